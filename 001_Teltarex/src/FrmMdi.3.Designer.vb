@@ -1,0 +1,53 @@
+Partial Class FrmMdi
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _menu_formation__8 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__9 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__10 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__11 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__12 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__13 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__14 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__15 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__16 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__17 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__18 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__19 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__20 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__21 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__22 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__23 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__24 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__25 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_formation__26 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_formation As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_sesam_organisme As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_sesam As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_1 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_2 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_3 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_4 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_5 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_6 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_7 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_8 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_9 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_10 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents _menu_logiciel_11 As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_logiciels As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_stock_approvisioner As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_stock_verifier As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_stock As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide_aide As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide_modeemploi As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide_Telemaintenance As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide_apropos As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide_simu As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide_fermerfenetre As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_aide As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents menu_vide As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents MainMenu1 As System.Windows.Forms.MenuStrip
+    Public WithEvents Timer1 As System.Windows.Forms.Timer
+    Public WithEvents Timer2 As System.Windows.Forms.Timer
+    Public WithEvents statut As System.Windows.Forms.Panel
+End Class

@@ -1,0 +1,55 @@
+Partial Class FrmMdi
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents outils As System.Windows.Forms.ToolStrip
+    Friend WithEvents ToolStripButton1 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton2 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton3 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton4 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton5 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton6 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton7 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton8 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton9 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton10 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton11 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton12 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton13 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton14 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripButton15 As System.Windows.Forms.ToolStripButton
+    Friend WithEvents message_fpatient As System.Windows.Forms.Label
+    Friend WithEvents Imageoutils As System.Windows.Forms.ImageList
+    Public WithEvents comm As System.Windows.Forms.Label
+    Friend WithEvents Tdate As System.Windows.Forms.Label
+    Friend WithEvents Theure As System.Windows.Forms.Label
+    Friend WithEvents TNomMedecin As System.Windows.Forms.Label
+    Friend WithEvents TNomMode As System.Windows.Forms.Label
+    Friend WithEvents DMPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DiagnosticTransmissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RelireCarteCPSToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DREDAnnulationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMaj As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ParamètresTransmissionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrescriptionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SpécialToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DécalageNuméroDeFactureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RéindexationDuRéférentielCCAMToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExporterLesGroupesDuneFactureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExporterLesGroupesB2DuneFactureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents VidageMémoireDeLaFactureToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LecteurSESAMVitaleToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents AnnuaireSanteToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAssistance As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RetraitementDesFichiersRSPToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents EPrescriptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents RechercheDeEPrescriptionsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparatorVSM As ToolStripSeparator
+    Friend WithEvents EnvoyerVoletDeSynthèseMédicaleVSMToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VersDMPPatientToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents VersAdresseMSSantéToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents ImprimerPourLePatientToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents menu_aide_AnyDesk As ToolStripMenuItem
+    Friend WithEvents teleAM As ToolStripMenuItem
+    Friend WithEvents DemandeDAccordPréalableToolStripMenuItem As ToolStripMenuItem
+    Friend WithEvents MiseÀJourManuelleToolStripMenuItem As ToolStripMenuItem
+End Class

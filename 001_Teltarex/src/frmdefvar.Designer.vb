@@ -1,0 +1,66 @@
+Partial Class frmdefvar
+    Inherits System.Windows.Forms.Form
+#Region "Code généré par le Concepteur Windows Form "
+    Public WithEvents _classe_5 As System.Windows.Forms.RadioButton
+    Public WithEvents Frame3D3 As System.Windows.Forms.GroupBox
+    Public WithEvents unite As System.Windows.Forms.TextBox
+    Public WithEvents max As System.Windows.Forms.TextBox
+    Public WithEvents min As System.Windows.Forms.TextBox
+    Public WithEvents nom As System.Windows.Forms.TextBox
+    Public WithEvents libelle As System.Windows.Forms.TextBox
+    Public WithEvents liste As System.Windows.Forms.ListBox
+    Public WithEvents cclasse As System.Windows.Forms.ComboBox
+    Public WithEvents cforme As System.Windows.Forms.ComboBox
+    Public WithEvents descriptif As System.Windows.Forms.TextBox
+    Public WithEvents _stype_4 As System.Windows.Forms.RadioButton
+    Public WithEvents _stype_2 As System.Windows.Forms.RadioButton
+    Public WithEvents _stype_1 As System.Windows.Forms.RadioButton
+    Public WithEvents _stype_3 As System.Windows.Forms.RadioButton
+    Public WithEvents _stype_5 As System.Windows.Forms.RadioButton
+    Public WithEvents _stype_0 As System.Windows.Forms.RadioButton
+    Public WithEvents lb_descriptif As System.Windows.Forms.Label
+    Public WithEvents lb_unite As System.Windows.Forms.Label
+    Public WithEvents lb_max As System.Windows.Forms.Label
+    Public WithEvents lb_min As System.Windows.Forms.Label
+    Public WithEvents lb_nom As System.Windows.Forms.Label
+    Public WithEvents lb_libelle As System.Windows.Forms.Label
+    Public WithEvents lb_liste As System.Windows.Forms.Label
+    Public WithEvents lb_classe As System.Windows.Forms.Label
+    Public WithEvents lb_forme As System.Windows.Forms.Label
+    Public WithEvents definition As System.Windows.Forms.GroupBox
+    Public WithEvents enregistre As System.Windows.Forms.Button
+    Public WithEvents retour As System.Windows.Forms.Button
+    Public WithEvents masque As System.Windows.Forms.Button
+    Public WithEvents annule As System.Windows.Forms.Button
+    Public WithEvents ajoute As System.Windows.Forms.Button
+    Public WithEvents efface As System.Windows.Forms.Button
+    Public WithEvents _choix_0 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_1 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_2 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_3 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_4 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_5 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_6 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_7 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_8 As System.Windows.Forms.TextBox
+    Public WithEvents _choix_9 As System.Windows.Forms.TextBox
+    Public WithEvents coef As System.Windows.Forms.TextBox
+    Public WithEvents lettre_clef As System.Windows.Forms.TextBox
+    Public WithEvents prix_ttc As System.Windows.Forms.TextBox
+    Public WithEvents prix_ss As System.Windows.Forms.TextBox
+    Public WithEvents unique As System.Windows.Forms.CheckBox
+    Public WithEvents calcul As System.Windows.Forms.CheckBox
+    Public WithEvents saisie As System.Windows.Forms.CheckBox
+    Public WithEvents suivie As System.Windows.Forms.CheckBox
+    Public WithEvents non_prescriptible As System.Windows.Forms.CheckBox
+    Public WithEvents liste_detaillee As System.Windows.Forms.CheckBox
+    Public WithEvents titre_cache As System.Windows.Forms.CheckBox
+    Public WithEvents _rmo_1 As System.Windows.Forms.RadioButton
+    Public WithEvents _rmo_2 As System.Windows.Forms.RadioButton
+    Public WithEvents _rmo_3 As System.Windows.Forms.RadioButton
+    Public WithEvents _rmo_0 As System.Windows.Forms.RadioButton
+    Public WithEvents lcoef As System.Windows.Forms.Label
+    Public WithEvents llettre_clef As System.Windows.Forms.Label
+    Public WithEvents Lprix As System.Windows.Forms.Label
+#End Region
+End Class

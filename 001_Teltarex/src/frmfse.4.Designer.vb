@@ -1,0 +1,64 @@
+Partial Friend Class frmfse
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+	Public WithEvents centente As System.Windows.Forms.ComboBox
+    Public WithEvents tdate As System.Windows.Forms.TextBox
+    Public WithEvents BPrintDEP As System.Windows.Forms.Button
+    Public WithEvents Label3 As System.Windows.Forms.Label
+    Public WithEvents SS_entente As System.Windows.Forms.GroupBox
+    Public WithEvents CFormuleAMC As System.Windows.Forms.ComboBox
+    Public WithEvents bparamformulefact As System.Windows.Forms.Button
+    Public WithEvents SSFrame3 As System.Windows.Forms.GroupBox
+    Public WithEvents SSFrame7 As System.Windows.Forms.GroupBox
+    Public WithEvents _ss_fse_TabPage1 As System.Windows.Forms.TabPage
+    Public WithEvents remarqueCCAM As System.Windows.Forms.TextBox
+    Public WithEvents cexo_tmCCAM As System.Windows.Forms.ComboBox
+    Public WithEvents Tnom As System.Windows.Forms.TextBox
+    Public WithEvents GridCCAM As AxMSFlexGridLib.AxMSFlexGrid
+    Public WithEvents _idf_0 As System.Windows.Forms.CheckBox
+    Public WithEvents _idf_1 As System.Windows.Forms.CheckBox
+    Public WithEvents _idf_2 As System.Windows.Forms.CheckBox
+    Public WithEvents _idf_3 As System.Windows.Forms.CheckBox
+    Public WithEvents modifie_acte As System.Windows.Forms.Button
+    Public WithEvents _x_8 As System.Windows.Forms.Label
+    Public WithEvents labexo As System.Windows.Forms.Label
+    Public WithEvents labID As System.Windows.Forms.Label
+    Public WithEvents lab_grid As System.Windows.Forms.Label
+    Public WithEvents LInfos As System.Windows.Forms.Label
+    Public WithEvents _y_0 As System.Windows.Forms.Label
+    Public WithEvents SSFrame9 As System.Windows.Forms.GroupBox
+    Public WithEvents _ss_fse_TabPage2 As System.Windows.Forms.TabPage
+    Public WithEvents tnbjours As System.Windows.Forms.TextBox
+    Public WithEvents TIdAT As System.Windows.Forms.TextBox
+    Public WithEvents TCodeAT As System.Windows.Forms.TextBox
+    Public WithEvents BAddAT As System.Windows.Forms.Button
+    Public WithEvents BModifAT As System.Windows.Forms.Button
+    Public WithEvents BSupprAT As System.Windows.Forms.Button
+    Public WithEvents Label13 As System.Windows.Forms.Label
+    Public WithEvents _zz_38 As System.Windows.Forms.Label
+    Public WithEvents _zz_36 As System.Windows.Forms.Label
+    Public WithEvents _zz_37 As System.Windows.Forms.Label
+    Public WithEvents SSFrame10 As System.Windows.Forms.GroupBox
+    Public WithEvents num_accident As System.Windows.Forms.TextBox
+    Public WithEvents cle_accident As System.Windows.Forms.TextBox
+    Public WithEvents _ddate_2 As System.Windows.Forms.TextBox
+    Public WithEvents CPieceAT As System.Windows.Forms.ComboBox
+    Public WithEvents PremSoins As System.Windows.Forms.CheckBox
+    Public WithEvents lab_nbjour As System.Windows.Forms.Label
+    Public WithEvents _l_2 As System.Windows.Forms.Label
+    Public WithEvents _l_4 As System.Windows.Forms.Label
+    Public WithEvents _l_3 As System.Windows.Forms.Label
+    Public WithEvents _zz_39 As System.Windows.Forms.Label
+    Public WithEvents FrAT As System.Windows.Forms.GroupBox
+    Public WithEvents _ss_fse_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents GridFse As AxMSFlexGridLib.AxMSFlexGrid
+    Public WithEvents Frame1 As System.Windows.Forms.GroupBox
+    Public WithEvents _ss_fse_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents ss_fse As System.Windows.Forms.TabControl
+    Public WithEvents retour As System.Windows.Forms.Button
+    Public WithEvents annule_frm As System.Windows.Forms.Button
+    Public WithEvents CFormuleAMCActe As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents CQualif As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents Label1 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+#End Region 
+End Class

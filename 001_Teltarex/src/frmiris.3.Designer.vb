@@ -1,0 +1,57 @@
+Partial Class frmiris
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents _zz_8 As System.Windows.Forms.Label
+    Public WithEvents _zz_9 As System.Windows.Forms.Label
+    Public WithEvents _zz_18 As System.Windows.Forms.Label
+    Public WithEvents _SSFrame2_0 As System.Windows.Forms.GroupBox
+    Public WithEvents CheckNon As System.Windows.Forms.CheckBox
+    Public WithEvents CheckOui As System.Windows.Forms.CheckBox
+    Public WithEvents _ChoixParcours_10 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_9 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_4 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_3 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_7 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_8 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_6 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_5 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_2 As System.Windows.Forms.RadioButton
+    Public WithEvents _ChoixParcours_1 As System.Windows.Forms.RadioButton
+    Public WithEvents BtnDeclaration As System.Windows.Forms.Button
+    Public WithEvents FrParcours As System.Windows.Forms.GroupBox
+    Public WithEvents CMedTrait As System.Windows.Forms.ComboBox
+    Public WithEvents tNumIdMed As System.Windows.Forms.TextBox
+    Public WithEvents tPrenomMed As System.Windows.Forms.TextBox
+    Public WithEvents tNomMed As System.Windows.Forms.TextBox
+    Public WithEvents BEnrMedTRait As System.Windows.Forms.Button
+    Public WithEvents BDelMedTrait As System.Windows.Forms.Button
+    Public WithEvents BVideChamps As System.Windows.Forms.Button
+    Public WithEvents Label6 As System.Windows.Forms.Label
+    Public WithEvents _zz_13 As System.Windows.Forms.Label
+    Public WithEvents Label5 As System.Windows.Forms.Label
+    Public WithEvents _zz_28 As System.Windows.Forms.Label
+    Public WithEvents _zz_29 As System.Windows.Forms.Label
+    Public WithEvents FrParcoursExt As System.Windows.Forms.GroupBox
+    Public WithEvents _z_6 As System.Windows.Forms.GroupBox
+    Public WithEvents _tabSesam_TabPage3 As System.Windows.Forms.TabPage
+    Public WithEvents confidentiel As System.Windows.Forms.TextBox
+    Public WithEvents _z_7 As System.Windows.Forms.GroupBox
+    Public WithEvents _tabSesam_TabPage4 As System.Windows.Forms.TabPage
+    Public WithEvents tabSesam As System.Windows.Forms.TabControl
+    Public WithEvents annule As System.Windows.Forms.Button
+    Public WithEvents BRetour As System.Windows.Forms.Button
+    Public WithEvents BForceCmuMutuelle As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
+    Public WithEvents ChoixParcours As Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray
+    Public WithEvents Label2 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents SSFrame1 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents SSFrame2 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents Tsituation As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents ancien_num_ss As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents cald As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents droits_amc As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents droits_amo As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents l_ident_mutuelle As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents tdate As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents z As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents zz As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+End Class

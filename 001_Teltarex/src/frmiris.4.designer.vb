@@ -1,0 +1,55 @@
+Partial Class frmiris
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents PrintDocument1 As System.Drawing.Printing.PrintDocument
+    Friend WithEvents PrintPreviewDialog1 As System.Windows.Forms.PrintPreviewDialog
+    Public WithEvents ACSA_TPCoordonne As System.Windows.Forms.Button
+    Public WithEvents ACSA_TopM As System.Windows.Forms.Button
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Public WithEvents ACSC_TPCoordonne As System.Windows.Forms.Button
+    Public WithEvents ACSC_TopM As System.Windows.Forms.Button
+    Friend WithEvents Label8 As System.Windows.Forms.Label
+    Public WithEvents ACSB_TPCoordonne As System.Windows.Forms.Button
+    Public WithEvents ACSB_TopM As System.Windows.Forms.Button
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Public WithEvents SortantDeCMU As System.Windows.Forms.Button
+    Public WithEvents GroupBox1 As System.Windows.Forms.GroupBox
+    Public WithEvents ContratACSTpSocialAMO As System.Windows.Forms.CheckBox
+    Public WithEvents AME_bt As System.Windows.Forms.Button
+    Public WithEvents _ChoixParcours_11 As RadioButton
+    Friend WithEvents bt_modifier_adr As System.Windows.Forms.Button
+    Friend WithEvents btnIMT As System.Windows.Forms.Button
+    Friend WithEvents btnInfosIMT As System.Windows.Forms.Button
+    Public WithEvents _ccim_0 As AdvancedCombobox
+    Public WithEvents ccim As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents _ccim_2 As AdvancedCombobox
+    Public WithEvents _ccim_1 As AdvancedCombobox
+    Public WithEvents btRechercher As Button
+    Friend WithEvents btAutre As Button
+    Public WithEvents _debald_0 As TextBox
+    Public WithEvents Label10 As Label
+    Public WithEvents _finald_0 As TextBox
+    Public WithEvents Label17 As Label
+    Public WithEvents Label18 As Label
+    Public WithEvents _debald_2 As TextBox
+    Public WithEvents Label14 As Label
+    Public WithEvents _finald_2 As TextBox
+    Public WithEvents Label15 As Label
+    Public WithEvents Label16 As Label
+    Public WithEvents _debald_1 As TextBox
+    Public WithEvents Label11 As Label
+    Public WithEvents _finald_1 As TextBox
+    Public WithEvents Label12 As Label
+    Public WithEvents Label13 As Label
+    Friend WithEvents _medald_0 As AdvancedCombobox
+    Public WithEvents medald As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents debald As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents finald As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Friend WithEvents _medald_2 As AdvancedCombobox
+    Friend WithEvents _medald_1 As AdvancedCombobox
+    Friend WithEvents btQrCode As System.Windows.Forms.Button
+    Public WithEvents T_CSR As System.Windows.Forms.TextBox
+    Public WithEvents Label19 As System.Windows.Forms.Label
+    Public WithEvents htp As System.Windows.Forms.CheckBox
+    Friend WithEvents cbNirFictif As System.Windows.Forms.ComboBox
+End Class

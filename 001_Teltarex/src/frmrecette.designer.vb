@@ -1,0 +1,54 @@
+Partial Class frmrecette
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents date_depot As System.Windows.Forms.TextBox
+    Public WithEvents montant As System.Windows.Forms.TextBox
+    Public WithEvents banque As System.Windows.Forms.ComboBox
+    Public WithEvents _paye_6 As System.Windows.Forms.CheckBox
+    Public WithEvents _paye_4 As System.Windows.Forms.CheckBox
+    Public WithEvents _paye_3 As System.Windows.Forms.CheckBox
+    Public WithEvents _paye_1 As System.Windows.Forms.CheckBox
+    Public WithEvents _paye_0 As System.Windows.Forms.CheckBox
+    Public WithEvents _paye_2 As System.Windows.Forms.CheckBox
+    Public WithEvents _paye_5 As System.Windows.Forms.CheckBox
+    Public WithEvents _mode_6 As System.Windows.Forms.CheckBox
+    Public WithEvents _mode_3 As System.Windows.Forms.CheckBox
+    Public WithEvents _mode_5 As System.Windows.Forms.CheckBox
+    Public WithEvents _mode_4 As System.Windows.Forms.CheckBox
+    Public WithEvents _mode_2 As System.Windows.Forms.CheckBox
+    Public WithEvents _mode_1 As System.Windows.Forms.CheckBox
+    Public WithEvents l_num_cheque As System.Windows.Forms.Label
+    Public WithEvents _l_4 As System.Windows.Forms.Label
+    Public WithEvents _l_3 As System.Windows.Forms.Label
+    Public WithEvents _l_2 As System.Windows.Forms.Label
+    Public WithEvents _l_1 As System.Windows.Forms.Label
+    Public WithEvents _l_0 As System.Windows.Forms.Label
+    Public WithEvents ssModeReglement As System.Windows.Forms.GroupBox
+    Public WithEvents paiement_annee As System.Windows.Forms.CheckBox
+    Public WithEvents BImprimer As System.Windows.Forms.Button
+    Public WithEvents Paiement_cabinet As System.Windows.Forms.CheckBox
+    Public WithEvents limpaye As System.Windows.Forms.ListBox
+    Public WithEvents paiement_jour As System.Windows.Forms.CheckBox
+    Public WithEvents paiement_tous As System.Windows.Forms.CheckBox
+    Public WithEvents frame_impaye As System.Windows.Forms.GroupBox
+    Public WithEvents lpaye As System.Windows.Forms.ListBox
+    Public WithEvents frame_paye As System.Windows.Forms.GroupBox
+    Public WithEvents enregistre As System.Windows.Forms.Button
+    Public WithEvents retour As System.Windows.Forms.Button
+    Public WithEvents imprime As System.Windows.Forms.Button
+    Public WithEvents annule As System.Windows.Forms.Button
+    Public WithEvents ajoute As System.Windows.Forms.Button
+    Public WithEvents efface As System.Windows.Forms.Button
+    Public WithEvents bouton_doc_fin As System.Windows.Forms.Button
+    Public WithEvents bouton_doc_suivant As System.Windows.Forms.Button
+    Public WithEvents bouton_doc_debut As System.Windows.Forms.Button
+    Public WithEvents bouton_doc_precedent As System.Windows.Forms.Button
+    Public WithEvents protection As protectionbouton
+    Public WithEvents _bcreateDRE_0 As System.Windows.Forms.Button
+    Public WithEvents BEdit As System.Windows.Forms.Button
+    Public WithEvents _zz_5 As System.Windows.Forms.Button
+    Public WithEvents _zz_4 As System.Windows.Forms.Button
+    Public WithEvents _zz_3 As System.Windows.Forms.Button
+    Public WithEvents administration As System.Windows.Forms.Button
+    Public WithEvents _bcreateDRE_1 As System.Windows.Forms.Button
+End Class

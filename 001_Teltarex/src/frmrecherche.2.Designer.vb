@@ -1,0 +1,64 @@
+Partial Class frmrecherche
+    Inherits System.Windows.Forms.Form
+#Region "Windows Form Designer generated code "
+    Public WithEvents _cvariable_1 As System.Windows.Forms.ComboBox
+    Public WithEvents _type_gen_0 As System.Windows.Forms.RadioButton
+    Public WithEvents _type_bio_0 As System.Windows.Forms.RadioButton
+    Public WithEvents _x_44 As System.Windows.Forms.Label
+    Public WithEvents _x_45 As System.Windows.Forms.Label
+    Public WithEvents _y_15 As System.Windows.Forms.GroupBox
+    Public WithEvents _age_12 As System.Windows.Forms.TextBox
+    Public WithEvents _age_13 As System.Windows.Forms.TextBox
+    Public WithEvents _age_14 As System.Windows.Forms.TextBox
+    Public WithEvents _age_15 As System.Windows.Forms.TextBox
+    Public WithEvents _x_30 As System.Windows.Forms.Label
+    Public WithEvents _x_39 As System.Windows.Forms.Label
+    Public WithEvents _x_40 As System.Windows.Forms.Label
+    Public WithEvents _x_41 As System.Windows.Forms.Label
+    Public WithEvents _x_42 As System.Windows.Forms.Label
+    Public WithEvents _x_43 As System.Windows.Forms.Label
+    Public WithEvents _y_14 As System.Windows.Forms.GroupBox
+    Public WithEvents _tdate_8 As System.Windows.Forms.TextBox
+    Public WithEvents _tdate_9 As System.Windows.Forms.TextBox
+    Public WithEvents _x_28 As System.Windows.Forms.Label
+    Public WithEvents _x_29 As System.Windows.Forms.Label
+    Public WithEvents _y_13 As System.Windows.Forms.GroupBox
+    Public WithEvents _nom_4 As System.Windows.Forms.TextBox
+    Public WithEvents _x_19 As System.Windows.Forms.Label
+    Public WithEvents SSFrame4 As System.Windows.Forms.GroupBox
+    Public WithEvents _onglet_TabPage7 As System.Windows.Forms.TabPage
+    Public WithEvents _onglet_TabPage8 As System.Windows.Forms.TabPage
+    Public WithEvents onglet As System.Windows.Forms.TabControl
+    Public WithEvents t_aide As System.Windows.Forms.PictureBox
+    Public WithEvents efface As System.Windows.Forms.Button
+    Public WithEvents ajoute As System.Windows.Forms.Button
+    Public WithEvents annule As System.Windows.Forms.Button
+    Public WithEvents imprime As System.Windows.Forms.Button
+    Public WithEvents retour As System.Windows.Forms.Button
+    Public WithEvents enregistre As System.Windows.Forms.Button
+    Public WithEvents Label2 As System.Windows.Forms.Label
+    Public WithEvents tout As System.Windows.Forms.GroupBox
+    Public WithEvents Label3 As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents TAge As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents age As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents auto_Renamed As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
+    Public WithEvents b_critere As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
+    Public WithEvents critere As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents cvariable As Microsoft.VisualBasic.Compatibility.VB6.ComboBoxArray
+    Public WithEvents liste As Microsoft.VisualBasic.Compatibility.VB6.ListBoxArray
+    Public WithEvents lprofession As Microsoft.VisualBasic.Compatibility.VB6.ListBoxArray
+    Public WithEvents nb_enfant As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents nom As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents osexe As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents sexe As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents situation As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents tdate As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents type_bio As Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray
+    Public WithEvents type_gen As Microsoft.VisualBasic.Compatibility.VB6.RadioButtonArray
+    Public WithEvents var_max As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents var_min As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents x As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents y As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents zz As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+#End Region
+End Class

@@ -1,0 +1,54 @@
+Partial Class param
+    Inherits System.Windows.Forms.Form
+
+    Public WithEvents ListOF As System.Windows.Forms.ListBox
+    Public WithEvents Command44 As System.Windows.Forms.Button
+    Public WithEvents Command43 As System.Windows.Forms.Button
+    Public WithEvents Command42 As System.Windows.Forms.Button
+    Public WithEvents _Frame1_11 As System.Windows.Forms.GroupBox
+    Public WithEvents Picture1 As System.Windows.Forms.PictureBox
+    Public WithEvents wanadoo_mail As System.Windows.Forms.TextBox
+    Public WithEvents wanadoo_pwd As System.Windows.Forms.TextBox
+    Public WithEvents wanadoo_id As System.Windows.Forms.TextBox
+    Public WithEvents Command23 As System.Windows.Forms.Button
+    Public WithEvents Command22 As System.Windows.Forms.Button
+    Public WithEvents Command19 As System.Windows.Forms.Button
+    Public WithEvents Label24 As System.Windows.Forms.Label
+    Public WithEvents Label23 As System.Windows.Forms.Label
+    Public WithEvents Label22 As System.Windows.Forms.Label
+    Public WithEvents _Frame1_7 As System.Windows.Forms.GroupBox
+    Public WithEvents Command40 As System.Windows.Forms.Button
+    Public WithEvents Picture2 As System.Windows.Forms.PictureBox
+    Public WithEvents Command29 As System.Windows.Forms.Button
+    Public WithEvents Command28 As System.Windows.Forms.Button
+    Public WithEvents Command27 As System.Windows.Forms.Button
+    Public WithEvents Label27 As System.Windows.Forms.Label
+    Public WithEvents _Frame1_5 As System.Windows.Forms.GroupBox
+    Public WithEvents bsvisible As System.Windows.Forms.CheckBox
+    Public WithEvents bsminutes As System.Windows.Forms.TextBox
+    Public WithEvents Command26 As System.Windows.Forms.Button
+    Public WithEvents Command25 As System.Windows.Forms.Button
+    Public WithEvents Command24 As System.Windows.Forms.Button
+    Public WithEvents bspass As System.Windows.Forms.TextBox
+    Public WithEvents bsuser As System.Windows.Forms.TextBox
+    Public WithEvents autoloadbs As System.Windows.Forms.CheckBox
+    Public WithEvents lienbs As System.Windows.Forms.CheckBox
+    Public WithEvents Picture3 As System.Windows.Forms.PictureBox
+    Public WithEvents Label28 As System.Windows.Forms.Label
+    Public WithEvents Label26 As System.Windows.Forms.Label
+    Public WithEvents Label25 As System.Windows.Forms.Label
+    Public WithEvents _Frame1_6 As System.Windows.Forms.GroupBox
+    Public WithEvents cbAC_Ouvrir As System.Windows.Forms.Button
+    Public WithEvents cbAC_PJ As System.Windows.Forms.CheckBox
+    Public WithEvents tbAC_DossierAPIMAIL As System.Windows.Forms.TextBox
+    Public WithEvents _obAC_Messagerie_0 As System.Windows.Forms.RadioButton
+    Public WithEvents _obAC_Messagerie_1 As System.Windows.Forms.RadioButton
+    Public WithEvents Picture4 As System.Windows.Forms.PictureBox
+    Public WithEvents Command32 As System.Windows.Forms.Button
+    Public WithEvents Command31 As System.Windows.Forms.Button
+    Public WithEvents Command30 As System.Windows.Forms.Button
+    Public WithEvents lblAC_Info As System.Windows.Forms.Label
+    Public WithEvents Label38 As System.Windows.Forms.Label
+    Public WithEvents Label29 As System.Windows.Forms.Label
+    Public WithEvents _Frame1_8 As System.Windows.Forms.GroupBox
+End Class

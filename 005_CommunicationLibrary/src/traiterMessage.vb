@@ -1,0 +1,221 @@
+Imports Teleservices
+Imports System.IO
+Imports System.IO.Compression
+Imports DMPLibrary.Tools
+
+Public Module traiterMessage
+    Public CDAEnCours As DMPLibrary.Tools.CDAReader.CDAFile
+    Public forcerIdentPatientCDA As Integer = -1
+
+    Sub interpreteMessageDossierLoc(fol As String, Optional ajoutHistorique As Boolean = True)
+        Dim dateDossier As Date
+        ' Only folders named exactly in this 18-digit form are handled; any other name is ignored
+        ' without a log entry.
+        If Date.TryParseExact(Path.GetFileName(fol), "yyyyMMddmmssffffff", System.Globalization.CultureInfo.InvariantCulture, System.Globalization.DateTimeStyles.None, dateDossier) Then
+            If File.Exists(fol & "/entete.txt") Then
+                Dim isIxranix As Boolean = False
+                ' Urgent DGS alerts are shown only when the host is IXRANIX.
+                If nomApplication = "IXRANIX" Then isIxranix = True Else isIxranix = False
+                traiteMessage(fol, isIxranix, ajoutHistorique)
+            End If
+
+        End If
+
+    End Sub
+    Function chargerFichierCDALoc(ByVal memPJ As MemoryStream, ByVal folderPath As String, ByVal emetteur As String, ByRef annule As Boolean) As String
+        ' CDAEnCours is set before the host is called, and traiteMessage reads it afterwards.
+        ' Nothing cancels the load without calling the host.
+        CDAEnCours = CDAReader.getBinaryFileFromCDA(memPJ)
+        If (CDAEnCours Is Nothing) Then
+            annule = True
+            Return ""
+        End If
+        Return Communication_librairie.chargerFichierCDA(memPJ, folderPath, emetteur, annule)
+    End Function
+
+    ''' <summary>
+    ''' Returns False if a CDA is cancelled or any entry throws.
+    ''' </summary>
+    Function traiteMessage(folderPath As String, Optional afficheDGSUrgent As Boolean = False, Optional ajoutHistorique As Boolean = True) As Boolean
+
+        Dim stream As New FileStream(folderPath & "/entete.txt", FileMode.Open)
+        Dim referenceMessage As String = StreamUtil.getStandardStringFromStream(stream)
+        stream.Close()
+        Dim namespaceFirstLine As Boolean = False
+        Dim strToSearchNW As String = "XDM/1.0/DDM"
+        ' XDM headers decide both CDA loading and which files are attached.
+        If referenceMessage.Contains(strToSearchNW) Then namespaceFirstLine = True
+
+        Dim HNETHNETMessage As Boolean = False
+        Dim strToSearchNW2 As String = "HNET.1/MSG"
+        If referenceMessage.Contains(strToSearchNW2) Then HNETHNETMessage = True
+
+        Log("Traitement du message " & folderPath)
+
+        ' The subject falls back to entete when the header has fewer than three lines.
+        Dim ligneSujet As String = entete
+        ' Header lines are split on CR, so any line after the first may start with LF. Element 0
+        ' goes to setMedecin, and element 1 is the sender and the DGS marker.
+        Dim splEntete() As String = referenceMessage.Split(vbCr)
+        Communication_librairie.setMedecin(splEntete(0))
+
+        If splEntete.Length > 2 Then
+            splEntete(2) = splEntete(2).Replace(vbLf, "")
+            ligneSujet = splEntete(2)
+        End If
+
+        Dim flagOK As Boolean = True
+        Dim contientPDF As Boolean = False
+
+        'Ajout des PJ zip
+        For Each fichier As String In Directory.EnumerateFiles(folderPath)
+
+            If Path.GetFileName(fichier) = "entete.txt" Then Continue For
+
+            If path.getextension(fichier).ToUpper = ".ZIP" Then
+                stream = New FileStream(fichier, FileMode.Open)
+
+                Dim zpFile As New ZipArchive(stream, ZipArchiveMode.Read)
+                Dim memPJ As IO.MemoryStream
+                Dim memPJStream As Stream
+
+                For Each ze As ZipArchiveEntry In zpFile.Entries
+                    ' Directory entries have an empty Name and are skipped.
+                    If ze.Name.Length > 0 Then
+
+                        Dim zipEntryStream As IO.Stream = ze.Open
+
+                        memPJ = New MemoryStream()
+
+                        memPJStream = memPJ
+                        StreamUtil.CopyTo(zipEntryStream, memPJStream)
+                        memPJ = memPJStream
+                        ' The entry is copied into memory and rewound, so the reader starts at its
+                        ' first byte.
+                        memPJ.Position = 0
+
+
+                        memPJ.Position = 0
+
+                        Try
+                            'traitement fichier selon l'extension
+                            If Right(ze.Name, 3).ToUpper = "XML" Then
+                                ' Only XML entries of IHE_XDM.ZIP other than METADATA.XML are
+                                ' loaded as CDA, and only for XDM headers.
+                                If namespaceFirstLine And path.getfilename(fichier).toupper = "IHE_XDM.ZIP" And ze.Name.ToUpper <> "METADATA.XML" Then
+                                    Dim IdentifiantMedecin As String = splEntete(1)
+                                    Dim annule As Boolean = False
+                                    Dim nomDocumentDansBase = chargerFichierCDALoc(memPJ, folderPath, IdentifiantMedecin, annule)
+                                    ' A cancelled CDA ends the whole message at once: later
+                                    ' entries, later files and the attachment pass below are
+                                    ' skipped, and the function returns False.
+                                    If annule = True Then
+
+                                        flagOK = False
+
+                                        If ajoutHistorique Then
+                                            Dim ipp As INDIVIDU_INS = OutilsCDA.getInformationsPatient(splEntete)
+                                            Communication_librairie.ajouteHistoriqueCDAPatientInconnu(folderPath, splEntete)
+
+                                        End If
+                                        memPJ.Close()
+                                        zipEntryStream.Close()
+                                        zpFile.Dispose()
+                                        zpFile = Nothing
+                                        stream.Close()
+                                        stream = Nothing
+                                        Return False
+                                    End If
+
+                                    ' recherche du PDF
+                                    For Each fich As String In Directory.EnumerateFiles(folderPath)
+                                        If path.getextension(fich).ToUpper = ".PDF" Then contientPDF = True : Exit For
+                                    Next
+
+                                    ' History is updated unless the folder holds a PDF and the CDA
+                                    ' type is SYNTH.
+                                    If contientPDF = False Or Not (CDAEnCours.codeTypeCDA = "SYNTH") Then
+                                        Communication_librairie.majHistoriqueDocument(nomDocumentDansBase)
+
+                                    End If
+
+                                End If
+
+                            End If
+                        Catch ex As Exception
+                            ' An error marks the message as failed but processing continues; the
+                            ' Finally block still closes both entry streams.
+                            flagOK = False
+                            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+                        Finally
+
+                            memPJ.Close()
+                            zipEntryStream.Close()
+
+                        End Try
+
+                    End If
+
+                Next
+
+                zpFile.Dispose()
+                zpFile = Nothing
+                stream.Close()
+                stream = Nothing
+            Else
+
+                'gestion messages DGS
+                If splEntete(1).ToUpper.Contains("DGS-URGENT") Then
+                    If afficheDGSUrgent Then
+                        Dim first As Integer = entete.IndexOf(vbCrLf)
+                        Dim second As Integer = entete.IndexOf(vbCrLf, first + 1)
+                        Dim third As Integer = entete.IndexOf(vbCrLf, second + 1)
+                        ' Keeps the text from the third CRLF on, that CRLF included. For
+                        ' "a\r\nb\r\nc\r\nmsg", third is 7 and message is "\r\nmsg".
+                        Dim message As String = entete.Substring(third, entete.Length - third)
+
+                        Try
+                            MessageUrgent._MessageUrgent(message)
+                            ' The folder is deleted only after the alert has been shown without
+                            ' error.
+                            Directory.Delete(folderPath, True)
+                        Catch ex As Exception
+                            MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+                        End Try
+                    End If
+
+                End If
+
+
+            End If
+        Next
+
+
+        ' Recherche et traitement du cda
+        For Each fichier As String In Directory.EnumerateFiles(folderPath)
+            If (Path.GetFileName(fichier) = "entete.txt") Then
+                Continue For
+            End If
+
+            ' And binds tighter than Or, so PDFs are always attached, while other files are
+            ' attached only when no CDA is held and the header is not XDM. CDAEnCours is
+            ' module-level and not cleared here, so it may still hold a CDA from an earlier call.
+            If CDAEnCours Is Nothing And namespaceFirstLine = False Or Path.GetExtension(fichier).ToUpper = ".PDF" Then
+
+                Dim dosMed As INDIVIDU_INS = OutilsCDA.getInformationsPatient(splEntete)
+                ' Without a patient identity in the header, the file is skipped silently.
+                If dosMed IsNot Nothing Then
+                    If Path.GetExtension(fichier).ToUpper = ".PDF" Then contientPDF = True
+
+                    Communication_librairie.addLog("Ajout des pieces jointes dans le dossier patient pour : " & dosMed.nom_naissance.ToUpper & " " & dosMed.prenom.ToLower & " (" & dosMed.DateNaissance & ")")
+                    Communication_librairie.ajouterPiecesJointesDossierPatient(namespaceFirstLine, fichier, splEntete(0), ligneSujet, dosMed.nom_naissance, dosMed.prenom, dosMed.DateNaissance)
+                End If
+
+            End If
+
+        Next
+
+        Return flagOK
+    End Function
+
+End Module

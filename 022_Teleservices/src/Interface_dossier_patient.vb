@@ -1,0 +1,13 @@
+Imports DMPLibrary
+Imports System.Drawing.Bitmap
+Imports System.Drawing.Imaging
+Imports System.Drawing.Printing
+Imports System.Security.Cryptography.X509Certificates
+Imports Spire.Pdf
+Imports System.Drawing.Drawing2D
+Imports System.Drawing.Rectangle
+Imports System.Math
+Imports System.Windows.Forms
+Imports System.Net.Mail
+Imports System.Exception
+Imports DMPLibrary.CDAmedical

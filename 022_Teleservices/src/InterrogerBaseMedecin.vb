@@ -1,0 +1,3 @@
+Option Strict Off
+Option Explicit On
+Imports System.ServiceModel

@@ -1,0 +1,3 @@
+Imports Teleservices
+Namespace Global.Structures_publiques_generales
+End Namespace

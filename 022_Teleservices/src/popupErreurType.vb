@@ -1,0 +1,15 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.Windows.Forms
+Imports System.Drawing.Printing
+
+''' <summary>
+''' Values start at 1 and rise with severity. afficherPopUp defaults to erreur.
+''' </summary>
+Public Enum popupErreurType
+    info = 1
+    avertissemnt = 2
+    erreur = 3
+    erreurCritique = 4
+End Enum

@@ -1,0 +1,5 @@
+Option Strict Off
+Option Explicit On
+
+Imports System.ServiceModel
+Imports System.Web.Services

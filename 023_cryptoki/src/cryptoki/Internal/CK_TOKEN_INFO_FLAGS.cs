@@ -1,0 +1,30 @@
+using System;
+
+namespace cryptoki.Internal {
+	/// <summary>
+	/// Bit values follow the PKCS #11 token flags and must not be renumbered; values 0x10 and
+	/// 0x1000-0x8000 are unused here, so tests should mask single bits rather than compare whole
+	/// values.
+	/// </summary>
+	[Flags]
+	internal enum CK_TOKEN_INFO_FLAGS : uint {
+		CKF_RNG = 0x000001,
+		CKF_WRITE_PROTECTED = 0x000002,
+		CKF_LOGIN_REQUIRED = 0x000004,
+		CKF_USER_PIN_INITIALIZED = 0x000008,
+		CKF_RESTORE_KEY_NOT_NEEDED = 0x000020,
+		CKF_CLOCK_ON_TOKEN = 0x000040,
+		CKF_PROTECTED_AUTHENTICATION_PATH = 0x000100,
+		CKF_DUAL_CRYPTO_OPERATIONS = 0x000200,
+		CKF_TOKEN_INITIALIZED = 0x000400,
+		CKF_SECONDARY_AUTHENTICATION = 0x000800,
+		CKF_USER_PIN_COUNT_LOW = 0x010000,
+		CKF_USER_PIN_FINAL_TRY = 0x020000,
+		CKF_USER_PIN_LOCKED = 0x040000,
+		CKF_USER_PIN_TO_BE_CHANGED = 0x080000,
+		CKF_SO_PIN_COUNT_LOW = 0x100000,
+		CKF_SO_PIN_FINAL_TRY = 0x200000,
+		CKF_SO_PIN_LOCKED = 0x400000,
+		CKF_SO_PIN_TO_BE_CHANGED = 0x800000
+	}
+}
