@@ -1,4 +1,7 @@
 Module vistareconnect
+    Sub Main()
+        win8reconnectnetdrives()
+    End Sub
     Private Const VER_PLATFORM_WIN32s As Short = 0
     Private Const VER_PLATFORM_WIN32_WINDOWS As Short = 1
     Private Const VER_PLATFORM_WIN32_NT As Short = 2
@@ -443,7 +446,7 @@ ByVal OldString As Integer) As Integer
 
         Dim length As Integer
         ' Without a null terminator the whole buffer, including any padding, is returned.
-        length = InStr(buffer, Chr$(0))
+        length = InStr(buffer, Chr(0))
         If length > 0 Then
             StringFromBuffer = Left$(buffer, length - 1)
         Else

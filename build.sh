@@ -1,0 +1,6 @@
+#!/bin/bash
+# Restores and builds the solution, the native stand-ins and the template databases.
+set -e
+cd "$(dirname "$0")"
+[ -f stubs/native/Makefile ] && make -s -C stubs/native
+dotnet build Teltarex.sln -nologo -v q -clp:ErrorsOnly

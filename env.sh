@@ -1,0 +1,12 @@
+# Sourced by test.sh and start.sh: the run-time settings of the Windows stand-ins.
+# WIN_DRIVE_ROOT is the folder under which drive X: is the folder x (c:\teltarex -> $WIN_DRIVE_ROOT/c/teltarex).
+TOP="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
+NATIVE="$TOP/stubs/native/lib"
+export WIN_DRIVE_ROOT="${WIN_DRIVE_ROOT:-$TOP/.run/root}"
+mkdir -p "$WIN_DRIVE_ROOT/c"
+export LD_LIBRARY_PATH="$NATIVE${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
+RUNENV=(env)
+[ -f "$NATIVE/libwinpath.so" ] && RUNENV=(env "LD_PRELOAD=$NATIVE/libwinpath.so")
+# Windows run under Xvfb where no display is set.
+XRUN=()
+[ -z "${DISPLAY:-}" ] && XRUN=(xvfb-run -a -s "-screen 0 1280x1024x24")
