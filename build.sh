@@ -3,4 +3,5 @@
 set -e
 cd "$(dirname "$0")"
 [ -f stubs/native/Makefile ] && make -s -C stubs/native
+make -s -C stubs/dorroro
 dotnet build Teltarex.sln -nologo -v q -clp:ErrorsOnly

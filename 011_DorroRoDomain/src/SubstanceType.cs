@@ -15,7 +15,8 @@ namespace DorroRo.Domain
         /// <summary>
         /// ACTIVE_EXCIPIENT is 2, the last member.
         /// </summary>
-        SUBSTANCETYPE_ACTIVE_EXCIPIENT = 2
+        SUBSTANCETYPE_ACTIVE_EXCIPIENT = 2,
+        ActivePrinciple = SUBSTANCETYPE_ACTIVE_PRINCIPLE
 
 	}
 }
