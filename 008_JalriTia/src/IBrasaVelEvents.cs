@@ -11,7 +11,7 @@ namespace JalriTia
     [System.Runtime.InteropServices.GuidAttribute("ED511FA4-7A52-11D3-9F7C-00A0D2165AC9")]
     [System.Runtime.InteropServices.InterfaceTypeAttribute(System.Runtime.InteropServices.ComInterfaceType.InterfaceIsIDispatch)]
     [System.Runtime.InteropServices.ComImport()]
-    public interface IBrasaVelEvents
+    public interface _DBrasaVelEvents
     {
         
         /// <summary>

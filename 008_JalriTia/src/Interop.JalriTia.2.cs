@@ -8,8 +8,8 @@ namespace JalriTia {
     [System.Runtime.InteropServices.GuidAttribute("ED511FA5-7A52-11D3-9F7C-00A0D2165AC9")]
     [System.Runtime.InteropServices.TypeLibTypeAttribute(((short)(38)))]
     [System.Runtime.InteropServices.ClassInterfaceAttribute(System.Runtime.InteropServices.ClassInterfaceType.None)]
-    [System.Runtime.InteropServices.ComSourceInterfacesAttribute("JalriTia.IBrasaVelEvents\0\0")]
-    public class BrasaVelClass : _DBrasaVel, BrasaVel, _DBrasaVelEvents_Event {
+    [System.Runtime.InteropServices.ComSourceInterfacesAttribute("JalriTia._DBrasaVelEvents\0\0")]
+    public partial class BrasaVelClass : _DBrasaVel, BrasaVel, _DBrasaVelEvents_Event {
         
         /// <summary>
         /// DISPID: 2

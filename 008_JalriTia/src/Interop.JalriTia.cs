@@ -7,14 +7,14 @@ namespace JalriTia
 
 
     /// <summary>
-    /// Implements IBrasaVelEvents and forwards each incoming event to the matching public delegate
+    /// Implements _DBrasaVelEvents and forwards each incoming event to the matching public delegate
     /// field. A field left null makes that event a silent no-op, so callers subscribe only to what
     /// they need. ClassInterfaceType.None keeps COM from seeing a generated class interface, so the
     /// object is reached only through the events interface.
     /// </summary>
     [global::System.Runtime.InteropServices.ClassInterface(global::System.Runtime.InteropServices.ClassInterfaceType.None)]
     [global::System.Runtime.InteropServices.TypeLibType(global::System.Runtime.InteropServices.TypeLibTypeFlags.FHidden)]
-    public sealed class EventSinkHelper : global::JalriTia.IBrasaVelEvents
+    public sealed class EventSinkHelper : global::JalriTia._DBrasaVelEvents
     {
         /// <summary>
         /// Each delegate field is public so wiring code can assign or clear it directly. Setting a

@@ -16,9 +16,12 @@ namespace JalriTia
     {
         
         /// <summary>
-        /// DispId 2 comes first because DispId 1 is not declared here. Renumbering any member makes
+        /// DispId 1 is the AlertDlg property. Renumbering any member makes
         /// Invoke run a different component method, with no compile-time error.
         /// </summary>
+        [System.Runtime.InteropServices.DispIdAttribute(1)]
+        bool AlertDlg { get; set; }
+        
         [System.Runtime.InteropServices.DispIdAttribute(2)]
         [System.Runtime.CompilerServices.MethodImplAttribute(System.Runtime.CompilerServices.MethodImplOptions.PreserveSig | System.Runtime.CompilerServices.MethodImplOptions.InternalCall)]
         bool EventTransaction(double dMontant, int lDevise);

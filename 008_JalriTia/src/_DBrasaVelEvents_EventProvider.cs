@@ -2478,9 +2478,9 @@ namespace JalriTia
 
     public void Dispose()
     {
-        // Finalize runs the cleanup directly. SuppressFinalize then keeps the garbage collector
+        // Runs the finalizer's cleanup directly. SuppressFinalize then keeps the garbage collector
         // from running the finalizer a second time for this object.
-        Finalize();
+        Cleanup();
         System.GC.SuppressFinalize(this);
     }
 }

@@ -39,7 +39,21 @@ namespace TLSi_AssertionLibrary
             CPS_UNDEFINED = 0,
             CPS_NON_PRESENTE = 1,
             CPS_CHANGED = 2,
-            CPS_ACTIVE = 3
+            CPS_ACTIVE = 3,
+            CPS_FALSE_CODE = 4,
+            // noms lus par les appelants
+            CpsStatusNotUsed = CPS_UNDEFINED,
+            CPS_ABSENT = CPS_NON_PRESENTE,
+            CPS_INSERTED_CODE_OK = CPS_ACTIVE
+        };
+
+        /// <summary>
+        /// Statut rendu par initialiserCarteVitale, sous le nom que lisent les appelants.
+        /// </summary>
+        public enum Statut_Lecteur
+        {
+            STATUT_NON_PRET = NFCReader.Statut_Lecteur.STATUT_NON_PRET,
+            CarteLue = NFCReader.Statut_Lecteur.STATUT_PRET
         };
 
         private bool generationAssertionPS;
@@ -198,6 +212,8 @@ namespace TLSi_AssertionLibrary
             {
                 if (psSignProv.EtatSession == SessionStatus.PinActif)
                     return CPS_Status.CPS_ACTIVE;
+                else if (psSignProv.EtatSession == SessionStatus.PinFaux)
+                    return CPS_Status.CPS_FALSE_CODE;
                 else
                 {
                     // When not logged in, a card still in its slot counts as changed, and no slot
