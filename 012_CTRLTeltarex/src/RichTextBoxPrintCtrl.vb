@@ -1,96 +1,36 @@
 Imports System.Drawing.Printing
 Public Class RichTextBoxPrintCtrl
     Inherits CtrTeltarexDotnet.AdvRichTextBox
-    Private Structure CHARRANGE
-        Public cpMin As Integer
-        Public cpMax As Integer
-    End Structure
-
-    Private Structure FORMATRANGE
-        Public hdc As IntPtr
-        Public hdcTarget As IntPtr
-        Public rc As RECT
-        Public rcPage As RECT
-        Public chrg As CHARRANGE
-    End Structure
-
-    Private Structure RECT
-        Public Left As Integer
-        Public Top As Integer
-        Public Right As Integer
-        Public Bottom As Integer
-    End Structure
-
-    ''' <summary>
-    ''' EM_FORMATRANGE measures in twips, but PrintPageEventArgs bounds are in hundredths of an
-    ''' inch; this factor scales one to the other, so a 100 margin becomes 1500.
-    ''' </summary>
-    Private Const AnInch As Double = 15
-
-    <System.Runtime.InteropServices.DllImport("USER32", EntryPoint:="SendMessageA", ExactSpelling:=True, CharSet:=System.Runtime.InteropServices.CharSet.Ansi, SetLastError:=True)> Private Shared Function SendMessage(ByVal hWnd As IntPtr, ByVal msg As Integer, ByVal wp As IntPtr, ByVal lp As IntPtr) As IntPtr
-    End Function
-
-    Private Const WM_USER As Integer = &H400
-
-    Private Const EM_FORMATRANGE As Integer = WM_USER + 57
-
     ''' <summary>
     ''' Returns the index of the first character that did not fit on this page; pass it back as
     ''' charFrom for the next page.
     ''' </summary>
     Public Function Print(ByVal charFrom As Integer, ByVal charTo As Integer, ByVal e As System.Drawing.Printing.PrintPageEventArgs) As Integer
-
-        Dim cr As CHARRANGE
-
-        Dim fr As FORMATRANGE
-
-        Dim hdc As IntPtr
-
-        cr.cpMin = charFrom
-        cr.cpMax = charTo
-
-        With fr
-            .chrg = cr
-            .rc.Top = CInt(e.MarginBounds.Top * AnInch)
-            .rc.Bottom = CInt(e.MarginBounds.Bottom * AnInch)
-            .rc.Left = CInt(e.MarginBounds.Left * AnInch)
-            .rc.Right = CInt(e.MarginBounds.Right * AnInch)
-            .rcPage.Top = CInt(e.PageBounds.Top * AnInch)
-            .rcPage.Bottom = CInt(e.PageBounds.Bottom * AnInch)
-            .rcPage.Left = CInt(e.PageBounds.Left * AnInch)
-            .rcPage.Right = CInt(e.PageBounds.Right * AnInch)
-
-            ' Graphics stays locked from GetHdc until ReleaseHdc, so no Graphics drawing may
-            ' happen between them.
-            hdc = e.Graphics.GetHdc()
-            .hdc = hdc
-            .hdcTarget = hdc
-
-        End With
-
-        Dim res As IntPtr = IntPtr.Zero
-
-        Dim wpar As IntPtr = IntPtr.Zero
-
-        ' A nonzero wParam makes the control render the range; zero would only measure it.
-        wpar = New IntPtr(1)
-
-        Dim lpar As IntPtr = IntPtr.Zero
-
-        lpar = System.Runtime.InteropServices.Marshal.AllocCoTaskMem(System.Runtime.InteropServices.Marshal.SizeOf(fr))
-
-        System.Runtime.InteropServices.Marshal.StructureToPtr(fr, lpar, False)
-
-        res = SendMessage(Handle, EM_FORMATRANGE, wpar, lpar)
-
-        ' SendMessage is synchronous, so the control has finished reading the block before it is
-        ' freed.
-        System.Runtime.InteropServices.Marshal.FreeCoTaskMem(lpar)
-
-        e.Graphics.ReleaseHdc(hdc)
-
-        Return res.ToInt32
-
+        ' Each paragraph is drawn with the font, colour and alignment of its first character,
+        ' wrapped in the margins, for as many characters as fit before the bottom margin.
+        Dim texte As String = Text
+        Dim selDebut As Integer = SelectionStart, selLongueur As Integer = SelectionLength
+        Dim y As Single = e.MarginBounds.Top
+        charTo = Math.Min(charTo, texte.Length)
+        Do While charFrom < charTo
+            Dim fin As Integer = texte.IndexOf(ControlChars.Lf, charFrom, charTo - charFrom)
+            If fin < 0 Then fin = charTo
+            Me.Select(charFrom, 1)
+            Dim police As Font = If(SelectionFont, Font)
+            Dim format As New StringFormat With {.Alignment = {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center}(MyBase.SelectionAlignment)}
+            Dim zone As New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, e.MarginBounds.Bottom - y)
+            Dim nbCar, nbLignes As Integer
+            ' The space stands for the paragraph end, so that an empty paragraph takes a line.
+            y += e.Graphics.MeasureString(texte.Substring(charFrom, fin - charFrom) & " ", police, zone.Size, format, nbCar, nbLignes).Height
+            If nbLignes = 0 Then Exit Do
+            Using pinceau As New SolidBrush(SelectionColor)
+                e.Graphics.DrawString(texte.Substring(charFrom, Math.Min(nbCar, fin - charFrom)), police, pinceau, zone, format)
+            End Using
+            If nbCar <= fin - charFrom Then charFrom += nbCar : Exit Do
+            charFrom = Math.Min(fin + 1, charTo)
+        Loop
+        Me.Select(selDebut, selLongueur)
+        Return charFrom
     End Function
 
     Private _selColor As Color = Color.Black
@@ -125,18 +65,10 @@ Public Class RichTextBoxPrintCtrl
 
     Private _SuspendCaret As Integer = 0
 
-    Private _EventMask As IntPtr
-
-    Private _ScrollPoint As IntPtr
-
-    <System.Runtime.InteropServices.DllImport("USER32", EntryPoint:="GetCaretPos", CharSet:=System.Runtime.InteropServices.CharSet.Ansi, SetLastError:=True, ExactSpelling:=True)>
-    Private Shared Function GetCaretPos(ByRef p As Point) As Integer
-    End Function
     Private bWasAtEnd As Boolean = True
     Public Sub SuspendPainting()
-        Dim p As New Point
-        GetCaretPos(p)
-        _SuspendCaret = GetCharIndexFromPosition(p)
+        ' WinForms gives no caret position: the caret is taken at the end of the selection.
+        _SuspendCaret = SelectionStart + SelectionLength
         _SuspendIndex = SelectionStart
         _SuspendLength = SelectionLength
 
@@ -147,21 +79,11 @@ Public Class RichTextBoxPrintCtrl
         Else
             bWasAtEnd = False
         End If
-        SendMessage(Handle, EM_GETSCROLLPOS, 0, _ScrollPoint)
-
-        SendMessage(Handle, WM_SETREDRAW, 0, IntPtr.Zero)
-
-        ' The mask is kept so ResumePainting can restore it.
-        _EventMask = SendMessage(Handle, EM_GETEVENTMASK, 0, IntPtr.Zero)
-
+        ' Nothing is painted until the message loop runs again, so the work done until
+        ' ResumePainting is not drawn.
         _painting = False
     End Sub
 
-    Private Const WM_SETREDRAW As Integer = 11
-    Private Const EM_GETEVENTMASK As Integer = (WM_USER + 59)
-    Private Const EM_SETEVENTMASK As Integer = (WM_USER + 69)
-    Private Const EM_GETSCROLLPOS As Integer = (WM_USER + 221)
-    Private Const EM_SETSCROLLPOS As Integer = (WM_USER + 222)
     Public Sub ResumePainting()
         ' Calls without a prior SuspendPainting do nothing.
         If Not _painting Then
@@ -182,12 +104,6 @@ Public Class RichTextBoxPrintCtrl
                 End If
                 Me.Select(_SuspendIndex, _SuspendLength)
             End If
-
-            SendMessage(Handle, EM_SETSCROLLPOS, 0, _ScrollPoint)
-
-            SendMessage(Handle, EM_SETEVENTMASK, 0, _EventMask)
-
-            SendMessage(Handle, WM_SETREDRAW, 1, IntPtr.Zero)
 
             _painting = True
 

@@ -188,7 +188,7 @@ Friend Class Form1
             ' Hidden during the loop to avoid a repaint for each node.
             TreeView1.Visible = False
             For Each Node As System.Windows.Forms.TreeNode In TreeView1.Nodes
-                Node.EnsureVisible()
+                Node.ExpandAll()
             Next Node
 			TreeView1.Visible = True
 			TreeView1.Nodes.Item(1).EnsureVisible()
@@ -207,9 +207,10 @@ Friend Class Form1
 						If MsgBox("Voulez-vous vraiment supprimer la clé '" & ssect & "' ?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "Suppression d'une clé de '" & TreeView1.SelectedNode.Parent.Text & "'") = MsgBoxResult.Yes Then
                             ' A null value makes the profile API remove the key.
                             ok = WritePrivateProfileString(TreeView1.SelectedNode.Parent.Text, ssect, CType(Nothing, String), curfile)
-                            ' The selection is moved first because LoadFile restores from the
+                            ' The selection is moved first, to the node shown just above (the
+                            ' previous key or the section), because LoadFile restores from the
                             ' selected node.
-                            TreeView1.SelectedNode = TreeView1.Nodes.Item(TreeView1.SelectedNode.Index - 1)
+                            TreeView1.SelectedNode = TreeView1.SelectedNode.PrevVisibleNode
                             LoadFile(curfile)
                         End If
                     End If

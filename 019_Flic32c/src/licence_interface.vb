@@ -136,7 +136,7 @@ Public Module licence_interface
                     Continue While
                 End If
             End If
-            If (sSoftware.Length > 0) Then
+            If (sSoftware.Length >= 30) Then
                 ' When both first-use codes match, the machine serial number and ControleCle
                 ' checks below are skipped.
                 If (sSoftware.Substring(26, 4) = cdePremiereUtilDate And sSoftware.Substring(21, 4) = cdePremiereUtilLocal) Then

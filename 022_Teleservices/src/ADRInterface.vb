@@ -4,6 +4,8 @@ Option Explicit On
 Imports System.Runtime.CompilerServices
 Imports System.ServiceModel
 
+Namespace ServiceDMT
+
 ''' <summary>
 ''' Members carry the wire values "1" to "3". Any other value fails to deserialize.
 ''' </summary>
@@ -90,3 +92,5 @@ Public Enum type_version_masque
     <System.Xml.Serialization.XmlEnumAttribute("0E")>  _
     Item0E
 End Enum
+
+End Namespace

@@ -7,7 +7,7 @@ Imports System.ServiceModel
 Imports System.IO
 Imports Teleservices.ServiceSignAPCV
 
-Module ApcvService
+Public Module ApcvService
 
     ''' <summary>
     ''' Module-level state shared by all calls. lastContextAPCV holds the server context that
@@ -587,7 +587,7 @@ Module ApcvService
         req.ResumeFacture.Resume.MontantTotalFacture = facture.montantFacture.ToString("0.00")
         req.ResumeFacture.Resume.NumeroFacture = facture.numeroFacture
 
-        Dim sha1Obj As Security.Cryptography.SHA1CryptoServiceProvider = New Security.Cryptography.SHA1CryptoServiceProvider()
+        Dim sha1Obj As System.Security.Cryptography.SHA1CryptoServiceProvider = New System.Security.Cryptography.SHA1CryptoServiceProvider()
 
 
         req.Facture.DonneeFSE = facture.donneeFSE

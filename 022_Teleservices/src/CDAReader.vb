@@ -16,6 +16,79 @@ Public Module CDAReader
         Public oldValeurVariable As String = ""
         Public lowRef As String = ""
         Public highRef As String = ""
+        ''' <summary>
+        ''' The result in each of its units: value, unit, reference range.
+        ''' </summary>
+        Public uniteVariable As New List(Of uneUniteVariable)
+    End Class
+
+    Public Class uneUniteVariable
+        Public numForme As Integer = 0
+        Public valeurVariable As String = ""
+        Public uniteVariable As String = ""
+        Public lowRef As String = ""
+        Public highRef As String = ""
+    End Class
+
+    ''' <summary>
+    ''' The patient of the document.
+    ''' </summary>
+    Public Class clUnePersonne
+        Public id As String = ""
+        Public nom As String = ""
+        Public nomUtilise As String = ""
+        Public prenom As String = ""
+        Public sexe As String = ""
+        Public dateNaissance As Date
+        Public adresse As clUneAdresse = Nothing
+        Public tel As New List(Of String)
+    End Class
+
+    Public Class clUneAdresse
+        Public rue As String = ""
+        Public cp As String = ""
+        Public ville As String = ""
+    End Class
+
+    ''' <summary>
+    ''' The medical summary (VSM): history, allergies, risk factors, long-term treatments.
+    ''' </summary>
+    Public Class clPathologies
+        Public pathologies As New List(Of clUnePathologie)
+        Public antecedantsMedicaux As New List(Of clUnePathologie)
+        Public antecedantsChirurgicaux As New List(Of clUnePathologie)
+        Public antecedantsFamiliaux As New List(Of clUnePathologie)
+        Public facteursDeRisqueModeDeVie As New List(Of String)
+        Public facteursDeRisqueProfessionnels As New List(Of String)
+        Public pointsDeVigilance As New List(Of String)
+        Public allergies As New List(Of clUneAllergie)
+        Public traitementAuLongCours As New List(Of clTraitementAuLongCours)
+    End Class
+
+    Public Class clUnePathologie
+        Public codePatho As String = ""
+        Public nomPatho As String = ""
+        Public datePatho As String = ""
+    End Class
+
+    Public Class clUneAllergie
+        Public codeCis As String = ""
+        Public agent As String = ""
+        Public manifestation As String = ""
+        Public dateDebut As String = ""
+    End Class
+
+    Public Class clTraitementAuLongCours
+        Public code As String = ""
+        Public medicament As String = ""
+        Public posologie As String = ""
+        Public codeForme As String = ""
+        Public route As String = ""
+        Public dateDebut As String = ""
+        Public dateFin As String = ""
+        Public period As String = ""
+        Public periodUnit As String = ""
+        Public quantite As String = ""
     End Class
     ''' <summary>
     ''' This is a value type, so the caller receives a copy. When the read fails or finds no
@@ -34,12 +107,15 @@ Public Module CDAReader
         Dim prenomPrescripteur As String
         Dim datePrescription As String
         Dim datePrelevement As String
+        Dim patient As clUnePersonne
+        Dim nirPatient As String
+        Dim pathologies As clPathologies
     End Structure
     ''' <summary>
     ''' Only a report carrying an observationMedia value comes back filled in. Patient, prescriber,
     ''' title, text and results are gathered on the way down but handed back only at that point.
     ''' </summary>
-    Public Function getBinaryFileFromCDA(cdaFilePath As String) As CDAFile
+    Public Function getBinaryFileFromCDA(cdaFilePath As Object) As CDAFile
         Try
             Dim xmldocument As New XmlDocument
 
@@ -49,6 +125,8 @@ Public Module CDAReader
 
             Dim cdaFileInSelection As New CDAFile
             cdaFileInSelection.variables = New List(Of var_biologie)
+            cdaFileInSelection.patient = New clUnePersonne
+            cdaFileInSelection.pathologies = New clPathologies
 
             ' XmlNode.Name includes any namespace prefix, so a root written as
             ' prefix:ClinicalDocument does not match and the method falls through to Return
@@ -65,6 +143,22 @@ Public Module CDAReader
                             For Each elem As XmlNode In child.ChildNodes
                                 If elem.Name = "patientRole" Then
                                     For Each elem2 As XmlNode In elem.ChildNodes
+                                        ' The NIR is the id whose root is the OID of the INS-NIR.
+                                        If elem2.Name = "id" AndAlso elem2.Attributes("root") IsNot Nothing AndAlso elem2.Attributes("root").Value.StartsWith("1.2.250.1.213.1.4.") Then
+                                            cdaFileInSelection.nirPatient = elem2.Attributes("extension").Value
+                                            cdaFileInSelection.patient.id = cdaFileInSelection.nirPatient
+                                        End If
+                                        If elem2.Name = "telecom" AndAlso elem2.Attributes("value") IsNot Nothing Then
+                                            cdaFileInSelection.patient.tel.Add(elem2.Attributes("value").Value.Replace("tel:", ""))
+                                        End If
+                                        If elem2.Name = "addr" Then
+                                            cdaFileInSelection.patient.adresse = New clUneAdresse
+                                            For Each a As XmlNode In elem2.ChildNodes
+                                                If a.Name = "streetAddressLine" Then cdaFileInSelection.patient.adresse.rue &= If(cdaFileInSelection.patient.adresse.rue = "", "", vbLf) & a.InnerText
+                                                If a.Name = "postalCode" Then cdaFileInSelection.patient.adresse.cp = a.InnerText
+                                                If a.Name = "city" Then cdaFileInSelection.patient.adresse.ville = a.InnerText
+                                            Next
+                                        End If
                                         If elem2.Name = "patient" Then
                                             For Each elem3 As XmlNode In elem2.ChildNodes
                                                 If elem3.Name = "name" Then
@@ -73,9 +167,17 @@ Public Module CDAReader
                                                             ' With several given elements, only the last one is
                                                             ' kept.
                                                             cdaFileInSelection.prenomPatient = elem4.InnerText
+                                                            cdaFileInSelection.patient.prenom = elem4.InnerText
                                                         End If
                                                         If elem4.Name = "family" Then
-                                                            cdaFileInSelection.nomPatient = elem4.InnerText
+                                                            ' The birth name (qualifier BR) and the name in use (SP).
+                                                            Dim qualifier As XmlAttribute = elem4.Attributes("qualifier")
+                                                            If qualifier IsNot Nothing AndAlso qualifier.Value = "SP" Then
+                                                                cdaFileInSelection.patient.nomUtilise = elem4.InnerText
+                                                            Else
+                                                                cdaFileInSelection.nomPatient = elem4.InnerText
+                                                                cdaFileInSelection.patient.nom = elem4.InnerText
+                                                            End If
                                                         End If
                                                     Next
                                                 End If
@@ -84,6 +186,11 @@ Public Module CDAReader
                                                     ' not parsed. A birthTime without a value attribute
                                                     ' throws and aborts the whole read.
                                                     cdaFileInSelection.dateNaissancePatient = elem3.Attributes("value").Value
+                                                    Dim dn As Date
+                                                    If Date.TryParseExact(Left(cdaFileInSelection.dateNaissancePatient, 8), "yyyyMMdd", Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dn) Then cdaFileInSelection.patient.dateNaissance = dn
+                                                End If
+                                                If elem3.Name = "administrativeGenderCode" Then
+                                                    cdaFileInSelection.patient.sexe = elem3.Attributes("code").Value
                                                 End If
                                             Next
                                         End If
@@ -224,6 +331,10 @@ Public Module CDAReader
                                                                                                                             ' Only the value attribute is kept; any other
                                                                                                                             ' attribute on this element is ignored.
                                                                                                                             var.valeurVariable = child13.Attributes("value").Value
+                                                                                                                            Dim unite As New uneUniteVariable
+                                                                                                                            unite.valeurVariable = var.valeurVariable
+                                                                                                                            If child13.Attributes("unit") IsNot Nothing Then unite.uniteVariable = child13.Attributes("unit").Value
+                                                                                                                            var.uniteVariable.Add(unite)
                                                                                                                         End If
                                                                                                                         If child13.Name = "entryRelationship" Then
                                                                                                                             For Each child14 As XmlNode In child13.ChildNodes
@@ -249,9 +360,11 @@ Public Module CDAReader
                                                                                                                                                 ' bound stays "".
                                                                                                                                                 If child16.Name = "low" Then
                                                                                                                                                     var.lowRef = child16.Attributes("value").Value
+                                                                                                                                                    If var.uniteVariable.Count > 0 Then var.uniteVariable(var.uniteVariable.Count - 1).lowRef = var.lowRef
                                                                                                                                                 End If
                                                                                                                                                 If child16.Name = "high" Then
                                                                                                                                                     var.highRef = child16.Attributes("value").Value
+                                                                                                                                                    If var.uniteVariable.Count > 0 Then var.uniteVariable(var.uniteVariable.Count - 1).highRef = var.highRef
                                                                                                                                                 End If
                                                                                                                                             Next
                                                                                                                                         End If

@@ -5,7 +5,7 @@ Imports System.Collections
 Imports System.Collections.Generic
 Imports DMPLibrary.Tools
 
-Module CommunBiologie
+Public Module CommunBiologie
 
     Public Class type_biologie
         Public IdLigneEx As Integer
@@ -508,5 +508,45 @@ Module CommunBiologie
         maj_var_interne = True
     End Function
 
+
+    ''' <summary>
+    ''' The French label of a LOINC code ("12345-4"), from the LOINC base; "" when unknown.
+    ''' </summary>
+    Public Function getLibelleLoinc(ByVal codeLoinc As String) As String
+        Dim rs As DAO.Recordset = lireLoinc(codeLoinc)
+        If rs Is Nothing Then Return ""
+        Dim libelle As String = videsinull(rs.Fields("Composant_francais"))
+        rs.Close()
+        Return libelle
+    End Function
+
+    ''' <summary>
+    ''' How a result of this LOINC code is entered: 1 for a text (scale Nom or Nar), 0 for a value.
+    ''' </summary>
+    Public Function getTypeFromLoinc(ByVal codeLoinc As String) As Integer
+        Dim rs As DAO.Recordset = lireLoinc(codeLoinc)
+        If rs Is Nothing Then Return 0
+        Dim type As Integer = 0
+        For Each f As DAO.Field In rs.Fields
+            If f.Name = "Echelle" AndAlso (videsinull(f) = "Nom" Or videsinull(f) = "Nar") Then type = 1
+        Next
+        rs.Close()
+        Return type
+    End Function
+
+    Private Function lireLoinc(ByVal codeLoinc As String) As DAO.Recordset
+        If videsinothing(codeLoinc) = "" Then Return Nothing
+        If db_Loinc Is Nothing Then
+            If NomCompletBaseLoinc = "" OrElse Not BaseUtil.OuvertureBase(db_Loinc, NomCompletBaseLoinc, False, False, False, "") Then Return Nothing
+        End If
+        Dim qd As DAO.QueryDef = db_Loinc.CreateQueryDef("", "PARAMETERS pCode Text(255); SELECT * FROM TableLoinc WHERE CodeLOINC = [pCode]")
+        qd.Parameters("pCode").Value = codeLoinc
+        Dim rs As DAO.Recordset = qd.OpenRecordset(DAO.RecordsetTypeEnum.dbOpenSnapshot)
+        If rs.EOF Then
+            rs.Close()
+            Return Nothing
+        End If
+        Return rs
+    End Function
 
 End Module

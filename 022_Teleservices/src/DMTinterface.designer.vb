@@ -1,4 +1,3 @@
-Namespace ZenveLio
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Class DMTinterface
     Inherits System.Windows.Forms.Form
@@ -480,4 +479,3 @@ Partial Class DMTinterface
     Friend WithEvents RapportToolStripMenuItem As ToolStripMenuItem
     Friend WithEvents Button1 As Button
 End Class
-End Namespace

@@ -4,6 +4,7 @@ Option Explicit On
 Imports System.Runtime.CompilerServices
 Imports System.ServiceModel
 Imports System.Threading.Tasks
+Imports Teleservices.ServiceICIR
 
 ''' <summary>
 ''' ConfigurationName has no dotted prefix, unlike the ADR and DMT contracts. Endpoint entries

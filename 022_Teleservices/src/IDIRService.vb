@@ -4,6 +4,7 @@ Option Explicit On
 Imports System.Runtime.CompilerServices
 Imports System.ServiceModel
 Imports System.Threading.Tasks
+Imports Teleservices.ServiceIDIR
 
 ''' <summary>
 ''' Unlike ICIRService, no FaultContract is declared here. A service error reaches callers as a

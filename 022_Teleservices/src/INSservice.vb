@@ -14,13 +14,10 @@ Public Module INSservice
     Public directCall As Boolean
     Public regexNom As New Regex("(('?[A-Z]+('| )?)*-{0,2}([A-Z]+('| )?)*)*")
     Public insBENEC As ServiceICIR.TraitsDIdentite1
-    Public ins_verif As ServiceIDIR.Individu
+    Public ins_verif As New ServiceIDIR.Individu
     Public prenoms() As String
     Public numPatientBase As String
     Public typeDocumentIdentite As String
-    Public nom_Usuel As String
-    Public nom_Famille As String
-    Public prenom_Beneficiaire As String
     Dim commandlineargs() As String 'make global as may need to pass it later from above
     Public datereference As String
     Public forcerAppelDuService As Boolean = False
@@ -1046,7 +1043,7 @@ Public Module INSservice
 
         Return qrCodeChaine
     End Function
-    Public Sub verifierNirINSRecu(ByRef base_dmp As DAO.Database, num_patient As Integer, patient As DMPLibrary.Tools.CDAReader.clUnePersonne, emetteur As String)
+    Public Sub verifierNirINSRecu(ByRef base_dmp As DAO.Database, num_patient As Integer, patient As CDAReader.clUnePersonne, emetteur As String)
 
         Dim NIR = zerosivide(patient.id)
         ' Sex comes from the first NIR digit: "1" gives M, anything else gives F.
@@ -1108,5 +1105,19 @@ Public Module INSservice
         recSet.Close()
 
     End Sub
+
+    ''' <summary>
+    ''' Text in the character set of the 2D-DOC codes (C40): upper case, accents taken off, any
+    ''' other character than A-Z, 0-9, space and the punctuation of that set becoming a space.
+    ''' "Hélène-Marie" gives "HELENE-MARIE".
+    ''' </summary>
+    Function encodeC40(ByVal texte As String) As String
+        Const jeu As String = "ABCDEFGHIJKLMNOPQRSTUVWXYZ0123456789 !""#$%&'()*+,-./:;<=>?@[\]^_"
+        Dim sb As New System.Text.StringBuilder
+        For Each c As Char In StringUtil.ucasejc(texte)
+            sb.Append(If(jeu.IndexOf(c) >= 0, c, " "c))
+        Next
+        Return sb.ToString()
+    End Function
 
 End Module

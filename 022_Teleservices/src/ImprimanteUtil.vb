@@ -4,7 +4,7 @@ Imports Spire.Doc
 Imports Spire.Doc.Documents
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
-Module ImprimanteUtil
+Public Module ImprimanteUtil
     ''pdf des liaisons internet 
     ''position dans le fichier en pixel==> on remet en twips 
     Public printerX, printerY, iSauvePositionY As Integer
@@ -19,7 +19,7 @@ Module ImprimanteUtil
     ''' <summary>
     ''' 1 mm = 1440 / 25.4 ≈ 56.7 twips.
     ''' </summary>
-    Public Const coeff_mm_twips As Double = pridavik.7
+    Public Const coeff_mm_twips As Double = 56.7
     ''' <summary>
     ''' Reciprocal of 56.7, so 567 twips × this ≈ 10 mm.
     ''' </summary>

@@ -22,7 +22,7 @@ Public Module KapLink
     End Sub
     Sub StartWebSocketServer()
         Try
-            KapLinkServerWebSocket = New WebSocketServer("192.168.1.125", 45002)
+            KapLinkServerWebSocket = New WebSocketServer(ServiceCommon.adresseService("192.168.1.125"), 45002)
             KapLinkServerWebSocket.messageReceivedHandler = AddressOf messageReceived
             KapLinkServerWebSocket.clientConnected = AddressOf clientConnected
             KapLinkServerWebSocket.startServer()

@@ -37,7 +37,7 @@ Public Class MessageUrgent
                 proc.Start()
                 proc.Close()
             Catch
-                afficherPopUp("Impossible de lancer " & url, popupErreurType.erreur)
+                teleservices_librairie.afficherPopUp("Impossible de lancer " & url, popupErreurType.erreur)
             End Try
 
         End If

@@ -6,13 +6,48 @@ Imports TLSi_AssertionLibrary
 Imports TLSi_AssertionLibrary.AssertionFactory
 Imports System.ServiceModel
 Imports System.Windows.Forms
-Imports ZenveLio.ServiceADR
 
-Namespace ZenveLio
 ''' <summary>
-''' One AssertionFactory serves every call. Whichever entry point runs first creates it.
+''' One AssertionFactory serves every call. Whichever entry point runs first creates it. The
+''' patient, card and practitioner fields below are filled before each call (by
+''' initialiserServiceDeStructure and the host) and read by every service.
 ''' </summary>
-Module ServiceCommon
+Public Module ServiceCommon
+
+    Public compteur As Integer
+    Public numserie As String = ""
+    Public NIR_Assure As String = ""
+    Public cle_NIR_Assure As String = ""
+    Public code_Regime As String = ""
+    Public code_Caisse As String = ""
+    Public code_Centre As String = ""
+    Public NIR_Beneficiaire As String = ""
+    Public cle_NIR_Beneficiaire As String = ""
+    Public date_Certification_NIR As String = ""
+    Public date_Naissance As String = ""
+    Public rang As String = ""
+    Public nom_Usuel As String = ""
+    Public nom_Famille As String = ""
+    Public nom_Patronymique As String = ""
+    Public prenom_Beneficiaire As String = ""
+    Public prenom_Usuel As String = ""
+    Public type_Carte As String = ""
+    Public type_Id_National As String = ""
+    Public id_National As String = ""
+    Public cle_Id_National As String = ""
+    Public identifiant_Type As String = ""
+    Public cle_Identifiant_Type As String = ""
+    Public code_specialite As String = ""
+    ''' <summary>
+    ''' The specialty of the practitioner as the card gives it (code_specialite may be forced).
+    ''' </summary>
+    Public vrai_code_specialite As String = ""
+    ''' <summary>
+    ''' NIR of the practitioner, when the host knows it: it then names the account of the calls.
+    ''' </summary>
+    Public NIR_Praticien As String = ""
+    Public versiontc As String = ""
+    Public numeroDInstanceLps As String = ""
 
     ''' <summary>
     ''' Validity of a saved practitioner assertion, in seconds (3600 = one hour).
@@ -154,7 +189,7 @@ Module ServiceCommon
 
             ' When the channel lookup fails, the signature is not initialized and no error is
             ' raised.
-            If (getCanal(structures_publiques_librairie.tcecini, False, g_resVitale, g_cps)) Then
+            If (getCanal(tcecini, False, g_resVitale, g_cps)) Then
 
                 factory.initialize_cps_signature(g_cps, g_resVitale, canal_cps_id, canal_vitale_id, code_porteur)
             End If
@@ -197,21 +232,41 @@ Module ServiceCommon
         Fisisv32.FISISV_LireCartePS(cpsResource, vitaleResource, codePin)
     End Sub
 
+    ''' <summary>
+    ''' The address a call goes to: the one the code names, unless the appSettings of the program's
+    ''' .config give another one under that address as key (a run points the services at this
+    ''' machine that way).
+    ''' </summary>
+    Public Function adresseService(ByVal adresse As String) As String
+        Dim remplacement As String = System.Configuration.ConfigurationManager.AppSettings(adresse)
+        If String.IsNullOrEmpty(remplacement) Then Return adresse
+        Return remplacement
+    End Function
+
+    ''' <summary>
+    ''' url names the service when it is not on the LPS platform (ApCV); avecAPCV adds the assertion
+    ''' of the ApCV context to the call.
+    ''' </summary>
     Public Function common_service_initialization(ByRef endPoint As System.ServiceModel.Description.ServiceEndpoint, ByVal useVitale As Boolean, _
                                     ByVal identifiant_Type As String, ByVal code_specialite As String, _
                                     ByVal cps_id As String, ByVal vitale_id As String, _
-                                    ByVal compteur As Integer, ByVal g_cps As String, ByVal g_resVitale As String) As Boolean
+                                    ByVal compteur As Integer, ByVal g_cps As String, ByVal g_resVitale As String, _
+                                    ByVal url As String, ByVal avecAPCV As Boolean) As Boolean
 
         Dim ServiceUrl As String = ""
         ' Qualification endpoint when encoursagrement is 1 or a test card is in use; production
         ' otherwise.
-        If (encoursagrement = 1 Or carte_de_test) Then
+        If url <> "" Then
+            ServiceUrl = url
+        ElseIf (encoursagrement = 1 Or carte_de_test) Then
             ServiceUrl = "https://qualiflps.services-ps.ameli.fr/lps"
         Else
             ServiceUrl = "https://services-ps.ameli.fr/lps"
         End If
 
-        endPoint.Address = New System.ServiceModel.EndpointAddress(ServiceUrl)
+        Dim adresse As String = adresseService(ServiceUrl)
+        endPoint.Address = New System.ServiceModel.EndpointAddress(adresse)
+        endPoint.Binding = ClientsWeb.liaison(adresse, endPoint.Binding.MessageVersion.Envelope Is EnvelopeVersion.Soap12)
 
         If (factory Is Nothing) Then
             factory = New AssertionFactory()
@@ -239,8 +294,8 @@ Module ServiceCommon
 
         ' A failed channel lookup skips assertion setup but still returns True. Only a failed
         ' initialize_assertions returns False.
-        If (getCanal(structures_publiques_librairie.tcecini, False, g_resVitale, g_cps)) Then
-            If Not factory.initialize_assertions(False, cps_id, vitale_id, compteur, useVitale, g_cps, g_resVitale, canal_cps_id, canal_vitale_id, CPS_Status.CpsStatusNotUsed) Then
+        If (getCanal(tcecini, False, g_resVitale, g_cps)) Then
+            If Not factory.initialize_assertions(False, cps_id, vitale_id, compteur, useVitale, g_cps, g_resVitale, canal_cps_id, canal_vitale_id, CPS_Status.CpsStatusNotUsed, avecAPCV) Then
                 Return False
             End If
 
@@ -252,16 +307,20 @@ Module ServiceCommon
         Return True
     End Function
 
-    Public Function createMessageID() As ServiceADR.AttributedURIType
-        Dim retour As New ServiceADR.AttributedURIType
+    Public Function createMessageID() As AttributedURIType
+        Dim retour As New AttributedURIType
         ' Gives values such as "uuid:" followed by a 36-character GUID.
         retour.Value = "uuid:" & Guid.NewGuid.ToString
         Return retour
     End Function
 
 
-    Public Function createContexteLPS(ByVal Emetteur As String, ByVal Nom As String, ByVal IDAM As String, ByVal Version As String) As ServiceADR.ContexteLPS
-        Dim retour As New ServiceADR.ContexteLPS
+    ''' <summary>
+    ''' versionLogiciel is the version of the running program; the context carries the approved
+    ''' Version.
+    ''' </summary>
+    Public Function createContexteLPS(ByVal Emetteur As String, ByVal Nom As String, ByVal IDAM As String, ByVal Version As String, Optional ByVal versionLogiciel As String = "") As ContexteLPS
+        Dim retour As New ContexteLPS
         retour.Emetteur = Emetteur
         Dim tempGen As DateTime = AssertionFactory.tempsGenerationAdrUTC
         ' In both patterns the braces, 0, T and Z are literal characters. The round trip through
@@ -274,8 +333,8 @@ Module ServiceCommon
 
         retour.Version = "01_00"
         retour.Nature = "CTXLPS"
-        retour.LPS = New ServiceADR.LOGICIEL
-        retour.LPS.IDAM = New ServiceADR.IdentiteStringRef
+        retour.LPS = New LOGICIEL
+        retour.LPS.IDAM = New IdentiteStringRef
         retour.LPS.IDAM.R = "4"
         retour.LPS.IDAM.Value = IDAM
         retour.LPS.Version = Version
@@ -289,15 +348,19 @@ Module ServiceCommon
     ''' Coverage data comes from module-level patient fields, not parameters, so they must be filled
     ''' before this call.
     ''' </summary>
-    Public Function Create_Bam(ByVal cps_id As String) As ServiceADR.ContexteBAM
+    ''' <summary>
+    ''' avecDateCertification sends the certification date of the beneficiary's NIR (the
+    ''' declaration of the doctor needs it).
+    ''' </summary>
+    Public Function Create_Bam(ByVal cps_id As String, Optional ByVal avecDateCertification As Boolean = True) As ContexteBAM
 
-        Dim return_context As New ServiceADR.ContexteBAM
+        Dim return_context As New ContexteBAM
         return_context.Version = "01_02"
         return_context.Id = Guid.NewGuid.ToString()
         return_context.Temps = AssertionFactory.tempsGenerationAdr
         return_context.Emetteur = cps_id
 
-        return_context.COUVERTURE = New ServiceADR.Couverture
+        return_context.COUVERTURE = New Couverture
         return_context.COUVERTURE.GrandRegime = code_Regime
 
         ' Organisme is sent only for a numeric code above zero, kept as the original text. For
@@ -326,19 +389,19 @@ Module ServiceCommon
         Catch
         End Try
 
-        return_context.COUVERTURE.ASSURE = New ServiceADR.Assure
-        return_context.COUVERTURE.ASSURE.Id = New ServiceADR.NIR
+        return_context.COUVERTURE.ASSURE = New Assure
+        return_context.COUVERTURE.ASSURE.Id = New NIR
         return_context.COUVERTURE.ASSURE.Id.Num = NIR_Assure
         return_context.COUVERTURE.ASSURE.Id.Cle = cle_NIR_Assure
 
-        return_context.COUVERTURE.BENEFICIAIRE = New ServiceADR.Beneficiaire
+        return_context.COUVERTURE.BENEFICIAIRE = New Beneficiaire
         ' date_Naissance is read as YYYYMMDD. For example, "19800315" becomes "1980-03-15".
         return_context.COUVERTURE.BENEFICIAIRE.DateNai = getDateText_YYYY_MM_DD_FromXMLDate(date_Naissance)
         return_context.COUVERTURE.BENEFICIAIRE.Rang = rang
 
         ' Nothing also counts as empty here, so no Nir element is written.
         If NIR_Beneficiaire <> "" Then
-            return_context.COUVERTURE.BENEFICIAIRE.Nir = New ServiceADR.NIRCertifie
+            return_context.COUVERTURE.BENEFICIAIRE.Nir = New NIRCertifie
             return_context.COUVERTURE.BENEFICIAIRE.Nir.Num = NIR_Beneficiaire
             return_context.COUVERTURE.BENEFICIAIRE.Nir.Cle = cle_NIR_Beneficiaire
 
@@ -347,7 +410,7 @@ Module ServiceCommon
                 date_Certification_NIR = ""
             End If
 
-            If date_Certification_NIR.Length = 0 Then
+            If date_Certification_NIR.Length = 0 Or Not avecDateCertification Then
                 return_context.COUVERTURE.BENEFICIAIRE.Nir.DateCertificationSpecified = False
             Else
                 return_context.COUVERTURE.BENEFICIAIRE.Nir.DateCertification = Mid(date_Certification_NIR, 1, 4) & "-" & Mid(date_Certification_NIR, 5, 2) & "-" & Mid(date_Certification_NIR, 7, 2)
@@ -387,7 +450,7 @@ Module ServiceCommon
             Else
                 erreur = "exception dans lireCartePS : " & ex.Message & " " & ex.InnerException.Message & " " & ex.StackTrace
             End If
-            interface_entree_generale_librairie.Log(erreur)
+            interneTeleservice.Log(erreur)
         End Try
     End Sub
 
@@ -445,5 +508,89 @@ Module ServiceCommon
         Return True
     End Function
 
+    ''' <summary>
+    ''' The patient data of a call, read from the Vitale card for beneficiary benec. Without
+    ''' useVitale the certification date of the NIR is also taken (a zero date counts as none).
+    ''' </summary>
+    Public Function initialiserStructureTeleservice(ByVal benec As Integer, ByVal useVitale As Boolean) As appelTeleserviceStructure
+        Dim appel As New appelTeleserviceStructure
+        appel.useVitale = useVitale
+        appel.nirAssure = VITALE.assure.Fields(VITALE_NUMERO_IMMAT)
+        appel.cle_nir_assure = VITALE.assure.Fields(VITALE_CLE_MATRICULE)
+        appel.regime = VITALE.assure.Fields(VITALE_CODE_REGIME)
+        appel.code_caisse = VITALE.assure.Fields(VITALE_CAISSE_GESTIONNAIRE)
+        appel.code_centre = VITALE.assure.Fields(VITALE_CENTRE_GESTIONNAIRE)
+        appel.numserie_vitale = VITALE.assure.Fields(VITALE_NUMERO_SERIE)
+        appel.dateNaissance = VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE)
+        appel.rang = VITALE.benef(benec).Fields(VITALE_RANG_GEMELLAIRE)
+        appel.nom_usuel = videsinothing(VITALE.benef(benec).Fields(VITALE_NOM_USUEL))
+        appel.nom_patronymique = videsinothing(VITALE.benef(benec).Fields(VITALE_NOM_PATRO))
+        appel.prenom_beneficiaire = videsinothing(VITALE.benef(benec).Fields(VITALE_PRENOM))
+        appel.nir_beneficiaire = videsinothing(VITALE.benef(benec).Fields(VITALE_NIR_CERTIFIE))
+        appel.cle_nir_beneficiaire = videsinothing(VITALE.benef(benec).Fields(VITALE_CLE_NIR_CERTIFIE))
+        appel.date_certification = ""
+        If Not useVitale Then
+            appel.date_certification = videsinothing(VITALE.benef(benec).Fields(VITALE_DATE_NIR_CERTIFIE))
+            If IsNumeric(appel.date_certification) AndAlso Val(appel.date_certification) = 0 Then appel.date_certification = ""
+        End If
+        Return appel
+    End Function
+
+    ''' <summary>
+    ''' Puts the patient data of the call, and the practitioner of the CPS card in its current
+    ''' situation, into the fields the services read.
+    ''' </summary>
+    Public Sub initialiserServiceDeStructure(ByVal appel As appelTeleserviceStructure)
+        NIR_Assure = videsinothing(appel.nirAssure)
+        cle_NIR_Assure = videsinothing(appel.cle_nir_assure)
+        code_Regime = videsinothing(appel.regime)
+        code_Caisse = videsinothing(appel.code_caisse)
+        code_Centre = videsinothing(appel.code_centre)
+        NIR_Beneficiaire = videsinothing(appel.nir_beneficiaire)
+        cle_NIR_Beneficiaire = videsinothing(appel.cle_nir_beneficiaire)
+        date_Certification_NIR = videsinothing(appel.date_certification)
+        date_Naissance = videsinothing(appel.dateNaissance)
+        rang = videsinothing(appel.rang)
+        nom_Usuel = videsinothing(appel.nom_usuel)
+        nom_Patronymique = videsinothing(appel.nom_patronymique)
+        prenom_Beneficiaire = videsinothing(appel.prenom_beneficiaire)
+        If videsinothing(appel.numserie_vitale) <> "" Then numserie = appel.numserie_vitale
+        If bloc1cps.Fields IsNot Nothing AndAlso bloc1cps.Fields.Length > CPS_PRENOM Then
+            type_Carte = bloc1cps.Fields(CPS_TYPE_CARTE)
+            type_Id_National = bloc1cps.Fields(CPS_TYPE_IDENT)
+            id_National = bloc1cps.Fields(CPS_NUMERO_IDENT)
+            cle_Id_National = bloc1cps.Fields(CPS_CLE_IDENT)
+            prenom_Usuel = bloc1cps.Fields(CPS_PRENOM)
+            If Left(id_National, 2) = "99" Then carte_de_test = True
+        End If
+        If situec >= 0 AndAlso situcps(situec).Fields IsNot Nothing AndAlso situcps(situec).Fields.Length > CPS_CODE_SPECIALITE Then
+            identifiant_Type = situcps(situec).Fields(CPS_IDENT_FACTURATION)
+            cle_Identifiant_Type = situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION)
+            code_specialite = situcps(situec).Fields(CPS_CODE_SPECIALITE)
+            vrai_code_specialite = code_specialite
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' The instance identifier of this installation ([general] instanceTranscam of the INI file),
+    ''' made once as a new GUID and kept in the file.
+    ''' </summary>
+    Public Function getInstanceTransCAM(ByVal fichierIni As String) As String
+        Dim valeur As String = Space(255)
+        Dim n As Integer = GetPrivateProfileString("general", "instanceTranscam", "", valeur, 255, fichierIni)
+        If n = 0 Then
+            valeur = Guid.NewGuid().ToString()
+            WritePrivateProfileString("general", "instanceTranscam", valeur, fichierIni)
+            Return valeur
+        End If
+        Return Left(valeur, n)
+    End Function
+
+    ''' <summary>
+    ''' Shows the error of a call to the SESAM-Vitale API (see Fisisv32.TrapSSVError).
+    ''' </summary>
+    Public Function TrapError(ByVal ret As Integer) As Integer
+        Return TrapSSVError(ret, 1)
+    End Function
+
 End Module
-End Namespace

@@ -15,5 +15,6 @@ Public Interface Teleservices_interface_dossier_patient
     ''' diffInterval is passed ByRef, so the implementation hands a value back alongside the
     ''' Boolean.
     ''' </summary>
+    Function getBasePatientSoftwareDirectory() As String
     Function estPatientMajAutoVSM(ByVal idPatient As String, ByRef diffInterval As Integer) As Boolean
 End Interface

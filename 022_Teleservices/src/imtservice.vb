@@ -14,12 +14,6 @@ Public Module IMTservice
     Public useVitale As Boolean
     Public directCall As Boolean
 
-    Public nom_Usuel As String
-    Public nom_Famille As String
-    Public prenom_Beneficiaire As String
-    Public nom_Patronymique As String
-    Public prenom_Usuel As String
-    Public type_Carte As String
 
     Public Event adr_exit()
 

@@ -36,6 +36,9 @@ Public Module mOutils
 
     End Function
 
+    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    Private Const SW_NORMAL As Integer = 1
+
     Public Sub SiteDALNERIA(ByRef frm As Form)
         Dim rep As Integer = 0
         rep = ShellExecute(frm.Handle.ToInt32, "Open", siteinternet, vbNullString, vbNullString, SW_NORMAL)
@@ -131,7 +134,7 @@ Public Module mOutils
 
     Public Sub sendHL7Message(ByVal message As String)
         ' URL du serveur MLLP
-        Dim url As String = "https://203.0.113.10:10011"
+        Dim url As String = ServiceCommon.adresseService("https://203.0.113.10:10011")
 
         ' Créer une requête HTTP
         Dim request As HttpWebRequest = WebRequest.Create(url)
@@ -164,7 +167,7 @@ Public Module mOutils
 
         'getInfosINSPatient
         Try
-            Dim infoINS As INDIVIDU_INS = getInfosINSPatient(idPatient)
+            Dim infoINS As INDIVIDU_INS = teleservices_lib_dmp.getInfosINSPatient(idPatient)
             Dim info As structures_publiques_cartevitale.donnpatass = teleservices_librairie.getInfosPatientBaseIdent(idPatient)
             If info Is Nothing Then
                 Return ""

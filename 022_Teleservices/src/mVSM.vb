@@ -29,7 +29,7 @@ Public Module mVSM
     Public afficherDateDeNaissanceAdultes As Boolean = False
 
 
-    Public Function getRsPatientIxranix(ByRef cda As DMPLibrary.Tools.CDAReader.CDAFile, ByRef integ_bd As DAO.Database) As DAO.Recordset
+    Public Function getRsPatientIxranix(ByRef cda As CDAReader.CDAFile, ByRef integ_bd As DAO.Database) As DAO.Recordset
         Dim myRs As DAO.Recordset
         ' Non-archived patients are searched first. Archived ones are tried only when none match.
         ' The caller gets the open recordset, possibly at EOF, and must close it.
@@ -42,7 +42,7 @@ Public Module mVSM
         getRsPatientIxranix = myRs
     End Function
 
-    Private Function getRequetePatientIxranix(ByRef cda As DMPLibrary.Tools.CDAReader.CDAFile, okArchive As Boolean) As String
+    Private Function getRequetePatientIxranix(ByRef cda As CDAReader.CDAFile, okArchive As Boolean) As String
         Dim requete As String
         ' Matches on birth name (nomjf) or used name (nom), plus first name. Values are
         ' upper-cased and single quotes are doubled to fit the SQL literal. LIKE treats the values
@@ -69,31 +69,31 @@ Public Module mVSM
     ''' .Count without null checks even when the patient has no data. The category numbers used here
     ''' (4, 5, 3, 6, 1) must stay the same as those written by IntegrerVSM_IxraNix.
     ''' </summary>
-    Public Function creerStructureDonneesVSM_IxraNix(identPatient As Integer, mydb As DAO.Database, dbOptions As Object) As DMPLibrary.Tools.CDAReader.clPathologies
+    Public Function creerStructureDonneesVSM_IxraNix(identPatient As Integer, mydb As DAO.Database, dbOptions As Object) As CDAReader.clPathologies
         Dim rsLoc As DAO.Recordset
         Dim rsPatient As DAO.Recordset
         Dim recrs As DAO.Recordset
-        Dim unTraitement As DMPLibrary.Tools.CDAReader.clTraitementAuLongCours
+        Dim unTraitement As CDAReader.clTraitementAuLongCours
         Dim unstr As String
         Dim tabante5() As String
         Dim tabantefa() As String
         Dim tabantetrans() As String
         Dim i As Integer
 
-        Dim retourpath As New DMPLibrary.Tools.CDAReader.clPathologies
+        Dim retourpath As New CDAReader.clPathologies
 
         retourpath.pointsDeVigilance = New List(Of String)
         retourpath.facteursDeRisqueModeDeVie = New List(Of String)
         retourpath.facteursDeRisqueProfessionnels = New List(Of String)
 
-        retourpath.pathologies = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)
-        retourpath.traitementAuLongCours = New List(Of DMPLibrary.Tools.CDAReader.clTraitementAuLongCours)
-        retourpath.allergies = New List(Of DMPLibrary.Tools.CDAReader.clUneAllergie)
-        retourpath.antecedantsChirurgicaux = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)
-        retourpath.antecedantsFamiliaux = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)
-        retourpath.antecedantsMedicaux = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)
+        retourpath.pathologies = New List(Of CDAReader.clUnePathologie)
+        retourpath.traitementAuLongCours = New List(Of CDAReader.clTraitementAuLongCours)
+        retourpath.allergies = New List(Of CDAReader.clUneAllergie)
+        retourpath.antecedantsChirurgicaux = New List(Of CDAReader.clUnePathologie)
+        retourpath.antecedantsFamiliaux = New List(Of CDAReader.clUnePathologie)
+        retourpath.antecedantsMedicaux = New List(Of CDAReader.clUnePathologie)
 
-        Dim unepath As DMPLibrary.Tools.CDAReader.clUnePathologie
+        Dim unepath As CDAReader.clUnePathologie
 
         rsLoc = mydb.OpenRecordset("Select * from S_DonneePatient where idcategorie = 4 and idPatient=" & identPatient, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         Do While rsLoc.EOF = False
@@ -143,7 +143,7 @@ Public Module mVSM
         Do While rsLoc.EOF = False
             recrs = mydb.OpenRecordset("Select * from S_Dictionnaire where id = " & rsLoc.Fields("iddictionnaire").Value, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             If recrs.EOF = False Then
-                Dim uneallergie As New DMPLibrary.Tools.CDAReader.clUneAllergie
+                Dim uneallergie As New CDAReader.clUneAllergie
                 uneallergie.codeCis = recrs.Fields("code").Value
                 uneallergie.agent = recrs.Fields("libelle").Value
                 If uneallergie.agent.Length > 0 Then
@@ -290,7 +290,7 @@ Public Module mVSM
     ''' Appends one row to the caller's S_DonneePatient recordset rs. rs stays in AddNew mode until
     ''' the Update at the end. dateajout comes from the allergy's dateDebut.
     ''' </summary>
-    Public Sub ajoutAllergiebdd(it As DMPLibrary.Tools.CDAReader.clUneAllergie, categorie As Integer, identPatient As Integer, ByRef rs As DAO.Recordset, ByRef mydb As DAO.Database, dbOptions As Object)
+    Public Sub ajoutAllergiebdd(it As CDAReader.clUneAllergie, categorie As Integer, identPatient As Integer, ByRef rs As DAO.Recordset, ByRef mydb As DAO.Database, dbOptions As Object)
         Dim rsLoctmp As DAO.Recordset
 
         rs.AddNew()
@@ -327,7 +327,7 @@ Public Module mVSM
     ''' <summary>
     ''' Same steps as ajoutAllergiebdd, using codePatho and datePatho.
     ''' </summary>
-    Public Sub ajoutPathologiebdd(it As DMPLibrary.Tools.CDAReader.clUnePathologie, categorie As Integer, identPatient As Integer, ByRef rs As DAO.Recordset, ByRef mydb As DAO.Database, dbOptions As Object)
+    Public Sub ajoutPathologiebdd(it As CDAReader.clUnePathologie, categorie As Integer, identPatient As Integer, ByRef rs As DAO.Recordset, ByRef mydb As DAO.Database, dbOptions As Object)
         Dim rsLoctmp As DAO.Recordset
 
         rs.AddNew()
@@ -572,12 +572,12 @@ Public Module mVSM
     ''' for existing ones, so importing the same document twice duplicates them. The category
     ''' numbers must match those read by creerStructureDonneesVSM_IxraNix.
     ''' </summary>
-    Public Sub IntegrerVSM_IxraNix(ByRef cda As DMPLibrary.Tools.CDAReader.CDAFile, identPatient As Integer, mydb As DAO.Database, dbOptions As Object)
+    Public Sub IntegrerVSM_IxraNix(ByRef cda As CDAReader.CDAFile, identPatient As Integer, mydb As DAO.Database, dbOptions As Object)
         Dim rs_p_d As DAO.Recordset
         Dim rs As DAO.Recordset
-        Dim unePathoLoc As DMPLibrary.Tools.CDAReader.clUnePathologie
-        Dim unAllergieLoc As DMPLibrary.Tools.CDAReader.clUneAllergie
-        Dim unLigneLoc As DMPLibrary.Tools.CDAReader.clTraitementAuLongCours
+        Dim unePathoLoc As CDAReader.clUnePathologie
+        Dim unAllergieLoc As CDAReader.clUneAllergie
+        Dim unLigneLoc As CDAReader.clTraitementAuLongCours
         Dim pdv As String
         Dim frmve As String
         Dim ft As String
@@ -956,7 +956,7 @@ Public Module mVSM
         If pathoLoc.traitementAuLongCours.Count > 0 Then
             graphic.drawString("traitement Au Long Cours", fontPDV, BrushBleu, New RectangleF(50, printerX, PageSize.Width - 100, 30))
             printerX = printerX + 30
-            For Each lTraitementCours As DMPLibrary.Tools.CDAReader.clTraitementAuLongCours In pathoLoc.traitementAuLongCours
+            For Each lTraitementCours As CDAReader.clTraitementAuLongCours In pathoLoc.traitementAuLongCours
                 graphic.drawString(lTraitementCours.dateDebut & " : " & lTraitementCours.medicament, font8, BrushNoir, New RectangleF(90, printerX, PageSize.Width - 100, 12))
                 printerX = printerX + 12
             Next

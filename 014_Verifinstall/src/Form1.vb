@@ -1,0 +1,17 @@
+Public Class Form1
+    ' Runs the checks of Module1 in their order; each one appends its lines to TextBox1.
+    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+        TesterVersionFramework()
+        TCfl(TextBox1)
+        changefichierlog(TextBox1)
+        For Each dossier As String In New String() {dossierx86santesocial(), dossierprogdatasantesocial()}
+            Try
+                voirdroits(dossier)
+                donnerdroits(dossier)
+            Catch ex As Exception
+                TextBox1.Text = TextBox1.Text & "Problème d'accès au dossier " & dossier & " " & ex.Message & vbCrLf
+            End Try
+        Next
+        controlerfichiers(dossierx86santesocial(), TextBox1)
+    End Sub
+End Class

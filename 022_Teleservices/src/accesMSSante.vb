@@ -1,0 +1,31 @@
+Option Compare Text
+Imports System.Security.Cryptography.X509Certificates
+
+''' <summary>
+''' The secure health mail (MSSanté): where its settings are, the certificate that authenticates
+''' the practice, the files joined to a message and the thread of the running transfer.
+''' </summary>
+Public Module accesMSSante
+
+    ''' <summary>
+    ''' Folder of the communication module, whose Kermyse.ini holds the [MsSante] and [general]
+    ''' settings of the mail.
+    ''' </summary>
+    Public RepertoireKermyse As String = My.Application.Info.DirectoryPath
+    ''' <summary>
+    ''' Certificate of the practice presented to the MSSanté servers, set once it is loaded.
+    ''' </summary>
+    Public authCertificate As X509Certificate2 = Nothing
+    Public transfertsThread As Threading.Thread = Nothing
+
+    Public Class pieceJointe
+        Public nomPiece As String = ""
+        Public type As String = ""
+        Public contenu() As Byte
+    End Class
+
+    Public Function getConfigIniMsSante() As String
+        Return RepertoireKermyse & "\Kermyse.ini"
+    End Function
+
+End Module

@@ -1,0 +1,78 @@
+' Stand-in for System.Management (WMI queries), which Mono does not implement: this machine has
+' no WMI provider, so every query lists no object. Called members only.
+Imports System.Collections
+
+Namespace System.Management
+
+    Public Class ManagementException
+        Inherits Exception
+    End Class
+
+    Public Class PropertyData
+        Public Property Name As String
+        Public Property Value As Object
+    End Class
+
+    Public Class ManagementBaseObject
+        Protected ReadOnly valeurs As New Generic.Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
+
+        Default Public ReadOnly Property Item(ByVal propertyName As String) As Object
+            Get
+                If Not valeurs.ContainsKey(propertyName) Then Throw New ManagementException()
+                Return valeurs(propertyName)
+            End Get
+        End Property
+
+        Public ReadOnly Property Properties As Generic.IEnumerable(Of PropertyData)
+            Get
+                Return valeurs.Select(Function(v) New PropertyData With {.Name = v.Key, .Value = v.Value}).ToList()
+            End Get
+        End Property
+    End Class
+
+    Public Class ManagementObject
+        Inherits ManagementBaseObject
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(ByVal path As String)
+        End Sub
+
+        ' Reads the object named by the path: no provider answers, as WMI does for an unknown object.
+        Public Sub [Get]()
+            Throw New ManagementException()
+        End Sub
+
+        Public Function InvokeMethod(ByVal methodName As String, ByVal args As Object()) As Object
+            Throw New ManagementException()
+        End Function
+    End Class
+
+    Public Class ManagementObjectCollection
+        Implements IEnumerable
+        Private ReadOnly objets As New Generic.List(Of ManagementObject)
+
+        Public ReadOnly Property Count As Integer
+            Get
+                Return objets.Count
+            End Get
+        End Property
+
+        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
+            Return objets.GetEnumerator()
+        End Function
+    End Class
+
+    Public Class ManagementObjectSearcher
+        Private ReadOnly requete As String
+
+        Public Sub New(ByVal queryString As String)
+            requete = queryString
+        End Sub
+
+        Public Function [Get]() As ManagementObjectCollection
+            Return New ManagementObjectCollection()
+        End Function
+    End Class
+End Namespace
