@@ -1,17 +1,38 @@
 ' Stand-in for Windows' file names in Visual Basic's Dir and Kill: on Linux
-' they split a path at '/' only, so "c:\teltarex\*.ini" was looked for as a
-' name in the current folder. Here '\' becomes '/' (past the "\\" of a share;
-' "\x", the root of the current drive, is "C:/x") before Visual Basic's own
-' Dir and Kill run, and the file-name layer (libwinpath.so) does the rest.
+' they split a path at '/' only and match names with regard to case, so
+' "c:\teltarex\*.ini" was looked for as a name in the current folder. Here
+' '\' becomes '/' (past the "\\" of a share; "\x", the root of the current
+' drive, is "C:/x"), the file-name layer (libwinpath.so) finds the folder,
+' and Dir matches the names without regard to case, as on Windows.
 ' Compiled into each Visual Basic project, whose own Dir and Kill it is then.
 Friend Module WindowsFileNames
+    Private dirTrouves As New System.Collections.Generic.Queue(Of String)
 
     Public Function Dir(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
-        Return FileSystem.Dir(NomLinux(PathName), Attributes)
+        dirTrouves.Clear()
+        Dim chemin As String = NomLinux(PathName)
+        Dim dossier As String = System.IO.Path.GetDirectoryName(chemin)
+        Dim modele As String = System.IO.Path.GetFileName(chemin)
+        If dossier = "" Then dossier = "."
+        If modele = "" Then modele = "*"
+        If Not System.IO.Directory.Exists(dossier) Then Return ""
+        Dim avecDossiers As Boolean = (Attributes And FileAttribute.Directory) <> 0
+        Dim noms As New System.Collections.Generic.List(Of String)
+        For Each entree As String In System.IO.Directory.GetFileSystemEntries(dossier)
+            Dim nom As String = System.IO.Path.GetFileName(entree)
+            If Not (nom.ToUpperInvariant() Like modele.Replace("[", "[[]").Replace("#", "[#]").ToUpperInvariant()) Then Continue For
+            If System.IO.Directory.Exists(entree) AndAlso Not avecDossiers Then Continue For
+            noms.Add(nom)
+        Next
+        For Each nom As String In noms
+            dirTrouves.Enqueue(nom)
+        Next
+        Return Dir()
     End Function
 
     Public Function Dir() As String
-        Return FileSystem.Dir()
+        If dirTrouves.Count = 0 Then Return ""
+        Return dirTrouves.Dequeue()
     End Function
 
     Public Sub Kill(ByVal PathName As String)
