@@ -4,13 +4,25 @@ cd "$(dirname "$0")"
 bash build.sh || { echo "build failed"; echo "0 passed, 1 failed"; exit 1; }
 source ./env.sh
 bash stubs/printing/setup-cups.sh
+# The smart-card service (pcsc-lite) that the WinScard stand-in talks to.
+pgrep -x pcscd >/dev/null || { mkdir -p /run/pcscd; /usr/sbin/pcscd; }
 export WIN_DRIVE_ROOT="$TOP/.run/test-root"
 rm -rf "$WIN_DRIVE_ROOT"; mkdir -p "$WIN_DRIVE_ROOT/c"
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')nunit.consolerunner/3.22.0/tools/nunit3-console.exe"
+# One X server for the whole run, where no display is set.
+if [ -z "${DISPLAY:-}" ]; then
+  rm -f "$TOP/.run/xdisplay"
+  Xvfb -displayfd 4 -screen 0 1280x1024x24 -nolisten tcp 4>"$TOP/.run/xdisplay" 2>/dev/null &
+  xpid=$!; trap 'kill $xpid 2>/dev/null' EXIT
+  for _ in $(seq 100); do [ -s "$TOP/.run/xdisplay" ] && break; sleep 0.1; done
+  export DISPLAY=":$(cat "$TOP/.run/xdisplay")"
+fi
 passed=0; failed=0
-for dll in tests/*/bin/Debug/*.Tests.dll; do
-  log="$TOP/.run/$(basename "$dll" .dll).log"
-  "${XRUN[@]}" "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor "$dll" > "$log" 2>&1
+for proj in $(dotnet sln Teltarex.sln list | grep '^tests/'); do
+  name=$(basename "$proj"); name=${name%.*}
+  dll="$(dirname "$proj")/bin/Debug/$name.dll"
+  log="$TOP/.run/$name.log"
+  "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor "$dll" > "$log" 2>&1
   line=$(grep -m1 "^ *Test Count:" "$log")
   p=$(sed -n 's/.*Passed: \([0-9]*\).*/\1/p' <<<"$line"); f=$(sed -n 's/.*Failed: \([0-9]*\).*/\1/p' <<<"$line")
   if [ -z "$p" ]; then p=0; f=1; fi

@@ -95,6 +95,9 @@ Module WinSCard
     ''' </summary>
     Public Const SCARD_AUTOALLOCATE As Integer = -1
 
+    Public Const SCARD_SCOPE_USER As UInt32 = 0
+    Public Const SCARD_S_SUCCESS As Integer = 0
+
     Public Enum SDCard_Attr
         SCARD_ATTR_VENDOR_NAME = &H10100
         SCARD_ATTR_VENDOR_IFD_TYPE = &H10101

@@ -39,7 +39,7 @@ Friend Class Form1
 		varpath = Trim(varpath)
 		' The buffer comes back padded with spaces around one terminator character. Trim removes
 		' the spaces and Left drops that last character. The same read pattern repeats below.
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		If varpath <> "" And Not IsDbNull(varpath) Then
 			Label7.Text = varpath
@@ -48,7 +48,7 @@ Friend Class Form1
 		varpath = Microsoft.VisualBasic.Space(255)
 		GetPrivateProfileString(g_rubrique, "picturecheck", "", varpath, 255, Filenameini)
 		varpath = Trim(varpath)
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		If varpath <> "" And Not IsDbNull(varpath) Then
 			If My.Computer.FileSystem.FileExists(gstrSrcPath & varpath) Then
@@ -60,7 +60,7 @@ Friend Class Form1
 		varpath = Microsoft.VisualBasic.Space(255)
 		GetPrivateProfileString(g_rubrique, "checkall", "", varpath, 255, Filenameini)
 		varpath = Trim(varpath)
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		' Only the exact lowercase value "yes" turns checkall on.
 		If varpath = "yes" Then
@@ -76,7 +76,7 @@ Friend Class Form1
 			varpath = Microsoft.VisualBasic.Space(255)
 			GetPrivateProfileString(g_rubrique, "check" & Trim(Str(i)), "", varpath, 255, Filenameini)
 			varpath = Trim(varpath)
-			varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+			varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 			
 			If varpath <> "" And Not IsDbNull(varpath) Then
 				Check2(i).Visible = True
@@ -131,7 +131,7 @@ Friend Class Form1
 		varpath = Microsoft.VisualBasic.Space(255)
 		GetPrivateProfileString(g_rubrique, "picturesetup", "", varpath, 255, Filenameini)
 		varpath = Trim(varpath)
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		Try
 			If varpath <> "" And Not IsDbNull(varpath) Then
@@ -150,44 +150,44 @@ Friend Class Form1
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "rep", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varmyPath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varmyPath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				If varmyPath <> "" Then
 					GetPrivateProfileString(myrep, "titre", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varpatitre = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varpatitre = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					If varpatitre = "" Then
 						varpatitre = varmyPath
 					End If
 					varpath = Microsoft.VisualBasic.Space(255)
 					GetPrivateProfileString(myrep, "exe", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varpatexe = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varpatexe = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					varpath = Microsoft.VisualBasic.Space(255)
                     GetPrivateProfileString(myrep, "lib1", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varpatlib1 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varpatlib1 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					varpath = Microsoft.VisualBasic.Space(255)
                     GetPrivateProfileString(myrep, "lib2", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varpatlib2 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varpatlib2 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					
 					varpath = Microsoft.VisualBasic.Space(255)
 					GetPrivateProfileString(myrep, "lancedradavio", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varlancedradavio = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varlancedradavio = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					varpath = Microsoft.VisualBasic.Space(255)
 					GetPrivateProfileString(myrep, "dossier", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					vardossier = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					vardossier = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					varpath = Microsoft.VisualBasic.Space(255)
 					GetPrivateProfileString(myrep, "objet", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varobjet = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varobjet = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					varpath = Microsoft.VisualBasic.Space(255)
 					GetPrivateProfileString(myrep, "logiciel", " ", varpath, 255, Filenameini)
 					varpath = Trim(varpath)
-					varlogiciel = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+					varlogiciel = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 					varpath = Microsoft.VisualBasic.Space(255)
 					var = "no"
 					' ItemData is the count before the add. After the add, Items.Count equals
@@ -231,7 +231,7 @@ Friend Class Form1
 		varpath = Microsoft.VisualBasic.Space(255)
 		GetPrivateProfileString("form", "caption", "néant", varpath, 255, Filenameini)
 		varpath = Trim(varpath)
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		If varpath <> "" And Not IsDbNull(varpath) Then
 			Me.Text = varpath
@@ -240,7 +240,7 @@ Friend Class Form1
 		varpath = Microsoft.VisualBasic.Space(255)
 		GetPrivateProfileString("form", "picture", "", varpath, 255, Filenameini)
 		varpath = Trim(varpath)
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		Me.BackgroundImageLayout = ImageLayout.None
 		
 		If varpath <> "" And Not IsDbNull(varpath) Then
@@ -254,7 +254,7 @@ Friend Class Form1
 		varpath = Trim(varpath)
 		' With Option Strict Off, the text is converted when assigned to g_items. A value of 0
 		' falls back to 100 sections.
-		g_items = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		g_items = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		If g_items = 0 Or IsDbNull(g_items) Then
 			g_items = 100
 		End If
@@ -267,7 +267,7 @@ Friend Class Form1
 			varpath = Microsoft.VisualBasic.Space(255)
 			GetPrivateProfileString("form", "item" & Trim(Str(j)), "", varpath, 255, Filenameini)
 			varpath = Trim(varpath)
-			myrep = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+			myrep = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 			If myrep = "" Or IsDbNull(myrep) Then
 				Exit For
 			End If
@@ -275,51 +275,51 @@ Friend Class Form1
 			GetPrivateProfileString(myrep, "rep", " ", varpath, 255, Filenameini)
 			varpath = Trim(varpath)
             Dim varMyPath As String
-            varMyPath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+            varMyPath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 			varpath = Microsoft.VisualBasic.Space(255)
 			If varMyPath <> "" Then
                 GetPrivateProfileString(myrep, "titre", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varpatitre = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varpatitre = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				If varpatitre = "" Then
                     varpatitre = varMyPath
 				End If
 				varpath = Microsoft.VisualBasic.Space(255)
                 GetPrivateProfileString(myrep, "exe", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varpatexe = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varpatexe = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				
 				GetPrivateProfileString(myrep, "lib1", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varpatlib1 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varpatlib1 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "lib2", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varpatlib2 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varpatlib2 = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "lancedradavio", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varlancedradavio = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varlancedradavio = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "dossier", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				vardossier = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				vardossier = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "objet", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varobjet = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varobjet = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "logiciel", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varlogiciel = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varlogiciel = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				varpath = Microsoft.VisualBasic.Space(255)
 				GetPrivateProfileString(myrep, "formcheck", " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
 				' formcheck "yes" makes selecting this entry open the speciality screen instead of
 				' installing.
-				var = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				var = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				
 				List1.Items.Add(New VB6.ListBoxItem(varpatitre, List1.Items.Count))
                 ReDim Preserve myarray(8, List1.Items.Count + 1)
@@ -345,7 +345,7 @@ Friend Class Form1
 		' else.
 		GetPrivateProfileString("form", "reference", "yes", varpath, 255, Filenameini)
 		varpath = Trim(varpath)
-		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		If varpath = "yes" Then
 			' This continues the Dir enumeration started in Form1_Load. No other Dir call may run
@@ -361,7 +361,7 @@ Friend Class Form1
 							varpath = Microsoft.VisualBasic.Space(255)
 							GetPrivateProfileString(VB6.Format(k, "00"), "rep", " ", varpath, 255, Filenameini)
 							varpath = Trim(varpath)
-							varpatitre = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+							varpatitre = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 							If LCase(varpatitre) = LCase(myNAme) Then
 								Exit For
 							End If
@@ -445,7 +445,7 @@ Friend Class Form1
 				varpath = Microsoft.VisualBasic.Space(255)
 				retval = GetPrivateProfileString(g_rubrique, "rub" & Trim(CStr(i)), " ", varpath, 255, Filenameini)
 				varpath = Trim(varpath)
-				varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(Chr(0)))
+				varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 				retval = InStr(1, varpath, modulerep)
 				If retval <> 0 Then
 					ismodule = -1
@@ -713,6 +713,8 @@ Friend Class Form1
         End If
     End Sub
     Private Sub List1_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles List1.SelectedIndexChanged
+        ' Mono's sorted list drops the selection on each Add and tells so: no entry then.
+        If List1.SelectedIndex < 0 Then Exit Sub
         If myarray(2, VB6.GetItemData(List1, List1.SelectedIndex) + 1) <> "" Then
             Label5.Text = "Attention :" & Chr(13) & Chr(10)
             Label5.Text = Label5.Text & Chr(13) & Chr(10)

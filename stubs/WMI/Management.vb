@@ -1,5 +1,6 @@
 ' Stand-in for System.Management (WMI queries), which Mono does not implement: this machine has
-' no WMI provider, so every query lists no object. Called members only.
+' no WMI provider, so every query lists no object, except Win32_PnPEntity, which lists the
+' machine's serial ports (/dev/ttyS0 is COM1) as Windows names them. Called members only.
 Imports System.Collections
 
 Namespace System.Management
@@ -23,6 +24,10 @@ Namespace System.Management
             End Get
         End Property
 
+        Public Function GetPropertyValue(ByVal propertyName As String) As Object
+            Return Me(propertyName)
+        End Function
+
         Public ReadOnly Property Properties As Generic.IEnumerable(Of PropertyData)
             Get
                 Return valeurs.Select(Function(v) New PropertyData With {.Name = v.Key, .Value = v.Value}).ToList()
@@ -34,6 +39,12 @@ Namespace System.Management
         Inherits ManagementBaseObject
 
         Public Sub New()
+        End Sub
+
+        Friend Sub New(ByVal proprietes As Generic.Dictionary(Of String, Object))
+            For Each p In proprietes
+                valeurs(p.Key) = p.Value
+            Next
         End Sub
 
         Public Sub New(ByVal path As String)
@@ -51,7 +62,7 @@ Namespace System.Management
 
     Public Class ManagementObjectCollection
         Implements IEnumerable
-        Private ReadOnly objets As New Generic.List(Of ManagementObject)
+        Friend ReadOnly objets As New Generic.List(Of ManagementObject)
 
         Public ReadOnly Property Count As Integer
             Get
@@ -72,7 +83,16 @@ Namespace System.Management
         End Sub
 
         Public Function [Get]() As ManagementObjectCollection
-            Return New ManagementObjectCollection()
+            Dim resultat As New ManagementObjectCollection()
+            If Text.RegularExpressions.Regex.IsMatch(requete, "\bfrom\s+Win32_PnPEntity\b", Text.RegularExpressions.RegexOptions.IgnoreCase) Then
+                For Each port As String In IO.Ports.SerialPort.GetPortNames()
+                    Dim n As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(port, "^/dev/ttyS(\d+)$")
+                    If Not n.Success Then Continue For
+                    Dim com As String = "COM" & (CInt(n.Groups(1).Value) + 1)
+                    resultat.objets.Add(New ManagementObject(New Generic.Dictionary(Of String, Object) From {{"Caption", "Port de communication (" & com & ")"}, {"DeviceID", port}}))
+                Next
+            End If
+            Return resultat
         End Function
     End Class
 End Namespace
