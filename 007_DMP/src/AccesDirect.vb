@@ -16,11 +16,11 @@ Public Class AccesDirect
     Declare Function SetWindowTextA Lib "user32.dll" (ByRef hWnd As Integer,
                        ByVal text As String) As Boolean
 
-    Private Shared baseUrlDebugIxraNix As String = "https://devh.ps.dmp.gouv.fr/ps/acces-web/AccesDirect"
+    Private Shared baseUrlDebugIxraNix As String = Teleservices.ServiceCommon.adresseService("https://devh.ps.dmp.gouv.fr/ps/acces-web/AccesDirect")
 
 
-    Private Shared baseUrlDebug As String = "https://devh.ps.dmp.gouv.fr/ps/acces-web/AccesDirect"
-    Private Shared baseUrlRelease As String = "https://www.dmp.fr/ps/acces-web/AccesDirect"
+    Private Shared baseUrlDebug As String = Teleservices.ServiceCommon.adresseService("https://devh.ps.dmp.gouv.fr/ps/acces-web/AccesDirect")
+    Private Shared baseUrlRelease As String = Teleservices.ServiceCommon.adresseService("https://www.dmp.fr/ps/acces-web/AccesDirect")
 
     Public Shared baseUrl As String = baseUrlRelease
     Public okNir As Boolean = False

@@ -383,7 +383,7 @@ Public Class RechercheDocumentsDMP
         For Each lvi In ListView1.Items
             If lvi.Checked Then
                 Try
-                    Dim cdaLoc As DMPLibrary.Tools.CDAReader.CDAFile = dmpInterface.getCDAFile(listeDocs(listeIndex(lvi.Index)).externalId, listeDocs(listeIndex(lvi.Index)).repositoryId)
+                    Dim cdaLoc As Teleservices.CDAReader.CDAFile = dmpInterface.getCDAFile(listeDocs(listeIndex(lvi.Index)).externalId, listeDocs(listeIndex(lvi.Index)).repositoryId)
                     If cdaLoc.contenuFichier IsNot Nothing Or cdaLoc.contenuHTML IsNot Nothing Then
                         Dim titreDoc As String = listeDocs(listeIndex(lvi.Index)).codeTypeDeDocument
                         For Mobjet.i = 0 To structures_publiques_generales.typesDoc.Length - 1
@@ -420,8 +420,8 @@ Public Class RechercheDocumentsDMP
         If listeDocs(listeIndex(indexDocument)).visibilite.Contains("INVISIBLE_REPRESENTANTS_LEGAUX") Then MsgBox("Attention, ce document n'est pas visible des représentants légaux pour préserver le secret du mineur titulaire du DMP")
 
         Try
-            Dim cdaLoc As DMPLibrary.Tools.CDAReader.CDAFile = dmpInterface.getCDAFile(listeDocs(listeIndex(indexDocument)).externalId, listeDocs(listeIndex(indexDocument)).repositoryId)
-            If Not cdaLoc Is Nothing AndAlso cdaLoc.contenuFichier IsNot Nothing Then
+            Dim cdaLoc As Teleservices.CDAReader.CDAFile = dmpInterface.getCDAFile(listeDocs(listeIndex(indexDocument)).externalId, listeDocs(listeIndex(indexDocument)).repositoryId)
+            If cdaLoc.contenuFichier IsNot Nothing Then
                 Dim titreDoc As String = listeDocs(listeIndex(indexDocument)).codeTypeDeDocument
                 Dim nomFic As String
                 If Not structures_publiques_generales.typesDoc Is Nothing Then
@@ -518,7 +518,7 @@ Public Class RechercheDocumentsDMP
         If fichierCDAEnString.Contains("?xml-stylesheet") = False And pourVisu Then
 
             errMsg = "creation xsl"
-            Mmain.Log(errMsg)
+            Log(errMsg)
 
             Dim xsltSettings As New XsltSettings()
 
@@ -621,7 +621,7 @@ Public Class RechercheDocumentsDMP
     Private Sub _auto_2_Click(ByVal sender As Object, ByVal e As EventArgs) Handles _auto_2.Click
         If Not IsDate(_tdate_0.Text) Then Exit Sub
         Dim JSD As Short
-        JSD = CShort(Day(CDate(_tdate_0.Text)))
+        JSD = CShort(DateAndTime.Day(CDate(_tdate_0.Text)))
         ' Day 17 moves back 16 days to the 1st. The end is one month later minus one day, which
         ' handles months of 28 to 31 days.
         _tdate_0.Text = Date.FromOADate(CType(_tdate_0.Text, Date).ToOADate() - JSD + 1).ToString("dd/MM/yyyy")

@@ -48,12 +48,10 @@ Public Module dmp
 
         Dim certificate As X509Certificate2 = CertificateUtil.GetCertificateFromStore(StoreName.CertificateAuthority, nomCertificatEnLigne)
         If certificate Is Nothing Then
-            certificate = getCertificateURL("http://igc-sante.esante.gouv.fr/AC/" & nomCertificatEnLigne & ".cer")
+            certificate = getCertificateURL(ServiceCommon.adresseService("http://igc-sante.esante.gouv.fr/AC/") & nomCertificatEnLigne & ".cer")
             If certificate Is Nothing Then
-                Call Mmain.Log("Certificat 'CN=" & nomCertificatEnLigne & "' non trouvé")
+                Call Log("Certificat 'CN=" & nomCertificatEnLigne & "' non trouvé")
                 Console.WriteLine("Certificat 'CN=" & nomCertificatEnLigne & "' non trouvé")
-
-                Console.ReadLine()
             Else
                 Dim caStore As New X509Store(StoreName.CertificateAuthority, StoreLocation.CurrentUser)
                 Try
@@ -130,7 +128,7 @@ Public Module dmp
     End Function
 
     Public Sub mettreAJourParametres()
-        Dim url As String = "https://www.dmp.fr/web/dmp/documents/param-lps"
+        Dim url As String = ServiceCommon.adresseService("https://www.dmp.fr/web/dmp/documents/param-lps")
         Dim request As Net.HttpWebRequest
         Dim response As Net.HttpWebResponse
         System.Net.ServicePointManager.ServerCertificateValidationCallback =
@@ -954,7 +952,7 @@ Public Module dmp
     End Function
 
 
-    Public Function initialiserEnvoiDocument(instanceID As String, codeTypeDoc As String, cim10 As DMPLibrary.VIHF.Role, connectionSecrete As Boolean, visiblePatient As Boolean, visiblePraticiens As Boolean, cacherAuxRep As Boolean, purposeOfUse As DMPLibrary.VIHF.tPurposeOfUse, raisonBrisDeGlace As String) As DMPLibrary.ServicesDMP.Alimentation
+    Public Function initialiserEnvoiDocument(instanceID As String, codeTypeDoc As String, cim10 As DMPLibrary.VIHF.Role, connectionSecrete As Boolean, visiblePatient As Boolean, visiblePraticiens As Boolean, Optional cacherAuxRep As Boolean = False, Optional purposeOfUse As DMPLibrary.VIHF.tPurposeOfUse = DMPLibrary.VIHF.tPurposeOfUse.TREATMENT, Optional raisonBrisDeGlace As String = "") As DMPLibrary.ServicesDMP.Alimentation
 
         If (correspTypeDoc Is Nothing) Then
             correspTypeDoc = chargerTableMap_xml("ASS_X04-CorrespondanceType-Classe-CISIS.xml")
@@ -1056,7 +1054,7 @@ Public Module dmp
             service.codeMaladieCIM10 = cim10.code
             service.libelleMaladieCIM10 = cim10.displayName
         End If
-        If Vitale_declaration.pasdelecteur = 1 Or structures_publiques_cps.situec < 0 Then
+        If Vitale_declaration.pasdelecteur <> 0 Or structures_publiques_cps.situec < 0 Then
             service.useCPS = False
         Else
             service.useCPS = True
@@ -1150,7 +1148,7 @@ Public Module dmp
 
         InitializeXDSService(service, dateActuelle, False)
         Try
-            If Vitale_declaration.pasdelecteur = 1 Or structures_publiques_cps.situec < 0 Then
+            If Vitale_declaration.pasdelecteur <> 0 Or structures_publiques_cps.situec < 0 Then
                 service.useCPS = False
             Else
                 service.useCPS = True
@@ -1221,7 +1219,7 @@ Public Module dmp
         End Try
 
         InitializeXDSService(service, dateActuelle, False)
-        If (Vitale_declaration.pasdelecteur = 1 Or structures_publiques_cps.situec < 0) Then
+        If (Vitale_declaration.pasdelecteur <> 0 Or structures_publiques_cps.situec < 0) Then
             service.useCPS = False
         Else
             service.useCPS = True
@@ -1230,7 +1228,7 @@ Public Module dmp
 
     End Function
 
-    Public Function getListeDocumentsDmpPatient(typeRecherche As DMPLibrary.ServicesDMP.XDSDocumentBaseService.eTypeRequeteRechercheAttribut, typeDoc As String, statutDocument As List(Of String), visibiliteDocument As List(Of String), oidDoc As String, dateDebut As String, dateFin As String, Optional returnType As DMPLibrary.DocumentRegistry_Service2.ResponseOptionTypeReturnType = DMPLibrary.DocumentRegistry_Service2.ResponseOptionTypeReturnType.LeafClass) As List(Of DMPLibrary.ServicesDMP.XDSDocumentBaseService.tDocumentInfos)
+    Public Function getListeDocumentsDmpPatient(typeRecherche As DMPLibrary.ServicesDMP.XDSDocumentBaseService.eTypeRequeteRechercheAttribut, typeDoc As String, statutDocument As List(Of String), visibiliteDocument As List(Of String), Optional oidDoc As String = "", Optional dateDebut As String = "", Optional dateFin As String = "", Optional returnType As DMPLibrary.DocumentRegistry_Service2.ResponseOptionTypeReturnType = DMPLibrary.DocumentRegistry_Service2.ResponseOptionTypeReturnType.LeafClass) As List(Of DMPLibrary.ServicesDMP.XDSDocumentBaseService.tDocumentInfos)
         Dim afficherMessagesDMP As Boolean = dmp.afficherMessagesDMP
         Dim liste As List(Of DMPLibrary.ServicesDMP.XDSDocumentBaseService.tDocumentInfos)
         liste = New List(Of DMPLibrary.ServicesDMP.XDSDocumentBaseService.tDocumentInfos)
@@ -1504,7 +1502,7 @@ Public Module dmp
     End Function
 
     Public Function setIdentitePatient(identite As Structures_publiques_services.statutIdentite, idPatient As String, Optional typeDoc As String = Nothing) As Boolean
-        Dim individuBase As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(idPatient)
+        Dim individuBase As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(idPatient)
         Dim statut_avant As Structures_publiques_services.statutIdentite = Structures_publiques_services.teleservices_lib_dmp.getStatutIdentite(idPatient).Item1
 
         If (statut_avant = Structures_publiques_services.statutIdentite.RecupereeNonVerifiee And (identite = Structures_publiques_services.statutIdentite.Recuperee Or identite = Structures_publiques_services.statutIdentite.Qualifiee)) Then
@@ -1541,7 +1539,7 @@ Public Module dmp
             mydyna1.Fields("StatutIns").Value = identite
             mydyna1.Update(1)
             mydyna1.Close()
-            Dim ins_apres As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(idPatient)
+            Dim ins_apres As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(idPatient)
             Call Teleservices.mOutils.logChangementStatut(individuBase, ins_apres, idPatient)
         Catch ex As Exception
             Return False
@@ -1672,7 +1670,7 @@ Public Module dmp
 
         If log.Length > 0 Then
             Dim pat As Teleservices.structures_publiques_cartevitale.donnpatass = Structures_publiques_services.teleservices_librairie.getInfosPatientCourant
-            INSservice.logMessageSimpleDALNERIA_INS_HISTO(pat, "MODIF IDENTITE : " & log, Nothing)
+            INSservice.logMessageSimpleFISI_INS_HISTO(pat, "MODIF IDENTITE : " & log, Nothing)
             Return True
         Else
             Return False
@@ -1711,7 +1709,7 @@ Public Module dmp
         If saisie.DialogResult = Windows.Forms.DialogResult.OK Then
             INSservice.typeDocumentIdentite = saisie.getDoc()
             INSservice.niveauconfiance = saisie.getNiveauDoc()
-            Dim individuBase As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(idPatient)
+            Dim individuBase As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(idPatient)
             Dim statut_avant As Structures_publiques_services.statutIdentite = Structures_publiques_services.teleservices_lib_dmp.getStatutIdentite(idPatient).Item1
 
             If GetPrivateProfileint("general", "INSAutoValid", 1, Teleservices.structures_publiques_generales.tcecini) <> 0 And INSservice.niveauconfiance >= 3 Then
@@ -1723,7 +1721,7 @@ Public Module dmp
                 Else
                     If (INSservice.typeDocumentIdentite.Length > 0) Then
                         Call setIdentitePatient(Structures_publiques_services.statutIdentite.ValideOrdreI, idPatient, INSservice.typeDocumentIdentite)
-                        Dim ins_apres As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(idPatient)
+                        Dim ins_apres As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(idPatient)
                         Call Teleservices.mOutils.logChangementStatut(individuBase, ins_apres, idPatient)
                     Else
                     End If
@@ -1740,7 +1738,7 @@ Public Module dmp
                         Else
                             Call setIdentitePatient(Structures_publiques_services.statutIdentite.Recuperee, idPatient, INSservice.typeDocumentIdentite)
                         End If
-                        Dim ins_apres As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(idPatient)
+                        Dim ins_apres As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(idPatient)
                         Call Teleservices.mOutils.logChangementStatut(individuBase, ins_apres, idPatient)
                     Else
                         Call setIdentitePatient(statut_avant, idPatient, INSservice.typeDocumentIdentite)

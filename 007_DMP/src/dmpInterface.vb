@@ -88,6 +88,8 @@ Public Module dmpInterface
     End Sub
     Public Sub InitialiserDMP(Optional l_fileIni As String = "", Optional debugMode As Boolean = False, Optional my_db As DAO.Database = Nothing, Optional dbDmpPath As String = "")
         appnameiniDMP = "DMP"
+        ' The tele-services reach the DMP base (identity statuses, parameters) through this part.
+        If teleservices_lib_dmp Is Nothing Then interface_entree_TLSI.initialiser_acces_dmp(New interfaceAccesDmp())
 
         If Filenameini = "" Then
             If l_fileIni = "" Then
@@ -525,7 +527,7 @@ Public Module dmpInterface
         byteStream.Write(retourstring, 0, retourstring.Length)
         ' The stream must be rewound after writing, or the reader would start at the end.
         byteStream.Position = 0
-        Return DMPLibrary.Tools.CDAReader.getBinaryFileFromCDA(byteStream)
+        Return Teleservices.CDAReader.getBinaryFileFromCDA(byteStream)
 
 
     End Function
@@ -652,14 +654,14 @@ Public Module dmpInterface
                             mydyna1 = dbaseDMP.OpenRecordset(rsql, DAO.RecordsetTypeEnum.dbOpenDynaset)
 
                             If Not (mydyna1.EOF) Then
-                                If Not (Directory.Exists(getBaseDirectory() & "/recus/")) Then
-                                    Directory.CreateDirectory(getBaseDirectory() & "/recus/")
+                                If Not (Directory.Exists(teleservices_lib_dmp.getBaseDirectory() & "/recus/")) Then
+                                    Directory.CreateDirectory(teleservices_lib_dmp.getBaseDirectory() & "/recus/")
                                 End If
 
                                 ' The receipt is saved as recus/<id>.txt and the newest matching
                                 ' row is marked envoi_ok. The folder is deleted only when a row
                                 ' matched. Otherwise it stays and is retried later.
-                                exporterDataDansFichier(System.Text.Encoding.UTF8.GetBytes(txt2), getBaseDirectory() & "/recus/" & mydyna1.Fields("id").Value & ".txt")
+                                exporterDataDansFichier(System.Text.Encoding.UTF8.GetBytes(txt2), teleservices_lib_dmp.getBaseDirectory() & "/recus/" & mydyna1.Fields("id").Value & ".txt")
                                 mydyna1.Edit()
                                 mydyna1.Fields("etat").Value = DMPetatDocumentEnum.envoi_ok
                                 mydyna1.Update()
@@ -675,6 +677,73 @@ Public Module dmpInterface
             End If
         End If
 
+    End Sub
+
+    ''' <summary>
+    ''' The situations of the practitioner's card for the DMP calls: those the host read
+    ''' (structures_publiques_cps.situcps), unless setCps already handed some over.
+    ''' </summary>
+    Public Sub initialiserLectureCartes()
+        If cps_values IsNot Nothing AndAlso cps_values.situcps.Count > 0 Then Exit Sub
+        setCps(structures_publiques_cps.situcps, structures_publiques_cps.situec)
+    End Sub
+
+    ''' <summary>
+    ''' The practitioner's situation for the DMP calls (structures_publiques_cps.situec): kept when
+    ''' valid, else picked among his card's situations; -1 without a card (the calls then go
+    ''' without the CPS). False when none is picked.
+    ''' </summary>
+    Public Function initialiserSituCPS() As Boolean
+        If cps_values Is Nothing OrElse cps_values.situcps.Count = 0 Then
+            structures_publiques_cps.situec = -1
+            Return True
+        End If
+        For i As Integer = 0 To Math.Min(cps_values.situcps.Count, structures_publiques_cps.situcps.Length) - 1
+            structures_publiques_cps.situcps(i) = cps_values.situcps(i)
+        Next
+        If structures_publiques_cps.situec < 0 OrElse structures_publiques_cps.situec >= cps_values.situcps.Count Then
+            Dim choix As New choixsitucps2
+            choix.situcps = cps_values.situcps
+            choix.numSituation = -1
+            choix.ShowDialog()
+            If choix.numSituation < 0 Then Return False
+            structures_publiques_cps.situec = choix.numSituation
+        End If
+        Return True
+    End Function
+
+    ''' <summary>
+    ''' Keeps the document's parameters for the DMP calls, reads its state in the DMP base (an
+    ''' update when it was sent already), then opens the sending window.
+    ''' </summary>
+    Public Sub envoyerDocumentDMP_Interne(titreDocument As String, documentPath As String, idTableDocument As String, idDocumentDansTable As String, brisDeGlace As Boolean, raisonBrisDeGlace As String, typeDocument As String)
+        preparerDocumentDMP(documentPath, idTableDocument, idDocumentDansTable, brisDeGlace, raisonBrisDeGlace)
+        Dim frm As New frmNouveauDocumentDmp
+        frm.titreDocument = titreDocument
+        frm.typeDocument = typeDocument
+        frm.ShowDialog()
+    End Sub
+
+    ''' <summary>
+    ''' Keeps the document's parameters for the DMP calls, reads its state in the DMP base, then
+    ''' opens the window that changes its status in the DMP (parentFrm shows the new state).
+    ''' </summary>
+    Public Sub majStatutDocumentDmp_Interne(documentPath As String, idTableDocument As String, idDocumentDansTable As String, brisDeGlace As Boolean, raisonBrisDeGlace As String, parentFrm As frmDocument)
+        preparerDocumentDMP(documentPath, idTableDocument, idDocumentDansTable, brisDeGlace, raisonBrisDeGlace)
+        Dim frm As New frmMajStatutDocument(parentFrm)
+        frm.ShowDialog()
+    End Sub
+
+    Private Sub preparerDocumentDMP(documentPath As String, idTableDocument As String, idDocumentDansTable As String, brisDeGlace As Boolean, raisonBrisDeGlace As String)
+        dmp.setDMPParameter("document", documentPath)
+        dmp.setDMPParameter("idTableDocument", idTableDocument)
+        dmp.setDMPParameter("idDocumentDansTable", idDocumentDansTable)
+        dmp.verifierDocumentBdd(CInt(idTableDocument), idDocumentDansTable)
+        Dim raison As VIHF.tPurposeOfUse = If(brisDeGlace, VIHF.tPurposeOfUse.EMERGENCY, VIHF.tPurposeOfUse.UC1_SimpleConsultation)
+        frmNouveauDocumentDmp.purposeOfUse = raison
+        frmNouveauDocumentDmp.raisonBrisDeGlace = raisonBrisDeGlace
+        frmMajStatutDocument.purposeOfUse = raison
+        frmMajStatutDocument.raisonBrisDeGlace = raisonBrisDeGlace
     End Sub
 
 End Module

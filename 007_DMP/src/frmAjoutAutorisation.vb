@@ -11,7 +11,7 @@ Public Class frmAjoutAutorisation
     Private Sub btEnvoyer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btEnvoyer.Click
 
         '' Est ce qu' on a un INS patient ?
-        If (insc.Length = 0 And nir.Length = 0) Then
+        If (dmp.insc.Length = 0 And nir.Length = 0) Then
             MsgBox("INS patient invalide, le DMP Ne peux pas fonctionner")
             Exit Sub
         End If
@@ -45,7 +45,7 @@ Public Class frmAjoutAutorisation
 
     Private Sub frmAjoutAutorisation_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' Est ce qu' on a un INS patient ?
-        If (insc.Length = 0 And nir.Length = 0) Then
+        If (dmp.insc.Length = 0 And nir.Length = 0) Then
             MsgBox("INS patient invalide, le DMP Ne peux pas fonctionner")
             Exit Sub
         End If

@@ -106,7 +106,7 @@ Public Class frmNouveauDocumentDmp
                 ' from the type of the embedded binary. Otherwise the CDA is built with the send
                 ' time in UTC.
                 If dmp.ancienneInstanceDocument.Length > 0 And IO.Path.GetExtension(dos1.documentPath) = ".xml" Then
-                    Dim fic As CDAFile = getBinaryFileFromCDAStr(dos1.documentPath)
+                    Dim fic As CDAFile = getBinaryFileFromCDA(dos1.documentPath)
                     dos1.xdsTypeDocumentForce = XDSDocumentBaseService.getXDSTypeFromExtension(XDSDocumentBaseService.getExtensionFromType(fic.typeFichier))
                     docCDA = New Xml.XmlDocument
                     docCDA.Load(dos1.documentPath)

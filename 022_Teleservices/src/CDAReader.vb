@@ -110,6 +110,7 @@ Public Module CDAReader
         Dim patient As clUnePersonne
         Dim nirPatient As String
         Dim pathologies As clPathologies
+        Dim codeTypeCDA As String
     End Structure
     ''' <summary>
     ''' Only a report carrying an observationMedia value comes back filled in. Patient, prescriber,
@@ -136,6 +137,8 @@ Public Module CDAReader
 
                     'Je renvoie les informations du patient à la racine du document CDA (entre les balises ClinicalDocument)
                     For Each child As XmlNode In nodemaitre.ChildNodes
+                        ' The document's type (ClinicalDocument/code, e.g. SYNTH).
+                        If child.Name = "code" AndAlso child.Attributes("code") IsNot Nothing Then cdaFileInSelection.codeTypeCDA = child.Attributes("code").Value
 
                         ' Nothing stops a second recordTarget from being read, and each one
                         ' overwrites the patient fields of the one before.

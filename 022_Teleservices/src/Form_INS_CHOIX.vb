@@ -23,4 +23,17 @@ Public Class Form_INS_CHOIX
         Controls.Add(ok) : Controls.Add(annuler)
         AcceptButton = ok : CancelButton = annuler
     End Sub
+
+    Public Function getDoc() As String
+        Return combo_choix.Text
+    End Function
+
+    ''' <summary>
+    ''' Trust in the document chosen: 3 for an identity document with a photograph (passport,
+    ''' identity cards, residence permit), 1 for the civil-status papers, 0 when none is chosen.
+    ''' </summary>
+    Public Function getNiveauDoc() As Integer
+        If combo_choix.SelectedIndex < 0 Then Return 0
+        Return If(combo_choix.SelectedIndex <= 2 OrElse combo_choix.SelectedIndex = 6, 3, 1)
+    End Function
 End Class

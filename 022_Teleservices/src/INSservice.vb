@@ -18,6 +18,10 @@ Public Module INSservice
     Public prenoms() As String
     Public numPatientBase As String
     Public typeDocumentIdentite As String
+    ''' <summary>
+    ''' Level of trust of the identity document last chosen (Form_INS_CHOIX.getNiveauDoc).
+    ''' </summary>
+    Public niveauconfiance As Integer
     Dim commandlineargs() As String 'make global as may need to pass it later from above
     Public datereference As String
     Public forcerAppelDuService As Boolean = False
@@ -923,6 +927,16 @@ Public Module INSservice
             teleservices_lib_dmp.setStatutIdentite(statutIdentite.Provisoire, numPatientBase, ins_assure.prenom)
             teleservices_lib_dmp.setErreurIdentitePatient(numPatientBase, "Verification Invalide, Verifier documents d'identité")
         End If
+    End Sub
+    ''' <summary>
+    ''' Appends one line to TLSI/FisiINS_HISTO.log, in the ';' fields frmTracesINS reads: date,
+    ''' practitioner, birth name, first name, INS number, patient, message and an optional value.
+    ''' </summary>
+    Public Sub logMessageSimpleFISI_INS_HISTO(ByVal pat As structures_publiques_cartevitale.donnpatass, ByVal message As String, ByVal valeur As String)
+        Dim ligne As String = Date.Now.ToString("dd/MM/yyyy HH:mm:ss", Globalization.CultureInfo.InvariantCulture) & ";PRATICIEN : " & id_National & ";NOM : " & pat.nomNaissance &
+            ";PRENOM : " & pat.prenom & ";MATRICULE : " & pat.numeroimm & ";ID : " & pat.identPatient & ";" & message & If(valeur Is Nothing, "", ";" & valeur)
+        IO.Directory.CreateDirectory(Application.StartupPath & "/TLSI/")
+        My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiINS_HISTO.log", ligne & vbNewLine, True)
     End Sub
     Private Sub logResult(ByVal assure_ins As INDIVIDU_INS, ByVal idPatient As String)
         Dim stringIns = ""

@@ -6,7 +6,11 @@ Public Interface Teleservice_interface_acces_dmp
     Function getCorrespondanceSecteur(ByVal type As String) As String
     Function getDMPParameter(ByVal parameter As String) As String
     Sub setDMPParameter(ByVal parameter As String, ByVal value As String)
-    Sub enregistrePatientINS(ByVal numPatient As String)
+    ''' <summary>
+    ''' Records the identity INSservice.ins_assure for the patient; nouvelleVerification False keeps
+    ''' the date of the last INSi verification (a new identity document only).
+    ''' </summary>
+    Sub enregistrePatientINS(ByVal numPatient As String, Optional ByVal nouvelleVerification As Boolean = True)
     Sub initVerifPatientINS(ByVal numPatient As String)
     ''' <summary>
     ''' Returns Date, not a nullable value, so an implementation must return something even for a
@@ -36,6 +40,7 @@ Public Interface Teleservice_interface_acces_dmp
 
     Sub ajouterDocumentMsSante(ByVal dtLocal As DateTime, ByVal idTableDocument As String, ByVal idDocumentDansTable As String, ByVal destinataire As String, ByVal objet As String)
     Function chargerTable(ByVal table As String) As DMPLibrary.VIHF.Role()
+    Function chargerTableBase_jv(ByVal table As String) As String(,)
     ''' <summary>
     ''' idPatient is an Integer here, while the other methods of this interface take it as a String.
     ''' Callers must convert.

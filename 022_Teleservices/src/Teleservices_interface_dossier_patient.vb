@@ -16,5 +16,6 @@ Public Interface Teleservices_interface_dossier_patient
     ''' Boolean.
     ''' </summary>
     Function getBasePatientSoftwareDirectory() As String
+    Sub validerDocumentsRecusPatient(ByVal idPatient As String)
     Function estPatientMajAutoVSM(ByVal idPatient As String, ByRef diffInterval As Integer) As Boolean
 End Interface

@@ -7,4 +7,8 @@ Public Module UpgradeSupport
     ''' </summary>
     Public DAODBEngine_definst As DAO.DBEngine = New DAO.DBEngine()
 
+    Public Function getEngine() As DAO.DBEngine
+        Return DAODBEngine_definst
+    End Function
+
 End Module

@@ -28,4 +28,11 @@ Public Module accesMSSante
         Return RepertoireKermyse & "\Kermyse.ini"
     End Function
 
+    ''' <summary>
+    ''' The message of a row of the communication module's history (its numero).
+    ''' </summary>
+    Public Function remplirMessageRecuCommun(ByVal rs As DAO.Recordset) As structures_publiques_generales.messageRecuCommun
+        Return New structures_publiques_generales.messageRecuCommun With {.numMess = zerosinull(rs.Fields("numero"))}
+    End Function
+
 End Module

@@ -161,6 +161,20 @@ Public Module mOutils
         End Using
     End Sub
 
+    ''' <summary>
+    ''' Records a change of a patient's identity status (the status of his first identity before
+    ''' and after) in TLSI/FisiINS.log, in the ';' fields frmTracesINS reads: date;time;operation;
+    ''' before;after;practitioner;patient;mode.
+    ''' </summary>
+    Public Sub logChangementStatut(ByVal avant As INDIVIDU_INS, ByVal apres As INDIVIDU_INS, ByVal idPatient As String)
+        Dim statutAvant As statutIdentite = If(avant IsNot Nothing AndAlso avant.ins_histo.Count > 0, avant.ins_histo(0).statut, statutIdentite.Provisoire)
+        Dim statutApres As statutIdentite = If(apres IsNot Nothing AndAlso apres.ins_histo.Count > 0, apres.ins_histo(0).statut, statutIdentite.Provisoire)
+        Dim ligne As String = Date.Now.ToString("dd/MM/yyyy;HH:mm:ss:ff", Globalization.CultureInfo.InvariantCulture) & ";CHANGEMENT STATUT;" & statutAvant.ToString() & ";" &
+            statutApres.ToString() & ";PRATICIEN : " & ServiceCommon.id_National & ";PATIENT : " & idPatient & ";MODE : Manuel;" & vbNewLine
+        Directory.CreateDirectory(Application.StartupPath & "/TLSI/")
+        My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiINS.log", ligne, True)
+    End Sub
+
     Public Function getLogModificationHL7(ByVal idPatient As String, ByVal new_statut As statutIdentite) As String
         Dim hl7Message As String = ""
         Dim maintenant As Date = DateTime.Now

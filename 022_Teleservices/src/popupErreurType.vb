@@ -5,11 +5,12 @@ Imports System.Windows.Forms
 Imports System.Drawing.Printing
 
 ''' <summary>
-''' Values start at 1 and rise with severity. afficherPopUp defaults to erreur.
+''' Values start at 1; info to erreurCritique rise with severity. afficherPopUp defaults to erreur.
 ''' </summary>
 Public Enum popupErreurType
     info = 1
     avertissemnt = 2
     erreur = 3
     erreurCritique = 4
+    information_ok = 5
 End Enum

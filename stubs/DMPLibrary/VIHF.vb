@@ -1,6 +1,6 @@
 ' Stand-in for the DMP client library DMPLibrary.dll (not to be had here): the coded values of the
-' health-document vocabularies (VIHF) and the constants of its base service, as their callers use
-' them. The DMP web services themselves are not part of this stand-in.
+' health-document vocabularies (VIHF) and the reason of an access to the DMP. The services are in
+' ServicesDMP.vb.
 
 Namespace VIHF
 
@@ -22,18 +22,15 @@ Namespace VIHF
         End Sub
     End Class
 
-End Namespace
-
-Namespace ServicesDMP
-
-    Public Class BaseService
-        ''' <summary>
-        ''' OIDs of the national health identifier (INS-NIR) in production and for test
-        ''' identities; oidNIR is the one in use.
-        ''' </summary>
-        Public Shared oidNIR_Prod As String = "1.2.250.1.213.1.4.8"
-        Public Shared oidNIR_Test As String = "1.2.250.1.213.1.4.10"
-        Public Shared oidNIR As String = oidNIR_Prod
-    End Class
+    ''' <summary>
+    ''' Why the practitioner reaches the record: an ordinary consultation, or an emergency access
+    ''' (bris de glace) for which a reason is sent.
+    ''' </summary>
+    Public Enum tPurposeOfUse
+        UC1_SimpleConsultation = 0
+        TREATMENT = 0
+        EMERGENCY = 1
+        BRIS_DE_GLACE = 1
+    End Enum
 
 End Namespace
