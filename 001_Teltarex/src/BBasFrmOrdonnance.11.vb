@@ -285,7 +285,7 @@ Partial Module BBasFrmOrdonnance
                 For i = 0 To patient.NbUvAllergieEcran - 1
                     With patient.UvAllergieEcran(i)
                         .NumClasse = ExtrNum(version, 0)
-                        .CodeClasse = getCodeClasseUVAllergie(.NumClasse, True)
+                        .CodeClasse = interface_vidal.getCodeClasseUVAllergie(.NumClasse, True)
                         If .CodeClasse = "" Then
                             MessageBox.Show("Une allergie à une UV non existante a été détectée, cette allergie va être supprimée : " & .NumClasse)
                             For j As Integer = i + 1 To patient.NbUvAllergieEcran - 1
@@ -293,7 +293,7 @@ Partial Module BBasFrmOrdonnance
                             Next j
                             patient.NbUvAllergieEcran -= 1
                         Else
-                            .LibelleClasse = getLibelleClasseUVAllergie(.NumClasse)
+                            .LibelleClasse = interface_vidal.getLibelleClasseUVAllergie(.NumClasse)
                             If FlgDev Then
                                 .LibelleClasse = .LibelleClasse & " ( " & .NumClasse & " )"
                             End If
@@ -307,7 +307,7 @@ Partial Module BBasFrmOrdonnance
                 For i = 0 To patient.NbMedicamentAllergieEcran - 1
                     With patient.MedicamentAllergieEcran(i)
                         .NumClasse = ExtrNum(version, 0)
-                        .CodeClasse = getNumProduitParCIP(.NumClasse)
+                        .CodeClasse = interface_vidal.getNumProduitParCIP(.NumClasse)
                         ' The empty test must stay first: OrElse keeps the numeric comparison from
                         ' running on an empty value.
                         If .CodeClasse = "" OrElse .CodeClasse = 0 Then 'CIP < Num BDM
@@ -327,7 +327,7 @@ Partial Module BBasFrmOrdonnance
                                     .CodeClasse = ""
                                 Else
                                     .NumClasse = RemplaceNull(rsProduit.Fields("f2").Value, 0)
-                                    .CodeClasse = getNumProduitParCIP(.NumClasse)
+                                    .CodeClasse = interface_vidal.getNumProduitParCIP(.NumClasse)
                                 End If
                                 rsProduit.Close()
                             End If
@@ -340,7 +340,7 @@ Partial Module BBasFrmOrdonnance
                             Next j
                             patient.NbMedicamentAllergieEcran -= 1
                         Else
-                            .LibelleClasse = getLibelleClasseMedicamentDeNum(.CodeClasse)
+                            .LibelleClasse = interface_vidal.getLibelleClasseMedicamentDeNum(.CodeClasse)
                             If FlgDev Then
                                 .LibelleClasse = .LibelleClasse & " ( " & .NumClasse & " )"
                             End If
@@ -354,7 +354,7 @@ Partial Module BBasFrmOrdonnance
                 For i = 0 To patient.NbSubstanceAllergieEcran - 1
                     With patient.SubstanceAllergieEcran(i)
                         .NumClasse = ExtrNum(version, 0)
-                        .CodeClasse = getCodeClasseSubstance(.NumClasse, True)
+                        .CodeClasse = interface_vidal.getCodeClasseSubstance(.NumClasse, True)
                         If .CodeClasse = "" Then
                             MessageBox.Show("Une allergie à une substance non existante a été détectée, cette allergie va être supprimée : " & .NumClasse)
                             For j As Integer = i + 1 To patient.NbSubstanceAllergieEcran - 1
@@ -362,7 +362,7 @@ Partial Module BBasFrmOrdonnance
                             Next j
                             patient.NbSubstanceAllergieEcran -= 1
                         Else
-                            .LibelleClasse = getLibelleAllergieSubstance(.NumClasse)
+                            .LibelleClasse = interface_vidal.getLibelleAllergieSubstance(.NumClasse)
                             If FlgDev Then
                                 .LibelleClasse = .LibelleClasse & " ( " & .CodeClasse & " )"
                             End If
@@ -376,7 +376,7 @@ Partial Module BBasFrmOrdonnance
                 For i = 0 To patient.NbClasseAllergieEcran - 1
                     With patient.ClasseAllergieEcran(i)
                         .NumClasse = ExtrNum(version, 0)
-                        .LibelleClasse = getLibelleClasse(.NumClasse, True)
+                        .LibelleClasse = interface_vidal.getLibelleClasse(.NumClasse, True)
                         If .LibelleClasse = "" Then
                             MessageBox.Show("Une allergie à une classe non existante a été détectée, cette allergie va être supprimée : " & .NumClasse)
                             For j As Integer = i + 1 To patient.NbClasseAllergieEcran - 1
@@ -390,7 +390,7 @@ Partial Module BBasFrmOrdonnance
                 strDebug = "Erreur Case dans DeCompAllergiePatient: " & NbVers
                 StopDev(strDebug)
         End Select
-        CalculClasseAllergiePatient(patient)
+        interface_vidal.CalculClasseAllergiePatient(patient)
 L1:
         ' Round-trip check. It re-encodes with the separator taken from the first character of the
         ' stored string and reports any difference. It is skipped for an empty field.
@@ -436,7 +436,7 @@ L1:
                     For i = 0 To patient.NbMedicamentInterdit - 1
                         With patient.MedicamentInterdit(i)
                             .NumClasse = ExtrNum(interdit, 0)
-                            nom = getLibelleClasseMedicamentDeNum(.NumClasse)
+                            nom = interface_vidal.getLibelleClasseMedicamentDeNum(.NumClasse)
                             If FlgDev Then
                                 nom = nom & " ( " & .NumClasse & " )"
                             End If
@@ -451,9 +451,9 @@ L1:
                     For i = 0 To patient.NbSubstanceInterdit - 1
                         With patient.SubstanceInterdit(i)
                             .NumClasse = ExtrNum(interdit, 0)
-                            .CodeClasse = getCodeClasseSubstance(.NumClasse, True)
-                            nom = getLibelleAllergieSubstance(.NumClasse)
-                            version = getLibelleSubstance(.CodeClasse, True)
+                            .CodeClasse = interface_vidal.getCodeClasseSubstance(.NumClasse, True)
+                            nom = interface_vidal.getLibelleAllergieSubstance(.NumClasse)
+                            version = interface_vidal.getLibelleSubstance(.CodeClasse, True)
                             ' The substance name is appended in parentheses only when it differs
                             ' from the allergy label.
                             If nom <> version Then nom = nom & " ( " & version & " )"
@@ -471,7 +471,7 @@ L1:
                     For i = 0 To patient.NbVoieInterdit - 1
                         With patient.VoieInterdit(i)
                             .NumClasse = ExtrNum(interdit, 0)
-                            nom = getLibelleVoie(.NumClasse)
+                            nom = interface_vidal.getLibelleVoie(.NumClasse)
                             If FlgDev Then
                                 nom = nom & " ( " & .NumClasse & " )"
                             End If

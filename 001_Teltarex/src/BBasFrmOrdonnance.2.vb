@@ -69,8 +69,8 @@ Partial Module BBasFrmOrdonnance
                 ' existing factors must agree with k and 1/k as judged by zzzControleEgal. They
                 ' report through StopDev and do not stop the overwrite below.
                 If FlgDev Then
-                    Unite1 = vidal.LectureUniteParNum(.k(i1, 0))
-                    Unite2 = vidal.LectureUniteParNum(.k(i2, 0))
+                    Unite1 = vidal.interface_vidal.LectureUniteParNum(.k(i1, 0))
+                    Unite2 = vidal.interface_vidal.LectureUniteParNum(.k(i2, 0))
                     If .k(i1, i1) <> 1 And .k(i1, i1) <> 0 Then
                         StopDev("Medicament = " & .LibelleMed & "  Controle K (.k(i1, i1) <> 1) i1=" & i & "  i2=" & i2 & "  k=" & k)
                     End If
@@ -178,7 +178,7 @@ Partial Module BBasFrmOrdonnance
         zzzInitUnitePoso(Medicament.LibelleMed, Medicament)
         ' TestK is evaluated after the four calls above, and zzzCalculUniteContenu runs only when
         ' it returns False.
-        If TestK(Medicament) = False Then Call vidal.zzzCalculUniteContenu(Medicament)
+        If TestK(Medicament) = False Then Call vidal.interface_vidal.zzzCalculUniteContenu(Medicament)
     End Sub
 
     '21/04/2020 on teste si la matrice K est correctement renseignée
@@ -233,7 +233,7 @@ Partial Module BBasFrmOrdonnance
         DecompUnite(sUniteSemp, uniteSemp)
         ' A valid parse is replaced by the catalogue record for that unit number; an invalid one
         ' keeps the parser's output.
-        If uniteSemp.FlgValide Then uniteSemp = vidal.LectureUniteParNum(uniteSemp.NumUnite)
+        If uniteSemp.FlgValide Then uniteSemp = vidal.interface_vidal.LectureUniteParNum(uniteSemp.NumUnite)
     End Sub
 
     Public Sub ModificationBaseVariablesPhysio()
@@ -359,7 +359,7 @@ Partial Module BBasFrmOrdonnance
                 For i = 0 To patient.NbClasseAllergiePatient - 1
                     For k As Short = 0 To Medicament.NbClasseAllergieMed - 1
                         If Medicament.ClasseAllergieMed(k).NiveauClasse = NiveauClasse And patient.ClasseAllergiePatient(i).NiveauClasse = j Then
-                            If CompareClasseAllergie(patient.ClasseAllergiePatient(i).NumClasse, Medicament.ClasseAllergieMed(k).NumClasse) Then
+                            If interface_vidal.CompareClasseAllergie(patient.ClasseAllergiePatient(i).NumClasse, Medicament.ClasseAllergieMed(k).NumClasse) Then
                                 Nb = Nb + 1
                                 libelle = libelle & Medicament.LibelleTraitement & "   <=>   " & patient.ClasseAllergiePatient(i).DefinitionClasse & "   ( Date Maj: " & Medicament.DateMaj & " )" & CrLf
                                 libelle = libelle & "   " & Medicament.ClasseAllergieMed(k).LibelleClasse & "   <=>   " & patient.ClasseAllergiePatient(i).LibelleClasse & CrLf
@@ -379,7 +379,7 @@ Partial Module BBasFrmOrdonnance
                 For i = 0 To patient.NbSubstanceAllergiePatient - 1
                     For k As Short = 0 To Medicament.NbSubstanceAllergieMed - 1
                         If Medicament.SubstanceAllergieMed(k).NiveauClasse = NiveauClasse And patient.SubstanceAllergiePatient(i).NiveauClasse = j Then
-                            If CompareSubstance(patient.SubstanceAllergiePatient(i).CodeClasse, Medicament.SubstanceAllergieMed(k).CodeClasse) Then
+                            If interface_vidal.CompareSubstance(patient.SubstanceAllergiePatient(i).CodeClasse, Medicament.SubstanceAllergieMed(k).CodeClasse) Then
                                 Nb = Nb + 1
                                 libelle = libelle & Medicament.LibelleTraitement & "   <=>   " & patient.SubstanceAllergiePatient(i).DefinitionClasse & "   ( Date Maj: " & Medicament.DateMaj & " )" & CrLf
                                 libelle = libelle & "   " & Medicament.SubstanceAllergieMed(k).LibelleClasse & "   <=>   " & patient.SubstanceAllergiePatient(i).LibelleClasse & CrLf
@@ -416,7 +416,7 @@ Partial Module BBasFrmOrdonnance
             ReDim Preserve ClasseAllergie(NbClasseAllergie)
             With ClasseAllergie(NbClasseAllergie)
                 .NumClasse = NumClasse
-                .LibelleClasse = vidal.getLibelleClasse(NumClasse, False)
+                .LibelleClasse = vidal.interface_vidal.getLibelleClasse(NumClasse, False)
                 .DefinitionClasse = DefinitionClasse
                 .NiveauClasse = NiveauClasse
             End With
@@ -436,7 +436,7 @@ Partial Module BBasFrmOrdonnance
             ReDim Preserve SubstanceAllergie(NbSubstanceAllergie)
             With SubstanceAllergie(NbSubstanceAllergie)
                 .CodeClasse = CodeSubstance
-                .LibelleClasse = vidal.getLibelleSubstance(CodeSubstance, False)
+                .LibelleClasse = vidal.interface_vidal.getLibelleSubstance(CodeSubstance, False)
                 .DefinitionClasse = DefinitionClasse
                 .NiveauClasse = NiveauClasse
             End With

@@ -51,11 +51,9 @@ Partial Module BasBase
 
     Public NomCompletTeltarexMda As String
 
-    Private warning As String
+    Public warning As String
 
-    Private s_tab1 As String
-
-    Private flg_nouvelle_version
+    Public flg_nouvelle_version
 
     ''' <summary>
     ''' These match the DAO field type codes, so they are compared directly with Field.Type and also

@@ -145,6 +145,8 @@ Partial Module BasCommun
         Dim LibelleUnite As String
     End Structure
     Public Structure TypeDocument
+        ' Classe docu_data des ordonnances.
+        Public Const Prescription As Short = 12
         Dim num As Integer
         Dim ald As Boolean
         Dim num_poso As Integer

@@ -10,6 +10,8 @@ Imports Teleservices.fonctionsCommunes
 ''' </summary>
 Module BasFichier
 
+  Public fso As New Scripting.FileSystemObject
+
   ''' <summary>
   ''' These are bit values tested with And in zzzCompareFichiers, so size, date and content checks
   ''' can be combined freely.

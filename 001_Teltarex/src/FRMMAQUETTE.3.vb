@@ -5,6 +5,9 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Friend Class frmmaquette
     Inherits System.Windows.Forms.Form
+    ' Modes de SelEnrTb employés ici.
+    Private Const NoIndex As Short = IdErreurSelEnrTbMessageEtEnr0
+    Private Const ChampIndex As Short = IdErreurSelEnrTb
     '----------------------------------------------------------------
     'frmMaquette - gestion des modèles de la base patient ------------
     '----------------------------------------------------------------

@@ -206,7 +206,7 @@ Partial Friend Class FrmMdi
         ' Only values from 1 to 10000 reach decalageFse. A result of 0 or less shows no message.
         If IsNumeric(ret) Then
             If Val(ret) >= 1 And Val(ret) <= 10000 Then
-                Dim rt As Long = decalageFse(ret)
+                Dim rt As Long = interface_entree_Transmission.decalageFse(ret)
 
                 If rt > 0 Then
                     MsgBox("Prochain numéro de feuille : " & Str(rt))

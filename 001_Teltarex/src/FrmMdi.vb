@@ -80,6 +80,9 @@ Partial Friend Class FrmMdi
   ''' rather than an exception, so the result spreads quietly into sizes.
   ''' </summary>
   Public KEcran As Double
+  Private mem_control_aide As Control
+  Private texte_aide As String
+  Private bx As Integer
   ''' <summary>
   ''' This follows the same rule as KEcran. It starts at 0.0, and a division by it yields Infinity
   ''' or NaN rather than an exception.

@@ -229,8 +229,8 @@ Partial Friend Class frmdocument
 			
 			' The index must be set before SeekEnr, because a DAO Seek searches on the current
 			' index.
-			BasBase.IndexEnr(PrestationNgap, "nom")
-			BasBase.SeekEnr(PrestationNgap, "=", "B")
+			BaseUtil.IndexEnr(PrestationNgap, "nom")
+			BaseUtil.SeekEnr(PrestationNgap, "=", "B")
 			' PrixSS is 65% of the full price, rounded by CInt. Coeff 20 at montant_ss 3 gives
 			' prix 60 and PrixSS 39. A letter other than b returns 0.
 			PrixSS_bio = CInt((coeff * ssv_ecrans.calcul_date_av_ap(PrestationNgap, "montant_ss", ddate)) * 0.65)
@@ -242,8 +242,8 @@ Partial Friend Class frmdocument
 		
 		If VB.LCase(lettre) = "b" Then
 			
-			BasBase.IndexEnr(PrestationNgap, "nom")
-			BasBase.SeekEnr(PrestationNgap, "=", "B")
+			BaseUtil.IndexEnr(PrestationNgap, "nom")
+			BaseUtil.SeekEnr(PrestationNgap, "=", "B")
 			prix_bio = CInt(coeff * ssv_ecrans.calcul_date_av_ap(PrestationNgap, "montant_ss", ddate))
 			
 		End If
@@ -255,8 +255,8 @@ Partial Friend Class frmdocument
 		Select Case lettre
 			Case "ami", "amo", "amk", "amy"
 				
-				BasBase.IndexEnr(PrestationNgap, "nom")
-				BasBase.SeekEnr(PrestationNgap, "=", lettre)
+				BaseUtil.IndexEnr(PrestationNgap, "nom")
+				BaseUtil.SeekEnr(PrestationNgap, "=", lettre)
 				PrixSS_para = CInt((coeff * ssv_ecrans.calcul_date_av_ap(PrestationNgap, "montant_ss", ddate)) * 0.65)
 			Case "F"
 				PrixSS_para = CInt(coeff * 0.65 * 100)
@@ -268,8 +268,8 @@ Partial Friend Class frmdocument
 		Select Case lettre
 			Case "ami", "amo", "amk", "amy"
 				
-				BasBase.IndexEnr(PrestationNgap, "nom")
-				BasBase.SeekEnr(PrestationNgap, "=", lettre)
+				BaseUtil.IndexEnr(PrestationNgap, "nom")
+				BaseUtil.SeekEnr(PrestationNgap, "=", lettre)
 				prix_para = CInt(coeff * ssv_ecrans.calcul_date_av_ap(PrestationNgap, "montant_ss", ddate))
 			Case "F"
 				' Forfait F ignores the date. Coeff 3 gives prix 300 and PrixSS 195.

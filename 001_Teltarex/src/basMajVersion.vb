@@ -16,6 +16,7 @@ Module basMajVersion
     ''' </summary>
     Public Const nb_etapemaj140 As Short = 20
     Private db_corr As DAO.Database
+    Private warning_structure As String
     Public iCptEtape As Short
     ''' <summary>
     ''' Filled by rempli_Tab_NumMedi from index 1. The same index in both arrays forms one old to

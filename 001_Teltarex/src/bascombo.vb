@@ -9,6 +9,8 @@ Imports Teleservices
 ''' casings.
 ''' </summary>
 Module bascombo
+	' 0 : item trouvé ; 1 : item par défaut ; 2 : aucun item (SelItem, SelCombo).
+	Public err_selitem As Short
 	' info bulle de l'exoneration
 	Dim tooltipComboExo As New ToolTip
     ''' <summary>

@@ -339,6 +339,7 @@ Partial Module bascommun_frm
 End Module
 
 Module commun_UI
+	Public Bloc_KeyPress As Boolean
 	Public Sub date_keypress(ByRef tdate As System.Windows.Forms.TextBox, ByRef KeyAscii As Short)
 		' Key code 106 does not insert a character. It replaces the whole text with sDateJour, and
 		' 9999 is clamped so the caret sits at the end.

@@ -65,7 +65,7 @@ Partial Module bascommun_frm
         End If
         Dim controle As Object
         ' enr is true only when the form contains a control named enregistre.
-        If CtrlTexte.chercherControle("enregistre", CType(f, Control), Nothing) Then
+        If controlsUtil.chercherControle("enregistre", CType(f, Control), Nothing) Then
             enr = True
         End If
         If f.MdiParent IsNot Nothing Then

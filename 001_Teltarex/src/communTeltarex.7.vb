@@ -58,7 +58,7 @@ Partial Module communTeltarex
         End If
         BaseUtil.OuvertureTable(db_com, Entente, "ssv_entente_base")
         BaseUtil.OuvertureTable(db_loc, TbGlossaire, "glossaire")
-        BaseUtil.OuvertureTable(db_loc, Cache, "cache_base")
+        BaseUtil.OuvertureTable(db_loc, BasCommun.Cache, "cache_base")
 
     End Sub
     ''' <summary>

@@ -19,6 +19,7 @@ Friend Class frmdefmod
 	''' </summary>
 	Public n_data As Integer
     Dim mem_n() As Integer
+    Dim flg_defmod As Boolean
     Dim num_sep_demo As Integer
     Dim flg_valide, flg_delete As Short
     Dim flg_nouveau As Short

@@ -8,6 +8,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 Friend Class frmInfofond
 
     Dim flg_active As Boolean
+    Dim tcode As String
     Dim rpps
 
 #Region "Variables"

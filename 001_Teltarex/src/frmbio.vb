@@ -42,6 +42,7 @@ Partial Friend Class frmbio
 
     Const frm_efface As Boolean = True 'permet de gérer le retour FrmRetour
     Dim NumFrmRetour As Short
+    Dim BioTab As New List(Of Teleservices.CommunBiologie.type_biologie)
     Dim mem_session As Short
     Dim Imprimante As Teleservices.ImprimanteUtil.TypeImprimante
     Public KEcran As Double

@@ -433,7 +433,7 @@ Friend Class frmdefcour
 	End Sub
 
     Public Sub retour_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles retour.Click
-		basTeltarex.appel_frm_menu(NumFrmRetour, False)
+		basaltyse.appel_frm_menu(NumFrmRetour, False)
 	End Sub
 
     Public Sub frmdefcour_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -485,7 +485,7 @@ Partial Friend Class frmdefssv
 
 
     Sub retour_Click(ByVal Sender As System.Object, ByVal eventArgs As System.EventArgs) Handles retour.Click
-        basTeltarex.appel_frm_menu(NumFrmRetour, False)
+        basaltyse.appel_frm_menu(NumFrmRetour, False)
     End Sub
 
 

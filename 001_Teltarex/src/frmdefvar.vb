@@ -2,6 +2,7 @@ Option Explicit On
 
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Friend Class frmdefvar
     Inherits System.Windows.Forms.Form
+    Private num_classe_var, num_type_var As Short
 
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()

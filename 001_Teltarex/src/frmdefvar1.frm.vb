@@ -9,6 +9,7 @@ Partial Friend Class frmdefvar1
 	''' </summary>
 	Public n_data As Integer
 	Public ModeForm As Short
+	Private num_classe_var, num_type_var As Short
 	Const frm_efface As Boolean = True
 	Private NumFrmRetour As Short
 	Private mem_session As Short

@@ -172,6 +172,7 @@ Inherits System.Windows.Forms.Form
 
 	Dim nb_poso As Short
 	Dim poso As String
+	Dim a_unite_poso, a_quart_poso As String
 	Dim renouv_poso As Short
 	Dim Italic As Short
 	Dim edimemy As Single

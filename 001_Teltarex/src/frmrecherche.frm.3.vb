@@ -1,0 +1,15 @@
+Option Compare Text
+Option Strict Off
+Option Explicit On
+
+Partial Friend Class frmrecherche
+
+    ' Active (couleur rouge, Tag 1) ou désactive (gris, Tag 0) le groupe de critères y(Index) ;
+    ' un groupe désactivé est vidé par maj_y_allControls.
+    Private Sub maj_y(ByVal Index As Short, ByVal FlgActif As Boolean)
+        y(Index).Tag = If(FlgActif, 1, 0)
+        y(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(If(FlgActif, &HC0, &H808080))
+        controlsUtil.maj_y_allControls(Me.Controls, y)
+    End Sub
+
+End Class
