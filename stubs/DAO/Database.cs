@@ -18,6 +18,7 @@ namespace DAO
         internal Database(Workspace ws, Fichier f, string nom, string connect)
         {
             this.ws = ws; F = f; this.nom = nom; this.connect = connect;
+            ws.Databases.Liste.Add(this);
         }
 
         void Verifier() { if (ferme) throw Erreur.Nouvelle(3420, "Object invalid or no longer set."); }
@@ -227,6 +228,7 @@ namespace DAO
             if (ferme) return;
             foreach (var rs in new List<Recordset>(ouverts)) rs.Close();
             ferme = true;
+            ws.Databases.Liste.Remove(this);
             F.Liberer();
         }
     }

@@ -25,6 +25,9 @@ namespace DAO
         }
 
         public string IniPath { get; set; }
+        // The Jet system database (users and rights): kept, without effect on SQLite files.
+        public string SystemDB { get; set; }
+        public Databases Databases { get { return defaut.Databases; } }
         public string DefaultUser { get; set; }
         public string DefaultPassword { get; set; }
         public Properties Properties { get { return proprietes; } }
@@ -77,6 +80,14 @@ namespace DAO
 
     public class DBEngineClass : DBEngine { }
 
+    public class Databases : System.Collections.IEnumerable
+    {
+        internal readonly List<Database> Liste = new List<Database>();
+        public int Count { get { return Liste.Count; } }
+        public Database this[int Index] { get { return Liste[Index]; } }
+        public System.Collections.IEnumerator GetEnumerator() { return Liste.GetEnumerator(); }
+    }
+
     public class Workspace
     {
         readonly string nom;
@@ -87,6 +98,8 @@ namespace DAO
 
         public string Name { get { return nom; } }
         public bool IsolateODBCTrans { get; set; }
+        // The databases opened in this workspace and not yet closed.
+        public Databases Databases { get; } = new Databases();
 
         public Database OpenDatabase(string Name, object Options = null, object ReadOnly = null, object Connect = null)
         {

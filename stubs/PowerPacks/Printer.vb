@@ -365,6 +365,14 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
             _x += TextWidth(texte)
         End Sub
 
+        ''' <summary>Draws a line from (x1, y1) to (x2, y2) in the fore colour, or the colour given.</summary>
+        Public Sub Line(x1 As Single, y1 As Single, x2 As Single, y2 As Single, Optional color As Integer = -1)
+            Dim crayon As New Pen(ColorTranslator.FromOle(If(color = -1, ForeColor, color)), 0.5F)
+            Dim a = Points(x1 - _scaleLeft), b = Points(y1 - _scaleTop), c = Points(x2 - _scaleLeft), d = Points(y2 - _scaleTop)
+            Ajouter(Sub(g) g.DrawLine(crayon, a, b, c, d))
+            _x = x2 : _y = y2
+        End Sub
+
         ''' <summary>Draws the picture at its own size with its top left corner at (x, y).</summary>
         Public Sub PaintPicture(picture As Image, x As Single, y As Single)
             Dim image As New Bitmap(picture)
