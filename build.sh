@@ -4,4 +4,6 @@ set -e
 cd "$(dirname "$0")"
 [ -f stubs/native/Makefile ] && make -s -C stubs/native
 make -s -C stubs/dorroro
+make -s -C stubs/FISIMAIL
+make -s -C stubs/dllapi
 dotnet build Teltarex.sln -nologo -v q -clp:ErrorsOnly

@@ -16,6 +16,7 @@ case "$prog" in
     f="$WIN_DRIVE_ROOT/c/Windows/galss.ini"
     [ -f "$f" ] || { mkdir -p "${f%/*}"; printf '[CONFIG]\r\nNbCanaux=1\r\n[PROTOCOLE1]\r\nNomLib=PSS\r\n[CANAL1]\r\nProtocole=1\r\nIndex=1\r\nNbPAD=1\r\n[CANAL1.PAD1]\r\nNbLAD=2\r\n[CANAL1.PAD1.LAD1]\r\nNomLAD=CPS\r\n[CANAL1.PAD1.LAD2]\r\nNomLAD=Log_SV\r\n' > "$f"; } ;;
   Welrenex) exe=016_Welrenex/src/bin/Debug/Welrenex.exe ;;
+  HoteCommunication) exe=005_CommunicationLibrary/host/bin/Debug/HoteCommunication.exe ;;
   LanceurTeleAssistance) exe=020_LanceurTeleAssistance/src/bin/Debug/LanceurTeleAssistance.exe ;;
   *) echo "unknown program: $prog"; exit 2 ;;
 esac

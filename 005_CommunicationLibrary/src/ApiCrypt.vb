@@ -96,7 +96,7 @@ Public Class ApiCrypt
     Private Const kFormatNonDisponible As Integer = -16
 
     ' Fenetre de progression et methodes de rappel
-    Private pr As Teleservices.progressionReception
+    Private pr As progressionReception
     Private incrementeMethode As BasicCallbackMethode
     Private erreurMethode As StringCallbackMethode
     Private initProgressMethode As IntCallbackMethode
@@ -401,7 +401,7 @@ Erreur:
         initProgressMethode = AddressOf Me.initProgress
         erreurMethode = AddressOf Me.afficheErreur
 
-        pr = New Teleservices.progressionReception
+        pr = New progressionReception
         pr.LblTitre.Text = "Récupération des résultats API Crypt en cours . . . ."
 
         pr.LblProgress.Text = "Connection au Serveur Pop"
@@ -554,7 +554,7 @@ Erreur:
                                     ' ":" replaced by "h" (09:05:07 gives 09h05h07). If that file
                                     ' already exists, the loop spins until the second changes, so
                                     ' two results saved in the same second get different names.
-                                    fichier_resultat = cheminResults & "\resutext" & VB6.Format(Year(Today), "00") & VB6.Format(Month(Today), "00") & VB6.Format(Day(Today), "00") & "_" & Replace(TimeOfDay, ":", "h") & ".hpr"
+                                    fichier_resultat = cheminResults & "\resutext" & VB6.Format(Year(Today), "00") & VB6.Format(Month(Today), "00") & VB6.Format(DateAndTime.Day(Today), "00") & "_" & Replace(TimeOfDay, ":", "h") & ".hpr"
                                     System.Windows.Forms.Application.DoEvents()
                                 Loop While Dir$(fichier_resultat) <> ""
 

@@ -160,7 +160,7 @@ L0:
                 "Vérifiez votre configuration dans Paramètres/Paramètres du module de communication/Mots de passe." & vbCrLf & vbCrLf & _
                 "Vous ne devez pas utiliser le module de communication avant d'avoir résolu ce problème...", MsgBoxStyle.Exclamation, titre)
         Else
-            If Dir(crs_labofichehtml.Fields("chemdata").Value) = "" Then
+            If Not Directory.Exists(crs_labofichehtml.Fields("chemdata").Value) Then
                 MsgBox("ATTENTION : le chemin des données correspondant à " & "LABOFISI" & "/" & "CABFISI" & "/" & "FISI" & " est incorrect." & vbCrLf & _
                     "Vérifiez votre configuration dans Paramètres/Paramètres du module de communication/Mots de passe." & vbCrLf & vbCrLf & _
                     "Vous ne devez pas utiliser le module de communication avant d'avoir résolu ce problème...", MsgBoxStyle.Exclamation, titre)
@@ -289,6 +289,14 @@ L0:
             End If
         Loop While hproc <> 0
         Return pid
+    End Function
+    ''' <summary>
+    ''' Le programme qui ouvre ce fichier (FindExecutable), "" quand il n'y en a pas.
+    ''' </summary>
+    Public Function findexename(ByVal fichier As String) As String
+        Dim resultat As String = New String(Chr(0), 260)
+        If FindExecutable(fichier, "", resultat) <= 32 Then Return ""
+        Return Left(resultat, InStr(resultat, Chr(0)) - 1)
     End Function
     Public Function LicenceSynchro() As Boolean
         Dim ret As Integer

@@ -5,7 +5,7 @@ Imports System.Diagnostics
 Imports System.Xml
 Imports System.Windows.Forms
 Imports Microsoft.VisualBasic.Compatibility
-Imports DMPLibrary.Tools
+Imports Teleservices
 Imports Teleservices.Structures_publiques_services
 
 Public Module OutilsCDA

@@ -4,11 +4,8 @@ Imports System.Threading
 Imports System.timers
 Imports CommunicationLibrary.Outils
 
-Public Module modJalnozo
+Partial Public Module modJalnozo
 
-    Public WithEvents SerialPort1 As IO.Ports.SerialPort
-
-    Public bufin() As Byte
     Public timeout As Boolean
     Public indin1 As Integer, indin2 As Integer
     Private Sub SerialPort1_DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles SerialPort1.DataReceived
@@ -23,12 +20,17 @@ Public Module modJalnozo
         End Select
 
         With SerialPort1
-            ' Reads at most bufin.Length bytes, so Read never writes past the buffer; any extra
-            ' bytes wait for the next event.
-            c = Math.Min(.BytesToRead, bufin.Length)
+            ' The bytes read go into the ring buffer that trtcomin reads (slots 1 to bufinlen,
+            ' indin2 the last one written); any extra bytes wait for the next event.
+            c = Math.Min(.BytesToRead, bufinlen)
             If c > 0 Then
-                a = .Read(bufin, 0, c)
-                indin2 = c
+                Dim lu(c - 1) As Byte
+                a = .Read(lu, 0, c)
+                For i As Integer = 0 To a - 1
+                    indin2 = indin2 + 1
+                    If indin2 > bufinlen Then indin2 = 1
+                    bufin(indin2) = lu(i)
+                Next
                 ' Ends only when trtcomin moves indin1 up to indin2, and nothing here moves
                 ' indin1.
                 Do Until indin1 = indin2

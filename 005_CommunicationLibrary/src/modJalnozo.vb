@@ -212,9 +212,8 @@ Partial Public Module modJalnozo
         ' FH000002.txt.
         identcorrespondance = identcorrespondance + 1
 
-        ' Dir of a folder path returns an empty string when the folder is missing or holds no
-        ' file, and in both cases the fixed path is used instead.
-        If Dir(medrep) = "" Then medrep = "c:\ixranix\data\"
+        ' A missing folder is replaced by the fixed path.
+        If Not IO.Directory.Exists(medrep) Then medrep = "c:\ixranix\data\"
         aj_repertoire_data = medrep
         ' Example: identcorrespondance 42 gives FH000042.txt in medrep. Above 999999 the number
         ' simply grows past six digits.

@@ -33,8 +33,8 @@ Partial Public Class param
 	Friend WithEvents TextBox4 As System.Windows.Forms.TextBox
 	Friend WithEvents Label39 As System.Windows.Forms.Label
 	Friend WithEvents Label40 As System.Windows.Forms.Label
-	Friend WithEvents btFisiIni As System.Windows.Forms.Button
-	Friend WithEvents TextFisiIni As System.Windows.Forms.TextBox
+	Friend WithEvents btDalneriaIni As System.Windows.Forms.Button
+	Friend WithEvents TextDalneriaIni As System.Windows.Forms.TextBox
 	Friend WithEvents Label41 As System.Windows.Forms.Label
 	''' <summary>
 	''' This flag holds False until code assigns it, so any check on it before the first assignment

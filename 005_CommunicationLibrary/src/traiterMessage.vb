@@ -1,10 +1,9 @@
 Imports Teleservices
 Imports System.IO
 Imports System.IO.Compression
-Imports DMPLibrary.Tools
 
 Public Module traiterMessage
-    Public CDAEnCours As DMPLibrary.Tools.CDAReader.CDAFile
+    Public CDAEnCours As CDAReader.CDAFile
     Public forcerIdentPatientCDA As Integer = -1
 
     Sub interpreteMessageDossierLoc(fol As String, Optional ajoutHistorique As Boolean = True)
@@ -26,7 +25,7 @@ Public Module traiterMessage
         ' CDAEnCours is set before the host is called, and traiteMessage reads it afterwards.
         ' Nothing cancels the load without calling the host.
         CDAEnCours = CDAReader.getBinaryFileFromCDA(memPJ)
-        If (CDAEnCours Is Nothing) Then
+        If CDAEnCours.contenuFichier Is Nothing Then
             annule = True
             Return ""
         End If
@@ -200,7 +199,7 @@ Public Module traiterMessage
             ' And binds tighter than Or, so PDFs are always attached, while other files are
             ' attached only when no CDA is held and the header is not XDM. CDAEnCours is
             ' module-level and not cleared here, so it may still hold a CDA from an earlier call.
-            If CDAEnCours Is Nothing And namespaceFirstLine = False Or Path.GetExtension(fichier).ToUpper = ".PDF" Then
+            If CDAEnCours.contenuFichier Is Nothing And namespaceFirstLine = False Or Path.GetExtension(fichier).ToUpper = ".PDF" Then
 
                 Dim dosMed As INDIVIDU_INS = OutilsCDA.getInformationsPatient(splEntete)
                 ' Without a patient identity in the header, the file is skipped silently.

@@ -1,5 +1,6 @@
 ' Stand-in for the patched OpenPop.NET library (POP3 client with an IMAP mode through an embedded
-' IMAP client), with the members the tele-services call; the mail protocols are done by MailKit.
+' IMAP client), with the members the tele-services and the communication module (Apicrypt
+' reception) call; the mail protocols and messages are done by MailKit/MimeKit.
 
 Imports System.Net.Security
 Imports System.Security.Cryptography.X509Certificates
@@ -14,11 +15,19 @@ Namespace OpenPop.Pop3
     End Enum
 
     ''' <summary>
+    ''' The base of the clients: Dispose releases the connection.
+    ''' </summary>
+    Public MustInherit Class Disposable
+        Implements IDisposable
+        Public MustOverride Sub Dispose() Implements IDisposable.Dispose
+    End Class
+
+    ''' <summary>
     ''' A POP3 client; with estIMAP set, it counts the messages of the folder its IMAP client has
-    ''' opened instead.
+    ''' opened instead. Messages are numbered from 1.
     ''' </summary>
     Public Class Pop3Client
-        Implements IDisposable
+        Inherits Disposable
 
         Public estIMAP As Boolean = False
         Public imapClient As Global.Joshi.Utils.Imap.Imap = Nothing
@@ -40,10 +49,98 @@ Namespace OpenPop.Pop3
             Return pop.GetMessageCount()
         End Function
 
-        Public Sub Dispose() Implements IDisposable.Dispose
+        Public Function GetMessageHeaders(ByVal numero As Integer) As Global.OpenPop.Mime.Header.MessageHeader
+            Return New Global.OpenPop.Mime.Header.MessageHeader(MimeKit.MimeMessage.Load(New IO.MemoryStream(GetMessageAsBytes(numero))))
+        End Function
+
+        Public Function GetMessage(ByVal numero As Integer) As Global.OpenPop.Mime.Message
+            Return New Global.OpenPop.Mime.Message(GetMessageAsBytes(numero))
+        End Function
+
+        ''' <summary>
+        ''' The message as received (RFC 822 bytes).
+        ''' </summary>
+        Public Function GetMessageAsBytes(ByVal numero As Integer) As Byte()
+            Using flux = pop.GetStream(numero - 1), copie As New IO.MemoryStream()
+                flux.CopyTo(copie)
+                Return copie.ToArray()
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Marks the message; the server deletes it when the session ends (Dispose).
+        ''' </summary>
+        Public Sub DeleteMessage(ByVal numero As Integer)
+            pop.DeleteMessage(numero - 1)
+        End Sub
+
+        Public Overrides Sub Dispose()
             If pop.IsConnected Then pop.Disconnect(True)
             pop.Dispose()
             If imapClient IsNot Nothing Then imapClient.Dispose()
+        End Sub
+    End Class
+
+End Namespace
+
+Namespace OpenPop.Mime
+
+    ''' <summary>
+    ''' A received message; MessagePart.Body is the decoded body of a single-part message, Nothing
+    ''' for a multipart one.
+    ''' </summary>
+    Public Class Message
+        Public ReadOnly MessagePart As New MessagePart()
+
+        Public Sub New(ByVal octets As Byte())
+            Dim partie = TryCast(MimeKit.MimeMessage.Load(New IO.MemoryStream(octets)).Body, MimeKit.MimePart)
+            If partie IsNot Nothing AndAlso partie.Content IsNot Nothing Then
+                Using corps As New IO.MemoryStream()
+                    partie.Content.DecodeTo(corps)
+                    MessagePart.Body = corps.ToArray()
+                End Using
+            End If
+        End Sub
+    End Class
+
+    Public Class MessagePart
+        Public Body As Byte()
+    End Class
+
+End Namespace
+
+Namespace OpenPop.Mime.Header
+
+    Public Class RfcMailAddress
+        Public ReadOnly Property Address As String
+
+        Public Sub New(ByVal adresse As String)
+            Address = adresse
+        End Sub
+    End Class
+
+    ''' <summary>
+    ''' The headers of a message.
+    ''' </summary>
+    Public Class MessageHeader
+        Public ReadOnly Property Subject As String
+        Public ReadOnly Property From As RfcMailAddress
+        Public ReadOnly Property [To] As New List(Of RfcMailAddress)
+        Public ReadOnly Property Cc As New List(Of RfcMailAddress)
+        Public ReadOnly Property [Date] As String
+        Public ReadOnly Property InReplyTo As New List(Of String)
+        Public ReadOnly Property ContentType As System.Net.Mime.ContentType
+        Public ReadOnly Property ContentDescription As String
+
+        Friend Sub New(ByVal m As MimeKit.MimeMessage)
+            Subject = m.Subject
+            From = New RfcMailAddress(m.From.Mailboxes.Select(Function(b) b.Address).FirstOrDefault())
+            [To].AddRange(m.To.Mailboxes.Select(Function(b) New RfcMailAddress(b.Address)))
+            Cc.AddRange(m.Cc.Mailboxes.Select(Function(b) New RfcMailAddress(b.Address)))
+            [Date] = m.Headers(MimeKit.HeaderId.Date)
+            If m.InReplyTo IsNot Nothing Then InReplyTo.Add(m.InReplyTo)
+            ContentType = New System.Net.Mime.ContentType(m.Body.ContentType.MimeType)
+            ContentDescription = m.Headers(MimeKit.HeaderId.ContentDescription)
         End Sub
     End Class
 

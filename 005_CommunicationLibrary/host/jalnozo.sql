@@ -1,0 +1,11 @@
+CREATE TABLE general (port TEXT(10), vitesse TEXT(10), parite TEXT(1), bits TEXT(2), arret TEXT(2), motpas TEXT(20), chaine1 TEXT(100), chaine2 TEXT(100), chaine3 TEXT(100), rep TEXT(255), activerkermit BIT);
+CREATE TABLE parametres (laboratoire TEXT(40), cabinet TEXT(40), medecin TEXT(40), motpas TEXT(20), bdd TEXT(255), chemdata TEXT(255), genererBio BIT, prescripteurBio TEXT(50));
+CREATE TABLE laboratoire (nomlabo TEXT(40));
+CREATE TABLE cabinet (nomcab TEXT(40));
+CREATE TABLE medecin (nommed TEXT(40));
+CREATE TABLE historique (numero COUNTER, [Date] DATETIME, heure DATETIME, emetteur TEXT(100), ldest TEXT(100), mdest TEXT(30), statut TEXT(50), sujetmessage TEXT(100), contentType TEXT(100), contentdescription TEXT(100), etat SHORT, DansFM BIT, baseixranix TEXT(255), dataixranix TEXT(255), patient LONG, [Type] TEXT(50), nompatient TEXT(50), prenompatient TEXT(50), dnaisspatient DATETIME, secupatient TEXT(50), fichier TEXT(255), lu BIT, associeaunumero LONG);
+INSERT INTO general VALUES ('Com1', '9600', 'N', '8', '1', '', '&F', '', '', 'c:\Ixranix\recus', False);
+INSERT INTO parametres VALUES ('LABOFISI', 'CABFISI', 'FISI', '', 'c:\Ixranix\bd\ixranix.mdb', 'c:\Ixranix\data\', False, '');
+INSERT INTO laboratoire VALUES ('LABOFISI');
+INSERT INTO cabinet VALUES ('CABFISI');
+INSERT INTO medecin VALUES ('FISI');
