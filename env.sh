@@ -6,9 +6,11 @@ export WIN_DRIVE_ROOT="${WIN_DRIVE_ROOT:-$TOP/.run/root}"
 mkdir -p "$WIN_DRIVE_ROOT/c"
 export LD_LIBRARY_PATH="$NATIVE${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 RUNENV=(env)
-# Mono takes the profile folders (AppData) from the XDG variables: Windows-style folders on drive C:.
-[ -f "$NATIVE/libwinpath.so" ] && RUNENV=(env "LD_PRELOAD=$NATIVE/libwinpath.so"
-  'XDG_CONFIG_HOME=C:\Users\Teltarex\AppData\Roaming' 'XDG_DATA_HOME=C:\Users\Teltarex\AppData\Local')
+# Mono takes the profile folders (AppData) from the XDG variables: Windows-style folders on drive C:,
+# with the environment a Windows session has; the practice's culture is French.
+[ -f "$NATIVE/libwinpath.so" ] && RUNENV=(env "LD_PRELOAD=$NATIVE/libwinpath.so" LANG=fr_FR.UTF-8
+  'XDG_CONFIG_HOME=C:\Users\Teltarex\AppData\Roaming' 'XDG_DATA_HOME=C:\Users\Teltarex\AppData\Local'
+  'APPDATA=C:\Users\Teltarex\AppData\Roaming' 'LOCALAPPDATA=C:\Users\Teltarex\AppData\Local' 'windir=C:\Windows')
 # Windows run under Xvfb where no display is set.
 XRUN=()
 [ -z "${DISPLAY:-}" ] && XRUN=(xvfb-run -a -s "-screen 0 1280x1024x24")

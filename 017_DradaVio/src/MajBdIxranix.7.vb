@@ -25,7 +25,7 @@ Partial Module MajBdIxranix
         mydbref = UpgradeSupport.DAODBEngine_definst.OpenDatabase(vpathref, False, False)
 
         ' Each table advances the gauge by 100, so 11 reference tables give a maximum of 1000.
-        majmdb.Gauge1.Max = (mydbref.TableDefs.Count - 1) * (100)
+        majmdb.Gauge1.Maximum = (mydbref.TableDefs.Count - 1) * (100)
         majmdb.Gauge1.Value = 0
 
 
@@ -131,13 +131,13 @@ Partial Module MajBdIxranix
             End If
 
             ' Keeps Value below Max; it is set to Max once the loop ends.
-            If majmdb.Gauge1.Value + 100 < majmdb.Gauge1.Max Then
+            If majmdb.Gauge1.Value + 100 < majmdb.Gauge1.Maximum Then
                 majmdb.Gauge1.Value = majmdb.Gauge1.Value + 100
                 majmdb.Refresh()
 
             End If
         Next maj_mdb.i
-        majmdb.Gauge1.Value = majmdb.Gauge1.Max
+        majmdb.Gauge1.Value = majmdb.Gauge1.Maximum
         mydbold.Close()
         mydbref.Close()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default

@@ -474,4 +474,49 @@ Partial Friend Class instobj
 		End Select
 		
 	End Sub
+
+	''' <summary>
+	''' Checks what the steps before etapeinstall entered: the configuration file of step 1 (which
+	''' gives the IxraNix database dbase), the objects folder of step 2.
+	''' </summary>
+	Function controleobjetok() As Boolean
+		controleobjetok = True
+		If etapeinstall >= 2 AndAlso Dir(Text1.Text) = "" Then
+			If etapeinstall = 2 Then MsgBox("Fichier de configuration introuvable : " & Text1.Text, MsgBoxStyle.Exclamation, Me.Text)
+			controleobjetok = False
+		ElseIf etapeinstall = 2 Then
+			dbase = ReadIniFile(Text1.Text, "path", "mdb")
+		ElseIf etapeinstall = 3 AndAlso Trim(Text2.Text) = "" Then
+			MsgBox("Entrez le chemin des objets", MsgBoxStyle.Exclamation, Me.Text)
+			controleobjetok = False
+		End If
+	End Function
+	Private Sub instobj_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+		Me.Text = cpfrm
+		Text2.Text = argDestinationDir
+		etapeinstall = 1
+		gereetape()
+	End Sub
+	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+		etapeinstall = etapeinstall + 1
+		gereetape()
+	End Sub
+	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
+		etapeinstall = etapeinstall - 1
+		gereetape()
+	End Sub
+	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
+		abandon = True
+		Me.Close()
+	End Sub
+	Private Sub Command4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command4.Click
+		Cd1Open.Filter = "fisim32.ini|*.ini"
+		Cd1Open.FileName = Text1.Text
+		If Cd1Open.ShowDialog() = DialogResult.OK Then Text1.Text = Cd1Open.FileName
+	End Sub
+	Private Sub Command5_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command5.Click
+		Cd1Open.Filter = "objsai.mdb|*.mdb"
+		Cd1Open.FileName = Text5.Text
+		If Cd1Open.ShowDialog() = DialogResult.OK Then Text5.Text = Cd1Open.FileName
+	End Sub
 End Class

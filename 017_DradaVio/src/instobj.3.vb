@@ -20,7 +20,7 @@ Partial Friend Class instobj
     ''' Shows either the speed fields for serial audiometer models or the exe and data path fields
     ''' for the three vendor suites. The paths are read from the settings file named in Text1.
     ''' </summary>
-    Private Sub Comboappareils_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Comboappareils_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Comboappareils.SelectedValueChanged
         Dim ret As String = ""
         Dim lng As Integer
 
@@ -129,7 +129,7 @@ Partial Friend Class instobj
     ''' Same layout as the audiometer handler, driving the tympanometer controls. Paths come from
     ''' the settings file in Text1, under the section named in each call.
     ''' </summary>
-    Private Sub Comboapptymp_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Comboapptymp_SelectedValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Comboapptymp.SelectedValueChanged
         Dim ret As String = ""
         Dim lng As Integer
 
@@ -224,5 +224,89 @@ Partial Friend Class instobj
                 ttextchemindata.Visible = False
                 tlabeldata.Visible = False
         End Select
+    End Sub
+
+    ' Step 6: the settings shown at step 4 are written back where step 4 read them.
+    Sub majaudiometrie()
+        WritePrivateProfileString("orl03", "commport", CStr(portcom), Text1.Text)
+        WritePrivateProfileString("orl03", "setting", Textevitessea.Text, Text1.Text)
+        WritePrivateProfileString("orl03", "materiel", Comboappareils.Text, Text1.Text)
+        Select Case Comboappareils.Text
+            Case "OTOSUITE"
+                WritePrivateProfileString("ORL03", "otoexe", Textcheminexe.Text, Text1.Text)
+                WritePrivateProfileString("ORL03", "dossierdoc", Textchemindata.Text, Text1.Text)
+            Case "AUDIOCONSOLE"
+                WritePrivateProfileString("ORL03", "audioconsoleexe", Textcheminexe.Text, Text1.Text)
+                WritePrivateProfileString("ORL03", "dossierdocaudioconsole", Textchemindata.Text, Text1.Text)
+            Case "DIAGNOSTICSUITE"
+                WritePrivateProfileString("ORL03", "diagnosticsuiteexe", Textcheminexe.Text, Text1.Text)
+                WritePrivateProfileString("ORL03", "diagnosticsuitedata", Textchemindata.Text, Text1.Text)
+        End Select
+    End Sub
+    Sub majimpedancemetrie()
+        WritePrivateProfileString("orl01", "commport", CStr(portcom), Text1.Text)
+        WritePrivateProfileString("orl01", "setting", Textevitessei.Text, Text1.Text)
+        WritePrivateProfileString("orl01", "materiel", Comboapptymp.Text, Text1.Text)
+        Select Case Comboapptymp.Text
+            Case "OTOSUITE"
+                WritePrivateProfileString("ORL01", "otoexe", tTextcheminexe.Text, Text1.Text)
+                WritePrivateProfileString("ORL01", "dossierdoc", ttextchemindata.Text, Text1.Text)
+            Case "AUDIOCONSOLE"
+                WritePrivateProfileString("ORL03", "audioconsoleexe", tTextcheminexe.Text, Text1.Text)
+                WritePrivateProfileString("ORL03", "dossierdocaudioconsole", ttextchemindata.Text, Text1.Text)
+            Case "DIAGNOSTICSUITE"
+                WritePrivateProfileString("ORL01", "diagnosticsuiteexe", tTextcheminexe.Text, Text1.Text)
+                WritePrivateProfileString("ORL01", "diagnosticsuitedata", ttextchemindata.Text, Text1.Text)
+        End Select
+    End Sub
+    Sub majvideo()
+        WritePrivateProfileString("video01", "compedale", CStr(portcom), Text1.Text)
+        WritePrivateProfileString("video01", "pedale", IIf(Check2.Checked, "1", "0"), Text1.Text)
+        WritePrivateProfileString("video01", "inversionpedale", IIf(Check3.Checked, "1", "0"), Text1.Text)
+        WritePrivateProfileString("video01", "optpedale", IIf(Option1(11).Checked, "1", "0"), Text1.Text)
+        WritePrivateProfileString("video01", "pascap", IIf(Check4.Checked, "1", "0"), Text1.Text)
+    End Sub
+    Sub majcardio()
+        WritePrivateProfileString("objsai1", "mdb", Text5.Text, Text1.Text)
+    End Sub
+    Sub majve2000()
+        WritePrivateProfileString("veo2000", "nommedic", Text6.Text, filenameini)
+        WritePrivateProfileString("veo2000", "examinateur", Text7.Text, filenameini)
+        WritePrivateProfileString("veo2000", "cabmedic", Text8.Text, filenameini)
+        WritePrivateProfileString("veo2000", "ad1medic", Text9.Text, filenameini)
+        WritePrivateProfileString("veo2000", "ad2medic", Text10.Text, filenameini)
+    End Sub
+    Sub majmetris()
+        WritePrivateProfileString("METRIS", "nomConsultant", Text6.Text, Text1.Text)
+        WritePrivateProfileString("METRIS", "prenomconsultant", Text7.Text, Text1.Text)
+        WritePrivateProfileString("METRIS", "idconsultant", Text8.Text, Text1.Text)
+    End Sub
+    Sub majlGDT()
+        WritePrivateProfileString("lGDT", "repexe", lGDTrepexe.Text, Text1.Text)
+        WritePrivateProfileString("lGDT", "repdata", lGDTREPDATA.Text, Text1.Text)
+        WritePrivateProfileString("lGDT", "pw", lgdtpw.Text, Text1.Text)
+        WritePrivateProfileString("lGDT", "usr", lgdtusr.Text, Text1.Text)
+        WritePrivateProfileString("lGDT", "pdata", lGDTpdata.Text, Text1.Text)
+        WritePrivateProfileString("lGDT", "fichierretour", lGDTfichierretour.Text, Text1.Text)
+    End Sub
+    ' These modules show no settings at step 4 (LOFFMED's devices are written by updbasemajobj):
+    ' their screens in typeobjet are all the update does.
+    Sub majsaisie()
+    End Sub
+    Sub majgrossesse()
+    End Sub
+    Sub majvaccins()
+    End Sub
+    Sub majprevention()
+    End Sub
+    Sub majintegrat()
+    End Sub
+    Sub majallergo()
+    End Sub
+    Sub majanesth()
+    End Sub
+    Sub majmhtml()
+    End Sub
+    Sub majloffmed()
     End Sub
 End Class

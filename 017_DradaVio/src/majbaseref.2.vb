@@ -1877,7 +1877,9 @@ Partial Module majbaseref
                     ' buffer. The station identifier used below is derived from what it leaves
                     ' there.
                     Dim chaine As String = Space(50)
-                    Dim retourflic32 As Integer = Flic32c_GetSerialNumber(chaine)
+                    Dim pbuf As IntPtr = Runtime.InteropServices.Marshal.StringToHGlobalAnsi(chaine)
+                    Dim retourflic32 As Integer = Flic32c_GetSerialNumber(pbuf)
+                    chaine = Runtime.InteropServices.Marshal.PtrToStringAnsi(pbuf) : Runtime.InteropServices.Marshal.FreeHGlobal(pbuf)
                     chaine = Trim(chaine)
                     ' Trim removes the buffer padding, and Left then drops the last remaining
                     ' character: a trimmed value of 9 characters keeps its first 8. If the

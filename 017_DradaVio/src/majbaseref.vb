@@ -5,7 +5,6 @@ Imports System.Security.Cryptography
 
 Partial Module majbaseref
     Public specialitepspourmajbaseref As Int16
-    Declare Function Flic32c_GetSerialNumber Lib "Flic32c.DLL" Alias "Flic32c_GetSerialNumber" (ByVal pbuf As String) As Integer
 
 
     ''' <summary>

@@ -67,7 +67,7 @@ Friend Class majmdb
             Text2.Focus()
             Text2.SelectionStart = Len(Text2.Text) 'set the cursor after the text
             Text2.SelectionLength = 1
-            Text2.SelectedText = ""
+            If Text2.SelectionLength > 0 Then Text2.SelectedText = ""
             ' DoEvents lets the trimmed text be processed before the three page-downs scroll the
             ' view to the latest lines.
             Application.DoEvents()

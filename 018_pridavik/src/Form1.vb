@@ -139,7 +139,7 @@ vcursor99:
             Dim continue_execution As Boolean = False
             Dim useCompressedFormat As Boolean = False
             Dim custom_path As Boolean = False
-            Dim save_path As String = ProblemeSauvegardeForm.Current_Backup_File
+            Dim save_path As String = ProblemeSauvegardeForm.get_Current_Backup_File()
             If save_path.Length > 0 Then
                 ' A value such as "/F d:\sav.bkf" keeps only its second word, d:\sav.bkf, and
                 ' marks the compressed format.
@@ -153,8 +153,8 @@ vcursor99:
                 End If
                 ' A UNC root never equals a drive name such as "C:\", so such a path always opens
                 ' the dialog.
-                Dim pathRoot As String = System.IO.Path.GetPathRoot(save_path)
-                For Each drive As System.IO.DriveInfo In My.Computer.FileSystem.Drives
+                Dim pathRoot As String = RacineChemin(save_path)
+                For Each drive As LecteurWindows In LecteursMachine()
                     Dim d As String = drive.Name
                     If drive.Name.ToUpper = pathRoot.ToUpper Then
                         continue_execution = True

@@ -18,7 +18,7 @@ Public Class ProblemeSauvegardeForm
 
         form_validated = False
         custom_path = False   ' lien d'un chemin pour une sauvegardde enregistree
-        Dim drive As String = System.IO.Path.GetPathRoot(save_path)
+        Dim drive As String = RacineChemin(save_path)
         UniteLbl.Text = drive
 
         maj_lecteurs()
@@ -85,9 +85,9 @@ Public Class ProblemeSauvegardeForm
         UsbPathList = testDisqueUSB()
 
         '-- Le reste du code met à jour la liste des supports de sauvegarde
-        Dim lecteur As System.IO.DriveInfo
+        Dim lecteur As LecteurWindows
         Dim lecteur_name As String
-        For Each lecteur In My.Computer.FileSystem.Drives
+        For Each lecteur In LecteursMachine()
 
             If lecteur.DriveType = IO.DriveType.CDRom Then
                 Continue For
@@ -182,7 +182,7 @@ Public Class ProblemeSauvegardeForm
 
             Dim backupbdi_drive As String
             Dim backupbdi_path As String
-            backupbdi_drive = System.IO.Path.GetPathRoot(save_path)
+            backupbdi_drive = RacineChemin(save_path)
             ' Keeps the part after the root. For example, "D:\Sauv\bd" with root "D:\" gives
             ' "Sauv\bd", and picking "E:\" makes "E:\Sauv\bd".
             backupbdi_path = Mid(save_path, backupbdi_drive.Length + 1, save_path.Length - backupbdi_drive.Length)

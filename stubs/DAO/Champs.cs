@@ -262,7 +262,10 @@ namespace DAO
             set
             {
                 if (rs == null) throw Erreur.Nouvelle(3219, "Invalid operation.");
-                Trouver(Item).Value = value;
+                var f = Trouver(Item);
+                // VB writes a field passed ByRef back into itself: nothing to change then.
+                if (ReferenceEquals(value, f)) return;
+                f.Value = value;
             }
         }
 

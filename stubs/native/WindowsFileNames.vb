@@ -11,7 +11,7 @@ Friend Module WindowsFileNames
     Public Function Dir(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
         dirTrouves.Clear()
         Dim chemin As String = NomLinux(PathName)
-        Dim dossier As String = System.IO.Path.GetDirectoryName(chemin)
+        Dim dossier As String = If(chemin = "", "", System.IO.Path.GetDirectoryName(chemin))
         Dim modele As String = System.IO.Path.GetFileName(chemin)
         If dossier = "" Then dossier = "."
         If modele = "" Then modele = "*"

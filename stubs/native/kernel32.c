@@ -943,3 +943,17 @@ EXPORT int FormatMessage(int flags, const char *source, int id, int lang, char *
 {
     return FormatMessageA(flags, source, id, lang, buf, n, args);
 }
+
+/* ---- file attributes: read-only is the write bits of the file ---- */
+EXPORT int SetFileAttributesA(const char *name, unsigned attr)
+{
+    char p[WP_MAX];
+    struct stat st;
+    if (!name) { errno = ERROR_PATH_NOT_FOUND; return 0; }
+    wp_resolve(name, p, sizeof p);
+    vb_keep(name);
+    if (stat(p, &st) != 0) { errno = ERROR_FILE_NOT_FOUND; return 0; }
+    if (chmod(p, (attr & 1) ? (st.st_mode & ~0222) : (st.st_mode | S_IWUSR)) != 0) { errno = ERROR_ACCESS_DENIED; return 0; }
+    return 1;
+}
+EXPORT int SetFileAttributes(const char *name, unsigned attr) { return SetFileAttributesA(name, attr); }

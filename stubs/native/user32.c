@@ -126,3 +126,9 @@ EXPORT int GetCaretPos(int *pt)
     if (pt) pt[0] = pt[1] = 0;
     return 1;
 }
+
+/* Synthesised key strokes go to the focused window of a Windows desktop; none is sent here. */
+EXPORT void keybd_event(unsigned char vk, unsigned char scan, unsigned flags, uintptr_t extra)
+{
+    (void)vk; (void)scan; (void)flags; (void)extra;
+}

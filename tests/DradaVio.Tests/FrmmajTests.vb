@@ -1,0 +1,34 @@
+' The IxraNix installation dialog: its first panel (IxraNix already there) chooses the kind of post.
+<TestFixture>
+Public Class FrmmajTests
+    Private Function Ouvrir(posteEnregistre As String) As Frmmaj
+        gstrposte = posteEnregistre
+        gstrTitle = "Mise à jour de IxraNix"
+        vtypeinstall = 2
+        Dim f As New Frmmaj()
+        f.Show()
+        Return f
+    End Function
+
+    <Test>
+    Public Sub ChoisitLeMonoPoste()
+        Dim f As Frmmaj = Ouvrir("A")
+        f.Command1.PerformClick()
+        Assert.AreEqual(-1, vtypeinstall)
+        Assert.IsTrue(f.IsDisposed)
+    End Sub
+
+    <Test>
+    Public Sub DemandeConfirmationSurUnPosteReseau()
+        Dim f As Frmmaj = Ouvrir("C")
+        Using New Boites("No")
+            f.Command1.PerformClick()
+        End Using
+        Assert.AreEqual(2, vtypeinstall)
+        Assert.IsTrue(f.Visible)
+        Using New Boites("Yes")
+            f.Command1.PerformClick()
+        End Using
+        Assert.AreEqual(-1, vtypeinstall)
+    End Sub
+End Class

@@ -1,0 +1,87 @@
+' The update script job (Copie.traiter_fichier): each line MODE*file*origin*destination*more, on
+' the folders C:\maj (%ORIGINE) and C:\dest (%DESTINATION) under the drive root.
+<TestFixture>
+Public Class ScriptTests
+    Private c As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c")
+    Private maj, dest As String
+
+    <SetUp>
+    Public Sub Preparer()
+        ' The practice works in French: file dates are read back as dd/MM/yyyy.
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("fr-FR")
+        ' As on Windows, where this variable is always set (Getpathini looks for a VirtualStore there).
+        Environment.SetEnvironmentVariable("LOCALAPPDATA", "C:\Users\Teltarex\AppData\Local")
+        maj = Path.Combine(c, "maj")
+        dest = Path.Combine(c, "dest")
+        For Each d As String In {maj, dest}
+            If Directory.Exists(d) Then Directory.Delete(d, True)
+            Directory.CreateDirectory(d)
+        Next
+        File.Delete(Path.Combine(c, "Windows", "tcsoin.ini"))
+        argLogiciel = "TELTAREX"
+        argDestinationDir = "C:\dest"
+        argDestinationDirWithAntislash = "C:\dest\"
+        pOrigineDir = "C:\maj"
+        lLogFile = "C:\dest\DradaVio.log"
+        bModeTest = False
+        gConfirmerCopie = False
+    End Sub
+
+    Private Sub Ecrire(dossier As String, nom As String, texte As String, Optional quand As Date = Nothing)
+        File.WriteAllText(Path.Combine(dossier, nom), texte)
+        If quand <> Nothing Then File.SetLastWriteTime(Path.Combine(dossier, nom), quand)
+    End Sub
+
+    Private Function Lire(nom As String) As String
+        Return File.ReadAllText(Path.Combine(dest, nom))
+    End Function
+
+    <Test>
+    Public Sub AppliqueLesReglesDuScript()
+        Dim versionnee As String = GetType(Assert).Assembly.Location  ' nunit.framework.dll: 3.14.0.0
+        Ecrire(maj, "confirme.txt", "nouveau") : Ecrire(dest, "confirme.txt", "ancien")
+        Ecrire(maj, "refuse.txt", "nouveau") : Ecrire(dest, "refuse.txt", "ancien")
+        Ecrire(maj, "recent.txt", "nouveau", #1/1/2024#) : Ecrire(dest, "recent.txt", "ancien", #1/1/2023#)
+        Ecrire(maj, "vieux.txt", "nouveau", #1/1/2022#) : Ecrire(dest, "vieux.txt", "ancien", #1/1/2023#)
+        Ecrire(maj, "limite.txt", "nouveau") : Ecrire(dest, "limite.txt", "ancien", #6/1/2020#)
+        File.Copy(versionnee, Path.Combine(maj, "plusrecent.dll")) : Ecrire(dest, "plusrecent.dll", "sans version")
+        Ecrire(maj, "moinsrecent.dll", "sans version") : File.Copy(versionnee, Path.Combine(dest, "moinsrecent.dll"))
+        Ecrire(maj, "param.ini", "livré") : Ecrire(dest, "param.ini", "local")
+        Ecrire(maj, "nouveau.txt", "nouveau")
+        Ecrire(dest, "obsolete.txt", "à supprimer")
+        Ecrire(maj, "maj.txt", String.Join(vbCrLf, {
+            "' mise à jour",
+            "CONFIRMER*1",
+            "TOUJOURS*confirme.txt*%ORIGINE*%DESTINATION*",
+            "TOUJOURS*refuse.txt*%ORIGINE*%DESTINATION*",
+            "CONFIRMER*0",
+            "TOUJOURS*nouveau.txt*%ORIGINE*%DESTINATION\sous*",
+            "DATE*recent.txt*%ORIGINE*%DESTINATION*",
+            "DATE*vieux.txt*%ORIGINE*%DESTINATION*",
+            "DATEINFERIEURE*limite.txt*%ORIGINE*%DESTINATION*01/01/2021",
+            "VERSION*plusrecent.dll*%ORIGINE*%DESTINATION*",
+            "VERSIONINFERIEURE*moinsrecent.dll*%ORIGINE*%DESTINATION*2.0.0.0",
+            "NONEXISTE*param.ini*%ORIGINE*%DESTINATION*",
+            "MODIFIERTCINI*basefactu*%DESTINATION\sesam32.mdb*general",
+            "EFFACERFICHIER*obsolete.txt*%DESTINATION*"}) & vbCrLf)
+
+        Using boites As New Boites("Yes", "No")
+            Assert.AreEqual(1, traiter_fichier("C:\maj\maj.txt"))
+            Assert.AreEqual(0, boites.Restantes)
+            Assert.AreEqual(0, boites.Inattendues)
+        End Using
+
+        Assert.AreEqual("nouveau", Lire("confirme.txt"))
+        Assert.AreEqual("ancien", Lire("refuse.txt"))
+        Assert.AreEqual("nouveau", Lire(Path.Combine("sous", "nouveau.txt")))
+        Assert.AreEqual("nouveau", Lire("recent.txt"))
+        Assert.AreEqual("ancien", Lire("vieux.txt"))
+        Assert.AreEqual("nouveau", Lire("limite.txt"))
+        FileAssert.AreEqual(versionnee, Path.Combine(dest, "plusrecent.dll"))
+        FileAssert.AreEqual(versionnee, Path.Combine(dest, "moinsrecent.dll"))
+        Assert.AreEqual("local", Lire("param.ini"))
+        StringAssert.Contains("basefactu=C:\dest\sesam32.mdb", File.ReadAllText(Path.Combine(c, "Windows", "tcsoin.ini")))
+        Assert.IsFalse(File.Exists(Path.Combine(dest, "obsolete.txt")))
+        StringAssert.Contains("Fichier C:\dest\vieux.txt non modifié", Lire("DradaVio.log"))
+    End Sub
+End Class
