@@ -2,13 +2,17 @@
    address with the desktop's opener (xdg-open), prints with lp, starts a
    program (a .NET one under Mono); FindExecutable names that opener;
    SHGetSpecialFolderPath gives Windows' folders under drive C:. The tray
-   icon (Shell_NotifyIcon) has no Win32 shell here: accepted, not shown. */
+   icon (Shell_NotifyIcon) is a small X window at the top right of the
+   screen: a click on it reaches the icon's window as the mouse message in X
+   of a mouse move, as Windows sends WM_MOUSEMOVE callbacks. */
 #include "win32.h"
 #include <ctype.h>
 #include <spawn.h>
 #include <strings.h>
 #include <sys/wait.h>
 #include <unistd.h>
+#include <pthread.h>
+#include <X11/Xlib.h>
 
 extern char **environ;
 
@@ -170,9 +174,62 @@ EXPORT int SHGetSpecialFolderPathA(int hwnd, char *path, int csidl, int create)
 }
 EXPORT int SHGetSpecialFolderPath(int hwnd, char *path, int csidl, int create) { return SHGetSpecialFolderPathA(hwnd, path, csidl, create); }
 
+struct notifyicondata { int cbSize, hWnd, uId, uFlags, uCallbackMessage, hIcon; char szTip[64]; };
+
+static volatile int tray_on;
+static pthread_t tray_thread;
+static struct notifyicondata tray_nid;
+
+static void *tray_loop(void *arg)
+{
+    (void)arg;
+    Display *d = XOpenDisplay(NULL);
+    if (!d) return NULL;
+    int scr = DefaultScreen(d);
+    XSetWindowAttributes a = {0};
+    a.override_redirect = True;
+    a.background_pixel = 0x2060c0;
+    a.event_mask = ButtonPressMask | ButtonReleaseMask | ExposureMask;
+    Window w = XCreateWindow(d, RootWindow(d, scr), DisplayWidth(d, scr) - 28, 2, 24, 24, 1, CopyFromParent, InputOutput,
+                             CopyFromParent, CWOverrideRedirect | CWBackPixel | CWEventMask, &a);
+    XStoreName(d, w, tray_nid.szTip);
+    XMapRaised(d, w);
+    XFlush(d);
+    while (tray_on) {
+        while (tray_on && XPending(d)) {
+            XEvent e;
+            XNextEvent(d, &e);
+            if (e.type != ButtonPress && e.type != ButtonRelease) continue;
+            int right = e.xbutton.button == Button3;
+            XEvent m = {0};
+            m.xmotion.type = MotionNotify;
+            m.xmotion.display = d;
+            m.xmotion.window = (Window)(unsigned)tray_nid.hWnd;
+            m.xmotion.root = RootWindow(d, scr);
+            m.xmotion.x = e.type == ButtonPress ? (right ? 0x204 : 0x201) : (right ? 0x205 : 0x202);
+            m.xmotion.same_screen = True;
+            XSendEvent(d, m.xmotion.window, False, PointerMotionMask, &m);
+            XFlush(d);
+        }
+        usleep(20000);
+    }
+    XDestroyWindow(d, w);
+    XCloseDisplay(d);
+    return NULL;
+}
+
 EXPORT int Shell_NotifyIconA(int msg, void *data)
 {
-    (void)msg; (void)data;
+    if (!data || !getenv("DISPLAY")) return 1;
+    if (msg == 0 && !tray_on) {
+        memcpy(&tray_nid, data, sizeof tray_nid);
+        tray_nid.szTip[63] = 0;
+        tray_on = 1;
+        if (pthread_create(&tray_thread, NULL, tray_loop, NULL) != 0) tray_on = 0;
+    } else if (msg == 2 && tray_on) {
+        tray_on = 0;
+        pthread_join(tray_thread, NULL);
+    }
     return 1;
 }
 EXPORT int Shell_NotifyIcon(int msg, void *data) { return Shell_NotifyIconA(msg, data); }
