@@ -980,7 +980,8 @@ L1:
 L0:
     End Function
     '
-    Public Function PrixCadreDroite(ByVal prix As Object, ByVal LongueurTotalChaine As Short,
+    ' Sans longueur, la largeur des cases montant des écrans FSE (basnomen_frm).
+    Public Function PrixCadreDroite(ByVal prix As Object, Optional ByVal LongueurTotalChaine As Short = 11,
                                     Optional ByVal NbBlancDebut As Short = 0,
                                     Optional ByRef NbBlancFin As Short = 0,
                                     Optional ByVal DateMonnaie As Object = Nothing,

@@ -416,7 +416,7 @@ Partial Module BasCommun
 
                 End If
 
-                Call ListeFichiers(RepertoireNouveau, TbNomFichier)
+                Call ListeFichiers(RepertoireNouveau, TbNomFichier, True)
 
                 For NumLecteur = 0 To UBound(TbNomFichier)
 

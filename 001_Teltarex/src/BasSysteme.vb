@@ -8,6 +8,11 @@ Option Explicit On
 ''' </summary>
 Module BasSysteme
 
+    ' Constantes VB6 de couleur (OLE, BGR) et de touches que les écrans nomment encore.
+    Public Const vbBlack As Integer = &H0, vbRed As Integer = &HFF, vbGreen As Integer = &HFF00, vbBlue As Integer = &HFF0000
+    Public Const vbMagenta As Integer = &HFF00FF, vbWhite As Integer = &HFFFFFF
+    Public Const vbKeyBack As Integer = 8, vbKeyInsert As Integer = 45, vbKeyDelete As Integer = 46
+
     Public Declare Sub Sleep Lib "kernel32" (ByVal dwMilliseconds As Integer)
     Private Declare Function QueryPerformanceCounterNatif Lib "kernel32" Alias "QueryPerformanceCounter" (ByRef lpPerformanceCount As Long) As Integer
     Private Declare Function QueryPerformanceFrequencyNatif Lib "kernel32" Alias "QueryPerformanceFrequency" (ByRef lpFrequency As Long) As Integer

@@ -594,7 +594,7 @@ Friend Class frmdefdesti
     ''' and identifier are always overwritten too, even with an empty value. The e-mail is filled
     ''' only when the box is empty.
     ''' </summary>
-    Public Sub rafraichirDeInfosMedecin(infMedecin As DMPLibrary.Tools.CDAReader.annuaireSante)
+    Public Sub rafraichirDeInfosMedecin(infMedecin As CDAReader.annuaireSante)
         If infMedecin IsNot Nothing Then
             tnom.Text = infMedecin.nom
             tprenom.Text = infMedecin.prenom

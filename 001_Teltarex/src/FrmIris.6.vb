@@ -203,7 +203,7 @@ Partial Friend Class frmiris
             frmMedecin.StartPosition = FormStartPosition.Manual
             frmMedecin.Location = New Point(1500, 300)
         Else
-            btnIMT.BackgroundImage = Resources.imti_desactive
+            btnIMT.BackgroundImage = My.Resources.imti_desactive
         End If
 
         rs = Nothing

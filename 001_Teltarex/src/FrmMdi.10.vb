@@ -108,7 +108,23 @@ L0:
         If Not menu_fichier_imprimer.Enabled Then Exit Sub
         'UPGRADE_NOTE: Le lecteur d'erreurs est ignoré. Cliquez ici pour plus d'informations. 'ON ERROR GOTO L
         On Error Resume Next
-        CObj(ActiveMdiChild).imprime_Click(eventSender, eventArgs)
+        AppelFenetreActive("imprime_Click", eventSender, eventArgs)
+    End Sub
+
+    ''' <summary>
+    ''' Appelle sur la fenêtre fille active la méthode de ce nom, publique ou non (le gestionnaire
+    ''' d'un bouton), avec les arguments donnés quand elle les prend, sinon sans argument.
+    ''' </summary>
+    Private Sub AppelFenetreActive(ByVal NomMethode As String, ByVal ParamArray Arguments() As Object)
+        If ActiveMdiChild Is Nothing Then Exit Sub
+        For Each args As Object() In {Arguments, New Object() {}}
+            For Each m As Reflection.MethodInfo In ActiveMdiChild.GetType().GetMethods(Reflection.BindingFlags.Public Or Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                If String.Compare(m.Name, NomMethode, True) = 0 And m.GetParameters().Length = args.Length Then
+                    m.Invoke(ActiveMdiChild, args)
+                    Exit Sub
+                End If
+            Next
+        Next
     End Sub
 
     Public Sub menu_medical_interdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_medical_interdit.Click
@@ -172,7 +188,7 @@ L0:
         If menu_fichier.Visible Then
             'UPGRADE_NOTE: Le lecteur d'erreurs est ignoré. Cliquez ici pour plus d'informations. 'ON ERROR GOTO L
             On Error Resume Next
-            CObj(ActiveMdiChild).retour_ClickEvent()
+            AppelFenetreActive("retour_Click", eventSender, eventArgs)
         End If
     End Sub
 

@@ -196,7 +196,7 @@ Partial Friend Class FrmMdi
     End Sub
 
     Private Sub mnuMaj_Click(sender As Object, e As EventArgs) Handles mnuMaj.Click
-        frmMaj.Show()
+        Call (New DradaVio.Frmmaj).Show()
     End Sub
 
 #End Region
@@ -484,6 +484,13 @@ Partial Friend Class FrmMdi
 
         menu_outil.DropDownItems.Add(objMenu)
 
+    End Sub
+
+    ''' <summary>
+    ''' Télédéclaration du médecin traitant du patient dont la carte Vitale a été lue.
+    ''' </summary>
+    Private Sub AppelDMTToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
+        Teleservices.interface_entree_TLSI.declarationMedecinTraitant(False)
     End Sub
 
 

@@ -9,7 +9,7 @@ Partial Friend Class FrmMdi
 
     Dim menuInitialise As Boolean = False
 
-    Dim childToShow As String = ""
+    Friend childToShow As String = ""
 
     Dim ToolTipAPCV As New System.Windows.Forms.ToolTip
 

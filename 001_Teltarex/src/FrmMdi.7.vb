@@ -240,8 +240,7 @@ Partial Friend Class FrmMdi
 		On Error Resume Next
 		' With late binding under Resume Next, the call is skipped when there is no active child
 		' or when the child has no such method.
-		Dim fenetre As Object = ActiveMdiChild
-		fenetre.ajoute_Click()
+		AppelFenetreActive("ajoute_Click", eventSender, eventArgs)
 	End Sub
 
 	Public Sub menu_edition_alerte_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_edition_alerte.Click
@@ -254,8 +253,7 @@ Partial Friend Class FrmMdi
 	Public Sub menu_edition_annuler_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_edition_annuler.Click
 		'*****annulation oper precedente
 		On Error Resume Next
-		Dim fenetre As Object = ActiveMdiChild
-		fenetre.annule_Click()
+		AppelFenetreActive("annule_Click", eventSender, eventArgs)
 	End Sub
 
 	Public Sub menu_medical_antecedent_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_medical_antecedent.Click
@@ -431,8 +429,7 @@ Partial Friend Class FrmMdi
 
 	Public Sub menu_edition_effacer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_edition_effacer.Click
 		On Error Resume Next
-		Dim fenetre As Object = ActiveMdiChild
-		fenetre.efface_Click()
+		AppelFenetreActive("efface_Click", eventSender, eventArgs)
 	End Sub
 
 	Public Sub menu_edition_enregistrer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_edition_enregistrer.Click

@@ -135,10 +135,10 @@ Partial Friend Class FrmMdi
         Dim Form As Object
         Form = ActiveMdiChild
         menu_option_listecomplete.Enabled = True
-        ' The prescription form keeps its flag on its inner document. Any other child is read
+        ' The prescription form's own flag is read directly. Any other child is read
         ' late-bound, so it must expose FlgListeComplete or the call fails at run time.
         If ActiveMdiChild.Name = "frmordonnance" Then
-            menu_option_listecomplete.Checked = FrmOrdonnanceForm.frmdocuordo.FlgListeComplete
+            menu_option_listecomplete.Checked = FrmOrdonnance.FlgListeComplete
         Else
             menu_option_listecomplete.Checked = Form.FlgListeComplete
         End If

@@ -108,6 +108,6 @@ Partial Friend Class FrmMdi
   ''' <summary>
   ''' This field is Private and Nothing until assigned.
   ''' </summary>
-  Dim syntheseImpression As DMPLibrary.Tools.CDAReader.clPathologies
+  Dim syntheseImpression As CDAReader.clPathologies
 
 End Class

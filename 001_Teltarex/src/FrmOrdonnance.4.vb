@@ -200,7 +200,7 @@ Partial Friend Class FrmOrdonnance
         End Try
     End Sub
 
-	Public Sub FrmOrdonnance_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs)
+	Public Sub FrmOrdonnance_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
 
 		'De cette forme, on revient sur la forme principale
         FinFormUnload(Me)
@@ -212,7 +212,7 @@ Partial Friend Class FrmOrdonnance
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 	End Sub
 
-	Private Sub ascenseur_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ScrollEventArgs)
+	Private Sub ascenseur_Scroll(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.ScrollEventArgs) Handles ascenseur.Scroll
 
 		'Fin d'une action sur l'ascenseur.
 
@@ -225,17 +225,17 @@ Partial Friend Class FrmOrdonnance
 
 		End Select
 	End Sub
-	Private Sub _SSClasseSemp_0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub _SSClasseSemp_0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _SSClasseSemp_0.Click
 		SSClasseSemp_ClickEvent(sender, e)
 	End Sub
-	Private Sub _SSubstitution_0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub _SSubstitution_0_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _SSubstitution_0.Click
 		SSubstitution_ClickEvent(sender, e)
 	End Sub
-	Private Sub _SSubstitution_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub _SSubstitution_1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _SSubstitution_1.Click
 		SSubstitution_ClickEvent(sender, e)
 	End Sub
 
-	Private Sub SSRetire_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SSRetire_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SSRetire.Click
         With sender
         ' The checkbox state is saved to the ini file under the key SSRetire in section init.
         EcritureFichierIni(.checked, "init", "SSRetire", Nothing)
@@ -246,13 +246,13 @@ Partial Friend Class FrmOrdonnance
             TNom.SelectionStart = 999
 		End If
 	End Sub
-	Private Sub SSRetire_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+	Private Sub SSRetire_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SSRetire.MouseUp
 		' The search is rerun on MouseUp only. Toggling with the keyboard saves the setting but
 		' does not rerun the search.
 		CalculSw()
 		RelanceRecherche()
 	End Sub
-	Private Sub SSHopital_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub SSHopital_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SSHopital.Click
         With sender
         EcritureFichierIni(.checked, "init", "SSHopital", Nothing)
 		End With
@@ -261,7 +261,7 @@ Partial Friend Class FrmOrdonnance
             TNom.SelectionStart = 999
 		End If
 	End Sub
-	Private Sub SSHopital_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs)
+	Private Sub SSHopital_MouseUp(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles SSHopital.MouseUp
 		CalculSw()
 		RelanceRecherche()
 	End Sub
@@ -334,7 +334,7 @@ Partial Friend Class FrmOrdonnance
         End If
     End Sub
 
-	Private Sub FlgChronique_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub FlgChronique_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlgChronique.Click
 		With OrdonnanceEnCours
         .FlgChronique = sender.checked
 
@@ -358,7 +358,7 @@ Partial Friend Class FrmOrdonnance
         End If
     End With
     End Sub
-	Private Sub FlgStandard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+	Private Sub FlgStandard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FlgStandard.Click
 		With OrdonnanceEnCours
         .FlgStandard = sender.checked
 

@@ -303,7 +303,7 @@ Partial Friend Class FrmOrdonnance
         cbSansEntete.Checked = False
     End Sub
 
-    Private Sub BEnregistrer_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BEnregistrer_Click(sender As System.Object, e As System.EventArgs) Handles BEnregistrer.Click
 
 
         ' Saving comes first so the previous and standard lists reloaded next include this
@@ -321,7 +321,7 @@ Partial Friend Class FrmOrdonnance
         End If
     End Sub
 
-    Private Sub BEnregistrer_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs)
+    Private Sub BEnregistrer_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles BEnregistrer.MouseDown
         ' MouseDown fires before Click, so the flag is already off when the save runs.
         OrdonnanceEnCours.FlgOrdoAValiderALaSortie = False
     End Sub
@@ -368,7 +368,7 @@ Partial Friend Class FrmOrdonnance
         End If
     End Sub
 
-    Private Sub BSupprimer_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BSupprimer_Click(sender As System.Object, e As System.EventArgs) Handles BSupprimer.Click
         ' Each list with a selection receives a simulated Delete, so both can run.
         If COrdoAnc.SelectedIndex > -1 Then
             COrdoAnc_KeyDown(COrdoAnc, New System.Windows.Forms.KeyEventArgs(Keys.Delete))
@@ -378,7 +378,7 @@ Partial Friend Class FrmOrdonnance
         End If
     End Sub
 
-    Private Sub BAnnuler_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub BAnnuler_Click(sender As System.Object, e As System.EventArgs) Handles BAnnuler.Click
         InitOrdonnanceTraitement(Me, OrdonnanceTraitement, patient, FlgToutesLesAlertes.Checked)
         OrdonnanceEnCours = RazOrdonnanceEnCours()
 
@@ -461,7 +461,7 @@ Partial Friend Class FrmOrdonnance
             Teleservices.destinataireDocument = "DMP Patient"
             ' The same document type code is passed to initialiserEnvoiDocument just below, so the
             ' two must stay in step.
-            typeDocument = "57833-6"
+            Teleservices.typeDocument = "57833-6"
             Dim alim As ServicesDMP.Alimentation = DMP.dmp.initialiserEnvoiDocument(timestampDocument, "57833-6", Nothing, False, True, True, False, Nothing, "")
 
             If alim Is Nothing Then

@@ -13,7 +13,7 @@ Partial Friend Class FrmOrdonnance
     Public WithEvents cbDMP As System.Windows.Forms.CheckBox
     Public WithEvents cbEpresc As System.Windows.Forms.CheckBox
 	
-	Private Sub BImprimer_Click(ByVal sender As Object, ByVal e As EventArgs)
+	Private Sub BImprimer_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BImprimer.Click
 		Dim ocb_printer As PrintDialog
         '-- pour test si printer
         Dim kPrint As Integer

@@ -276,7 +276,7 @@ Partial Friend Class FrmOrdonnance
         Next
     End Sub
 
-    Private Sub Feuille_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs)
+    Private Sub Feuille_Paint(sender As System.Object, e As System.Windows.Forms.PaintEventArgs) Handles Feuille.Paint
         ' The whole sheet is redrawn from OrdonnanceEnCours on every paint.
         TransfertOrdonnanceMemoireEcran(e, OrdonnanceEnCours)
         If boutonPaint = False Then
@@ -292,27 +292,27 @@ Partial Friend Class FrmOrdonnance
 
     End Sub
 
-    Private Sub _SSClasseSemp_1_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub _SSClasseSemp_1_Click(sender As System.Object, e As System.EventArgs) Handles _SSClasseSemp_1.Click
         SSClasseSemp_ClickEvent(sender, e)
     End Sub
 
-    Private Sub _SSClasseSemp_2_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub _SSClasseSemp_2_Click(sender As System.Object, e As System.EventArgs) Handles _SSClasseSemp_2.Click
         SSClasseSemp_ClickEvent(sender, e)
     End Sub
 
-    Private Sub _SSClasseSemp_3_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub _SSClasseSemp_3_Click(sender As System.Object, e As System.EventArgs) Handles _SSClasseSemp_3.Click
         SSClasseSemp_ClickEvent(sender, e)
     End Sub
 
-    Private Sub _SSClasseSemp_4_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub _SSClasseSemp_4_Click(sender As System.Object, e As System.EventArgs) Handles _SSClasseSemp_4.Click
         SSClasseSemp_ClickEvent(sender, e)
     End Sub
 
-    Private Sub _SSClasseSemp_5_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub _SSClasseSemp_5_Click(sender As System.Object, e As System.EventArgs) Handles _SSClasseSemp_5.Click
         SSClasseSemp_ClickEvent(sender, e)
     End Sub
 
-    Private Sub _SSClasseSemp_6_Click(sender As System.Object, e As System.EventArgs)
+    Private Sub _SSClasseSemp_6_Click(sender As System.Object, e As System.EventArgs) Handles _SSClasseSemp_6.Click
         SSClasseSemp_ClickEvent(sender, e)
 
     End Sub
@@ -373,7 +373,7 @@ Partial Friend Class FrmOrdonnance
     ''' <summary>
     ''' The label and the global consent flag always follow the checkbox.
     ''' </summary>
-    Private Sub cbConsentement_CheckedChanged(sender As Object, e As EventArgs)
+    Private Sub cbConsentement_CheckedChanged(sender As Object, e As EventArgs) Handles cbConsentement.CheckedChanged
         lblConsentement.Visible = cbConsentement.Checked
         consentementConsultationEPrescription = cbConsentement.Checked
     End Sub
@@ -381,7 +381,7 @@ Partial Friend Class FrmOrdonnance
     ''' <summary>
     ''' Prints through the same handler as BImprimer. Consent is neither checked nor changed here.
     ''' </summary>
-    Private Sub BImprimerSansConsentement_Click(sender As Object, e As EventArgs)
+    Private Sub BImprimerSansConsentement_Click(sender As Object, e As EventArgs) Handles BImprimerSansConsentement.Click
         BImprimer_Click(sender, e)
     End Sub
 End Class

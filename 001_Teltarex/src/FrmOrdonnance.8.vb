@@ -108,7 +108,7 @@ Partial Class FrmOrdonnance
     ''' <summary>
     ''' The timer is stopped first so one start gives one search.
     ''' </summary>
-    Private Sub time_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub time_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles time.Tick
         time.Stop()
         Call rechercheNom()
     End Sub
@@ -117,7 +117,7 @@ Partial Class FrmOrdonnance
         ComboMentionNS.Visible = FlgNs.Checked
     End Sub
 
-    Private Sub btPharmacie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btPharmacie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btPharmacie.Click
         Dim tso As Boolean = False
 
         ' A single TSO medicine is enough to open the pharmacy picker in TSO mode.
@@ -139,7 +139,7 @@ Partial Class FrmOrdonnance
         End If
     End Sub
 
-    Private Sub btMsSante_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btMsSante_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btMsSante.Click
         ' choix destinataire (famille, medecin traitant, autre)
 
         Dim destinataire As destinataireMsSante = destinataireMsSante.recupererDestinataireMsSante("57833-6", True, "")
@@ -250,12 +250,12 @@ Partial Class FrmOrdonnance
 
     End Sub
 
-    Private Sub ComboMentionNS_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub ComboMentionNS_DropDownClosed(ByVal sender As Object, ByVal e As System.EventArgs) Handles ComboMentionNS.DropDownClosed
         ' The combo hides once its list closes; checking FlgNs shows it again.
         ComboMentionNS.Visible = False
     End Sub
 
-    Private Sub btDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btDetails_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btDetails.Click
         Dim fenetre As New FrmDetailsMedicament
         ' The edited codes are copied back however the dialog was closed.
         fenetre.tbACL.Text = MedicamentEnCours.CIPACL13
@@ -267,7 +267,7 @@ Partial Class FrmOrdonnance
         MedicamentEnCours.CodeMedicabase = fenetre.tbMedicabase.Text
     End Sub
 
-    Private Sub btGenerique_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btGenerique_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btGenerique.Click
         ' A missing or empty biosimilar group shows nothing.
         If MedicamentEnCours.NumGroupBiosimilaire Is Nothing Then Exit Sub
         If MedicamentEnCours.NumGroupBiosimilaire.Length = 0 Then Exit Sub
@@ -292,7 +292,7 @@ Partial Class FrmOrdonnance
         MedicamentEnCours.Posologie.poso(0).Prise(0).FrequencePrise = fenetre.valeur
     End Sub
 
-    Private Sub btFrequence_click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btFrequence_click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btFrequence.Click
         If (CFrequencePoso.SelectedIndex < 0) Then
             majFrequenceSlider(FrmFrequencePoso.typeFrequence.jours, 0)
             Exit Sub
@@ -306,12 +306,12 @@ Partial Class FrmOrdonnance
         End If
     End Sub
 
-    Private Sub btAutre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btAutre_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btAutre.Click
         Dim fenetre As New DetailsAutreMedecin
         fenetre.ShowDialog()
     End Sub
 
-    Private Sub ComboMentionsSpeciales_SelectedIndexChanged(sender As System.Object, e As System.EventArgs)
+    Private Sub ComboMentionsSpeciales_SelectedIndexChanged(sender As System.Object, e As System.EventArgs) Handles ComboMentionsSpeciales.SelectedIndexChanged
         ' Choosing index 6 appends the gray prompt, again on each new choice; any other choice
         ' clears the whole comment if it still holds the prompt, including text typed around it.
         If sender.SelectedIndex = 6 Then

@@ -124,7 +124,7 @@ L0:
     ''' debutImpression must be True when a print job starts. The first page builds cj from the
     ''' current RTF and font, and later pages reuse that same cj.
     ''' </summary>
-    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
+    Private Sub PrintDocument1_PrintPage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
         Dim ev As New Teleservices.clImpressionStandard
         ev.ev = e
         If debutImpression Then
@@ -134,7 +134,7 @@ L0:
         End If
         cj.imprRTF(ev, Me.lDossierRTF.Font, False)
     End Sub
-    Private Sub lDossierRTF_MouseWheel(sender As Object, e As MouseEventArgs)
+    Private Sub lDossierRTF_MouseWheel(sender As Object, e As MouseEventArgs) Handles lDossierRTF.MouseWheel
         If ModifierKeys And Keys.Control = Keys.Control Then
             ' Stores the zoom under the same key read in factivate.
             EcritureFichierIni(lDossierRTF.ZoomFactor, "ZoomFactor", NomFrmControleIndex(lDossierRTF), NomCompletControleIni)

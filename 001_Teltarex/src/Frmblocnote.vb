@@ -784,10 +784,6 @@ Friend Class frmblocnote
 
             cdaFile = DMP.dmpInterface.getCDAFile(listeDocumentsVaccin.Item(i).externalId, listeDocumentsVaccin.Item(i).repositoryId)
 
-            If cdaFile Is Nothing Then
-                Continue For
-            End If
-
             If cdaFile.vaccinations Is Nothing Then
                 Continue For
             End If

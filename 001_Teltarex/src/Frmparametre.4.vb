@@ -97,8 +97,8 @@ Partial Friend Class Frmparametre
 
         ' Example: a stored vmargeg of 8505 shows as 10, since 8505 / 56.7 / 15 = 10; the format
         ' keeps at most two decimals.
-        xoff_feuille_soins.Text = VB6.Format(CDbl(donfds.vmargeg) * 1 / pridavik.7 / 15, "###0.##")
-        yoff_feuille_soins.Text = VB6.Format(CDbl(donfds.vmargeh) * 1 / pridavik.7 / 15, "###0.##")
+        xoff_feuille_soins.Text = VB6.Format(CDbl(donfds.vmargeg) * 1 / 56.7 / 15, "###0.##")
+        yoff_feuille_soins.Text = VB6.Format(CDbl(donfds.vmargeh) * 1 / 56.7 / 15, "###0.##")
 
         ModeleCerfa.Checked = LecIniBool("Feuille_de_soins", "Cerfa", wvaldefaut, wvalnonrep)
 

@@ -1,5 +1,5 @@
 Imports DMPLibrary
-Imports DMPLibrary.Tools.CDAReader
+Imports Teleservices.CDAReader
 Imports System.Net.Mail
 Imports ssv_ecrans
 Imports Teleservices.accesMSSante

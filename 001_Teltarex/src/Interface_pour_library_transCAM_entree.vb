@@ -1,6 +1,5 @@
 Option Compare Text
 Imports System.Runtime.InteropServices.Marshal
-Imports System.Windows.Forms.ToolStripMenuItem
 Imports System.Runtime.InteropServices
 Imports System.Security.AccessControl
 Imports ZenveLio.structures_publiques_librairie
@@ -17,11 +16,11 @@ Public Class Interface_pour_library_transCAM_entree
     Implements Formsoin_interface
 
 
-    Public Sub visualiser_ARL()
+    Public Sub visualiser_ARL() Implements Formsoin_interface.visualiser_ARL
 
     End Sub
 
-    Public Sub visualiser_alertes()
+    Public Sub visualiser_alertes() Implements Formsoin_interface.visualiser_alertes
     End Sub
 
 #Region "gestion_droits_utilisateurs"
@@ -31,7 +30,7 @@ Public Class Interface_pour_library_transCAM_entree
     ''' affiche l'ecran des options dans le cas ou l'utilisateur n'a pas encore choisi ses options(nouveau praticien)
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub affiche_options_nouveau_praticien()
+    Public Sub affiche_options_nouveau_praticien() Implements Formsoin_interface.affiche_options_nouveau_praticien
         ' The options are re-read only after the dialog closes, so the physician row reflects what
         ' was just chosen.
         Dim topts As New Formoptps1
@@ -60,7 +59,7 @@ Public Class Interface_pour_library_transCAM_entree
     ''' <summary>
     ''' Tag "1" marks a convention file and "2" any other file.
     ''' </summary>
-    Public Sub fenetre_importation_fichier_complementaire(ByVal fichier As String, ByVal fichier_convention As Boolean)
+    Public Sub fenetre_importation_fichier_complementaire(ByVal fichier As String, ByVal fichier_convention As Boolean) Implements Formsoin_interface.fenetre_importation_fichier_complementaire
         Dim fimpfic As New frmimptab
 
         If fichier_convention = True Then
@@ -85,7 +84,7 @@ Public Class Interface_pour_library_transCAM_entree
     ''' <param name="contrat"></param>
     ''' <returns>Doit on arrêter la transmission ?</returns>
     ''' <remarks></remarks>
-    Public Function gerer_contrat_complementaire_convention_non_trouvee(ByRef contrat As String, fseEnrichie As Boolean) As Boolean
+    Public Function gerer_contrat_complementaire_convention_non_trouvee(ByRef contrat As String, fseEnrichie As Boolean) As Boolean Implements Formsoin_interface.gerer_contrat_complementaire_convention_non_trouvee
         ' Enriched invoices stop the transmission. Otherwise the contract is cleared and the
         ' transmission continues.
         If fseEnrichie Then
@@ -97,43 +96,43 @@ Public Class Interface_pour_library_transCAM_entree
     End Function
 #End Region
 
-    Public Sub TransImpressionFacture(ByVal nofact As Integer)
+    Public Sub TransImpressionFacture(ByVal nofact As Integer) Implements Formsoin_interface.TransImpressionFacture
         
 
 
     End Sub
 
-    Sub affiche_envoi_auto()
+    Sub affiche_envoi_auto() Implements Formsoin_interface.affiche_envoi_auto
 
 
     End Sub
 
-    Public Sub affiche_choix_situation_remplacement_praticien()
+    Public Sub affiche_choix_situation_remplacement_praticien() Implements Formsoin_interface.affiche_choix_situation_remplacement_praticien
         Dim fcr As New choixremplace
         fcr.ShowDialog()
         fcr = Nothing
     End Sub
 
-    Public Sub STS_OuvrirEcran()
+    Public Sub STS_OuvrirEcran() Implements Formsoin_interface.STS_OuvrirEcran
         MessageBox.Show("erreur dans les données de la complementaire, veuillez vérifier les formules choisies")
     End Sub
 
-    Public Sub AfficherErreursTransmission()
+    Public Sub AfficherErreursTransmission() Implements Formsoin_interface.AfficherErreursTransmission
         Dim f As New ErreursTrans
         f.ShowDialog()
         f = Nothing
     End Sub
 
-    Public Sub demandeCodePinTLA()
+    Public Sub demandeCodePinTLA() Implements Formsoin_interface.demandeCodePinTLA
         fcodepin2.ShowDialog()
         fcodepin2 = Nothing
     End Sub
 
-    Public Sub affiche_parametres_complementaires(Optional rechargerComplementaire As Boolean = False, Optional contrat As String = "", Optional routage As String = "")
+    Public Sub affiche_parametres_complementaires(Optional rechargerComplementaire As Boolean = False, Optional contrat As String = "", Optional routage As String = "") Implements Formsoin_interface.affiche_parametres_complementaires
 
     End Sub
 
-    Public Sub avant_reimpression_fse()
+    Public Sub avant_reimpression_fse() Implements Formsoin_interface.avant_reimpression_fse
 
     End Sub
 
@@ -141,7 +140,7 @@ Public Class Interface_pour_library_transCAM_entree
     ''' Returns -1 when a printer is confirmed, and 0 on cancel or on any error. The chosen settings
     ''' are only passed on in the -1 case.
     ''' </summary>
-    Public Function choix_imprimante() As Short
+    Public Function choix_imprimante() As Short Implements Formsoin_interface.choix_imprimante
         On Error GoTo L0
         Cursor.Current = declare32.vbnormal
         Dim d As DialogResult = PrintDialog1.ShowDialog()
@@ -157,24 +156,24 @@ L0:
         Return 0
     End Function
 
-    Sub afficheRelectureVitale()
+    Sub afficheRelectureVitale() Implements Formsoin_interface.afficheRelectureVitale
         lectureVitaleOk = True
     End Sub
 
-    Sub setValiditeFse(fse_valide As Boolean)
+    Sub setValiditeFse(fse_valide As Boolean) Implements Formsoin_interface.setValiditeFse
 
     End Sub
 
 
-    Public Sub majongpat()
+    Public Sub majongpat() Implements Formsoin_interface.majongpat
 
 
     End Sub
-    Public Sub charger_sup_assure()
+    Public Sub charger_sup_assure() Implements Formsoin_interface.charger_sup_assure
 
     End Sub
 
-    Public Sub affichemessage(ByRef message As Object, ByRef titre As Object, ByRef erreur As Object, ByVal mi_fichierini As String)
+    Public Sub affichemessage(ByRef message As Object, ByRef titre As Object, ByRef erreur As Object, ByVal mi_fichierini As String) Implements Formsoin_interface.affichemessage
         Dim f As New frmmessage
         f.Text = titre
         f.Text1.Text = message
@@ -189,42 +188,42 @@ L0:
         f = Nothing
     End Sub
 
-    Public Sub loadrecto()
+    Public Sub loadrecto() Implements Formsoin_interface.loadrecto
 
 
     End Sub
 
-    Public Sub chdonfds()
+    Public Sub chdonfds() Implements Formsoin_interface.chdonfds
 
 
     End Sub
 
-    Public Sub miseAJourTotal_Fse()
+    Public Sub miseAJourTotal_Fse() Implements Formsoin_interface.miseAJourTotal_Fse
 
     End Sub
 
 
-    Public Sub recharge_complementaire_de_facture_controlechampsfse()
+    Public Sub recharge_complementaire_de_facture_controlechampsfse() Implements Formsoin_interface.recharge_complementaire_de_facture_controlechampsfse
 
     End Sub
 
-    Public Sub voirenregpartiel()
+    Public Sub voirenregpartiel() Implements Formsoin_interface.voirenregpartiel
     End Sub
 
-    Public Function reinitparcours() As Integer
+    Public Function reinitparcours() As Integer Implements Formsoin_interface.reinitparcours
 
     End Function
 
-    Public Sub rechargelistemt()
+    Public Sub rechargelistemt() Implements Formsoin_interface.rechargelistemt
     End Sub
 
 
-    Public Function gereaffichageparcours(ByRef reinit As Integer, Optional reInitValeurParcours As Boolean = False) As Integer
+    Public Function gereaffichageparcours(ByRef reinit As Integer, Optional reInitValeurParcours As Boolean = False) As Integer Implements Formsoin_interface.gereaffichageparcours
 
     End Function
 
 
-    Public Function geretopparcours() As Integer
+    Public Function geretopparcours() As Integer Implements Formsoin_interface.geretopparcours
 
     End Function
 
@@ -232,7 +231,7 @@ L0:
     ''' Demande le code pin au démarrage
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub demanderCodePinDemarrage()
+    Public Sub demanderCodePinDemarrage() Implements Formsoin_interface.demanderCodePinDemarrage
         If LecIniBool("ssv", "validation_ssv", Nothing, Nothing) Then
             ' tampon(0) is reset before the dialog. An empty value afterwards means no PIN was
             ' entered.
@@ -259,7 +258,7 @@ L0:
     ''' demande le code pin et renvoi vrai si il a été entré
     ''' </summary>
     ''' <remarks></remarks>
-    Public Function demanderCodePinSimple() As Boolean
+    Public Function demanderCodePinSimple() As Boolean Implements Formsoin_interface.demanderCodePinSimple
         tampon(0) = False
         tampon(1) = "CPS"
         frmcodecps.ShowDialog()
@@ -269,20 +268,20 @@ L0:
         Return retour
     End Function
 
-    Public Sub montrerLogTransmission(ByVal message As String, logfenoption As Boolean)
+    Public Sub montrerLogTransmission(ByVal message As String, logfenoption As Boolean) Implements Formsoin_interface.montrerLogTransmission
     End Sub
 #Region "fenetre message"
 
-    Public Sub montrerApercu()
+    Public Sub montrerApercu() Implements Formsoin_interface.montrerApercu
 
 
     End Sub
 
-    Public Sub fermerApercu()
+    Public Sub fermerApercu() Implements Formsoin_interface.fermerApercu
 
     End Sub
 
-    Public Sub montrerControleCompletCCAM()
+    Public Sub montrerControleCompletCCAM() Implements Formsoin_interface.montrerControleCompletCCAM
         Dim fnoid As New frmControleComplet
         fnoid.ShowDialog()
         fnoid = Nothing
@@ -292,21 +291,21 @@ L0:
 #End Region
 
 
-    Public Sub maj_donnees_patient()
+    Public Sub maj_donnees_patient() Implements Formsoin_interface.maj_donnees_patient
 
 
     End Sub
 
-    Public Sub reinitialiserMontant()
+    Public Sub reinitialiserMontant() Implements Formsoin_interface.reinitialiserMontant
 
 
     End Sub
 
-    Public Sub initNouFds_formsoin()
+    Public Sub initNouFds_formsoin() Implements Formsoin_interface.initNouFds_formsoin
 
     End Sub
 
-    Sub mise_a_jour_ligne_prestation_charger_fse_brouillon(ByVal ligne As Integer)
+    Sub mise_a_jour_ligne_prestation_charger_fse_brouillon(ByVal ligne As Integer) Implements Formsoin_interface.mise_a_jour_ligne_prestation_charger_fse_brouillon
 
 
     End Sub
@@ -315,7 +314,7 @@ L0:
     ''' Returns the chosen convention index plus one, or 0 when no convention exists or the choice
     ''' was cancelled. Cancelling also clears numOc.
     ''' </summary>
-    Public Function afficheChoixConventionOC_Unique(ByRef rscor As DAO.Recordset, ByRef regime_caisse_centre As String, ByRef numOc As String) As Integer
+    Public Function afficheChoixConventionOC_Unique(ByRef rscor As DAO.Recordset, ByRef regime_caisse_centre As String, ByRef numOc As String) As Integer Implements Formsoin_interface.afficheChoixConventionOC_Unique
         ''retourne l'indice de la convention choisie plus 1,        0 si pas de convention, ou si l'utilisateur a annulé
         Dim fc As New choixconvention
         fc.windicechoixcomp = 0
@@ -344,22 +343,22 @@ L0:
         fc = Nothing
     End Function
 
-    Public Sub lire_carte_ps_interface()
+    Public Sub lire_carte_ps_interface() Implements Formsoin_interface.lire_carte_ps_interface
 
 
     End Sub
 
-    Public Function chargerfsexml(ByVal nblignesxml As Short, ByVal patientxml As ZenveLio.structures_publiques_xml.patientcartexml, ByVal facxml As ZenveLio.structures_publiques_xml.facturexml) As Integer
+    Public Function chargerfsexml(ByVal nblignesxml As Short, ByVal patientxml As ZenveLio.structures_publiques_xml.patientcartexml, ByVal facxml As ZenveLio.structures_publiques_xml.facturexml) As Integer Implements Formsoin_interface.chargerfsexml
     End Function
 
-    Public Function reglementpartiel() As Integer
+    Public Function reglementpartiel() As Integer Implements Formsoin_interface.reglementpartiel
 
 
     End Function
 
 #Region "choix CMU / ALD / ACS"
 
-    Public Function choixCMU(ByRef ACStypechoix2 As ZenveLio.structures_publiques_sts.ACStypechoixenum) As Boolean
+    Public Function choixCMU(ByRef ACStypechoix2 As ZenveLio.structures_publiques_sts.ACStypechoixenum) As Boolean Implements Formsoin_interface.choixCMU
 
         ACStypechoix2 = ssv_ecrans.ACStypechoix
         Return True
@@ -368,19 +367,19 @@ L0:
 
 #End Region
 
-    Public Sub afficheChoixForcage()
+    Public Sub afficheChoixForcage() Implements Formsoin_interface.afficheChoixForcage
         Dim f As New frmForcage
         f.ShowDialog()
         f = Nothing
     End Sub
 
-    Sub verifierSaisie(ByRef SP_Value As String, ByRef indicesaisie As Short)
+    Sub verifierSaisie(ByRef SP_Value As String, ByRef indicesaisie As Short) Implements Formsoin_interface.verifierSaisie
 
     End Sub
 
 
 
-    Public Sub montrerMessageAttente(ByVal montrer As Boolean)
+    Public Sub montrerMessageAttente(ByVal montrer As Boolean) Implements Formsoin_interface.montrerMessageAttente
         If montrer Then
             frmvide1.Show()
             frmvide1.configPourAffichageFSE()
@@ -389,11 +388,11 @@ L0:
         End If
     End Sub
 
-    Public Sub afficherMessageAttente(ByVal message As String)
+    Public Sub afficherMessageAttente(ByVal message As String) Implements Formsoin_interface.afficherMessageAttente
         MajTMessage(frmvide1.TMessage, message)
     End Sub
 
-    Public Function afficheChoixConventionOC_Separe(ByRef rscor As DAO.Recordset, ByRef nomContrat As String) As Integer
+    Public Function afficheChoixConventionOC_Separe(ByRef rscor As DAO.Recordset, ByRef nomContrat As String) As Integer Implements Formsoin_interface.afficheChoixConventionOC_Separe
         ''retourne l'indice de la convention choisie plus 1,        0 si pas de convention, ou si l'utilisateur a annulé
         Dim fc As New choixconvention
         fc.Show()
@@ -420,7 +419,7 @@ L0:
     ''' Builds the patient summary from the current row. It returns Nothing for a null or exhausted
     ''' recordset.
     ''' </summary>
-    Function getInfosPatientBaseTb(ByRef tbPatientLoc As DAO.Recordset) As donnpatass
+    Function getInfosPatientBaseTb(ByRef tbPatientLoc As DAO.Recordset) As donnpatass Implements Formsoin_interface.getInfosPatientBaseTb
 
         If tbPatientLoc Is Nothing Then Return Nothing
         If tbPatientLoc.EOF Then Return Nothing
@@ -475,7 +474,7 @@ L0:
     End Function
 
 
-    Public Function getInfosPatientBase() As donnpatass
+    Public Function getInfosPatientBase() As donnpatass Implements Formsoin_interface.getInfosPatientBase
 
 
         Return getInfosPatientBaseTb(tbPatient)
@@ -487,7 +486,7 @@ L0:
     ''' dateNaissance is read as yyyymmdd and rewritten as dd/mm/yyyy to match date_nais. For
     ''' example, "19850312" becomes "12/03/1985".
     ''' </summary>
-    Function getInfosPatientBaseSelection(numSecu As String, dateNaissance As String, rang As String) As donnpatass
+    Function getInfosPatientBaseSelection(numSecu As String, dateNaissance As String, rang As String) As donnpatass Implements Formsoin_interface.getInfosPatientBaseSelection
         Dim requete As String = ""
 
 
@@ -528,7 +527,7 @@ L0:
     ''' Creates a patient row from the Vitale beneficiary at index indp, after closing any current
     ''' recordset.
     ''' </summary>
-    Public Sub creer_patient(ByVal indp As Integer)
+    Public Sub creer_patient(ByVal indp As Integer) Implements Formsoin_interface.creer_patient
         If tbPatient IsNot Nothing Then
             tbPatient.Close()
         End If
@@ -545,7 +544,7 @@ L0:
 
         tbPatient.Update()
     End Sub
-    Public Sub misajour_patient(ByVal indp)
+    Public Sub misajour_patient(ByVal indp) Implements Formsoin_interface.misajour_patient
         ' Does nothing when no patient recordset is current.
         If tbPatient Is Nothing Then Exit Sub
         tbPatient.Edit()
@@ -553,19 +552,19 @@ L0:
         tbPatient.Update()
 
     End Sub
-    Public Function getContratMutuelleBasePatient() As String
+    Public Function getContratMutuelleBasePatient() As String Implements Formsoin_interface.getContratMutuelleBasePatient
         Return ssv_ecrans.parametresComplementaire.parametres.contrat
     End Function
-    Public Sub ajout_patient_xml(ByVal patientnvxml As patientcreationxml)
+    Public Sub ajout_patient_xml(ByVal patientnvxml As patientcreationxml) Implements Formsoin_interface.ajout_patient_xml
 
     End Sub
 
-    Sub charger_vitale_manuel(en_smg As Boolean)
+    Sub charger_vitale_manuel(en_smg As Boolean) Implements Formsoin_interface.charger_vitale_manuel
 
     End Sub
 
 
-    Function exportXmlPatient(patientxml As patientcartexml, nomAssure As String, nomBeneficiaire As String) As ZenveLio.structures_publiques_xml.retourExportXMLStr
+    Function exportXmlPatient(patientxml As patientcartexml, nomAssure As String, nomBeneficiaire As String) As ZenveLio.structures_publiques_xml.retourExportXMLStr Implements Formsoin_interface.exportXmlPatient
         Return New ZenveLio.structures_publiques_xml.retourExportXMLStr
 
     End Function
@@ -576,7 +575,7 @@ L0:
     ''' </summary>
     ''' <returns>un indicateur si un correspondant a été trouvé</returns>
     ''' <remarks></remarks>
-    Public Function rechercher_patient_vitale(ByVal indvitale As Short) As Boolean
+    Public Function rechercher_patient_vitale(ByVal indvitale As Short) As Boolean Implements Formsoin_interface.rechercher_patient_vitale
         Dim requete As String
         'on recherche si patient existe deja
         '        le champs nom doit avoir été vidé de tout accent pour pouvoir matcher
@@ -587,36 +586,36 @@ L0:
         Return Not tbPatient.EOF
     End Function
 
-    Public Sub TLA_MAJ_DonneesComp(donneesCompTLA() As SSVBloc, nbdonneesCompTLA As Short)
+    Public Sub TLA_MAJ_DonneesComp(donneesCompTLA() As SSVBloc, nbdonneesCompTLA As Short) Implements Formsoin_interface.TLA_MAJ_DonneesComp
 
     End Sub
 
-    Public Function getInfoRtfDeBasePatient(ByVal typeInfoAChercher As String, ByRef infoRetournee As String) As Boolean
+    Public Function getInfoRtfDeBasePatient(ByVal typeInfoAChercher As String, ByRef infoRetournee As String) As Boolean Implements Formsoin_interface.getInfoRtfDeBasePatient
 
     End Function
 
 
-    Public Function okPatientBase() As Boolean
+    Public Function okPatientBase() As Boolean Implements Formsoin_interface.okPatientBase
 
     End Function
     ''' <summary>
     ''' met l'info du patient en cours de façon a ce qu'il soit retrouve si il a deja ete lu
     ''' </summary>
     ''' <remarks></remarks>
-    Public Sub selectionnerPatientCourantBaseSiPresent(identPatient As Integer)
+    Public Sub selectionnerPatientCourantBaseSiPresent(identPatient As Integer) Implements Formsoin_interface.selectionnerPatientCourantBaseSiPresent
 
     End Sub
 
-    Public Sub savprixixranix()
+    Public Sub savprixixranix() Implements Formsoin_interface.savprixixranix
 
     End Sub
 
-    Public Function getIdentifiantPatientCourantBase() As Integer
+    Public Function getIdentifiantPatientCourantBase() As Integer Implements Formsoin_interface.getIdentifiantPatientCourantBase
         ' Requires tbPatient to be positioned on a row.
         Return CInt(tbPatient.Fields("num").Value)
     End Function
 
-    Public Sub SetPeriodesMutuelleDeBasePatient(index_beneficiaire As Integer, contrat_vitale_sans_date_de_validite As Boolean)
+    Public Sub SetPeriodesMutuelleDeBasePatient(index_beneficiaire As Integer, contrat_vitale_sans_date_de_validite As Boolean) Implements Formsoin_interface.SetPeriodesMutuelleDeBasePatient
 
     End Sub
 
@@ -645,7 +644,7 @@ L0:
         Return medecin
     End Function
 
-    Public Function getLibelleRegimePatient(ByVal identPatient As String) As String
+    Public Function getLibelleRegimePatient(ByVal identPatient As String) As String Implements Formsoin_interface.getLibelleRegimePatient
         Return ""
     End Function
     ''' <summary>
@@ -654,7 +653,7 @@ L0:
     ''' are not marked as processed; every other notice reaches setRetourTraite, whether or not an
     ''' invoice was found.
     ''' </summary>
-    Public Sub receptionRSP(ByVal infosRspRecu As RSPInfos)
+    Public Sub receptionRSP(ByVal infosRspRecu As RSPInfos) Implements Formsoin_interface.receptionRSP
         Dim rsCons As DAO.Recordset
         Dim totalMontantFacture As Double
         Dim laSt, tmp As String
@@ -886,11 +885,11 @@ L0:
 
     End Sub
 
-    Public Sub imprimerFeuilleDeSoins(noFse As Integer, Optional cheminFichier As String = "")
+    Public Sub imprimerFeuilleDeSoins(noFse As Integer, Optional cheminFichier As String = "") Implements Formsoin_interface.imprimerFeuilleDeSoins
         interface_entree_Transmission.imprimerFse(noFse, 0, True, cheminFichier)
     End Sub
 
-    Public Function recupereInfosPatientImpression(identPatient As Integer, nomPatient As String, prenomPatient As String) As tPatientInfos
+    Public Function recupereInfosPatientImpression(identPatient As Integer, nomPatient As String, prenomPatient As String) As tPatientInfos Implements Formsoin_interface.recupereInfosPatientImpression
         ' recup des infos du patient
         Dim critererecherchePatient = "(num = " & identPatient & ")"
 
@@ -926,14 +925,14 @@ L0:
         Return False
     End Function
 
-    Public Sub compacterBaseDeDonneePurge()
+    Public Sub compacterBaseDeDonneePurge() Implements Formsoin_interface.compacterBaseDeDonneePurge
     End Sub
 
     Function retourTransmission() As Boolean Implements Formsoin_interface.retourTransmission
         Return False
     End Function
 
-    Sub afficherParametresTransmission()
+    Sub afficherParametresTransmission() Implements Formsoin_interface.afficherParametresTransmission
         Dim fparatrans As New pinternet
         fparatrans.ShowDialog()
         fparatrans = Nothing
@@ -946,7 +945,7 @@ L0:
     ''' </summary>
     ''' <param name="choixAtV"></param>
     ''' <remarks></remarks>
-    Sub choixAccidentDeTravail(annule As Boolean, choixAtV As tChoixAt)
+    Sub choixAccidentDeTravail(annule As Boolean, choixAtV As tChoixAt) Implements Formsoin_interface.choixAccidentDeTravail
         If annule Then
             facfse.ident.en_accident_de_travail = False
         Else
@@ -1007,21 +1006,21 @@ L0:
     End Sub
 
 
-    Public Sub afficheChoixPrescripteur(affiche As Boolean)
+    Public Sub afficheChoixPrescripteur(affiche As Boolean) Implements Formsoin_interface.afficheChoixPrescripteur
     End Sub
-    Sub init_interface_parfds()
-
-    End Sub
-
-    Sub miseAJourOct()
+    Sub init_interface_parfds() Implements Formsoin_interface.init_interface_parfds
 
     End Sub
 
-    Sub apresModificationConventionContratComplementaire()
+    Sub miseAJourOct() Implements Formsoin_interface.miseAJourOct
 
     End Sub
 
-    Sub fermerApplication()
+    Sub apresModificationConventionContratComplementaire() Implements Formsoin_interface.apresModificationConventionContratComplementaire
+
+    End Sub
+
+    Sub fermerApplication() Implements Formsoin_interface.fermerApplication
         interface_entree_generale_librairie.fermerBasesTransCAM()
         FinPgm()
     End Sub
@@ -1031,7 +1030,7 @@ L0:
     ''' </summary>
     ''' <param name="identFse"></param>
     ''' <remarks></remarks>
-    Sub gererFSETLA(identFse As Integer)
+    Sub gererFSETLA(identFse As Integer) Implements Formsoin_interface.gererFSETLA
         Dim optionsLoc As optionsPraticien
 
         optionsLoc = getOptionsPraticienLoc(tbMedecin)
@@ -1040,12 +1039,12 @@ L0:
         TraiteFSE(identFse, Convert.ToInt64(optionsLoc.noIdentFact))
     End Sub
 
-    Public Function getSerialNumber() As String
+    Public Function getSerialNumber() As String Implements Formsoin_interface.getSerialNumber
         ' Spaces are removed, so "AB 12 34" becomes "AB1234".
         Return num_serie.Replace(" ", "")
     End Function
 
-    Public Sub retourIMT()
+    Public Sub retourIMT() Implements Formsoin_interface.retourIMT
         If Not imt_active() Then Exit Sub
         'delete les traces de l'imt
         communTeltarex.nom_medecinBD = Nothing
@@ -1085,7 +1084,7 @@ L0:
     ''' </summary>
     ''' <returns></returns>
     ''' <remarks></remarks>
-    Function jeSuisMedecinTraitant() As Boolean
+    Function jeSuisMedecinTraitant() As Boolean Implements Formsoin_interface.jeSuisMedecinTraitant
         Dim empty = ""
         Dim nom As String = ""
         Dim num As String = ""
@@ -1106,7 +1105,7 @@ L0:
 
     End Function
 
-    Public Function fseValidePourTransmission(numFse As Integer) As Boolean
+    Public Function fseValidePourTransmission(numFse As Integer) As Boolean Implements Formsoin_interface.fseValidePourTransmission
         Dim rs As DAO.Recordset
 
         ' The ini default of 1 sends every FSE. Otherwise only the latest consultation row with
@@ -1124,25 +1123,25 @@ L0:
         End If
     End Function
 
-    Public Sub miseAJourInformationsStockageFSE(ByRef sto_fse As Stockage.descsto)
+    Public Sub miseAJourInformationsStockageFSE(ByRef sto_fse As Stockage.descsto) Implements Formsoin_interface.miseAJourInformationsStockageFSE
 
     End Sub
 
-    Public Function getOptionsPraticienAg2035() As optionsAg2035
+    Public Function getOptionsPraticienAg2035() As optionsAg2035 Implements Formsoin_interface.getOptionsPraticienAg2035
 
         Return Nothing
 
 
     End Function
 
-    Public Function getInfosPatientCourant() As infosGeneralesPatient
+    Public Function getInfosPatientCourant() As infosGeneralesPatient Implements Formsoin_interface.getInfosPatientCourant
         Dim infos As New infosGeneralesPatient
         infos.nomFamille = ""
         infos.nomUsuel = ""
         Return infos
     End Function
 
-    Public Sub printDMTCerfa(ByVal declaration As DeclarationMT)
+    Public Sub printDMTCerfa(ByVal declaration As DeclarationMT) Implements Formsoin_interface.printDMTCerfa
 
 
         Try
@@ -1166,15 +1165,15 @@ L0:
     End Sub
 
 
-    Sub lireVitale_callback()
+    Sub lireVitale_callback() Implements Formsoin_interface.lireVitale_callback
     End Sub
 
-    Function getRecordsetPatientCourant() As DAO.Recordset
+    Function getRecordsetPatientCourant() As DAO.Recordset Implements Formsoin_interface.getRecordsetPatientCourant
         Return tbPatient
     End Function
 
 
-    Function getMessageRecu(numMess As Integer) As messageRecuCommun
+    Function getMessageRecu(numMess As Integer) As messageRecuCommun Implements Formsoin_interface.getMessageRecu
         Dim cn As DAO.Database
         Dim res As DAO.Recordset
         Dim st As String
@@ -1205,16 +1204,16 @@ L0:
         Return Nothing
     End Function
 
-    Sub ajouteLogApplication(message As String)
+    Sub ajouteLogApplication(message As String) Implements Formsoin_interface.ajouteLogApplication
         AjouteJournal(message, True)
 
     End Sub
 
-    Public Function getInfosPatientBaseIdent(identPatient As Integer) As donnpatass
+    Public Function getInfosPatientBaseIdent(identPatient As Integer) As donnpatass Implements Formsoin_interface.getInfosPatientBaseIdent
         Return interface_generale_TransCAM.getInfosPatientBaseIdent(identPatient)
     End Function
 
-    Sub afficherPopUp(message As String, Optional type As popupErreurType = popupErreurType.erreur)
+    Sub afficherPopUp(message As String, Optional type As popupErreurType = popupErreurType.erreur) Implements Formsoin_interface.afficherPopUp
         MessageBox.Show(message)
     End Sub
 

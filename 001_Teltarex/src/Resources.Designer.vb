@@ -4,6 +4,8 @@ Option Explicit On
 Imports System
 
 
+Namespace My.Resources
+
 '''<summary>
 '''  A strongly-typed resource class, for looking up localized strings, etc.
 '''</summary>
@@ -584,3 +586,4 @@ Public Module Resources
         End Get
     End Property
 End Module
+End Namespace

@@ -24,7 +24,7 @@ Imports System.Web
 
 
 Partial Friend Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
+    Implements Vidal_interface
 
     ''' <summary>
     ''' Appends one row to t4b with num set to the highest num plus 10 and gé set to the highest gé
@@ -76,8 +76,63 @@ Partial Friend Class VidalOrdonnanceIntegre
 
     End Sub
 
+    ''' <summary>
+    ''' Numérote les lignes de NomTable dans le champ num : dizaines suivies du chiffre de la table
+    ''' (t00 : 0, t0g : 1, t0h : 2, t0i : 3), que remplirInfosMedDeNumMed relit par NumMed Mod 10.
+    ''' </summary>
+    Private Sub CreationNumTable(ByRef db As DAO.Database, ByVal NomTable As String)
+        Dim rs As DAO.Recordset = Nothing
+        Dim NewNum As Integer
+
+        Select Case NomTable
+            Case "t0g" : NewNum = 10 + IdTypeBaseT0g
+            Case "t0h" : NewNum = 10 + IdTypeBaseT0h
+            Case "t0i" : NewNum = 10 + IdTypeBaseT0i
+            Case Else : NewNum = 10 + IdTypeBaseT00
+        End Select
+        AjouteChamp(db, NomTable, "num", DB_LONG)
+
+        OuvertureTable(db, rs, NomTable)
+        Do While Not rs.EOF
+            EditEnr(rs)
+            rs.Fields("num").Value = NewNum
+            UpdateEnr(rs)
+            NewNum = NewNum + 10
+            rs.MoveNext()
+        Loop
+        rs.Close()
+    End Sub
+
+    ''' <summary>
+    ''' Appends one row to t00 with num set to the highest num plus 10, every other field zeroed
+    ''' as in AjoutEnrdansTableT4b, and the label in f3, the name the searches read.
+    ''' </summary>
+    Private Sub AjoutEnrdansTableT00(ByRef db As DAO.Database, ByRef libelle As String)
+        Dim rs As DAO.Recordset = Nothing
+        Dim NewNum As Integer
+        Dim i As Short
+
+        OuvertureTable(db, rs, "t00")
+        rs.Index = "num"
+        rs.MoveLast()
+        NewNum = rs.Fields("num").Value + 10
+
+        AddNewEnr(rs, False)
+        On Error Resume Next
+        For i = 0 To db.TableDefs("t00").Fields.Count - 1
+            rs.Fields(i).Value = 0
+            rs.Fields(i).Value = "0"
+        Next i
+        On Error GoTo 0
+        rs.Fields("num").Value = NewNum
+        rs.Fields("f3").Value = libelle
+
+        UpdateEnr(rs)
+        rs.Close()
+    End Sub
+
     '-----------------------------------------------------
-    Public Sub zzzCalculUniteContenu(ByRef Medicament As TypeMedicament)
+    Public Sub zzzCalculUniteContenu(ByRef Medicament As TypeMedicament) Implements Vidal_interface.zzzCalculUniteContenu
         ' Reads the package quantity and unit for the grouping code, then folds in the grouping
         ' unit and the intake unit as conversion factors.
         Dim rChampsSupplementaires As DAO.Recordset = Nothing

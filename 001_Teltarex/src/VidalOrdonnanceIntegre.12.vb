@@ -10,10 +10,10 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 #End Region
 
 Partial Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
+    Implements Vidal_interface
 
     '------------------------------------------------------------------------
-    Public Sub initPatientPhysio(ByRef patient As TypePatient)
+    Public Sub initPatientPhysio(ByRef patient As TypePatient) Implements Vidal_interface.initPatientPhysio
         '------------------------------------------------------------------------
         Dim RecordSet As DAO.Recordset
         Dim _age As String, _select As String, _from As String
@@ -231,7 +231,7 @@ Partial Class VidalOrdonnanceIntegre
     ''' specialty to a t4b code, then that t4b row supplies f8. If there are several rows, the first
     ''' one is used.
     ''' </summary>
-    Public Function getCodeMedicamentVirtuel(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament) As String
+    Public Function getCodeMedicamentVirtuel(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament) As String Implements Vidal_interface.getCodeMedicamentVirtuel
 
         Dim CodeMedicament As String = ""
         Dim RecordSet As DAO.Recordset
@@ -278,7 +278,7 @@ Partial Class VidalOrdonnanceIntegre
 
     End Sub
 
-    Public Sub CalculPrixProduit(ByRef CodeProduit As String, ByRef NbUcd As Single, ByRef prix As Single, ByRef PrixRmbt As Single, ByRef NbBoiteCalcule As Integer)
+    Public Sub CalculPrixProduit(ByRef CodeProduit As String, ByRef NbUcd As Single, ByRef prix As Single, ByRef PrixRmbt As Single, ByRef NbBoiteCalcule As Integer) Implements Vidal_interface.CalculPrixProduit
         '------------------------------------------------------------------------------------------
         'initialisation a 0
         prix = 0
@@ -310,7 +310,7 @@ Partial Class VidalOrdonnanceIntegre
     End Sub
     Public Function AjouteClasseAllergieDeSubstance(ByVal CodeSubstance As String, ByVal libelle As String, _
                                                     ByVal NiveauClasse As Short, _
-                                                    ByRef NbClasseAllergie As Integer, ByRef ClasseAllergie() As TypeClasse) As Boolean
+                                                    ByRef NbClasseAllergie As Integer, ByRef ClasseAllergie() As TypeClasse) As Boolean Implements Vidal_interface.AjouteClasseAllergieDeSubstance
         Dim _Recset As DAO.Recordset
         Dim ind As Short
         Dim ResultatOK As Boolean = False
@@ -333,7 +333,7 @@ Partial Class VidalOrdonnanceIntegre
     End Function
 
     '-------------------------------------------------------------------------------------
-    Public Sub RechercheInteractionAlimentaire(ByRef comboInteraction As ComboBox, ByVal s As String)
+    Public Sub RechercheInteractionAlimentaire(ByRef comboInteraction As ComboBox, ByVal s As String) Implements Vidal_interface.RechercheInteractionAlimentaire
         '-------------------------------------------------------------------------------------
         Dim j As Short
         Dim i As Integer
@@ -390,7 +390,7 @@ Partial Class VidalOrdonnanceIntegre
     End Function
 
 
-    Public Function CalculInteractionPhysicoChimique(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef libelle As String = "") As Short
+    Public Function CalculInteractionPhysicoChimique(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef libelle As String = "") As Short Implements Vidal_interface.CalculInteractionPhysicoChimique
         '----------------------------------------------------------------------------------------------------------------------------------------------
         Dim RecordSet As DAO.Recordset
         Dim _sFrom, _sWhere As String

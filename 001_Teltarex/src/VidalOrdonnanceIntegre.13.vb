@@ -11,7 +11,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     ''' index therefore sees each pair once. The result is the number of matching substance pairs
     ''' found in this call, not a count of medications.
     ''' </summary>
-    Public Function CalculInteractionSubstances(ByRef Ordonnance As BBasFrmOrdonnance.TypeOrdonnance, ByRef iMedicament As Short, ByRef FlgComparaisonSuivantSeulement As Boolean) As Short
+    Public Function CalculInteractionSubstances(ByRef Ordonnance As BBasFrmOrdonnance.TypeOrdonnance, ByRef iMedicament As Short, ByRef FlgComparaisonSuivantSeulement As Boolean) As Short Implements Vidal_interface.CalculInteractionSubstances
         Dim j As Short
 
         Dim n, iSubActMed, iSubActCherchee As Short
@@ -85,7 +85,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
     End Function
 
-    Public Function CalculInteractionAlimentaire(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef libelle As String = "") As Short
+    Public Function CalculInteractionAlimentaire(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef libelle As String = "") As Short Implements Vidal_interface.CalculInteractionAlimentaire
 
         Dim InteractionFound, c, j As Short
 
@@ -161,7 +161,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     End Function
 
 
-    Public Function getBaseInfosMed(ByRef medicament As BBasFrmOrdonnance.TypeMedicament, ByVal n As Integer, ByVal FlgPassageMedEnVersion8 As Boolean) As Boolean
+    Public Function getBaseInfosMed(ByRef medicament As BBasFrmOrdonnance.TypeMedicament, ByVal n As Integer, ByVal FlgPassageMedEnVersion8 As Boolean) As Boolean Implements Vidal_interface.getBaseInfosMed
         Dim rs As DAO.Recordset
 
         rs = basSQL.SelEnrNum(BasCommun.db_med, "cor", n)
@@ -187,7 +187,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     End Function
 
 
-    Public Function CalculInteractionPhysio(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, ByRef patient As BasCommun.TypePatient, Optional ByRef libelle As String = "") As Short
+    Public Function CalculInteractionPhysio(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, ByRef patient As BasCommun.TypePatient, Optional ByRef libelle As String = "") As Short Implements Vidal_interface.CalculInteractionPhysio
         '-------------------------------------------------------------------------------------------------------------------------------
 
         Dim InteractionFound As Short

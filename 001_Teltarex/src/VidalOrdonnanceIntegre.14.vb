@@ -7,7 +7,7 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Class VidalOrdonnanceIntegre
 
-    Inherits Vidal_interface
+    Implements Vidal_interface
     Private Function ControlePoso(ByRef poso As BBasFrmOrdonnance.TypePoso, ByRef PosologieSemp As BBasFrmOrdonnance.TypePosologieSemp, ByRef libelle As String) As Integer
 
         ' The result is a set of bits: 4 below minimum, 8 above maximum, 32 above maximum dose, 64
@@ -104,7 +104,7 @@ Partial Class VidalOrdonnanceIntegre
         End If
     End Function
 
-    Public Function CalculInteractionPosologie(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, ByRef patient As BasCommun.TypePatient, Optional ByRef libelle As String = "") As Short
+    Public Function CalculInteractionPosologie(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, ByRef patient As BasCommun.TypePatient, Optional ByRef libelle As String = "") As Short Implements Vidal_interface.CalculInteractionPosologie
         Dim libelPoso As String = ""
         Dim Cpt_Poso As Short
         Dim cpt_prise As Short
@@ -191,7 +191,7 @@ Partial Class VidalOrdonnanceIntegre
         Medicament = New BBasFrmOrdonnance.TypeMedicament
         Medicament.Initialize()
         OuvertureBase(db_med, NomCompletBaseMed, False, False, False, "")
-        frmdocuordo.FlgListeComplete = True
+        FrmOrdonnance.FlgListeComplete = True
 
         ' modif des champs Retire et Hopital
         RS = SqlSelect(db_med, "t4b", "fretire", "", "", "", "", 0, False)

@@ -103,7 +103,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
     ' Renvoie la composition du produit recherché à partir du nom_s, 
     ' récupèré dans la famille Substance, de la base MED
-    Public Function molecule_produit(ByRef n As Integer) As String
+    Public Function molecule_produit(ByRef n As Integer) As String Implements Vidal_interface.molecule_produit
 
 
         Dim Temp2 As String
@@ -195,7 +195,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
     End Function
 
-    Public Function getListeLibelleClasseSemp() As Collections.Generic.List(Of String)
+    Public Function getListeLibelleClasseSemp() As Collections.Generic.List(Of String) Implements Vidal_interface.getListeLibelleClasseSemp
         Dim res As List(Of String) = New List(Of String)
         Dim i As Short
         Dim rs As DAO.Recordset
@@ -223,7 +223,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     '               * iClasse As Integer
     '                   - Classe de la combo à initialiser
     '
-    Public Sub InitCClasse(ByRef tcclasse() As Object, ByRef iClasse As Short)
+    Public Sub InitCClasse(ByRef tcclasse() As Object, ByRef iClasse As Short) Implements Vidal_interface.InitCClasse
         Dim i As Short
         Dim j As Short
         Dim rs As DAO.Recordset
@@ -280,7 +280,7 @@ Partial Friend Class VidalOrdonnanceIntegre
         End Select
     End Sub
 
-    Public Function getIdForAtcClass(ByVal atcName As String) As Integer
+    Public Function getIdForAtcClass(ByVal atcName As String) As Integer Implements Vidal_interface.getIdForAtcClass
         Dim rs As DAO.Recordset
         rs = SqlSelect(BasCommun.db_med, "t42", "f0 = '" & Replace(atcName, "'", "''") & "'", "", "num,f2")
 
@@ -295,7 +295,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     End Function
 
 
-    Public Sub ajoutListeProduitsPourLibelle(ByRef eventSender As Object, ByVal s As String)
+    Public Sub ajoutListeProduitsPourLibelle(ByRef eventSender As Object, ByVal s As String) Implements Vidal_interface.ajoutListeProduitsPourLibelle
         Dim rs As DAO.Recordset
         Dim j As Short
 
@@ -318,7 +318,7 @@ Partial Friend Class VidalOrdonnanceIntegre
         rs.Close() : rs = Nothing
     End Sub
 
-    Public Sub ajoutListeSubstancePourLibelle(ByRef eventSender As Object, ByVal s As String)
+    Public Sub ajoutListeSubstancePourLibelle(ByRef eventSender As Object, ByVal s As String) Implements Vidal_interface.ajoutListeSubstancePourLibelle
         Dim rs As DAO.Recordset
         rs = rRechercheSubstanceParLibelle(s)
 
@@ -332,7 +332,7 @@ Partial Friend Class VidalOrdonnanceIntegre
         rs.Close() : rs = Nothing
     End Sub
 
-    Public Sub ajoutListeVoiePourLibelle(ByRef eventSender As Object, ByVal s As String)
+    Public Sub ajoutListeVoiePourLibelle(ByRef eventSender As Object, ByVal s As String) Implements Vidal_interface.ajoutListeVoiePourLibelle
         Dim rs As DAO.Recordset
         rs = rRechercheVoie(s)
 
@@ -349,7 +349,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     End Sub
 
     ' A partir d'un cip, on retourne le libelle de la vente
-    Public Function getLibelleMedicamentDeCIP(ByVal cip As String) As String
+    Public Function getLibelleMedicamentDeCIP(ByVal cip As String) As String Implements Vidal_interface.getLibelleMedicamentDeCIP
         ' Nothing gives "". Every path closes the recordset it opened.
         If cip Is Nothing Then
             Return ""
@@ -389,7 +389,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     End Function
 
     ' à partir d'un CodeCIS 
-    Public Function getLibelleMedicamentDeCIS(ByVal cis As String) As String
+    Public Function getLibelleMedicamentDeCIS(ByVal cis As String) As String Implements Vidal_interface.getLibelleMedicamentDeCIS
         If cis Is Nothing Then
             Return ""
         End If
@@ -417,7 +417,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
     ' Renvoie "" s'il ne trouve pas de medicemnt sinon renvoie le libelle
     ' Recupere le premiere enregistreement de notre rs si il y a pls enr ..
-    Public Function getLibelleMedicamentDeCodeSpecialite(ByVal codeSpecialite As String) As String
+    Public Function getLibelleMedicamentDeCodeSpecialite(ByVal codeSpecialite As String) As String Implements Vidal_interface.getLibelleMedicamentDeCodeSpecialite
         If codeSpecialite Is Nothing Then
             Return ""
         End If

@@ -9,35 +9,35 @@ Imports Teleservices
 
 Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
 
-    Public Function getLibelleClasse(ByVal numClasse As Integer, ByVal flgPasEnr As Boolean) As String
+    Public Function getLibelleClasse(ByVal numClasse As Integer, ByVal flgPasEnr As Boolean) As String Implements Vidal_interface.getLibelleClasse
         getLibelleClasse = basSQL.SelChampAvecF0(db_med, "t56", "f1", numClasse, flgPasEnr, False)
     End Function
 
-    Public Function getLibelleSubstance(ByVal CodeSubstance As String, ByVal flgPasEnr As Boolean) As String
+    Public Function getLibelleSubstance(ByVal CodeSubstance As String, ByVal flgPasEnr As Boolean) As String Implements Vidal_interface.getLibelleSubstance
         getLibelleSubstance = basSQL.SelChampAvecF0(db_med, "t27", "f2", CodeSubstance, flgPasEnr, False)
     End Function
 
-    Public Function getLibelleAllergieSubstance(ByVal CodeSubstance As String) As String
+    Public Function getLibelleAllergieSubstance(ByVal CodeSubstance As String) As String Implements Vidal_interface.getLibelleAllergieSubstance
         getLibelleAllergieSubstance = basSQL.SelChampAvecNum(db_med, "t54", "f2", CodeSubstance, True, False)
     End Function
 
-    Public Function getLibelleClasseMedicament(ByVal CodeClasse As String) As String
+    Public Function getLibelleClasseMedicament(ByVal CodeClasse As String) As String Implements Vidal_interface.getLibelleClasseMedicament
         getLibelleClasseMedicament = basSQL.SelChampAvecF0(db_med, "t4b", "f2", CodeClasse, True, False)
     End Function
 
-    Public Function getLibelleClasseMedicamentDeNum(ByVal numClasse As String) As String
+    Public Function getLibelleClasseMedicamentDeNum(ByVal numClasse As String) As String Implements Vidal_interface.getLibelleClasseMedicamentDeNum
         getLibelleClasseMedicamentDeNum = basSQL.SelChampAvecNum(db_med, "t4b", "f2", numClasse, True, False)
     End Function
 
-    Public Function getLibelleClasseUVAllergie(ByVal NumClasse As Integer) As String
+    Public Function getLibelleClasseUVAllergie(ByVal NumClasse As Integer) As String Implements Vidal_interface.getLibelleClasseUVAllergie
         getLibelleClasseUVAllergie = basSQL.SelChampAvecNum(db_med, "t00", "fg", NumClasse, True, False)
     End Function
 
-    Public Function getLibelleVoie(ByVal NumClasse As Integer) As String
+    Public Function getLibelleVoie(ByVal NumClasse As Integer) As String Implements Vidal_interface.getLibelleVoie
         getLibelleVoie = basSQL.SelChampAvecF0(db_med, "t15", "f1", NumClasse, True, False)
     End Function
 
-    Public Function getLibelleUnite(ByVal NumUniteQuantite As Integer) As String
+    Public Function getLibelleUnite(ByVal NumUniteQuantite As Integer) As String Implements Vidal_interface.getLibelleUnite
         Dim Unite_Retour As String = ""
         Dim rs As Recordset = basSQL.SelEnrNum(db_med, "PosoUnite", NumUniteQuantite)
         ' Returns "" when PosoUnite has no row for this number.
@@ -47,32 +47,32 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
         Return Unite_Retour
     End Function
 
-    Public Function getCodeCIS_CodeSpecialiteGlobale(ByVal codeSpecialiteGlobale As String) As Integer
+    Public Function getCodeCIS_CodeSpecialiteGlobale(ByVal codeSpecialiteGlobale As String) As Integer Implements Vidal_interface.getCodeCIS_CodeSpecialiteGlobale
         getCodeCIS_CodeSpecialiteGlobale = basSQL.SelChampAvecF0(db_med, "t4b", "f3", codeSpecialiteGlobale, False, False)
     End Function
 
-    Public Function getCodeClasseUVAllergie(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String
+    Public Function getCodeClasseUVAllergie(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String Implements Vidal_interface.getCodeClasseUVAllergie
         getCodeClasseUVAllergie = basSQL.SelChampAvecNum(db_med, "t00", "f1", numClasse, pasEnrAutorise, False)
     End Function
 
-    Public Function getCodeSpecialiteUVAllergie(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String
+    Public Function getCodeSpecialiteUVAllergie(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String Implements Vidal_interface.getCodeSpecialiteUVAllergie
         getCodeSpecialiteUVAllergie = basSQL.SelChampAvecNum(db_med, "t00", "f0", numClasse, pasEnrAutorise, False)
     End Function
 
-    Public Function getCodeClasseMedicament(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String
+    Public Function getCodeClasseMedicament(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String Implements Vidal_interface.getCodeClasseMedicament
         getCodeClasseMedicament = basSQL.SelChampAvecNum(db_med, "t4b", "f0", numClasse, pasEnrAutorise, False)
     End Function
 
-    Public Function getCodeClasseMedicamentPourRecherche(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String
+    Public Function getCodeClasseMedicamentPourRecherche(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String Implements Vidal_interface.getCodeClasseMedicamentPourRecherche
         ' This runs the same query as getCodeClasseMedicament.
         getCodeClasseMedicamentPourRecherche = basSQL.SelChampAvecNum(db_med, "t4b", "f0", numClasse, pasEnrAutorise, False)
     End Function
 
-    Public Function getCodeClasseSubstance(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String
+    Public Function getCodeClasseSubstance(ByVal numClasse As Integer, ByVal pasEnrAutorise As Boolean) As String Implements Vidal_interface.getCodeClasseSubstance
         getCodeClasseSubstance = basSQL.SelChampAvecNum(db_med, "t54", "f0", numClasse, pasEnrAutorise, False)
     End Function
 
-    Public Sub ajoutElementCache(ByVal n As Integer, ByVal reqValue As Boolean)
+    Public Sub ajoutElementCache(ByVal n As Integer, ByVal reqValue As Boolean) Implements Vidal_interface.ajoutElementCache
         basSQL.SqlInit()
         basSQL.SqlAjout(f_cache, reqValue, False)
         ' The last digit of n chooses the table to update: 0 updates t00 and 4 updates t4b. Any
@@ -335,7 +335,7 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
 
     End Function
 
-    Function estMedicamentPrisEnChargeAld(ByVal NumMed As Integer) As Boolean
+    Function estMedicamentPrisEnChargeAld(ByVal NumMed As Integer) As Boolean Implements Vidal_interface.estMedicamentPrisEnChargeAld
         'Fonction non implémentée : nécessité d'avoir un abonnement Vidal Ordonnance Integre complet (base t36)
         Return False
     End Function
@@ -374,7 +374,7 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
         Db.Close()
         Db = Nothing
     End Function
-    Public Function getVersion() As String
+    Public Function getVersion() As String Implements Vidal_interface.getVersion
         Return RechercheVersionBaseMed(NomCompletBaseMed)
     End Function
 
@@ -412,13 +412,13 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
         Return -1
     End Function
 
-    Function RechercheCISP2(ByVal sRecherche As String, ByRef liste As Object) As Integer
+    Function RechercheCISP2(ByVal sRecherche As String, ByRef liste As Object) As Integer Implements Vidal_interface.RechercheCISP2
         Dim Retour As Integer = 0
         ' This always returns 0 and never touches liste.
         Return Retour
     End Function
 
-    Public Sub remplirInfosMedDeNumMed(ByRef medicament As BBasFrmOrdonnance.TypeMedicament, ByVal NumMed As Integer)
+    Public Sub remplirInfosMedDeNumMed(ByRef medicament As BBasFrmOrdonnance.TypeMedicament, ByVal NumMed As Integer) Implements Vidal_interface.remplirInfosMedDeNumMed
         Dim nimodmed As Integer = NumMed Mod 10
 
         ' The last digit of NumMed picks the source table. 0 and 5 read t00, 1 reads t0G, 2 reads
@@ -454,4 +454,18 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
             'Cas non implémentés
         End If
     End Sub
+
+    ' La base de médicaments locale ne contient pas les effets indésirables
+    Function getEffetIndesirable(ByVal numEffet As Integer) As String Implements Vidal_interface.getEffetIndesirable
+        Return ""
+    End Function
+
+    Function getEffetsIndesirablesPourProduits(ByVal numEffetIndesirable As Integer, ByVal NumMed As List(Of Integer)) As List(Of String) Implements Vidal_interface.getEffetsIndesirablesPourProduits
+        Return New List(Of String)
+    End Function
+
+    Public Function RechercheEffetsIndesirable(ByVal sRecherche As String, ByRef liste As ComboBox) As Integer Implements Vidal_interface.RechercheEffetsIndesirable
+        liste.Items.Clear()
+        Return 0
+    End Function
 End Class

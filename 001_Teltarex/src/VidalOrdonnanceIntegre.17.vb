@@ -1,5 +1,5 @@
 Partial Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
+    Implements Vidal_interface
 
     Structure interactions
         Dim indiceClasse0 As Short

@@ -9,7 +9,7 @@ Imports ZenveLio
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
+    Implements Vidal_interface
 
 
     ''' <summary>
@@ -275,7 +275,7 @@ Partial Class VidalOrdonnanceIntegre
 
                     ' Hidden items (f_cache) are kept only for the complete list, and are then
                     ' indented by five spaces.
-                    If (Not FrmOrdonnanceForm.frmdocuordo.FlgListeComplete And t.Fields(f_cache).Value) Then GoTo PREMEDSUIVANT
+                    If (Not FrmOrdonnance.FlgListeComplete And t.Fields(f_cache).Value) Then GoTo PREMEDSUIVANT
 
                     'UPGRADE_WARNING: La limite inférieure de la collection ListeNumUv a été changée de 1 à 0. Cliquez ici pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="0F1C9BE1-AECC-4FBA-ACAF-DE99818182B1"'
                     'UPGRADE_WARNING: La limite inférieure de la collection ListeLib a été changée de 1 à 0. Cliquez ici pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="0F1C9BE1-AECC-4FBA-ACAF-DE99818182B1"'
@@ -491,7 +491,7 @@ FINRECHERCHE:
                                      Optional ByRef FlgTriPrix As Boolean = False,
                                      Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing,
                                      Optional ByRef listCountMax As Integer = 0,
-                                     Optional ByRef FlgAvecHomeo As Boolean = True)
+                                     Optional ByRef FlgAvecHomeo As Boolean = True) Implements Vidal_interface.RechercheUVParLibelle
 
         Dim rI As Recordset
 
@@ -522,7 +522,7 @@ FINRECHERCHE:
         rRecherchePathologieParLibelle = Teltarex.basSQL.SqlSelect(db_med, sT0, sWhere, sOrder, f_Choix, "", "", 0, False)
 
     End Function
-    Public Sub addNodesPathologie(ByRef no As TreeNode)
+    Public Sub addNodesPathologie(ByRef no As TreeNode) Implements Vidal_interface.addNodesPathologie
         Dim rI As DAO.Recordset
         ' Root children are the t4N rows whose code f3 contains a hyphen, which is the range
         ' form such as A00-B99.
@@ -539,7 +539,7 @@ FINRECHERCHE:
         rI = Nothing
     End Sub
 
-    Public Sub OpenNodePathologie(ByVal key As String, ByRef patho As TreeView)
+    Public Sub OpenNodePathologie(ByVal key As String, ByRef patho As TreeView) Implements Vidal_interface.OpenNodePathologie
         Dim rI As DAO.Recordset
         ' The id goes into the SQL unquoted, so key must be "r" followed by digits. t4s.f0 is
         ' the parent id and t4s.f1 is the child id.
@@ -555,7 +555,7 @@ FINRECHERCHE:
         rI = Nothing
     End Sub
 
-    Public Sub RechercheNodesPathologie(ByRef SRecherche As String, ByRef mems As String, ByRef no As TreeNode, ByRef patho As TreeView)
+    Public Sub RechercheNodesPathologie(ByRef SRecherche As String, ByRef mems As String, ByRef no As TreeNode, ByRef patho As TreeView) Implements Vidal_interface.RechercheNodesPathologie
         ' Both strings are ByRef. If the caller passes the variables its input handlers
         ' update, a keystroke processed by DoEvents makes them differ and this search stops.
         mems = SRecherche
@@ -582,7 +582,7 @@ FINRECHERCHE:
         rI = Nothing
     End Sub
 
-    Public Function getCim10ParId(ByVal id As Integer) As String
+    Public Function getCim10ParId(ByVal id As Integer) As String Implements Vidal_interface.getCim10ParId
         Dim i As DAO.Recordset
         i = Teltarex.basSQL.SqlSelect(db_med, "t4n", CalculWhereLibelle(id, "f0", False), "", "f0 , f2, f3 ", "", "", 0, False)
         ' Returns "" when the id is not found. getIdParCim10 returns 0 instead.
@@ -595,7 +595,7 @@ FINRECHERCHE:
 
     End Function
 
-    Public Function getIdParCim10(ByVal cim10 As String) As Integer
+    Public Function getIdParCim10(ByVal cim10 As String) As Integer Implements Vidal_interface.getIdParCim10
         Dim i As DAO.Recordset
         i = Teltarex.basSQL.SqlSelect(db_med, "t4n", CalculWhereLibelle(cim10, "f3", False), "", "f0 , f2, f3 ", "", "", 0, False)
         If i.EOF Then

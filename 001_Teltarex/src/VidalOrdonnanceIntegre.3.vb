@@ -22,7 +22,7 @@ Partial Class VidalOrdonnanceIntegre
 
 #Region "Par famille plein ecran"
 
-    Public Sub RecherchePathologieParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0)
+    Public Sub RecherchePathologieParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RecherchePathologieParLibelle
         Dim rRechercheClasseAtc As Recordset
         Dim i As Integer
         Dim Slibelle As String
@@ -66,7 +66,7 @@ Partial Class VidalOrdonnanceIntegre
         rRechercheClasseAtc = Nothing
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
     End Sub
-    Public Sub RechercheSubstanceParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0)
+    Public Sub RechercheSubstanceParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheSubstanceParLibelle
         Dim rRechercheClasseAtc As Recordset
         Dim i As Integer
         Dim SLibelle As String
@@ -108,7 +108,7 @@ Partial Class VidalOrdonnanceIntegre
         rRechercheClasseAtc = Nothing
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
-    Public Sub RechercheClasseAtcParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0)
+    Public Sub RechercheClasseAtcParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheClasseAtcParLibelle
         Dim rClasseAtc As Recordset
         Dim i As Integer
         Dim Slibelle As String
@@ -149,7 +149,7 @@ Partial Class VidalOrdonnanceIntegre
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
     End Sub
-    Public Sub RechercheMotifParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0)
+    Public Sub RechercheMotifParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheMotifParLibelle
         Dim rRechercheClasseAtc As Recordset
         Dim i As Integer
         Dim Slibelle As String
@@ -300,7 +300,7 @@ ContinueFonction:
     End Sub
 
 
-    Public Sub recupereInfosGenerique(ByRef medicament As TypeMedicament)
+    Public Sub recupereInfosGenerique(ByRef medicament As TypeMedicament) Implements Vidal_interface.recupereInfosGenerique
         Dim rinfosGenerique As Recordset
         Dim SFrom As String
         Dim SRecherche As String

@@ -4,13 +4,13 @@ Imports Microsoft.VisualBasic.Compatibility
 Imports Teleservices
 
 Partial Friend Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
+    Implements Vidal_interface
 
     ''' <summary>
     ''' Fills Medicament from the drug database and returns True on success. Bit 2 of IdType also
     ''' recomputes prices and loads the extra labels. Changed cached values are written back to t00.
     ''' </summary>
-    Public Overloads Function MajUvDansMedicament(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef IdType As Short = 0) As Boolean
+    Public Overloads Function MajUvDansMedicament(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef IdType As Short = 0) As Boolean Implements Vidal_interface.MajUvDansMedicament
         Dim Enr, EnrAmm, EnrGen As DAO.Recordset
         Dim Ch As String
         Dim FlgMaj As Boolean

@@ -5,7 +5,7 @@ Option Explicit On
 Imports Teleservices
 
 Partial Friend Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
+    Implements Vidal_interface
 
     ''' <summary>
     ''' Fills Medicament in place from the drug database for its CodeSpecialiteGlobal and writes
@@ -14,7 +14,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     ''' forces the Semp class and price recompute; 8 forces the DCI label recompute. Returns True on
     ''' success and False on an invalid code or a trapped error.
     ''' </summary>
-    Function MajSpecialiteDansMedicament(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef IdType As Short = 0) As Boolean
+    Function MajSpecialiteDansMedicament(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef IdType As Short = 0) As Boolean Implements Vidal_interface.MajSpecialiteDansMedicament
         Dim k, iEpp, IndiceSpec, compteSpecInteraction, IndiceProduit As Short
         Dim iSmr As Short
         Dim FlgCalcul As Boolean

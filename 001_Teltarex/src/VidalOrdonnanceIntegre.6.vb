@@ -12,7 +12,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 	Implements Vidal_interface
 
 
-	Public Function LectureUniteParSymbole(ByRef LibelleSymbole As String) As BBasFrmOrdonnance.TypeUnite
+	Public Function LectureUniteParSymbole(ByRef LibelleSymbole As String) As BBasFrmOrdonnance.TypeUnite Implements Vidal_interface.LectureUniteParSymbole
 		Dim NumPlace As Integer
 		Dim Unite As BBasFrmOrdonnance.TypeUnite
 		Dim rs As DAO.Recordset
@@ -48,7 +48,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 	''' last resort, a label beginning with "seringue" or "comprimé" maps to that generic unit;
 	''' Option Compare Text makes that test case-insensitive.
 	''' </summary>
-	Public Function LectureUniteParLibelle(ByVal LibelleUnite As String) As BBasFrmOrdonnance.TypeUnite
+	Public Function LectureUniteParLibelle(ByVal LibelleUnite As String) As BBasFrmOrdonnance.TypeUnite Implements Vidal_interface.LectureUniteParLibelle
 		Dim rs As DAO.Recordset
 		Dim Libelle As String
 
@@ -97,7 +97,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
 	End Function
 
-	Public Function LectureUniteParNum(ByVal NumUnite As Object) As BBasFrmOrdonnance.TypeUnite
+	Public Function LectureUniteParNum(ByVal NumUnite As Object) As BBasFrmOrdonnance.TypeUnite Implements Vidal_interface.LectureUniteParNum
 
 		Dim UniteParam As BBasFrmOrdonnance.TypeUnite
 		Dim rs As DAO.Recordset

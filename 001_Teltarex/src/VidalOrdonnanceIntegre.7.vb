@@ -6,9 +6,9 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 #End Region ' Imports
 
 Partial Friend Class VidalOrdonnanceIntegre
-	Inherits Vidal_interface
+	Implements Vidal_interface
 	'Recherche des specialites rattachees a une classe VIDAL
-	Public Function RechercheMedicamentParClasse(ByRef classe As String, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer
+	Public Function RechercheMedicamentParClasse(ByRef classe As String, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer Implements Vidal_interface.RechercheMedicamentParClasse
 		
 		Dim rs As DAO.Recordset
 		Dim iRc As Integer
@@ -116,7 +116,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 		RechercheMedicamentParClasse = iRc
 	End Function
 	
-	Public Function RechercheMedicamentParClasseId(ByRef classeId As Integer, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer
+	Public Function RechercheMedicamentParClasseId(ByRef classeId As Integer, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer Implements Vidal_interface.RechercheMedicamentParClasseId
 		Dim iRc As Integer
 		Dim rsClasse As DAO.Recordset
 		Dim libelleClasse As String
@@ -136,7 +136,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 		RechercheMedicamentParClasseId = iRc
 	End Function
 	
-	Public Function RechercheIntentionTherapeutique(ByVal sRecherche As String, ByRef liste As Object) As Integer
+	Public Function RechercheIntentionTherapeutique(ByVal sRecherche As String, ByRef liste As Object) As Integer Implements Vidal_interface.RechercheIntentionTherapeutique
 		Dim rs, rsEvoc As DAO.Recordset
 		Dim i, j As Short
 		Dim iPos As Integer

@@ -1,8 +1,8 @@
 Option Compare Text
 
 Partial Friend Class VidalOrdonnanceIntegre
-    Inherits Vidal_interface
-    Public Sub CalculClasseAllergiePatient(ByRef patient As BasCommun.TypePatient)
+    Implements Vidal_interface
+    Public Sub CalculClasseAllergiePatient(ByRef patient As BasCommun.TypePatient) Implements Vidal_interface.CalculClasseAllergiePatient
         ' Both counts are reset so a recalculation rebuilds the class and substance lists from the
         ' recorded allergies instead of appending to the previous result.
         patient.NbClasseAllergiePatient = 0
@@ -161,7 +161,7 @@ Partial Friend Class VidalOrdonnanceIntegre
     ''' Checks every product of Medicament against every condition class of the patient. The count
     ''' and text are stored in slot 2 of the medicament, and the count is returned.
     ''' </summary>
-    Public Function CalculInteractionPatho(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, ByRef patient As BasCommun.TypePatient, Optional ByRef libelle As String = "") As Short
+    Public Function CalculInteractionPatho(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, ByRef patient As BasCommun.TypePatient, Optional ByRef libelle As String = "") As Short Implements Vidal_interface.CalculInteractionPatho
         Dim NbInteraction As Short
         Dim NumProduit As Short
         Dim NumClasse As Short
@@ -239,7 +239,7 @@ Partial Friend Class VidalOrdonnanceIntegre
         Medicament.LibelleInteraction(2) = libelle
         CalculInteractionPatho = NbInteraction
     End Function
-    Public Sub MajV8Physio(ByRef tb As DAO.Recordset)
+    Public Sub MajV8Physio(ByRef tb As DAO.Recordset) Implements Vidal_interface.MajV8Physio
         Dim val As String
         Dim physio As String
         Dim i As Short

@@ -51,7 +51,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 	
 	
 	'UPGRADE_WARNING: La structure Nothing n'est pas complètement identique à la structure Null dans VB6. Cliquez ici pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
-	Public Sub RechercheProduitParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True)
+	Public Sub RechercheProduitParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True) Implements Vidal_interface.RechercheProduitParLibelle
 		Dim rMoleculeAssociee As DAO.Recordset
 		Dim STmp As String
 		Dim sELementRecherche, [lib] As String
@@ -210,7 +210,7 @@ fin:
 	
 	
 	'UPGRADE_WARNING: La structure Nothing n'est pas complètement identique à la structure Null dans VB6. Cliquez ici pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
-	Public Sub RechercheDcParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True)
+	Public Sub RechercheDcParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True) Implements Vidal_interface.RechercheDcParLibelle
 		Dim rMoleculeAssociee As DAO.Recordset
 		Dim i As Integer
 		Dim idhtml As Integer
@@ -250,7 +250,7 @@ fin:
 		rRechercheLPPParLibelle = rRecordset
 	End Function
 	
-	Public Sub RechercheLPPParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True)
+	Public Sub RechercheLPPParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True) Implements Vidal_interface.RechercheLPPParLibelle
 		Dim rrecordset As DAO.Recordset
 		
 		rrecordset = rRechercheLPPParLibelle(SRecherche, FlgTriPrix)
@@ -260,7 +260,7 @@ fin:
 		rrecordset = Nothing
 	End Sub
 	
-	Public Function getNumProduitParLPP(ByVal lpp As Integer) As Integer
+	Public Function getNumProduitParLPP(ByVal lpp As Integer) As Integer Implements Vidal_interface.getNumProduitParLPP
 		Dim rLpp, rLl As DAO.Recordset
 		Dim SChamps, SWhere, SOrderBy, STable As String
 		Dim lpp_tmp As Long
@@ -309,7 +309,7 @@ fin:
 	End Function
 	
 	
-	Public Function getNumProduitParCIP(ByVal cip As String) As Integer
+	Public Function getNumProduitParCIP(ByVal cip As String) As Integer Implements Vidal_interface.getNumProduitParCIP
         Dim reponse As DAO.Recordset
         Dim SChamps, SWhere, SOrderBy, STable As String
 
@@ -339,7 +339,7 @@ fin:
         End If
     End Function
 
-    Public Function getNumProduitParCIP13(ByVal cip As String) As Integer
+    Public Function getNumProduitParCIP13(ByVal cip As String) As Integer Implements Vidal_interface.getNumProduitParCIP13
         AjouteJournal("getNumProduitParCIP13 : " & cip, True)
 
         Dim reponse As DAO.Recordset
@@ -355,7 +355,7 @@ fin:
         End If
     End Function
 
-    Function getCIP13parNumProduit(ByVal numMed As Long) As String
+    Function getCIP13parNumProduit(ByVal numMed As Long) As String Implements Vidal_interface.getCIP13parNumProduit
 
         Dim repprod As DAO.Recordset
         Dim cip As String

@@ -310,7 +310,7 @@ LIBSORTIEAJOUT:
 		
 	End Sub
 	
-	Function RechercheMedicamentParClasseId(ByRef classeId As Integer, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer
+	Function RechercheMedicamentParClasseId(ByRef classeId As Integer, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer Implements Vidal_interface.RechercheMedicamentParClasseId
 		Dim tId As Collections.Generic.List(Of Integer)
 		Dim oProd As Product
 		
@@ -340,7 +340,7 @@ LIBSORTIEAJOUT:
 		Return cntItem
 	End Function
 	
-	Public Function RechercheMedicamentParClasse(ByRef classe As String, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer
+	Public Function RechercheMedicamentParClasse(ByRef classe As String, ByRef liste As System.Windows.Forms.ListBox, ByVal idTypeMedLoc As Short, ByVal triParPrixUCD As Boolean) As Integer Implements Vidal_interface.RechercheMedicamentParClasse
 		Dim atc As AtcList
 		Dim atcid As Integer
 		

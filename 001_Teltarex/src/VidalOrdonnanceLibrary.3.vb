@@ -31,7 +31,7 @@ Partial Class VidalOrdonnanceLibrary
 	''' unsupported type returns False. Any exception raised during the lookups is logged and also
 	''' returns False.
 	''' </summary>
-	Public Function MajUvDansMedicament(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef IdType As Short = 0) As Boolean
+	Public Function MajUvDansMedicament(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament, Optional ByRef IdType As Short = 0) As Boolean Implements Vidal_interface.MajUvDansMedicament
 		Dim bResult As Boolean = False
 		Dim index As Integer
 		Dim trouve As Boolean

@@ -358,7 +358,7 @@ Partial Class VidalOrdonnanceLibrary
     ''' <summary>
     ''' Always returns an invalid unit, whatever symbol is passed.
     ''' </summary>
-    Public Function LectureUniteParSymbole(ByRef LibelleSymbole As String) As BBasFrmOrdonnance.TypeUnite
+    Public Function LectureUniteParSymbole(ByRef LibelleSymbole As String) As BBasFrmOrdonnance.TypeUnite Implements Vidal_interface.LectureUniteParSymbole
         Dim retour = New BBasFrmOrdonnance.TypeUnite()
         retour.FlgValide = False
         Return retour
@@ -395,7 +395,7 @@ Partial Class VidalOrdonnanceLibrary
     ''' The key is the label with accents removed, in upper case. For example, "Gélule" is looked up
     ''' as "GELULE". An unmatched label returns a reset unit with FlgValide False.
     ''' </summary>
-    Function LectureUniteParLibelle(ByVal LibelleUnite As String) As BBasFrmOrdonnance.TypeUnite
+    Function LectureUniteParLibelle(ByVal LibelleUnite As String) As BBasFrmOrdonnance.TypeUnite Implements Vidal_interface.LectureUniteParLibelle
 
         LectureUniteParLibelle = BBasFrmOrdonnance.razUnite()
         LectureUniteParLibelle.FlgValide = False
@@ -410,7 +410,7 @@ Partial Class VidalOrdonnanceLibrary
 
     End Function
 
-    Public Function LectureUniteParNum(ByVal NumUnite As Object) As BBasFrmOrdonnance.TypeUnite
+    Public Function LectureUniteParNum(ByVal NumUnite As Object) As BBasFrmOrdonnance.TypeUnite Implements Vidal_interface.LectureUniteParNum
         Dim l = New List(Of Integer)
         ' NumUnite is converted to Integer when it is added, so a non-numeric value throws here.
         l.Add(NumUnite)
@@ -430,20 +430,20 @@ Partial Class VidalOrdonnanceLibrary
         End If
     End Function
 
-    Public Sub zzzCalculUniteContenu(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament)
+    Public Sub zzzCalculUniteContenu(ByRef Medicament As BBasFrmOrdonnance.TypeMedicament) Implements Vidal_interface.zzzCalculUniteContenu
     End Sub
 
-    Function molecule_produit(ByRef n As Integer) As String
+    Function molecule_produit(ByRef n As Integer) As String Implements Vidal_interface.molecule_produit
         Return Nothing
     End Function
 
-    Sub MajV8Physio(ByRef tb As DAO.Recordset)
+    Sub MajV8Physio(ByRef tb As DAO.Recordset) Implements Vidal_interface.MajV8Physio
     End Sub
 
     ''' <summary>
     ''' Under Option Compare Text this comparison ignores case. For example, "ab12" equals "AB12".
     ''' </summary>
-    Function CompareSubstance(ByRef CodeSubstance1 As String, ByRef CodeSubstance2 As String) As Boolean
+    Function CompareSubstance(ByRef CodeSubstance1 As String, ByRef CodeSubstance2 As String) As Boolean Implements Vidal_interface.CompareSubstance
         CompareSubstance = (CodeSubstance1 = CodeSubstance2)
     End Function
 End Class

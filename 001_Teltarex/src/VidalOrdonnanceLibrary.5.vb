@@ -13,7 +13,7 @@ Partial Class VidalOrdonnanceLibrary
     ''' marks substances found through a pack or product, level 1 a substance entered directly, and
     ''' level 0 a class.
     ''' </summary>
-    Public Sub CalculClasseAllergiePatient(ByRef patient As Teltarex.BasCommun.TypePatient)
+    Public Sub CalculClasseAllergiePatient(ByRef patient As Teltarex.BasCommun.TypePatient) Implements Vidal_interface.CalculClasseAllergiePatient
 
         ' Both counts are reset first because the Ajoute helpers append at the ByRef count.
         ' Without the reset, a second call would add to the previous result instead of replacing
@@ -224,7 +224,7 @@ Partial Class VidalOrdonnanceLibrary
                                                     , ByVal NiveauClasse As Short _
                                                     , ByRef NbClasseAllergie As Integer _
                                                     , ByRef ClasseAllergie() As Teltarex.BasCommun.TypeClasse _
-                                                    ) As Boolean
+                                                    ) As Boolean Implements Vidal_interface.AjouteClasseAllergieDeSubstance
     End Function
 
     ''' <summary>

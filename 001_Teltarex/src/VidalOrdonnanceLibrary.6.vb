@@ -266,7 +266,7 @@ Partial Class VidalOrdonnanceLibrary
     End Sub
     Public Sub ajoutListeProduitsPourLibelle(ByRef eventSender As Object, ByVal s As String) Implements Vidal_interface.ajoutListeProduitsPourLibelle
 
-        RechercheProduitParLibelle(s, eventSender)
+        RechercheProduitParLibelle(s, eventSender, 0)
 
     End Sub
     Public Sub ajoutListeSubstancePourLibelle(ByRef eventSender As Object, ByVal s As String) Implements Vidal_interface.ajoutListeSubstancePourLibelle
@@ -475,7 +475,7 @@ Partial Class VidalOrdonnanceLibrary
         Return _pint.Id
 
     End Function
-    Public Function lancerMonographie(ByRef WebBrowser As WebBrowser, ByVal url As String, ByVal timeout As Short) As Boolean Implements Vidal_interface.lancerMonographie
+    Public Function lancerMonographie(ByRef WebBrowser As WebBrowser, ByVal url As String, ByVal timeout As Short) As Boolean
 
         WebBrowser.Navigate(New Uri(url))
         WebBrowser.Visible = True

@@ -156,6 +156,17 @@ Partial Friend Class VidalOrdonnanceLibrary
         Return res
     End Function
 
+    Function getInfosBiosimilaires(ByRef medicament As BBasFrmOrdonnance.TypeMedicament) As Short Implements Vidal_interface.getInfosBiosimilaires
+        ' Groupe de biosimilaires du produit (NumUv), comme recupereInfosGenerique pour les génériques
+        Dim groupe As BiosimilarGroupProductTypeCouple = vidal.vapi.GetService(Of BiosimilarGroupService).SearchByProductId(medicament.NumUv)
+        If groupe Is Nothing OrElse groupe.BiosimilarGroup Is Nothing Then
+            Return 0
+        End If
+        medicament.NumGroupBiosimilaire = groupe.BiosimilarGroup.Id
+        medicament.LibelleGroupeBiosimilaire = groupe.BiosimilarGroup.Name
+        Return groupe.ProductBiosimilarType
+    End Function
+
     Public Sub recupereInfosGenerique(ByRef medicament As BBasFrmOrdonnance.TypeMedicament) Implements Vidal_interface.recupereInfosGenerique
         'Vidal Acces
         'si on a un element, toujours declaré à nothing ??? sinon pas de generique
@@ -224,7 +235,7 @@ Partial Friend Class VidalOrdonnanceLibrary
 
     End Function
 
-    Public Function getDateVersion() As Date
+    Public Function getDateVersion() As Date Implements Vidal_interface.getDateVersion
         Dim version As DorroRo.Domain.Versions = vidal.vapi.GetService(Of DatabaseInfoService).GetAllVersions()
         Return version.LastUpdateDate
     End Function
@@ -266,7 +277,7 @@ Partial Friend Class VidalOrdonnanceLibrary
         Return liste.Items.Count
     End Function
 
-    Function getJSonPatient(ByRef patient As BasCommun.TypePatient) As String Implements Vidal_interface.getJSonPatient
+    Function getJSonPatient(ByRef patient As BasCommun.TypePatient) As String
 
         '''Birthday
         Dim birthdate As Date = patient.DateNaissance
@@ -321,7 +332,7 @@ Partial Friend Class VidalOrdonnanceLibrary
         Dim jsonPatient As String = vidal.vapi.GetService(Of DrugPrescriptionAnalysisService).PatientFromObjToJson2018(birthdate, genre, weight, height, amenorrhea, patient.DateAllaitement, creatineClearance, insuffisanceHepatique, allergicClass, allergicsubstances, allergicPathoes)
         Return jsonPatient
     End Function
-    Function getJSonLignePrescription(medicament As BBasFrmOrdonnance.TypeMedicament) As String Implements Vidal_interface.getJSonLignePrescription
+    Function getJSonLignePrescription(medicament As BBasFrmOrdonnance.TypeMedicament) As String
         Dim multiplFrequency As Double = 0
         ' A day interval of 0 means the frequency unit sets the per-day multiplier, read from the
         ' PosoFrequence table. Otherwise one intake every N days gives 1/N, e.g. every 2 days

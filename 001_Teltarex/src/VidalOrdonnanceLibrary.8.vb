@@ -319,7 +319,7 @@ Partial Friend Class VidalOrdonnanceLibrary
     ''' appended to what the list already holds. The function never assigns its result, so it
     ''' returns 0 in every case.
     ''' </summary>
-    Public Shadows Function RechercheCISP2(ByVal sRecherche As String, ByRef liste As Object) As Integer
+    Public Shadows Function RechercheCISP2(ByVal sRecherche As String, ByRef liste As Object) As Integer Implements Vidal_interface.RechercheCISP2
 
         Dim cisp As DorroRo.Domain.CispList = vidal.vapi.GetService(Of DorroRo.Services.CispService).SearchByName(sRecherche)
         If cisp Is Nothing Then

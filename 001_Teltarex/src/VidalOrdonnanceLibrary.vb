@@ -27,7 +27,7 @@ Partial Friend Class VidalOrdonnanceLibrary
         vidal.vapi.Dispose()
     End Sub
 
-    Public Sub initialiserVidal()
+    Public Sub initialiserVidal() Implements Vidal_interface.initialiserVidal
         Call OuvertureBase(db_med, NomCompletBaseMed, False, False, False, "")
         ' Keeps the name as DAO reports it for the opened database.
         NomCompletBaseMed = db_med.Name
@@ -66,7 +66,7 @@ Partial Friend Class VidalOrdonnanceLibrary
 
         Loop While result.Result.Count <> 0
     End Sub
-    Public Sub RechercheProduitParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True)
+    Public Sub RechercheProduitParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True) Implements Vidal_interface.RechercheProduitParLibelle
 
         ' A bound of 5 gives six slots; all six statuses are sent, so withdrawn and pre-marketing
         ' products are also returned.
@@ -140,7 +140,7 @@ Partial Friend Class VidalOrdonnanceLibrary
 
     End Sub
 
-    Public Sub RechercheInteractionAlimentaire(ByRef comboInteraction As System.Windows.Forms.ComboBox, s As String)
+    Public Sub RechercheInteractionAlimentaire(ByRef comboInteraction As System.Windows.Forms.ComboBox, s As String) Implements Vidal_interface.RechercheInteractionAlimentaire
         Dim interactList As ContraIndicationList = vidal.vapi.GetService(Of ContraIndicationService).SearchByName(s)
         For Each interactionAlim In interactList
             Dim no As Integer = comboInteraction.Items.Add(interactionAlim.Name)
@@ -150,7 +150,7 @@ Partial Friend Class VidalOrdonnanceLibrary
 
     End Sub
 
-    Public Sub RechercheClasseAtcParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0)
+    Public Sub RechercheClasseAtcParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheClasseAtcParLibelle
         Dim aList As AtcList
         ' The term is matched against ATC codes, not names.
         aList = vidal.vapi.GetService(Of AtcService).SearchByCode(SRecherche)
@@ -196,7 +196,7 @@ Partial Friend Class VidalOrdonnanceLibrary
     Public Sub RechercheMotifParLibelle(ByRef SRecherche As String,
                                         ByRef liste As Object,
                                         Optional ByRef nbRecord As Integer = 0,
-                                        Optional ByRef listCountMax As Integer = 0)
+                                        Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheMotifParLibelle
         Dim r As DAO.Recordset
         Dim l As Integer
         Dim lFrom As Integer = 0
@@ -238,24 +238,24 @@ Partial Friend Class VidalOrdonnanceLibrary
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
 
-    Public Sub RecherchePathologieParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0)
+    Public Sub RecherchePathologieParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RecherchePathologieParLibelle
 
 
         RechercheIntentionTherapeutique(SRecherche, liste)
 
     End Sub
 
-    Public Function getCim10ParId(id As Integer) As String
+    Public Function getCim10ParId(id As Integer) As String Implements Vidal_interface.getCim10ParId
         Dim api = vidal.vapi.GetService(Of Cim10Service)().SearchById(id)
         Return api.Code
     End Function
 
 
-    Public Sub RechercheSubstancePourAllergie(ByRef SRecherche As String, ByRef liste As Object)
+    Public Sub RechercheSubstancePourAllergie(ByRef SRecherche As String, ByRef liste As Object) Implements Vidal_interface.RechercheSubstancePourAllergie
         Call RechercheSubstanceParLibelle(SRecherche, liste, 0, 0)
     End Sub
 
-    Public Sub RechercheClassePourAllergie(ByRef SRecherche As String, ByRef liste As Object)
+    Public Sub RechercheClassePourAllergie(ByRef SRecherche As String, ByRef liste As Object) Implements Vidal_interface.RechercheClassePourAllergie
         Dim aList As AllergyList
         aList = vidal.vapi.GetService(Of AllergyService).SearchByName(SRecherche)
 
@@ -265,7 +265,7 @@ Partial Friend Class VidalOrdonnanceLibrary
         Next
     End Sub
 
-    Public Sub RechercheDcParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True)
+    Public Sub RechercheDcParLibelle(ByRef SRecherche As String, ByRef liste As Object, ByRef idproduit As Short, Optional ByRef nbRecord As Integer = 0, Optional ByRef FlgTriPrix As Boolean = False, Optional ByRef FlgRechercheSpecialiteHumaineSeulement As Object = Nothing, Optional ByRef listCountMax As Integer = 0, Optional ByRef FlgAvecHomeo As Boolean = True) Implements Vidal_interface.RechercheDcParLibelle
 
         prpdc = vidal.vapi.GetService(Of CommonNameGroupService).SearchByName(SRecherche & "$")
         If prpdc Is Nothing Then Exit Sub

@@ -127,7 +127,6 @@ Interface Vidal_interface
     ''' id takes -1 when the caller omits it.
     ''' </summary>
     Function InitWebBrowser(ByRef CodeProduitGlobal As String, ByRef WebBrowser As System.Windows.Forms.WebBrowser, Optional ByRef id As Short = -1) As Boolean
-    Sub MajBaseSempVersion8(ByRef f As frmvide1)
     Function getInfosBiosimilaires(ByRef medicament As BBasFrmOrdonnance.TypeMedicament) As Short
     Function getListeMedicamentsBiosimilaires(ByRef medicament As BBasFrmOrdonnance.TypeMedicament) As List(Of KeyValuePair(Of Integer, String))
     Sub recupereInfosGenerique(ByRef medicament As BBasFrmOrdonnance.TypeMedicament)

@@ -58,7 +58,7 @@ Partial Module basImprimante
                 End If
             Next
         Else
-            Dim pp As New Drawing.Printing.PaperSize("Custom", CInt(Imprimante.LargeurPapier / pridavik.7), CInt(Imprimante.HauteurPapier / pridavik.7))
+            Dim pp As New Drawing.Printing.PaperSize("Custom", CInt(Imprimante.LargeurPapier / 56.7), CInt(Imprimante.HauteurPapier / 56.7))
             pr.DefaultPageSettings.PaperSize = pp
         End If
 

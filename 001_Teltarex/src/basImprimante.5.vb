@@ -272,7 +272,7 @@ print_error:
     ''' </summary>
     Public Function getTexteEnteteIns() As String
         Dim individu As Teleservices.Structures_publiques_services.INDIVIDU_INS
-        individu = Teleservices.Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(CStr(patient.NumPatient))
+        individu = Teleservices.Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(CStr(patient.NumPatient))
         Dim strPrintIns As String = ""
 
         getTexteEnteteIns = ""

@@ -83,7 +83,7 @@ Partial Module basImprimante
                 End If
             End If
 
-            mois_age = CShort(DateDiff(DateInterval.Month, CDate(complete_date_nais(ddn)), sDateJour))
+            mois_age = CShort(DateDiff(DateInterval.Month, CDate(complete_date_nais(ddn)), CDate(sDateJour)))
 
             Dim num_var As Integer
             Dim v As Object
@@ -130,11 +130,11 @@ Partial Module basImprimante
                 Case "non_ald"
                     ' Settings positions are in millimetres and 56.7 converts them to twips. For
                     ' example, 10 mm gives 567 twips.
-                    printerX = CInt(LecIniVal("Ordonnance", "X3") * pridavik.7)
-                    printerY = CInt(LecIniVal("Ordonnance", "Y3") * pridavik.7)
+                    printerX = CInt(LecIniVal("Ordonnance", "X3") * 56.7)
+                    printerY = CInt(LecIniVal("Ordonnance", "Y3") * 56.7)
                 Case "ald"
-                    printerX = CInt(LecIniVal("Ordonnance_ald", "X7") * pridavik.7)     'X7 1ère ligne adresse assuré
-                    printerY = CInt(LecIniVal("Ordonnance_ald", "Y7") * pridavik.7)     'Y7 1ère ligne adresse assuré
+                    printerX = CInt(LecIniVal("Ordonnance_ald", "X7") * 56.7)     'X7 1ère ligne adresse assuré
+                    printerY = CInt(LecIniVal("Ordonnance_ald", "Y7") * 56.7)     'Y7 1ère ligne adresse assuré
             End Select
 
             If sansEntete Then
@@ -163,7 +163,7 @@ Partial Module basImprimante
                 printerY = printerY + iSauvePositionY
             End If
 
-            Dim expectedDMP As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getIndividusINS(patient.NumPatient)
+            Dim expectedDMP As Structures_publiques_services.INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(patient.NumPatient)
 
             'historique pour ne pas venir Patient en base a chaque impression
             Dim sexeTmp As String
@@ -258,7 +258,7 @@ Partial Module basImprimante
                 End If
 
                 ImprimeChaineNewPrinter(ev, graphic, age, Imprimante, False, 0, 0, 0, False)
-                printerX = CInt(yTmp + 6 * pridavik.7)
+                printerX = CInt(yTmp + 6 * 56.7)
 
                 ' printerY advances only when the weight line is actually drawn, so the lines
                 ' below close up when there is no weight.
@@ -270,7 +270,7 @@ Partial Module basImprimante
                 End If
 
                 age = ""
-                printerX = CInt(yTmp + 6 * pridavik.7)
+                printerX = CInt(yTmp + 6 * 56.7)
 
                 ' The sex line is printed for codes 4 and 5, or whenever no salutation was
                 ' printed.
@@ -304,7 +304,7 @@ Partial Module basImprimante
 
                 AjouteJournal("Après sexe", True)
 
-                printerX = CInt(yTmp + 6 * pridavik.7)
+                printerX = CInt(yTmp + 6 * 56.7)
 
 
                 ' A qualified first INS entry replaces the social security number with the INS
@@ -371,7 +371,7 @@ Partial Module basImprimante
                 End If
 
                 'Le 16/06/2019
-                printerX = CInt(yTmp + 6 * pridavik.7)
+                printerX = CInt(yTmp + 6 * 56.7)
 
                 graphic.DrawString("Caisse : " + age, printerFont, printerBrush,
                                    _TwipsToPixelsX(printerX) + _TwipsToPixelsX(Imprimante.ScaleLeft),
@@ -429,11 +429,11 @@ Partial Module basImprimante
             ' sansEntete does not override these positions, unlike the identity block.
             Select Case s1
                 Case "non_ald"
-                    printerX = CInt(LecIniVal("Ordonnance", "X1") * pridavik.7)
-                    printerY = CInt(LecIniVal("Ordonnance", "Y1") * pridavik.7)
+                    printerX = CInt(LecIniVal("Ordonnance", "X1") * 56.7)
+                    printerY = CInt(LecIniVal("Ordonnance", "Y1") * 56.7)
                 Case "ald"
-                    printerX = CInt(LecIniVal("Ordonnance_ald", "X5") * pridavik.7)
-                    printerY = CInt(LecIniVal("Ordonnance_ald", "Y5") * pridavik.7)
+                    printerX = CInt(LecIniVal("Ordonnance_ald", "X5") * 56.7)
+                    printerY = CInt(LecIniVal("Ordonnance_ald", "Y5") * 56.7)
             End Select
 
             ' Uses the same 10-pixel downward shift and duplicate offset as the identity block, so

@@ -32,7 +32,7 @@ Partial Module basImprimante
 
         ' For example, with MarginBounds.Left = 100 the margin is lowered by 200 / 56.7, about
         ' 3.53.
-        margeGauche = CType(margeGauche - (2 * ev.MarginBounds.Left) / pridavik.7, Single)
+        margeGauche = CType(margeGauche - (2 * ev.MarginBounds.Left) / 56.7, Single)
         h2(0) = 0
         s_texte = s2
 
@@ -400,7 +400,7 @@ Partial Module basImprimante
                     For i As Integer = rprinter.optionsImpressionRTFActuelles.h(0) To rprinter.optionsImpressionRTFActuelles.h.Length - 1
                         rprinter.optionsImpressionRTFActuelles.h(i) += memCurrentY + _PixelsToTwipsY(hauteur2 - bottom)
                     Next
-                    rprinter.imprRTF(impressionStandard, Control.DefaultFont)
+                    rprinter.imprRTF(impressionStandard, Control.DefaultFont, pourMesure)
                 End If
             End If
         End If

@@ -45,7 +45,7 @@ Partial Module basImprimante
             fcourriel = New Font("Arial", 8)
             Dim textBrush As SolidBrush = New SolidBrush(Color.Black)
             ' impression du QrCode du patient
-            Dim n As INDIVIDU_INS = getIndividusINS(patient.NumPatient)
+            Dim n As INDIVIDU_INS = Structures_publiques_services.teleservices_lib_dmp.getInfosINSPatient(patient.NumPatient)
 
             Dim iLimiteY As Integer
             Dim iLimiteX As Integer
@@ -82,7 +82,7 @@ Partial Module basImprimante
             e.Graphics.DrawString(stEnteteINS, fcourriel, textBrush, RectangleINS)
         End If
 
-        bu.imprRTF(optionImprLN, fonteAImprimer)
+        bu.imprRTF(optionImprLN, fonteAImprimer, False)
 
         If typeDocImpression = "11488-4" Or typeDocImpression = "18761-7" Or typeDocImpression = "75496-0" Or typeDocImpression = "CERT_DECL" Or typeDocImpression = "11490-0" Then
             ' The space left for the body is the page height minus the notice and both margins,
@@ -100,7 +100,7 @@ Partial Module basImprimante
                         ' foot of the page instead of at the top.
                         bu.optionsImpressionRTFActuelles.h(i) = bu.optionsImpressionRTFActuelles.h(i) + ImprimanteLoc.hauteur - hauteurRGPD - ImprimanteLoc.MargeBas
                     Next i
-                    bu.imprRTF(optionImprLN, fRGPD)
+                    bu.imprRTF(optionImprLN, fRGPD, False)
                 End If
             End If
         End If

@@ -5,7 +5,6 @@ Option Explicit On
 Imports System.IO
 Imports Microsoft.VisualBasic
 
-Imports System.Windows.Forms.DataVisualization.Charting
 Imports Teleservices.PrintDocument
 Imports Teleservices.HprimPmsi2
 Imports Teleservices.BasePMSI3

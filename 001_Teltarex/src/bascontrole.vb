@@ -176,9 +176,9 @@ Module bascontrole
 			Teleservices.BaseUtil.OuvertureTable(ba, ta, NomTable)
 
 			If TypeOf Controle Is ComboBox Then
-				bascombo.inicombo(DirectCast(Controle, Windows.Forms.ComboBox), ta, "nom")
+				bascombo.inicombo(DirectCast(Controle, Windows.Forms.ComboBox), ta, "nom", "num")
 			ElseIf TypeOf Controle Is ListBox Then
-				bascombo.inilistbox(DirectCast(Controle, Windows.Forms.ListBox), ta, "nom")
+				bascombo.inilistbox(DirectCast(Controle, Windows.Forms.ListBox), ta, "nom", "num")
 			End If
 			' Tag keeps the table name, which boite_insert and boite_delete use to reopen the
 			' table. When RechercheNomBase finds no base, the list and Tag stay as they were.

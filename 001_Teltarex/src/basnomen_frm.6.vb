@@ -118,7 +118,7 @@ Partial Module basnomen_frm
         ' Modifiers are numbered 1 to 4. The label's trailing space makes labels like "code
         ' modificateur 1". Only the first character of each entry is kept.
         For t = 1 To 4
-            Save_Attribut(sLibForcageModif & t, Typeforcage, Left(detail_acte.modif(t), 1), Strfse.facfse.prest(iNumPrestation).modCCAM.modAMO(t), ssv_ecrans.Forcage(iNumPrestation).force_modificateur(t), Strfse.facfse.prest(iNumPrestation).modCCAM.modAMO(t)) 'code modificateur
+            Save_Attribut(sLibForcageModif & t, Typeforcage, Microsoft.VisualBasic.Left(detail_acte.modif(t), 1), Strfse.facfse.prest(iNumPrestation).modCCAM.modAMO(t), ssv_ecrans.Forcage(iNumPrestation).force_modificateur(t), Strfse.facfse.prest(iNumPrestation).modCCAM.modAMO(t)) 'code modificateur
         Next t
 
         Save_Attribut(sLibForcageRbmtExcept, Typeforcage, detail_acte.remboursement_exeptionnel, Strfse.facfse.prest(iNumPrestation).remboursementexceptionnelCCAM, ssv_ecrans.Forcage(iNumPrestation).force_remboursement, Strfse.facfse.prest(iNumPrestation).remboursementexceptionnelCCAM) 'code remboursement exceptionnel

@@ -4,7 +4,6 @@ Imports ZenveLio
 Imports ZenveLio.Strfse
 
 Partial Module basnomen_frm
-    Public Const ColorForcePonctuel As Integer = &HFF8888
     ''' <summary>
     ''' Late-bound form: f must expose control arrays montant, montant_amo, montant_rmbt_amo,
     ''' montant_rmbt_amc and montant_depassement indexed by i.

@@ -6,6 +6,7 @@ Imports System.Web.HttpUtility
 Imports Microsoft.Office.Interop
 Imports Teleservices
 Imports ZenveLio
+Imports DAO.DataTypeEnum
 
 Partial Module communTeltarex
     ''' <summary>

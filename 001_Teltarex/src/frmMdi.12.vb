@@ -117,7 +117,7 @@ Partial Class FrmMdi
                             ' If no grouping code is found for the act, activity and date, the
                             ' code already stored on the act is kept.
                             If infoActe.codeRegroupement = "" Then infoActe.codeRegroupement = videsinothing(facfse.prest(j).regroupementCCAM)
-                            infoActe.prixUnitaire = CCAM_RecupMontant(prestation, videsinothing(facfse.prest(j).activiteCCAM),
+                            infoActe.prixUnitaire = interface_entree_CCAM.CCAM_RecupMontant(prestation, videsinothing(facfse.prest(j).activiteCCAM),
                                                                       videsinothing(facfse.prest(j).phasetraitementCCAM), facfse.ident.datfse, tarifSpecifique)
                             facfse.prest(j).regroupementCCAM = infoActe.codeRegroupement
                             ' The unit price is only ever raised to the reference price, never

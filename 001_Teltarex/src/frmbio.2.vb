@@ -339,7 +339,7 @@ Partial Class frmbio
 
                 For p = 0 To BioTab.Count - 1
                     If (BioTab(p).IdExType > 0) Then
-                        Dim ld As DMPLibrary.Tools.CDAReader.uneUniteVariable
+                        Dim ld As CDAReader.uneUniteVariable
                         ld = BioTab(p).variable.uniteVariable(BioTab(p).indexParcoursLie)
 
                         maxBio = maxBio + 1
@@ -377,7 +377,7 @@ Partial Class frmbio
             Case "nom"
                 comp_bio = ""
                 For p = 0 To BioTab.Count - 1
-                    Dim ld As DMPLibrary.Tools.CDAReader.uneUniteVariable
+                    Dim ld As CDAReader.uneUniteVariable
                     ld = BioTab(p).variable.uniteVariable(BioTab(p).indexParcoursLie)
 
                     ' Variables whose numForme is 1 and empty values are left out of the summary.

@@ -6,7 +6,7 @@ Imports Teleservices.BaseUtil
 Imports Teleservices.ImprimanteUtil
 Imports Teleservices.CommunBiologie
 Imports Teleservices.CDA.CDAConstante
-Imports DMPLibrary.Tools.CDAReader
+Imports Teleservices.CDAReader
 Imports Teleservices.CommunVariablesTrans
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 

@@ -247,7 +247,7 @@ Partial Friend Class frmbio
     'Recupere le type biologique et affiche
     Private Sub setSaisie(ByRef j As Short, ByRef ts As type_biologie)
 
-        Dim uniteVariable As DMPLibrary.Tools.CDAReader.uneUniteVariable
+        Dim uniteVariable As CDAReader.uneUniteVariable
         uniteVariable = ts.variable.uniteVariable(ts.indexParcoursLie)
         ' A chosen list item is stored as one colour character followed by the value. For example,
         ' "2123" gives colour "2" and value "123". Colour "9" is never overwritten.

@@ -26,7 +26,7 @@ Partial Friend Class frmbio
 			Dim temp_BioTab As New Teleservices.CommunBiologie.type_biologie
 			With temp_BioTab
 				.initialise()
-				.variable.uniteVariable.Add(New DMPLibrary.Tools.CDAReader.uneUniteVariable)
+				.variable.uniteVariable.Add(New CDAReader.uneUniteVariable)
 			End With
 			BioTab.Add(temp_BioTab)
 		Loop
@@ -329,7 +329,7 @@ Partial Friend Class frmbio
 		Dim Index = CShort(tmp(tmp.Length - 1))
 		Dim i_tab_BioTab As Integer = calcul_index(Index)
 		If i_tab_BioTab >= BioTab.Count() Then Exit Sub
-		Dim parc As DMPLibrary.Tools.CDAReader.uneUniteVariable = BioTab.Item(i_tab_BioTab).variable.uniteVariable(BioTab.Item(i_tab_BioTab).indexParcoursLie)
+		Dim parc As CDAReader.uneUniteVariable = BioTab.Item(i_tab_BioTab).variable.uniteVariable(BioTab.Item(i_tab_BioTab).indexParcoursLie)
 		' Stores the unit now shown as the preferred one for this variable code.
 		Teleservices.CommunBiologie.setUnitePreferee(db_pat, BioTab(i_tab_BioTab).variable.codeVariable, parc.uniteVariable)
 	End Sub

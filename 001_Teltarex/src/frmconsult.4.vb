@@ -236,10 +236,10 @@ Fin_Controle_Vitale:
 
                 If flg_protection = 0 Then
                     If Me.SSngap.Checked = True Then  'new 4.60.003
-                        CompNomenFse(facfse.prest) 'new 6.0.020
+                        CompNomenFse(facfse.prest, False) 'new 6.0.020
 
                     Else
-                        ' The second argument is set for CCAM coding and omitted for NGAP coding.
+                        ' The second argument is True for CCAM coding and False for NGAP coding.
                         CompNomenFse(facfse.prest, True)
                     End If
                 End If
@@ -510,7 +510,7 @@ Fin_Controle_Vitale:
                                 facfse.ident.avecAdr = False
                             End If
 
-                            If enregistrement_fse(facfse.ident.datfse, 0, facfse.ident.montanttotalregle) Then
+                            If enregistrement_fse(facfse.ident.datfse, 0, facfse.ident.montanttotalregle, Nothing) Then
 
                                 Dim params As New structures_publiques_librairie.parametresSauvegardeReglement
                                 params.tpAmo = facfse.ident.tpAmo_b
@@ -519,7 +519,7 @@ Fin_Controle_Vitale:
                                 ' The name is built as surname and first name, followed by the
                                 ' usual name in parentheses, all taken from the first beneficiary
                                 ' on the card.
-                                params.nomCompletPatient = Trim(VITALE.benef.Item(1).Fields(structures_publiques_cartevitale.VITALE_NOM_PATRO) & " " & VITALE.benef.Item(1).Fields(structures_publiques_cartevitale.VITALE_PRENOM)) & "(" & Trim(VITALE.benef.Item(1).Fields(structures_publiques_cartevitale.VITALE_NOM_USUEL)) & ")"
+                                params.nomCompletPatient = Trim(VITALE.benef(1).Fields(structures_publiques_cartevitale.VITALE_NOM_PATRO) & " " & VITALE.benef(1).Fields(structures_publiques_cartevitale.VITALE_PRENOM)) & "(" & Trim(VITALE.benef(1).Fields(structures_publiques_cartevitale.VITALE_NOM_USUEL)) & ")"
                                 params.libelleBanque = ""
                                 params.typeReglement = ""
                                 params.regime = ""
@@ -535,7 +535,7 @@ Fin_Controle_Vitale:
                                 End If
                                 Interface_entree_reglement.initialiserReglement()
                                 Interface_entree_reglement.chargerListeReglement()
-                                Interface_entree_reglement.enregistrerReglement(params, lienavecag)
+                                Interface_entree_reglement.enregistrerReglement(params, lienavecag, False)
 
                                 'Ouverture et formattage des feuilles de consultation et d'impayé.
                                 Call FormaterFacture(consult, impaye)

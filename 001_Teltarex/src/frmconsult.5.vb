@@ -389,7 +389,7 @@ err_system:
 	Public Sub CNom_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cnom.SelectedIndexChanged
 	End Sub
 
-	Private Sub cnom_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cnom.SelectionChangeCommitted
+	Public Sub cnom_SelectionChangeCommitted(ByVal sender As Object, ByVal e As System.EventArgs) Handles cnom.SelectionChangeCommitted
 		commun_cnom_click(Me)
 		maj_ecran(False)
 		If enregistre.Enabled Then enr_fse = 0

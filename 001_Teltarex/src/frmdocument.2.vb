@@ -47,7 +47,7 @@ Partial Friend Class frmdocument
     Private Sub edi_titre_new(ByRef graphic As Graphics, ByRef pt As Short)
         SelEnrTb(tdocu(pt).num, med, 0, "")
         SelEnrTb(med.Fields("clasthe01").Value, ct1, 0, "")
-        printerFont = New Font(printerFont.FontFamily, 12 * zoom, FontStyle.Bold)
+        printerFont = New Font(printerFont.FontFamily, 12 * Imprimante.zoom, FontStyle.Bold)
         graphic.DrawString(BasChaine.Reduc(videsinull(ct1.Fields("com_pat")), 0), printerFont, printerBrush, _TwipsToPixelsX(printerX) + _TwipsToPixelsX(Imprimante.ScaleLeft), _TwipsToPixelsY(printerY))
         ' Advance by two font heights, converted to twips, so a blank line follows the heading.
         printerY = printerY + 2 * _PixelsToTwipsY(printerFont.Height - 1)

@@ -26,7 +26,7 @@ Partial Class frminsertglossaire
     Public WithEvents bouton_doc_suivant As System.Windows.Forms.Button
     Public WithEvents bouton_doc_debut As System.Windows.Forms.Button
     Public WithEvents bouton_doc_precedent As System.Windows.Forms.Button
-    Public WithEvents protection As CTRLTeltarex.protectionbouton
+    Public WithEvents protection As Teltarex.protectionbouton
     Public WithEvents flg_enr As CTRLTeltarex.Altysecheck
     Public WithEvents lsous_glossaire As System.Windows.Forms.Label
     Public WithEvents lglossaire As System.Windows.Forms.Label
@@ -54,7 +54,7 @@ Partial Class frminsertglossaire
         Me.bouton_doc_suivant = New System.Windows.Forms.Button()
         Me.bouton_doc_debut = New System.Windows.Forms.Button()
         Me.bouton_doc_precedent = New System.Windows.Forms.Button()
-        Me.protection = New CTRLTeltarex.protectionbouton()
+        Me.protection = New Teltarex.protectionbouton()
         Me.flg_enr = New CTRLTeltarex.Altysecheck()
         Me.lsous_glossaire = New System.Windows.Forms.Label()
         Me.lglossaire = New System.Windows.Forms.Label()

@@ -106,7 +106,7 @@ Partial Friend Class frmiris
 
             ' on force le lancement de la recherche des droits acs cmu uniquement si le patient n'est pas exonéré ACS
             If typeComplementaire <> TELESERVICES.structures_publiques_cartevitale.typeComplementaireEnum.aucunTypeCMU_ACS And choix = structures_publiques_sts.ACStypechoixenum.nonConcerneLTD Then
-                bloque = voircompmutuelle140(False, False)
+                bloque = Interface_entree_complementaire.voircompmutuelle140(False, False)
                 ' --> appel à la nouvelle MAJ complementaire
                 forcerCMU(ssv_ecrans.parametresComplementaire.parametres)
             End If

@@ -68,7 +68,7 @@ Partial Friend Class frmrecette
 	''' VB array bounds are inclusive: 201 slots, indices 0 to 200. Writing index 201 or higher
 	''' raises IndexOutOfRangeException.
 	''' </summary>
-	Dim Tmontant(200) As type_montant
+	Public Tmontant(200) As type_montant
 	''' <summary>
 	''' This matches the six mode checkboxes, _mode_1 to _mode_6. The paid checkboxes run from
 	''' _paye_0 to _paye_6, seven in all, so the two sets are numbered differently.

@@ -219,7 +219,7 @@ Partial Friend Class frmreparation
                         ' 2014 gives "11/3/2014", read as 11 Mar 2014. When the day is over 12 the
                         ' swapped reading is invalid and IsDate rejects it, so 25 Nov 2014 is left
                         ' unchanged.
-                        newdate = Month(tbpaiementNew.Fields("date_depot").Value) & "/" & Day(tbpaiementNew.Fields("date_depot").Value) & "/" & Year(tbpaiementNew.Fields("date_depot").Value)
+                        newdate = Month(tbpaiementNew.Fields("date_depot").Value) & "/" & DateAndTime.Day(tbpaiementNew.Fields("date_depot").Value) & "/" & Year(tbpaiementNew.Fields("date_depot").Value)
                         If IsDate(newdate) Then
                             If (tbrecette.Fields("date").Value <= CDate(newdate)) Then
                                 ' The swapped date is kept only if it is closer to the receipt

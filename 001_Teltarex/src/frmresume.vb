@@ -16,7 +16,7 @@ Partial Friend Class frmresume
 
     Private printer As New VB6.Printer
     Private checkPrint As Integer
-    Private id_couleur_resume_actif As Color = Color.Blue
+    Private id_couleur_resume_actif As Color = System.Drawing.Color.Blue
     Public n_data As Integer
 
     Public ModeForm As Short   ' 1- classique 2:maquette  3: dessin 4: toute l'info

@@ -363,14 +363,15 @@ ErrImprimeTournee:
 #Region "Impression des quittances"
     ''' <summary>
     ''' Prints a receipt on its own Printer p, not on the shared basImprimante.Printer. It reads the
-    ''' current recette, impaye, Tmontant, tbPatient and Medecin values. f1 is late-bound and must
-    ''' expose n_data, mode(), payeur and flg_autre_recette.
+    ''' current recette, impaye, tbPatient and Medecin values. f1 is late-bound and must
+    ''' expose Tmontant, n_data, mode(), payeur and flg_autre_recette.
     ''' </summary>
     Public Sub imprime_quittance(ByRef Imprimante As Teleservices.ImprimanteUtil.TypeImprimante, ByRef f1 As Object)
         Dim i As Short
         Dim p As New PowerPacks.Printing.Compatibility.VB6.Printer
         Dim c As String
         Dim ce As DAO.Recordset = Nothing
+        Dim Tmontant() As type_montant = f1.Tmontant
 
         If basImprimante.InitPrinter(p, Imprimante) Then
 

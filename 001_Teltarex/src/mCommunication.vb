@@ -92,7 +92,7 @@ Module mCommunication
   ''' <summary>
   ''' Copies display preferences into mVSM before printing. Always returns True.
   ''' </summary>
-  Public Function imprVSM_Pdf(ByVal printDocName As String, ByRef synthese As DMPLibrary.Tools.CDAReader.clPathologies) As Boolean
+  Public Function imprVSM_Pdf(ByVal printDocName As String, ByRef synthese As CDAReader.clPathologies) As Boolean
     mVSM.texteRGPDRtf = videsinull(tbMedecin.Fields("RGPD"))
     mVSM.afficherCodeLieuDeNaissance = bpref(81)
     mVSM.afficherPrenomsDeNaissance = bpref(82)
@@ -195,7 +195,7 @@ Module mCommunication
       End If
     End If
     If errorMsg.CodeErreur = "DMPOk" Then
-      Dim pat_as As DMPLibrary.Tools.CDAReader.clPathologies = creerStructureDonneesVSM(tbpatient)
+      Dim pat_as As CDAReader.clPathologies = creerStructureDonneesVSM(tbpatient)
       If pat_as IsNot Nothing Then
         Dim [of] As XmlDocument = l_alim.creerDocumentSynthese(pat_as, timestamp_.ToUniversalTime, Nothing)
         If [of] Is Nothing Then
@@ -233,20 +233,20 @@ Module mCommunication
   ''' History and risk-factor text comes from rsPatient; allergies, pathologies and treatments come
   ''' from the in-memory patient.
   ''' </summary>
-  Public Function creerStructureDonneesVSM(ByRef rsPatient As DAO.Recordset) As DMPLibrary.Tools.CDAReader.clPathologies
-    Dim pat_as = New DMPLibrary.Tools.CDAReader.clPathologies()
+  Public Function creerStructureDonneesVSM(ByRef rsPatient As DAO.Recordset) As CDAReader.clPathologies
+    Dim pat_as = New CDAReader.clPathologies()
     pat_as.pointsDeVigilance = New List(Of String)()
     pat_as.facteursDeRisqueModeDeVie = New List(Of String)()
     pat_as.facteursDeRisqueProfessionnels = New List(Of String)()
-    pat_as.pathologies = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)
-    pat_as.traitementAuLongCours = New List(Of DMPLibrary.Tools.CDAReader.clTraitementAuLongCours)()
-    pat_as.allergies = New List(Of DMPLibrary.Tools.CDAReader.clUneAllergie)()
-    pat_as.antecedantsChirurgicaux = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)()
-    pat_as.antecedantsFamiliaux = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)()
-    pat_as.antecedantsMedicaux = New List(Of DMPLibrary.Tools.CDAReader.clUnePathologie)()
+    pat_as.pathologies = New List(Of CDAReader.clUnePathologie)
+    pat_as.traitementAuLongCours = New List(Of CDAReader.clTraitementAuLongCours)()
+    pat_as.allergies = New List(Of CDAReader.clUneAllergie)()
+    pat_as.antecedantsChirurgicaux = New List(Of CDAReader.clUnePathologie)()
+    pat_as.antecedantsFamiliaux = New List(Of CDAReader.clUnePathologie)()
+    pat_as.antecedantsMedicaux = New List(Of CDAReader.clUnePathologie)()
 
 
-    Dim l_patho As DMPLibrary.Tools.CDAReader.clUnePathologie
+    Dim l_patho As CDAReader.clUnePathologie
     Dim l_texte = rsPatient.Fields("ant_med").Value
     Dim retour As Short = 0
     Dim l_text_reduc As String
@@ -254,7 +254,7 @@ Module mCommunication
     Dim l_texteDependants() As String
     l_texteDependants = l_text_reduc.Split(vbCr)
     For i As Integer = 0 To l_texteDependants.Length - 1
-      l_patho = New DMPLibrary.Tools.CDAReader.clUnePathologie()
+      l_patho = New CDAReader.clUnePathologie()
       ' VB Trim strips only spaces, so the LF left at the start of a line after splitting CRLF
       ' text on CR is removed separately.
       l_texteDependants(i) = Trim(l_texteDependants(i))
@@ -285,7 +285,7 @@ Module mCommunication
     Dim l_texteDependants_chir() As String
     l_texteDependants_chir = l_text_reduc_chir.Split(vbCr)
     For i As Integer = 0 To l_texteDependants_chir.Length - 1
-      l_patho = New DMPLibrary.Tools.CDAReader.clUnePathologie()
+      l_patho = New CDAReader.clUnePathologie()
       l_texteDependants_chir(i) = Trim(l_texteDependants_chir(i))
 
 
@@ -310,7 +310,7 @@ Module mCommunication
     ' Only drug allergies carry a CIS code: NumClasse with the Vidal library, otherwise converted
     ' from CodeClasse.
     For i As Integer = 0 To patient.NbMedicamentAllergieEcran - 1
-      Dim allergie As New DMPLibrary.Tools.CDAReader.clUneAllergie()
+      Dim allergie As New CDAReader.clUneAllergie()
       If vidal.VidalLibrary Then
         allergie.codeCis = patient.MedicamentAllergieEcran(i).NumClasse
       Else
@@ -326,7 +326,7 @@ Module mCommunication
     Next
 
     For i = 0 To patient.NbSubstanceAllergiePatient - 1
-      Dim allergie As New DMPLibrary.Tools.CDAReader.clUneAllergie()
+      Dim allergie As New CDAReader.clUneAllergie()
       allergie.agent = Trim(patient.SubstanceAllergieEcran(i).LibelleClasse)
       allergie.agent = allergie.agent.Replace(vbLf, "")
       If (allergie.agent.Length > 0) Then
@@ -335,7 +335,7 @@ Module mCommunication
       End If
     Next
     For i = 0 To patient.NbUvAllergieEcran - 1
-      Dim allergie As New DMPLibrary.Tools.CDAReader.clUneAllergie()
+      Dim allergie As New CDAReader.clUneAllergie()
       allergie.agent = Trim(patient.UvAllergieEcran(i).LibelleClasse)
       allergie.agent = allergie.agent.Replace(vbLf, "")
       If (allergie.agent.Length > 0) Then
@@ -345,7 +345,7 @@ Module mCommunication
     Next
 
     For i = 0 To patient.NbClasseAllergieEcran - 1
-      Dim allergie As New DMPLibrary.Tools.CDAReader.clUneAllergie()
+      Dim allergie As New CDAReader.clUneAllergie()
       allergie.agent = Trim(patient.ClasseAllergieEcran(i).LibelleClasse)
       allergie.agent = allergie.agent.Replace(vbLf, "")
       If (allergie.agent.Length > 0) Then
@@ -361,7 +361,7 @@ Module mCommunication
     Dim l_texteDependants_famil() As String
     l_texteDependants_famil = l_text_reduc_famil.Split(vbCr)
     For i As Integer = 0 To l_texteDependants_famil.Length - 1
-      l_patho = New DMPLibrary.Tools.CDAReader.clUnePathologie()
+      l_patho = New CDAReader.clUnePathologie()
       l_texteDependants_famil(i) = Trim(l_texteDependants_famil(i))
       l_texteDependants_famil(i) = l_texteDependants_famil(i).Replace(vbLf, "")
       Dim l_texteCodeLibelle As String() = l_texteDependants_famil(i).Split(SepExtr)
@@ -397,7 +397,7 @@ Module mCommunication
     ' Loads the pathologies into memory; NbClassePatho is read only after this.
     TransfertPathoBaseMemoire(patient)
     For i = 0 To patient.NbClassePatho - 1
-      Dim pathologie As New DMPLibrary.Tools.CDAReader.clUnePathologie()
+      Dim pathologie As New CDAReader.clUnePathologie()
       pathologie.nomPatho = Trim(patient.ClassePatho(i).LibelleClasse)
       pathologie.nomPatho = pathologie.nomPatho.Replace(vbLf, "")
       pathologie.codePatho = vidal.interface_vidal.getCim10ParId(BasCommun.patient.ClassePatho(i).NumClasse)
@@ -451,7 +451,7 @@ Module mCommunication
         If ordo2.Medicament.Length = 0 Then
           rsdocu.MoveNext()
         Else
-          Dim l_treatment = New DMPLibrary.Tools.CDAReader.clTraitementAuLongCours()
+          Dim l_treatment = New CDAReader.clTraitementAuLongCours()
           l_treatment.medicament = rsdocu.Fields("nom").Value
 
           l_treatment.code = ""

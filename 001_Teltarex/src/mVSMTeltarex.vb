@@ -1,5 +1,5 @@
 Option Compare Text
-Imports DMPLibrary.Tools.CDAReader
+Imports Teleservices.CDAReader
 Imports Microsoft.VisualBasic.Compatibility
 Imports Teleservices
 Module mVSMTeltarex

@@ -1,11 +1,11 @@
 Public Class pharmacieOrdonnanceTSO
 
-   Public pharmacieHabilitee As DMPLibrary.Tools.CDAReader.annuaireSante
+   Public pharmacieHabilitee As CDAReader.annuaireSante
    Public pourTSO As Boolean = False
 
    Private Sub btOK_Click(sender As System.Object, e As System.EventArgs) Handles btOK.Click
       If Teleservices.ePrescription.listeAdressesPharmacies Is Nothing Then
-         pharmacieHabilitee = New DMPLibrary.Tools.CDAReader.annuaireSante()
+         pharmacieHabilitee = New CDAReader.annuaireSante()
          pharmacieHabilitee.raisonSociale = Me.ComboBox1.Text
       Else
          ' Only an exact key match returns the directory entry. Any other text becomes a new entry
@@ -13,7 +13,7 @@ Public Class pharmacieOrdonnanceTSO
          If Teleservices.ePrescription.listeAdressesPharmacies.ContainsKey(Me.ComboBox1.Text) Then
             pharmacieHabilitee = Teleservices.ePrescription.listeAdressesPharmacies(Me.ComboBox1.Text)
          Else
-            pharmacieHabilitee = New DMPLibrary.Tools.CDAReader.annuaireSante()
+            pharmacieHabilitee = New CDAReader.annuaireSante()
             pharmacieHabilitee.raisonSociale = Me.ComboBox1.Text
          End If
       End If

@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports Microsoft.VisualBasic.Compatibility.VB6
 
-Friend Class Frmmaj
+Public Class Frmmaj
     Inherits System.Windows.Forms.Form
     Dim fermetureparcode As Boolean
     ''' <summary>

@@ -96,9 +96,18 @@ Public Module BaseUtil
         tb.AddNew()
     End Sub
 
-    Public Sub UpdateEnr(ByRef tb As DAO.Recordset, Optional ByVal FlgMessage As Boolean = True)
+    ''' <summary>
+    ''' Writes the record and gives its number (field num): a new record has it from AddNew, as Jet
+    ''' gives its counter; 0 for a table without num.
+    ''' </summary>
+    Public Function UpdateEnr(ByRef tb As DAO.Recordset, Optional ByVal FlgMessage As Boolean = True) As Integer
+        Dim num As Integer = 0
+        For Each champ As DAO.Field In tb.Fields
+            If String.Compare(champ.Name, "num", True) = 0 Then num = CInt(zerosinull(champ.Value)) : Exit For
+        Next
         tb.Update()
-    End Sub
+        Return num
+    End Function
 
     ''' <summary>
     ''' Copies into tbDestination the values of the fields both records have.

@@ -89,6 +89,11 @@ Public Module CDAReader
         Public period As String = ""
         Public periodUnit As String = ""
         Public quantite As String = ""
+        ' Vaccination
+        Public rangVaccination As String = ""
+        Public lotNumber As String = ""
+        Public reactionEventuelle As String = ""
+        Public regionAdministration As String = ""
     End Class
     ''' <summary>
     ''' This is a value type, so the caller receives a copy. When the read fails or finds no
@@ -111,6 +116,7 @@ Public Module CDAReader
         Dim nirPatient As String
         Dim pathologies As clPathologies
         Dim codeTypeCDA As String
+        Dim vaccinations As List(Of clTraitementAuLongCours)
     End Structure
     ''' <summary>
     ''' Only a report carrying an observationMedia value comes back filled in. Patient, prescriber,
@@ -466,16 +472,24 @@ Public Module CDAReader
         End Try
     End Function
 
-End Module
+    ''' <summary>
+    ''' These fields have no initial values and stay Nothing until assigned, unlike the empty-string
+    ''' defaults of var_biologie.
+    ''' </summary>
+    Public Class annuaireSante
+        Public raisonSociale As String
+        Public nom As String
+        Public prenom As String
+        Public adresse As String
+        Public cp As String
+        Public ville As String
+        Public tel As String
+        Public tel2 As String
+        Public telecopie As String
+        Public mail As String
+        Public mailMsSante As String
+        Public siret As String
+        Public IdentificationNationalePP As String
+    End Class
 
-''' <summary>
-''' These fields have no initial values and stay Nothing until assigned, unlike the empty-string
-''' defaults of var_biologie.
-''' </summary>
-Public Class annuaireSante
-    Public raisonSociale As String
-    Public nom As String
-    Public prenom As String
-    Public adresse As String
-    Public tel As String
-End Class
+End Module

@@ -24,6 +24,8 @@ Public Class frmLectQrCode
         Medicament
         APCV
         AMC
+        Vaccin
+        modeAuto
     End Enum
 
     Private WithEvents port As SerialPort

@@ -112,6 +112,35 @@ Public Module structures_publiques_cartevitale
         ACS_B
         ACS_C
         AME 'Bénéficiaire État étranger
+        ' Noms employés par Teltarex (001)
+        aucunTypeCMU_ACS
+        cmuBase
+        cmuComplementaire
+        acs
+        acsA
+        acsB
+        acsC
+        acsBase
+        ltd
+        Complementaire_non_renseigne
+        CMU_C_Sans_renouvellement_D13_21
+        CMU_C_Sans_renouvellement_D13_25
+        CMU_C_Avec_renouvellement_D13_21
+        CMU_C_Avec_renouvellement_D13_25
+        Sortant_CMU_C_D20_88
+        Beneficiaire_ACS_Sans_Renouvellement_D13_25
+        Contrat_A
+        Contrat_B
+        Contrat_C
+        interruptionTravail
+        CMU
+        ALD
+        AT
+        SousMarinsPauvres
+        LPP
+        RegimeLocalAlasace
+        QuatrSpedidale
+        Aucun = Aucune
     End Enum
 
     Public VITALE_TYPE_CARTE As Short
@@ -636,12 +665,16 @@ Public Module structures_publiques_cartevitale
         Non_defini
         Non_accident
         En_accident
+        manquant
+        enAttente
     End Enum
 
     Public Enum etatAld
         Non_defini
         Non_ald
         En_ald
+        manquant
+        enAttente
     End Enum
 
     Public Structure patientcreationxml

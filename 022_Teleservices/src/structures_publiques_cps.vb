@@ -47,6 +47,9 @@ Public Module structures_publiques_cps
         Aucun = 1
         Optam = 2
         OptamCo = 3
+        GENERAL = 4
+        Activee = 5
+        Inactive = 6
     End Enum
 
     Public Class optionsPraticienStr
@@ -103,6 +106,7 @@ Public Module structures_publiques_cps
         Auxiliaire = 2
         Biologiste = 3
         Pharmacien = 4
+        estCPE = 5
     End Enum
 
     Public cps_values As Vitale_declaration.cps = Nothing

@@ -11,4 +11,6 @@ Public Enum typeDocumentDMP
     CRO = 70
     MessageSimple = 80
     Certificat = 90
+    Vaccins = Vaccin
+    DMPdocOrdonnance = Ordonnance
 End Enum
