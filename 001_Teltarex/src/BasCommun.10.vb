@@ -9,6 +9,9 @@ Imports Teleservices.BaseUtil
 ''' </summary>
 Partial Module BasCommun
 
+    ' Cellules du dernier fichier CSV lu par clsCSVFile (colonne, ligne), à partir de 1.
+    Public iFieldData(,) As String
+
     Public db_pat As DAO.Database
     Public db_consult As DAO.Database
     Public db_docu As DAO.Database

@@ -109,7 +109,7 @@ Partial Friend Class frmglossaire
     ''' Début de glisser d'un élément de liste vers le mémo (souris enfoncée, mode 4).
     ''' </summary>
     Public Sub gestion_list(ByVal ListeSource As Object, ByRef KeyCode As Short, ByVal Button As Short, ByVal Mode As Short)
-        If Mode = 4 And Button = 1 AndAlso ListeSource.SelectedIndex >= 0 Then pensebete_drag = CStr(ListeSource.Text)
+        If Mode = 4 And Button = 1 AndAlso ListeSource.SelectedIndex >= 0 Then frmpensebete.pensebete_drag = CStr(ListeSource.Text)
     End Sub
 
     Private Sub Affiche()

@@ -16,7 +16,7 @@ Friend Class frmpensebete
     Public KEcranHorizontal As Double
 
     Public oldWndProcPenseBete As Integer
-    Private pensebete_drag As String
+    Friend pensebete_drag As String
     Private FlgPasEnregistrementPosition As Boolean
     Private Imprimante As Teleservices.ImprimanteUtil.TypeImprimante
 
