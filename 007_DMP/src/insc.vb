@@ -2,7 +2,7 @@ Option Compare Text
 
 Imports System.Text
 
-Module insc
+Public Module insc
 
     ''' <summary>
     ''' Maps a lowercase hex digit's character code to 0-15; any other code, uppercase 'A'-'F'

@@ -21,8 +21,8 @@ Public Module accesIMT
 
     Public synchronizingObject As Form = Nothing
 
-    Private methode As structures_publiques_librairie.BasicCallbackMethode
-    Private imt_thread_exited_on_form_thread_callback As structures_publiques_librairie.BasicCallbackMethode
+    Private methode As BasicCallbackMethode
+    Private imt_thread_exited_on_form_thread_callback As BasicCallbackMethode
     Public imt_thread As Threading.Thread = Nothing
 
     ''' <summary>
@@ -44,7 +44,7 @@ Public Module accesIMT
     ''' Returns False when both NIRs are empty, when the duplicate check matches, or on an
     ''' IOException. Otherwise it returns True, even when no thread is started.
     ''' </summary>
-    Public Function AppelerIMT(ByRef parametresIMT As appelAdrStructure, Optional ByVal retour_imt As structures_publiques_librairie.BasicCallbackMethode = Nothing, Optional frmSync As Form = Nothing) As Boolean
+    Public Function AppelerIMT(ByRef parametresIMT As appelAdrStructure, Optional ByVal retour_imt As BasicCallbackMethode = Nothing, Optional frmSync As Form = Nothing) As Boolean
         ' Cleared before any early return.
         IMTservice.initOK = False
         If frmSync IsNot Nothing Then
@@ -72,7 +72,7 @@ Public Module accesIMT
         ' A fresh result object is created on every call that gets past the checks above. Its
         ' nirBeneficiaire holds the beneficiary NIR when one is given, otherwise the insured's,
         ' and the next call's duplicate check compares against it.
-        IMTservice.medecinIMT = New structures_publiques_librairie.MTstructure
+        IMTservice.medecinIMT = New MTstructure
 
         If parametresIMT.nir_beneficiaire = "" Then
             IMTservice.medecinIMT.nirBeneficiaire = parametresIMT.nirAssure
@@ -101,7 +101,7 @@ Public Module accesIMT
         ' key is absent, so a new GUID is generated and stored to serve as this installation's
         ' instance identifier from then on.
         keyValue = Space(255)
-        ret = GetPrivateProfileString("general", "instanceTranscam", "", keyValue, 255, structures_publiques_librairie.tcecini)
+        ret = GetPrivateProfileString("general", "instanceTranscam", "", keyValue, 255, tcecini)
 
         If ret = 0 Then
             instanceTransCAM = Guid.NewGuid().ToString()
@@ -149,9 +149,9 @@ Public Module accesIMT
 
             IMTservice.useVitale = parametresIMT.useVitale
 
-            IMTservice.compteur = CInt(VB6.Format(CVcompteur, "####0"))
+            ServiceCommon.compteur = CInt(VB6.Format(CVcompteur, "####0"))
 
-            IMTservice.versiontc = versionTransCAM
+            ServiceCommon.versiontc = versionTransCAM
 
             IMTservice.directCall = True
 
@@ -160,7 +160,7 @@ Public Module accesIMT
             IMTservice.frmSync = parametresIMT.synchronizingObject
 
 
-            IMTservice.numserie = parametresIMT.numserie_vitale
+            ServiceCommon.numserie = parametresIMT.numserie_vitale
             ServiceCommon.NIR_Assure = parametresIMT.nirAssure
             ServiceCommon.cle_NIR_Assure = parametresIMT.cle_nir_assure
             ServiceCommon.code_Regime = parametresIMT.regime
@@ -175,20 +175,20 @@ Public Module accesIMT
 
             IMTservice.datereference = getDateText_DD_MM_YYYY_FromXMLDate(datereference8car)
 
-            IMTservice.type_Carte = bloc1cps.Fields(0)
-            IMTservice.type_Id_National = bloc1cps.Fields(1)
-            IMTservice.id_National = bloc1cps.Fields(2)
+            ServiceCommon.type_Carte = bloc1cps.Fields(0)
+            ServiceCommon.type_Id_National = bloc1cps.Fields(1)
+            ServiceCommon.id_National = bloc1cps.Fields(2)
 
-            If Left(IMTservice.id_National, 2) = "99" Then
+            If Left(ServiceCommon.id_National, 2) = "99" Then
                 carte_de_test = True
             End If
 
-            IMTservice.cle_Id_National = bloc1cps.Fields(3)
-            IMTservice.nom_Patronymique = bloc1cps.Fields(5)
-            IMTservice.prenom_Usuel = bloc1cps.Fields(6)
-            IMTservice.identifiant_Type = situcps(situec).Fields(8)
-            IMTservice.cle_Identifiant_Type = situcps(situec).Fields(9)
-            IMTservice.code_specialite = situcps(situec).Fields(13)
+            ServiceCommon.cle_Id_National = bloc1cps.Fields(3)
+            ServiceCommon.nom_Patronymique = bloc1cps.Fields(5)
+            ServiceCommon.prenom_Usuel = bloc1cps.Fields(6)
+            ServiceCommon.identifiant_Type = situcps(situec).Fields(8)
+            ServiceCommon.cle_Identifiant_Type = situcps(situec).Fields(9)
+            ServiceCommon.code_specialite = situcps(situec).Fields(13)
 
         Catch ioe As IO.IOException
 
@@ -292,7 +292,7 @@ Public Module accesIMT
                 imt_thread_exited_on_form_thread_callback = AddressOf imt_thread_exited_on_form_thread
                 synchronizingObject.Invoke(imt_thread_exited_on_form_thread_callback)
             Catch ex As Exception
-                structures_publiques_librairie.statutIMT_exec = statutIMTType.EnErreur
+                statutIMT_exec = statutIMTType.EnErreur
                 structures_publiques_librairie.erreurIMT = imtErreurType.ErreurDeCommunication
                 structures_publiques_librairie.texteErreurIMT = "Erreur lors de la synchronisation du thread : " + ex.Message
             End Try
@@ -306,12 +306,12 @@ Public Module accesIMT
     ''' is never handed on as an answer.
     ''' </summary>
     Public Sub imt_thread_exited_on_form_thread()
-        If Not methode Is Nothing And structures_publiques_librairie.statutIMT_exec <> structures_publiques_librairie.statutIMTType.EnErreur Then
+        If Not methode Is Nothing And statutIMT_exec <> statutIMTType.EnErreur Then
             methode()
         End If
     End Sub
 
-    Public Function appel_imt(ByRef parentForm As form, ByRef retour_imt As structures_publiques_librairie.BasicCallbackMethode, ByVal benec As Integer, dateReference As Date, ByVal Optional useVitale As Boolean = True, Optional ByVal frmMajSynchronizingObject As form = Nothing) As Boolean
+    Public Function appel_imt(ByRef parentForm As form, ByRef retour_imt As BasicCallbackMethode, ByVal benec As Integer, dateReference As Date, ByVal Optional useVitale As Boolean = True, Optional ByVal frmMajSynchronizingObject As form = Nothing) As Boolean
         Dim parametresIMT As New appelAdrStructure
 
         parametresIMT.nirAssure = structures_publiques_cartevitale.VITALE.assure.Fields(VITALE_NUMERO_IMMAT)

@@ -59,13 +59,13 @@ Module AdrService
     ''' <summary>
     ''' Each call builds a new uuid-prefixed GUID, so no two requests share a message ID.
     ''' </summary>
-    Public Function createMessageID() As ServiceADR.AttributedURIType
-        Dim adressage As New ServiceADR.AttributedURIType
+    Public Function createMessageID() As Teleservices.AttributedURIType
+        Dim adressage As New Teleservices.AttributedURIType
         adressage.Value = "uuid:" + System.Guid.NewGuid().ToString()
         Return adressage
     End Function
-    Public Function createContexteLPS(Emetteur As String, Nom As String, IDAM As String, Version As String) As ServiceADR.ContexteLPS
-        Dim contexteLogiciel As New ServiceADR.ContexteLPS
+    Public Function createContexteLPS(Emetteur As String, Nom As String, IDAM As String, Version As String) As Teleservices.ContexteLPS
+        Dim contexteLogiciel As New Teleservices.ContexteLPS
         contexteLogiciel.Emetteur = Emetteur
         Dim date1 As DateTime = TLSi_AssertionLibrary.AssertionFactory.tempsGenerationAdrUTC
         date1 = Date.ParseExact(date1.ToString("{0:yyyy-MM-ddTHH:mm:ss.fffZ}"), "{0:yyyy-MM-ddTHH:mm:ss.fffZ}", System.Globalization.CultureInfo.InvariantCulture)
@@ -73,8 +73,8 @@ Module AdrService
         contexteLogiciel.Id = System.Guid.NewGuid().ToString()
         contexteLogiciel.Version = "01_00"
         contexteLogiciel.Nature = "CTXLPS"
-        contexteLogiciel.LPS = New ServiceADR.LOGICIEL()
-        contexteLogiciel.LPS.IDAM = New ServiceADR.IdentiteStringRef()
+        contexteLogiciel.LPS = New Teleservices.LOGICIEL()
+        contexteLogiciel.LPS.IDAM = New Teleservices.IdentiteStringRef()
         contexteLogiciel.LPS.IDAM.R = "4"
         contexteLogiciel.LPS.IDAM.Value = IDAM
         contexteLogiciel.LPS.Version = Version
@@ -87,13 +87,13 @@ Module AdrService
     ''' non-numeric, zero, or Int32-overflowing values leave them unset, because the conversion
     ''' exception is swallowed.
     ''' </summary>
-    Public Function Create_Bam(cps_id As String) As ServiceADR.ContexteBAM
-        Dim CTX As New ServiceADR.ContexteBAM
+    Public Function Create_Bam(cps_id As String) As Teleservices.ContexteBAM
+        Dim CTX As New Teleservices.ContexteBAM
         CTX.Version = "01_02"
         CTX.Id = System.Guid.NewGuid().ToString()
         CTX.Temps = TLSi_AssertionLibrary.AssertionFactory.tempsGenerationAdr
         CTX.Emetteur = cps_id
-        CTX.COUVERTURE = New ServiceADR.Couverture()
+        CTX.COUVERTURE = New Teleservices.Couverture()
         CTX.COUVERTURE.GrandRegime = code_Regime
         Try
             If Not code_Caisse Is Nothing Then
@@ -115,17 +115,17 @@ Module AdrService
             End If
         Catch
         End Try
-        CTX.COUVERTURE.ASSURE = New ServiceADR.Assure()
-        CTX.COUVERTURE.ASSURE.Id = New ServiceADR.NIR()
+        CTX.COUVERTURE.ASSURE = New Teleservices.Assure()
+        CTX.COUVERTURE.ASSURE.Id = New Teleservices.NIR()
         CTX.COUVERTURE.ASSURE.Id.Num = NIR_Assure
         CTX.COUVERTURE.ASSURE.Id.Cle = cle_NIR_Assure
-        CTX.COUVERTURE.BENEFICIAIRE = New ServiceADR.Beneficiaire()
+        CTX.COUVERTURE.BENEFICIAIRE = New Teleservices.Beneficiaire()
         CTX.COUVERTURE.BENEFICIAIRE.DateNai = getDateText_YYYY_MM_DD_FromXMLDate(date_Naissance)
         CTX.COUVERTURE.BENEFICIAIRE.Rang = rang
         ' Comparing with "" is also false for Nothing in VB, so a missing beneficiary NIR omits
         ' the Nir block.
         If NIR_Beneficiaire <> "" Then
-            CTX.COUVERTURE.BENEFICIAIRE.Nir = New ServiceADR.NIRCertifie
+            CTX.COUVERTURE.BENEFICIAIRE.Nir = New Teleservices.NIRCertifie
             CTX.COUVERTURE.BENEFICIAIRE.Nir.Num = NIR_Beneficiaire
             CTX.COUVERTURE.BENEFICIAIRE.Nir.Cle = cle_NIR_Beneficiaire
             ' Comparing with Nothing is true for both Nothing and "", so this normalizes Nothing
@@ -234,7 +234,7 @@ Module AdrService
                         Dim datetest As XmlElement = datedelareponsetrouvées(0)
                         Dim datReponse As String = datetest.InnerText
                         ' The text is converted to a Date with the current culture's rules.
-                        Dim datedelaReponseADR As [Date] = datReponse
+                        Dim datedelaReponseADR As Date = datReponse
                         ' The saved answer is reused only if its DatedelaReponse is today or
                         ' later. Any failure while reading it (no such element, unparsable date)
                         ' is logged and falls through to a fresh call.
@@ -256,7 +256,7 @@ Module AdrService
                 End Try
             End If
             Dim ADRServiceClient As New ServiceADR.ADRServicePortTypeClient()
-            Dim securityHeader As New ServiceADR.SecurityHeaderType
+            Dim securityHeader As New Teleservices.SecurityHeaderType
             messagelog = Format(Now(), "dd/MM/yyyy;HH:mm:ss:ff") + ";REQUETE;DEB;" + Format(noreq, "00000000") + vbCrLf
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiADR.log", messagelog, True)
             If GetPrivateProfileint("FisiHRI", "tracexmlrq", 0, tcecini) = 1 Then
@@ -266,11 +266,11 @@ Module AdrService
             Dim pointDeTerminaison As ServiceEndpoint = ADRServiceClient.Endpoint
             ' When initialization fails, the method returns without logging and without writing
             ' ADRResponse.xml.
-            Dim bok As Boolean = common_service_initialization(pointDeTerminaison, useVitale, identifiant_Type + cle_Identifiant_Type, code_specialite, type_Id_National + id_National, numserie.PadLeft(12, "0"c), compteur, G_resCPS, G_resVitale)
+            Dim bok As Boolean = common_service_initialization(pointDeTerminaison, useVitale, identifiant_Type + cle_Identifiant_Type, code_specialite, type_Id_National + id_National, numserie.PadLeft(12, "0"c), compteur, G_resCPS, G_resVitale, "", False)
             If Not bok Then
                 Exit Sub
             End If
-            Dim contexteLogiciel As ServiceADR.ContexteLPS
+            Dim contexteLogiciel As Teleservices.ContexteLPS
             ' Agreement mode or a test card selects the test IDAM and version. All other cases use
             ' the production values.
             If encoursagrement = 1 Or carte_de_test Then

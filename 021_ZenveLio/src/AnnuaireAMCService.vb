@@ -15,7 +15,7 @@ Imports Teleservices
 Imports System.Net
 
 Namespace ZenveLio
-Module AnnuaireAMCService
+Public Module AnnuaireAMCService
 
     Private commandlineargs As String()
     Private messagecompletude As String = ""
@@ -37,9 +37,9 @@ Module AnnuaireAMCService
         ' The same condition picks the demo URL in appelAnnuaire2, so test cards and approval mode
         ' both go to the demo service.
         If Teleservices.structures_publiques_generales.encoursagrement = 1 Or structures_publiques_cps.carte_de_test Then
-            dmt.donneesVitale.carte.nature = ServiceDMT.type_nature.cartedetest
+            dmt.donneesVitale.carte.nature = ServiceDMT.type_nature.T ' carte de test, as 022's DMTiService
         Else
-            dmt.donneesVitale.carte.nature = ServiceDMT.type_nature.cartedusysteme
+            dmt.donneesVitale.carte.nature = ServiceDMT.type_nature.R ' carte du système
         End If
         dmt.donneesVitale.beneficiaire = New ServiceDMT.type_beneficiaire
 
@@ -60,7 +60,7 @@ Module AnnuaireAMCService
         dmt.donneesVitale.beneficiaire.identite.nomDetaille.nomFamille = Teleservices.ServiceCommon.nom_usuel
         dmt.donneesVitale.beneficiaire.identite.nomDetaille.nomUsuel = Teleservices.ServiceCommon.nom_usuel
         dmt.donneesVitale.beneficiaire.identite.nomDetaille.nomUsage = Nothing
-        dmt.donneesVitale.beneficiaire.identite.nomDetaille.civilite = ServiceDMT.long_civilite.selonCommunication
+        dmt.donneesVitale.beneficiaire.identite.nomDetaille.civilite = ServiceDMT.long_civilite.Item1 ' selon communication: 022's DMTiService sends 1
         If structures_publiques_cartevitale.benec = 1 Then
             dmt.donneesVitale.beneficiaire.porteur = "1"
         Else

@@ -76,7 +76,7 @@ Partial Public Class AutoPurg
         Dim messagePurge As String = ""
         Dim nbEnr, nbFiles As Integer
         Dim lRes As Integer
-        PurgeLog(CType(cDuree.SelectedIndex, PURGEAUTO_DUREE))
+        AutoPurgMod.PurgeLog(CType(cDuree.SelectedIndex, PURGEAUTO_DUREE))
         Source = "Purge manuelle"
         ' vbDefaultButton2 makes No the default, so pressing Enter does not start a purge. Both
         ' confirmations share this style.

@@ -319,7 +319,7 @@ Module AutoPurgMod
             Case Else
                 ' An unknown type only shows this message. The shared cleanup below still runs and
                 ' the function still returns success.
-                afficherPopUp("Type de purge non implémentée...", popupErreurType.MsgBoxOK)
+                teleservices_librairie.afficherPopUp("Type de purge non implémentée...", popupErreurType.MsgBoxOK)
         End Select
 
         ' These cleanups run for every purge type. They remove reception rows whose file has
@@ -343,7 +343,7 @@ Module AutoPurgMod
         Exit Function
 err_:
         System.Windows.Forms.Cursor.Current = Teleservices.declare32.vbnormal
-        afficherPopUp("Erreur " & Err.Number & " pendant la purge : " & ErrorToString() & vbNewLine & vbNewLine & "Il est très fortement déconseillé de continuer à télétransmettre avant d'avoir résolu ce problème et relancé une purge sans obtenir d'erreur.", popupErreurType.MsgBoxOK)
+        teleservices_librairie.afficherPopUp("Erreur " & Err.Number & " pendant la purge : " & ErrorToString() & vbNewLine & vbNewLine & "Il est très fortement déconseillé de continuer à télétransmettre avant d'avoir résolu ce problème et relancé une purge sans obtenir d'erreur.", popupErreurType.MsgBoxOK)
         Log("Erreur " & Err.Number & " pendant la purge : " & ErrorToString() & ". Il est très fortement déconseillé de continuer à télétransmettre avant d'avoir résolu ce problème et relancé une purge sans obtenir d'erreur.")
         System.Windows.Forms.Cursor.Current = carr_init
         PurgeAuto = 0

@@ -158,9 +158,10 @@ Public Interface Formsoin_interface
 
     Sub ajouteLogApplication(ByVal message As String)
     ''' <summary>
-    ''' type defaults to popUpInfo when omitted.
+    ''' type defaults to erreur when omitted, as in Teleservices_interface and in the host (001).
     ''' </summary>
-    Sub afficherPopUp(ByVal message As String, Optional type As Teleservices.popupErreurType = Teleservices.popupErreurType.popUpInfo)
+    Sub afficherPopUp(ByVal message As String, Optional type As Teleservices.popupErreurType = Teleservices.popupErreurType.erreur)
+    Function getMessageRecu(ByVal numMess As Integer) As Teleservices.structures_publiques_generales.messageRecuCommun
 
 End Interface
 End Namespace

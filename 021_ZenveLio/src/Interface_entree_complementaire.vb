@@ -17,7 +17,7 @@ Public Module Interface_entree_complementaire
                                                         ByVal dreSsFse As Boolean,
                                                         ByVal parametresComplementaire As parametresComplementaireStructure) As retour_valider_parametres_complementaires_manuels_str
 
-        Return Teleservices.moduleValidationParametres.valider_parametres_complementaires_manuels(gestionUnique,
+        Return moduleValidationParametres.valider_parametres_complementaires_manuels(gestionUnique,
                                                         en_CMU,
                                                         en_AME,
                                                         acteEnSerie,
@@ -418,7 +418,7 @@ Public Module Interface_entree_complementaire
     Public Sub majcomp(ByVal ajout As Boolean,
                       ByVal numMutuelle As String,
                       ByVal typeContrat As String,
-                      ByVal infosComplementaire As Teleservices.structures_publiques_sts.frecord)
+                      ByVal infosComplementaire As structures_publiques_sts.frecord)
         Dim rs As DAO.Recordset
 
         If ajout = True Or numMutuelle.Length = 0 Then

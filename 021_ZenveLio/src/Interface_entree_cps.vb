@@ -676,7 +676,7 @@ Public Module Interface_entree_cps
         ' card being read. Editing a record whose name differs from the card leaves its password
         ' unchanged.
         If Not bloc1cps.Fields Is Nothing Then
-            If (options.nomPs = bloc1cps.Fields.Item(5)) Then
+            If (options.nomPs = bloc1cps.Fields(5)) Then
                 rs.Fields("Password").Value = options.motDePasse
             End If
         End If
@@ -858,7 +858,7 @@ Public Module Interface_entree_cps
 
                     ' majlienag2035 runs before rs.Update, so the link file is written before the
                     ' record is saved.
-                    majlienag2035(options.cheminLienBanques, "TRANSCAM", mot)
+                    mag2035.majlienag2035(options.cheminLienBanques, "TRANSCAM", mot)
                 End If
                 rs.Update(UpdateTypeEnum.dbUpdateRegular, False)
             End If
@@ -1073,7 +1073,7 @@ Public Module Interface_entree_cps
 
         ' ServiceCommon.lireCartePS runs only after a read that returned 0.
         If (ret_cps = 0) Then
-            ServiceCommon.lireCartePS(G_resCPS2, G_resVitale, codepin2, Nothing)
+            ServiceCommon.lireCartePS(G_resCPS2, G_resVitale, codepin2)
         End If
 
         codepin2 = Chr(0)
@@ -1222,7 +1222,7 @@ Public Module Interface_entree_cps
         End If
 
         If (recherche_OC(benec, daterefamc, RTrim(facxml.ident.contratcomp), VITALE.assure.Fields(VITALE_CODE_REGIME), VITALE.assure.Fields(VITALE_CAISSE_GESTIONNAIRE), VITALE.assure.Fields(VITALE_CENTRE_GESTIONNAIRE), facxml.ident.routagecomp, idcomp, IDct, adcp, widentct, resultat, SIRET, False) = True) Then
-            If Not utiliserFseEnrichie() Then
+            If Not ssvfse.utiliserFseEnrichie() Then
                 Return True
             End If
         End If

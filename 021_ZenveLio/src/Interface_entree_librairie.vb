@@ -725,7 +725,7 @@ erreurSuppression:
         If Trim(infosExecutant.numident & infosExecutant.cleident) <> "" Then
             ' controlecle is tested before the identifier is parsed as a number. The all-zero
             ' identifier is rejected separately.
-            If controlecle(infosExecutant.numident & infosExecutant.cleident) < 0 Then
+            If donnps.controlecle(infosExecutant.numident & infosExecutant.cleident) < 0 Then
                 MsgBox("Identification exécutant ou clé invalide")
                 Return -1
             End If
@@ -1881,6 +1881,7 @@ sortieok:
         Dim i As Short
         Dim j As Short
         Dim datecalc As Date
+        Dim datemintarif, datemaxtarif As Date
 
         datemintarif = CDate(saisiefse(0).datesaisie)
         datemaxtarif = CDate(saisiefse(0).datesaisie)

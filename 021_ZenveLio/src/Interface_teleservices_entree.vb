@@ -337,7 +337,7 @@ Public Class Interface_teleservices_entree
         Return interface_librairie.getInfosPatientBaseIdent(identPatient)
     End Function
 
-    Public Sub afficherPopUp(ByVal message As String, Optional ByVal type As popupErreurType = popupErreurType.AUCUN) Implements Teleservices_interface.afficherPopUp
+    Public Sub afficherPopUp(ByVal message As String, Optional ByVal type As popupErreurType = popupErreurType.erreur) Implements Teleservices_interface.afficherPopUp
         Call interface_librairie.afficherPopUp(message, type)
     End Sub
 

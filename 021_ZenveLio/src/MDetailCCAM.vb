@@ -603,7 +603,7 @@ Module mdetailCCAM
         g3122.TypeDeGroupe = 3122
         g3122.NombreDeChamps = 1
 
-        g3122.Champ(0) = CCAM_RenvoyerCodeCombo(codeAssociation)
+        g3122.Champ(0) = CCAMmod.CCAM_RenvoyerCodeCombo(codeAssociation)
 
     End Sub
 
@@ -1037,13 +1037,13 @@ Module mdetailCCAM
         ReDim facfse.wprestCCAM(wmaxLignCCAM).wmodCCAM.modAMC(4)
 
         'Nouvelle version avec base access
-        If CCAM_RecupRemboursementExceptionnel(pActe, activite, phase, CDate(datePrestation), montantDefautTP) = False Then
+        If CCAMmod.CCAM_RecupRemboursementExceptionnel(pActe, activite, phase, CDate(datePrestation), montantDefautTP) = False Then
             facfse.wprestCCAM(wmaxLignCCAM).wremboursementexceptionnelCCAM = " "
         Else
             facfse.wprestCCAM(wmaxLignCCAM).wremboursementexceptionnelCCAM = "O"
         End If
         'Nouvelle version avec base access
-        If CCAM_RecupSupplementCharge(pActe, activite, phase, CDate(datePrestation)) > 0 And auCabinet = True Then
+        If CCAMmod.CCAM_RecupSupplementCharge(pActe, activite, phase, CDate(datePrestation)) > 0 And auCabinet = True Then
             facfse.wprestCCAM(wmaxLignCCAM).wsupplementchargeCCAM = "C"
         Else
             facfse.wprestCCAM(wmaxLignCCAM).wsupplementchargeCCAM = ""
@@ -1084,12 +1084,12 @@ Module mdetailCCAM
         If acteInconnu = True Then
             facfse.wprestCCAM(wmaxLignCCAM).wregroupementCCAM = CCAM_RecupCodeRegroupementHR(pActe)
         Else
-            facfse.wprestCCAM(wmaxLignCCAM).wregroupementCCAM = CCAM_RecupCodeRegroupement(pActe, activite, CDate(datePrestation))
+            facfse.wprestCCAM(wmaxLignCCAM).wregroupementCCAM = CCAMmod.CCAM_RecupCodeRegroupement(pActe, activite, CDate(datePrestation))
         End If
 
 
         'Nouvelle version avec base access
-        listeModificateurs = getModificateursCompatibles(Now, facfse.wprestCCAM(wmaxLignCCAM).wacteCCAM, facfse.wprestCCAM(wmaxLignCCAM).wactiviteCCAM)
+        listeModificateurs = mControlesCCAM.getModificateursCompatibles(Now, facfse.wprestCCAM(wmaxLignCCAM).wacteCCAM, facfse.wprestCCAM(wmaxLignCCAM).wactiviteCCAM)
         ' GetPrivateProfileInt returns the default 0 when the key is absent, so both modifier
         ' options are off unless set to 1.
         If GetPrivateProfileInt("options", "modificateurz", 0, structures_publiques_generales.tcecini) = 1 Then
@@ -1107,7 +1107,7 @@ Module mdetailCCAM
 
 
         If acteInconnu = False Then
-            montantActe = CCAM_RecupMontant(pActe, activite, phase, CDate(datePrestation), False)
+            montantActe = CCAMmod.CCAM_RecupMontant(pActe, activite, phase, CDate(datePrestation), False)
             ' Decimal equality: any difference from the tariff amount, even one cent, forces the
             ' entered amount.
             If montantActe = montant Then
@@ -1125,7 +1125,7 @@ Module mdetailCCAM
             facfse.wprestCCAM(wmaxLignCCAM).wmontantpaye = montant
         End If
 
-        InitTableauControlesDansWork(wmaxLignCCAM)
+        mControlesCCAM.InitTableauControlesDansWork(wmaxLignCCAM, False)
 
         facfse.wprestCCAM(wmaxLignCCAM).wdonneeforcee(0) = False ' pour ne pas modifier à la réception
 

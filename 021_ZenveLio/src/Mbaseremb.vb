@@ -14,9 +14,9 @@ Module Mbaseremb
     ''' coefficient, -13 empty zone, -2 unknown professional type, or the code from the chosen path.
     ''' majorfin receives the retained supplement and base1 the reimbursement base.
     ''' </summary>
-    Public Function baseremb(ByRef dateact1, ByRef datderpreta1, ByRef datbas1, ByRef datinstal1, ByRef typrof1, ByRef speciaps1, ByRef codconvent1, ByRef codpresta1, _
-    ByRef coefK1, ByRef cprestacompl1, ByRef clasapar1, ByVal zonetarif1, ByRef zonimplant1, ByRef numexam1, ByRef prixuni1 As Double, ByRef qte1, _
-    ByRef monthono1, ByRef natmajo1, ByRef majorfin, ByRef base1, ByRef denombrement1) As Short
+    Public Function baseremb(ByRef dateact1 As Object, ByRef datderpreta1 As Object, ByRef datbas1 As Object, ByRef datinstal1 As Object, ByRef typrof1 As Object, ByRef speciaps1 As Object, ByRef codconvent1 As Object, ByRef codpresta1 As Object, _
+    ByRef coefK1 As Object, ByRef cprestacompl1 As Object, ByRef clasapar1 As Object, ByVal zonetarif1 As Object, ByRef zonimplant1 As Object, ByRef numexam1 As Object, ByRef prixuni1 As Double, ByRef qte1 As Object, _
+    ByRef monthono1 As Object, ByRef natmajo1 As Object, ByRef majorfin As Object, ByRef base1 As Object, ByRef denombrement1 As Object) As Short
 
         Dim majop7 As Single
         Dim majop8, majop9, majop10, majop11, majop12 As Single
@@ -89,9 +89,9 @@ Module Mbaseremb
         End If
     End Function
 
-    Public Function baserembaux(ByRef datactaux, ByRef datebaseaux, ByRef speciaux, ByRef conventaux, ByRef prestaux, ByRef coefaux, ByRef prestacomplaux, _
-    ByRef zontarifaux, ByRef prixuaux As Double, ByRef qteaux, ByRef monthonoaux, ByRef natmajaux, _
-    ByRef Majo8, ByRef Majo11, ByRef Majofin, ByRef baseaux)
+    Public Function baserembaux(ByRef datactaux As Object, ByRef datebaseaux As Object, ByRef speciaux As Object, ByRef conventaux As Object, ByRef prestaux As Object, ByRef coefaux As Object, ByRef prestacomplaux As Object, _
+    ByRef zontarifaux As Object, ByRef prixuaux As Double, ByRef qteaux As Object, ByRef monthonoaux As Object, ByRef natmajaux As Object, _
+    ByRef Majo8 As Object, ByRef Majo11 As Object, ByRef Majofin As Object, ByRef baseaux As Object)
 
         baserembaux = 0
 
@@ -173,10 +173,10 @@ Module Mbaseremb
 
     End Function
 
-    Public Function baserembpres(ByRef dateact, ByRef datderpresta, ByRef datbas, ByRef datinstal, ByRef profsant, ByRef speciaps, ByRef codconvent, ByRef codpresta, _
-    ByRef coefK, ByRef cprestacompl, ByRef clasapar, ByRef zonetarif, ByRef zonimplant, ByRef numexam, ByRef prixuni As Double, ByRef qte, _
-    ByRef monthono, ByRef natmajo, ByRef Majop7, ByRef Majop8, ByRef Majop9, ByRef Majop10, _
-    ByRef Majop11, ByRef Majop12, ByRef Majopfin, ByRef basepres) As Short
+    Public Function baserembpres(ByRef dateact As Object, ByRef datderpresta As Object, ByRef datbas As Object, ByRef datinstal As Object, ByRef profsant As Object, ByRef speciaps As Object, ByRef codconvent As Object, ByRef codpresta As Object, _
+    ByRef coefK As Object, ByRef cprestacompl As Object, ByRef clasapar As Object, ByRef zonetarif As Object, ByRef zonimplant As Object, ByRef numexam As Object, ByRef prixuni As Double, ByRef qte As Object, _
+    ByRef monthono As Object, ByRef natmajo As Object, ByRef Majop7 As Object, ByRef Majop8 As Object, ByRef Majop9 As Object, ByRef Majop10 As Object, _
+    ByRef Majop11 As Object, ByRef Majop12 As Object, ByRef Majopfin As Object, ByRef basepres As Object) As Short
 
         ' And binds tighter than Or here. traitB1bis is used only for specialties 18, 19 and 36,
         ' and only when soinsdentaires is on. Every other case goes through traitB1.
@@ -255,8 +255,8 @@ Module Mbaseremb
     ''' With P, a percentage of the act is weighed against it in traitB9 or traitB12. An empty
     ''' complement leaves Majofin unchanged.
     ''' </summary>
-    Public Function majoration(ByRef mdatebase, ByRef mspecia, ByRef mconvent, ByRef mpresta, ByRef mcoef, ByRef mprestacompl, ByRef mzontarif, ByRef prixumaj As Double, ByRef natmaj, ByRef majob7, ByRef majob8, _
-    ByRef MajoB9, ByRef MajoB10, ByRef MajoB11, ByRef MajoB12, ByRef Majofin)
+    Public Function majoration(ByRef mdatebase As Object, ByRef mspecia As Object, ByRef mconvent As Object, ByRef mpresta As Object, ByRef mcoef As Object, ByRef mprestacompl As Object, ByRef mzontarif As Object, ByRef prixumaj As Double, ByRef natmaj As Object, ByRef majob7 As Object, ByRef majob8 As Object, _
+    ByRef MajoB9 As Object, ByRef MajoB10 As Object, ByRef MajoB11 As Object, ByRef MajoB12 As Object, ByRef Majofin As Object)
 
         Dim resul7 As Short
         Dim resul8 As Short
@@ -440,7 +440,7 @@ Module Mbaseremb
         End Select
     End Function
 
-    Public Function traitB11(ByRef datebase11 As Date, ByRef speciaB11, ByRef conventB11, ByRef prestaB11, ByRef zontarifB11, ByRef MajoB11) As Short
+    Public Function traitB11(ByRef datebase11 As Date, ByRef speciaB11 As Object, ByRef conventB11 As Object, ByRef prestaB11 As Object, ByRef zontarifB11 As Object, ByRef MajoB11 As Object) As Short
 
         Dim prixuB11 As Single
         Dim majodjf11 As Single
@@ -491,7 +491,7 @@ Module Mbaseremb
     ''' 0 means no cap. Example: 1 × 2 × 10.00 + 5.00 = 25.00. A fee of 20.00 gives 20.00, and a fee
     ''' of 0 gives 25.00.
     ''' </summary>
-    Public Function traitB13(ByRef coef13, ByRef prixuB2 As Double, ByRef qte13, ByRef honorB13, ByRef Majofin, ByRef base13) As Short
+    Public Function traitB13(ByRef coef13 As Object, ByRef prixuB2 As Double, ByRef qte13 As Object, ByRef honorB13 As Object, ByRef Majofin As Object, ByRef base13 As Object) As Short
 
         Dim px As Double
         px = qte13 * coef13 * prixuB2 + Majofin
@@ -509,7 +509,7 @@ Module Mbaseremb
     ''' The base is the tariff price plus the supplement, capped by the fee. Unlike traitB13, a fee
     ''' of 0 gives a base of 0 for any non-negative price. This function always returns 1.
     ''' </summary>
-    Public Function traitB14(ByRef datebase14, ByRef speciaB14, ByRef conventB14, ByRef prestaB14, ByRef zontarifB14, ByRef prixuB14 As Double, ByRef honorB14, ByRef Majofin, ByRef baseB14) As Short
+    Public Function traitB14(ByRef datebase14 As Object, ByRef speciaB14 As Object, ByRef conventB14 As Object, ByRef prestaB14 As Object, ByRef zontarifB14 As Object, ByRef prixuB14 As Double, ByRef honorB14 As Object, ByRef Majofin As Object, ByRef baseB14 As Object) As Short
         Dim codres As Short
         Dim datebase As Date
         Dim specia As Integer

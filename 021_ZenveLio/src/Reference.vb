@@ -21,7 +21,7 @@ Namespace ZenveLio
         '<summary>
         'code behavior réponse à la demande SI_REQMT
         '</summary>
-        Public medecinIMT As structures_publiques_librairie.MTstructure
+        Public medecinIMT As MTstructure
         Public useVitale As Boolean
         Public directCall As Boolean
         Public compteur As Integer
@@ -92,7 +92,7 @@ Namespace ZenveLio
         Dim messagelog As String = ""
         Dim loadingform As Boolean = True
         Public initOK As Boolean = False
-        Public Sub interrogerMedecin(Optional methode As structures_publiques_librairie.BasicCallbackMethode = Nothing, Optional frmSync As System.Windows.Forms.Form = Nothing)
+        Public Sub interrogerMedecin(Optional methode As BasicCallbackMethode = Nothing, Optional frmSync As System.Windows.Forms.Form = Nothing)
             Try
                 Dim folderResponses As String = My.Application.Info.DirectoryPath & "\TLSI\Reponses_IMT\"
                 If Not IO.Directory.Exists(folderResponses) Then IO.Directory.CreateDirectory(folderResponses)
@@ -141,7 +141,7 @@ Namespace ZenveLio
                                 handle_IMT_response(methode, cheminFichierReponse) 'on utilise le fichier XML conrtenant la réponse
                                 ' The execution status is set back to NonLancé after a handled
                                 ' answer, whether it came from the cache or the service.
-                                statutIMT_exec = structures_publiques_librairie.statutIMTType.NonLancé
+                                statutIMT_exec = statutIMTType.NonLancé
                                 Exit Sub
                             End If
                         End If
@@ -169,7 +169,7 @@ Namespace ZenveLio
                 ' becomes "000000000123".
                 rescps = numserie.ToString.TrimStart("0"c).PadLeft(12, "0"c)
 
-                Dim initok As Boolean = ServiceCommon.common_service_initialization(appel.Endpoint, useVitale, identifiant_Type & cle_Identifiant_Type, code_specialite, type_Id_National & id_National, numserie.PadLeft(12, "0"c), compteur, g_resCps, g_resvitale)
+                Dim initok As Boolean = ServiceCommon.common_service_initialization(appel.Endpoint, useVitale, identifiant_Type & cle_Identifiant_Type, code_specialite, type_Id_National & id_National, numserie.PadLeft(12, "0"c), compteur, g_resCps, g_resvitale, "", False)
                 ' When initialization fails the sub returns here without writing an error file or
                 ' invoking the callback.
                 If Not initok Then Exit Sub
@@ -208,7 +208,7 @@ Namespace ZenveLio
                     ' Passing Nothing makes the handler read IMTResponse.xml, the file written
                     ' above or injected by hand.
                     handle_IMT_response(methode, Nothing)
-                    statutIMT_exec = structures_publiques_librairie.statutIMTType.NonLancé
+                    statutIMT_exec = statutIMTType.NonLancé
                 Catch ex As FaultException
                     'ici gérer les exceptions : écrire un fichier d'erreur avec les informations sur les erreurs
                     Dim code As String = ""
@@ -287,16 +287,16 @@ Namespace ZenveLio
         ''' This marks the execution as failed, stamps the time on medecinIMT and then invokes the
         ''' optional callback.
         ''' </summary>
-        Public Sub gereErreur(methode As structures_publiques_librairie.BasicCallbackMethode)
-            statutIMT_exec = structures_publiques_librairie.statutIMTType.EnErreur
+        Public Sub gereErreur(methode As BasicCallbackMethode)
+            statutIMT_exec = statutIMTType.EnErreur
             medecinIMT.temps = DateTime.Now
             lanceCallBack(methode)
         End Sub
-        Sub lanceCallBack(methode As structures_publiques_librairie.BasicCallbackMethode)
+        Sub lanceCallBack(methode As BasicCallbackMethode)
             If methode IsNot Nothing Then methode.Invoke
         End Sub
 
-        Public Sub handle_IMT_response(methode As structures_publiques_librairie.BasicCallbackMethode, Optional path_reponse As String = Nothing)
+        Public Sub handle_IMT_response(methode As BasicCallbackMethode, Optional path_reponse As String = Nothing)
             ' lire le fichier de réponse
             Dim xmlDoc As New Xml.XmlDocument
             ' Under Option Compare Text, Nothing compares equal to "". An empty path therefore
@@ -308,7 +308,7 @@ Namespace ZenveLio
             Dim elementsInfo As Xml.XmlNodeList = xmlDoc.DocumentElement.GetElementsByTagName("SI_INFOMT")
             Dim XMLinfoMTnode As Xml.XmlNode = elementsInfo.Item(0)
             ' A new structure is created so that fields from an earlier answer never carry over.
-            medecinIMT = New structures_publiques_librairie.MTstructure
+            medecinIMT = New MTstructure
 
             Dim parcoursChildComptesNodes As Xml.XmlNode
             Dim parcoursChildNodes As Xml.XmlNode
@@ -388,12 +388,12 @@ Namespace ZenveLio
             ' missing one, sets both the result and the execution status to EnErreur.
             Select Case medecinIMT.code
                 Case "00"
-                    statutIMT_result = structures_publiques_librairie.statutIMTResult.MédecinTrouvé
+                    statutIMT_result = statutIMTResult.MédecinTrouvé
                 Case "10"
-                    statutIMT_result = structures_publiques_librairie.statutIMTResult.MédecinNonTrouvé
+                    statutIMT_result = statutIMTResult.MédecinNonTrouvé
                 Case Else
-                    statutIMT_result = structures_publiques_librairie.statutIMTResult.EnErreur
-                    statutIMT_exec = structures_publiques_librairie.statutIMTType.EnErreur
+                    statutIMT_result = statutIMTResult.EnErreur
+                    statutIMT_exec = statutIMTType.EnErreur
             End Select
             ' The callback runs only after both statuses are set, so it can read them.
             lanceCallBack(methode)

@@ -10,16 +10,16 @@ Module Rembkilo
     ' cette fonction calcule le rembkm selon le type de profession (résident ou auxiliaire)
     '-------------------------------------------------------------------
     Public Function rembkilom1(ByRef datekm1 As Date, _
-    ByRef typeprofs, _
-    ByRef convent1, _
-    ByRef speciaps1, _
-    ByRef codeplace1, _
-    ByRef zonetarif1, _
-    ByRef typindemkm1, _
-    ByRef nbrkm1, _
-    ByRef montdeplace1, _
+    ByRef typeprofs As Object, _
+    ByRef convent1 As Object, _
+    ByRef speciaps1 As Object, _
+    ByRef codeplace1 As Object, _
+    ByRef zonetarif1 As Object, _
+    ByRef typindemkm1 As Object, _
+    ByRef nbrkm1 As Object, _
+    ByRef montdeplace1 As Object, _
     ByRef rembkm1 As Object, _
-    ByRef denombr1) As Short
+    ByRef denombr1 As Object) As Short
         rembkilom1 = 0
         Select Case typeprofs
             Case "R"
@@ -34,15 +34,15 @@ Module Rembkilo
     ' cette fonction calcule le rembkm des auxiliaires
     '-------------------------------------------------------------------
     Public Function rembkilomAUX(ByRef datekmAux As Date, _
-     ByRef conventaux, _
-     ByRef specialaux, _
-     ByRef typrestaux, _
-     ByRef zonetarifaux, _
-     ByRef typindemkmAUX, _
-     ByRef nbrkmAUX, _
-     ByRef montindemAUX, _
+     ByRef conventaux As Object, _
+     ByRef specialaux As Object, _
+     ByRef typrestaux As Object, _
+     ByRef zonetarifaux As Object, _
+     ByRef typindemkmAUX As Object, _
+     ByRef nbrkmAUX As Object, _
+     ByRef montindemAUX As Object, _
      ByRef rembkmAUX As Object, _
-     ByRef denombr) As Short
+     ByRef denombr As Object) As Short
         Select Case typrestaux
             Case "IFA" 'Franchise postale
                 Return traitF3(datekmAux, conventaux, specialaux, zonetarifaux, montindemAUX, rembkmAUX, nbrkmAUX * denombr)
@@ -59,15 +59,15 @@ Module Rembkilo
     'Cette fonction calcule le rembkm en fonction des paramètref1,F2,F3,F4
     '-------------------------------------------------------------------
     Public Function rembkilomPRES(ByRef datekm As Date, _
-        ByRef codconvent, _
-        ByRef specialps, _
-        ByRef codedeplace, _
-        ByRef zontarif, _
-        ByRef typindemkm, _
-        ByRef nbrkm, _
-        ByRef montdeplace, _
+        ByRef codconvent As Object, _
+        ByRef specialps As Object, _
+        ByRef codedeplace As Object, _
+        ByRef zontarif As Object, _
+        ByRef typindemkm As Object, _
+        ByRef nbrkm As Object, _
+        ByRef montdeplace As Object, _
         ByRef rembkm As Object, _
-        ByRef denombr) As Short
+        ByRef denombr As Object) As Short
         Select Case specialps
             Case 21
                 Select Case codedeplace
@@ -104,11 +104,11 @@ Module Rembkilo
     'Le code deplace ID
     '----------------------------------------------------------
     Public Function traitF1(ByRef datekmF1 As Date, _
-     ByRef conventF1, _
-     ByRef speciaF1, _
-     ByRef zontarifF1, _
-     ByRef montdeplace1, _
-     ByRef rembdeplace1)
+     ByRef conventF1 As Object, _
+     ByRef speciaF1 As Object, _
+     ByRef zontarifF1 As Object, _
+     ByRef montdeplace1 As Object, _
+     ByRef rembdeplace1 As Object)
 
         Dim instr As String
         Select Case conventF1
@@ -151,11 +151,11 @@ Module Rembkilo
     'directeur d'agence et de BOP ,résident,auxiliaire,médecin,tarif DT,DOM,TOM,ET et MONACO
     '----------------------------------------------------------
     Public Function traitF2(ByRef datekmF2 As Date, _
-     ByRef conventF2, _
-     ByRef speciaF2, _
-     ByRef zontarifF2, _
-     ByRef montdeplace2, _
-     ByRef rembdeplace2)
+     ByRef conventF2 As Object, _
+     ByRef speciaF2 As Object, _
+     ByRef zontarifF2 As Object, _
+     ByRef montdeplace2 As Object, _
+     ByRef rembdeplace2 As Object)
 
         Dim instr As String
         traitF2 = -17
@@ -198,12 +198,12 @@ Module Rembkilo
     ' transport public ,hotesse accueil,réceptionniste,elève docker,formateur,Elève sédentaire, agent DT.
     '-------------------------------------------------------------------------------
     Public Function traitF3(ByRef datekmF3 As Date, _
-     ByRef conventF3, _
-     ByRef speciaF3, _
-     ByRef zontarifF3, _
-     ByRef montdeplace3, _
-     ByRef rembdeplace3, _
-     ByRef quantite3) As Object
+     ByRef conventF3 As Object, _
+     ByRef speciaF3 As Object, _
+     ByRef zontarifF3 As Object, _
+     ByRef montdeplace3 As Object, _
+     ByRef rembdeplace3 As Object, _
+     ByRef quantite3 As Object) As Object
 
         Dim instr As String
         instr = " select * from PRIXDEP" & posteuro & " where specia =" & speciaF3 & " AND convention = " & conventF3 _
@@ -241,9 +241,9 @@ Module Rembkilo
     '          suivant la spécialité du salarié et la zone tarrifaire
     '------------------------------------------------------------------------------------------
     Public Function traitF4(ByRef datekmF4 As Date, _
-     ByRef conventF4, _
-     ByRef speciapsF4, _
-     ByRef zontarifF4, _
+     ByRef conventF4 As Object, _
+     ByRef speciapsF4 As Object, _
+     ByRef zontarifF4 As Object, _
      ByRef typindemkm4 As Object, _
      ByRef nbrkm4 As Object, _
      ByRef montindemF4 As Object, _

@@ -10,7 +10,7 @@ Partial Public Class SignFSE
 	Inherits System.Windows.Forms.Form
 
 	Private Sub bARL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bARL.Click
-		visualiserARL(Val(ListeFS.Rows(ListeFS.SelectedRows.Item(0).Index).Cells(0).Value))
+		TransVisuARL(Val(ListeFS.Rows(ListeFS.SelectedRows.Item(0).Index).Cells(0).Value))
 	End Sub
 	
 	Private Sub bAuto_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bAuto.Click
@@ -64,7 +64,7 @@ sortieAuto:
 		If (fseAnnulee(noFse) = True) Then
 			restaure = restaurerOuTraitementManuelFSE(noFse, ceder)
 		Else
-			restaure = supprimerFSE(noFse)
+			restaure = mGestionFse.supprimerFSE(noFse)
 		End If
 
 		If restaure Then
@@ -98,7 +98,7 @@ erreurDeleteFse:
 		If (GetPrivateProfileint("options", "debuglog", 0, tcecini) = 1) Then
 			interface_entree_generale_librairie.Log("Vérification de la CPS en cours")
 		End If
-		If (CPSCS_EstOK() = False) Then
+		If (TLAmod.CPSCS_EstOK() = False) Then
 			Exit Sub
 		End If
 
@@ -141,7 +141,7 @@ erreurDeleteFse:
 	
 	Private Sub bSigner_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bSigner.Click
 		Cursor = System.Windows.Forms.Cursors.WaitCursor
-		If SignerFSEUnique(Val(ListeFS.Rows(ListeFS.SelectedRows.Item(0).Index).Cells(0).Value), True) = True Then
+		If mGestionFse.SignerFSEUnique(Val(ListeFS.Rows(ListeFS.SelectedRows.Item(0).Index).Cells(0).Value), True) = True Then
 			bSelectChange = True 'recharger la page
 		End If
 		Cursor = System.Windows.Forms.Cursors.Default
@@ -211,7 +211,7 @@ erreurDeleteFse:
 				End If
 			Next rowIndex
 			
-			chargerLesFacturesTLA(rsfse, getIdentPraticien(comboPrat.SelectedIndex - 1), toSend)
+			TLAmod.chargerLesFacturesTLA(rsfse, getIdentPraticien(comboPrat.SelectedIndex - 1), toSend)
 			bSelectChange = True
 		End If
 	End Sub
@@ -493,7 +493,7 @@ erreurDeleteFse:
 		End Try
 
 		' This call is outside the Try, so its errors are not logged with the erreur step.
-		retour = EnvoyerFSE(rs_stockage_res_selection)
+		retour = creationLot.EnvoyerFSE(rs_stockage_res_selection)
 
 		interface_librairie.montrerMessageAttente(False)
 		Cursor.Current = System.Windows.Forms.Cursors.Default

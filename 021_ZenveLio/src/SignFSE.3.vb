@@ -43,7 +43,7 @@ Partial Public Class SignFSE
                 End If
                 ' The "logfenetre" option is read again after the connection, so the value used
                 ' below is the one in force now.
-                Call RASconnexion(Timerconnexion)
+                Call Transmit.RASconnexion(Timerconnexion)
                 sNomSec = "options"
                 sNomIni = "logfenetre"
                 lDec1 = GetPrivateProfileint(sNomSec, sNomIni, 0, tcecini)
@@ -55,7 +55,7 @@ Partial Public Class SignFSE
                 ' message when "logfenetre" is 0.
                 If lDec5 <> 1 Or lDec1 = 1 Then
                     Me.Hide()
-                    Call Transmission(True)
+                    Call Transmit.Transmission(True)
                     Me.Show()
                 Else
                     sNomSec = "options"
@@ -66,7 +66,7 @@ Partial Public Class SignFSE
                         Application.DoEvents()
                         Cursor.Current = Cursors.WaitCursor
                     End If
-                    Call Transmission(True)
+                    Call Transmit.Transmission(True)
                 End If
             End If
         End If

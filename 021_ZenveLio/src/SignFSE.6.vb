@@ -77,7 +77,7 @@ Partial Public Class SignFSE
             If comboPrat.SelectedIndex > 0 Then
                 ' Index 0 of the combo is not a practitioner, so the index is shifted down by one.
                 ' Results other than 0, 1 or 2 leave the buttons as already set.
-                Select Case TLA_FonctionsAutorisees(comboPrat.SelectedIndex - 1, False, False)
+                Select Case TLAmod.TLA_FonctionsAutorisees(comboPrat.SelectedIndex - 1, False, False)
                     Case 0
                         'donneur : pas de prise en charge et pas de validation
                         bTLA3.Enabled = False
@@ -175,7 +175,7 @@ Partial Public Class SignFSE
                         '(ligne ARL obligatoire)
                         If rsfse.Fields("SDES_ARL").Value And
                            Not rsfse.Fields("SDES_ACCEPTEE").Value And
-                           getEtatLot(rsfse.Fields("sdes_no_lot").Value) = EtatLot.ETATLOT_ARLRECU Then
+                           Transmit.RecupEtatLot(bdd, CInt(rsfse.Fields("sdes_no_lot").Value)) = EtatLot.ETATLOT_ARLRECU Then
                             'cas des fact transmises mais rejetées dans l'arl
                             bDelete.Text = "Traitement manuel de la facture"
                             bDelete.Enabled = True

@@ -783,6 +783,7 @@ Partial Class SignFSE
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.ActiveCaption
         Me.CancelButton = Me.btok
+        Me.KeyPreview = True
         Me.ClientSize = New System.Drawing.Size(644, 435)
         Me.Controls.Add(Me.ListeFS)
         Me.Controls.Add(Me.Frame1)

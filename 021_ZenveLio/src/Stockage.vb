@@ -372,14 +372,14 @@ L0:
         retour = Teleservices.Fisisv32.FISISV_SSV_SignerFactureCPS(Teleservices.structures_publiques_generales.G_resCPS,
                                                                 Teleservices.structures_publiques_generales.G_resVitale,
                                                                 Teleservices.structures_publiques_cps.codepin,
-                                                                Asc(bufcartevit))
+                                                                Chr(Asc(bufcartevit)))
         ' &HFF21 asks for the PIN and retries once.
         If retour = &HFF21 Then
             structures_publiques_librairie.interface_librairie.demanderCodePinSimple()
             retour = Teleservices.Fisisv32.FISISV_SSV_SignerFactureCPS(Teleservices.structures_publiques_generales.G_resCPS,
                                                                 Teleservices.structures_publiques_generales.G_resVitale,
                                                                 Teleservices.structures_publiques_cps.codepin,
-                                                                Asc(bufcartevit))
+                                                                Chr(Asc(bufcartevit)))
         End If
 
         If Teleservices.Fisisv32.TrapSSVError(retour, -1, "SecuriserFactureStockee") Then
@@ -703,18 +703,18 @@ L0:
             If Teleservices.structures_publiques_cps.carte_de_test Then
                 If cartedetest Then
                     retour = Teleservices.Fisisv32.FISISV_SSV_FormaterFactures(rstocdre.Fields("SDES_type_facture").Value,
-                                                                            typefact, Asc("D"))
+                                                                            typefact, Chr(Asc("D")))
                     Teleservices.ApcvService.lastType = Teleservices.ServiceAUTH_APCV.TypeCarteType.Ps_Test
 
                 Else
                     retour = Teleservices.Fisisv32.FISISV_SSV_FormaterFactures(rstocdre.Fields("SDES_type_facture").Value,
-                                                                            typefact, Asc("T"))
+                                                                            typefact, Chr(Asc("T")))
                     Teleservices.ApcvService.lastType = Teleservices.ServiceAUTH_APCV.TypeCarteType.Ps
 
                 End If
             Else
                 retour = Teleservices.Fisisv32.FISISV_SSV_FormaterFactures(rstocdre.Fields("SDES_type_facture").Value,
-                                                                            typefact, Asc("R"))
+                                                                            typefact, Chr(Asc("R")))
                 Teleservices.ApcvService.lastType = Teleservices.ServiceAUTH_APCV.TypeCarteType.Pass
 
             End If
@@ -1200,14 +1200,14 @@ L0:
                     Dim buildversion As String = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(0)
                     retour = Teleservices.Fisisv32.FISISV_SSV_SignerFactureCPS(Teleservices.structures_publiques_generales.G_resCPS,
                       Teleservices.structures_publiques_generales.G_resVitale,
-                      Teleservices.structures_publiques_cps.codepin, Asc(buildversion))
+                      Teleservices.structures_publiques_cps.codepin, Chr(Asc(buildversion)))
                     ' &HFF21 asks for the PIN and retries once; a second failure goes to
                     ' TrapSSVError.
                     If retour = &HFF21 Then
                         structures_publiques_librairie.interface_librairie.demanderCodePinSimple()
                         retour = Teleservices.Fisisv32.FISISV_SSV_SignerFactureCPS(Teleservices.structures_publiques_generales.G_resCPS,
                           Teleservices.structures_publiques_generales.G_resVitale,
-                          Teleservices.structures_publiques_cps.codepin, Asc(buildversion))
+                          Teleservices.structures_publiques_cps.codepin, Chr(Asc(buildversion)))
                     End If
 
 

@@ -1760,13 +1760,13 @@ L1:
                 Log("Mise à jour vers Ag2035")
                 ' Claims skipped as duplicates have noStockage 0 here.
                 For i As Integer = 0 To fseTLA.Count - 1
-                    savfse2035(fseTLA(i).noStockage, 2, regime, caisse, centre)
+                    mag2035.savfse2035(fseTLA(i).noStockage, 2, regime, caisse, centre)
                 Next
 
                 ' enregregfsetla runs only when the ini switch is set.
                 If GetPrivateProfileint("general", "enregregfsetla", 0, tcecini) <> 0 Then
                     For i As Integer = 0 To fseTLA.Count - 1
-                        enregregfsetla(fseTLA(i).noStockage)
+                        mreglement.enregregfsetla(fseTLA(i).noStockage)
                     Next
                 End If
             End If
@@ -2094,13 +2094,13 @@ L0:
 
         l = FISISV_LireCartePS(G_resCPS, G_resVitale, codepin2)
         If l = 0 Then
-            ServiceCommon.lireCartePS(G_resCPS, G_resVitale, codepin2, Nothing)
+            ServiceCommon.lireCartePS(G_resCPS, G_resVitale, codepin2)
         End If
 
         If l = 1024 Then
             Wait(tempsattentelongapreslecteur)
             FISISV_LireCartePS(G_resCPS, G_resVitale, codepin2)
-            ServiceCommon.lireCartePS(G_resCPS, G_resVitale, codepin2, Nothing)
+            ServiceCommon.lireCartePS(G_resCPS, G_resVitale, codepin2)
         End If
         TrapSSVError(l, , "CPS_Praticiens_OK")
 

@@ -11,12 +11,12 @@ Partial Module Tauremb
     '-------------------------------------------------------
     Function tauxrembCCAM(ByRef regimepatient As Short, ByRef typresc As String, ByRef specia As String, _
                            ByRef remcc As String, ByVal remald As String, ByVal remacc As String, _
-                            ByRef remdatexec, ByRef remdatnai As String, ByRef remdatpresc, _
-                            ByRef datfac, ByRef remdatderprest, ByRef acteisole, ByRef prestaremb As String, _
+                            ByRef remdatexec As Object, ByRef remdatnai As String, ByRef remdatpresc As Object, _
+                            ByRef datfac As Object, ByRef remdatderprest As Object, ByRef acteisole As Object, ByRef prestaremb As String, _
                             ByRef prestaCCAM As Boolean, ByRef baseremb_CCAM As Double, ByRef baserembhorsforfait_CCAM As Double, _
-                            ByRef baserembthAMO_CCAM As Double, ByRef remcoeffk, ByRef rembudget, ByRef remactexo, _
-                            ByRef remtraitexo, ByRef remtrentej, ByRef taux As Short, ByRef tauxcom, ByRef codjustifCCAM, _
-                            ByRef rangacte As Integer, ByRef ligneacte As Short, ByRef codeJustifModifie As Boolean, ByRef regroupementCCAM As String, ByRef baserembforcee) As Short
+                            ByRef baserembthAMO_CCAM As Double, ByRef remcoeffk As Object, ByRef rembudget As Object, ByRef remactexo As Object, _
+                            ByRef remtraitexo As Object, ByRef remtrentej As Object, ByRef taux As Short, ByRef tauxcom As Object, ByRef codjustifCCAM As Object, _
+                            ByRef rangacte As Integer, ByRef ligneacte As Short, ByRef codeJustifModifie As Boolean, ByRef regroupementCCAM As String, ByRef baserembforcee As Object) As Short
         '----------------
         'Objet : Calcule le taux de remboursement pour 1 acte CCAM
         'Entree : cf Ci-dessous

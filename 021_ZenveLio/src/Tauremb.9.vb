@@ -15,7 +15,7 @@ Partial Module Tauremb
     ''' its rate, and a negative status when a lookup fails. Only the four-digit part of the code
     ''' drives the choice; the first digit is not tested.
     ''' </summary>
-    Function traitt52(ByRef t52regimpat, ByRef t52typs, ByRef t52cc As String, ByRef t52ald, ByRef t52acc, ByRef t52date, ByRef t52presta, ByRef t52specia, ByRef tauxt52, ByRef tauxcomt52, ByRef justt52) As Short
+    Function traitt52(ByRef t52regimpat As Object, ByRef t52typs As Object, ByRef t52cc As String, ByRef t52ald As Object, ByRef t52acc As Object, ByRef t52date As Object, ByRef t52presta As Object, ByRef t52specia As Object, ByRef tauxt52 As Object, ByRef tauxcomt52 As Object, ByRef justt52 As Object) As Short
         Dim famt52 As String = " "
         Dim codelibt52 As String = Space(4)
 
@@ -98,7 +98,7 @@ Partial Module Tauremb
 
     End Function
 
-    Function traitt52bis(ByRef t52bregimpat, ByRef t52btyps, ByRef t52bcc As String, ByRef t52bald, ByRef t52bacc, ByRef t52bdate, ByRef t52bpresta, ByRef t52bspecia, ByRef tauxt52bis, ByRef tauxcomt52bis, ByRef justt52bis) As Short
+    Function traitt52bis(ByRef t52bregimpat As Object, ByRef t52btyps As Object, ByRef t52bcc As String, ByRef t52bald As Object, ByRef t52bacc As Object, ByRef t52bdate As Object, ByRef t52bpresta As Object, ByRef t52bspecia As Object, ByRef tauxt52bis As Object, ByRef tauxcomt52bis As Object, ByRef justt52bis As Object) As Short
         Dim famt52bis As String = " "
         Dim codelibt52bis As String = Space(4)
 
@@ -165,7 +165,7 @@ Partial Module Tauremb
 
     End Function
 
-    Function traitt52ter(ByRef t52tregimpat, ByRef t52ttyps, ByRef t52tcc As String, ByRef t52tald, ByRef t52tacc, ByRef t52tdate, ByRef t52tpresta, ByRef t52tspecia, ByRef tauxt52ter, ByRef tauxcomt52ter, ByRef justt52ter) As Short
+    Function traitt52ter(ByRef t52tregimpat As Object, ByRef t52ttyps As Object, ByRef t52tcc As String, ByRef t52tald As Object, ByRef t52tacc As Object, ByRef t52tdate As Object, ByRef t52tpresta As Object, ByRef t52tspecia As Object, ByRef tauxt52ter As Object, ByRef tauxcomt52ter As Object, ByRef justt52ter As Object) As Short
         Dim famt52ter As String = " "
         Dim codelibt52ter As String = Space(4)
 
@@ -317,7 +317,7 @@ Partial Module Tauremb
 
     End Function
 
-    Public Function traitt92(ByRef t92regimpat, ByRef t92typs, ByRef t92cc As String, ByRef t92ald, ByRef t92acc, ByRef t92date, ByRef t92presta, ByRef t92specia, ByRef tauxt92, ByRef tauxcomt92, ByRef justt92) As Short
+    Public Function traitt92(ByRef t92regimpat As Object, ByRef t92typs As Object, ByRef t92cc As String, ByRef t92ald As Object, ByRef t92acc As Object, ByRef t92date As Object, ByRef t92presta As Object, ByRef t92specia As Object, ByRef tauxt92 As Object, ByRef tauxcomt92 As Object, ByRef justt92 As Object) As Short
         Dim famt92 As String = " "
         Dim codelibt92 As String = Space(4)
 
@@ -451,7 +451,7 @@ Partial Module Tauremb
     End Function
 
     'saisir t92bis 
-    Function traitt92bis(ByRef t92bregimpat, ByRef t92btyps, ByRef t92bcc As String, ByRef t92bald, ByRef t92bacc, ByRef t92bdate, ByRef t92Bpresta, ByRef t92bspecia, ByRef tauxt92bis, ByRef tauxcomt92bis, ByRef justt92bis) As Short
+    Function traitt92bis(ByRef t92bregimpat As Object, ByRef t92btyps As Object, ByRef t92bcc As String, ByRef t92bald As Object, ByRef t92bacc As Object, ByRef t92bdate As Object, ByRef t92Bpresta As Object, ByRef t92bspecia As Object, ByRef tauxt92bis As Object, ByRef tauxcomt92bis As Object, ByRef justt92bis As Object) As Short
         Dim famt92bis As String
         Dim codelibt92bis As String
         famt92bis = " "

@@ -159,7 +159,7 @@ Public Function YaNJoursOuvres(ByRef datedebut As Date, ByRef n As Short) As Dat
         ' FirstDayOfWeek.Sunday and FirstDayOfWeek.Saturday, so the comparison holds.
         wTabjws = CShort(Weekday(dj))
         ' si férié passer au jour précédent
-        If (isferie(dj) Or wTabjws = FirstDayOfWeek.Sunday Or wTabjws = FirstDayOfWeek.Saturday) Then
+        If (ssvfse.isferie(dj) Or wTabjws = FirstDayOfWeek.Sunday Or wTabjws = FirstDayOfWeek.Saturday) Then
         Else
             i = CShort(i + 1)
         End If

@@ -76,7 +76,7 @@ Partial Public Module Transmit
         idown = 0
         For bret = 1 To ido
             If Len(subdir(bret)) > 0 Then
-                ffsm = Dir(balroot & subdir(bret) & "\" & chemincpls & "*.*", vbNormal)
+                ffsm = Dir(balroot & subdir(bret) & "\" & chemincpls & "*.*", FileAttribute.Normal)
                 While Len(ffsm) > 0
                     ' Archived copies end in ".old" and must be skipped here, otherwise they would
                     ' be offered for import again on every run.
@@ -92,7 +92,7 @@ Partial Public Module Transmit
 
         'Demander à l'utilisateur s'il désire que l'on traite ces fichiers maintenant
         If idown > 0 Then
-            montrerMessageAttente(False)
+            interface_librairie.montrerMessageAttente(False)
             If MsgBox("Des fichiers normés (Conventions complémentaires) sont en attente de traitement." & vbCrLf & vbCrLf & _
                 "Voulez-vous les traiter maintenant ?", vbQuestion + vbYesNo, "TransCAM") = vbYes Then
                 'ouvrir la fenetre de suivi AVEC barre de menu
@@ -176,7 +176,7 @@ Partial Public Module Transmit
                 Case "C"
                     Log("Traitement du fichier normé de conventions : " & fic)
                     'ouvrir la fenetre de suivi AVEC barre de menu
-                    fenetre_importation_fichier_complementaire(fic, True)
+                    interface_librairie.fenetre_importation_fichier_complementaire(fic, True)
                     'si al'importation avec frmimptab.vb a reussi
                     If resultat_frmimptab > 0 Then
                         trans_nbconvtraites = trans_nbconvtraites + 1
@@ -186,7 +186,7 @@ Partial Public Module Transmit
                 Case "R"
                     Log("Traitement du fichier normé de regroupements : " & fic)
                     'ouvrir la fenetre de suivi AVEC barre de menu
-                    fenetre_importation_fichier_complementaire(fic, False)
+                    interface_librairie.fenetre_importation_fichier_complementaire(fic, False)
                     'si al'importation avec frmimptab.vb a reussi
                     If resultat_frmimptab > 0 Then
                         trans_nbregrouptraites = trans_nbregrouptraites + 1

@@ -1,6 +1,5 @@
 Option Compare Text
 Option Strict Off
-Imports System.String
 Imports Teleservices.structures_publiques_generales
 Imports Teleservices
 Imports Teleservices.declare32
@@ -10,7 +9,6 @@ Imports Teleservices.UpgradeSupport
 Imports Fisi_Lib_User
 Imports TLSi_AssertionLibrary2
 Imports System.Web.Services
-Imports System.IO.File
 Imports TLSi_AssertionLibrary
 
 Namespace ZenveLio

@@ -24,7 +24,7 @@ Public Class choixat
             ' and centre. For example, "12345678" becomes "012345678", giving "01", "234" and
             ' "5678".
             Dim strnum As String = VITALE.accidenttravail.Fields(3).PadLeft(9, "0")
-            valret.regacc = Left(strnum, 2)
+            valret.regacc = Microsoft.VisualBasic.Left(strnum, 2)
             valret.caisseacc = Mid(strnum, 3, 3)
             valret.centacc = Mid(strnum, 6, 4)
             Dim strnumt As String = VITALE.accidenttravail.Fields(5).PadLeft(9, "0")
@@ -33,8 +33,8 @@ Public Class choixat
             If valret.regacc = 1 Then
                 ' For regime 01 the nine digits are eight of accident number plus one key digit.
                 ' For example, "212503157" gives noacc "21250315" and cleacc "7".
-                valret.noacc = Left(strnumt, 8)
-                valret.cleacc = Right(strnumt, 1)
+                valret.noacc = Microsoft.VisualBasic.Left(strnumt, 8)
+                valret.cleacc = Microsoft.VisualBasic.Right(strnumt, 1)
                 '===> Normalement  Date d'accident = JJ | 20 + MM | yymmdd,
                 ' Mais certaines AT en carte sont souvent à l'envers
                 Dim m07 As String = Mid(strnumt, 5, 2)
@@ -43,12 +43,12 @@ Public Class choixat
                 ' which is why CDate gets "03/5/21" rather than "03/05/21". A non-numeric pair
                 ' makes CDbl throw.
                 If CDbl(d07) > 20 Then d07 = CDbl(d07) - 20
-                Dim y08 As String = Left(strnumt, 2)
+                Dim y08 As String = Microsoft.VisualBasic.Left(strnumt, 2)
                 valret.dateacc = CDate(m07 & "/" & d07 & "/" & y08).ToString("dd/MM/yyyy")
             Else
                 ' Other regimes store the date as yyyymmdd in the first eight digits, and it is
                 ' rewritten as dd/MM/yyyy.
-                valret.dateacc = CDate(Mid$(strnumt, 7, 2) & "/" & Mid$(strnumt, 5, 2) & "/" & Left$(strnumt, 4)).ToString("dd/MM/yyyy")
+                valret.dateacc = CDate(Mid$(strnumt, 7, 2) & "/" & Mid$(strnumt, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnumt, 4)).ToString("dd/MM/yyyy")
                 If Not IsDate(valret.dateacc) Then valret.dateacc = ""
             End If
         End If
@@ -58,22 +58,22 @@ Public Class choixat
             ' This is the same layout as Option1, taken from the second card record in fields 6
             ' and 8.
             Dim strnum As String = VITALE.accidenttravail.Fields(6).PadLeft(9, "0")
-            valret.regacc = Left(strnum, 2)
+            valret.regacc = Microsoft.VisualBasic.Left(strnum, 2)
             valret.caisseacc = Mid(strnum, 3, 3)
             valret.centacc = Mid(strnum, 6, 4)
             Dim strnumt As String = VITALE.accidenttravail.Fields(8).PadLeft(9, "0")
             If valret.regacc = 1 Then
-                valret.noacc = Left(strnumt, 8)
-                valret.cleacc = Right(strnumt, 1)
+                valret.noacc = Microsoft.VisualBasic.Left(strnumt, 8)
+                valret.cleacc = Microsoft.VisualBasic.Right(strnumt, 1)
                 '===> Normalement  Date d'accident = JJ | 20 + MM | yymmdd
                 ' Mais certaines AT en carte sont souvent à l'envers
                 Dim m07 As String = Mid(strnumt, 5, 2)
                 Dim d07 As String = Mid(strnumt, 3, 2)
                 If CDbl(d07) > 20 Then d07 = CDbl(d07) - 20
-                Dim y08 As String = Left(strnumt, 2)
+                Dim y08 As String = Microsoft.VisualBasic.Left(strnumt, 2)
                 valret.dateacc = CDate(m07 & "/" & d07 & "/" & y08).ToString("dd/MM/yyyy")
             Else
-                valret.dateacc = CDate(Mid$(strnumt, 7, 2) & "/" & Mid$(strnumt, 5, 2) & "/" & Left$(strnumt, 4)).ToString("dd/MM/yyyy")
+                valret.dateacc = CDate(Mid$(strnumt, 7, 2) & "/" & Mid$(strnumt, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnumt, 4)).ToString("dd/MM/yyyy")
             End If
         End If
 
@@ -96,7 +96,7 @@ Public Class choixat
             ' An empty or zero field pads to nine zeros, and then the fund codes are sent blank
             ' instead of "00", "000" and "0000".
             If strnum <> "000000000" Then
-                valret.regacc = Left(strnum, 2)
+                valret.regacc = Microsoft.VisualBasic.Left(strnum, 2)
                 valret.caisseacc = Mid(strnum, 3, 3)
                 valret.centacc = Mid(strnum, 6, 4)
             Else
@@ -141,7 +141,7 @@ Public Class choixat
              Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(5) <> "") Then
 
             Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(5).PadLeft(9, "0")
-            Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Left$(strnum, 4)
+            Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnum, 4)
             ' Regime 01, or a number that does not read as yyyymmdd, falls back to the
             ' yy/day+20/month layout.
             If Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(4) = "01" Or Not IsDate(strdate) Then
@@ -151,7 +151,7 @@ Public Class choixat
                 Dim m07 As String = Mid(strnum, 5, 2)
                 Dim d07 As String = Mid(strnum, 3, 2)
                 If CDbl(d07) > 20 Then d07 = CDbl(d07) - 20
-                Dim y08 As String = Left(strnum, 2)
+                Dim y08 As String = Microsoft.VisualBasic.Left(strnum, 2)
                 Option1.Text = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3) & " " &
                                     Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(4) & " n° " & strnum & " du " &
                                      CDate(m07 & "/" & d07 & "/" & y08).ToString("dd/MM/yyyy")
@@ -169,7 +169,7 @@ Public Class choixat
                 Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8) <> "0") Then
             Option2.Visible = True
             Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8).PadLeft(8, "0")
-            Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Left$(strnum, 4)
+            Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnum, 4)
             If Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(7) = "01" Or Not IsDate(strdate) Then
                 '===> Normalement  Date d'accident = JJ | 20 + MM | yymmdd
                 ' Mais certaines AT en carte sont souvent à l'envers
@@ -177,7 +177,7 @@ Public Class choixat
                 Dim m07 As String = Mid(strnum, 5, 2)
                 Dim d07 As String = Mid(strnum, 3, 2)
                 If CDbl(d07) > 20 Then d07 = CDbl(d07) - 20
-                Dim y08 As String = Left(strnum, 2)
+                Dim y08 As String = Microsoft.VisualBasic.Left(strnum, 2)
                 Option2.Text = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6) & " " &
                                     Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(7) & " n° " & strnum & " du " &
                                      CDate(m07 & "/" & d07 & "/" & y08).ToString("dd/MM/yyyy")
@@ -196,7 +196,7 @@ Public Class choixat
             Dim hnumcaisse As String
             ' The fund is displayed as "RR CCC NNNN". For example, "012345678" shows as "01 234
             ' 5678".
-            hnumcaisse = Left(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3).PadLeft(9, "0"), 2) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3).PadLeft(9, "0"), 3, 3) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3).PadLeft(9, "0"), 6, 4)
+            hnumcaisse = Microsoft.VisualBasic.Left(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3).PadLeft(9, "0"), 2) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3).PadLeft(9, "0"), 3, 3) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3).PadLeft(9, "0"), 6, 4)
             Label1.Text = "Flux envoyé à " & hnumcaisse
 
         End If
@@ -207,7 +207,7 @@ Public Class choixat
     Private Sub Option2_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Option2.CheckedChanged
         If eventSender.Checked Then
             Dim fnumcaisse As String
-            fnumcaisse = Left(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6).PadLeft(9, "0"), 2) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6).PadLeft(9, "0"), 3, 3) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6).PadLeft(9, "0"), 6, 4)
+            fnumcaisse = Microsoft.VisualBasic.Left(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6).PadLeft(9, "0"), 2) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6).PadLeft(9, "0"), 3, 3) & " " & Mid(Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(6).PadLeft(9, "0"), 6, 4)
             Label1.Text = "Flux envoyé à " & fnumcaisse
 
         End If

@@ -10,7 +10,7 @@ Imports Teleservices.structures_publiques_cartevitale
 Imports Teleservices.Vitale_declaration
 
 Namespace ZenveLio
-Module donfds
+Public Module donfds
 	
 	Public wmajornuitferie As Double
 	

@@ -150,14 +150,14 @@ Partial Public Class frmparspecia
 		controle = True
 		If Text1.Text <> "" Then
 			If Not IsNumeric(Text1.Text) Then
-				afficherPopUp("Entrez une durée valide pour le contexte particulier", popupErreurType.warning)
+				teleservices_librairie.afficherPopUp("Entrez une durée valide pour le contexte particulier", popupErreurType.warning)
 				controle = False
 				Exit Function
 			End If
 		End If
 		If Text2.Text <> "" Then
 			If Not IsNumeric(Text2.Text) Then
-				afficherPopUp("Entrez une durée valide pour le contexte particulier", popupErreurType.warning)
+				teleservices_librairie.afficherPopUp("Entrez une durée valide pour le contexte particulier", popupErreurType.warning)
 				controle = False
 				Exit Function
 			End If
@@ -168,12 +168,12 @@ Partial Public Class frmparspecia
 			If Text3.Text = "" Then Text3.Text = 0
 			If Text4.Text = "" Then Text4.Text = 999
 			If Not IsNumeric(Text3.Text) Then
-				afficherPopUp("Entrez un age valide", popupErreurType.warning)
+				teleservices_librairie.afficherPopUp("Entrez un age valide", popupErreurType.warning)
 				controle = False
 				Exit Function
 			End If
 			If Not IsNumeric(Text4.Text) Then
-                afficherPopUp("Entrez un age valide", popupErreurType.warning)
+                teleservices_librairie.afficherPopUp("Entrez un age valide", popupErreurType.warning)
                 controle = False
                 Exit Function
             End If
@@ -187,11 +187,11 @@ Partial Public Class frmparspecia
             If Text6.Text = "" Then Text6.Text = 0
             If Text5.Text = "" Then Text5.Text = 999
             If Not IsNumeric(Text5.Text) Then
-                afficherPopUp("Entrez un age valide", popupErreurType.warning)
+                teleservices_librairie.afficherPopUp("Entrez un age valide", popupErreurType.warning)
                 controle = False
             Else
                 If Not IsNumeric(Text6.Text) Then
-                    afficherPopUp("Entrez un age valide", popupErreurType.warning)
+                    teleservices_librairie.afficherPopUp("Entrez un age valide", popupErreurType.warning)
                     controle = False
                 Else
 
@@ -214,7 +214,7 @@ Partial Public Class frmparspecia
         rs = bdd.OpenRecordset(sql, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         Dim idx As Short
         If rs.EOF = True And rs.EOF = True Then
-            afficherPopUp("Aucune spécialité n'existe", popupErreurType.warning)
+            teleservices_librairie.afficherPopUp("Aucune spécialité n'existe", popupErreurType.warning)
             Me.Close()
             Exit Sub
         Else

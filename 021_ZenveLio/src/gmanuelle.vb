@@ -636,7 +636,7 @@ erreur_rez:
                                             End If
                                         End If
                                     Case "CODECOUVERTURE"
-                                        J = Trim(voirald(benec, date_de_reference_AMO, date_de_reference_AMO)) & Trim(voirsitu(benec, VITALE.benef(benec).Fields(VITALE_SITUATION), date_de_reference_AMO, date_de_reference_AMO))
+                                        J = Trim(interface_entree_vitale.voirald(benec, date_de_reference_AMO, date_de_reference_AMO)) & Trim(voirsitu(benec, VITALE.benef(benec).Fields(VITALE_SITUATION), date_de_reference_AMO, date_de_reference_AMO))
                                     Case "NOMASSURE", "NOMASSU"
                                         J = patient(indpat).nomass
                                     Case "PRENOMASSURE", "PRENOMASSU"

@@ -58,7 +58,7 @@ Module impfds
     ''' Returns the definition index i whose colno(i) equals the display position colonne. Returns
     ''' -1 when no definition maps to it and 0 when the layout has never been loaded.
     ''' </summary>
-    Public Function champdelacolonne(ByRef tableau As colaff, ByRef colonne) As Short
+    Public Function champdelacolonne(ByRef tableau As colaff, ByRef colonne As Object) As Short
         Dim i As Short
         If tableau.nbcol = 0 Then
             champdelacolonne = 0
@@ -74,7 +74,7 @@ Module impfds
             champdelacolonne = -1
         End If
     End Function
-    Public Function contenulistview(ByRef liste, ByRef selitem, ByRef tableauc As colaff, ByRef tableau As champaff, ByRef champbase As String) As String
+    Public Function contenulistview(ByRef liste As Object, ByRef selitem As Object, ByRef tableauc As colaff, ByRef tableau As champaff, ByRef champbase As String) As String
         Dim colcher As Integer
 
         colcher = colonneduchamp(tableauc, tableau, champbase)
@@ -107,7 +107,7 @@ Module impfds
         Next i
         colonneduchamp = -1
     End Function
-    Public Sub charge_ecran_liste(ByRef Champ, ByRef tableauc As colaff, ByRef tableau As champaff, ByRef champbase As String, ByRef lstv)
+    Public Sub charge_ecran_liste(ByRef Champ As Object, ByRef tableauc As colaff, ByRef tableau As champaff, ByRef champbase As String, ByRef lstv As Object)
         ' charge le chmap <champ> avec le contenu de la listview <lstv> dont le champ
         ' est <champbase> en tenant compte de la disposition des colonnes du tableau
         ' <tableauc> qui est alimenté par lecture de TCLISTES.INI
@@ -556,7 +556,7 @@ fin:
     ''' Takes the header text of a clicked column. The matching definition gives the primary key
     ''' coltri1 and, when set, the secondary key coltri2 prefixed with ", ".
     ''' </summary>
-    Public Sub inittri(ByRef colh, ByRef colaffa As colaff, ByRef triencoursa, ByRef triencours2a, ByRef descencoursa)
+    Public Sub inittri(ByRef colh As Object, ByRef colaffa As colaff, ByRef triencoursa As Object, ByRef triencours2a As Object, ByRef descencoursa As Object)
         ' détermine le champ de tri fonction de la colonne colh
         Dim i As Short
         Dim Triprecedent As String

@@ -22,11 +22,11 @@ Public Module interface_entree_tarifs
             reponse = InputBox("Indiquez votre montant personnel en Euros pour l'acte '" & act & "' : ", "TransCAM", zerorsinull(rs_select.Fields("montant")).ToString("0.00"))
             If reponse <> "" Then
                 effaceTest = False
-                If CCAM_ActeExiste(Today, rs_select.Fields("code_acte").Value) Then
+                If CCAMmod.CCAM_ActeExiste(Today, rs_select.Fields("code_acte").Value) Then
                     ' This compares against the amount still stored, so it must run before the
                     ' Edit below overwrites it. When the stored amount equals the CCAM amount, the
                     ' original is kept as a second row after the update.
-                    If CCAM_RecupMontant(rs_select.Fields("code_acte").Value, Defaut_Activite, Defaut_Phase, datePrestation, complementPrestation) = rs_select.Fields("montant").Value Then
+                    If CCAMmod.CCAM_RecupMontant(rs_select.Fields("code_acte").Value, Defaut_Activite, Defaut_Phase, datePrestation, complementPrestation) = rs_select.Fields("montant").Value Then
                         effaceTest = True 'le montant qui est remplacé est le montant ccam initial: on le stocke dans la table de saisie si on a supprimé le montant personnel
                     End If
                 End If
@@ -44,8 +44,8 @@ Public Module interface_entree_tarifs
                     rs_select.Fields("code_acte").Value = act
                     rs_select.Fields("activite").Value = Defaut_Activite
                     rs_select.Fields("phase").Value = Defaut_Phase
-                    rs_select.Fields("libelle").Value = CCAM_RecupLibelle(False, act)
-                    rs_select.Fields("libelle_long").Value = CCAM_RecupLibelle(True, act)
+                    rs_select.Fields("libelle").Value = CCAMmod.CCAM_RecupLibelle(False, act)
+                    rs_select.Fields("libelle_long").Value = CCAMmod.CCAM_RecupLibelle(True, act)
                     rs_select.Fields("montant").Value = montant
                     rs_select.Fields("acteperso").Value = True
                     rs_select.Fields("frequence").Value = 0

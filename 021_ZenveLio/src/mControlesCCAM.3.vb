@@ -38,7 +38,7 @@ Partial Module mControlesCCAM
                         ' designates a real line.
                         If saisiefse(i).prestfac(j) = 0 Then Exit For
                         If facfse.prest(saisiefse(i).prestfac(j)).prestaCCAM = True Then
-                            If CCAM_ActeExiste(saisiefse(i).datesaisie, facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed) = False Then
+                            If CCAMmod.CCAM_ActeExiste(saisiefse(i).datesaisie, facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed) = False Then
                                 suppressionerreurs = True
                             End If
                         End If

@@ -59,7 +59,7 @@ Partial Module mControlesCCAM
                     Select Case wcontrole
                         Case 0, 1 'code acte existe
                             If wcontrole = 0 Then
-                                controle_ok = CCAM_ActeExiste(date_prestation, facfse.wprestCCAM(wprestligne).wacteCCAM)
+                                controle_ok = CCAMmod.CCAM_ActeExiste(date_prestation, facfse.wprestCCAM(wprestligne).wacteCCAM)
                             Else
                                 controle_ok = CC8(date_prestation, facfse.wprestCCAM(wprestligne).wacteCCAM)
                             End If
@@ -620,7 +620,7 @@ i_suivant:
                         Case 37
 
                         Case 38
-                            facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = CCAM_DentOK(facfse.wprestCCAM(wprestligne).wdetaildent)
+                            facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = CCAMmod.CCAM_DentOK(facfse.wprestCCAM(wprestligne).wdetaildent)
                             If Not facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok Then
                                 Call AjouterForcage("", wprestligne, wcontrole)
                             End If

@@ -135,7 +135,7 @@ Module mControlesCCAM
                     MsgBox("Entente préalable avec date invalide")
                     Return (-1)
                 Else
-                    If facfse.wprest(j).wep = "1" And DateDiff(DateInterval.Day, facfse.wprest(j).wdatep, facfse.ident.datfse) < 10 Then
+                    If facfse.wprest(j).wep = "1" And DateDiff(DateInterval.Day, CDate(facfse.wprest(j).wdatep), facfse.ident.datfse) < 10 Then
                         rep = MsgBox("Entente préalable avec date invalide", MsgBoxStyle.OkCancel)
                         Return (-1)
                     End If
@@ -333,17 +333,17 @@ Module mControlesCCAM
     ' Description : Ajouter une erreur forçable au tableau de forçage, elles n'ont pas à être forcées ici mais pourront empêcher
     ' le passage de la prestation via la fonction forcageOK qui est testée juste après et concerne le suivi des prestas en cours ici.
     ' ---------------------------------------------------------------
-    Public Sub AjouterForcage(ByRef pDonnee As String, ByRef z As Integer, ByRef nControle As Integer, ByRef pMessage As String)
+    Public Sub AjouterForcage(ByRef pDonnee As String, ByRef z As Integer, ByRef nControle As Integer, Optional ByRef pMessage As String = "")
         ' Entries are 1-based and appended one at a time. This module never resets the counter.
         nForcages = nForcages + 1
-        ReDim Preserve tForcages(nForcages)
-        tForcages(nForcages).Wligne = z
-        tForcages(nForcages).controle = nControle
+        ReDim Preserve tForcages_Renamed(nForcages)
+        tForcages_Renamed(nForcages).Wligne = z
+        tForcages_Renamed(nForcages).controle = nControle
         ' If no message is given, the slot's stored text is used, followed by the data value.
         If Len(pMessage) = 0 Then
-            tForcages(nForcages).libelle = facfse.wprestCCAM(z).tControles(nControle).Texte + pDonnee
+            tForcages_Renamed(nForcages).libelle = facfse.wprestCCAM(z).tControles(nControle).Texte + pDonnee
         Else
-            tForcages(nForcages).libelle = pMessage
+            tForcages_Renamed(nForcages).libelle = pMessage
         End If
     End Sub
     ' ---------------------------------------------------------------
@@ -360,8 +360,8 @@ Module mControlesCCAM
         Dim okok As Boolean = True
 
         For z = 1 To nForcages
-            If facfse.wprestCCAM(tForcages(z).Wligne).tControles(tForcages(z).controle).Forcable Then
-                If Not facfse.wprestCCAM(tForcages(z).Wligne).tControles(tForcages(z).controle).Force Then
+            If facfse.wprestCCAM(tForcages_Renamed(z).Wligne).tControles(tForcages_Renamed(z).controle).Forcable Then
+                If Not facfse.wprestCCAM(tForcages_Renamed(z).Wligne).tControles(tForcages_Renamed(z).controle).Force Then
                     okok = False
                     Exit For
                 End If

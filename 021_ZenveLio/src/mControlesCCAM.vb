@@ -233,7 +233,7 @@ Partial Module mControlesCCAM
                         ' A zero index ends the list of invoice lines for this entry.
                         If saisiefse(i).prestfac(j) = 0 Then Exit For
                         If facfse.prest(saisiefse(i).prestfac(j)).prestaCCAM = True Then
-                            If CCAM_ActeExiste(saisiefse(i).datesaisie, facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed) = False Then
+                            If CCAMmod.CCAM_ActeExiste(saisiefse(i).datesaisie, facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed) = False Then
                                 PrestaSansCCAMEnGTA = True
                             End If
                         End If

@@ -1,5 +1,4 @@
 Option Compare Text
-Imports System.String
 Imports DAO
 Imports System.Data.OleDb
 Imports Teleservices

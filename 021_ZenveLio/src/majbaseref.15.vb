@@ -68,8 +68,8 @@ Partial Module majbaseref
         Call nettoyerPrixprestation("APC", CDate("01/11/2023"))
         ' The nettoyerPrixprestation call just above, with the same 01/11/2023 date, runs only for
         ' APC. APV shares this specialty list and prices but gets no such call first.
-        majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 0, pridavik.5, True, 9, 35, 19.06, CDate("01/11/2023"), CDate("31/12/3999"))
-        majbase_majPrixActeListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 0, pridavik.5, True, 9, 35, 19.06, CDate("01/11/2023"), CDate("31/12/3999"))
+        majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 0, 56.5, True, 9, 35, 19.06, CDate("01/11/2023"), CDate("31/12/3999"))
+        majbase_majPrixActeListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 0, 56.5, True, 9, 35, 19.06, CDate("01/11/2023"), CDate("31/12/3999"))
         ' rajout 11,3 € → 67,8 €
         majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 96, 67.8, True, 9, 35, 19.06, CDate("01/11/2023"), CDate("31/12/3999"))
         ' 56.5 € + 11.3 € = 67.8 €, which is also 56.5 € × 1.2. APC and APV are written as pairs

@@ -177,12 +177,12 @@ Partial Module majbaseref
                                     ByVal specia As Integer, _
                                     ByVal zonetarif As Integer, _
                                     ByVal prixconv As Double, _
-                                    ByVal prixauto As Double, _
-                                    ByVal convention As Integer, _
-                                    ByVal majornuit As Double, _
-                                    ByVal majordjf As Double, _
-                                    ByVal debutvalid As DateTime, _
-                                    ByVal finvalid As DateTime, _
+                                    Optional ByVal prixauto As Double = 0, _
+                                    Optional ByVal convention As Integer = 9, _
+                                    Optional ByVal majornuit As Double = 0, _
+                                    Optional ByVal majordjf As Double = 0, _
+                                    Optional ByVal debutvalid As DateTime = #1/1/1900#, _
+                                    Optional ByVal finvalid As DateTime = #12/31/3999#, _
                                     Optional ByVal selectionZoneTarifaire As Boolean = True, _
                                     Optional ByVal selectionConvention As Boolean = True, _
                                     Optional ByVal dansIntervalleDate As Boolean = True)
@@ -461,9 +461,9 @@ Partial Module majbaseref
                                          ByVal nonsoumisemtm As Boolean, _
                                          ByVal type As String, _
                                          ByVal typenomenclature As String, _
-                                         ByVal groupefonctgeneral As String, _
-                                         ByVal groupefonctdetail As String, _
-                                         ByVal codageaffine As Boolean)
+                                         Optional ByVal groupefonctgeneral As String = "", _
+                                         Optional ByVal groupefonctdetail As String = "", _
+                                         Optional ByVal codageaffine As Boolean = False)
 
         Dim rspr As Recordset
         interface_entree_tarifs.majActesModifies(code)
@@ -553,8 +553,8 @@ Partial Module majbaseref
                                         ByVal TRtheorAMPIN3 As Single, _
                                         ByVal TRtheorAMPI As Single, _
                                         ByVal TRtheorCRPCEN As Single, _
-                                        ByVal sdsmg As Boolean, _
-                                        ByVal actnatassmg As Boolean)
+                                        Optional ByVal sdsmg As Boolean = False, _
+                                        Optional ByVal actnatassmg As Boolean = False)
 
         Dim rspd As Recordset
         interface_entree_tarifs.majActesModifies(codeprestation)
@@ -656,14 +656,14 @@ Partial Module majbaseref
                                           ByVal conjointveuf As Boolean, _
                                           ByVal enfant As Boolean, _
                                           ByVal autreayantdroit As Boolean, _
-                                          ByVal da As Boolean, _
-                                          ByVal dm As Boolean, _
-                                          ByVal daed As Boolean, _
-                                          ByVal dmde As Boolean, _
-                                          ByVal ageminm As String, _
-                                          ByVal agemina As String, _
-                                          ByVal agemaxm As String, _
-                                          ByVal agemaxa As String)
+                                          Optional ByVal da As Boolean = False, _
+                                          Optional ByVal dm As Boolean = False, _
+                                          Optional ByVal daed As Boolean = False, _
+                                          Optional ByVal dmde As Boolean = False, _
+                                          Optional ByVal ageminm As String = "", _
+                                          Optional ByVal agemina As String = "", _
+                                          Optional ByVal agemaxm As String = "", _
+                                          Optional ByVal agemaxa As String = "")
         Dim rspq As Recordset
         interface_entree_tarifs.majActesModifies(codeprestation)
         sqlstr = "select * from prestaqual where codeprestation='" & Replace(codeprestation, "'", "''") & "'"

@@ -211,8 +211,8 @@ Partial Module majbaseref
                                ByVal sup As Boolean, _
                                ByVal exclups As Boolean, _
                                ByVal acteCCAM As Boolean, _
-                               ByVal justifexo As String, _
-                               ByVal natureassu As String)
+                               Optional ByVal justifexo As String = "", _
+                               Optional ByVal natureassu As String = "")
 
         If acteCCAM = True Then
             sqlstr = "select * from T153 where acteccam='" & Replace(prestation, "'", "''") & "' and (justifexo='' or justifexo is null) and (natureassu='' or natureassu is null)"

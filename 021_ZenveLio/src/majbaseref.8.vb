@@ -59,7 +59,7 @@ Partial Module majbaseref
             majbase_majsaisieactes(acte, sup, acte_saisi, CStr(Convert.ToInt32(listespecialites(t))), acte_equiv, prix_acte, coef_autorise, debutvalid, justePrix, False, False, "", "", "")
         Next
     End Sub
-    Sub majbase_majPrixActeListeSpecialites(prestation As String, sup As Boolean, specialites As String, zonetarif As Integer, prix_acte As Double, coef_autorise As Boolean, convention As Integer, majornuit As Double, majordjf As Double, debutvalid As Date, finvalid As Date)
+    Sub majbase_majPrixActeListeSpecialites(prestation As String, sup As Boolean, specialites As String, zonetarif As Integer, prix_acte As Double, coef_autorise As Boolean, convention As Integer, majornuit As Double, majordjf As Double, debutvalid As Date, Optional finvalid As Date = #12/31/3999#)
         Dim t As Integer
         Dim listespecialites As List(Of String)
         Dim ts As Boolean
@@ -98,7 +98,7 @@ Partial Module majbaseref
         Next
         Return listespecialites
     End Function
-    Sub majbase_majprestaassListe(prestaSecondaire As String, sup As Boolean, prestaSupport As String, specialites As String)
+    Sub majbase_majprestaassListe(prestaSecondaire As String, sup As Boolean, prestaSupport As String, Optional specialites As String = "0")
         Dim t As Integer
         Dim t2 As Integer
         Dim listesupports() As String

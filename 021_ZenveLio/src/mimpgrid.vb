@@ -420,7 +420,7 @@ Module mimpgrid
         End If
         largeurTot = 0
         For rajout = 0 To fgr.Columns.Count - 1
-            largeurTot = largeurTot + fgr.Columns(rajout).Width + 1
+            largeurTot = largeurTot + fgr.Columns(CInt(rajout)).Width + 1
         Next
         '--- Regler le bug de largeurs supérieures à 100%
         If largeurTot > fgr.Width Then
@@ -431,7 +431,7 @@ Module mimpgrid
         For rajout = 0 To fgr.Columns.Count - 1
             ' Each column's share of 100 is assigned to an Integer and rounded. For widths 100,
             ' 200 and 300 the base is 603, giving 17, 33 and 50.
-            tabcol(rajout) = (fgr.Columns(rajout).Width * 100) / largeurTot
+            tabcol(rajout) = (fgr.Columns(CInt(rajout)).Width * 100) / largeurTot
 
         Next
         fgselection = selection

@@ -36,7 +36,7 @@ Public Module Mmain
     Public Declare Function OpenProcess Lib "kernel32" (ByVal dwDesiredAccess As Integer, ByVal bInheritHandle As Integer, ByVal dwProcessId As Integer) As Integer
     Public Declare Function CloseHandle Lib "kernel32" (ByVal hObject As Integer) As Integer
 
-    Private Declare Function GetWindowsDirectory& Lib "kernel32" Alias "GetWindowsDirectoryA" (ByVal lpBuffer As String, ByVal nSize&)
+    Public Declare Function GetWindowsDirectory& Lib "kernel32" Alias "GetWindowsDirectoryA" (ByVal lpBuffer As String, ByVal nSize&)
     Public Declare Function SetFileAttributes& Lib "kernel32" Alias "SetFileAttributesA" (ByVal lpFileName As String, ByVal dwFileAttributes&)
 
     Public Const FILE_ATTRIBUTE_ARCHIVE = &H20
@@ -1867,7 +1867,7 @@ erreur:
     Public Function RecupererSpecialitePratEC() As String
 
         ' Padded to two digits: "7" becomes "07".
-        RecupererSpecialitePratEC = fonctionsCommunes.zerosivide(situcps(situec).Fields(13)).PadLeft(2, "0"c)
+        RecupererSpecialitePratEC = CStr(fonctionsCommunes.zerosivide(situcps(situec).Fields(13))).PadLeft(2, "0"c)
     End Function
     Public Function RecupererCategoriePratEC() As String
 

@@ -17,7 +17,7 @@ Module moduleValidationParametres
                                             ByRef DRE As Boolean)
         Dim w_en_erreur As Integer, wnocontratcomp As String
         ' Vérification de la situation, on force la PEC si tiers payant présent et non ALD
-        wnocontratcomp = nocontratcomp(paramsTiersPayant.index_beneficiaire, paramsTiersPayant.wdref, facfse.ident.en_AME)
+        wnocontratcomp = vbcartevitale.nocontratcomp(paramsTiersPayant.index_beneficiaire, paramsTiersPayant.wdref, facfse.ident.en_AME)
         ' VB And/Or do not short-circuit, so voirdroitscomp and getTypeCMU are both called every
         ' time. Inside the parentheses, And binds first, so the last alternative is (Not
         ' cmuabandon And type CMU). A CMU contract number or "       R" qualifies even after
@@ -147,7 +147,7 @@ Module moduleValidationParametres
             ' returns False.
             If paramsTiersPayant.avecVitale And tiersPayantAMO Then
                 If facfse.ident.autreSituationDeMigrant Then
-                    If Not referencehorsdroitsAMO(paramsTiersPayant.wdref, True, -1) Then
+                    If Not vbcartevitale.referencehorsdroitsAMO(paramsTiersPayant.wdref, True, -1) Then
                         tpAMO = True
                     End If
                 Else
@@ -775,7 +775,7 @@ Module moduleValidationParametres
                 facfse.ident.tpcomp = IIf(facfse.ident.tpAmc_b, "O", "N")
                 facfse.ident.avec_DRE = parametresVitale.DRE
                 facfse.ident.en_AME = parametresVitale.AME
-                valid_conv_compl = voircompmutuelle140(False, False)
+                valid_conv_compl = Mutuelles.voircompmutuelle140(False, False)
                 parametresVitale.tpAmc = facfse.ident.tpAmc_b
             End If
             facfse.ident.en_AME = parametresVitale.AME

@@ -415,7 +415,7 @@ Module mreglement
             ' leave amounts unchanged, 50.00 to pay with 20.00 and 15.00 already paid returns
             ' "15.00".
             facfse.ident.montanttotalregle = facfse.ident.montanttotalregle + conversiondevisetarif(CDbl(montantRegle))
-            montantRegle = conversiondevisepaiement(CDbl(montantAPayer) - facfse.ident.montanttotalregle).ToString("0.00")
+            montantRegle = mpaiements.conversiondevisepaiement(CDbl(montantAPayer) - facfse.ident.montanttotalregle).ToString("0.00")
             reglementpartiel = 0
             qtepai2035 = ereglement.nbpai
             ' A payment of type 99 still counts in montanttotalregle. Its amount and currency are

@@ -37,7 +37,7 @@ Module mtesttarifs
         Texte = Texte & facfse.prest(saisiefse(0).prestfac(indtesttt)).prixunitaire.ToString("0.00") & vbTab
         Texte = Texte & facfse.prest(saisiefse(0).prestfac(indtesttt)).baseremb.ToString("0.00") & vbTab
         Texte = Texte & saisiefse(0).ald & vbTab
-        Texte = Texte & voirald(benec, date_de_reference_AMO, date_de_reference_AMO) & vbTab
+        Texte = Texte & interface_entree_vitale.voirald(benec, date_de_reference_AMO, date_de_reference_AMO) & vbTab
         Texte = Texte & getCodeSituationADate(Nothing) & vbTab
         Texte = Texte & (facfse.prest(saisiefse(0).prestfac(indtesttt)).codjustif) & vbTab
         Texte = Texte & facfse.prest(saisiefse(0).prestfac(indtesttt)).tauxremb.ToString("0.00") & vbTab

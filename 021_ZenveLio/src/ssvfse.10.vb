@@ -183,7 +183,7 @@ FIN:
                 fsessv(indfsessv).Fields(4) = fsessv(indfsessv).Fields(4) & "1"
             End If
         End If
-        fsessv(indfsessv).Fields(1) = UCase(nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME))
+        fsessv(indfsessv).Fields(1) = UCase(vbcartevitale.nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME))
         If (facfse.ident.topcmu) And (facfse.ident.cc.modegestion <> 2) Or (facfse.ident.cc.modegestion <> 2 And facfse.ident.patientmedecinreferent) Or facfse.ident.tpcoordonne Then
             ' Ten characters, nine spaces then "M". This replaces the contract number, so the
             ' blank check at the end cannot fail on this path.
@@ -191,7 +191,7 @@ FIN:
         End If
 
 
-        If nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME) = NO_CONTRAT_AME And Not facfse.ident.en_AME And facfse.ident.cc.modegestion = 1 Then
+        If vbcartevitale.nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME) = NO_CONTRAT_AME And Not facfse.ident.en_AME And facfse.ident.cc.modegestion = 1 Then
         End If
 
         If facfse.ident.topcmu And Not mutuelles.choixcmusortant Then

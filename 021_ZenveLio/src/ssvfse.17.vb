@@ -169,19 +169,19 @@ Partial Public Module ssvfse
 
                         ' When the primary ALD+situation differs from the secondary one, both are
                         ' rated and the higher statutory rate is kept.
-                        If voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)) <> _
+                        If interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)) <> _
                             voiraldbis(benec, VITALE.benef(benec).Fields(VITALE_ALD), CDate(saisiefse(wwindfse1).datesaisie), CDate(saisiefse(wwindfse1).datesaisie)) & getCodeSituationBisADate(CDate(saisiefse(wwindfse1).datesaisie), CDate(saisiefse(wwindfse1).datesaisie)) Then
 
                             ' The primary result goes into locals so it can be restored. If this
                             ' lookup fails, the line keeps its earlier rate and coverage.
-                            resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
+                            resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
                                 Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 5, 2) & "/" & Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 1, 4), facfse.ident.datpres, facfse.ident.datfse, date_de_reference_AMO, acti_en_serie, facfse.prest(facfse.wprest(indicework).wnoprestfac).presta_Renamed, donfds.arrondi1(facfse.prest(facfse.wprest(indicework).wnoprestfac).coefficient / _
                                        facfse.prest(facfse.wprest(indicework).wnoprestfac).diviseur), VITALE.assure.Fields(VITALE_CODE_GESTION), coderegl, BM, coderegl2, vtauxrembhorsassure, tauxmemo1, tauxmemo2)
 
                             If resultat >= 0 Then
                                 ' Coverage is first set to the primary values and is switched to
                                 ' the secondary ones only if they win.
-                                saisiefse(wwindfse1).couvertureligne.ald = voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
+                                saisiefse(wwindfse1).couvertureligne.ald = interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
                                 saisiefse(wwindfse1).couvertureligne.situation = getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie))
 
                                 resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), voiraldbis(benec, VITALE.benef(benec).Fields(VITALE_ALD), CDate(saisiefse(wwindfse1).datesaisie), CDate(saisiefse(wwindfse1).datesaisie)) & getCodeSituationBisADate(CDate(saisiefse(wwindfse1).datesaisie), CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
@@ -215,18 +215,18 @@ Partial Public Module ssvfse
 
                             End If
                         Else
-                            resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
+                            resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
                             Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 5, 2) & "/" & Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 1, 4), facfse.ident.datpres, facfse.ident.datfse, date_de_reference_AMO, acti_en_serie, facfse.prest(facfse.wprest(indicework).wnoprestfac).presta_Renamed, donfds.arrondi1(facfse.prest(facfse.wprest(indicework).wnoprestfac).coefficient / _
                             facfse.prest(facfse.wprest(indicework).wnoprestfac).diviseur), VITALE.assure.Fields(VITALE_CODE_GESTION), coderegl, BM, coderegl2, facfse.prest(facfse.wprest(indicework).wnoprestfac).tauxremb, tauxmemo, facfse.wprest(indicework).wcodjustif)
-                            saisiefse(wwindfse1).couvertureligne.ald = voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
+                            saisiefse(wwindfse1).couvertureligne.ald = interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
                             saisiefse(wwindfse1).couvertureligne.situation = getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie))
 
                         End If
                     Else
-                        resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
+                        resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
                         Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 5, 2) & "/" & Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 1, 4), facfse.ident.datpres, facfse.ident.datfse, date_de_reference_AMO, acti_en_serie, facfse.prest(facfse.wprest(indicework).wnoprestfac).presta_Renamed, donfds.arrondi1(facfse.prest(facfse.wprest(indicework).wnoprestfac).coefficient / _
                         facfse.prest(facfse.wprest(indicework).wnoprestfac).diviseur), VITALE.assure.Fields(VITALE_CODE_GESTION), coderegl, BM, coderegl2, facfse.prest(facfse.wprest(indicework).wnoprestfac).tauxremb, tauxmemo, facfse.prest(facfse.wprest(indicework).wnoprestfac).codjustif)
-                        saisiefse(wwindfse1).couvertureligne.ald = voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
+                        saisiefse(wwindfse1).couvertureligne.ald = interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
                         saisiefse(wwindfse1).couvertureligne.situation = getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie))
 
 

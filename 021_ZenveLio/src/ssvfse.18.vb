@@ -299,7 +299,7 @@ Partial Public Module ssvfse
         ' These are captured before the card can be reread, so the comparison further down can
         ' detect changed complementary rights.
         noPolice = voirdroitscomp(benec, date_de_reference_AMC, facfse.ident.en_AME, Date.MinValue)
-        noAdherent = nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME)
+        noAdherent = vbcartevitale.nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME)
 
 
         Dim datelectvitale As String
@@ -351,7 +351,7 @@ Partial Public Module ssvfse
             If facfse.ident.en_CMU Or facfse.ident.mutuelleforcee Then
                 ' This is taken before a possible reread and written back afterwards, except for
                 ' reading type 2, so the CMU or forced contract number survives the reread.
-                noAdherentCMU = nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME)
+                noAdherentCMU = vbcartevitale.nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME)
                 If VITALE_TYPE_LECTURE = 0 Then
                     lire_carte_vitale(timer_vitale, dateFeuilleDeSoins, facfse.ident.mode_desynchro)
                 End If
@@ -397,7 +397,7 @@ Partial Public Module ssvfse
             End If
 
             If facfse.ident.topcmu And Not facfse.ident.en_CMU And Not cbvforcagecmu Then
-                If Not contratCMU140(benec, remp_gestion_cmu, facfse.ident.cc.modegestion, noingencli, noingencli2, zfd, "") Then
+                If Not vbcartevitale.contratCMU140(benec, remp_gestion_cmu, facfse.ident.cc.modegestion, noingencli, noingencli2, zfd, "") Then
                     Cursor.Current = Cursors.Default
                     VB.MsgBox("La carte VITALE a été relue et les droits CMU ont changé. Vérifiez les éléments et confirmez l'enregistrement")
                     ' Third-party payment flags are cleared and their "O"/"N" mirrors kept in step
@@ -417,7 +417,7 @@ Partial Public Module ssvfse
             End If
             If Not facfse.ident.topcmu And Not (siforcageAMO("N") And facfse.ident.cc.modegestion = 1) And Not cbvcontratmodifie Then
                 'on suppose que lont a deja lu la carte
-                If contratCMU140(benec, remp_gestion_cmu, facfse.ident.cc.modegestion, noingencli, noingencli2, zfd, "") Then
+                If vbcartevitale.contratCMU140(benec, remp_gestion_cmu, facfse.ident.cc.modegestion, noingencli, noingencli2, zfd, "") Then
                     ' This stops unless the management code is 10, 11 or 30. Code 31 passes unless
                     ' repcomplementaireseparee is 6; for example, 31 with 6 stops and 31 with 2
                     ' passes.
@@ -436,7 +436,7 @@ Partial Public Module ssvfse
             ' This is skipped for top_m_b or a forced mutual. When the new rights read "N",
             ' complementary third-party payment is switched off before stopping.
             If (voirdroitscomp(benec, date_de_reference_AMC, facfse.ident.en_AME, Date.MinValue) <> noPolice _
-      Or nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME) <> noAdherent) _
+      Or vbcartevitale.nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME) <> noAdherent) _
       And Not facfse.ident.top_m_b And Not facfse.ident.mutuelleforcee Then
                 Cursor.Current = Cursors.Default
                 VB.MsgBox("La carte VITALE a été relue et les droits ont changé. Vérifiez les éléments et confirmez l'enregistrement")

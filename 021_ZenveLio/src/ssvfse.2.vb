@@ -153,7 +153,7 @@ Partial Public Module ssvfse
 			datedujour = getDateLectureVitale(madate)
 
 			'Le 27/04/2020
-			If referencehorsdroitsAMO(datedujour, vitale_presente, -1) = True Then
+			If vbcartevitale.referencehorsdroitsAMO(datedujour, vitale_presente, -1) = True Then
 				'***************** Annulation du tiers payant   *********************************
 				'Modif 06/06/2014 : Ajour pour séjour hospitalier
                 If ((facfse.ident.autreSituationDeMigrant = True) Or (facfse.ident.avecAdr = True)) Then

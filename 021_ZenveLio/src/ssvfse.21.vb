@@ -7,7 +7,6 @@ Imports ZenveLio.Declarat
 Imports ZenveLio.Strfse
 Imports ZenveLio.Interface_FDS
 Imports ZenveLio
-Imports ZenveLio.Formsoin_interface
 Imports System.Windows.Forms
 Imports Teleservices
 

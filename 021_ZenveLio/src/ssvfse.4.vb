@@ -135,7 +135,7 @@ Partial Public Module ssvfse
                     ' together with modegestion = 1. Or does not short-circuit, so nocontratcomp
                     ' is always called.
                     If facfse.ident.topcmu And facfse.ident.cc.modegestion = 1 Or facfse.ident.tpcoordonne Or facfse.ident.patientmedecinreferent And facfse.ident.cc.modegestion = 1 _
-                        Or nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME) = NO_CONTRAT_AME And facfse.ident.cc.modegestion = 1 _
+                        Or vbcartevitale.nocontratcomp(benec, date_de_reference_AMC, facfse.ident.en_AME) = NO_CONTRAT_AME And facfse.ident.cc.modegestion = 1 _
                         Then
                         'pas de ligne 1330
                     Else

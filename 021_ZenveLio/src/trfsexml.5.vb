@@ -37,7 +37,7 @@ Partial Module trfsexml
                 VITALE.cbenef(indicebenef).nbmutuelle = 0
             End If
             'forcer les dates
-            Dim w As Integer = inddroitscomp140(indicebenef, date_de_reference_AMC)
+            Dim w As Integer = vbcartevitale.inddroitscomp140(indicebenef, date_de_reference_AMC)
             ' With blocks present but no index found, block 1 is overwritten rather than a new one
             ' added.
             If w = 0 And VITALE.cbenef(indicebenef).nbdonneescomp > 0 Then w = 1

@@ -3,7 +3,6 @@ Imports System.Windows.Forms
 Imports Microsoft.VisualBasic.Compatibility
 Imports System.Data.Odbc
 Imports Teleservices.VITALE_CONSTANTES
-Imports Fisigrille.Fisigrille
 Imports ZenveLio.structures_publiques_xml
 Imports Teleservices
 

@@ -50,7 +50,7 @@ Partial Module vbcartevitale
                     End If
                 Else
 
-                    afficherPopUp("Pas de 4 ??  " & Str(VITALE_NO_BLOC_ASSURE), popupErreurType.Avertissement)
+                    teleservices_librairie.afficherPopUp("Pas de 4 ??  " & Str(VITALE_NO_BLOC_ASSURE), popupErreurType.Avertissement)
                     Return False
                 End If
                 If ret < 0 Then Exit For
@@ -169,7 +169,7 @@ Partial Module vbcartevitale
 
                         ' An unknown block id aborts the read with whatever blocks were loaded so
                         ' far.
-                        afficherPopUp("Id de bloc inconnu ?", popupErreurType.Avertissement)
+                        teleservices_librairie.afficherPopUp("Id de bloc inconnu ?", popupErreurType.Avertissement)
 
                         Return False
 
@@ -361,7 +361,7 @@ Partial Module vbcartevitale
         structures_publiques_librairie.widentct = 0
         If Not recherche_OC(benec, saisiefse(0).datesaisie, TC2, VITALE.assure.Fields(VITALE_CODE_REGIME), VITALE.assure.Fields(VITALE_CAISSE_GESTIONNAIRE), VITALE.assure.Fields(VITALE_CENTRE_GESTIONNAIRE), "", codmut, nump, nums, structures_publiques_librairie.widentct, ermuti, acsVersionString) Then
             ' An unknown contract only warns; the ACS settings above stay in place.
-            afficherPopUp("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." + vbCr + vbLf + "Pas de tiers payant sur part AMC possible", popupErreurType.Avertissement)
+            teleservices_librairie.afficherPopUp("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." + vbCr + vbLf + "Pas de tiers payant sur part AMC possible", popupErreurType.Avertissement)
         End If
         Facfse.ident.topcmu = False
 

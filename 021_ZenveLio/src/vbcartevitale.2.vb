@@ -38,13 +38,13 @@ Partial Module vbcartevitale
 
 		' Only the Boolean result of this call is used. The indcmu value tested further down comes
 		' from the second contratCMU140 call.
-		topcontratCMU140 = contratCMU140(ind0:=CShort(parametresComplementaire.index_beneficiaire),
-										 indcmu:=tpcmu,
-										 tpcmu:=tpcmu,
-										 ntiers:=n,
-										 ntiers_voyant:=ntiers,
-										 dtref:=parametresComplementaire.dateDeReference,
-										 ams:="")
+		topcontratCMU140 = contratCMU140(CShort(parametresComplementaire.index_beneficiaire),
+										 tpcmu,
+										 tpcmu,
+										 n,
+										 ntiers,
+										 parametresComplementaire.dateDeReference,
+										 "")
 
 		' With neither a CMU nor an ACS contract, only the razcontratcomp defaults and the AMC
 		' number are kept.
@@ -62,28 +62,28 @@ Partial Module vbcartevitale
 		If UCase(parametresComplementaire.routage) = "RO" Then cdmodegestion = 1 Else If parametresComplementaire.routage <> "" Then cdmodegestion = 2
 		' For an ACS contract, the AMO and AMC tiers-payant flags are determined before the
 		' contract is positioned from the current wsnapmut record.
-		If (estcontratcompACS(index_beneficiaire:=CShort(parametresComplementaire.index_beneficiaire),
+		If (estcontratcompACS(indbenef:=CShort(parametresComplementaire.index_beneficiaire),
 							  en_AME:=Strfse.facfse.ident.en_AME) <> "") Then
 
-			determineTPACS(Strfse.facfse.ident.tpAmo_b, Strfse.facfse.ident.tpAmc_b)
+			TPACS.determineTPACS(Strfse.facfse.ident.tpAmo_b, Strfse.facfse.ident.tpAmc_b)
 			TPACS_positionnecontratCB(contrat:=parametresComplementaire.contrat,
 									  routage:=parametresComplementaire.routage,
 									  wsnapmut:=wsnapmut,
 									  forcageTopM:=parametresComplementaire.forcageTopM)
-			determinecontratACS(index_beneficiaire:=CShort(parametresComplementaire.index_beneficiaire),
+			determinecontratACS(indbenef:=CShort(parametresComplementaire.index_beneficiaire),
 								en_AME:=Strfse.facfse.ident.en_AME)
 
 		End If
 
 		' This step is skipped when the contract was modified, so a user-entered contract is never
 		' reclassified as CMU.
-		If (contratCMU140(ind0:=parametresComplementaire.index_beneficiaire,
-						  indcmu:=indcmu,
-						  tpcmu:=tpcmu,
-						  ntiers:=n,
-						  ntiers_voyant:=ntiers,
-						  dtref:=parametresComplementaire.dateDeReference,
-						  ams:="") _
+		If (contratCMU140(parametresComplementaire.index_beneficiaire,
+						  indcmu,
+						  tpcmu,
+						  n,
+						  ntiers,
+						  parametresComplementaire.dateDeReference,
+						  "") _
 			 And
 			 (Not Teleservices.structures_publiques_cartevitale.cbvcontratmodifie)) Then
 
@@ -180,8 +180,8 @@ Partial Module vbcartevitale
 			If parametresComplementaire.contrat <> "" Then
 				' The entitlement index is searched at the AMO reference date; 0 means no matching
 				' entitlement.
-				windcomp = inddroitscomp140(index_beneficiaire:=parametresComplementaire.index_beneficiaire,
-											prmdateref:=date_de_reference_AMO)
+				windcomp = inddroitscomp140(indicebenef:=parametresComplementaire.index_beneficiaire,
+											dateavoir:=date_de_reference_AMO)
 				If windcomp > 0 Then
 					If VITALE.cbenef(parametresComplementaire.index_beneficiaire).nbmutuelle > 0 Then
 						If parametresComplementaire.contrat = Trim(VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(windcomp).Fields(VITALE_MUT_IDENT)) Then
@@ -357,14 +357,14 @@ Partial Module vbcartevitale
 
 					' The index is recomputed here at the parameter reference date, not at the AMO
 					' date used above.
-					windcomp = inddroitscomp140(index_beneficiaire:=parametresComplementaire.index_beneficiaire,
-												prmdateref:=parametresComplementaire.dateDeReference)
+					windcomp = inddroitscomp140(indicebenef:=parametresComplementaire.index_beneficiaire,
+												dateavoir:=parametresComplementaire.dateDeReference)
 					If windcomp > 0 Then
 						If VITALE.cbenef(parametresComplementaire.index_beneficiaire).nbmutuelle > 0 Then
 							If Strfse.facfse.ident.cc.modegestion = 2 Then
 								forcecontratcomp(parametresComplementaire:=parametresComplementaire,
-												 dtfac:=date_de_reference_AMC,
-												 aiguillagefourni:="")
+												 dateavoir:=date_de_reference_AMC,
+												 compedi:="")
 								' mutuelleAnnulee is set only in separate mode when the card has
 								' mutuelle blocks.
 								parametresComplementaire.mutuelleAnnulee = True
@@ -393,8 +393,8 @@ Partial Module vbcartevitale
 								End If
 
 								forcecontratcomp(parametresComplementaire:=parametresComplementaire,
-												 dtfac:=date_de_reference_AMC,
-												 aiguillagefourni:="")
+												 dateavoir:=date_de_reference_AMC,
+												 compedi:="")
 								If Not recherche_OC(parametresComplementaire.index_beneficiaire,
 													parametresComplementaire.dateDeReference,
 													RTrim(parametresComplementaire.contrat),
@@ -410,8 +410,8 @@ Partial Module vbcartevitale
 						ElseIf (VITALE.cbenef(parametresComplementaire.index_beneficiaire).nbdonneescomp > 0) Then
 							If Strfse.facfse.ident.cc.modegestion = 2 Then
 								forcecontratcomp(parametresComplementaire:=parametresComplementaire,
-												 dtfac:=date_de_reference_AMC,
-												 aiguillagefourni:="")
+												 dateavoir:=date_de_reference_AMC,
+												 compedi:="")
 								' On the complementary-data path, the "N" forcing is added only
 								' when the convention lookup succeeds.
 								If Not recherche_OC(parametresComplementaire.index_beneficiaire,
@@ -427,8 +427,8 @@ Partial Module vbcartevitale
 													origine_contexte_conventionnel) Then widentct = -1 Else ajouteforcageAMO("N")
 							Else
 								forcecontratcomp(parametresComplementaire:=parametresComplementaire,
-												 dtfac:=date_de_reference_AMC,
-												 aiguillagefourni:="")
+												 dateavoir:=date_de_reference_AMC,
+												 compedi:="")
 								If Not recherche_OC(parametresComplementaire.index_beneficiaire,
 													parametresComplementaire.dateDeReference,
 													RTrim(parametresComplementaire.contrat),
@@ -445,8 +445,8 @@ Partial Module vbcartevitale
 						End If
 					Else
 						forcecontratcomp(parametresComplementaire:=parametresComplementaire,
-										 dtfac:=date_de_reference_AMC,
-										 aiguillagefourni:="")
+										 dateavoir:=date_de_reference_AMC,
+										 compedi:="")
 						If Not recherche_OC(parametresComplementaire.index_beneficiaire,
 											parametresComplementaire.dateDeReference,
 											RTrim(parametresComplementaire.contrat),
@@ -493,8 +493,8 @@ Partial Module vbcartevitale
 									parametresComplementaire.domaine = Strfse.facfse.ident.cc.domaine
 									parametresComplementaire.hote = Strfse.facfse.ident.cc.hote
 									forcecontratcomp(parametresComplementaire:=parametresComplementaire,
-													 dtfac:=date_de_reference_AMC,
-													 aiguillagefourni:=contratCMU)
+													 dateavoir:=date_de_reference_AMC,
+													 compedi:=contratCMU)
 								End If
 							End If
 						End If
@@ -623,8 +623,8 @@ Partial Module vbcartevitale
 
 						' The card block to update is found at the AMO reference date minus one
 						' year.
-						windcomp = inddroitscomp140(index_beneficiaire:=parametresComplementaire.index_beneficiaire,
-													prmdateref:=DateAdd(DateInterval.Year, (-1), date_de_reference_AMO))
+						windcomp = inddroitscomp140(indicebenef:=parametresComplementaire.index_beneficiaire,
+													dateavoir:=DateAdd(DateInterval.Year, (-1), date_de_reference_AMO))
 
 						If windcomp > 0 Then
 							VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(windcomp).Fields(VITALE_MUT_IDENT) =
@@ -703,12 +703,12 @@ Partial Module vbcartevitale
 
 							If Strfse.facfse.ident.cc.modegestion = 2 Then
 								' gestion séparée
-								windcomp = inddroitscomp140(index_beneficiaire:=parametresComplementaire.index_beneficiaire,
-															prmdateref:=DateAdd(DateInterval.Year, (-1), date_de_reference_AMC))
+								windcomp = inddroitscomp140(indicebenef:=parametresComplementaire.index_beneficiaire,
+															dateavoir:=DateAdd(DateInterval.Year, (-1), date_de_reference_AMC))
 							Else
 								' gestion coordonnée
-								windcomp = inddroitscomp140(index_beneficiaire:=parametresComplementaire.index_beneficiaire,
-															prmdateref:=DateAdd(DateInterval.Year, (-1), date_de_reference_AMO))
+								windcomp = inddroitscomp140(indicebenef:=parametresComplementaire.index_beneficiaire,
+															dateavoir:=DateAdd(DateInterval.Year, (-1), date_de_reference_AMO))
 							End If
 
 							' The user-facing parameters are written back into the card's

@@ -121,7 +121,7 @@ Partial Module vbcartevitale
 		' date_de_reference_AMO. An unreadable birth date does not exclude.
 		If structures_publiques_cartevitale.VITALE.benef(indb).Fields(structures_publiques_cartevitale.VITALE_QUALITE).PadLeft(2, "0"c) = "06" Then
 			If IsDate(cvdatejjmmaaaa(structures_publiques_cartevitale.VITALE.benef(indb).Fields(structures_publiques_cartevitale.VITALE_DATE_NAISSANCE))) Then
-				If DateDiff(DateInterval.Day, cvdatejjmmaaaa(structures_publiques_cartevitale.VITALE.benef(indb).Fields(structures_publiques_cartevitale.VITALE_DATE_NAISSANCE)), date_de_reference_AMO) > (16 * 365) + 4 Then Exit Function
+				If DateDiff(DateInterval.Day, CDate(cvdatejjmmaaaa(structures_publiques_cartevitale.VITALE.benef(indb).Fields(structures_publiques_cartevitale.VITALE_DATE_NAISSANCE))), date_de_reference_AMO) > (16 * 365) + 4 Then Exit Function
 			End If
 		End If
 		' Regimes 97, 98 and above 99 never qualify; 99 qualifies only for the listed centre, or

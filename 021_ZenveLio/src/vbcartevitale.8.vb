@@ -41,7 +41,7 @@ Namespace ZenveLio
                 dateReference = Now
             End If
             If Not IsDate(dateFeuilleDeSoin) Then
-                afficherPopUp("Date de la feuille de soins non numérique", popupErreurType.erreur)
+                teleservices_librairie.afficherPopUp("Date de la feuille de soins non numérique", popupErreurType.erreur)
                 enlecturevit = False
                 Exit Sub
             End If
@@ -232,7 +232,7 @@ Namespace ZenveLio
                                 ' A return other than the beneficiary block means the loop hit a
                                 ' negative return before finding benec beneficiary blocks.
                                 If ret <> VITALE_NO_BLOC_BENEFICIAIRE Then
-                                    afficherPopUp("Erreur de lecture carte vitale", popupErreurType.erreur)
+                                    teleservices_librairie.afficherPopUp("Erreur de lecture carte vitale", popupErreurType.erreur)
                                 Else
                                     VITALE.benef(benec) = InterfaceSSV.SSVBuffer2Bloc(tbv)
                                     If Not controle_donnees_vitale(benec) Then
@@ -252,7 +252,7 @@ Namespace ZenveLio
                             End If
                         End If
                     Else
-                        afficherPopUp("carte bizarre ", popupErreurType.erreur)
+                        teleservices_librairie.afficherPopUp("carte bizarre ", popupErreurType.erreur)
                     End If
                 Else
                     If Not timer_vitale Is Nothing Then

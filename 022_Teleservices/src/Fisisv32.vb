@@ -403,7 +403,7 @@ Public Module Fisisv32
     ''' becomes the message box title and the prefix of the file log line. Fnct is ByRef but is
     ''' never written here.
     ''' </summary>
-    Function TrapSSVError(ByVal err_Renamed As Integer, ByRef bDisplay As Short, Optional ByRef Fnct As String = "") As Integer
+    Function TrapSSVError(ByVal err_Renamed As Integer, Optional ByRef bDisplay As Short = 1, Optional ByRef Fnct As String = "") As Integer
 
         ' Gestion centralisée de l'affichage des erreurs
         ' Si le résultat ne fait pas état d'une erreur,

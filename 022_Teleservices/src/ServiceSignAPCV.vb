@@ -106,6 +106,10 @@ Namespace ServiceSignAPCV
     <XmlType([Namespace]:="http://www.sesam-vitale.fr/apcv/sign/1/0")>
     Public Class SignatureFactureType
         <XmlElement(DataType:="base64Binary")> Public Signature As Byte()
+        ''' <summary>The hash occurrence and the signatures of the FSE and of the DRE, as the care-sheet engine (021, Stockage.vb) adds them to the invoice.</summary>
+        <XmlIgnore()> Public occurrence As String
+        <XmlIgnore()> Public SignatureFSE As Byte()
+        <XmlIgnore()> Public SignatureDRE As Byte()
     End Class
 
     <XmlType([Namespace]:="http://www.sesam-vitale.fr/apcv/sign/1/0")>

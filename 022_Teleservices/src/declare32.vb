@@ -48,6 +48,14 @@ Public Module declare32
     Public saisiedetaillee As Boolean = False
     Public choixatencours As Boolean = False
 
+    ''' <summary>
+    ''' A string setting of an INI file ("" when absent).
+    ''' </summary>
+    Friend Function lireChaineIni(ByVal section As String, ByVal cle As String, ByVal fichier As String) As String
+        Dim buffer As String = Space(1024)
+        Return Left(buffer, GetPrivateProfileString(section, cle, "", buffer, 1024, fichier))
+    End Function
+
     Public Function GetWindowsDir() As String
         Dim buffer As String = Space(260)
         Dim n As Integer = GetWindowsDirectory(buffer, 260)

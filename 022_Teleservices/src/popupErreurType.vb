@@ -13,4 +13,21 @@ Public Enum popupErreurType
     erreur = 3
     erreurCritique = 4
     information_ok = 5
+        ' Names the care-sheet engine (021) uses
+        AUCUN = 0
+        information = info
+        informationnelle = info
+        popUpInfo = info
+        clibre = info
+        MsgBoxOK = information_ok
+        attention = avertissemnt
+        Avertissement = avertissemnt
+        warning = avertissemnt
+        AvertissementAvecValidation = avertissemnt
+        popError = erreur
+        ERREUR_BLOQUANTE = erreurCritique
+        popupErreurbloquant = erreurCritique
+        gravissime = erreurCritique
+        Critique = erreurCritique
+        Fatale = erreurCritique
 End Enum

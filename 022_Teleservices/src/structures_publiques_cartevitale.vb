@@ -50,6 +50,8 @@ Public Module structures_publiques_cartevitale
         typeCarteVitale_Normal
         typeCarteVitale_Demo
         typeCarteVitale_Test
+        provisoire = 3
+        MSA = 4
     End Enum
 
     ''' <summary>
@@ -112,35 +114,17 @@ Public Module structures_publiques_cartevitale
         ACS_B
         ACS_C
         AME 'Bénéficiaire État étranger
-        ' Noms employés par Teltarex (001)
-        aucunTypeCMU_ACS
-        cmuBase
-        cmuComplementaire
-        acs
-        acsA
-        acsB
-        acsC
-        acsBase
-        ltd
-        Complementaire_non_renseigne
-        CMU_C_Sans_renouvellement_D13_21
-        CMU_C_Sans_renouvellement_D13_25
-        CMU_C_Avec_renouvellement_D13_21
-        CMU_C_Avec_renouvellement_D13_25
-        Sortant_CMU_C_D20_88
-        Beneficiaire_ACS_Sans_Renouvellement_D13_25
-        Contrat_A
-        Contrat_B
-        Contrat_C
-        interruptionTravail
-        CMU
-        ALD
-        AT
-        SousMarinsPauvres
-        LPP
-        RegimeLocalAlasace
-        QuatrSpedidale
-        Aucun = Aucune
+        ' Names of the care-sheet engine (021)
+        CMU = 20
+        CMU_CAISSE_140 = 21
+        CMU_140_BIS = 22
+        CMU_140_SORTANTE = 23
+        CMU_REFERENCEE_140 = 24
+        CMU_AUTRE = 25
+        ACS = ACS_A
+        SANS_COMP = 26
+        RENOUV_MUT = 27
+        codeCmu = 28
     End Enum
 
     Public VITALE_TYPE_CARTE As Short
@@ -184,6 +168,8 @@ Public Module structures_publiques_cartevitale
         ErreurComplementaire_OK
         ErreurComplementaire_Annuler
         ErreurComplementaire_NePasMettreAJour
+        contratIncorrect = 3
+        numeroContrat = 4
     End Enum
 
 
@@ -665,16 +651,26 @@ Public Module structures_publiques_cartevitale
         Non_defini
         Non_accident
         En_accident
-        manquant
-        enAttente
+        ' Names of the care-sheet engine (021)
+        nonSaisie = Non_defini
+        non_renseigne = Non_defini
+        accidentDuTravail = En_accident
+        accident_du_travail = En_accident
+        nonAccident = Non_accident
+        pas_un_accident_du_travail = Non_accident
     End Enum
 
     Public Enum etatAld
         Non_defini
         Non_ald
         En_ald
-        manquant
-        enAttente
+        ' Names of the care-sheet engine (021): not answered, yes, no
+        alDPasSaisi = Non_defini
+        pas_renseigne = Non_defini
+        alDSaisi = En_ald
+        aldCritereDetresse = En_ald
+        alDPasENRapport = Non_ald
+        pasEnAld = Non_ald
     End Enum
 
     Public Structure patientcreationxml

@@ -47,9 +47,10 @@ Public Module structures_publiques_cps
         Aucun = 1
         Optam = 2
         OptamCo = 3
-        GENERAL = 4
-        Activee = 5
-        Inactive = 6
+        ' Coordination option of the practitioner's settings (021): N, O, C
+        eNormale = 10
+        eOsteopathe = 11
+        eChiropracteur = 12
     End Enum
 
     Public Class optionsPraticienStr
@@ -71,6 +72,10 @@ Public Module structures_publiques_cps
         Antilles
         Guyane_Reunion
         Mayotte
+        eTarifMetropole = Metropole
+        eTarifAntilles = Antilles
+        eTarifGuyaneReunion = Guyane_Reunion
+        eTarifMayotte = Mayotte
     End Enum
 
     Public Structure optionsPraticien
@@ -106,7 +111,12 @@ Public Module structures_publiques_cps
         Auxiliaire = 2
         Biologiste = 3
         Pharmacien = 4
-        estCPE = 5
+        ' Card types of the care-sheet engine (021, from dettypps)
+        Generaliste = 10
+        ActeDepense = 11
+        AutresActes = 12
+        Honoraires = 13
+        CPX = 14
     End Enum
 
     Public cps_values As Vitale_declaration.cps = Nothing

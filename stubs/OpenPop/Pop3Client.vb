@@ -31,6 +31,10 @@ Namespace OpenPop.Pop3
 
         Public estIMAP As Boolean = False
         Public imapClient As Global.Joshi.Utils.Imap.Imap = Nothing
+        ''' <summary>Set by the care-sheet engine (021 PopInterface.vb:30-32): trace wanted, the account, the trace file.</summary>
+        Public modeDiagnostic As Boolean = False
+        Public mailClient As String = ""
+        Public DiagFichier As String = ""
         Private ReadOnly pop As New MailKit.Net.Pop3.Pop3Client()
 
         Public Sub Connect(ByVal hote As String, ByVal port As Integer, ByVal useSsl As Boolean, ByVal delaiLecture As Integer, ByVal delaiEcriture As Integer, ByVal validation As RemoteCertificateValidationCallback)
@@ -55,6 +59,11 @@ Namespace OpenPop.Pop3
 
         Public Function GetMessage(ByVal numero As Integer) As Global.OpenPop.Mime.Message
             Return New Global.OpenPop.Mime.Message(GetMessageAsBytes(numero))
+        End Function
+
+        ''' <summary>The attachments of a message (021 PopInterface.vb:387).</summary>
+        Public Function GetPiecesJointes(ByVal numero As Integer) As List(Of Global.OpenPop.Mime.MessagePart)
+            Return GetMessage(numero).FindAllAttachments()
         End Function
 
         ''' <summary>
@@ -91,9 +100,27 @@ Namespace OpenPop.Mime
     ''' </summary>
     Public Class Message
         Public ReadOnly MessagePart As New MessagePart()
+        Private ReadOnly pieces As New List(Of MessagePart)
+
+        ''' <summary>The attachments, decoded, with their file name and Content-Description (021 PopInterface.vb:555).</summary>
+        Public Function FindAllAttachments() As List(Of MessagePart)
+            Return New List(Of MessagePart)(pieces)
+        End Function
 
         Public Sub New(ByVal octets As Byte())
-            Dim partie = TryCast(MimeKit.MimeMessage.Load(New IO.MemoryStream(octets)).Body, MimeKit.MimePart)
+            Dim mime = MimeKit.MimeMessage.Load(New IO.MemoryStream(octets))
+            For Each piece In mime.BodyParts.OfType(Of MimeKit.MimePart)()
+                If Not piece.IsAttachment AndAlso piece.FileName Is Nothing Then Continue For
+                Dim p As New MessagePart()
+                p.FileName = If(piece.FileName, "(no name)")
+                p.ContentDescription = piece.Headers(MimeKit.HeaderId.ContentDescription)
+                Using corps As New IO.MemoryStream()
+                    piece.Content.DecodeTo(corps)
+                    p.Body = corps.ToArray()
+                End Using
+                pieces.Add(p)
+            Next
+            Dim partie = TryCast(mime.Body, MimeKit.MimePart)
             If partie IsNot Nothing AndAlso partie.Content IsNot Nothing Then
                 Using corps As New IO.MemoryStream()
                     partie.Content.DecodeTo(corps)
@@ -105,6 +132,8 @@ Namespace OpenPop.Mime
 
     Public Class MessagePart
         Public Body As Byte()
+        Public FileName As String = ""
+        Public ContentDescription As String = ""
     End Class
 
 End Namespace
@@ -131,8 +160,19 @@ Namespace OpenPop.Mime.Header
         Public ReadOnly Property InReplyTo As New List(Of String)
         Public ReadOnly Property ContentType As System.Net.Mime.ContentType
         Public ReadOnly Property ContentDescription As String
+        ''' <summary>Every header by name (021 PopInterface.vb:265 reads ACTION, REPORTING-MTA...).</summary>
+        Public ReadOnly Property UnknownHeaders As New System.Collections.Specialized.NameValueCollection()
+        ''' <summary>The message as received (021 PopInterface.vb:474).</summary>
+        Public rawMessage As Byte()
 
         Friend Sub New(ByVal m As MimeKit.MimeMessage)
+            For Each h In m.Headers
+                UnknownHeaders.Add(h.Field.ToUpperInvariant(), h.Value)
+            Next
+            Using copie As New IO.MemoryStream()
+                m.WriteTo(copie)
+                rawMessage = copie.ToArray()
+            End Using
             Subject = m.Subject
             From = New RfcMailAddress(m.From.Mailboxes.Select(Function(b) b.Address).FirstOrDefault())
             [To].AddRange(m.To.Mailboxes.Select(Function(b) New RfcMailAddress(b.Address)))

@@ -856,6 +856,16 @@ EXPORT int GetFileTime(int h, struct filetime *created, struct filetime *accesse
     return 1;
 }
 
+/* The size of an open file: low 32 bits returned, high ones in *high. */
+EXPORT unsigned GetFileSize(int h, unsigned *high)
+{
+    struct stat st;
+    int fd = handle_fd(h);
+    if (fd < 0 || fstat(fd, &st) < 0) return 0xFFFFFFFFu;
+    if (high) *high = (unsigned)((unsigned long long)st.st_size >> 32);
+    return (unsigned)st.st_size;
+}
+
 /* A time left at zero stays as it is. */
 EXPORT int SetFileTime(int h, const struct filetime *created, const struct filetime *accessed, const struct filetime *written)
 {

@@ -1,0 +1,50 @@
+Option Strict Off
+Option Explicit On
+
+Imports ZenveLio.structures_publiques_librairie
+
+''' <summary>
+''' Recording a payment (interface_entree_reglement.enregistrerReglement): the acts of the sheet go
+''' to actes and the patient's payment to paiements, with no accounting export.
+''' </summary>
+<TestFixture>
+Public Class ReglementTests
+    Inherits BaseEssai
+
+    Protected Overrides Sub CreerTables()
+        db.Execute("CREATE TABLE actes (nofse LONG, DateFSE DATETIME, IdPS LONG, idpatient LONG, prixacte DOUBLE, monnaie TEXT(1), coefficient DOUBLE, quantite DOUBLE, diviseur DOUBLE, Prestation TEXT(10) COLLATE NOCASE, patient TEXT(50) COLLATE NOCASE)")
+        db.Execute("CREATE TABLE paiements (identpaiement LONG, nofse LONG, montantpaye DOUBLE, montantdu DOUBLE, montanttotal DOUBLE, novisite LONG, patient TEXT(50) COLLATE NOCASE, payeur TEXT(50) COLLATE NOCASE, hp TEXT(1), identps LONG, identpatient LONG, devise TEXT(1), datefds TEXT(10), datepaiement TEXT(10), datevisite TEXT(10), remisenbanque TEXT(10), banquepayeur TEXT(20), modereglement TEXT(2), typetierspayant TEXT(10))")
+        db.Execute("INSERT INTO paiements (identpaiement, nofse, montantpaye, patient) VALUES (7, 41, 23, 'MARTIN PAUL')")
+    End Sub
+
+    <Test>
+    Public Sub EnregistreActesEtPaiement()
+        NouvelleFeuille()
+        UnActe("G", "15/03/2024", 26.5, 26.5, 70)
+        Strfse.facfse.ident.nofse(1) = 42
+        Strfse.facfse.ident.mttotal = 26.5
+        ssvfse.nombrefse = 1
+        ' One payment by the patient, in cash (mode 0, stored as mode 1).
+        mreglement.listeIdentifiantsReglements.Clear()
+        mreglement.listeIdentifiantsReglements.AddRange(New Short() {1, 2, 3})
+        mreglement.ereglement.Initialize()
+        mreglement.ereglement.nbpai = 1
+        mreglement.ereglement.pai(1).montantpaye = 26.5
+        mreglement.ereglement.pai(1).payeur = "DUPONT JEANNE"
+        mreglement.ereglement.pai(1).modereg = 0
+        mreglement.ereglement.pai(1).monnaie = "E"
+        Dim params As New parametresSauvegardeReglement
+        params.nomCompletPatient = "DUPONT JEANNE"
+        params.dateFeuilleDeSoins = "15/03/2024"
+
+        interface_entree_reglement.enregistrerReglement(params, False, False)
+
+        Assert.AreEqual(1, CInt(Valeur("select count(*) from actes where nofse=42")))
+        Assert.AreEqual("G", Valeur("select Prestation from actes where nofse=42"))
+        Assert.AreEqual(26.5, CDbl(Valeur("select prixacte from actes where nofse=42")), 0.001)
+        Assert.AreEqual(8, CInt(Valeur("select identpaiement from paiements where nofse=42")))
+        Assert.AreEqual("DUPONT JEANNE", Valeur("select payeur from paiements where nofse=42"))
+        Assert.AreEqual(26.5, CDbl(Valeur("select montantpaye from paiements where nofse=42")), 0.001)
+        Assert.AreEqual("1", CStr(Valeur("select modereglement from paiements where nofse=42")))
+    End Sub
+End Class
