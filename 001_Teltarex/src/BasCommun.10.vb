@@ -115,8 +115,6 @@ Partial Module BasCommun
     ' Glossaire et sous-glossaire choisis en dernier (frmglossaire, frminsertglossaire).
     Public NumGlossaireMem As Short
     Public NumSousGlossaireMem As Short
-    ' Table choisie pour frmpartab.
-    Public typpar As Short
     ' Kilomètres du patient (indemnités kilométriques plaine, montagne, à pied-ski).
     Public nb_km_patient(2) As Integer
     ' Equivalents proposés par frmoptim : (0, i) médicament, (1, i) drapeaux, (2, i) ordre.

@@ -48,13 +48,13 @@ Namespace ZenveLio
 		Me.Command1.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
 		Me.Command1.Location = New System.Drawing.Point(8, 360)
 		Me.Command1.Name = "Command1"
-		Me.Command1.Size = New System.Drawing.Size(150, 25)
+		Me.Command1.Size = New System.Drawing.Size(180, 25)
 		Me.Command1.TabIndex = 1
 		Me.Command1.Text = "&Envoyer les lots en attente"
 		Me.Command2.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left, System.Windows.Forms.AnchorStyles)
-		Me.Command2.Location = New System.Drawing.Point(166, 360)
+		Me.Command2.Location = New System.Drawing.Point(196, 360)
 		Me.Command2.Name = "Command2"
-		Me.Command2.Size = New System.Drawing.Size(150, 25)
+		Me.Command2.Size = New System.Drawing.Size(180, 25)
 		Me.Command2.TabIndex = 2
 		Me.Command2.Text = "&Traiter les retours reçus"
 		Me.Command3.Anchor = CType(System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)

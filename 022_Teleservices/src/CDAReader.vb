@@ -79,6 +79,7 @@ Public Module CDAReader
     End Class
 
     Public Class clTraitementAuLongCours
+        Public id As String = ""
         Public code As String = ""
         Public medicament As String = ""
         Public posologie As String = ""

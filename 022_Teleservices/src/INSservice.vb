@@ -1134,4 +1134,20 @@ Public Module INSservice
         Return sb.ToString()
     End Function
 
+    ''' <summary>
+    ''' Takes an INSi answer kept in a file (an identity flow received otherwise than by a call)
+    ''' and shows the identity it gives as after a search.
+    ''' </summary>
+    Public Sub integrerFluxIdentite()
+        Using choix As New OpenFileDialog With {.Title = "Flux d'identité INSi", .Filter = "Flux INSi (*.xml)|*.xml"}
+            If choix.ShowDialog() <> DialogResult.OK Then Exit Sub
+            Try
+                handle_INS_response(choix.FileName)
+                afficheResultINS()
+            Catch ex As Exception
+                teleservices_librairie.afficherPopUp("Flux d'identité illisible : " & ex.Message, popupErreurType.erreur)
+            End Try
+        End Using
+    End Sub
+
 End Module

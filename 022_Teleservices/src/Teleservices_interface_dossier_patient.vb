@@ -18,4 +18,8 @@ Public Interface Teleservices_interface_dossier_patient
     Function getBasePatientSoftwareDirectory() As String
     Sub validerDocumentsRecusPatient(ByVal idPatient As String)
     Function estPatientMajAutoVSM(ByVal idPatient As String, ByRef diffInterval As Integer) As Boolean
+    ''' <summary>
+    ''' The INI file of the secure health mail settings (return address of each practitioner).
+    ''' </summary>
+    Function getConfigIniMsSante() As String
 End Interface

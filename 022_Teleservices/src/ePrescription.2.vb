@@ -114,7 +114,15 @@ Partial Public Module ePrescription
     ''' birth date (aaaa-mm-jj).
     ''' </summary>
     Public Function creerQrCodeEPrescription(ByVal identifiant As String, ByVal nom As String, ByVal prenom As String, ByVal dateNaissance As String) As String
-        Return "{""S"":{""V"":2,""ID"":""" & identifiant & """,""N"":""" & Replace(nom, """", "").PadRight(90) & """,""P"":""" & Replace(prenom, """", "").PadRight(90) & """,""D"":""" & dateNaissance & """}}"
+        Return "{""S"":{""V"":2,""ID"":""" & identifiant & """,""N"":""" & nomQrCode(nom) & """,""P"":""" & nomQrCode(prenom) & """,""D"":""" & dateNaissance & """}}"
+    End Function
+
+    ''' <summary>
+    ''' A name as the reader takes it: letters, digits, spaces and hyphens (any other sign becomes a
+    ''' space), on at least 90 characters.
+    ''' </summary>
+    Private Function nomQrCode(ByVal nom As String) As String
+        Return Text.RegularExpressions.Regex.Replace(If(nom, ""), "[^\p{L}\p{Nd} \-]", " ").PadRight(90)
     End Function
 
     ''' <summary>

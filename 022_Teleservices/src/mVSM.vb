@@ -27,6 +27,10 @@ Public Module mVSM
     Public afficherMrMmeMlle As Boolean = False
     Public afficherNomPrenomUtilises As Boolean = True
     Public afficherDateDeNaissanceAdultes As Boolean = False
+    ''' <summary>
+    ''' Prints the birth first names the INS gives under the card number.
+    ''' </summary>
+    Public afficherPrenomsDeNaissance As Boolean = False
 
 
     Public Function getRsPatientIxranix(ByRef cda As CDAReader.CDAFile, ByRef integ_bd As DAO.Database) As DAO.Recordset
@@ -833,6 +837,10 @@ Public Module mVSM
             graphic.drawString("Matricule INS : " & infosins.ins_histo.Item(0).num_identifiant & infosins.ins_histo.Item(0).cle & " (" & textNIR_NIA & ")" & textLieuNaissance, identifiant, BrushNoir, New RectangleF(100, PositionActuelle, PageSize.Width - 100, 20))
         End If
         PositionActuelle += 20
+        If afficherPrenomsDeNaissance AndAlso infosins IsNot Nothing AndAlso videsinothing(infosins.prenoms).Length > 0 Then
+            graphic.drawString("Prénoms de naissance : " & infosins.prenoms, identifiant, BrushNoir, New RectangleF(100, PositionActuelle, PageSize.Width - 100, 20))
+            PositionActuelle += 20
+        End If
 
         'Datamatrix INS et journal d'envoi
         If Not infosins Is Nothing Then

@@ -125,6 +125,33 @@ Public Module structures_publiques_cartevitale
         SANS_COMP = 26
         RENOUV_MUT = 27
         codeCmu = 28
+        ' Names Teltarex (001) uses
+        aucunTypeCMU_ACS = 29
+        cmuBase
+        cmuComplementaire
+        acsA
+        acsB
+        acsC
+        acsBase
+        ltd
+        Complementaire_non_renseigne
+        CMU_C_Sans_renouvellement_D13_21
+        CMU_C_Sans_renouvellement_D13_25
+        CMU_C_Avec_renouvellement_D13_21
+        CMU_C_Avec_renouvellement_D13_25
+        Sortant_CMU_C_D20_88
+        Beneficiaire_ACS_Sans_Renouvellement_D13_25
+        Contrat_A
+        Contrat_B
+        Contrat_C
+        interruptionTravail
+        ALD
+        AT
+        SousMarinsPauvres
+        LPP
+        RegimeLocalAlasace
+        QuatrSpedidale
+        Aucun = Aucune
     End Enum
 
     Public VITALE_TYPE_CARTE As Short
@@ -658,6 +685,9 @@ Public Module structures_publiques_cartevitale
         accident_du_travail = En_accident
         nonAccident = Non_accident
         pas_un_accident_du_travail = Non_accident
+        ' Names Teltarex (001) uses
+        manquant = 3
+        enAttente = 4
     End Enum
 
     Public Enum etatAld
@@ -671,6 +701,9 @@ Public Module structures_publiques_cartevitale
         aldCritereDetresse = En_ald
         alDPasENRapport = Non_ald
         pasEnAld = Non_ald
+        ' Names Teltarex (001) uses
+        manquant = 3
+        enAttente = 4
     End Enum
 
     Public Structure patientcreationxml

@@ -51,6 +51,10 @@ Public Module structures_publiques_cps
         eNormale = 10
         eOsteopathe = 11
         eChiropracteur = 12
+        ' Names Teltarex (001) uses
+        GENERAL = 4
+        Activee = 5
+        Inactive = 6
     End Enum
 
     Public Class optionsPraticienStr
@@ -117,6 +121,7 @@ Public Module structures_publiques_cps
         AutresActes = 12
         Honoraires = 13
         CPX = 14
+        estCPE = 5
     End Enum
 
     Public cps_values As Vitale_declaration.cps = Nothing
