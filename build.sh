@@ -7,3 +7,4 @@ make -s -C stubs/dorroro
 make -s -C stubs/FISIMAIL
 make -s -C stubs/dllapi
 dotnet build Teltarex.sln -nologo -v q -clp:ErrorsOnly
+bash 001_Teltarex/data/make-data.sh

@@ -21,6 +21,19 @@ case "$prog" in
   DradaVio) exe=017_DradaVio/src/bin/Debug/DradaVio.exe ;;
   HoteCommunication) exe=005_CommunicationLibrary/host/bin/Debug/HoteCommunication.exe ;;
   LanceurTeleAssistance) exe=020_LanceurTeleAssistance/src/bin/Debug/LanceurTeleAssistance.exe ;;
+  Teltarex|Compta|Comptabilite|Paramétrage|"Sauve Recup"|"Réparation Base"|"Maj Pgm")
+    # 001's seven programs run from C:\teltarex, where MainCommun reads Teltarex.ini beside the exe; the
+    # data (Teltarex.ini, tcsoin.ini, etalon\ and altybase\ from the templates) is laid out on first start.
+    d="$WIN_DRIVE_ROOT/c/teltarex"; data=001_Teltarex/data/bin
+    [ -f "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit 2>/dev/null)" ] && [ -d "$data" ] || bash build.sh || exit 1
+    if [ ! -d "$d/altybase" ]; then
+      mkdir -p "$d/altybase"
+      cp -rp "$data/etalon" "$d/" && cp -p "$data"/altybase/* "$d/altybase/"
+      for b in basecom basepat baseconsult basedocu basevar; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
+      cp "$data/Teltarex.ini" "$data/tcsoin.ini" "$d/"
+    fi
+    cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
+    exe="$d/$prog.exe" ;;
   *) echo "unknown program: $prog"; exit 2 ;;
 esac
 [ -f "$exe" ] || bash build.sh || exit 1

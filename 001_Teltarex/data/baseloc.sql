@@ -1,5 +1,7 @@
 -- baseloc.mdb: the template of each doctor's own base baseloc<N>.mdb (glossary, lists, tariffs).
 -- Made into baseloc.mdb by make-data.sh (the DAO stand-in's SQLite layout; proprietes.sql adds the table properties).
+-- Rows 0 and 1 of the data tables are the control rows the code falls back on (patient 1: no patient);
+-- row 100, their sep_demo, separates them from the user's rows, which the code numbers from 101.
 
 CREATE TABLE "version" ("num" LONG DEFAULT 0, "version" SHORT DEFAULT 0, "date" DATETIME, "commentaire" MEMO COLLATE NOCASE DEFAULT '', "flg" LONG DEFAULT 0, "euro" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "version.num" ON "version" ("num");

@@ -1,5 +1,7 @@
 -- basepat.mdb: the patients and everything billed to them.
 -- Made into basepat.mdb by make-data.sh (the DAO stand-in's SQLite layout; proprietes.sql adds the table properties).
+-- Rows 0 and 1 of the data tables are the control rows the code falls back on (patient 1: no patient);
+-- row 100, their sep_demo, separates them from the user's rows, which the code numbers from 101.
 
 CREATE TABLE "version" ("num" LONG DEFAULT 0, "version" SHORT DEFAULT 0, "date" DATETIME, "commentaire" MEMO COLLATE NOCASE DEFAULT '', "flg" LONG DEFAULT 0, "euro" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "version.num" ON "version" ("num");
@@ -10,7 +12,7 @@ CREATE UNIQUE INDEX "patient_data.num" ON "patient_data" ("num");
 CREATE INDEX "patient_data.nom-prenom" ON "patient_data" ("nom", "prenom");
 CREATE INDEX "patient_data.nom" ON "patient_data" ("nom");
 CREATE INDEX "patient_data.num_medecin" ON "patient_data" ("num_medecin");
-INSERT INTO "patient_data" ("num") VALUES (0), (1), (100);
+INSERT INTO "patient_data" ("num", "annule") VALUES (0, 0), (1, 0), (100, -1);
 CREATE TABLE "mutuelle_data" ("num" LONG DEFAULT 0, "num_patient" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "libelle" TEXT(255) COLLATE NOCASE DEFAULT '', "num_conv1" LONG DEFAULT 0);
 CREATE UNIQUE INDEX "mutuelle_data.num" ON "mutuelle_data" ("num");
 CREATE INDEX "mutuelle_data.num_patient" ON "mutuelle_data" ("num_patient");

@@ -22,6 +22,10 @@ Partial Module BBasFrmOrdonnance
     ''' </summary>
     Public Sub test(ByRef txt_deb As String, ByRef nb_t_bis As Integer, ByRef pt As Short, ByVal nb_t As Integer, ByVal t(,) As Integer)
         Dim flg As Boolean
+        ' med : la fiche med_bis_base du médicament pt de l'ordonnance en cours (NumMed vaut num * 10,
+        ' plus 5 pour l'agrément 1) ; un médicament qui n'y est pas ne répond à aucune ligne.
+        Dim med As DAO.Recordset = SelEnrNum(db_com, "med_bis_base", OrdonnanceEnCours.Medicament(pt - 1).NumMed \ 10)
+        If med Is Nothing OrElse med.EOF Then Exit Sub
 
         flg = False
         For i As Integer = 1 To nb_t

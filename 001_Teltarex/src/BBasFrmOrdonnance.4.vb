@@ -146,6 +146,25 @@ Partial Module BBasFrmOrdonnance
         sql = 3
         DupliqueTable_NomBase(SourceBase, SourceTable, DestinationBase, DestinationTable, sql)
     End Sub
+    ''' <summary>
+    ''' Version 8 : med_bis_base reçoit NumMed, la clé du médicament dans t00 de la base médicaments
+    ''' telle que MajMedBis l'écrit (num * 10, plus 5 pour l'agrément 1).
+    ''' </summary>
+    Public Sub MajV8MedBis()
+        Dim db As DAO.Database = Nothing
+        Dim rs As DAO.Recordset = Nothing
+        AjouteChamp_NomBase(NomCompletBaseCom, "med_bis_base", "NumMed", DAO.DataTypeEnum.dbText, 13, "")
+        OuvertureBase(db, NomCompletBaseCom)
+        OuvertureTable(db, rs, "med_bis_base")
+        Do Until rs.EOF
+            EditEnr(rs)
+            rs.Fields("NumMed").Value = CStr(rs.Fields("num").Value * 10 + If(Val("" & rs.Fields("agrement").Value) = 1, 5, 0))
+            UpdateEnr(rs)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        db.Close()
+    End Sub
     Public Sub MajV8MedCache(ByRef NomBaseLoc As String)
         Dim db As DAO.Database
         Dim rs As DAO.Recordset

@@ -199,7 +199,7 @@ Partial Module BBasFrmOrdonnance
                         Case "kg", "kilogramme"
                             ' Quantity per kg times the weight. For example, 10 per kg × 20 kg =
                             ' 200.
-                            .QuantitePatient = .QuantitePosoSemp() * patient.Poids
+                            .QuantitePatient = .QuantitePosoSemp * patient.Poids
                             .FlgControlable = patient.Poids > 0
                             If patient.Poids = 0 Then
                                 .LibelleNonControlable = "Poids NON SAISI"

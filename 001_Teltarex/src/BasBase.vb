@@ -231,7 +231,7 @@ Partial Module BasBase
 
         RechercheNomCompletBaseDansEtalon = ""
 
-        NomCourtBase = System.IO.Path.GetFileName(NomCompletBase)
+        NomCourtBase = System.IO.Path.GetFileName(Replace(NomCompletBase, "\", "/"))
         NomCompletBaseEtalon = NomCourtBase
 
         If InStr(NomCourtBase, "baseloc", CompareMethod.Text) > 0 Then NomCompletBaseEtalon = "baseloc" & ".mdb"
@@ -683,7 +683,7 @@ traite_err:
 
         Call OuvertureBase(db, NomCompletBase)
 
-        NomBase = System.IO.Path.GetFileNameWithoutExtension(NomCompletBase)
+        NomBase = System.IO.Path.GetFileNameWithoutExtension(Replace(NomCompletBase, "\", "/"))
 
         For i = 0 To db.TableDefs.Count - 1
             tdef = db.TableDefs.Item(i)
@@ -1227,7 +1227,7 @@ traite_err:
         If NomCompletBaseDestination = "" Then NomCompletBaseDestinationFichier = NomCompletBaseOrigine
 
         ' Example: for D:\data\pat.mdb the template copy is RepertoireTemp & "pat_.tmp".
-        NomCompletBaseEtalonCompacte = RepertoireTemp & System.IO.Path.GetFileNameWithoutExtension(NomCompletBaseOrigine) & "_.tmp"
+        NomCompletBaseEtalonCompacte = RepertoireTemp & System.IO.Path.GetFileNameWithoutExtension(Replace(NomCompletBaseOrigine, "\", "/")) & "_.tmp"
 
         ' The temporary name must be free because DAO CompactDatabase does not write over an
         ' existing file.
@@ -2108,7 +2108,7 @@ traite_err:
 
         Call AjoutePropriete(db, NomTable, "nom", DB_MEMO, NomTable)
 
-        Call AjoutePropriete(db, NomTable, "base", DB_MEMO, System.IO.Path.GetFileNameWithoutExtension(db.Name))
+        Call AjoutePropriete(db, NomTable, "base", DB_MEMO, System.IO.Path.GetFileNameWithoutExtension(Replace(db.Name, "\", "/")))
 
     End Sub
 

@@ -384,6 +384,8 @@ Partial Module BasCommun
 
     ' Message d'avancement dans la zone de texte d'une fenêtre d'attente.
     Public Sub MajTMessage(ByRef TMessage As Object, ByVal Message As String)
+        ' init_generale_teltarex et maj_version se lancent aussi sans fenêtre d'attente.
+        If TMessage Is Nothing Then Exit Sub
         TMessage.Text = Message
         TMessage.Refresh()
     End Sub

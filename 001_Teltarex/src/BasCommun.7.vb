@@ -23,7 +23,7 @@ Partial Module BasCommun
     '--- Médecins
     Public tbMedecin As DAO.Recordset
 
-    Public classe_base() As String
+    Public classe_base(9) As String
 
     Public Sub MajV8VarCache(ByRef NomBaseLoc As String)
         Dim dbcom As DAO.Database = Nothing
@@ -446,7 +446,7 @@ Partial Module BasCommun
         comp_situation = sNumsituation & "¤" & sLibsituation
     End Function
 
-    Public Function decomp_situation(ByVal sValueField As String, ByVal bLibelle As Boolean) As String
+    Public Function decomp_situation(ByVal sValueField As String, Optional ByVal bLibelle As Boolean = False) As String
         Dim posit As Short
         If Not bLibelle Then
             ' Only the first character is returned, so the number part must be one character long.

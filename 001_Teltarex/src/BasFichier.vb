@@ -81,9 +81,9 @@ Module BasFichier
     zzzEcritureDateFichier(NomCompletFichier, dateFichier)
   End Sub
 
-  Public Sub TestPresenceFichierObligatoire(ByRef NomCompletFichier As String)
-    zzzTestPresenceFichierObligatoire(NomCompletFichier)
-  End Sub
+  Public Function TestPresenceFichierObligatoire(ByRef NomCompletFichier As String) As Boolean
+    Return zzzTestPresenceFichierObligatoire(NomCompletFichier)
+  End Function
 
   '*******************************************************************************
   Public Function CompareNomFichiers(ByRef NomCompletFichier As String, ByRef NomCompletFichierAvecStar As String,
@@ -121,10 +121,10 @@ Module BasFichier
       End If
     End If
 
-    nomF = System.IO.Path.GetFileNameWithoutExtension(NomCompletFichier)
+    nomF = System.IO.Path.GetFileNameWithoutExtension(Replace(NomCompletFichier, "\", "/"))
     extensionF = ExtraitExtension(NomCompletFichier)
 
-    nomAvecstarF = System.IO.Path.GetFileNameWithoutExtension(NomCompletFichierAvecStar)
+    nomAvecstarF = System.IO.Path.GetFileNameWithoutExtension(Replace(NomCompletFichierAvecStar, "\", "/"))
     extensionAvecstarF = ExtraitExtension(NomCompletFichierAvecStar)
 
     ' A star counts only as the last character. InStr returns the first star, so "abc*" becomes
@@ -235,7 +235,7 @@ Erreur:
       For Each Sf In Tf.SubFolders
         ' Each subfolder is searched with the same file pattern as the top level, adding to the
         ' same list.
-        zzzListeFichiers(NomCompletRepertoireF & AjouteSlashRepertoire(Sf.Name) & System.IO.Path.GetFileName(NomCompletFichierF), ListeFichiers, True, False)
+        zzzListeFichiers(NomCompletRepertoireF & AjouteSlashRepertoire(Sf.Name) & System.IO.Path.GetFileName(Replace(NomCompletFichierF, "\", "/")), ListeFichiers, True, False)
       Next
     End If
     Exit Sub
@@ -954,7 +954,9 @@ Erreur:
       ' from the current folder. With CurDir "C:\temp", "docs\a.txt" becomes "C:\temp\docs\a.txt".
       ' ExtraitDisque calls this function again with CurDir, which already has a colon, so the
       ' recursion ends there.
-      If Left(zzzNomCompletFichier, 1) = "\" Then
+      If Left(zzzNomCompletFichier, 1) = "/" Then
+        ' A name given by the system here (the program's folder, CurDir) is already complete.
+      ElseIf Left(zzzNomCompletFichier, 1) = "\" Then
         zzzNomCompletFichier = ExtraitDisque(CurDir()) & Mid(zzzNomCompletFichier, 2)
       Else
         zzzNomCompletFichier = AjouteSlashRepertoire(CurDir()) & zzzNomCompletFichier
@@ -1084,8 +1086,9 @@ Erreur:
 
     NomRepertoireOrigineF = ExtraitRepertoire(NomCompletOrigine)
     NomRepertoireDestinationF = ExtraitRepertoire(NomCompletDestination)
-    NomFichierOrigine = System.IO.Path.GetFileName(NomCompletOrigine)
-    NomFichierDestination = System.IO.Path.GetFileName(NomCompletDestination)
+    ' Windows names: the file name follows the last \ (Path splits at / only on Linux).
+    NomFichierOrigine = System.IO.Path.GetFileName(Replace(NomCompletOrigine, "\", "/"))
+    NomFichierDestination = System.IO.Path.GetFileName(Replace(NomCompletDestination, "\", "/"))
 
     NomFichierF = System.IO.Path.GetFileNameWithoutExtension(NomFichierDestination)
     LibelleErreur = "Erreur dans le nom Destination: " & NomFichierDestination
@@ -1333,15 +1336,15 @@ Suite:
     MssgErreur(LibelleErreur, True, True, True)
   End Function
 
-  Private Sub zzzTestPresenceFichierObligatoire(ByRef NomCompletFichier As String, Optional ByRef TailleFichier As Object = Nothing)
+  Private Function zzzTestPresenceFichierObligatoire(ByRef NomCompletFichier As String, Optional ByRef TailleFichier As Object = Nothing) As Boolean
     Dim libelle As String = ""
 
-    If TestPresenceFichier(NomCompletFichier, libelle, TailleFichier) Then Exit Sub
+    If TestPresenceFichier(NomCompletFichier, libelle, TailleFichier) Then Return True
 
     libelle = "zzzTestPresenceFichier   " & NomCompletFichier & CrLf &
               AjouteCrLf(libelle)
     MssgErreur(libelle, True, True, True)
-  End Sub
+  End Function
 
   Public Function TailleFichier(ByRef NomCompletFichier As String) As Decimal
     Dim TailleF As Decimal

@@ -84,7 +84,7 @@ Partial Friend Class frmiris
 		Dim sQualite As String = "-1"
 		' Only the last character of the quality is kept, so "01" selects 1. An empty quality
 		' gives -1, which is no selection.
-		If VITALE.benef(structures_publiques_cartevitale.benec).Fields(structures_publiques_cartevitale.VITALE_QUALITE) <> "" Then sQualite = (Right(VITALE.benef(structures_publiques_cartevitale.benec).Fields(structures_publiques_cartevitale.VITALE_QUALITE), 1))
+		If VITALE.benef(structures_publiques_cartevitale.benec).Fields(structures_publiques_cartevitale.VITALE_QUALITE) <> "" Then sQualite = (Strings.Right(VITALE.benef(structures_publiques_cartevitale.benec).Fields(structures_publiques_cartevitale.VITALE_QUALITE), 1))
 		bascombo.SelItem(Val(sQualite), cqualite)
 		Dim ALDVitale As Object = voirald(structures_publiques_cartevitale.benec, structures_publiques_cartevitale.date_de_reference_AMO, structures_publiques_cartevitale.date_de_reference_AMO)
 		If ALDVitale <> "" Then

@@ -92,20 +92,20 @@ Partial Friend Class frmfse
                             indiceK = 0
                             sel_combo(cidk(indiceK), facfse.prest(i).presta_Renamed)
                             cidk(indiceK).Text = facfse.prest(i).presta_Renamed
-                            _nb_km(indiceK).Text = facfse.prest(i).quantite
-                            _nb_km(indiceK).Visible = True
+                            nb_km(indiceK).Text = facfse.prest(i).quantite
+                            nb_km(indiceK).Visible = True
                         Case "IKM"
                             indiceK = 1
                             sel_combo(cidk(indiceK), facfse.prest(i).presta_Renamed)
                             cidk(indiceK).Text = facfse.prest(i).presta_Renamed
-                            _nb_km(indiceK).Text = facfse.prest(i).quantite
-                            _nb_km(indiceK).Visible = True
+                            nb_km(indiceK).Text = facfse.prest(i).quantite
+                            nb_km(indiceK).Visible = True
                         Case "IKS"
                             indiceK = 2
                             sel_combo(cidk(indiceK), facfse.prest(i).presta_Renamed)
                             cidk(indiceK).Text = facfse.prest(i).presta_Renamed
-                            _nb_km(indiceK).Text = facfse.prest(i).quantite
-                            _nb_km(indiceK).Visible = True
+                            nb_km(indiceK).Text = facfse.prest(i).quantite
+                            nb_km(indiceK).Visible = True
 
                     End Select
 
@@ -452,7 +452,7 @@ Partial Friend Class frmfse
 
         End If
     End Sub
-    Private Sub ddate_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs)
+    Private Sub ddate_KeyPress(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyPressEventArgs) Handles ddate.KeyPress
         Dim KeyAscii As Short = CShort(Asc(eventArgs.KeyChar))
         Dim Index As Short = ddate.GetIndex(eventSender)
         date_keypress(ddate(Index), KeyAscii)
@@ -462,7 +462,7 @@ Partial Friend Class frmfse
             eventArgs.Handled = True
         End If
     End Sub
-    Private Sub ddate_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs)
+    Private Sub ddate_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles ddate.KeyUp
         Dim KeyCode As Short = CShort(eventArgs.KeyCode)
         Dim Shift As Short = CShort(eventArgs.KeyData \ &H10000)
         Dim Index As Short = ddate.GetIndex(eventSender)
@@ -564,7 +564,7 @@ Partial Friend Class frmfse
 
     End Sub
 
-    Private Sub taux_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs)
+    Private Sub taux_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles taux.Click
         Dim Index As Short = taux.GetIndex(eventSender)
         ' The rate can be forced only from tab 0 and only for non-CCAM acts.
         If ss_fse.SelectedIndex = 0 And Not facfse.prest(Index).prestaCCAM Then

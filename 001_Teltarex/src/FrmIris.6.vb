@@ -289,7 +289,7 @@ Partial Friend Class frmiris
                 ' In degraded mode, a card of type "02" cannot teletransmit.
                 If Medecin.type_carte = "02" Then fse_secu.Enabled = False
             End If
-            If Strfse.facfse.ident.avecAdr() Then
+            If Strfse.facfse.ident.avecAdr Then
                 x_ald.Enabled = False
                 lamo.Enabled = False
             Else

@@ -1,7 +1,6 @@
 Option Compare Text
 
 
-Imports Interop.Scripting
 Imports System.Data.OleDb
 Imports System.IO.Path
 Imports Microsoft.VisualBasic.Compatibility

@@ -11,7 +11,7 @@ Partial Friend Class FrmMdi
 
 #Region "Designer-declared controls"
 #End Region
-    Public Function maj_frm(ByRef f As Object, ByRef flag_efface As Short, Optional ByRef NomMenu As String = "", Optional ByRef flgCheck As Boolean = False) As Short
+    Public Function maj_frm(ByRef f As Object, Optional ByRef flag_efface As Short = 0, Optional ByRef NomMenu As String = "", Optional ByRef flgCheck As Boolean = False) As Short
         ' When child 298 is active and the RTF editor form is passed, return 0 at once and leave
         ' the menus and the Tag as they are.
         If (NumFrmChildActive = 298 And f.name = "EDITRTF") Then

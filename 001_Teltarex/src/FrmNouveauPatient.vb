@@ -25,6 +25,12 @@ Public Class FrmNouveauPatient
         Me.Hide()
     End Sub
 
+    ' Branché par New (AddHandler) ; OK sans carte y passe aussi : l'appelant interroge l'ADR.
+    Private Sub Adr_Button_Click(sender As System.Object, e As System.EventArgs)
+        useAdr = True
+        Me.Hide()
+    End Sub
+
     Private Sub DateNaissanceTextBox_TextChanged(sender As System.Object, e As System.EventArgs) Handles DateNaissanceTextBox.TextChanged
         ' Assigning Text raises TextChanged again. The loop only stops once trtdatechange returns
         ' the text unchanged.

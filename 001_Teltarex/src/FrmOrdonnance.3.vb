@@ -1,6 +1,5 @@
 Option Compare Text
 
-Imports Interop.TelService
 Imports TeleTransmission.TransmissionUtil
 Imports TeleTransmission
 Imports Telepaiement.PaiementUtil
@@ -305,7 +304,8 @@ Partial Friend Class FrmOrdonnance
 						Libelle = Libelle & "   Agrément : " & .LibelleAgrement & CrLf
 					End If
 					Libelle = Libelle & "   Prix de l'UCD : "
-					If .TypeBase = Medicament.BaseDonnee_Medicaments.Vidal Then
+					' Seule la base Vidal (VidalOrdonnanceLibrary) remplit PrixUcdSpecialite.
+					If vidal.VidalLibrary Then
 						Libelle = Libelle & VB6.Format(.PrixUcdSpecialite, "0.0000")
 					Else
 						Libelle = Libelle & VB6.Format(.PrixUcdUv, "0.0000")

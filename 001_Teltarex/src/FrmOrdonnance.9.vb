@@ -21,6 +21,14 @@ Partial Friend Class FrmOrdonnance
 
 #Region "Ouverture"
 
+    ' Fenêtre fille de FrmMdi, comme les autres écrans du dossier.
+    Public Sub New()
+        MyBase.New()
+        InitializeComponent()
+        Me.MdiParent = My.Forms.FrmMdi
+        My.Forms.FrmMdi.Show()
+    End Sub
+
     Private Sub FrmOrdonnance_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
         DebutFormLoad(Me, False)
         InitImprimante(Imprimante, Me.Name)
@@ -1005,7 +1013,6 @@ Partial Friend Class FrmOrdonnance
     ' impression (FlgApresImpression) le traitement du patient est relu, il la contient.
     Private Function EnregistreEtMajOrdonnance(ByRef Ordonnance As TypeOrdonnance, ByVal FlgApresImpression As Boolean) As Boolean
         If Ordonnance.NbMedicament = 0 Or ModeForm = 3 Then Return False
-        If Ordonnance.FlgStandard Then Ordonnance.AncienLibelleOrdoStandard = COrdoStandard.Text
         MajOrdonnance(Ordonnance)
         If Ordonnance.FlgStandard And COrdoStandard.Text <> "" Then Ordonnance.NomOrdo = COrdoStandard.Text
         If Not TransfertOrdonnanceMemoireBase(Ordonnance) Then Return False

@@ -484,7 +484,7 @@ Partial Friend Class frmdocument
 			Case bascommun.Med
 				_recherche_1.Enabled = True
 				tclasse.Visible = False
-			Case bascommun.para, bascommun.bio
+			Case bascommun.para, 13 ' 13 : biologie
 				_recherche_1.Enabled = False
 				tclasse.Visible = True
 		End Select

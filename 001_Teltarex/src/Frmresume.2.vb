@@ -305,12 +305,10 @@ L0:
 		End If
 		
 		If flg_recherche Then
-			lATX.SelectedText = sTexte
-			' Paragraph counters advance only for text that contains an RTF "\par".
-			If InStr(sTexte, "\par", CompareMethod.Text) <> 0 Then
-				ldossierrtfnumpar = ldossierrtfnumpar + 1
-				ldossierrtfcurpar = ldossierrtfcurpar + 1
-			End If
+			' Chaque texte ajouté est une ligne (un paragraphe) de la synthèse.
+			lATX.SelectedText = sTexte & vbLf
+			ldossierrtfnumpar = ldossierrtfnumpar + 1
+			ldossierrtfcurpar = ldossierrtfcurpar + 1
 			
 			' lNumDoc is 0 for plain text, such as headers and blank lines.
 			maj_ldossier(lNumDoc, ldossierrtfcurpar, ldossierrtfnumpar)

@@ -63,7 +63,12 @@ Partial Module basImprimante
         End If
 
 
-        measurementGraphics = pr.CreateMeasurementGraphics()
+        Try
+            measurementGraphics = pr.CreateMeasurementGraphics()
+        Catch ex As NotImplementedException
+            ' Mono ne donne pas de surface de mesure d'imprimante : celle d'une image en tient lieu.
+            measurementGraphics = Graphics.FromImage(New Bitmap(1, 1))
+        End Try
         If Imprimante.orientation = 1 Then
             pr.DefaultPageSettings.Landscape = False
         Else

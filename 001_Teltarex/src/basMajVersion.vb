@@ -385,7 +385,7 @@ Module basMajVersion
         Dim VersionBase As Short
         Dim DateFichierEtalon As Date
         If TestPresenceFichier(NomCompletBase, "", Nothing) Then
-            sNomBase = IO.Path.GetFileName(NomCompletBase)
+            sNomBase = IO.Path.GetFileName(Replace(NomCompletBase, "\", "/"))
             ' Any file whose name contains "baseloc", in any case, is compared with the single
             ' reference file baseloc.mdb.
             If InStr(sNomBase, "baseloc", CompareMethod.Text) > 0 Then

@@ -107,7 +107,7 @@ line_err:
 
     If m_controle = True Then
       ' A ribbon-type protection control is left untouched.
-      If TypeOf f.protection Is AxSSRibbon Then
+      If TypeName(f.protection) = "AxSSRibbon" Then
         Exit Sub
       End If
       f.protection.value = True

@@ -326,7 +326,7 @@ Module bascontrole
 	End Function
 
 	' controle de la saisie d'une date
-	Function date_cntl(ByRef ct As TextBox, ByRef part As Boolean, ByRef vide As Boolean, Optional ByRef ctrl_ante As Object = Nothing, Optional ByRef mille As Object = Nothing, Optional ByRef lunaire As Boolean = False, Optional ByRef ctrl_sct As Boolean = False, Optional ByRef sct As String = "") As Short
+	Function date_cntl(ByRef ct As TextBox, Optional ByRef part As Boolean = False, Optional ByRef vide As Boolean = False, Optional ByRef ctrl_ante As Object = Nothing, Optional ByRef mille As Object = Nothing, Optional ByRef lunaire As Boolean = False, Optional ByRef ctrl_sct As Boolean = False, Optional ByRef sct As String = "") As Short
 
 		' Returns -1 for an accepted date, otherwise 0 after a message box, with the saved Tag
 		' text restored unless ctrl_sct is set. With ctrl_sct, sct is checked instead and the

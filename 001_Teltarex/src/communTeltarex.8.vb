@@ -92,7 +92,7 @@ Partial Module communTeltarex
             If FlgMedecinRemplacant(iNumMed) Then '01082022 : On utilise la situation paramétrée pour une FDS remplacant
                 ' 15072022 : Le choix des CPS (différents de 1) n'a plus aucune influence. Ceci pourrait redevenir standard quand un remplaçant pourra avoir une situation2, 3, etc en exclusivité
                 Medecin.NumSituation = decomp_situation(tbMedecin.Fields("situation").Value)
-                If ZenveLio.Interface_entree_cps.chargerSituationCps(Medecin.NumSituation) Then
+                If ZenveLio.Interface_entree_cps.chargerSituationCps(Medecin.NumSituation, False, False) Then
                     ecccps = 0
                     Call Teleservices.declare32.WritePrivateProfileString("general", "lastcps", bloc1cps.Fields(5), tcecini)
                     ZenveLio.Interface_entree_librairie.initialisationParametresFeuilleDeSoins()

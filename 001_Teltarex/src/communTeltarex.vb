@@ -341,7 +341,7 @@ gestion_erreur:
         ' A state of 0 becomes -1 as soon as rights, a known type or a contract are present.
         If amc_etat = 0 And
            (parametresComplementaire.possedeDesDroitsComplementairesADateRefAMCb = True Or
-            parametresComplementaire.typeComplementaire <> enumTypeComplementaire.inconnue Or
+            parametresComplementaire.typeComplementaire <> structures_publiques_cartevitale.typeComplementaireEnum.Aucune Or
             Trim(parametresComplementaire.parametres.contrat) <> "") Then
             amc_etat = -1
         End If
@@ -352,7 +352,7 @@ gestion_erreur:
             amc_etat = 1
         End If
 
-        If parametresComplementaire.typeComplementaire <> enumTypeComplementaire.inconnue And parametresComplementaire.possedeDesDroitsComplementairesADateRefAMCb Then
+        If parametresComplementaire.typeComplementaire <> structures_publiques_cartevitale.typeComplementaireEnum.Aucune And parametresComplementaire.possedeDesDroitsComplementairesADateRefAMCb Then
             amc_etat = -1
         End If
 
@@ -575,12 +575,12 @@ gestion_erreur:
             End If
 
             nReKg = nReKg & " - N°: " & tbPatient.Fields("num").Value
-            ' The scheme and care pathway appear only in modes beyond Vitale-only.
-            If mode_fse_patient > modeSSV.modeVitaleUniquement Then
+            ' The scheme and care pathway appear only in an FSE mode (mode_fse_patient above 0).
+            If mode_fse_patient > structures_publiques_fse.eMode_fse.mode_aucune_FSE Then
                 nReKg = nReKg + " - Régime n°" + VITALE.assure.Fields(VITALE_CODE_REGIME)
             End If
             nReKg = nReKg & " "
-            If mode_fse_patient > modeSSV.modeVitaleUniquement Then
+            If mode_fse_patient > structures_publiques_fse.eMode_fse.mode_aucune_FSE Then
                 nReKg = nReKg & " - " & maj_labParcours()
             End If
             nReKg = nReKg & " "

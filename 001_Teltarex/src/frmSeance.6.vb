@@ -13,4 +13,14 @@ Partial Class frmSeance
     Private num_prescripteur_courant As Integer
     Private sDescriptionSerie As String
 
+    ' Prescripteur de la série saisi à l'écran : date de prescription, numéro et clé, spécialité
+    ' d'un prescripteur salarié.
+    Private Structure TypePrescripteurSerie
+        Dim date_prescription As String
+        Dim num_identification_prescripteur As String
+        Dim cle_identification_prescripteur As String
+        Dim code_specialite_salarie As String
+    End Structure
+    Private prescripteur As TypePrescripteurSerie
+
 End Class

@@ -25,8 +25,8 @@ Partial Friend Class frmbio
         Dim index_var As Integer
 
         Dim commentaire As String
-        Dim unVarBio As DMPLibrary.type_variable_biologie
-        Dim unVal As DMPLibrary.type_valeur_biologie
+        Dim unVarBio As CDAReader.var_biologie
+        Dim unVal As CDAReader.uneUniteVariable
 
         Select Case s
 

@@ -25,7 +25,7 @@ Partial Friend Class frmbio
 		Do While i_tab_BioTab >= BioTab.Count
 			Dim temp_BioTab As New Teleservices.CommunBiologie.type_biologie
 			With temp_BioTab
-				.initialise()
+				.Initialize()
 				.variable.uniteVariable.Add(New CDAReader.uneUniteVariable)
 			End With
 			BioTab.Add(temp_BioTab)

@@ -22,7 +22,7 @@ Friend Class frmcompta_fse
 	''' Menu number used on return. factivate falls back to 98 when maj_frm gives 0.
 	''' </summary>
 	Dim NumFrmRetour As Short
-	Dim Hprim, FichierSmtp As DAO.Recordset
+	Dim Hprim, FichierSmtp, LotFse, LotDre, FichierFse, FichierDre, FichierArlFse, FichierArlDre, ArlFse, ArlDre, FichierRspFse, RspFse, FichierRspDre, RspDre As DAO.Recordset
 
     Dim mem_session As Short '1-> facture ; -1 -> Devis
     Dim Imprimante As Teleservices.ImprimanteUtil.TypeImprimante

@@ -42,7 +42,9 @@ Partial Friend Class frmconsult
                 Next
                 MajImc()
             Case "code_feuille"
+                ' Quatre chiffres, même lus d'un champ numérique ("0100" revenu en 100).
                 code_feuille_lu = Reduc(consult.Fields("code_feuille").Value, 0)
+                If IsNumeric(code_feuille_lu) Then code_feuille_lu = VB6.Format(Val(code_feuille_lu), "0000")
                 _choix_0.Checked = Strings.Left(code_feuille_lu, 1) = "1"
             Case "code"
                 ' Le titre est fait des codes puis des conclusions, séparés par " - ".

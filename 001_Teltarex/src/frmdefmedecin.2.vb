@@ -173,7 +173,8 @@ Partial Friend Class frmdefmedecin
             InitCnom(i)
 
             SelItem(i, cnom, -1)
-            n_data = i * 100
+            n_data = i
+            maj_ecran()
 
         Else
 
@@ -182,11 +183,11 @@ Partial Friend Class frmdefmedecin
             tbMedecin.Fields("annule").Value = False
             UpdateEnr(tbMedecin, False)
 
-            System.IO.File.Copy(RepertoireAltybaseServeur & "baseloc.mdb", RepertoireAltybaseServeur & "baseloc" & Str(NbMedecinMax + 1) & ".mdb")
+            System.IO.File.Copy(RepertoireAltybaseServeur & "baseloc.mdb", RepertoireAltybaseServeur & "baseloc" & CStr(NbMedecinMax + 1) & ".mdb")
 
 
             Dim Dbparam As DAO.Database = Nothing
-            OuvertureBase(Dbparam, RepertoireAltybaseServeur & "baseloc" & Str(NbMedecinMax + 1) & ".mdb", db_exclusif, False, False, "")
+            OuvertureBase(Dbparam, RepertoireAltybaseServeur & "baseloc" & CStr(NbMedecinMax + 1) & ".mdb", db_exclusif, False, False, "")
             Dim Tbparam As DAO.Recordset = Nothing
             OuvertureTable(Dbparam, Tbparam, "version", 0, False, "")
 
@@ -213,6 +214,7 @@ Partial Friend Class frmdefmedecin
             InitCnom(NbMedecinMax * 100)
             SelItem(NbMedecinMax * 100, cnom, -1)
             n_data = NbMedecinMax * 100
+            maj_ecran()
 
             If Situcps(situec).Fields IsNot Nothing Then
                 If MsgBox("Voulez vous récupérer les informations de la Carte CPS ?", MsgBoxStyle.YesNo) = vbYes Then

@@ -1268,7 +1268,7 @@ Partial Friend Class frmdefvar1
 								If Mid(cmt, 1, 1) = "[" Then
 									n = Val(Mid(cmt, 2, Len(cmt) - 1))
 									If n < 100 Then
-										choix(k).Text = "(" & frmmaquette.Controls("libelle")(n - 1).Text & ")"
+										choix(k).Text = "(" & frmmaquette.libelle(n - 1).Text & ")"
 										choix(k).Tag = n
 									ElseIf calcul_classe_var(n) = 4 Then
 										BaseUtil.OuvertureTable(db_com, ext, "bio_base", 0, False, "")

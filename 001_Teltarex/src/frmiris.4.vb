@@ -281,7 +281,7 @@ Partial Friend Class frmiris
             fse_visite.Visible = FlgVersionAuxiliaire Or FlgSimuTLAPDT
 
             FrParcours.Visible = FlgVersionPrescripteur
-            BtnDeclaration.Enabled = iEtatParcours = eParcours.Charge
+            BtnDeclaration.Enabled = iEtatParcours = iEtatNouveauMedTraitant
 
             flg_maj_ecran = False
 

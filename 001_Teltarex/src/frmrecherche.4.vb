@@ -96,11 +96,20 @@ Partial Friend Class frmrecherche
         lpays.Items.Clear()
         rs = db_pat.OpenRecordset("SELECT DISTINCT pays_nais FROM patient_data WHERE pays_nais <> '' ORDER BY pays_nais", DAO.RecordsetTypeEnum.dbOpenSnapshot)
         Do While Not rs.EOF
-            lpays.Items.Add(New VB6.ListBoxItem(CStr(rs.Fields("pays_nais").Value), lpays.Items.Count + 1))
+            lpays.Items.Add(New VB6.ListBoxItem(CStr(rs.Fields("pays_nais").Value), CodePays(CStr(rs.Fields("pays_nais").Value))))
             rs.MoveNext()
         Loop
         rs.Close()
     End Sub
+
+    ' Numéro d'un pays dans lpays, tiré de son nom seul : il reste le même quand la liste change.
+    Private Function CodePays(ByVal s As String) As Integer
+        Dim h As Long = 7
+        For Each c As Char In UCase(s)
+            h = (h * 31 + AscW(c)) Mod 1000000007
+        Next
+        Return CInt(h)
+    End Function
 
     ' Variables de biologie (classe 4) dans cvariable pair, variables générales (classe 9) dans
     ' cvariable impair ; l'ItemData est le numéro de variable de var_data.
@@ -261,7 +270,7 @@ Partial Friend Class frmrecherche
         onglet.SelectedIndex = Index
     End Sub
 
-    Private Sub protection_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles protection.Click
+    Public Sub protection_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles protection.Click
         maj_bouton()
     End Sub
 
@@ -490,7 +499,9 @@ Partial Friend Class frmrecherche
         Dim champAnnule As Boolean
         LNom.Items.Clear()
         If med Is Nothing Or debut = "" Then Exit Sub
-        champAnnule = BaseUtil.FieldExist(med, "annule")
+        For Each f As DAO.Field In med.Fields
+            If f.Name = "annule" Then champAnnule = True
+        Next
         LNom.BeginUpdate()
         If Not (med.EOF And med.BOF) Then med.MoveFirst()
         Do While Not med.EOF And LNom.Items.Count < 500
@@ -696,7 +707,7 @@ Partial Friend Class frmrecherche
         End If
         printer.Font = VB6.FontChangeName(printer.Font, Parametres.Imprimante.NamePolice)
         printer.Font = VB6.FontChangeSize(printer.Font, 9)
-        printer.Print("Recherche : " & VB6.GetItemString(CNom, Math.Max(CNom.SelectedIndex, 0)) & "   " & lab_nb_pat.Text & " patient(s)")
+        printer.Print("Recherche : " & CNom.Text & "   " & lab_nb_pat.Text & " patient(s)")
         printer.Print(" ")
         printer.Print(texte.Text)
         printer.EndDoc()

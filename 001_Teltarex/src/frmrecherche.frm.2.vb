@@ -432,8 +432,10 @@ Partial Friend Class frmrecherche
                         ' tvar(it,0) = 0 means the variable row is unused. Otherwise it holds the
                         ' chosen variable's item data.
                         tvar(it, 0) = 0
-                        If System.Drawing.ColorTranslator.ToOle(y.Item(15 + it).ForeColor) = 192 And cvariable.Item(it).SelectedIndex > -1 Then
-                            tvar(it, 0) = VB6.GetItemData(cvariable.Item(it), cvariable.Item(it).SelectedIndex)
+                        ' The row's variable is in its general (odd) or bio (even) combo.
+                        Dim cv As System.Windows.Forms.ComboBox = cvariable.Item(If(type_gen.Item(it).Checked, 2 * it + 1, 2 * it))
+                        If System.Drawing.ColorTranslator.ToOle(y.Item(15 + it).ForeColor) = 192 And cv.SelectedIndex > -1 Then
+                            tvar(it, 0) = VB6.GetItemData(cv, cv.SelectedIndex)
 
                             ' 0 and 100000000 are the defaults for an empty or unconvertible
                             ' bound. CInt rounds a decimal to a whole number.

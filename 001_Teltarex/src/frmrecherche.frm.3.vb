@@ -5,10 +5,12 @@ Option Explicit On
 Partial Friend Class frmrecherche
 
     ' Active (couleur rouge, Tag 1) ou désactive (gris, Tag 0) le groupe de critères y(Index) ;
-    ' un groupe désactivé est vidé par maj_y_allControls.
+    ' un groupe désactivé est vidé par maj_y_allControls ; Index -1 ne fait que ce vidage.
     Private Sub maj_y(ByVal Index As Short, ByVal FlgActif As Boolean)
-        y(Index).Tag = If(FlgActif, 1, 0)
-        y(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(If(FlgActif, &HC0, &H808080))
+        If Index >= 0 Then
+            y(Index).Tag = If(FlgActif, 1, 0)
+            y(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(If(FlgActif, &HC0, &H808080))
+        End If
         controlsUtil.maj_y_allControls(Me.Controls, y)
     End Sub
 

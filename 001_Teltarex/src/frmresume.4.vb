@@ -193,8 +193,8 @@ Partial Friend Class frmresume
         If numpar > UBound(tdossier) + 1 Then
             ReDim Preserve tdossier(numpar - 1)
             ReDim Preserve tdossier1(numpar - 1)
-            ReDim Preserve ldossierrtfpars(numpar)
         End If
+        If curpar > UBound(ldossierrtfpars) Then ReDim Preserve ldossierrtfpars(curpar)
         tdossier(curpar - 1) = lNumDoc
         tdossier1(curpar - 1) = 0
         ldossierrtfpars(curpar) = lDossierRTF.SelectionStart
@@ -360,6 +360,61 @@ Partial Friend Class frmresume
     Private Sub frmresume_KeyDown(ByVal sender As Object, ByVal e As KeyEventArgs) Handles Me.KeyDown
         Dim KeyCode As Short = e.KeyCode
         gestion_clavier(KeyCode, Me)
+    End Sub
+
+    ' Ligne de la synthèse qui contient le caractère pos, -1 hors des lignes.
+    Private Function LigneDeLaPosition(ByVal pos As Integer) As Integer
+        For i As Integer = 0 To ldossierrtfnumpar - 1
+            If pos >= ldossierrtfpars(i) And pos < ldossierrtfpars(i + 1) Then Return i
+        Next
+        Return -1
+    End Function
+
+    ' Un clic sur une ligne venue d'un document la sélectionne seule (fond jaune) ; un second clic
+    ' la désélectionne.
+    Private Sub lDossierRTF_MouseUp(ByVal sender As Object, ByVal e As MouseEventArgs) Handles lDossierRTF.MouseUp
+        If e.Button <> MouseButtons.Left Or lDossierRTF.SelectionLength > 0 Then Exit Sub
+        Dim i As Integer = LigneDeLaPosition(lDossierRTF.SelectionStart)
+        If i < 0 Then Exit Sub
+        If tdossier(i) = 0 Then Exit Sub
+        Dim dejaSeule As Boolean = tdossier1(i) < 0 And nb_selection = 1
+        DESelectTout()
+        If Not dejaSeule Then
+            tdossier1(i) = -tdossier1(i) - 1
+            maj_fond_parRTF(i)
+            nb_selection = 1
+            num_selection = i
+        End If
+        maj_bouton()
+    End Sub
+
+    ' Menu Édition, Tout sélectionner : toutes les lignes venues d'un document.
+    Public Sub SelectTout()
+        nb_selection = 0
+        For i As Integer = 0 To ldossierrtfnumpar - 1
+            If tdossier(i) <> 0 Then
+                If tdossier1(i) >= 0 Then tdossier1(i) = -tdossier1(i) - 1
+                maj_fond_parRTF(i)
+                nb_selection = nb_selection + 1
+                num_selection = i
+            End If
+        Next
+        ' Plusieurs lignes : aucune facture n'est désignée pour la feuille de soins.
+        If nb_selection <> 1 Then num_selection = -1
+        maj_bouton()
+    End Sub
+
+    ' Menu Édition, Tout désélectionner.
+    Public Sub DESelectTout()
+        For i As Integer = 0 To ldossierrtfnumpar - 1
+            If tdossier1(i) < 0 Then
+                tdossier1(i) = -tdossier1(i) - 1
+                maj_fond_parRTF(i)
+            End If
+        Next
+        nb_selection = 0
+        num_selection = -1
+        maj_bouton()
     End Sub
 
 End Class

@@ -532,7 +532,7 @@ SuiteSauve:
     Public Function sauvegarde_fisi() As Boolean
         Dim NomFicFisi As String
 
-        NomFicFisi = My.Application.Info.DirectoryPath & "\pridavik.exe"
+        NomFicFisi = IO.Path.Combine(My.Application.Info.DirectoryPath, "pridavik.exe")
         ' If the utility is in neither place, the application path is kept and the missing-file
         ' message below names it.
         If Dir(NomFicFisi) = "" Then

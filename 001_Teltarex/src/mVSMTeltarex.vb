@@ -531,7 +531,7 @@ err1:
         '------------------
 
         s = ""
-        For Each fr In cda.pathologies.facteursDeRisqueModeDeVie
+        For Each fr As String In cda.pathologies.facteursDeRisqueModeDeVie
             s &= fr & vbCrLf
         Next
         rs.Fields("fact_famil").Value = s
@@ -541,7 +541,7 @@ err1:
         '------------------
 
         s = ""
-        For Each fr In cda.pathologies.facteursDeRisqueProfessionnels
+        For Each fr As String In cda.pathologies.facteursDeRisqueProfessionnels
             s &= fr & vbCrLf
         Next
         rs.Fields("fact_pro").Value = s

@@ -83,7 +83,7 @@ Partial Module ssv_ecrans
         DecSP1(indexPrestation - 1).coef = facfse.prest(indexPrestation).coefficient.ToString("G", CultureInfo.InvariantCulture)
     End Sub
 
-    Public Sub DecompNomenFse(ByVal s As String, ByRef bCCAM As Boolean, Optional ByRef NotNomNomen As Boolean = False, Optional ByRef NotExtractQualif As Boolean = False, Optional ByRef EraseAllPrestations As Boolean = False, Optional ByRef bNotCalculFSE As Boolean = False, Optional ByRef bNotCalculNomenGroupe As Boolean = False)
+    Public Sub DecompNomenFse(ByVal s As String, Optional ByRef bCCAM As Boolean = False, Optional ByRef NotNomNomen As Boolean = False, Optional ByRef NotExtractQualif As Boolean = False, Optional ByRef EraseAllPrestations As Boolean = False, Optional ByRef bNotCalculFSE As Boolean = False, Optional ByRef bNotCalculNomenGroupe As Boolean = False)
         Try
             Dim i As Short
             Dim j As Integer

@@ -83,38 +83,38 @@ Partial Module ssv_ecrans
 
                 Case 1110
 
-                    duree_transport = GroupeSV1.get_Champ(0)
-                    dateFSE = GroupeSV1.get_Champ(2)
+                    duree_transport = GroupeSV1.Champ(0)
+                    dateFSE = GroupeSV1.Champ(2)
                 Case 1120
-                    date_facturation = GroupeSV1.get_Champ(0) & GroupeSV1.get_Champ(1)
-                    num_facturation = GroupeSV1.get_Champ(12) & GroupeSV1.get_Champ(13)
-                    acco_trav = GroupeSV1.get_Champ(5)
+                    date_facturation = GroupeSV1.Champ(0) & GroupeSV1.Champ(1)
+                    num_facturation = GroupeSV1.Champ(12) & GroupeSV1.Champ(13)
+                    acco_trav = GroupeSV1.Champ(5)
 
                 Case 1130
-                    critere_patient = GroupeSV1.get_Champ(1)
-                    cle_patient = GroupeSV1.get_Champ(2)
-                    date_naissance = GroupeSV1.get_Champ(3)
-                    code_ass_prot_tiers = GroupeSV1.get_Champ(4)
+                    critere_patient = GroupeSV1.Champ(1)
+                    cle_patient = GroupeSV1.Champ(2)
+                    date_naissance = GroupeSV1.Champ(3)
+                    code_ass_prot_tiers = GroupeSV1.Champ(4)
 
 
                 Case 1160
-                    code_union = GroupeSV1.get_Champ(0)
-                    cle_union = GroupeSV1.get_Champ(1)
+                    code_union = GroupeSV1.Champ(0)
+                    cle_union = GroupeSV1.Champ(1)
 
                 Case 1321
 
-                    If (GroupeSV1.get_Champ(7) = "RO") Then
+                    If (GroupeSV1.Champ(7) = "RO") Then
                         topFFM = True
                     Else
                         topALSACE = True
                     End If
                 Case 1410
                     ' CDbl raises an error on a non-numeric field. This happens before the Try.
-                    If CDbl(GroupeSV1.get_Champ(0)) = 3 Or CDbl(GroupeSV1.get_Champ(0)) = 4 Then
+                    If CDbl(GroupeSV1.Champ(0)) = 3 Or CDbl(GroupeSV1.Champ(0)) = 4 Then
                         topFFM = True
                     End If
 
-                    If CDbl(GroupeSV1.get_Champ(0)) = 1 Then
+                    If CDbl(GroupeSV1.Champ(0)) = 1 Then
                         topFSEFacturable = False
                     Else
                         topFSEFacturable = True
@@ -126,9 +126,9 @@ Partial Module ssv_ecrans
                     tbimp = Nothing
                     ' The lookup tries name plus amount first, parsed with the invariant culture.
                     ' If parsing fails or no row matches, it falls back to the name alone.
-                    If Double.TryParse(GroupeSV1.get_Champ(5), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, montant_ss_ap) Then
+                    If Double.TryParse(GroupeSV1.Champ(5), System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture, montant_ss_ap) Then
                         tbimp = SqlSelect(db_com, "ssv_prestation_base",
-                                            "where nom = '" & Replace(GroupeSV1.get_Champ(3), "'", "''") & "' and montant_ss_ap=" & montant_ss_ap.ToString(System.Globalization.CultureInfo.InvariantCulture), "", "", "", "", 0, False)
+                                            "where nom = '" & Replace(GroupeSV1.Champ(3), "'", "''") & "' and montant_ss_ap=" & montant_ss_ap.ToString(System.Globalization.CultureInfo.InvariantCulture), "", "", "", "", 0, False)
                         If tbimp.RecordCount = 0 Then
                             tbimp.Close()
                             tbimp = Nothing
@@ -138,7 +138,7 @@ Partial Module ssv_ecrans
 
 
                         tbimp = SqlSelect(db_com, "ssv_prestation_base",
-                                            "where nom = '" & Replace(GroupeSV1.get_Champ(3), "'", "''") & "'", "", "", "", "", 0, False)
+                                            "where nom = '" & Replace(GroupeSV1.Champ(3), "'", "''") & "'", "", "", "", "", 0, False)
                     End If
 
                     ' If neither lookup finds a row, num_prestation keeps its initialized value,
@@ -151,14 +151,14 @@ Partial Module ssv_ecrans
                     If presta_Renamed.Length > 0 Then
                         presta_Renamed = presta_Renamed & " + "
                     End If
-                    presta_Renamed = presta_Renamed & GroupeSV1.get_Champ(3)
+                    presta_Renamed = presta_Renamed & GroupeSV1.Champ(3)
 
                     nb_prestation_facturee = nb_prestation_facturee + 1
                 Case 1910
 
-                    montant_total = GroupeSV1.get_Champ(1)
-                    montant_comp = GroupeSV1.get_Champ(2)
-                    montant = GroupeSV1.get_Champ(4)
+                    montant_total = GroupeSV1.Champ(1)
+                    montant_comp = GroupeSV1.Champ(2)
+                    montant = GroupeSV1.Champ(4)
                     ' Example: total 5000, comp 1000, montant 1500 gives 2500.
                     total_ao = CStr(CDbl(montant_total) - CDbl(montant_comp) - CDbl(montant))
 

@@ -340,7 +340,7 @@ Partial Module ssv_ecrans
 
             If i_type = 0 Then
                 Dim listeModif As List(Of choixDetail)
-                listeModif = getListeChoix(, 4, sDateJour, Support.Format(sDateJour, "yyyymmdd"), s_code_acte)
+                listeModif = getListeChoix(False, 4, sDateJour, Support.Format(sDateJour, "yyyymmdd"), s_code_acte, s_activite, s_code_acte, s_activite, "", "", "", "")
                 For TIndex = 0 To listeModif.Count - 1
                     END_START = f1.CModif.Count
                     For x As Short = 1 To END_START

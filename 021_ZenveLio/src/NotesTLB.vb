@@ -9,7 +9,7 @@ Imports ZenveLio.Strfse
 Imports ZenveLio.ssvfse
 
 Namespace ZenveLio
-Module NotesTLB
+Public Module NotesTLB
     ''' <summary>
     ''' Builds the whole dump as one string before writing anything, then writes it in a single
     ''' step. A failure while gathering fields therefore never leaves a half-written file. The two
