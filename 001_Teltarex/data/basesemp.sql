@@ -7,7 +7,7 @@
 -- refund mode.
 
 CREATE TABLE version ("num" LONG DEFAULT 0, "version" SHORT DEFAULT 0, "date" DATETIME, "commentaire" MEMO COLLATE NOCASE DEFAULT '', "flg" LONG DEFAULT 0, "euro" BIT DEFAULT 0);
-CREATE UNIQUE INDEX "version.num" ON version ("num");
+CREATE INDEX "version.num" ON version ("num");
 INSERT INTO version (num, version, "date", commentaire) SELECT 0, majeur, datetime('now', 'localtime'), 'Démo' FROM _v;
 INSERT INTO version (num, version, "date", commentaire) SELECT 1, sous_version, datetime('now', 'localtime'), '' FROM _v;
 -- The date of the base (RechercheDateBaseMed): "8" and yymmdd, the day it is made.
@@ -80,7 +80,7 @@ CREATE TABLE med_base ("num" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFA
 CREATE UNIQUE INDEX "med_base.num" ON med_base ("num");
 CREATE TABLE med_unite ("num" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "nom_edition" TEXT(255) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "med_unite.num" ON med_unite ("num");
-CREATE TABLE PosoUnite ("num" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "nompluriel" TEXT(255) COLLATE NOCASE DEFAULT '', "CoeffUnitePoso" DOUBLE DEFAULT 0);
+CREATE TABLE PosoUnite ("num" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "nompluriel" TEXT(255) COLLATE NOCASE DEFAULT '', "nom_edition" TEXT(255) COLLATE NOCASE DEFAULT '', "CoeffUnitePoso" DOUBLE DEFAULT 0);
 CREATE UNIQUE INDEX "PosoUnite.num" ON PosoUnite ("num");
 CREATE TABLE PosoFrequence ("num" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "nom_edition" TEXT(255) COLLATE NOCASE DEFAULT '', "FlgAvecUnite" BIT DEFAULT 0, "UniteJour" DOUBLE DEFAULT 0, "FlgMultiple" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "PosoFrequence.num" ON PosoFrequence ("num");
@@ -124,10 +124,10 @@ INSERT INTO t01 (f0, f3, f6, f7) VALUES ('1000101', '2.18', '3', '1'), ('1000201
 INSERT INTO t1d (f0, f1, f2, f3, f4) VALUES ('1', 'Remboursement à 65 %', '3', '0.65', '0');
 
 -- Posology lists.
-INSERT INTO PosoUnite (num, nom, nompluriel, CoeffUnitePoso) VALUES (1, 'comprimé', 'comprimés', 1), (2, 'gélule', 'gélules', 1), (3, 'sachet', 'sachets', 1), (4, 'cuillère-mesure', 'cuillères-mesures', 1);
-INSERT INTO med_unite (num, nom, nom_edition) VALUES (1, 'comprimé', 'comprimé'), (2, 'gélule', 'gélule'), (3, 'sachet', 'sachet');
+INSERT INTO PosoUnite (num, nom, nompluriel, nom_edition, CoeffUnitePoso) VALUES (1, 'comprimé', 'comprimés', '¤ comprimé(s)', 1), (2, 'gélule', 'gélules', '¤ gélule(s)', 1), (3, 'sachet', 'sachets', '¤ sachet(s)', 1), (4, 'cuillère-mesure', 'cuillères-mesures', '¤ cuillère(s)-mesure(s)', 1);
+INSERT INTO med_unite (num, nom, nom_edition) VALUES (1, 'comprimé', '¤ comprimé(s)'), (2, 'gélule', '¤ gélule(s)'), (3, 'sachet', '¤ sachet(s)');
 INSERT INTO Forme (num, nom, unite_poso) VALUES (1, 'comprimé', '1'), (2, 'gélule', '2'), (3, 'sachet', '3');
 INSERT INTO PosoFrequence (num, nom, nom_edition, FlgAvecUnite, UniteJour, FlgMultiple) VALUES
-  (101, 'par jour', 'par jour', -1, 1, -1), (102, 'le matin', 'le matin', 0, 1, 0),
+  (101, 'par jour', '¤ fois par jour', -1, 1, -1), (102, 'le matin', 'le matin', 0, 1, 0),
   (103, 'matin, midi et soir', 'le matin, le midi et le soir', 0, 0.33, -1), (104, 'matin et soir', 'le matin et le soir', 0, 0.5, -1);
-INSERT INTO PosoDuree (num, nom, nom_edition, UniteJour) VALUES (1, 'jour(s)', 'jour(s)', 1), (2, 'semaine(s)', 'semaine(s)', 7), (3, 'mois', 'mois', 30.5);
+INSERT INTO PosoDuree (num, nom, nom_edition, UniteJour) VALUES (1, 'jour(s)', 'pendant ¤ jour(s)', 1), (2, 'semaine(s)', 'pendant ¤ semaine(s)', 7), (3, 'mois', 'pendant ¤ mois', 30.5);

@@ -40,8 +40,9 @@ Module Demarrage
                 Loop
 
                 If NomExe <> NomExeParametre Then init_generale_teltarex()
-                ' Les menus d'après la version du médecin connecté.
+                ' Les menus et la barre d'outils d'après la version du médecin connecté.
                 FrmMdi.creation_menus()
+                FrmMdi.init_menu()
                 Select Case NomExe
                     Case NomExeParametre
                         AffichageFrmChild(101)

@@ -22,9 +22,14 @@ Partial Friend Class FrmOrdonnance
 #Region "Ouverture"
 
     ' Fenêtre fille de FrmMdi, comme les autres écrans du dossier.
+    ' Faux pendant InitializeComponent : les textes posés par le concepteur ne passent pas par les
+    ' gestionnaires de la posologie.
+    Private FormPrete As Boolean
+
     Public Sub New()
         MyBase.New()
         InitializeComponent()
+        FormPrete = True
         Me.MdiParent = My.Forms.FrmMdi
         My.Forms.FrmMdi.Show()
     End Sub
@@ -327,8 +332,8 @@ Partial Friend Class FrmOrdonnance
     ' Substance ou intention thérapeutique choisie : ses médicaments passent dans la liste.
     Private Sub LRubrique_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles LRubrique.SelectedIndexChanged
         Dim n As Integer
-        Dim triPrix As Boolean = tsstri(1) IsNot Nothing AndAlso tsstri(1).Checked
-        If FlgRechercheEnCours Or LRubrique.SelectedIndex < 0 Then Exit Sub
+        If Not FormPrete OrElse FlgRechercheEnCours Or LRubrique.SelectedIndex < 0 Then Exit Sub
+        Dim triPrix As Boolean = tsstri IsNot Nothing AndAlso tsstri(1) IsNot Nothing AndAlso tsstri(1).Checked
         Dim num As Integer = VB6.GetItemData(LRubrique, LRubrique.SelectedIndex)
         DebutRechercheEnCours()
         lnom.Items.Clear()
@@ -350,7 +355,7 @@ Partial Friend Class FrmOrdonnance
 #Region "Posologie du médicament en saisie"
 
     Private Function TransfertEnCours() As Boolean
-        Return CBool(FlgTransfertPosologieMemoireEcran)
+        Return Not FormPrete OrElse CBool(FlgTransfertPosologieMemoireEcran)
     End Function
 
     ' Unités de fréquence et de durée de la base des médicaments, chargées une fois.
@@ -618,7 +623,7 @@ Partial Friend Class FrmOrdonnance
     End Sub
 
     Private Sub CPosologie_TextChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles CPosologie.TextChanged
-        If bloqueChangeTextePosologie Then Exit Sub
+        If bloqueChangeTextePosologie Or Not FormPrete Then Exit Sub
         MedicamentEnCours.Posologie.LibelleNumPosologie = CPosologie.Text
         MajBoutonsFrm()
     End Sub
@@ -998,10 +1003,11 @@ Partial Friend Class FrmOrdonnance
 
     ' Le nom tapé est celui de l'ordonnance standard à enregistrer.
     Private Sub COrdoStandard_TextChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles COrdoStandard.TextChanged
-        If FlgStandard.Checked Then rafraichirBoutonsImprimerEnregistrer()
+        If FormPrete AndAlso FlgStandard.Checked Then rafraichirBoutonsImprimerEnregistrer()
     End Sub
 
     Private Sub COrdoStandard_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles COrdoStandard.SelectedIndexChanged
+        If Not FormPrete Then Exit Sub
         BSupprimer.Enabled = (COrdoAnc.SelectedIndex > -1) Or (COrdoStandard.SelectedIndex > -1)
     End Sub
 

@@ -111,7 +111,12 @@ Partial Module basImprimante
         ' matches the printer just returned.
         printSettings = New System.Drawing.Printing.PrinterSettings
         printSettings.PrinterName = prName
-        measurementGraphics = printSettings.CreateMeasurementGraphics()
+        Try
+            measurementGraphics = printSettings.CreateMeasurementGraphics()
+        Catch ex As NotImplementedException
+            ' Mono n'a pas de Graphics de mesure d'imprimante : celui d'une image en tient lieu.
+            measurementGraphics = Graphics.FromImage(New Bitmap(1, 1))
+        End Try
         Return pr
     End Function
 

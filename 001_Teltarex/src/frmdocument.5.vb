@@ -662,8 +662,12 @@ Partial Friend Class frmdocument
     End Sub
 
     ' Un champ de la ligne en modification : la ligne de la feuille suit.
+    ' Faux pendant InitializeComponent : les valeurs posées par le concepteur ne passent pas par les
+    ' gestionnaires.
+    Private FormPrete As Boolean
+
     Private Sub ligne_modifiee()
-        If flg_maj_ecran Then Exit Sub
+        If flg_maj_ecran Or Not FormPrete Then Exit Sub
         If flgmod1 >= id_flgmod1_modif And pt_tempo >= 1 Then
             transfert(-2, pt_tempo, 0)
             flgmod1 = id_flgmod1_modif
@@ -771,7 +775,7 @@ Partial Friend Class frmdocument
 
     ' Cases ALD (1) et hors ALD (0) de la ligne en saisie, l'une ou l'autre.
     Private Sub hr_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles _hr_0.CheckedChanged, _hr_1.CheckedChanged
-        If flg_maj_ecran Then Exit Sub
+        If flg_maj_ecran Or Not FormPrete Then Exit Sub
         flg_maj_ecran = True
         If eventSender Is _hr_1 Then _hr_0.Checked = Not _hr_1.Checked Else _hr_1.Checked = Not _hr_0.Checked
         flg_maj_ecran = False
@@ -930,7 +934,7 @@ Partial Friend Class frmdocument
     End Sub
 
     Private Sub standard_CheckedChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles standard.CheckedChanged
-        If flg_maj_ecran Then Exit Sub
+        If flg_maj_ecran Or Not FormPrete Then Exit Sub
         If standard.Checked Then
             chronique.Checked = False
             ordo_standard.SelectedIndex = -1

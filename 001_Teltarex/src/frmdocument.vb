@@ -30,6 +30,7 @@ Inherits System.Windows.Forms.Form
 		MyBase.New()
 		'This call is required by the Windows Form Designer.
 		InitializeComponent()
+		FormPrete = True
 		' Assigning MdiParent throws ArgumentException unless FrmMdi has IsMdiContainer set. This
 		' assignment has to follow InitializeComponent so that the controls already exist when the
 		' form becomes a child.

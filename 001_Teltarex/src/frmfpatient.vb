@@ -108,7 +108,7 @@ Partial Friend Class frmfpatient
     ' Un numéro complet (13 chiffres et la clé) dont la clé ne correspond pas s'affiche en rouge.
     Private Sub ctrl_num_ss()
         Dim s As String = Replace(num_ss.Text, " ", "")
-        If s.Length = 15 AndAlso IsNumeric(Strings.Left(s, 13)) AndAlso calcul_cle_ss(Strings.Left(s, 13)) <> Strings.Right(s, 2) Then
+        If Len(s) = 15 AndAlso IsNumeric(Strings.Left(s, 13)) AndAlso calcul_cle_ss(Strings.Left(s, 13)) <> Strings.Right(s, 2) Then
             num_ss.ForeColor = Color.Red
         Else
             num_ss.ForeColor = SystemColors.WindowText
@@ -134,7 +134,7 @@ Partial Friend Class frmfpatient
         If _sexe_1.Checked Then sexe = 2
         Dim ss As String = Replace(num_ss.Text, " ", "")
         ' Sans choix, le sexe se lit sur le premier chiffre du numéro de sécurité sociale.
-        If sexe = 0 And ss.Length = 15 And (Strings.Left(ss, 1) = "1" Or Strings.Left(ss, 1) = "2") Then sexe = CShort(Strings.Left(ss, 1))
+        If sexe = 0 And Len(ss) = 15 And (Strings.Left(ss, 1) = "1" Or Strings.Left(ss, 1) = "2") Then sexe = CShort(Strings.Left(ss, 1))
         If IsDate(date_nais.Text) Then date_nais.Text = CDate(date_nais.Text).ToString("dd/MM/yyyy")
 
         SelEnrTb(n_data, tbPatient, IdErreurSelEnrTbMessage, "")

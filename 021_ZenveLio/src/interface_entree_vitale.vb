@@ -208,7 +208,7 @@ Public Module interface_entree_vitale
     ''' 12 gives "0012".
     ''' </summary>
     Public Function getCodeSituationADate(Optional ByVal dateExecution As Date = Nothing) As String
-        If dateExecution = vbNullString Then
+        If dateExecution = Nothing Then
             dateExecution = date_de_reference_AMO
         End If
         Return Convert.ToInt32(vbcartevitale.voirsitu(benec, Vitale.benef(benec).Fields(VITALE_SITUATION), date_de_reference_AMO, dateExecution)).ToString("0000")

@@ -142,6 +142,7 @@ namespace DAO
                 try { n = cmd.ExecuteNonQuery(); }
                 catch (Mono.Data.Sqlite.SqliteException e) { throw Fichier.Traduire(e, requete); }
                 if (ddl) F.Invalider();
+                else if (n > 0) F.Ecritures++;
                 return n;
             }
         }

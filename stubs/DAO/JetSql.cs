@@ -169,6 +169,16 @@ namespace DAO
                 }
             }
 
+            // SELECT [DISTINCT] TOP n ...  ->  SELECT [DISTINCT] ... LIMIT n
+            string limite = null;
+            if (p >= 0 && t[p].Est("SELECT"))
+            {
+                int k = Suivant(t, p);
+                if (k >= 0 && (t[k].Est("DISTINCT") || t[k].Est("DISTINCTROW") || t[k].Est("ALL"))) k = Suivant(t, k);
+                int n = k >= 0 && t[k].Est("TOP") ? Suivant(t, k) : -1;
+                if (n >= 0 && t[n].Type == TypeJeton.Nombre) { limite = t[n].Texte; t.RemoveRange(k, n - k + 1); }
+            }
+
             var sb = new StringBuilder();
             if (creeTable != null) sb.Append("CREATE TABLE ").Append(Nom(creeTable)).Append(" AS ");
             for (int k = 0; k < t.Count; k++)
@@ -199,6 +209,7 @@ namespace DAO
                     default: sb.Append(j.Texte); break;
                 }
             }
+            if (limite != null) sb.Append(" LIMIT ").Append(limite);
             return sb.ToString();
         }
 

@@ -166,6 +166,8 @@ namespace DAO
         internal readonly SqliteConnection Cnx;
         internal bool LectureSeule;
         internal int Niveau;
+        // Rows written by SQL (Database.Execute): a table-type Recordset opened before reads its table again.
+        internal int Ecritures;
         int utilisateurs;
         Dictionary<string, InfoTable> tables;
         bool metaPresente;

@@ -52,6 +52,7 @@ namespace DAO
         Donnees d;
         List<Ligne> vue;
         int versionVue = -1;
+        int ecrituresLues;
         int pos, atteint;
         InfoIndex index;
         int mode;
@@ -114,6 +115,13 @@ namespace DAO
             CreerChamps();
             pos = 0; atteint = Math.Min(1, d.Lignes.Count);
             versionVue = -1;
+            ecrituresLues = F.Ecritures;
+        }
+
+        // A table-type Recordset shows what SQL wrote in its table since it was read, as Jet's does.
+        void Actualiser()
+        {
+            if (table != null && type == (short)RecordsetTypeEnum.dbOpenTable && mode == 0 && ecrituresLues != F.Ecritures) Charger();
         }
 
         void Lire(Donnees nd, string sql, List<string> noms, bool avecRid)
@@ -340,7 +348,7 @@ namespace DAO
 
         public void MoveFirst()
         {
-            Verifier(); var v = Vue();
+            Verifier(); Actualiser(); var v = Vue();
             int p = 0;
             while (p < v.Count && v[p].Supprimee) p++;
             if (p >= v.Count) throw Erreur.Nouvelle(Erreur.PasEnregistrementCourant, "No current record.");
@@ -349,7 +357,7 @@ namespace DAO
 
         public void MoveLast(int Options = 0)
         {
-            Verifier(); var v = Vue();
+            Verifier(); Actualiser(); var v = Vue();
             int p = v.Count - 1;
             while (p >= 0 && v[p].Supprimee) p--;
             if (p < 0) throw Erreur.Nouvelle(Erreur.PasEnregistrementCourant, "No current record.");
@@ -466,7 +474,7 @@ namespace DAO
         // fields as keys are given) fits; "<=" and "<" the last one.
         public void Seek(string Comparison, object Key1, params object[] Key2)
         {
-            Verifier();
+            Verifier(); Actualiser();
             if (table == null) throw Erreur.Nouvelle(3251, "Operation is not supported for this type of object.");
             if (index == null) throw Erreur.Nouvelle(3019, "Operation invalid without a current index.");
             var cles = new List<object> { Key1 };
