@@ -1,0 +1,273 @@
+Option Strict Off
+
+''' <summary>
+''' Fait, dans le domaine du programme, ce que ferait l'utilisateur : lance Sub Main sur son propre
+''' fil de fenêtres, répond aux messages par leur premier bouton (Oui, OK) et au choix de la démonstration
+''' (Prescripteur), donne le code « Démo » du médecin 100 à la connexion, et s'arrête quand
+''' l'accueil est la fenêtre active.
+''' </summary>
+Public Class Pilote
+    Inherits MarshalByRefObject
+
+    Private ReadOnly notes As New Text.StringBuilder
+    Private fini As Boolean
+    Private finMain As Boolean
+    Private occupe As Boolean
+    Private codeDonne As Boolean
+    Private nbMessages As Integer
+    Private nbErreurs As Integer
+    ' Les boutons dont le clic tourne encore (une fenêtre modale ouverte par ce clic).
+    Private ReadOnly enCours As New HashSet(Of Control)
+
+    Public Overrides Function InitializeLifetimeService() As Object
+        Return Nothing
+    End Function
+
+    Public Sub Lancer()
+        Dim fil As New Thread(AddressOf Executer) With {.IsBackground = True}
+        fil.SetApartmentState(ApartmentState.STA)
+        fil.Start()
+    End Sub
+
+    Public Function Termine() As Boolean
+        Return fini
+    End Function
+
+    ' Les clics qui ont levé une exception (chacune est dans le journal).
+    Public Function Erreurs() As Integer
+        Return nbErreurs
+    End Function
+
+    ' Sub Main a rendu la main (ou a échoué) : plus rien ne viendra.
+    Public Function Arrete() As Boolean
+        Return finMain
+    End Function
+
+    Public Function Journal() As String
+        SyncLock notes
+            Return notes.ToString()
+        End SyncLock
+    End Function
+
+    Private Sub Noter(ByVal s As String)
+        SyncLock notes
+            notes.AppendLine(s)
+        End SyncLock
+    End Sub
+
+    ' Valeur d'une variable d'un module de Teltarex ("Medecin.NumMedecin" : champ d'un champ).
+    Public Function Valeur(ByVal NomModule As String, ByVal Nom As String) As String
+        Dim v As Object = Nothing
+        Dim t As Type = Programme().GetType("Teltarex." & NomModule, True, True)
+        For Each partie As String In Nom.Split("."c)
+            Dim f As FieldInfo = t.GetField(partie, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Static Or BindingFlags.Instance Or BindingFlags.IgnoreCase)
+            v = f.GetValue(v)
+            t = f.FieldType
+        Next
+        Return CStr(v)
+    End Function
+
+    Public Function FenetreActive() As String
+        Dim mdi As Form = Fenetre("FrmMdi")
+        If mdi Is Nothing OrElse mdi.ActiveMdiChild Is Nothing Then Return ""
+        Return mdi.ActiveMdiChild.Name
+    End Function
+
+    Public Function MenusVisibles() As String
+        Dim mdi As Object = Fenetre("FrmMdi")
+        Dim l As New List(Of String)
+        For Each m As ToolStripItem In mdi.MainMenu1.Items
+            If m.Available Then l.Add(m.Name)
+        Next
+        Return String.Join(" ", l)
+    End Function
+
+    Private Shared Function Programme() As Assembly
+        Return Assembly.Load("Teltarex")
+    End Function
+
+    Private Shared Function Fenetre(ByVal nom As String) As Form
+        For Each f As Form In Application.OpenForms
+            If String.Compare(f.Name, nom, True) = 0 Then Return f
+        Next
+        Return Nothing
+    End Function
+
+    ' Le dossier d'un patient fait à l'écran depuis l'accueil, puis retrouvé par son nom.
+    Private etape As Integer
+    Private patientNom, patientPrenom, patientNaissance As String
+    Private numCree, numRetrouve As Integer
+    Private listeTrouvee, nomAffiche As String
+
+    ''' <summary>
+    ''' Depuis l'accueil : bouton Patient, « Nouveau patient », l'état civil saisi et enregistré ;
+    ''' puis « Rechercher », le début du nom tapé, le patient choisi dans la liste.
+    ''' </summary>
+    Public Sub CreerPuisRetrouverPatient(ByVal nom As String, ByVal prenom As String, ByVal naissance As String)
+        patientNom = nom : patientPrenom = prenom : patientNaissance = naissance
+        etape = 1
+    End Sub
+
+    Public Function PatientFait() As Boolean
+        Return etape = 9
+    End Function
+
+    ' « numéro créé|numéro retrouvé|lignes de la liste|nom affiché à la réouverture »
+    Public Function PatientResultat() As String
+        Return numCree & "|" & numRetrouve & "|" & listeTrouvee & "|" & nomAffiche
+    End Function
+
+    Private Shared Function Champ(ByVal f As Form, ByVal nom As String) As Control
+        Return f.Controls.Find(nom, True)(0)
+    End Function
+
+    Private Shared Function Ouverte(ByVal nom As String) As Form
+        Dim f As Form = Fenetre(nom)
+        If f IsNot Nothing AndAlso f.Visible Then Return f
+        Return Nothing
+    End Function
+
+    Private Sub EtapePatient()
+        Dim r As Form = Ouverte("frmRPatient")
+        Dim p As Form = Ouverte("frmfpatient")
+        Select Case etape
+            Case 1
+                Noter("Accueil : bouton Patient")
+                Cliquer(Fenetre("frmmenu").Controls.Find("_Bouton_0", True))
+                etape = 2
+            Case 2
+                If r Is Nothing Then Exit Sub
+                Noter("Recherche : nouveau patient")
+                Cliquer({Champ(r, "nouveau")})
+                etape = 3
+            Case 3
+                If p Is Nothing OrElse r IsNot Nothing Then Exit Sub
+                Dim n As Integer = CObj(p).n_data
+                If n <= 1 Then Exit Sub
+                numCree = n
+                Champ(p, "nom").Text = patientNom
+                Champ(p, "prenom").Text = patientPrenom
+                Champ(p, "date_nais").Text = patientNaissance
+                CType(Champ(p, "_sexe_1"), RadioButton).Checked = True
+                Noter("Etat civil du dossier " & n & " : enregistrer")
+                Cliquer({Champ(p, "enregistre")})
+                etape = 4
+            Case 4
+                If p Is Nothing OrElse Champ(p, "enregistre").Enabled OrElse enCours.Count > 0 Then Exit Sub
+                Noter("Etat civil : rechercher")
+                Cliquer({Champ(p, "rechercher")})
+                etape = 5
+            Case 5
+                If r Is Nothing Then Exit Sub
+                Champ(r, "tnom").Text = Left(patientNom, 4)
+                Dim lnom As ListBox = Champ(r, "lnom")
+                Dim l As New List(Of String)
+                For Each o As Object In lnom.Items
+                    l.Add(lnom.GetItemText(o))
+                Next
+                listeTrouvee = String.Join(" / ", l)
+                Noter("Recherche « " & Left(patientNom, 4) & " » : " & listeTrouvee)
+                For i As Integer = 0 To lnom.Items.Count - 1
+                    If lnom.GetItemText(lnom.Items(i)).StartsWith(patientNom & " ") Then lnom.SelectedIndex = i
+                Next
+                Cliquer({Champ(r, "ok")})
+                etape = 6
+            Case 6
+                If r IsNot Nothing OrElse p Is Nothing OrElse enCours.Count > 0 Then Exit Sub
+                numRetrouve = CObj(p).n_data
+                nomAffiche = Champ(p, "nom").Text & " " & Champ(p, "prenom").Text & " " & Champ(p, "date_nais").Text
+                Noter("Dossier rouvert : " & numRetrouve & " " & nomAffiche)
+                etape = 9
+        End Select
+    End Sub
+
+    Private Sub Executer()
+        Dim minuterie As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler minuterie.Tick, AddressOf Regarder
+        minuterie.Start()
+        Try
+            Programme().GetType("Teltarex.Demarrage", True).GetMethod("Main").Invoke(Nothing, Nothing)
+        Catch ex As Exception
+            Noter("Sub Main : " & ex.ToString())
+        End Try
+        finMain = True
+    End Sub
+
+    Private Sub Regarder(ByVal sender As Object, ByVal e As EventArgs)
+        If occupe Or (fini And etape = 0) Then Exit Sub
+        occupe = True
+        Try
+            Dim fenetres As New List(Of Form)
+            For Each f As Form In Application.OpenForms
+                fenetres.Add(f)
+            Next
+            ' Les fenêtres modales d'abord (messages, choix de la démonstration), puis la connexion.
+            For Each f As Form In fenetres
+                If f.GetType().Name = "MessageBoxForm" Then
+                    Noter("Message « " & f.Text & " » : " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)))
+                    If Cliquer(f.Controls) Then nbMessages += 1
+                    ' Des messages sans fin : le démarrage ne mène nulle part.
+                    If nbMessages > 40 Then finMain = True
+                    Exit Sub
+                ElseIf f.Name = "frmdialog" Then
+                    Noter("Choix : " & f.Text)
+                    Cliquer(f.Controls.Find("_choix_1", True))
+                    Exit Sub
+                End If
+            Next
+            If fini Then
+                EtapePatient()
+                Exit Sub
+            End If
+            For Each f As Form In fenetres
+                If f.Name = "frmInfofond" Then
+                    Dim okay As Button = f.Controls.Find("okay", True)(0)
+                    Dim okay1 As Button = f.Controls.Find("okay1", True)(0)
+                    Dim code As Control = f.Controls.Find("T_code", True)(0)
+                    If okay.Visible And okay.Enabled Then
+                        Cliquer({okay})
+                    ElseIf code.Visible And Not codeDonne Then
+                        codeDonne = True
+                        code.Text = "Démo"
+                    ElseIf okay1.Visible And okay1.Enabled Then
+                        Cliquer({okay1})
+                    End If
+                    Exit Sub
+                End If
+            Next
+            If FenetreActive() = "frmmenu" Then fini = True
+        Catch ex As Exception
+            Noter("Pilote : " & ex.ToString())
+        Finally
+            occupe = False
+        End Try
+    End Sub
+
+    ' Un clic sur le premier bouton de la liste (celui d'un message : Oui ou OK), posté sur le fil
+    ' des fenêtres : le clic qui ouvre une fenêtre modale ne bloque pas la minuterie, et un bouton
+    ' dont le clic tourne encore n'est pas cliqué à nouveau.
+    Private Function Cliquer(ByVal controles As IEnumerable) As Boolean
+        For Each c As Control In controles
+            If TypeOf c Is Button Then
+                If enCours.Contains(c) Then Return False
+                enCours.Add(c)
+                c.BeginInvoke(New MethodInvoker(
+                    Sub()
+                        Try
+                            GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+                        Catch ex As Exception
+                            Noter("Clic sur " & c.Name & " : " & ex.ToString())
+                            ' Le même échec à chaque clic : le programme n'ira pas plus loin.
+                            nbErreurs += 1
+                            If nbErreurs >= 3 Then finMain = True
+                        Finally
+                            enCours.Remove(c)
+                        End Try
+                    End Sub))
+                Return True
+            End If
+        Next
+        Return False
+    End Function
+
+End Class
