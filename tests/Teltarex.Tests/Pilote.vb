@@ -270,4 +270,53 @@ Public Class Pilote
         Return False
     End Function
 
+    ' Teltarex démarré sur un C:\teltarex neuf, la connexion de démonstration faite sans erreur.
+    Public Shared Function JusquALAccueil() As Pilote
+        Dim install As String = Dossier()
+        Installer(install)
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install})
+        Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
+        p.Lancer()
+        Dim limite As Date = Now.AddMinutes(4)
+        Do Until p.Termine() Or p.Arrete() Or Now > limite
+            Thread.Sleep(250)
+        Loop
+        Assert.That(p.Termine(), [Is].True, "l'accueil n'est pas venu :" & vbLf & p.Journal())
+        Assert.That(p.Erreurs(), [Is].EqualTo(0), p.Journal())
+        Return p
+    End Function
+
+    ' C:\teltarex
+    Public Shared Function Dossier() As String
+        Dim racine As String = Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT")
+        Assert.That(racine, [Is].Not.Null.And.Not.Empty, "WIN_DRIVE_ROOT")
+        Return Path.Combine(racine, "c", "teltarex")
+    End Function
+
+
+    ' Le dossier C:\teltarex d'un premier démarrage (start.sh) : programmes, Teltarex.ini,
+    ' tcsoin.ini, les modèles etalon\ et altybase\ avec les bases de travail copiées des modèles.
+    Public Shared Sub Installer(ByVal install As String)
+        Dim depot As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Pilote).Assembly.Location), "..", "..", "..", ".."))
+        Dim donnees As String = Path.Combine(depot, "001_Teltarex", "data", "bin")
+        Dim programmes As String = Path.GetDirectoryName(Directory.GetFiles(Path.Combine(depot, "001_Teltarex", "src", "bin"), "Teltarex.exe", SearchOption.AllDirectories)(0))
+        If Directory.Exists(install) Then Directory.Delete(install, True)
+        Copier(donnees, install)
+        For Each b As String In {"basecom", "basepat", "baseconsult", "basedocu", "basevar"}
+            File.Copy(Path.Combine(install, "etalon", b & ".mdb"), Path.Combine(install, "altybase", b & ".mdb"))
+        Next
+        Copier(programmes, install)
+    End Sub
+
+    Private Shared Sub Copier(ByVal source As String, ByVal destination As String)
+        Directory.CreateDirectory(destination)
+        For Each f As String In Directory.GetFiles(source)
+            File.Copy(f, Path.Combine(destination, Path.GetFileName(f)), True)
+            File.SetLastWriteTime(Path.Combine(destination, Path.GetFileName(f)), File.GetLastWriteTime(f))
+        Next
+        For Each d As String In Directory.GetDirectories(source)
+            Copier(d, Path.Combine(destination, Path.GetFileName(d)))
+        Next
+    End Sub
+
 End Class
