@@ -281,7 +281,7 @@ Partial Module BasCommun
             Try
 
                 ' If the executable's date cannot be read, sDateSoft keeps its earlier value.
-                sDateSoft = VB.Format(FileIO.FileSystem.GetFileInfo(NomCompletAppExe).LastWriteTime, "dd/MM/yy")
+                sDateSoft = VB.Format(FileDateTime(NomCompletAppExe), "dd/MM/yy")
 
             Catch ex As Exception
 

@@ -84,7 +84,7 @@ Partial Friend Class frmreparation
 		NumeroEtape = "191"
 		
 		' Eviter de créer dans etalon les fichiers temporaires _.tmp qui sont utilisés lors de la mise à jour des bases
-		basalt = RepertoireTemp & Path.GetFileNameWithoutExtension(NomBase) & "_.tmp"
+		basalt = RepertoireTemp & Path.GetFileNameWithoutExtension(Replace(NomBase, "\", "/")) & "_.tmp"
 		' Any work copy left by an earlier run is deleted first, because DAO CompactDatabase fails
 		' when the destination file already exists.
 		EffaceFichier(basalt)
@@ -395,13 +395,13 @@ bye:
 			n2 = "docu_data"
 			champ = "texte"
 
-			ftmp = RepertoireTemp & Path.GetFileNameWithoutExtension(n) & "_.tmp"
+			ftmp = RepertoireTemp & Path.GetFileNameWithoutExtension(Replace(n, "\", "/")) & "_.tmp"
 
 			t_table.Text = n2
 			Call ajouTMessage("Compression de la base: " & n & " => " & ftmp & CrLf, Nothing)
 
 			' Copie de la base étalon dans le fichier temporaire
-			CompacteBase(RepertoireEtalon & Path.GetFileNameWithoutExtension(n) & ".mdb", ftmp)
+			CompacteBase(RepertoireEtalon & Path.GetFileNameWithoutExtension(Replace(n, "\", "/")) & ".mdb", ftmp)
 
 			' Vide la table du fichier temporaire
 			BaseUtil.OuvertureBase(db, ftmp, True, False, False, "")

@@ -991,7 +991,7 @@ SuiteSauve:
         FichierZipTravail = RepertoireAltySauve & NomMachine & "_teltarex.zip"
         Dim nomFicCRZip As String
         Dim nomCR As String
-        nomCR = System.IO.Path.GetFileNameWithoutExtension(NomCompletBaseMed)
+        nomCR = System.IO.Path.GetFileNameWithoutExtension(Replace(NomCompletBaseMed, "\", "/"))
         nomFicCRZip = RepertoireAltySauve & NomMachine & "_" & nomCR & ".zip"
 
         ' A client machine also copies its archive into the server's "Postes Client" folder, which
@@ -1016,12 +1016,12 @@ SuiteSauve:
         ' and free space must be at least 55 MB because of the 10 % margin below.
         TailleAEconomiser = TailleFichier(FichierZipTravail) _
         - TailleFichier(NomRep & NomMachine & "_teltarex.zip")
-        Flg2 = Not CompareFichiers(nomFicCRZip, NomRep & System.IO.Path.GetFileName(nomFicCRZip), 3, "", False) And 0
+        Flg2 = Not CompareFichiers(nomFicCRZip, NomRep & System.IO.Path.GetFileName(Replace(nomFicCRZip, "\", "/")), 3, "", False) And 0
         If Flg2 Then
             'le fichier sur le serveur diffère par sa taille ou la date de
             'la sauvegarde precedente
             TailleSauvegarde = TailleSauvegarde + TailleFichier(nomFicCRZip)
-            TailleAEconomiser = TailleAEconomiser + TailleFichier(nomFicCRZip) - TailleFichier(NomRep & System.IO.Path.GetFileName(nomFicCRZip))
+            TailleAEconomiser = TailleAEconomiser + TailleFichier(nomFicCRZip) - TailleFichier(NomRep & System.IO.Path.GetFileName(Replace(nomFicCRZip, "\", "/")))
         End If
 
         Libelle = "La place libre sur le support de destination de la sauvegarde est trop faible" _
@@ -1034,10 +1034,10 @@ SuiteSauve:
         ' A 10 % margin is kept over the net growth computed above.
         If TailleLibre >= (TailleAEconomiser * 1.1) Then
             ' copie du fichier
-            CopieFichier(FichierZipTravail, NomRep & System.IO.Path.GetFileName(FichierZipTravail), True)
+            CopieFichier(FichierZipTravail, NomRep & System.IO.Path.GetFileName(Replace(FichierZipTravail, "\", "/")), True)
             If Flg2 Then
                 'fichier de compte rendu present ou different de la derniere sauvegarde
-                CopieFichier(nomFicCRZip, NomRep & System.IO.Path.GetFileName(nomFicCRZip), True)
+                CopieFichier(nomFicCRZip, NomRep & System.IO.Path.GetFileName(Replace(nomFicCRZip, "\", "/")), True)
             End If
             ' taille disponible
             TestPresenceDisque(ExtraitDisque(NomRep), TailleTotal, TailleLibre)
@@ -1189,7 +1189,7 @@ SuiteSauve:
         'contrôle si le fichier de restauration provient d'teltarex (nom standard)
         If InStr(NomFichierCourant, NomMachine & "_teltarex", CompareMethod.Text) = 0 Then
 
-            Chemin = System.IO.Path.GetFileName(NomFichierCourant)
+            Chemin = System.IO.Path.GetFileName(Replace(NomFichierCourant, "\", "/"))
             Dim se As Integer
             se = InStr(Chemin, "_teltarex", CompareMethod.Text)
             If se > 0 Then

@@ -24,25 +24,21 @@ Public Module BaseUtil
     End Enum
 
     ''' <summary>
-    ''' Opens a base. A missing file is created when FlgCreation is set; sNumPassword is the
-    ''' password of the base. Returns False (with a message) when it cannot be opened.
+    ''' Opens a base (exclusively when FlgOuvExclusive is set); sNumPassword is the password of
+    ''' the base. Returns False when it cannot be opened, with a message unless FlgSansMessage.
     ''' </summary>
-    Public Function OuvertureBase(ByRef db As DAO.Database, ByVal NomBase As String, Optional ByVal FlgCreation As Boolean = False, Optional ByVal FlgCorrectionAuto As Boolean = False, Optional ByVal FlgOuvExclusive As Boolean = False, Optional ByVal sNumPassword As String = "") As Boolean
+    Public Function OuvertureBase(ByRef db As DAO.Database, ByVal NomBase As String, Optional ByVal FlgOuvExclusive As Boolean = False, Optional ByVal FlgCorrectionAuto As Boolean = False, Optional ByVal FlgSansMessage As Boolean = False, Optional ByVal sNumPassword As String = "") As Boolean
         Try
             Dim connect As String = ""
             If sNumPassword <> "" Then connect = ";pwd=" & sNumPassword
             If Not File.Exists(NomBase) Then
-                If Not FlgCreation Then
-                    MssgErreur("Base introuvable : " & NomBase)
-                    Return False
-                End If
-                db = UpgradeSupport.DAODBEngine_definst.CreateDatabase(NomBase, DAO.LanguageConstants.dbLangGeneral)
-                Return True
+                If Not FlgSansMessage Then MssgErreur("Base introuvable : " & NomBase)
+                Return False
             End If
             db = UpgradeSupport.DAODBEngine_definst.OpenDatabase(NomBase, FlgOuvExclusive, False, connect)
             Return True
         Catch ex As Exception
-            MssgErreur("Ouverture de la base " & NomBase & " impossible : " & ex.Message)
+            If Not FlgSansMessage Then MssgErreur("Ouverture de la base " & NomBase & " impossible : " & ex.Message)
             Return False
         End Try
     End Function
@@ -131,7 +127,7 @@ Public Module BaseUtil
         Dim dbSource As DAO.Database = Nothing
         Dim dbDest As DAO.Database = Nothing
         If Not OuvertureBase(dbSource, NomBaseSource) Then Exit Sub
-        If Not OuvertureBase(dbDest, NomBaseDestination, True) Then dbSource.Close() : Exit Sub
+        If Not OuvertureBase(dbDest, NomBaseDestination) Then dbSource.Close() : Exit Sub
         Try
             If Not checkExistTable(dbDest, NomTableDestination, False) Then
                 Dim tdf As DAO.TableDef = dbDest.CreateTableDef(NomTableDestination)

@@ -382,8 +382,13 @@ namespace DAO
             }
             string decl = DeclarationJet(type, taille);
             var reste = mots.GetRange(Math.Min(i, mots.Count), mots.Count - Math.Min(i, mots.Count));
-            if (decl.Contains("PRIMARY KEY") && reste.Exists(j => j.Est("PRIMARY")))
+            // A counter with its own PRIMARY KEY constraint: the AutoNumber follows that key.
+            int pk = decl.Contains("PRIMARY KEY") ? reste.FindIndex(j => j.Est("PRIMARY")) : -1;
+            if (pk >= 0)
+            {
                 decl = "INTEGER";
+                if (pk + 1 < reste.Count && reste[pk + 1].Est("KEY")) reste.Insert(pk + 2, new Jeton(TypeJeton.Mot, "AUTOINCREMENT"));
+            }
             sb.Append(' ').Append(decl);
             if (reste.Count > 0) sb.Append(' ').Append(Rendre(reste));
             return sb.ToString();
