@@ -3,7 +3,7 @@
 # Each NAME.sql becomes an SQLite file NAME.mdb in the layout of the DAO stand-in (stubs/DAO), then
 # proprietes.sql adds the table properties. Into folder (default data/bin):
 #   etalon/   basecom basepat baseconsult basedocu basevar baseloc compta medecin (.mdb)
-#   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb
+#   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb, DMP.mdb
 #   Teltarex.ini, tcsoin.ini
 # The version rows hold the program's version (its AssemblyVersion attribute in ../src, else 0.0) as
 # MainCommun computes it: the major, then the minor (0 counts as 1, below 100 times 100).
@@ -29,7 +29,7 @@ for t in t00 t01 t02 t07 t08 t0a t0g t0h t0i t0j t0k t0l t0o t10 t11 t12 t14 t15
 done
 for b in basecom basepat baseconsult basedocu basevar baseloc compta medecin; do fais $b "$out.tmp/etalon/$b.mdb"; done
 fais basesemp "$out.tmp/altybase/basesemp.mdb" "$tnn"
-for b in BasePoso BaseSempAbstract; do fais $b "$out.tmp/altybase/$b.mdb"; done
+for b in BasePoso BaseSempAbstract DMP; do fais $b "$out.tmp/altybase/$b.mdb"; done
 : > "$out.tmp/altybase/Teltarex.mda"
 cp Teltarex.ini tcsoin.ini "$out.tmp/"
 rm -rf "$out"; mv "$out.tmp" "$out"

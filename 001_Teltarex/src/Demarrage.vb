@@ -39,7 +39,16 @@ Module Demarrage
                     Threading.Thread.Sleep(20)
                 Loop
 
-                If NomExe <> NomExeParametre Then init_generale_teltarex()
+                If NomExe <> NomExeParametre Then
+                    init_generale_teltarex()
+                    ' Le DMP, sur la base des patients : sa base et l'accès des téléservices aux
+                    ' statuts d'identité (InitPatient les lit). Un échec est journalisé.
+                    Try
+                        DMP.dmpInterface.InitialiserDMP(NomCompletAppIni, False, db_pat, NomCompletBaseDMP)
+                    Catch ex As Exception
+                        ZenveLio.interface_entree_generale_librairie.Log(ex.Message & vbCrLf & ex.StackTrace)
+                    End Try
+                End If
                 ' Les menus et la barre d'outils d'après la version du médecin connecté.
                 FrmMdi.creation_menus()
                 FrmMdi.init_menu()
