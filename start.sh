@@ -30,7 +30,7 @@ case "$prog" in
       mkdir -p "$d/altybase"
       cp -rp "$data/etalon" "$d/" && cp -p "$data"/altybase/* "$d/altybase/"
       for b in basecom basepat baseconsult basedocu basevar; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
-      cp "$data/Teltarex.ini" "$data/tcsoin.ini" "$d/"
+      cp "$data"/*.ini "$d/"
     fi
     cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
     exe="$d/$prog.exe" ;;

@@ -4,7 +4,8 @@
 # proprietes.sql adds the table properties. Into folder (default data/bin):
 #   etalon/   basecom basepat baseconsult basedocu basevar baseloc compta medecin (.mdb)
 #   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb
-#   Teltarex.ini, tcsoin.ini
+#   altybase/ sesam32.mdb, the ZenveLio library's base (../../021_ZenveLio/data/sesam32.sql), and its CCAM.mdb (empty)
+#   Teltarex.ini, tcsoin.ini, fisisv32.ini
 # The version rows hold the program's version (its AssemblyVersion attribute in ../src, else 0.0) as
 # MainCommun computes it: the major, then the minor (0 counts as 1, below 100 times 100).
 set -e
@@ -31,5 +32,7 @@ for b in basecom basepat baseconsult basedocu basevar baseloc compta medecin; do
 fais basesemp "$out.tmp/altybase/basesemp.mdb" "$tnn"
 for b in BasePoso BaseSempAbstract; do fais $b "$out.tmp/altybase/$b.mdb"; done
 : > "$out.tmp/altybase/Teltarex.mda"
-cp Teltarex.ini tcsoin.ini "$out.tmp/"
+sqlite3 -bail "$out.tmp/altybase/sesam32.mdb" ".read ../../021_ZenveLio/data/sesam32.sql"
+: > "$out.tmp/altybase/CCAM.mdb"
+cp Teltarex.ini tcsoin.ini fisisv32.ini "$out.tmp/"
 rm -rf "$out"; mv "$out.tmp" "$out"

@@ -1,0 +1,36 @@
+-- sesam32.mdb: the ZenveLio library's base (bdd: billing, drafts and sending share it), the tables,
+-- fields and indexes the start, the manual loading of the practitioner and the jobs read.
+-- Made by 001_Teltarex/data/make-data.sh in the DAO stand-in's SQLite layout (into altybase\,
+-- where tcsoin.ini's basefactu/basebrouillon/baseenvoi point).
+
+CREATE TABLE "parametres" ("nom" TEXT(50) COLLATE NOCASE, "valeur" TEXT(255) COLLATE NOCASE);
+CREATE UNIQUE INDEX "parametres.nom" ON "parametres" ("nom");
+
+-- The practitioners known to the library (a CPS read adds its situation). The one row is the
+-- demonstration doctor of 001 (medecin_base num 100), loaded by name at the demo login.
+CREATE TABLE "praticien" ("IdPS" INTEGER PRIMARY KEY AUTOINCREMENT, "nomps" TEXT(50) COLLATE NOCASE, "prenomps" TEXT(50) COLLATE NOCASE,
+  "password" TEXT(50) COLLATE NOCASE, "codecivilite" TEXT(2) COLLATE NOCASE, "typcarteps" TEXT(2) COLLATE NOCASE,
+  "typidentnat" TEXT(1) COLLATE NOCASE, "noidentnat" TEXT(11) COLLATE NOCASE, "cleidentnat" TEXT(1) COLLATE NOCASE,
+  "modeexercice" TEXT(2) COLLATE NOCASE, "statutexercice" TEXT(2) COLLATE NOCASE, "secteuractivite" TEXT(2) COLLATE NOCASE,
+  "numerosituation" BYTE, "typidentstruc" TEXT(1) COLLATE NOCASE, "noidentstruc" TEXT(14) COLLATE NOCASE,
+  "cleidentstruc" TEXT(1) COLLATE NOCASE, "raisonsocstruc" TEXT(40) COLLATE NOCASE, "typidentfacps" BYTE,
+  "noidentfac" TEXT(8) COLLATE NOCASE, "cleidentfac" TEXT(1) COLLATE NOCASE, "noidentremplace" TEXT(8) COLLATE NOCASE,
+  "cleidentremplace" TEXT(1) COLLATE NOCASE, "codconventionnel" TEXT(1) COLLATE NOCASE, "specialite" TEXT(2) COLLATE NOCASE,
+  "zonetarifaire" TEXT(2) COLLATE NOCASE, "zoneik" TEXT(2) COLLATE NOCASE, "agrement1" TEXT(1) COLLATE NOCASE,
+  "agrement2" TEXT(1) COLLATE NOCASE, "agrement3" TEXT(1) COLLATE NOCASE, "habfse" TEXT(1) COLLATE NOCASE, "hablot" TEXT(1) COLLATE NOCASE,
+  "caisseexecutant" LONG, "depcmu" BIT DEFAULT 0, "referent" BIT DEFAULT 0, "optioncoordination" TEXT(1) COLLATE NOCASE,
+  "datepreminstall" DATETIME, "dateinstallsm" DATETIME,
+  "chelien" TEXT(255) COLLATE NOCASE, "cherecettes" TEXT(255) COLLATE NOCASE, "chenoemie" TEXT(255) COLLATE NOCASE,
+  "cpterecettese" TEXT(20) COLLATE NOCASE, "cptetiersamo" TEXT(20) COLLATE NOCASE, "cptetiersmut" TEXT(20) COLLATE NOCASE,
+  "prefixe" TEXT(10) COLLATE NOCASE, "agoptccam" SHORT,
+  "gestionCCAM" BIT, "gestionNGAP" BIT, "gestionExecutant" BIT, "utilisationSTS" BIT, "STSassistanceAuto" BIT,
+  "STSaffichageinformation" BIT, "traiterretours" BIT DEFAULT 0);
+CREATE INDEX "praticien.nomps" ON "praticien" ("nomps");
+INSERT INTO praticien (IdPS, nomps, prenomps, password, codecivilite, typcarteps, typidentnat, noidentnat, numerosituation,
+  modeexercice, statutexercice, secteuractivite, typidentfacps, noidentfac, codconventionnel, specialite, zonetarifaire, zoneik,
+  agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination)
+  VALUES (1, 'DEMONSTRATION', 'Docteur', '', '', '0', '8', '', 1, '0', '1', '31', 0, '', '1', '01', '00', '00', '0', '0', '0', '1', '1', 751, 'N');
+
+-- Who replaces whom (identremplacant replaces identremplace, each with its situation).
+CREATE TABLE "remplacant" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "idps" LONG, "identremplacant" TEXT(9) COLLATE NOCASE,
+  "situationremplacant" SHORT, "identremplace" TEXT(9) COLLATE NOCASE, "situationremplace" SHORT, "datesremplacement" TEXT(24) COLLATE NOCASE);
