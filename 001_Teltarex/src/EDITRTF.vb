@@ -94,6 +94,7 @@ Partial Friend Class EDITRTF
                 tout.Text = If(NomFichier = "", "Nouveau texte", NomFichier)
         End Select
         NumFrmRetour = FrmMdi.maj_frm(Me, -1, "menu_outil_texte", True)
+        FrmMdi.maj_menu_edit(1)
         enregistre.Enabled = False
         FinFormActivate(Me, False)
         texte.Focus()
@@ -110,6 +111,7 @@ Partial Friend Class EDITRTF
     End Function
 
     Private Sub EDITRTF_Deactivate(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Deactivate
+        FrmMdi.maj_menu_edit(0)
         FinFormDeactivate(Me, "menu_outil_texte")
     End Sub
 

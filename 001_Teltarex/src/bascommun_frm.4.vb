@@ -224,6 +224,7 @@ Partial Module bascommun_frm
     'appelee lorsque l'on quitte la fiche, soit par add new ou edit, soit par sortie
     Public Sub FinFormActivate(ByRef f As Object, Optional ByRef FlgDemasque As Boolean = False)
         If f.MdiParent IsNot Nothing Then
+            FrmMdi.FrmMdiOutilEnabled(True)
         End If
 
         Dim flg_pensebete As Boolean
