@@ -23,6 +23,9 @@ Partial Module BasBase
             .NamePolice = "Arial"
             .NamePoliceChasseFixe = "Courier new"
         End With
+        BasChaine.CrLf = vbCrLf
+        BasChaine.Lf = vbLf
+        BasChaine.Tabul = vbTab
         BasSysteme.Parametres.Imprimante.NamePolice = "Arial"
         BasSysteme.Parametres.Imprimante.NamePoliceChasseFixe = "Courier new"
         BasSysteme.Parametres.KLoupe = 1

@@ -72,7 +72,7 @@ Partial Friend Class frmreparation
     ' le chaînage) qui n'y sont plus, quand leur patient existe.
     Private Sub btRecupConsult_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btRecupConsult.Click
         Dim nomOld As String = Strings.Left(NomCompletBaseConsult, Len(NomCompletBaseConsult) - 3) & "old"
-        Dim dbOld As DAO.Database = Nothing, dbNew As DAO.Database = Nothing, dbPat As DAO.Database = Nothing
+        Dim dbOld As DAO.Database = Nothing, dbNew As DAO.Database = Nothing, dbPat As DAO.Database = Nothing, dbCom As DAO.Database = Nothing
         Dim tbOld As DAO.Recordset = Nothing, tbNew As DAO.Recordset = Nothing, tbPat As DAO.Recordset = Nothing
         Dim er As String = ""
         Dim nb As Integer
@@ -95,6 +95,9 @@ Partial Friend Class frmreparation
         OuvertureBase(dbOld, nomOld, db_exclusif, False, False, "")
         OuvertureBase(dbNew, NomCompletBaseConsult, db_exclusif, False, False, "")
         OuvertureBase(dbPat, NomCompletBasePat, db_exclusif, False, False, "")
+        ' ControleConsult checks the doctor of each consultation in tbMedecin, as the chaining does.
+        OuvertureBase(dbCom, NomCompletBaseCom, db_exclusif, False, False, "")
+        OuvertureTable(dbCom, tbMedecin, "medecin_base", 4, False, "")
         OuvertureTable(dbOld, tbOld, "consult_data", 4, False, "")
         OuvertureTable(dbNew, tbNew, "consult_data", 0, False, "")
         OuvertureTable(dbPat, tbPat, "patient_data", 0, False, "")
@@ -130,6 +133,7 @@ Partial Friend Class frmreparation
         dbOld.Close()
         dbNew.Close()
         dbPat.Close()
+        dbCom.Close()
 
         ajouTMessage(s_tab1 & nb & " consultation(s) récupérée(s)" & CrLf & "Récupération terminée" & CrLf & CrLf, Nothing)
         Cursor.Current = System.Windows.Forms.Cursors.Default

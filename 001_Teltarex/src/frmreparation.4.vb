@@ -72,8 +72,7 @@ Partial Friend Class frmreparation
         tbpatientOld.Close()
         tbpatientOld = Nothing
 
-        BasCommun.tbPatient.Close()
-        BasCommun.tbPatient = Nothing
+        ' tbPatient stays open on the old base: the later passes name their patients from it.
 
         tbpatNew.Close()
         tbpatNew = Nothing

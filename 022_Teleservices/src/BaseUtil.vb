@@ -53,7 +53,8 @@ Public Module BaseUtil
     ''' </summary>
     Public Function OuvertureTable(ByRef db As DAO.Database, ByRef tb As DAO.Recordset, ByVal NomTable As String, Optional ByVal TypeOuverture As Integer = 0, Optional ByVal FlgLectureSeule As Boolean = False, Optional ByVal NomIndex As String = "") As Boolean
         Try
-            Dim type As DAO.RecordsetTypeEnum = If(TypeOuverture = 0, DAO.RecordsetTypeEnum.dbOpenTable, CType(TypeOuverture, DAO.RecordsetTypeEnum))
+            ' Type 4, the callers' reading mode, is a table too: they set its index and Seek on it.
+            Dim type As DAO.RecordsetTypeEnum = If(TypeOuverture = 0 Or TypeOuverture = 4, DAO.RecordsetTypeEnum.dbOpenTable, CType(TypeOuverture, DAO.RecordsetTypeEnum))
             If FlgLectureSeule Then
                 tb = db.OpenRecordset(NomTable, type, DAO.RecordsetOptionEnum.dbReadOnly)
             Else
