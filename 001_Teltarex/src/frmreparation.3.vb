@@ -437,8 +437,11 @@ BasDessin:
                         compare_num_enr(NomCompletBaseDocu, NomcompletBaseDocu_old)
                         compare_num_enr(NomCompletBaseVar, NomCompletBaseVar_old)
 
-                        ' The renames below run only after this call. A base file still open
-                        ' cannot be renamed.
+                        ' The renames below run only after this call and the closing of the bases
+                        ' opened here. A base file still open cannot be renamed.
+                        For Each db As Database In {dbpatnew, dbpatold, dbpatsuppr, dbconsultold, dbconsultsuppr, dbdocuold, dbdocusuppr, dbvarold, dbvarsuppr}
+                            db.Close()
+                        Next
                         FermerBasesTeltarex()
 
                         ' This assumes a three-letter extension. For base.xdb the backup is
