@@ -34,3 +34,28 @@ INSERT INTO praticien (IdPS, nomps, prenomps, password, codecivilite, typcarteps
 -- Who replaces whom (identremplacant replaces identremplace, each with its situation).
 CREATE TABLE "remplacant" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "idps" LONG, "identremplacant" TEXT(9) COLLATE NOCASE,
   "situationremplacant" SHORT, "identremplace" TEXT(9) COLLATE NOCASE, "situationremplace" SHORT, "datesremplacement" TEXT(24) COLLATE NOCASE);
+
+-- The supplementary insurers' agreements (each start registers the CMU/ACS contracts here).
+CREATE TABLE "mutuelles4" ("numero" INTEGER PRIMARY KEY AUTOINCREMENT, "numcontrat" TEXT(10) COLLATE NOCASE, "typecontrat" SHORT,
+  "typepresta" TEXT(1) COLLATE NOCASE, "presta" TEXT(3) COLLATE NOCASE, "aiguillagests" TEXT(2) COLLATE NOCASE, "specialite" SHORT,
+  "stmalpres" SHORT, "malpres" DOUBLE, "stnrpres" SHORT, "nrres" DOUBLE, "criteresecondaire" TEXT(50) COLLATE NOCASE,
+  "identsignataire" TEXT(10) COLLATE NOCASE, "libellesignataire" TEXT(50) COLLATE NOCASE, "libelleorganisme" TEXT(50) COLLATE NOCASE);
+CREATE INDEX "mutuelles4.numcontrat" ON "mutuelles4" ("numcontrat");
+
+-- The acts offered when entering a care sheet, by specialty (its code without leading zero, or ALL),
+-- with the practitioner's own price (table saisie_actesE: prices in euros).
+CREATE TABLE "saisie_actesE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "SPECIALITE" TEXT(3) COLLATE NOCASE, "ACTE_SAISI" TEXT(10) COLLATE NOCASE,
+  "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" TEXT(1) COLLATE NOCASE, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
+  "QUALIF_DEPENSE" TEXT(1) COLLATE NOCASE, "PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_DATE_FIN" DATETIME);
+CREATE INDEX "saisie_actesE.SPECIALITE" ON "saisie_actesE" ("SPECIALITE");
+
+-- The specialties of the practitioners (code as the CPS gives it), and whether the care pathway applies.
+CREATE TABLE "specialites" ("code" SHORT, "libelle" TEXT(50) COLLATE NOCASE, "excluparc" BIT DEFAULT 0);
+CREATE UNIQUE INDEX "specialites.code" ON "specialites" ("code");
+INSERT INTO specialites (code, libelle, excluparc) VALUES (1, 'Médecine générale', 0);
+
+-- The reference prices of the acts (NGAP), by specialty (0: any), tariff zone and convention, over
+-- their validity (prixprestE: in euros).
+CREATE TABLE "prixprestE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "prestation" TEXT(5) COLLATE NOCASE, "specia" SHORT, "zonetarif" SHORT,
+  "convention" SHORT, "debutvalid" DATETIME, "finvalid" DATETIME, "prixconv" DOUBLE, "prixauto" DOUBLE, "Majordjf" DOUBLE, "Majornuit" DOUBLE);
+CREATE INDEX "prixprestE.prestation" ON "prixprestE" ("prestation");

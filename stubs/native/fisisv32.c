@@ -51,6 +51,13 @@ EXPORT int FISISV_SRT_InitLIB(int convention)
     return 0;
 }
 
+EXPORT int FISISV_SRT_TermLIB(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    srt_ok = 0;
+    return 0;
+}
+
 EXPORT int FISISV_STS_InitLIB(void)
 {
     if (!lib_ok) return LIB_NON_INITIALISEE;
