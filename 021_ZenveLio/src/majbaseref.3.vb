@@ -23,9 +23,9 @@ Partial Module majbaseref
         Dim sSQL As String
         ' A blank presta matches rows where presta is NULL as well as blank.
         If presta = "    " Or presta = "" Then
-            sSQL = "select * from " & tb & " where numcontrat = '" & Replace(contratmut, "'", "''") & "  ' and typepresta = '" & Replace(typepresta, "'", "''") & "' and (presta is null or presta = '" & Replace(presta, "'", "''") & "')"
+            sSQL = "select * from " & tb & " where numcontrat = '" & Replace(contratmut, "'", "''") & "' and typepresta = '" & Replace(typepresta, "'", "''") & "' and (presta is null or presta = '" & Replace(presta, "'", "''") & "')"
         Else
-            sSQL = "select * from " & tb & " where numcontrat = '" & Replace(contratmut, "'", "''") & "  ' and typepresta = '" & Replace(typepresta, "'", "''") & "' and presta = '" & Replace(presta, "'", "''") & "'"
+            sSQL = "select * from " & tb & " where numcontrat = '" & Replace(contratmut, "'", "''") & "' and typepresta = '" & Replace(typepresta, "'", "''") & "' and presta = '" & Replace(presta, "'", "''") & "'"
         End If
         Dim rs As DAO.Recordset = db.OpenRecordset(sSQL, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         ' BOF and EOF are both true only when no row matched. When several rows match, only the
