@@ -83,7 +83,6 @@
         'frmglossaire
         '
         Me.ClientSize = New System.Drawing.Size(320, 250)
-        Me.ControlBox = False
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lglossaire, Me.liste, Me.apercu, Me.inserer, Me.modifier, Me.nouveau, Me.fermer})
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "frmglossaire"

@@ -154,10 +154,10 @@ Partial Friend Class frmglossaire
             Next
             Return res
         End If
-        Dim qd As DAO.QueryDef = db_loc.CreateQueryDef("", "PARAMETERS pG Short, pS Short, pNom Text (255); SELECT num, nom, texte FROM glossaire WHERE num_glossaire = pG AND (num_sous_glossaire = pS OR num_sous_glossaire = 0) AND nom LIKE pNom & '*' ORDER BY nom")
+        Dim qd As DAO.QueryDef = db_loc.CreateQueryDef("", "PARAMETERS pG Short, pS Short, pNom Text (255); SELECT num, nom, texte FROM glossaire WHERE num_glossaire = pG AND (num_sous_glossaire = pS OR num_sous_glossaire = 0) AND nom LIKE pNom ORDER BY nom")
         qd.Parameters("pG").Value = NumGlossaireMem
         qd.Parameters("pS").Value = NumSousGlossaireMem
-        qd.Parameters("pNom").Value = SqlCtrlLike(Debut, False)
+        qd.Parameters("pNom").Value = SqlCtrlLike(Debut, False) & "*"
         Dim rs As DAO.Recordset = qd.OpenRecordset(DAO.RecordsetTypeEnum.dbOpenSnapshot)
         Do While Not rs.EOF
             res.Add(New ElementGlossaire With {.num = rs.Fields("num").Value, .nom = BasChaine.Reduc(rs.Fields("nom").Value, 0), .texte = BasChaine.Reduc(rs.Fields("texte").Value, 0), .code = ""})

@@ -417,7 +417,7 @@ gestion_erreur:
 
                 Else
 
-                    tableau.Top = ajust_screen("h", 5250 * KEcran, False)
+                    tableau.Top = ImprimanteUtil._TwipsToPixelsY(ajust_screen("h", 5250 * KEcran, False))
                 End If
             End If
 
