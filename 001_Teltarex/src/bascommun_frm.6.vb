@@ -31,9 +31,14 @@ Partial Module bascommun_frm
                 AppelFactivate(f)
             Else
                 Dim h As EventHandler = Sub(s As Object, e As EventArgs) AppelFactivate(fenetre)
+                ' Une fenêtre modale que son code cache (Hide) rend la main comme fermée par Annuler :
+                ' Mono, sans cela, laisse désactivées les autres fenêtres.
+                Dim cache As EventHandler = Sub(s As Object, e As EventArgs) If Not fenetre.Visible AndAlso fenetre.Modal AndAlso fenetre.DialogResult = DialogResult.None Then fenetre.DialogResult = DialogResult.Cancel
                 AddHandler f.Shown, h
+                AddHandler f.VisibleChanged, cache
                 f.ShowDialog()
                 RemoveHandler f.Shown, h
+                RemoveHandler f.VisibleChanged, cache
             End If
         Finally
             FormTagLoad = ""

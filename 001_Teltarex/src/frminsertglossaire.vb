@@ -174,7 +174,7 @@ Friend Class frminsertglossaire
         If Not bouton_doc_debut.Enabled Then
             If tb_glossaire.EOF = False Then
                 tb_glossaire.MoveNext()
-                If NoMatch(tb_glossaire) Or tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire Or tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
+                If NoMatch(tb_glossaire) OrElse tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire OrElse tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
                     bouton_doc_fin.Enabled = False
                 Else
                     n_item = tb_glossaire.Fields("num").Value
@@ -209,7 +209,7 @@ Friend Class frminsertglossaire
         If Not bouton_doc_fin.Enabled Then
             If tb_glossaire.BOF = False Then
                 tb_glossaire.MovePrevious()
-                If NoMatch(tb_glossaire) Or tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire Or tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
+                If NoMatch(tb_glossaire) OrElse tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire OrElse tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
                     bouton_doc_debut.Enabled = False
                 Else
                     n_item = tb_glossaire.Fields("num").Value
@@ -275,7 +275,7 @@ Friend Class frminsertglossaire
         num_insert_sous_glossaire = NumSousGlossaireMem
         SeekEnr(tb_glossaire, ">=", num_insert_glossaire, num_insert_sous_glossaire, "")
         ' No entry exists for this group: position on record 1 and disable all navigation.
-        If NoMatch(tb_glossaire) Or tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire Or tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
+        If NoMatch(tb_glossaire) OrElse tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire OrElse tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
             SelEnrTb(1, tb_glossaire, 0, "")
             bouton_doc_debut.Enabled = False
             bouton_doc_fin.Enabled = False
