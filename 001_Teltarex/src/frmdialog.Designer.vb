@@ -59,7 +59,6 @@
         'frmdialog
         '
         Me.ClientSize = New System.Drawing.Size(460, 136)
-        Me.ControlBox = False
         Me.Controls.Add(Me.lmessage)
         Me.Controls.Add(Me._choix_1)
         Me.Controls.Add(Me._choix_2)
