@@ -277,7 +277,7 @@ Partial Friend Class frmdefmedecin
         If n_rempla < 0 Then
             If Trim(nom_rempla.Text) = "" Then Exit Sub
             For n = n_data + 1 To n_data + 99
-                If Not SelEnrTb(n, tbMedecin, 0, "") Then Exit For
+                If Not SelEnrTb(n, tbMedecin, IdErreurSelEnrTb, "") Then Exit For
             Next
             If n > n_data + 99 Then Exit Sub
             AddNewEnr(tbMedecin)
