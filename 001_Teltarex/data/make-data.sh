@@ -3,7 +3,7 @@
 # Each NAME.sql becomes an SQLite file NAME.mdb in the layout of the DAO stand-in (stubs/DAO), then
 # proprietes.sql adds the table properties. Into folder (default data/bin):
 #   etalon/   basecom basepat baseconsult basedocu basevar baseloc compta medecin (.mdb)
-#   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb
+#   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb, DMP.mdb
 #   altybase/ sesam32.mdb, the ZenveLio library's base (../../021_ZenveLio/data/sesam32.sql), and its CCAM.mdb (empty)
 #   Teltarex.ini, tcsoin.ini, fisisv32.ini
 # The version rows hold the program's version (its AssemblyVersion attribute in ../src, else 0.0) as
@@ -30,7 +30,7 @@ for t in t00 t01 t02 t07 t08 t0a t0g t0h t0i t0j t0k t0l t0o t10 t11 t12 t14 t15
 done
 for b in basecom basepat baseconsult basedocu basevar baseloc compta medecin; do fais $b "$out.tmp/etalon/$b.mdb"; done
 fais basesemp "$out.tmp/altybase/basesemp.mdb" "$tnn"
-for b in BasePoso BaseSempAbstract; do fais $b "$out.tmp/altybase/$b.mdb"; done
+for b in BasePoso BaseSempAbstract DMP; do fais $b "$out.tmp/altybase/$b.mdb"; done
 : > "$out.tmp/altybase/Teltarex.mda"
 sqlite3 -bail "$out.tmp/altybase/sesam32.mdb" ".read ../../021_ZenveLio/data/sesam32.sql"
 : > "$out.tmp/altybase/CCAM.mdb"
