@@ -22,7 +22,7 @@ for proj in $(dotnet sln Teltarex.sln list | grep '^tests/'); do
   name=$(basename "$proj"); name=${name%.*}
   dll="$(dirname "$proj")/bin/Debug/$name.dll"
   log="$TOP/.run/$name.log"
-  "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor "$dll" > "$log" 2>&1
+  timeout 1800 "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor "$dll" > "$log" 2>&1
   line=$(grep -m1 "^ *Test Count:" "$log")
   p=$(sed -n 's/.*Passed: \([0-9]*\).*/\1/p' <<<"$line"); f=$(sed -n 's/.*Failed: \([0-9]*\).*/\1/p' <<<"$line")
   if [ -z "$p" ]; then p=0; f=1; fi
