@@ -121,6 +121,13 @@ Public Class Pilote
         Return f.Controls.Find(nom, True)(0)
     End Function
 
+    Private Shared Sub TousLesBoutons(ByVal parent As Control, ByVal liste As List(Of Control))
+        For Each c As Control In parent.Controls
+            If TypeOf c Is Button And c.Visible Then liste.Add(c)
+            TousLesBoutons(c, liste)
+        Next
+    End Sub
+
     Private Shared Function Ouverte(ByVal nom As String) As Form
         Dim f As Form = Fenetre(nom)
         If f IsNot Nothing AndAlso f.Visible Then Return f
@@ -212,6 +219,20 @@ Public Class Pilote
                 ElseIf f.Name = "frmdialog" Then
                     Noter("Choix : " & f.Text)
                     Cliquer(f.Controls.Find("_choix_1", True))
+                    Exit Sub
+                ElseIf f.Name = "ChoixRegion" Then
+                    ' La région du cabinet (celle de tcsoin.ini).
+                    If f.Controls.Find("Text1", True)(0).Text = "" Then f.Controls.Find("Text1", True)(0).Text = "11"
+                    Noter("Région : 11")
+                    Cliquer(f.Controls.Find("Command1", True))
+                    Exit Sub
+                ElseIf Not fini And f.Modal And f.Visible And f.Name <> "frmInfofond" Then
+                    ' Les autres choix du premier démarrage : le premier bouton, à gauche.
+                    Dim boutons As New List(Of Control)
+                    TousLesBoutons(f, boutons)
+                    boutons.Sort(Function(x, y) x.Left.CompareTo(y.Left))
+                    Noter("Choix « " & f.Text & " » : " & If(boutons.Count > 0, boutons(0).Text, ""))
+                    Cliquer(boutons)
                     Exit Sub
                 End If
             Next
@@ -306,6 +327,18 @@ Public Class Pilote
             File.Copy(Path.Combine(install, "etalon", b & ".mdb"), Path.Combine(install, "altybase", b & ".mdb"))
         Next
         Copier(programmes, install)
+        ' La bibliothèque Sesam Vitale lit fisisv32.ini près du programme lancé, ici le lanceur des
+        ' tests, sinon l'y recopie de C:\Windows : il y est mis, et la copie d'un passage précédent
+        ' ôtée. Elle prend pour tcsoin.ini la ligne de commande (celle du lanceur) : ses bases sont
+        ' alors à leur place par défaut, C:\transcam\bd\ et bd\ près du programme.
+        Dim c As String = Path.GetDirectoryName(install)
+        Directory.CreateDirectory(Path.Combine(c, "Windows"))
+        File.Copy(Path.Combine(donnees, "fisisv32.ini"), Path.Combine(c, "Windows", "fisisv32.ini"), True)
+        File.Delete(Path.Combine(Application.StartupPath, "fisisv32.ini"))
+        Directory.CreateDirectory(Path.Combine(c, "transcam", "bd"))
+        File.Copy(Path.Combine(donnees, "altybase", "sesam32.mdb"), Path.Combine(c, "transcam", "bd", "sesam32.mdb"), True)
+        Directory.CreateDirectory(Path.Combine(install, "bd"))
+        File.Copy(Path.Combine(donnees, "altybase", "CCAM.mdb"), Path.Combine(install, "bd", "CCAM.mdb"), True)
     End Sub
 
     Private Shared Sub Copier(ByVal source As String, ByVal destination As String)
