@@ -204,6 +204,8 @@ Partial Friend Class frmreparation
                     compare_num_enr = False
                 End If
 pas_num:
+                ' The error is ended, so the next table without "num" is skipped the same way.
+                On Error GoTo -1
             End If
         Next idtb
         ' Close errors are ignored so a recordset that was never opened does not stop the other
