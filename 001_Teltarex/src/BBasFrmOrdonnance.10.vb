@@ -357,8 +357,8 @@ Partial Module BBasFrmOrdonnance
             Dim dateminimum As Date = DateAdd("m", -(1 * Val(traitementchargerseulementenmois)), Now())
 
             Rs = SqlSelect(db_docu, "docu_data", "Classe = 12" & " AND num_patient = " & patient.NumPatient, "", "", "", "", 0, False)
-            f.TOrdoEnV8.text = "Recherche Traitement du Patient ( " & Rs.RecordCount & " Ordonnances ) . . . ."
-            f.TOrdoEnV8.Visible = True : f.Refresh()
+            CType(f, FrmOrdonnance).TOrdoEnV8.text = "Recherche Traitement du Patient ( " & Rs.RecordCount & " Ordonnances ) . . . ."
+            CType(f, FrmOrdonnance).TOrdoEnV8.Visible = True : f.Refresh()
 
             Try
                 For i = 0 To Rs.RecordCount - 1
@@ -368,7 +368,7 @@ Partial Module BBasFrmOrdonnance
                         ' A decompressed text starting with ¤ shows the version 8 message before
                         ' MajOrdoVersion8 runs.
                         If Left(DeCompresseChaine(Rs.Fields("texte").Value), 1) = "¤" Then
-                            f.TOrdoEnV8.text = "Passage des Ordonnances en Version 8 . . . ." : f.TOrdoEnV8.Visible = True : f.Refresh()
+                            CType(f, FrmOrdonnance).TOrdoEnV8.text = "Passage des Ordonnances en Version 8 . . . ." : CType(f, FrmOrdonnance).TOrdoEnV8.Visible = True : f.Refresh()
                         End If
                         MajOrdoVersion8(Rs, FlgVersion8)
                         ord = TransfertOrdonnanceBaseMemoire(Rs.Fields("num").Value, patient)
@@ -381,7 +381,7 @@ Partial Module BBasFrmOrdonnance
             Catch ex As Exception
             End Try
         End If
-        f.TOrdoEnV8.Visible = False : f.Refresh()
+        CType(f, FrmOrdonnance).TOrdoEnV8.Visible = False : f.Refresh()
         FrmMdi.comm.Text = "" : FrmMdi.comm.Refresh()
         Windows.Forms.Cursor.Current = FormCurs
     End Sub

@@ -195,9 +195,9 @@ Partial Module BBasFrmOrdonnance
         FrmMdi.comm.Text = "Calcul des Interactions en cours... ( " & OrdonnanceTraitement.NbMedicament & " Prescriptions )"
         FrmMdi.comm.Refresh()
 
-        f.TOrdoenV8.text = "Calcul des Interactions en cours... ( " & OrdonnanceTraitement.NbMedicament & " Prescriptions )"
-        f.TOrdoEnV8.Visible = True
-        f.TOrdoEnV8.Refresh()
+        CType(f, FrmOrdonnance).TOrdoEnV8.text = "Calcul des Interactions en cours... ( " & OrdonnanceTraitement.NbMedicament & " Prescriptions )"
+        CType(f, FrmOrdonnance).TOrdoEnV8.Visible = True
+        CType(f, FrmOrdonnance).TOrdoEnV8.Refresh()
 
         With OrdonnanceTraitement
 
@@ -322,7 +322,7 @@ Partial Module BBasFrmOrdonnance
 
         End With
 
-        f.TOrdoEnV8.Visible = False
+        CType(f, FrmOrdonnance).TOrdoEnV8.Visible = False
         f.Refresh()
 
         FrmMdi.comm.Text = ""

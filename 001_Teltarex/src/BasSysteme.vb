@@ -117,6 +117,8 @@ Module BasSysteme
     End Sub
 
     Public Function RemplaceNull(ByVal v As Object, Optional ByVal Defaut As Object = "") As Object
+        ' Rs!champ donne le champ : c'est sa valeur qui compte.
+        If TypeOf v Is DAO.Field Then v = CType(v, DAO.Field).Value
         If v Is Nothing OrElse IsDBNull(v) Then Return Defaut
         Return v
     End Function

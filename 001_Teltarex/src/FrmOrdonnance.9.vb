@@ -210,6 +210,7 @@ Partial Friend Class FrmOrdonnance
     ' Une boîte en relief redessinée avec ses contrôles avant un long traitement.
     Private Sub BugControl3DVisible(ByVal c As Control)
         c.Visible = True
+        c.BringToFront()
         c.Refresh()
     End Sub
 
@@ -392,6 +393,8 @@ Partial Friend Class FrmOrdonnance
             With Medicament
                 FPoso.Enabled = .NumMed > 0
                 If .NumMed > 0 Then FPoso.Text = "Posologie : " & .LibellePublicMed Else FPoso.Text = "Posologie"
+                ' La posologie du médicament choisi passe devant la liste des médicaments.
+                If .NumMed > 0 Then FPoso.BringToFront()
                 LDosage.Visible = .NumMed > 0
                 TDosage.Text = .Posologie.Dosage
                 For i = 0 To .NbVoie - 1

@@ -121,7 +121,8 @@ Module basSQL
     ' enregistrement. Rend Nothing quand la requête échoue.
     Public Function SqlSelect(ByVal db As DAO.Database, ByVal Table As String, Optional ByVal Where As String = "", Optional ByVal OrderBy As String = "", Optional ByVal Champs As String = "", Optional ByVal GroupBy As String = "", Optional ByVal Having As String = "", Optional ByRef TempsExecuteSql As Integer = 0, Optional ByVal bFirstSolo As Boolean = False) As DAO.Recordset
         If Trim(Champs) = "" Then Champs = "*"
-        Dim sql As String = "SELECT " & If(bFirstSolo, "TOP 1 ", "") & Champs & " FROM " & Table & Clause("WHERE", Where) & Clause("GROUP BY", GroupBy) & Clause("HAVING", Having) & Clause("ORDER BY", OrderBy)
+        ' Une jointure vient avec son FROM.
+        Dim sql As String = "SELECT " & If(bFirstSolo, "TOP 1 ", "") & Champs & If(Table.TrimStart().StartsWith("FROM ", StringComparison.OrdinalIgnoreCase), " ", " FROM ") & Table & Clause("WHERE", Where) & Clause("GROUP BY", GroupBy) & Clause("HAVING", Having) & Clause("ORDER BY", OrderBy)
         Return SqlRecordset(db, sql, TempsExecuteSql)
     End Function
 

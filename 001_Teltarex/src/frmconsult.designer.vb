@@ -133,7 +133,7 @@ Partial Class frmconsult
     Private nom_medecin As String
     Private gen_var As DAO.Recordset
     Public bform_active As Boolean
-    Public FlgTestPrescription As Boolean
+    Public Shared FlgTestPrescription As Boolean
     Private touttop As Short
     Private toutleft As Short
 End Class
