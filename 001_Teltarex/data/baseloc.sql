@@ -18,7 +18,7 @@ CREATE INDEX "glossaire.num_glossaire-num_sous_glossaire-nom" ON "glossaire" ("n
 INSERT INTO "glossaire" ("num") VALUES (0), (1);
 CREATE TABLE "cache_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_classe" SHORT DEFAULT 0, "num_tb" LONG DEFAULT 0, "NumMed" LONG DEFAULT 0);
 CREATE UNIQUE INDEX "cache_base.num" ON "cache_base" ("num");
-CREATE TABLE "nomen_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "description" MEMO COLLATE NOCASE DEFAULT '', "detail" MEMO COLLATE NOCASE DEFAULT '', "detaileuro" TEXT(255) COLLATE NOCASE DEFAULT '', "montant" LONG DEFAULT 0, "montant_ss" LONG DEFAULT 0, "ccam" TEXT(255) COLLATE NOCASE DEFAULT '', "infirmier" BIT DEFAULT 0, "kine" BIT DEFAULT 0);
+CREATE TABLE "nomen_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "description" MEMO COLLATE NOCASE DEFAULT '', "detail" MEMO COLLATE NOCASE DEFAULT '', "detaileuro" TEXT(255) COLLATE NOCASE DEFAULT '', "montant" LONG DEFAULT 0, "montant_ss" LONG DEFAULT 0, "ccam" BIT DEFAULT 0, "infirmier" BIT DEFAULT 0, "kine" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "nomen_base.num" ON "nomen_base" ("num");
 CREATE INDEX "nomen_base.nom" ON "nomen_base" ("nom");
 INSERT INTO "nomen_base" ("num") VALUES (0), (1);

@@ -170,6 +170,10 @@ Partial Friend Class frmconsult
             mem_session = session
             If tampon(0) = "" Then tampon(0) = "init"
         End If
+        If (tampon(0) = "" Or tampon(0) = "init") And num_consult <= 0 Then
+            init_consult_jour()
+            n_data_courant = num_consult
+        End If
         init_combo(Me)
 
         Select Case tampon(0)

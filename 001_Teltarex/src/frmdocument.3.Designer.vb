@@ -836,6 +836,11 @@ Partial Class frmdocument
 		Me.BackColor = System.Drawing.SystemColors.Control
 		Me.ClientSize = New System.Drawing.Size(908, 567)
 		Me.ControlBox = False
+		Me.protection = New Teltarex.protectionbouton()
+		Me.protection.Location = New System.Drawing.Point(650, 0)
+		Me.protection.Name = "protection"
+		Me.protection.Size = New System.Drawing.Size(33, 25)
+		Me.Controls.Add(Me.protection)
 		Me.Controls.Add(Me.tout)
 		Me.Controls.Add(Me.Administration)
 		Me.Cursor = System.Windows.Forms.Cursors.Default
