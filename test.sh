@@ -21,14 +21,20 @@ passed=0; failed=0
 for proj in $(dotnet sln Teltarex.sln list | grep '^tests/'); do
   name=$(basename "$proj"); name=${name%.*}
   dll="$(dirname "$proj")/bin/Debug/$name.dll"
-  log="$TOP/.run/$name.log"
-  timeout 1800 "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor "$dll" > "$log" 2>&1
+  # Tests that run a program in its own application domain (category LanceLeProgramme) get their own
+  # process: under Mono, the program's assemblies loaded there clash with those the other tests load.
+  wheres=("")
+  grep -qa LanceLeProgramme "$dll" && wheres=("cat != LanceLeProgramme" "cat == LanceLeProgramme")
+  for where in "${wheres[@]}"; do
+  log="$TOP/.run/$name${where:+.${where:4:2}}.log"
+  timeout 1800 "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor ${where:+--where "$where"} "$dll" > "$log" 2>&1
   line=$(grep -m1 "^ *Test Count:" "$log")
   p=$(sed -n 's/.*Passed: \([0-9]*\).*/\1/p' <<<"$line"); f=$(sed -n 's/.*Failed: \([0-9]*\).*/\1/p' <<<"$line")
   if [ -z "$p" ]; then p=0; f=1; fi
-  [ "$f" != 0 ] && { echo "== $dll"; sed -n '/Errors, Failures and Warnings/,/Test Run Summary/p' "$log"; tail -5 "$log"; }
-  echo "$(basename "$dll"): $p passed, $f failed"
+  [ "$f" != 0 ] && { echo "== $dll $where"; sed -n '/Errors, Failures and Warnings/,/Test Run Summary/p' "$log"; tail -5 "$log"; }
+  echo "$(basename "$dll")${where:+ ($where)}: $p passed, $f failed"
   passed=$((passed + p)); failed=$((failed + f))
+  done
 done
 echo "$passed passed, $failed failed"
 [ "$failed" = 0 ]

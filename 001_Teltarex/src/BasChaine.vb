@@ -29,9 +29,9 @@ Module BasChaine
     ''' </summary>
     Public SepTableau As New VB6.FixedLengthString(1)
     Public SepCompress As New VB6.FixedLengthString(1)
-    Public CrLf As String = vbCrLf
-    Public Lf As String = vbLf
-    Public Tabul As String = vbTab
+    Public CrLf As String
+    Public Lf As String
+    Public Tabul As String
     '
     Public Const DateEuro As String = "01/01/2002"
     Public FlgPhaseEuro As Boolean

@@ -9,7 +9,7 @@ Imports System.Windows.Forms
 ''' (le programme et les données livrées dans C:\teltarex). Le programme tourne dans un domaine
 ''' d'application dont c'est le dossier : il y prend son nom (Teltarex) et son Teltarex.ini.
 ''' </summary>
-<TestFixture>
+<TestFixture, Category("LanceLeProgramme")>
 Public Class DemarrageTests
 
     <Test>

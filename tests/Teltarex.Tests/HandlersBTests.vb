@@ -6,7 +6,7 @@ Option Strict Off
 ''' ouvert par l'aiguillage (appel_frm_menu), comme ses menus le font. Chaque attente a sa limite
 ''' et échoue avec le journal.
 ''' </summary>
-<TestFixture>
+<TestFixture, Category("LanceLeProgramme")>
 Public Class HandlersBTests
 
     Private p As Pilote

@@ -1,0 +1,200 @@
+Option Strict Off
+
+''' <summary>
+''' L'ordonnance, les éditions des recettes et la synthèse, utilisées par leurs contrôles dans
+''' Teltarex démarré par le Pilote jusqu'à l'accueil, pour un patient fait à l'écran. Chaque attente
+''' a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class HandlersATests
+
+    Private ecrans As EcransA
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim install As String = Pilote.Dossier()
+        Pilote.Installer(install)
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install})
+        ecrans = CType(domaine.CreateInstanceFromAndUnwrap(GetType(EcransA).Assembly.Location, GetType(EcransA).FullName), EcransA)
+        ecrans.Demarrer("ESSAI", "Anne")
+    End Sub
+
+    ' Le programme quitte son fil de fenêtres (son domaine reste : sous Mono, le décharger casse
+    ' les assemblages que le domaine des tests partage avec lui).
+    <OneTimeTearDown>
+    Public Sub Arreter()
+        If ecrans IsNot Nothing Then ecrans.Arreter()
+    End Sub
+
+    ' Un médicament cherché par son nom, choisi par Entrée, sa posologie donnée par les champs de
+    ' posologie, posé sur la feuille par Entrée, puis l'ordonnance enregistrée.
+    <Test>
+    Public Sub OrdonnanceSaisieParLaPosologieEstEnregistree()
+        Dim nom As String = ecrans.Ordonnance("PARA", "2", "3", "5")
+        Assert.That(nom, Does.Contain("PARACETAMOL").And.Contain("3 fois par jour").And.Contain("5 jours"), ecrans.Journal())
+    End Sub
+
+    ' Les deux éditions des recettes : tiers payants non pointés, vérification des impayés.
+    <Test>
+    Public Sub RecettesTiersPayantsNonPointesEtImpayes()
+        Dim r As String() = ecrans.Recettes()
+        Assert.That(r(0), Does.Contain("Edition des tiers payants non pointés du"), ecrans.Journal())
+        Assert.That(r(1), Does.Contain("Vérification des impayés du").And.Contain("consultation(s) vérifiée(s)"), ecrans.Journal())
+    End Sub
+
+    ' La synthèse du dossier du patient ouvert.
+    <Test>
+    Public Sub SyntheseDuPatient()
+        Assert.That(ecrans.Synthese(), Does.Contain("Synthèse du dossier de ESSAI Anne"), ecrans.Journal())
+    End Sub
+
+End Class
+
+''' <summary>
+''' Dans le domaine du programme : le Pilote mène jusqu'à l'accueil et fait le patient, puis
+''' répond aux messages ; chaque action passe sur le fil des fenêtres, avec une limite de temps.
+''' </summary>
+Public Class EcransA
+    Inherits MarshalByRefObject
+
+    Private pilote As Pilote
+    Private mdi As Form
+    Private ReadOnly notes As New Text.StringBuilder
+
+    Public Overrides Function InitializeLifetimeService() As Object
+        Return Nothing
+    End Function
+
+    ' Les notes, celles du Pilote, puis la fin du journal que Teltarex tient (ses erreurs rattrapées).
+    Public Function Journal() As String
+        Dim fichier As String = RepertoireLoocal & "journal.txt"
+        SyncLock notes
+            Return notes.ToString() & pilote.Journal() & If(File.Exists(fichier), "Journal de Teltarex :" & vbLf & Right(File.ReadAllText(fichier), 4000), "")
+        End SyncLock
+    End Function
+
+    Private Sub Noter(ByVal s As String)
+        SyncLock notes
+            notes.AppendLine(s)
+        End SyncLock
+    End Sub
+
+    Public Sub Demarrer(ByVal nom As String, ByVal prenom As String)
+        pilote = New Pilote
+        pilote.Lancer()
+        Attendre(Function() pilote.Termine() Or pilote.Arrete(), "l'accueil", 240, False)
+        If Not pilote.Termine() Or pilote.Erreurs() > 0 Then Throw New Exception("l'accueil n'est pas venu :" & vbLf & Journal())
+        For Each f As Form In Application.OpenForms
+            If f.Name = "FrmMdi" Then mdi = f
+        Next
+        Sur(Sub() FlgJournal = True)
+        pilote.CreerPuisRetrouverPatient(nom, prenom, "01/02/1970")
+        Attendre(Function() pilote.PatientFait() Or pilote.Arrete(), "le dossier du patient", 120, False)
+    End Sub
+
+    Public Sub Arreter()
+        If mdi Is Nothing OrElse mdi.IsDisposed Then Exit Sub
+        Try
+            mdi.BeginInvoke(New MethodInvoker(Sub() Application.ExitThread()))
+            Attendre(Function() pilote.Arrete(), "la fin du programme", 20, False)
+        Catch ex As Exception
+        End Try
+    End Sub
+
+    ' L'ordonnance : le nom tapé, Entrée choisit le premier médicament ; quantité, fréquence par
+    ' jour, durée en jours ; Entrée le pose sur la feuille, Enregistrer. Rend le nom enregistré.
+    Public Function Ordonnance(ByVal recherche As String, ByVal quantite As String, ByVal frequence As String, ByVal duree As String) As String
+        Dim f As FrmOrdonnance = Ouvrir(300, "FrmOrdonnance")
+        Sur(Sub() f.TNom.Text = recherche)
+        Attendre(Function() f.lnom.Items.Count > 0, "la liste des médicaments")
+        Sur(Sub()
+                Touche(f.TNom, Keys.Enter)
+                f.CQuantitePoso.SelectedIndex = 0
+                f.NbUnitePoso.Text = quantite
+                f.NbFrequencePoso.Text = frequence
+                f.CFrequencePoso.SelectedIndex = 0
+                f.NbDureePoso.Text = duree
+                f.CDureePoso.SelectedIndex = 0
+                Touche(f.NbDureePoso, Keys.Enter)
+                Noter("Lignes sur la feuille : " & OrdonnanceEnCours.NbMedicament)
+                Cliquer(f.BEnregistrer)
+            End Sub)
+        Return Sur(Function()
+                       Dim rs As DAO.Recordset = SelEnrNum(db_docu, "docu_data", OrdonnanceEnCours.NumOrdo)
+                       Return If(rs.EOF, "", CStr(rs.Fields("nom").Value))
+                   End Function)
+    End Function
+
+    ' Recettes : « Tiers payants non pointés » puis « Vérification des impayés » ; rend chaque texte.
+    Public Function Recettes() As String()
+        Dim f As frmcompta = Ouvrir(400, "frmcompta")
+        Dim r(1) As String
+        Sur(Sub()
+                Cliquer(f._bouton_8)
+                r(0) = f.TexteRTF.Text
+                Cliquer(f._bouton_9)
+                r(1) = f.TexteRTF.Text
+            End Sub)
+        Return r
+    End Function
+
+    Public Function Synthese() As String
+        Dim f As frmresume = Ouvrir(203, "frmresume")
+        Attendre(Function() f.lDossierRTF.TextLength > 0, "le texte de la synthèse")
+        Return Sur(Function() f.lDossierRTF.Text)
+    End Function
+
+    ' L'écran d'un numéro ouvert comme par son bouton de la barre d'outils, rendu une fois visible.
+    Private Function Ouvrir(ByVal numero As Short, ByVal nom As String) As Form
+        mdi.BeginInvoke(New MethodInvoker(Sub()
+                                              Try
+                                                  appel_frm_outil(numero)
+                                              Catch ex As Exception
+                                                  Noter("Ecran " & numero & " : " & ex.ToString())
+                                              End Try
+                                          End Sub))
+        Dim f As Form = Nothing
+        Attendre(Function()
+                     f = Nothing
+                     For Each o As Form In Application.OpenForms
+                         If String.Compare(o.Name, nom, True) = 0 AndAlso o.Visible AndAlso Array.TrueForAll(o.Controls.Find("tout", False), Function(t) t.Visible) Then f = o
+                     Next
+                     Return f IsNot Nothing
+                 End Function, nom)
+        Return f
+    End Function
+
+    ' Sur le fil des fenêtres (les messages ouverts entre-temps reçoivent leur réponse du Pilote).
+    Private Function Sur(ByVal fonction As Func(Of Object), Optional ByVal secondes As Integer = 60) As Object
+        Dim r As IAsyncResult = mdi.BeginInvoke(fonction)
+        If Not r.AsyncWaitHandle.WaitOne(secondes * 1000) Then Throw New TimeoutException("le fil des fenêtres ne répond plus" & vbLf & Journal())
+        Return mdi.EndInvoke(r)
+    End Function
+
+    Private Sub Sur(ByVal action As Action)
+        Sur(Function()
+                action()
+                Return Nothing
+            End Function)
+    End Sub
+
+    Private Sub Attendre(ByVal condition As Func(Of Boolean), ByVal quoi As String, Optional ByVal secondes As Integer = 60, Optional ByVal SurLeFil As Boolean = True)
+        Dim limite As Date = Now.AddSeconds(secondes)
+        Do Until If(SurLeFil, CBool(Sur(Function() condition())), condition())
+            If Now > limite Then Throw New TimeoutException("pas venu : " & quoi & vbLf & Journal())
+            Thread.Sleep(200)
+        Loop
+    End Sub
+
+    ' Un clic de la souris sur un bouton actif, son onglet choisi d'abord.
+    Private Shared Sub Cliquer(ByVal b As Button)
+        If TypeOf b.Parent Is TabPage Then CType(b.Parent.Parent, TabControl).SelectedTab = CType(b.Parent, TabPage)
+        If Not (b.Visible And b.Enabled) Then Throw New InvalidOperationException(b.Name & " ne peut être cliqué")
+        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, New Object() {EventArgs.Empty})
+    End Sub
+
+    Private Shared Sub Touche(ByVal c As Control, ByVal k As Keys)
+        GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(k)})
+    End Sub
+
+End Class
