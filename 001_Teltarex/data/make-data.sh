@@ -4,7 +4,7 @@
 # proprietes.sql adds the table properties. Into folder (default data/bin):
 #   etalon/   basecom basepat baseconsult basedocu basevar baseloc compta medecin (.mdb)
 #   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb, DMP.mdb
-#   altybase/ sesam32.mdb, the ZenveLio library's base (../../021_ZenveLio/data/sesam32.sql), and its CCAM.mdb (empty)
+#   altybase/ sesam32.mdb, the ZenveLio library's base (../../021_ZenveLio/data/sesam32.sql), and its CCAM.mdb (CCAM.sql)
 #   Teltarex.ini, tcsoin.ini, fisisv32.ini
 # The version rows hold the program's version (its AssemblyVersion attribute in ../src, else 0.0) as
 # MainCommun computes it: the major, then the minor (0 counts as 1, below 100 times 100).
@@ -33,6 +33,6 @@ fais basesemp "$out.tmp/altybase/basesemp.mdb" "$tnn"
 for b in BasePoso BaseSempAbstract DMP; do fais $b "$out.tmp/altybase/$b.mdb"; done
 : > "$out.tmp/altybase/Teltarex.mda"
 sqlite3 -bail "$out.tmp/altybase/sesam32.mdb" ".read ../../021_ZenveLio/data/sesam32.sql"
-: > "$out.tmp/altybase/CCAM.mdb"
+sqlite3 -bail "$out.tmp/altybase/CCAM.mdb" ".read ../../021_ZenveLio/data/CCAM.sql"
 cp Teltarex.ini tcsoin.ini fisisv32.ini "$out.tmp/"
 rm -rf "$out"; mv "$out.tmp" "$out"
