@@ -347,6 +347,8 @@ Public Class RtfPrinter
         Dim pos_deb_corps As Integer = tmpstr.IndexOf("\lang", posFin)
         Dim pos_deb_corps2 As Integer = tmpstr.IndexOf("\viewkind", posFin)
         If pos_deb_corps2 <> -1 Then pos_deb_corps = pos_deb_corps2
+        ' Without either (Mono's RichTextBox writes neither), the body follows the font table.
+        If pos_deb_corps = -1 Then pos_deb_corps = posFin
         pos_deb_corps = tmpstr.IndexOf("\", pos_deb_corps + 1)
 
         retour.posFinEntete = pos_deb_corps

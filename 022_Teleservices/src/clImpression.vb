@@ -43,6 +43,8 @@ Public Class clImpressionStandard
     End Sub
 
     Function getTotalSize() As SizeF Implements clImpression.getTotalSize
+        ' Mono's printer Graphics has an empty clip: the page gives the size there.
+        If ev.Graphics.VisibleClipBounds.IsEmpty Then Return ev.PageBounds.Size
         Return ev.Graphics.VisibleClipBounds.Size()
     End Function
 

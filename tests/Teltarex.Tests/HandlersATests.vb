@@ -42,10 +42,11 @@ Public Class HandlersATests
         Assert.That(r(1), Does.Contain("Vérification des impayés du").And.Contain("consultation(s) vérifiée(s)"), ecrans.Journal())
     End Sub
 
-    ' La synthèse du dossier du patient ouvert.
+    ' La synthèse du dossier du patient ouvert, puis imprimée par son bouton (relue dans le PDF).
     <Test>
-    Public Sub SyntheseDuPatient()
+    Public Sub SyntheseDuPatientImprimee()
         Assert.That(ecrans.Synthese(), Does.Contain("Synthèse du dossier de ESSAI Anne"), ecrans.Journal())
+        Assert.That(ecrans.SyntheseImprimee("ESSAI Anne"), Does.Contain("Synthèse du dossier de ESSAI Anne"), ecrans.Journal())
     End Sub
 
 End Class
@@ -142,6 +143,27 @@ Public Class EcransA
         Dim f As frmresume = Ouvrir(203, "frmresume")
         Attendre(Function() f.lDossierRTF.TextLength > 0, "le texte de la synthèse")
         Return Sur(Function() f.lDossierRTF.Text)
+    End Function
+
+    ' Imprimer : le texte du PDF nouveau (dans ~/PDF, par la file d'impression) qui nomme le patient.
+    Public Function SyntheseImprimee(ByVal patient As String) As String
+        Dim f As frmresume = Ouvrir(203, "frmresume")
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim avant As New List(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        Sur(Sub() Cliquer(f.imprime))
+        Dim texte As String = ""
+        Attendre(Function()
+                     For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier, "*.pdf"), New String() {})
+                         If Not avant.Contains(pdf) Then
+                             Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+                             Dim t As String = p.StandardOutput.ReadToEnd()
+                             p.WaitForExit()
+                             If t.Contains(patient) Then texte = t
+                         End If
+                     Next
+                     Return texte <> ""
+                 End Function, "le PDF de la synthèse", 60, False)
+        Return texte
     End Function
 
     ' L'écran d'un numéro ouvert comme par son bouton de la barre d'outils, rendu une fois visible.
