@@ -180,6 +180,9 @@ Partial Friend Class frmdocument
             imprime.Enabled = False
             imprimeSansConsentement.Enabled = False
         Else
+            ' Des lignes : le document s'imprime (en duplicata en lecture seule).
+            imprime.Enabled = True
+            imprimeSansConsentement.Enabled = True
             If ModeForm = 3 Then
                 imprime.Text = "Duplicata Avec" & vbCrLf & "Consentement"
                 imprimeSansConsentement.Text = "Duplicata Sans" & vbCrLf & "Consentement"
