@@ -85,7 +85,19 @@ Public Module BaseUtil
         Return Not tb.NoMatch
     End Function
 
+    ''' <summary>
+    ''' Edits record NumEnr (field num) when given, the current record otherwise: after AddNew and
+    ''' Update the current record is still the one before, so the number is sought first.
+    ''' </summary>
     Public Sub EditEnr(ByRef tb As DAO.Recordset, Optional ByVal NumEnr As Object = Nothing)
+        If NumEnr IsNot Nothing AndAlso (tb.EOF OrElse tb.BOF OrElse CInt(tb.Fields("num").Value) <> CInt(NumEnr)) Then
+            If tb.Type = DAO.RecordsetTypeEnum.dbOpenTable Then
+                tb.Index = "num"
+                tb.Seek("=", NumEnr)
+            Else
+                tb.FindFirst("num = " & CInt(NumEnr))
+            End If
+        End If
         tb.Edit()
     End Sub
 
