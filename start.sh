@@ -28,7 +28,7 @@ case "$prog" in
     [ -f "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit 2>/dev/null)" ] && [ -d "$data" ] || bash build.sh || exit 1
     if [ ! -d "$d/altybase" ]; then
       mkdir -p "$d/altybase"
-      cp -rp "$data/etalon" "$d/" && cp -p "$data"/altybase/* "$d/altybase/"
+      cp -rp "$data/etalon" "$data/Documentation" "$d/" && cp -p "$data"/altybase/* "$d/altybase/"
       for b in basecom basepat baseconsult basedocu basevar; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
       cp "$data"/*.ini "$d/"
     fi

@@ -6,6 +6,7 @@
 #   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb, DMP.mdb
 #   altybase/ sesam32.mdb, the ZenveLio library's base (../../021_ZenveLio/data/sesam32.sql), and its CCAM.mdb (CCAM.sql)
 #   Teltarex.ini, tcsoin.ini, fisisv32.ini
+#   Documentation/LienDocumentation.ini (the help texts of the menu ?, Aide)
 # The version rows hold the program's version (its AssemblyVersion attribute in ../src, else 0.0) as
 # MainCommun computes it: the major, then the minor (0 counts as 1, below 100 times 100).
 set -e
@@ -35,4 +36,5 @@ for b in BasePoso BaseSempAbstract DMP; do fais $b "$out.tmp/altybase/$b.mdb"; d
 sqlite3 -bail "$out.tmp/altybase/sesam32.mdb" ".read ../../021_ZenveLio/data/sesam32.sql"
 sqlite3 -bail "$out.tmp/altybase/CCAM.mdb" ".read ../../021_ZenveLio/data/CCAM.sql"
 cp Teltarex.ini tcsoin.ini fisisv32.ini "$out.tmp/"
+mkdir "$out.tmp/Documentation" && cp LienDocumentation.ini "$out.tmp/Documentation/"
 rm -rf "$out"; mv "$out.tmp" "$out"

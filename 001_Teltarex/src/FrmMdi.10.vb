@@ -198,9 +198,9 @@ L0:
             Else
                 'UPGRADE_NOTE: Le lecteur d'erreurs est ignoré. Cliquez ici pour plus d'informations. 'ON ERROR GOTO L
                 On Error Resume Next
-                .ActiveControl.SelStart = 0
+                .ActiveControl.SelectionStart = 0
                 ' A length of 30000 selects up to 30000 characters from the start.
-                .ActiveControl.SelLength = 30000
+                .ActiveControl.SelectionLength = 30000
             End If
         End With
     End Sub

@@ -58,9 +58,15 @@ Module basaltyse
             Case 312
                 AffichageFrmChild(If(NumFrmRetourMenu(2) >= 200 And NumFrmRetourMenu(2) < 300, NumFrmRetourMenu(2), 204))
             Case 103, 209
-                ExecFichier(MajCheminAvec(LecIniString("logiciel", "nom_internet")), False, LecIniString("logiciel", "nom_favori"))
+                Try
+                    ExecFichier(MajCheminAvec(LecIniString("logiciel", "nom_internet")), False, LecIniString("logiciel", "nom_favori"))
+                Catch ex As Exception
+                End Try
             Case 210, 310
-                ExecFichier(MajCheminAvec(LecIniString("logiciel", "nom_agenda")), False, "")
+                Try
+                    ExecFichier(MajCheminAvec(LecIniString("logiciel", "nom_agenda")), False, "")
+                Catch ex As Exception
+                End Try
             Case 213, 313
                 frmpensebete.maj_pensebete(If(FlgPensebeteActif, -1, -2))
             Case 114, 214, 314
