@@ -22,6 +22,7 @@ CREATE TABLE "nomen_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(2
 CREATE UNIQUE INDEX "nomen_base.num" ON "nomen_base" ("num");
 CREATE INDEX "nomen_base.nom" ON "nomen_base" ("nom");
 INSERT INTO "nomen_base" ("num") VALUES (0), (1);
+INSERT INTO "nomen_base" ("num", "nom") VALUES (3, 'Consultation annulée'), (4, 'Consultation en attente');
 INSERT INTO "nomen_base" ("num", "nom", "montant", "montant_ss", "infirmier") VALUES (5, 'AMI 1', 315, 315, -1);
 CREATE TABLE "srt_prestation_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "code_acte" TEXT(255) COLLATE NOCASE DEFAULT '', "nom" TEXT(255) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "srt_prestation_base.num" ON "srt_prestation_base" ("num");

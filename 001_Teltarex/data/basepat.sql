@@ -85,9 +85,10 @@ CREATE TABLE "rec_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_patient" 
 CREATE UNIQUE INDEX "rec_data.num" ON "rec_data" ("num");
 CREATE INDEX "rec_data.num_patient" ON "rec_data" ("num_patient");
 CREATE INDEX "rec_data.num_recette" ON "rec_data" ("num_recette");
+CREATE INDEX "rec_data.num_patient-date" ON "rec_data" ("num_patient", "date");
 CREATE INDEX "rec_data.type_origine-num_origine" ON "rec_data" ("type_origine", "num_origine");
 CREATE INDEX "rec_data.num_medecin-date-num" ON "rec_data" ("num_medecin", "date", "num");
-INSERT INTO "rec_data" ("num") VALUES (0), (1), (100);
+INSERT INTO "rec_data" ("num", "date") VALUES (0, '1900-01-01 00:00:00'), (1, '1900-01-01 00:00:00'), (100, '1900-01-01 00:00:00');
 CREATE TABLE "serie_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_patient" LONG DEFAULT 0, "num_medecin" LONG DEFAULT 0, "num_consult" LONG DEFAULT 0, "num_exec" LONG DEFAULT 0, "num_complement" LONG DEFAULT 0, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "prenom" TEXT(255) COLLATE NOCASE DEFAULT '', "adr1" TEXT(255) COLLATE NOCASE DEFAULT '', "adr_rue" TEXT(255) COLLATE NOCASE DEFAULT '', "tel_pers" TEXT(255) COLLATE NOCASE DEFAULT '', "nom_med" TEXT(255) COLLATE NOCASE DEFAULT '', "id_med" TEXT(255) COLLATE NOCASE DEFAULT '', "tel_med" TEXT(255) COLLATE NOCASE DEFAULT '', "numidentification" TEXT(255) COLLATE NOCASE DEFAULT '', "date_prescription" DATETIME, "date_deb" DATETIME, "date_fin" DATETIME, "date_seance" DATETIME, "heure_seance" LONG DEFAULT 0, "compheure" TEXT(255) COLLATE NOCASE DEFAULT '', "duree" LONG DEFAULT 0, "acte" TEXT(255) COLLATE NOCASE DEFAULT '', "texte_acte" MEMO COLLATE NOCASE DEFAULT '', "montant_acte" LONG DEFAULT 0, "nb_seance" SHORT DEFAULT 0, "suivi" TEXT(255) COLLATE NOCASE DEFAULT '', "pointage" BIT DEFAULT 0, "cloture" BIT DEFAULT 0, "commentaire" MEMO COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "serie_data.num" ON "serie_data" ("num");
 CREATE INDEX "serie_data.num_patient" ON "serie_data" ("num_patient");

@@ -143,7 +143,10 @@ L0:
     End Sub
 
     Public Sub menu_option_listecomplete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_option_listecomplete.Click
-        CObj(ActiveMdiChild).menu_option_listecomplete()
+        ' La liste complète (les médicaments masqués compris) : l'indicateur de l'écran (ordonnance
+        ' ou document) s'inverse, puis sa liste de médicaments se refait.
+        CObj(ActiveMdiChild).FlgListeComplete = Not CObj(ActiveMdiChild).FlgListeComplete
+        AppelFenetreActive(If(ActiveMdiChild.Name = "frmdocument", "maj", "RelanceRecherche"))
         menu_option_Click(menu_option, eventArgs)
     End Sub
 

@@ -8,6 +8,7 @@ Option Explicit On
 ''' </summary>
 Friend Class frmadmin
 
+    Public KEcran, KEcranHorizontal As Double
     Public action As String = ""
     Public Sdate As String = ""
     Public NumMedecin As Integer

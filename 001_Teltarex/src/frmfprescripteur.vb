@@ -8,6 +8,7 @@ Option Explicit On
 ''' </summary>
 Friend Class frmfprescripteur
 
+    Public KEcran, KEcranHorizontal As Double
     Private num As Integer
     Private tb As DAO.Recordset
 
