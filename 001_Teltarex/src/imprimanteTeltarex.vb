@@ -1065,7 +1065,7 @@ ErrImpressionFeuille:
                 If r.RecordCount > 0 Then
                     ' The street is used only when it holds fewer than 3 line breaks. Shorter
                     ' multi-line streets are printed upper-cased with their breaks kept.
-                    Lignesup = NbOccurenceDansChaine(r.Fields("adr_rue").Value, vbCrLf)
+                    Lignesup = NbOccurenceDansChaine((r.Fields("adr_rue").Value), vbCrLf)
                     If Lignesup < 3 Then
                         Ligne_sup = Ligne_sup & UCase(r.Fields("adr_rue").Value) & " " 'adresse supplementaire
                     Else
