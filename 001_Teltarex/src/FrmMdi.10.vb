@@ -143,7 +143,10 @@ L0:
     End Sub
 
     Public Sub menu_option_listecomplete_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_option_listecomplete.Click
-        CObj(ActiveMdiChild).menu_option_listecomplete()
+        ' La liste complète (les médicaments masqués compris) : l'indicateur de l'écran (ordonnance
+        ' ou document) s'inverse, puis sa liste de médicaments se refait.
+        CObj(ActiveMdiChild).FlgListeComplete = Not CObj(ActiveMdiChild).FlgListeComplete
+        AppelFenetreActive(If(ActiveMdiChild.Name = "frmdocument", "maj", "RelanceRecherche"))
         menu_option_Click(menu_option, eventArgs)
     End Sub
 
@@ -198,9 +201,9 @@ L0:
             Else
                 'UPGRADE_NOTE: Le lecteur d'erreurs est ignoré. Cliquez ici pour plus d'informations. 'ON ERROR GOTO L
                 On Error Resume Next
-                .ActiveControl.SelStart = 0
+                .ActiveControl.SelectionStart = 0
                 ' A length of 30000 selects up to 30000 characters from the start.
-                .ActiveControl.SelLength = 30000
+                .ActiveControl.SelectionLength = 30000
             End If
         End With
     End Sub
