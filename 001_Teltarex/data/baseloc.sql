@@ -21,7 +21,9 @@ CREATE UNIQUE INDEX "cache_base.num" ON "cache_base" ("num");
 CREATE TABLE "nomen_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "description" MEMO COLLATE NOCASE DEFAULT '', "detail" MEMO COLLATE NOCASE DEFAULT '', "detaileuro" TEXT(255) COLLATE NOCASE DEFAULT '', "montant" LONG DEFAULT 0, "montant_ss" LONG DEFAULT 0, "ccam" BIT DEFAULT 0, "infirmier" BIT DEFAULT 0, "kine" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "nomen_base.num" ON "nomen_base" ("num");
 CREATE INDEX "nomen_base.nom" ON "nomen_base" ("nom");
-INSERT INTO "nomen_base" ("num") VALUES (0), (1);
+INSERT INTO "nomen_base" ("num") VALUES (0);
+INSERT INTO "nomen_base" ("num", "nom", "detail", "montant", "montant_ss", "ccam") VALUES (1, '4', '', 0, 0, 1), (2, '5', '', 0, 0, 0),
+  (3, 'Consultation annulée', '', 0, 0, 0), (4, 'Consultation en attente', '', 0, 0, 0), (5, 'C', '$C$C$¤1¤C¤1¤2500¤¤$¤0¤0¤$0$', 2500, 2500, 0);
 CREATE TABLE "srt_prestation_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "code_acte" TEXT(255) COLLATE NOCASE DEFAULT '', "nom" TEXT(255) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "srt_prestation_base.num" ON "srt_prestation_base" ("num");
 CREATE TABLE "srt_forcage" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_presta" LONG DEFAULT 0, "type" SHORT DEFAULT 0);

@@ -78,3 +78,51 @@ EXPORT int FISISV_RecupStruct(int index, char *buf, int len)
     (void)index; (void)buf; (void)len;
     return STRUCTURE_ABSENTE;
 }
+
+/* The referential (SRT) as the consultation's act checks call it: an input
+   zone opened, filled with groups, then a datum consulted or a rule applied.
+   The stand-in's referential holds no data: a datum or a rule asked for is
+   answered as absent from it, and no result block is left to fetch. */
+#define ORDRE_INCORRECT    (-5)   /* calls in the wrong order */
+#define TAILLE_BLOC        (-3)   /* wrong block size */
+#define DONNEE_ABSENTE     0xD002 /* datum absent from the referential */
+
+static int zone_srt; /* groups in the open input zone, -1 when none is open */
+
+__attribute__((constructor)) static void zone_fermee(void) { zone_srt = -1; }
+
+static int srt_pret(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    return 0;
+}
+
+EXPORT int FISISV_SRT_CommencerZoneEntree(void)
+{
+    int r = srt_pret();
+    if (r) return r;
+    zone_srt = 0;
+    return 0;
+}
+
+EXPORT int FISISV_SRT_CompleterZoneEntree(const char *bloc, int len)
+{
+    int r = srt_pret();
+    if (r) return r;
+    if (zone_srt < 0) return ORDRE_INCORRECT;
+    if (!bloc || len <= 0) return TAILLE_BLOC;
+    zone_srt++;
+    return 0;
+}
+
+static int srt_question(void)
+{
+    int r = srt_pret();
+    if (r) return r;
+    if (zone_srt < 0) return ORDRE_INCORRECT;
+    return DONNEE_ABSENTE;
+}
+
+EXPORT int FISISV_SRT_ConsulterDonnee(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
+EXPORT int FISISV_SRT_ControlerDonnees(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
+EXPORT int FISISV_SRT_AppliquerRegle(const char *id) { (void)id; return srt_question(); }
