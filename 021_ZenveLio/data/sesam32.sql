@@ -59,3 +59,8 @@ INSERT INTO specialites (code, libelle, excluparc) VALUES (1, 'Médecine génér
 CREATE TABLE "prixprestE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "prestation" TEXT(5) COLLATE NOCASE, "specia" SHORT, "zonetarif" SHORT,
   "convention" SHORT, "debutvalid" DATETIME, "finvalid" DATETIME, "prixconv" DOUBLE, "prixauto" DOUBLE, "Majordjf" DOUBLE, "Majornuit" DOUBLE);
 CREATE INDEX "prixprestE.prestation" ON "prixprestE" ("prestation");
+-- The acts of the referential (prestations): their nomenclature, function groups and flags. No act
+-- is listed here: a code not found in it is billed as the practice entered it.
+CREATE TABLE "prestations" ("code" TEXT(10) COLLATE NOCASE, "Type" TEXT(1) COLLATE NOCASE, "typenomenclature" TEXT(10) COLLATE NOCASE,
+  "groupefonctgeneral" TEXT(20) COLLATE NOCASE, "groupefonctdetail" TEXT(20) COLLATE NOCASE, "codageaffine" BIT DEFAULT 0, "nonsoumisemtm" BIT DEFAULT 0);
+CREATE INDEX "prestations.code" ON "prestations" ("code");
