@@ -48,6 +48,8 @@ CREATE TABLE "saisie_actesE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "SPECIA
   "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" TEXT(1) COLLATE NOCASE, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
   "QUALIF_DEPENSE" TEXT(1) COLLATE NOCASE, "PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_DATE_FIN" DATETIME);
 CREATE INDEX "saisie_actesE.SPECIALITE" ON "saisie_actesE" ("SPECIALITE");
+-- The consultation (C) at the practice's price, for every specialty.
+INSERT INTO saisie_actesE (SPECIALITE, ACTE_SAISI, ACTE, ACTE_EQUIV, COEF_AUTORISE, COMPLEMENT_PREST, QUALIF_DEPENSE, PRIX_ACTE) VALUES ('ALL', 'C', 'C', 'C', '0', ' ', ' ', 25);
 
 -- The specialties of the practitioners (code as the CPS gives it), and whether the care pathway applies.
 CREATE TABLE "specialites" ("code" SHORT, "libelle" TEXT(50) COLLATE NOCASE, "excluparc" BIT DEFAULT 0);
@@ -64,3 +66,7 @@ CREATE INDEX "prixprestE.prestation" ON "prixprestE" ("prestation");
 CREATE TABLE "prestations" ("code" TEXT(10) COLLATE NOCASE, "Type" TEXT(1) COLLATE NOCASE, "typenomenclature" TEXT(10) COLLATE NOCASE,
   "groupefonctgeneral" TEXT(20) COLLATE NOCASE, "groupefonctdetail" TEXT(20) COLLATE NOCASE, "codageaffine" BIT DEFAULT 0, "nonsoumisemtm" BIT DEFAULT 0);
 CREATE INDEX "prestations.code" ON "prestations" ("code");
+-- The CCAM acts the practice adds outside the referential (ActesCCAM): none at first.
+CREATE TABLE "ActesCCAM" ("CodeActeCCAM" TEXT(7) COLLATE NOCASE, "Libelle" TEXT(255) COLLATE NOCASE, "PrixUnitaire" DOUBLE DEFAULT 0,
+  "CodeRegroupement" TEXT(3) COLLATE NOCASE);
+CREATE INDEX "ActesCCAM.CodeActeCCAM" ON "ActesCCAM" ("CodeActeCCAM");
