@@ -194,6 +194,8 @@ Partial Friend Class frmconsult
 		Else
 			If interface_entree_vitale.voirald(structures_publiques_cartevitale.benec, structures_publiques_cartevitale.date_de_reference_AMO, structures_publiques_cartevitale.date_de_reference_AMO) Then _choix_0.Enabled = True 'autorise le sans ald si benef d'ald 30%
 		End If
+		' Consultation en ALD : le choix de l'ALD visée (FrmChoixAldConsult).
+		btDetailAld.Visible = _choix_0.Checked
 		'mise à jour de l'ecran
 		bascommun_frm.flg_maj_ecran = True
 		ssv_ecrans.maj_TP_ecran(Me, False, False)
