@@ -1,0 +1,81 @@
+Option Strict Off
+
+''' <summary>
+''' L'écran de consultation, utilisé par ses contrôles dans Teltarex que le Pilote mène jusqu'à
+''' l'accueil, pour un patient fait à l'écran ; l'écran est ouvert par l'aiguillage comme le fait
+''' le menu Médical, Consultations. Chaque attente a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class HandlersCTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' L'observation et la conclusion tapées, la cotation choisie dans la liste (le montant la
+    ' suit), Enregistrer : la consultation du jour du patient relue dans la base.
+    <Test, Order(1)>
+    Public Sub ConsultationEnregistree()
+        Dim r As String = p.ConsultationEnregistree("CONSULTE", "Luc", "Toux depuis trois jours", "Bronchite aigue", "C")
+        Assert.That(r, Does.StartWith("Bronchite aigue|C|2500|").And.Contain("Toux depuis trois jours"), p.Journal())
+    End Sub
+
+    ' Une nouvelle consultation : un code posé dans la liste des codes (Inser) et la conclusion
+    ' font le titre enregistré ; la consultation précédente affichée puis la suivante, les codes
+    ' et la conclusion sont relus du titre.
+    <Test, Order(2)>
+    Public Sub TitreFaitDesCodesEtDeLaConclusion()
+        Dim r() As String = p.ConsultationAvecCode("J20", "Angine")
+        Assert.That(r(0), [Is].EqualTo("J20 - Angine"), p.Journal())
+        Assert.That(r(1), [Is].EqualTo("J20|Angine"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Rend « titre|cotation|montant en centimes|texte » de la consultation enregistrée.
+    Public Function ConsultationEnregistree(ByVal nom As String, ByVal prenom As String, ByVal observation As String, ByVal conclusion As String, ByVal cotation As String) As String
+        CreerPuisRetrouverPatient(nom, prenom, "03/04/1980")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim f As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("saisie", Function()
+                               f.observation.Text = observation
+                               f.diagnostics.Text = conclusion
+                               For i As Integer = 0 To f.cnomenclature.Items.Count - 1
+                                   If f.cnomenclature.GetItemText(f.cnomenclature.Items(i)).StartsWith(cotation & " ") Then f.cnomenclature.SelectedIndex = i
+                               Next
+                               Return Nothing
+                           End Function)
+        ClicJusquAuBout(f.enregistre)
+        Return SurLeFil("relecture", Function()
+                                         Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_consult, "consult_data", "num = " & f.n_data)
+                                         Return rs.Fields("nom").Value & "|" & rs.Fields("nomenclature").Value & "|" & rs.Fields("montant").Value & "|" & rs.Fields("texte").Value
+                                     End Function)
+    End Function
+
+    ' Ajouter, le code et la conclusion, Enregistrer ; rend le titre lu dans la base, puis
+    ' « codes|conclusion » de l'écran après « précédente » et « suivante ».
+    Public Function ConsultationAvecCode(ByVal code As String, ByVal conclusion As String) As String()
+        Dim f As frmconsult = Fenetre("frmconsult")
+        Dim avant As Integer = SurLeFil("consultation", Function() f.n_data)
+        ClicJusquAuBout(f.ajoute)
+        AttendreQue("la nouvelle consultation", Function() f.n_data > avant)
+        SurLeFil("code", Function()
+                             f.b_code.Text = code
+                             GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lcode, New Object() {New KeyEventArgs(Keys.Insert)})
+                             f.diagnostics.Text = conclusion
+                             Return Nothing
+                         End Function)
+        ClicJusquAuBout(f.enregistre)
+        Dim n As Integer = SurLeFil("numéro", Function() f.n_data)
+        Dim titre As String = SurLeFil("titre", Function() basSQL.SqlSelect(BasCommun.db_consult, "consult_data", "num = " & n).Fields("nom").Value)
+        ClicJusquAuBout(f.bouton_doc_precedent)
+        ClicJusquAuBout(f.bouton_doc_suivant)
+        Return {titre, SurLeFil("écran", Function() If(f.n_data = n, "", "consultation " & f.n_data & " ") & String.Join(",", f.lcode.Items.Cast(Of Object).Select(Function(o) f.lcode.GetItemText(o))) & "|" & f.diagnostics.Text)}
+    End Function
+
+End Class
