@@ -95,7 +95,7 @@ INSERT INTO "recherche_critere" ("num") VALUES (0), (1);
 CREATE TABLE "ssv_prestation_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "libelle" TEXT(255) COLLATE NOCASE DEFAULT '', "num_prestation" LONG DEFAULT 0, "num_specialite" SHORT DEFAULT 0, "coeff" DOUBLE DEFAULT 0, "min" LONG DEFAULT 0, "montant_ss_ap" LONG DEFAULT 0, "datefin_ssv" DATETIME);
 CREATE UNIQUE INDEX "ssv_prestation_base.num" ON "ssv_prestation_base" ("num");
 CREATE INDEX "ssv_prestation_base.nom" ON "ssv_prestation_base" ("nom");
-INSERT INTO "ssv_prestation_base" ("num") VALUES (0), (1);
+INSERT INTO "ssv_prestation_base" ("num", "datefin_ssv") VALUES (0, '1900-01-01 00:00:00'), (1, '1900-01-01 00:00:00');
 CREATE INDEX "ssv_prestation_base.num_specialite-num_prestation" ON "ssv_prestation_base" ("num_specialite", "num_prestation");
 CREATE TABLE "ssv_specialite_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "cps_valide" BIT DEFAULT 0, "date_ssv" DATETIME, "num_prestation" LONG DEFAULT 0, "num_specialite" SHORT DEFAULT 0, "nuit_av" TEXT(255) COLLATE NOCASE DEFAULT '', "nuit_ap" TEXT(255) COLLATE NOCASE DEFAULT '', "dimanche_av" TEXT(255) COLLATE NOCASE DEFAULT '', "dimanche_ap" TEXT(255) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "ssv_specialite_base.num" ON "ssv_specialite_base" ("num");
