@@ -220,8 +220,8 @@ Partial Friend Class frmconsult
         init_consult_jour()
         session = session + 1
         mem_session = session
-        init_combo(Me)
         n_data = -1
+        init_combo(Me)
         SelItem(num_consult, cnom)
         cnom_SelectionChangeCommitted(cnom, New System.EventArgs())
     End Sub
@@ -428,7 +428,7 @@ Partial Friend Class frmconsult
                 affiche_combo_nomen(Me, False)
                 sel_combo(cnomenclature, Reduc(tb.Fields("nomenclature").Value, 0))
             End If
-            montant.Text = PrixCadre(tb.Fields("montant").Value / 100, Nothing, Nothing, Nothing, Nothing, "")
+            montant.Text = PrixCadre(tb.Fields("montant").Value / 100, Nothing, Nothing, consult.Fields("date").Value, Nothing, "")
         End If
         tb.Close()
         maj_bouton()
