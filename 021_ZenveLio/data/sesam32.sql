@@ -46,8 +46,10 @@ CREATE INDEX "mutuelles4.numcontrat" ON "mutuelles4" ("numcontrat");
 -- with the practitioner's own price (table saisie_actesE: prices in euros).
 CREATE TABLE "saisie_actesE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "SPECIALITE" TEXT(3) COLLATE NOCASE, "ACTE_SAISI" TEXT(10) COLLATE NOCASE,
   "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" TEXT(1) COLLATE NOCASE, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
-  "QUALIF_DEPENSE" TEXT(1) COLLATE NOCASE, "PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_DATE_FIN" DATETIME);
+  "QUALIF_DEPENSE" TEXT(1) COLLATE NOCASE, "PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_DATE_FIN" DATETIME, "pasliste" BIT DEFAULT 0);
 CREATE INDEX "saisie_actesE.SPECIALITE" ON "saisie_actesE" ("SPECIALITE");
+-- The consultation (C) at the practice's price, for every specialty.
+INSERT INTO saisie_actesE (SPECIALITE, ACTE_SAISI, ACTE, ACTE_EQUIV, COEF_AUTORISE, COMPLEMENT_PREST, QUALIF_DEPENSE, PRIX_ACTE) VALUES ('ALL', 'C', 'C', 'C', '0', ' ', ' ', 25);
 
 -- The specialties of the practitioners (code as the CPS gives it), and whether the care pathway applies.
 CREATE TABLE "specialites" ("code" SHORT, "libelle" TEXT(50) COLLATE NOCASE, "excluparc" BIT DEFAULT 0);
@@ -59,3 +61,12 @@ INSERT INTO specialites (code, libelle, excluparc) VALUES (1, 'Médecine génér
 CREATE TABLE "prixprestE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "prestation" TEXT(5) COLLATE NOCASE, "specia" SHORT, "zonetarif" SHORT,
   "convention" SHORT, "debutvalid" DATETIME, "finvalid" DATETIME, "prixconv" DOUBLE, "prixauto" DOUBLE, "Majordjf" DOUBLE, "Majornuit" DOUBLE);
 CREATE INDEX "prixprestE.prestation" ON "prixprestE" ("prestation");
+-- The acts of the referential (prestations): their nomenclature, function groups and flags. No act
+-- is listed here: a code not found in it is billed as the practice entered it.
+CREATE TABLE "prestations" ("code" TEXT(10) COLLATE NOCASE, "Type" TEXT(1) COLLATE NOCASE, "typenomenclature" TEXT(10) COLLATE NOCASE,
+  "groupefonctgeneral" TEXT(20) COLLATE NOCASE, "groupefonctdetail" TEXT(20) COLLATE NOCASE, "codageaffine" BIT DEFAULT 0, "nonsoumisemtm" BIT DEFAULT 0);
+CREATE INDEX "prestations.code" ON "prestations" ("code");
+-- The CCAM acts the practice adds outside the referential (ActesCCAM): none at first.
+CREATE TABLE "ActesCCAM" ("CodeActeCCAM" TEXT(7) COLLATE NOCASE, "Libelle" TEXT(255) COLLATE NOCASE, "PrixUnitaire" DOUBLE DEFAULT 0,
+  "CodeRegroupement" TEXT(3) COLLATE NOCASE);
+CREATE INDEX "ActesCCAM.CodeActeCCAM" ON "ActesCCAM" ("CodeActeCCAM");
