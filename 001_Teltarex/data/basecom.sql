@@ -136,7 +136,7 @@ CREATE INDEX "ssv_civilite_base.nom" ON "ssv_civilite_base" ("nom");
 CREATE TABLE "ssv_qualite_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "phase" SHORT DEFAULT 0);
 CREATE UNIQUE INDEX "ssv_qualite_base.num" ON "ssv_qualite_base" ("num");
 CREATE INDEX "ssv_qualite_base.nom" ON "ssv_qualite_base" ("nom");
-CREATE TABLE "ssv_gestion_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "code_regime" SHORT DEFAULT 0, "code_gestion" SHORT DEFAULT 0);
+CREATE TABLE "ssv_gestion_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "code_regime" SHORT DEFAULT 0, "code_gestion" TEXT(2) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "ssv_gestion_base.num" ON "ssv_gestion_base" ("num");
 CREATE INDEX "ssv_gestion_base.code_regime" ON "ssv_gestion_base" ("code_regime");
 CREATE INDEX "ssv_gestion_base.code_regime-code_gestion" ON "ssv_gestion_base" ("code_regime", "code_gestion");
@@ -348,6 +348,12 @@ INSERT INTO ssv_specialite_base (num, nom, cps_valide, num_specialite) VALUES
   (1, 'Médecine générale', -1, 1), (22, 'Médecin généraliste (SESAM)', -1, 22), (24, 'Infirmier', -1, 24), (26, 'Masseur kinésithérapeute', -1, 26);
 INSERT INTO ssv_regime_base (num, nom, phase) VALUES (1, 'Régime général', 1), (2, 'Régime agricole', 1), (3, 'Indépendants', 1), (8, 'Mines', 1), (91, 'Mutuelle générale de l''Education nationale', 1);
 INSERT INTO ssv_qualite_base (num, nom, phase) VALUES (0, 'Assuré', 1), (1, 'Ascendant, descendant, collatéraux', 1), (2, 'Conjoint', 1), (6, 'Enfant', 1);
+-- The rights screen (frmiris) lists them: treatment indicators of the complementary (the codes the
+-- library sets: 00, 01, 02, 62) and the STS code it sets (U).
+INSERT INTO ssv_indic (num, num_indic, libelle, amc) VALUES (1, 0, 'Aucun', '-1'), (2, 1, 'Gestion unique', '-1'), (3, 2, 'Gestion séparée', '-1'), (4, 62, 'CMU', '-1'), (5, 1, 'Gestion unique', '0'), (6, 2, 'Gestion séparée', '0');
+INSERT INTO ssv_code_sts (num, code, libelle) VALUES (1, 'U', 'CMU');
+-- Its management codes (by regime; regime -1, code 00: the row shown when the card's code is unknown).
+INSERT INTO ssv_gestion_base (num, nom, code_regime, code_gestion) VALUES (1, 'Non renseigné', -1, '00'), (2, 'Régime général', 1, '70');
 INSERT INTO ssv_civilite_base (num, nom) VALUES (1, 'Monsieur'), (2, 'Madame');
 INSERT INTO ssv_zone_tarif_base (num, nom, code_convention, code_zone) VALUES (1, 'Métropole', 1, 0), (2, 'Métropole', 2, 0);
 INSERT INTO ssv_convention_base (num, nom) VALUES (0, 'Non conventionné'), (1, 'Conventionné'), (2, 'Conventionné avec dépassement');

@@ -59,3 +59,14 @@ INSERT INTO specialites (code, libelle, excluparc) VALUES (1, 'Médecine génér
 CREATE TABLE "prixprestE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "prestation" TEXT(5) COLLATE NOCASE, "specia" SHORT, "zonetarif" SHORT,
   "convention" SHORT, "debutvalid" DATETIME, "finvalid" DATETIME, "prixconv" DOUBLE, "prixauto" DOUBLE, "Majordjf" DOUBLE, "Majornuit" DOUBLE);
 CREATE INDEX "prixprestE.prestation" ON "prixprestE" ("prestation");
+
+-- The recipient bodies of the care sheets (orgadest, loaded from the bodies' file): regime, fund and
+-- centre, the computer centre, their names. The rights screen lists a regime's funds from it.
+CREATE TABLE "orgadest" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "regime" SHORT, "caisse" SHORT, "centre" TEXT(4) COLLATE NOCASE,
+  "libelle" TEXT(255) COLLATE NOCASE, "destinataire" TEXT(255) COLLATE NOCASE, "centreinfo" TEXT(3) COLLATE NOCASE,
+  "libelleregime" TEXT(70) COLLATE NOCASE, "adresse1" TEXT(255) COLLATE NOCASE, "adresse2" TEXT(255) COLLATE NOCASE,
+  "ville" TEXT(255) COLLATE NOCASE, "codpost" TEXT(5) COLLATE NOCASE, "cedex" TEXT(255) COLLATE NOCASE,
+  "telephone" TEXT(20) COLLATE NOCASE, "fax" TEXT(20) COLLATE NOCASE);
+CREATE INDEX "orgadest.regime" ON "orgadest" ("regime", "caisse");
+INSERT INTO orgadest (regime, caisse, centre, libelle, destinataire, centreinfo, libelleregime, ville, codpost) VALUES
+  (1, 751, '', 'CPAM DE PARIS', '', '001', 'Régime général', 'PARIS', '75000');
