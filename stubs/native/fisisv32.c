@@ -72,6 +72,26 @@ EXPORT int FISISV_LireConfiguration(void)
     return SSV_LECTEUR_MUET;
 }
 
+/* The referential's entry zone (SRT): the groups a rule or a lookup is then
+   applied to. The care sheet's controls start it and fill it; a group is
+   taken as it comes (the engine checks it when a rule reads it). */
+static int zone_srt;
+
+EXPORT int FISISV_SRT_CommencerZoneEntree(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    zone_srt = 0;
+    return 0;
+}
+
+EXPORT int FISISV_SRT_CompleterZoneEntree(const char *bloc, int taille)
+{
+    (void)bloc;
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    if (taille > 0) zone_srt++;
+    return 0;
+}
+
 /* The result blocks of the last call: none, since no call reaches a reader. */
 EXPORT int FISISV_RecupStruct(int index, char *buf, int len)
 {
