@@ -14,7 +14,7 @@ Partial Friend Class frmfse
 
     Private Sub maj_ecran()
 
-        frmfse.ActiveForm.Update()
+        Me.Update()
         ' While this flag is True, the qualifier and AMC formula handlers do nothing. The controls
         ' can then be filled without writing back to facfse or prompting for formula parameters.
         ' It must be reset before the recalculation at the end.

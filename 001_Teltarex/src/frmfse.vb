@@ -9,16 +9,16 @@ Partial Friend Class frmfse
     ''' </summary>
     Private components As System.ComponentModel.IContainer
     Public ToolTip1 As System.Windows.Forms.ToolTip
-    Friend WithEvents SSFrame1 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
-    Friend WithEvents bparamformule As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
-    Friend WithEvents carnet As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
-    Friend WithEvents idf As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
-    Friend WithEvents l As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
-    Friend WithEvents nb_km As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
-    Friend WithEvents prix_unit As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
-    Friend WithEvents x As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
-    Friend WithEvents y As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
-    Friend WithEvents zz As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents SSFrame1 As Microsoft.VisualBasic.Compatibility.VB6.GroupBoxArray
+    Public WithEvents bparamformule As Microsoft.VisualBasic.Compatibility.VB6.ButtonArray
+    Public WithEvents carnet As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents idf As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
+    Public WithEvents l As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents nb_km As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents prix_unit As Microsoft.VisualBasic.Compatibility.VB6.TextBoxArray
+    Public WithEvents x As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents y As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
+    Public WithEvents zz As Microsoft.VisualBasic.Compatibility.VB6.LabelArray
     Friend WithEvents ShapeContainer1 As Microsoft.VisualBasic.PowerPacks.ShapeContainer
     ''' <summary>
     ''' The preview shows pages only once its Document refers to a PrintDocument, whose PrintPage
