@@ -1,0 +1,53 @@
+Option Strict Off
+
+''' <summary>
+''' L'écran des droits du patient (frmiris), ouvert par le bouton « Sécu / Mutuelle » de la fiche
+''' d'un patient fait à l'écran dans Teltarex que le Pilote mène jusqu'à l'accueil, sans lecteur
+''' de cartes. Chaque attente a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class HandlersDTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' Le numéro d'immatriculation tapé, le mode « Papier » choisi, Retour : le numéro est dans la
+    ' fiche du patient, la feuille de soins du patient sera sur papier.
+    <Test>
+    Public Sub DroitsDuPatientEnregistres()
+        Dim r() As String = p.DroitsEnregistres("DROITS", "Paul", "1 70 02 75 123 456")
+        Assert.That(r(0), Does.Contain(Teleservices.StringUtil.sep0 & "1700275123456" & Teleservices.StringUtil.sep0), p.Journal())
+        Assert.That(r(1), [Is].EqualTo(CStr(ZenveLio.structures_publiques_fse.eMode_fse.FSE_Papier)), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Rend la colonne ssv de la fiche relue dans la base et le mode de la feuille de soins.
+    Public Function DroitsEnregistres(ByVal nom As String, ByVal prenom As String, ByVal numSS As String) As String()
+        CreerPuisRetrouverPatient(nom, prenom, "01/02/1970")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim fiche As Form = Fenetre("frmfpatient")
+        Noter("Clic sur securite")
+        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
+        AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
+        Dim f As Object = Fenetre("frmiris")
+        SurLeFil("saisie", Function()
+                               f.t_num_ss.Text = numSS
+                               Return Nothing
+                           End Function)
+        ClicJusquAuBout(f.fse_papier)
+        ClicJusquAuBout(f.BRetour)
+        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        Return SurLeFil("relecture", Function()
+                                         Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_pat, "patient_data", "num = " & BasCommun.patient.NumPatient)
+                                         Return New String() {CStr(rs.Fields("ssv").Value), CStr(ssv_ecrans.mode_fse_patient)}
+                                     End Function)
+    End Function
+
+End Class
