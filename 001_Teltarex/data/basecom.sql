@@ -342,7 +342,10 @@ INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, nu
   num_specialite, secteur, zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins)
   VALUES (100, 'DEMONSTRATION', 'Docteur', 'DD', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
   1, 1, 0, 0, '0', -1, -1),
-  -- 300: the doctor the demonstration takes when it simulates a card reader (frmInfofond).
+  -- 200: the practice's second demonstration prescriber (BasculeModeTeltarex); the doctors are numbered
+  -- in steps of 100 (NbMedecinBase). 300: the one the demonstration takes when it simulates a card reader.
+  (200, 'DEMONSTRATION', 'Associé', 'DA', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
+  1, 1, 0, 0, '0', -1, -1),
   (300, 'DEMONSTRATION', 'Docteur', 'DD', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
   1, 1, 0, 0, '0', -1, -1);
 
