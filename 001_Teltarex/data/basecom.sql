@@ -341,12 +341,6 @@ INSERT INTO medecin_base (num, nom, annule) VALUES (0, '', -1);
 INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, num_compte, num_radiation, code, code_2035,
   num_specialite, secteur, zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins)
   VALUES (100, 'DEMONSTRATION', 'Docteur', 'DD', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
-  1, 1, 0, 0, '0', -1, -1),
-  -- 200: the practice's second demonstration prescriber (BasculeModeTeltarex); the doctors are numbered
-  -- in steps of 100 (NbMedecinBase). 300: the one the demonstration takes when it simulates a card reader.
-  (200, 'DEMONSTRATION', 'Associé', 'DA', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
-  1, 1, 0, 0, '0', -1, -1),
-  (300, 'DEMONSTRATION', 'Docteur', 'DD', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
   1, 1, 0, 0, '0', -1, -1);
 
 -- SESAM-Vitale reference rows the start and the patient file read.
@@ -367,8 +361,6 @@ INSERT INTO ssv_zone_ik_base (num, nom) VALUES (0, 'Plaine'), (1, 'Montagne');
 INSERT INTO ssv_jour_ferie (num, date_f, fixe) VALUES (1, '01/01', -1), (2, '01/05', -1), (3, '08/05', -1), (4, '14/07', -1), (5, '15/08', -1), (6, '01/11', -1), (7, '11/11', -1), (8, '25/12', -1);
 INSERT INTO ssv_prestation_base (num, nom, libelle, num_prestation, num_specialite, coeff, montant_ss_ap) VALUES
   (101, 'G', 'Consultation de médecine générale', 1, 1, 1, 3000), (102, 'V', 'Visite', 2, 1, 1, 3000), (103, 'CS', 'Consultation spécialiste', 3, 1, 1, 3000);
--- The acts the general practice (specialty 1) bills: the care sheet offers them.
-INSERT INTO ssv_specialite_prestation (num, num_specialite, num_prestation) VALUES (1, 1, 101), (2, 1, 102);
 
 -- Short lists of the patient file.
 INSERT INTO pat_b_profession (num, nom) VALUES (1, 'Employé'), (2, 'Enseignant'), (3, 'Retraité'), (4, 'Sans profession');
