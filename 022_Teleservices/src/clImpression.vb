@@ -10,7 +10,22 @@ Imports Spire.Pdf.Graphics
 Public Class clImpressionStandard
     Implements clImpression
 
-    Public ev As System.Drawing.Printing.PrintPageEventArgs
+    Private _ev As System.Drawing.Printing.PrintPageEventArgs
+    Public Property ev As System.Drawing.Printing.PrintPageEventArgs
+        Get
+            Return _ev
+        End Get
+        Set(value As System.Drawing.Printing.PrintPageEventArgs)
+            _ev = value
+            ' Mono's printer Graphics (its clip is empty) places text in points whatever the page unit
+            ' and draws fonts 4/3 too big; in points scaled by 0.72, text and lines both go in
+            ' hundredths of an inch, the unit of the page's bounds, as measured on a 96 dpi Graphics.
+            If value IsNot Nothing AndAlso value.Graphics.VisibleClipBounds.IsEmpty Then
+                value.Graphics.PageUnit = GraphicsUnit.Point
+                value.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+            End If
+        End Set
+    End Property
 
     Sub drawString(str As String, ft As System.Drawing.Font, br As clBrush, rect As System.Drawing.RectangleF) Implements clImpression.drawString
         ev.Graphics.DrawString(str, ft, br.getBrush, rect)

@@ -54,7 +54,7 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
 
     Public Class Printer
         Private Const TwipsParCentieme As Single = 14.4F   ' 1/100 inch, the unit of PrinterSettings
-        Private Const TwipsParPoint As Single = 20.0F       ' the unit the pages are drawn in
+        Private Const TwipsParUnite As Single = 15.0F       ' the unit the pages are drawn in: 1/96 inch
 
         ' The pending document: one list of drawing steps per page; Nothing when no document is open.
         Private Shared s_pages As List(Of List(Of Action(Of Graphics)))
@@ -360,7 +360,7 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
             ' Sized in page units (points): a font sized in points is drawn too large on Mono's pages.
             Dim police As New Font(_police.FontFamily, _police.SizeInPoints, _police.Style, GraphicsUnit.World)
             Dim pinceau As New SolidBrush(ColorTranslator.FromOle(ForeColor))
-            Dim x = Points(_x - _scaleLeft), y = Points(_y - _scaleTop)
+            Dim x = Unites(_x - _scaleLeft), y = Unites(_y - _scaleTop)
             Ajouter(Sub(g) g.DrawString(texte, police, pinceau, x, y, Format))
             _x += TextWidth(texte)
         End Sub
@@ -368,7 +368,7 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
         ''' <summary>Draws a line from (x1, y1) to (x2, y2) in the fore colour, or the colour given.</summary>
         Public Sub Line(x1 As Single, y1 As Single, x2 As Single, y2 As Single, Optional color As Integer = -1)
             Dim crayon As New Pen(ColorTranslator.FromOle(If(color = -1, ForeColor, color)), 0.5F)
-            Dim a = Points(x1 - _scaleLeft), b = Points(y1 - _scaleTop), c = Points(x2 - _scaleLeft), d = Points(y2 - _scaleTop)
+            Dim a = Unites(x1 - _scaleLeft), b = Unites(y1 - _scaleTop), c = Unites(x2 - _scaleLeft), d = Unites(y2 - _scaleTop)
             Ajouter(Sub(g) g.DrawLine(crayon, a, b, c, d))
             _x = x2 : _y = y2
         End Sub
@@ -376,15 +376,15 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
         ''' <summary>Draws the picture at its own size with its top left corner at (x, y).</summary>
         Public Sub PaintPicture(picture As Image, x As Single, y As Single)
             Dim image As New Bitmap(picture)
-            Dim gauche = Points(x - _scaleLeft), haut = Points(y - _scaleTop)
-            Dim largeur = image.Width * 72.0F / image.HorizontalResolution
-            Dim hauteur = image.Height * 72.0F / image.VerticalResolution
+            Dim gauche = Unites(x - _scaleLeft), haut = Unites(y - _scaleTop)
+            Dim largeur = image.Width * 96.0F / image.HorizontalResolution
+            Dim hauteur = image.Height * 96.0F / image.VerticalResolution
             Ajouter(Sub(g) g.DrawImage(image, gauche, haut, largeur, hauteur))
         End Sub
 
-        ' A length in units of the scale, as points (the unit the page is drawn in).
-        Private Function Points(valeur As Single) As Single
-            Return valeur * Facteur() / TwipsParPoint
+        ' A length in units of the scale, in the unit the page is drawn in.
+        Private Function Unites(valeur As Single) As Single
+            Return valeur * Facteur() / TwipsParUnite
         End Function
 
         '--- document
@@ -431,7 +431,10 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
                 Dim n = 0
                 AddHandler doc.PrintPage,
                     Sub(s, e)
+                        ' Mono's printer Graphics draws fonts 4/3 too big: at 3/4 of a point a unit, text and
+                        ' lines come out at their size, as measured on a 96 dpi Graphics.
                         e.Graphics.PageUnit = GraphicsUnit.Point
+                        e.Graphics.Transform = New Drawing2D.Matrix(0.75F, 0, 0, 0.75F, 0, 0)
                         For Each etape In pages(n)
                             etape(e.Graphics)
                         Next
