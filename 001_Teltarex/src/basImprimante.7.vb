@@ -258,6 +258,8 @@ Partial Module basImprimante
         Dim police As Object = New Font(BasSysteme.Parametres.Imprimante.NamePolice, 8, FontStyle.Regular)
         Ligne1 = ""
         Ligne2 = "Membre d'une association agréée, le règlement des honoraires par chèque est accepté."
+        ' Both callers give the bottom of the page in pixels; below it is reckoned in twips.
+        memCurrentY = _PixelsToTwipsY(memCurrentY)
         Dim hauteur1 As Single = measurementGraphics.MeasureString(Ligne1, police).Height
         Dim hauteur2 As Single = measurementGraphics.MeasureString(Ligne2, police).Height
 
