@@ -119,11 +119,11 @@ Partial Friend Class FrmMdi
         On Error Resume Next
         f.Text = " "
 
-        ' Tool entries 18 and above have no title row. NumMenu must also fall within the first
-        ' bound of defoutil.
+        ' Tool entries 18 and above have no title row. The row of level NumMenu is NumMenu - 1
+        ' (creation_menus), so the home screen (level 0) keeps the blank title.
         If numero_menu < 18 Then
-            If NumMenu <= UBound(defoutil, 1) Then
-                f.Text = defoutil(NumMenu, numero_menu, 1)
+            If NumMenu - 1 <= UBound(defoutil, 1) Then
+                f.Text = defoutil(NumMenu - 1, numero_menu, 1)
             End If
         End If
         On Error GoTo 0

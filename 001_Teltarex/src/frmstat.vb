@@ -405,7 +405,8 @@ gestion_erreur:
 
             ' The grid is placed by statistic. The act count keeps the position set by the chart
             ' right-click toggle. RIAP takes the top with a vertical scrollbar for its 33 rows.
-            ' The others sit under the chart.
+            ' The others sit under the chart, placed from the chart itself: a fixed 5250 twips
+            ' fits only where the font scales the designed form by 14/13 as on the author's screen.
             tableau.ScrollBars = MSFlexGridLib.ScrollBarsSettings.flexScrollBarNone
 
             If n_data = 19 Then
@@ -417,7 +418,7 @@ gestion_erreur:
 
                 Else
 
-                    tableau.Top = ImprimanteUtil._TwipsToPixelsY(ajust_screen("h", 5250 * KEcran, False))
+                    tableau.Top = courbe.Bottom
                 End If
             End If
 
