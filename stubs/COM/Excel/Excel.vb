@@ -101,6 +101,8 @@ Namespace Microsoft.Office.Interop.Excel
         ''' <summary>Puts the clipboard's picture at the active cell, named "Picture n".</summary>
         Public Sub Paste()
             Dim image = Windows.Forms.Clipboard.GetImage()
+            ' A PNG stream is a picture too (Mono's clipboard keeps no bitmap).
+            If image Is Nothing AndAlso Windows.Forms.Clipboard.ContainsData("PNG") Then image = Image.FromStream(CType(Windows.Forms.Clipboard.GetData("PNG"), IO.Stream))
             If image Is Nothing Then Throw New InvalidOperationException("Paste method of Worksheet class failed")
             _numeroImage += 1
             Images.Add(New Shape(Me, "Picture " & _numeroImage, New Bitmap(image), CelluleActive))
