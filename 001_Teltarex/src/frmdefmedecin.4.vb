@@ -510,7 +510,7 @@ Partial Friend Class frmdefmedecin
 
     ' Les identifiants du professionnel affiché.
     Private Sub btInfos_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles btInfos.Click
-        tampon(0) = "infos"
+        tampon(0) = "cps"
         tampon(1) = nom.Text & " " & prenom.Text & CrLf & "Identifiant national : " & TNumIdentification.Text & CrLf & "Numéro de facturation : " & _TNumIdFacture_0.Text & CrLf & "Situation n°" & Tnumsituation.Text & " " & TLibsituation.Text & CrLf & "Spécialité : " & Cspecialite.Text & CrLf & "Convention : " & Cconvention.Text & "   Zone : " & ctarif.Text
         tampon(2) = "Informations du professionnel de santé"
         AffichageFrm(frmtexte, Nothing, False)

@@ -114,6 +114,8 @@ Partial Friend Class frmreparation
                     If SeekEnr(tbPat, "=", tbOld.Fields("num_patient").Value, Nothing, Nothing, Nothing, Nothing) Then
                         AddNewEnr(tbNew, 0)
                         CopieChamps(tbOld, tbNew)
+                        ' Elle garde son numéro, celui de ses documents (num_consult).
+                        tbNew.Fields("num").Value = tbOld.Fields("num").Value
                         If Not ControleConsult(tbNew, er) Then
                             ajout_warning(s_nom_table(tbNew) & " est erroné :  " & er & CrLf, Nothing)
                         End If
