@@ -1684,7 +1684,12 @@ gestion_erreur:
         Using ctxmem As New IO.MemoryStream()
             Call courbe.SaveImage(ctxmem, System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Bmp)
             Dim bmp As New Drawing.Bitmap(ctxmem)
-            Call Clipboard.SetImage(bmp)
+            ' As for the export, the chart also goes as a PNG stream (Mono's clipboard keeps no bitmap).
+            Dim donnees As New DataObject(DataFormats.Bitmap, bmp)
+            Dim png As New IO.MemoryStream()
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            donnees.SetData("PNG", png)
+            Call Clipboard.SetDataObject(donnees, True)
         End Using
 
         Print_Graph(courbe.Visible, tableau)

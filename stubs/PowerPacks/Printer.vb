@@ -377,8 +377,9 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
         Public Sub PaintPicture(picture As Image, x As Single, y As Single)
             Dim image As New Bitmap(picture)
             Dim gauche = Points(x - _scaleLeft), haut = Points(y - _scaleTop)
-            Dim largeur = image.Width * 72.0F / image.HorizontalResolution
-            Dim hauteur = image.Height * 72.0F / image.VerticalResolution
+            ' A bitmap made in memory has the screen's 96 dots an inch (Mono gives it 0).
+            Dim largeur = image.Width * 72.0F / If(image.HorizontalResolution > 0, image.HorizontalResolution, 96.0F)
+            Dim hauteur = image.Height * 72.0F / If(image.VerticalResolution > 0, image.VerticalResolution, 96.0F)
             Ajouter(Sub(g) g.DrawImage(image, gauche, haut, largeur, hauteur))
         End Sub
 
