@@ -405,7 +405,8 @@ gestion_erreur:
 
             ' The grid is placed by statistic. The act count keeps the position set by the chart
             ' right-click toggle. RIAP takes the top with a vertical scrollbar for its 33 rows.
-            ' The others sit under the chart.
+            ' The others sit under the chart, placed from the chart itself: a fixed 5250 twips
+            ' fits only where the font scales the designed form by 14/13 as on the author's screen.
             tableau.ScrollBars = MSFlexGridLib.ScrollBarsSettings.flexScrollBarNone
 
             If n_data = 19 Then
@@ -417,7 +418,7 @@ gestion_erreur:
 
                 Else
 
-                    tableau.Top = ImprimanteUtil._TwipsToPixelsY(ajust_screen("h", 5250 * KEcran, False))
+                    tableau.Top = courbe.Bottom
                 End If
             End If
 
@@ -1643,7 +1644,13 @@ gestion_erreur:
             Using ctxmem As New IO.MemoryStream()
                 Call courbe.SaveImage(ctxmem, System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Bmp)
                 Dim bmp As New Drawing.Bitmap(ctxmem)
-                Call Clipboard.SetImage(bmp)
+                ' The chart also goes as a PNG stream, a picture Excel pastes too: Mono's clipboard
+                ' keeps no bitmap.
+                Dim donnees As New DataObject(DataFormats.Bitmap, bmp)
+                Dim png As New IO.MemoryStream()
+                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+                donnees.SetData("PNG", png)
+                Call Clipboard.SetDataObject(donnees, True)
             End Using
 
             export_stats(DialExportSave.FileName, tableau)
@@ -1677,7 +1684,12 @@ gestion_erreur:
         Using ctxmem As New IO.MemoryStream()
             Call courbe.SaveImage(ctxmem, System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Bmp)
             Dim bmp As New Drawing.Bitmap(ctxmem)
-            Call Clipboard.SetImage(bmp)
+            ' As for the export, the chart also goes as a PNG stream (Mono's clipboard keeps no bitmap).
+            Dim donnees As New DataObject(DataFormats.Bitmap, bmp)
+            Dim png As New IO.MemoryStream()
+            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+            donnees.SetData("PNG", png)
+            Call Clipboard.SetDataObject(donnees, True)
         End Using
 
         Print_Graph(courbe.Visible, tableau)
