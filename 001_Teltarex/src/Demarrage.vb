@@ -59,7 +59,7 @@ Module Demarrage
                         AffichageFrmChild(400)
                     Case Else
                         ' L'accueil (niveau 0 des menus).
-                        AffichageFrmChild(0)
+                        AffichageFrmChild(98)
                 End Select
         End Select
 

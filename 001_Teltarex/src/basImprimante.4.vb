@@ -270,8 +270,9 @@ Partial Module basImprimante
         On Error GoTo L0
         If GraphVisible Then
             Printer.Orientation = vbPRORLandscape
-            ' The graph comes from the clipboard, so it must be copied there before this call.
-            Call Printer.PaintPicture(Clipboard.GetImage(), 1, 1)
+            ' The graph comes from the clipboard, so it must be copied there before this call (as a PNG stream where
+            ' the clipboard keeps no bitmap).
+            Call Printer.PaintPicture(If(Clipboard.GetImage(), Image.FromStream(CType(Clipboard.GetData("PNG"), IO.Stream))), 1, 1)
         Else
             Printer.Orientation = vbPRORPortrait
         End If

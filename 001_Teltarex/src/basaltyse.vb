@@ -52,7 +52,7 @@ Module basaltyse
                 For Each f As Form In My.Forms.FrmMdi.MdiChildren
                     If f.Name <> "frmmenu" Then f.Close()
                 Next
-                AffichageFrmChild(0)
+                AffichageFrmChild(98)
             Case 206
                 AffichageFrmChild(If(NumFrmRetourMenu(3) >= 300 And NumFrmRetourMenu(3) < 400, NumFrmRetourMenu(3), 300))
             Case 312
