@@ -174,12 +174,10 @@ Partial Friend Class FrmMdi
         menu_outil_sesam_lot.Enabled = flg_debug
 
         menu_outil_administratif.Enabled = False
-        For Each ctl As System.Windows.Forms.Control In ActiveMdiChild.Controls
-            ' With Option Compare Text this name test ignores case. The entry mirrors the child's
-            ' own Administration control.
-            If ctl.Name = "Administration" Then
-                menu_outil_administratif.Enabled = CObj(ActiveMdiChild).Administration.Enabled
-            End If
+        ' The entry mirrors the child's own Administration control, wherever it sits (Find
+        ' ignores case).
+        For Each ctl As System.Windows.Forms.Control In ActiveMdiChild.Controls.Find("Administration", True)
+            menu_outil_administratif.Enabled = ctl.Enabled
         Next
 
         If VersionTeltarex = 4 Then

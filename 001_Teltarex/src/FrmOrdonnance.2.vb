@@ -261,9 +261,7 @@ Partial Friend Class FrmOrdonnance
                         numItem = numItem + 1
                         VB6.SetItemData(COrdoAnc, Index, CInt(rs.Fields("num").Value))
                         itemDataOrdoAnc.Insert(0, rs.Fields("num").Value)
-                    End If
-                Else
-                    If rs.Fields("Date").Value > datedebut Then
+                    ElseIf rs.Fields("Date").Value > datedebut Then
                         ' Inserted at numItem, right after the top block and ahead of rows this
                         ' branch added before.
                         .Items.Insert(numItem, "   " & ItemCombo(rs))
