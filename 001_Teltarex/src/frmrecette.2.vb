@@ -362,8 +362,9 @@ Partial Friend Class frmrecette
             End Select
 
         End If
-        ' Print is offered only when there is more than one data line.
+        ' Print and Administration are offered only on a saved receipt (row 1 is the new one's).
         imprime.Enabled = n_data > 1
+        administration.Enabled = n_data > 1
         _mode_1.Enabled = True
         _mode_2.Enabled = True
         _mode_3.Enabled = True
