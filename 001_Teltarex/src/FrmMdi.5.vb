@@ -520,10 +520,11 @@ Partial Friend Class FrmMdi
 
         On Error Resume Next
 
-        ' Late-bound call on the active child. With On Error Resume Next, a missing child or
-        ' method does nothing.
+        ' Late-bound call on the active child, whose handler takes no argument or the click's
+        ' two. With On Error Resume Next, a missing child or method does nothing.
         Dim frmActive As Object = ActiveMdiChild
         frmActive.administration_Click()
+        If Err.Number <> 0 Then Err.Clear() : frmActive.administration_Click(Nothing, Nothing)
 
     End Sub
     Public Sub menu_administratif_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_administratif.Click
