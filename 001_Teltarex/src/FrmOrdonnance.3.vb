@@ -415,6 +415,10 @@ Partial Friend Class FrmOrdonnance
 			actif = True
 		End If
 
+		' Printing comes on here; the cases below turn it off.
+		BImprimer.Enabled = True
+		BImprimerSansConsentement.Enabled = True
+
 		' While the loading thread is running, saving and printing stay disabled.
 		If Not thrChargeOrdo Is Nothing Then
 			If thrChargeOrdo.ThreadState = System.Threading.ThreadState.Running Then

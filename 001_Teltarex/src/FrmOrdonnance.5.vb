@@ -166,7 +166,7 @@ Partial Friend Class FrmOrdonnance
             If patient.NumPatient > 1 And Medecin.flg_cps Then
                 ' In the Jet dialect used by DAO, * is the wildcard, so this keeps rows with any
                 ' non-null ePrescription. Only the presence of a row is tested.
-                rs = SqlSelect(db_docu, "docu_data", "where num_patient= " & CStr(patient.NumPatient) & "AND titre = 'Ordonnance' AND ePrescription LIKE '*'", "", "", "", "", 0, False)
+                rs = SqlSelect(db_docu, "docu_data", "where num_patient= " & CStr(patient.NumPatient) & " AND titre = 'Ordonnance' AND ePrescription LIKE '*'", "", "", "", "", 0, False)
                 If rs IsNot Nothing Then
                     If Not rs.EOF Then
                         ' ePrescriptions are fetched from the service only when the patient

@@ -241,7 +241,7 @@ Partial Friend Class FrmOrdonnance
                         Dim EPres As Boolean = ePrescription.statutEPresc = 3
                         ' The DMP copy is sent only when the ePrescription status is 3, DMP is
                         ' enabled and checked, and the first print succeeded.
-                        If EPres And LectureFichierIni("logiciel", "activationDMP", Nothing, Nothing) = 1 And cbDMP.Checked And Not impressionErreur Then
+                        If EPres And LectureFichierIni("logiciel", "activationDMP", 0, Nothing) = 1 And cbDMP.Checked And Not impressionErreur Then
                             initialiserPrinterDMP(ps)
                             If PrintDocumentDMP IsNot Nothing Then
                                 ' Sent on a background thread so the form stays responsive.
