@@ -120,8 +120,13 @@ INSERT INTO cor (num, nom, nomred, unite_vente, cip, NumMedv8) VALUES
 INSERT INTO t25 (f0, f1, f2) VALUES ('01', 'comprimé', '01'), ('02', 'comprimé dispersible', '02');
 INSERT INTO t24 (f0, f1, f2, f3, f4, f5, f6, f7) VALUES ('1', 'comprimé', '0', '1', 'cp', 'comprimé', 'comprimé', 'comprimés');
 INSERT INTO t14 (f0, f1) VALUES ('1', 'Médicament');
-INSERT INTO t01 (f0, f3, f6, f7) VALUES ('1000101', '2.18', '3', '1'), ('1000201', '2.92', '3', '1'), ('1000301', '1.94', '3', '1');
-INSERT INTO t1d (f0, f1, f2, f3, f4) VALUES ('1', 'Remboursement à 65 %', '3', '0.65', '0');
+INSERT INTO t01 (f0, f3, f6, f7) VALUES ('1000101', '2,18', '3', '1'), ('1000201', '2,92', '3', '1'), ('1000301', '1,94', '3', '1');
+-- t1d, the refund modes, has only the fields the price lookup reads beside t01's (joined, a shared name is ambiguous).
+CREATE TABLE t1d ("num" LONG, "f0" TEXT(255) COLLATE NOCASE, "f1" TEXT(255) COLLATE NOCASE, "f2" TEXT(255) COLLATE NOCASE,
+  "f3" TEXT(255) COLLATE NOCASE, "f4" TEXT(255) COLLATE NOCASE);
+CREATE INDEX "t1d.num" ON t1d (num);
+CREATE INDEX "t1d.f0" ON t1d (f0);
+INSERT INTO t1d (f0, f1, f2, f3, f4) VALUES ('1', 'Remboursement à 65 %', '3', '0,65', '0');
 
 -- Posology lists.
 INSERT INTO PosoUnite (num, nom, nompluriel, nom_edition, CoeffUnitePoso) VALUES (1, 'comprimé', 'comprimés', '¤ comprimé(s)', 1), (2, 'gélule', 'gélules', '¤ gélule(s)', 1), (3, 'sachet', 'sachets', '¤ sachet(s)', 1), (4, 'cuillère-mesure', 'cuillères-mesures', '¤ cuillère(s)-mesure(s)', 1);

@@ -23,7 +23,7 @@ fais() { # fais NAME FILE [SQL run first]
 # The drug base's tables tNN share one layout, num and the fields f0 to f9 and fa to fu (text); its
 # SQL adds the typed fields and the rows.
 tnn=""
-for t in t00 t01 t02 t07 t08 t0a t0g t0h t0i t0j t0k t0l t0o t10 t11 t12 t14 t15 t16 t17 t18 t1a t1c t1d \
+for t in t00 t01 t02 t07 t08 t0a t0g t0h t0i t0j t0k t0l t0o t10 t11 t12 t14 t15 t16 t17 t18 t1a t1c \
   t1g t24 t25 t26 t27 t28 t2a t2c t2g t2l t2m t2p t2s t31 t34 t36 t37 t39 t3b t3c t3e t3f t42 t45 t49 t4a \
   t4b t4c t4d t4e t4k t4n t4s t50 t51 t52 t54 t55 t56 t57 t58 t59 t5a t5b t5e t5i t5j t60 t63; do
   c='"num" LONG'; for f in 0 1 2 3 4 5 6 7 8 9 a b c d e f g h i j k l m n o p q r s t u; do c="$c, \"f$f\" TEXT(255) COLLATE NOCASE"; done

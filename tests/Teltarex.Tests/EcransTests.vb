@@ -21,12 +21,6 @@ Public Class EcransTests
         Loop
     End Sub
 
-    ' Le programme quitte son fil de fenêtres, comme à la fin des tests des recettes.
-    <OneTimeTearDown>
-    Public Sub Arreter()
-        If p IsNot Nothing Then p.QuitterLeFil()
-    End Sub
-
     ' Trajet, motif et lieu tapés, Imprimer : la page porte le patient et ce qui a été tapé.
     <Test>
     Public Sub BonDeTransportImprime()
@@ -127,16 +121,6 @@ Partial Public Class Pilote
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(k)})
         Return Nothing
     End Function
-
-    Public Sub QuitterLeFil()
-        Dim mdi As Form = Fenetre("FrmMdi")
-        If mdi Is Nothing OrElse mdi.IsDisposed Then Exit Sub
-        mdi.BeginInvoke(New MethodInvoker(Sub() Application.ExitThread()))
-        Dim limite As Date = Now.AddSeconds(20)
-        Do Until finMain Or Now > limite
-            Thread.Sleep(200)
-        Loop
-    End Sub
 
     Private Shared Function TextePdf(ByVal pdf As String) As String
         Dim info As New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True}

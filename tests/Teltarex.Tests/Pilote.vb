@@ -291,6 +291,20 @@ Public Class Pilote
         Return False
     End Function
 
+    ' Les programmes lancés par JusquALAccueil, que la fin des tests arrête.
+    Friend Shared ReadOnly Lances As New List(Of Pilote)
+
+    ' Le programme quitte son fil de fenêtres (sinon Mono ne sort pas à la fin des tests).
+    Public Sub QuitterLeFil()
+        Dim mdi As Form = Fenetre("FrmMdi")
+        If mdi Is Nothing OrElse mdi.IsDisposed Then Exit Sub
+        mdi.BeginInvoke(New MethodInvoker(Sub() Application.ExitThread()))
+        Dim limite As Date = Now.AddSeconds(20)
+        Do Until finMain Or Now > limite
+            Thread.Sleep(200)
+        Loop
+    End Sub
+
     ' Teltarex démarré sur un C:\teltarex neuf, la connexion de démonstration faite sans erreur.
     Public Shared Function JusquALAccueil() As Pilote
         Dim install As String = Dossier()
@@ -298,6 +312,7 @@ Public Class Pilote
         Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install})
         Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
         p.Lancer()
+        Lances.Add(p)
         Dim limite As Date = Now.AddMinutes(4)
         Do Until p.Termine() Or p.Arrete() Or Now > limite
             Thread.Sleep(250)
@@ -352,4 +367,15 @@ Public Class Pilote
         Next
     End Sub
 
+End Class
+
+' À la fin des tests, chaque programme lancé quitte son fil de fenêtres.
+<SetUpFixture>
+Public Class FinDesProgrammes
+    <OneTimeTearDown>
+    Public Sub Arreter()
+        For Each p As Pilote In Pilote.Lances
+            p.QuitterLeFil()
+        Next
+    End Sub
 End Class
