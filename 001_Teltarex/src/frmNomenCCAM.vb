@@ -426,6 +426,11 @@ acte_non_choisi:
 
 	Private Sub ok_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ok.Click
         check_modifs() '1.56
+        ' The chosen set goes back to the caller as frmnomenclature's OK does: its number in
+        ' tampon(1), "ok" in tampon(0) for a saved set.
+        tampon(1) = n_data
+        tampon(0) = If(n_data > 1, "ok", "")
+        If Modal Then DialogResult = DialogResult.OK
 		Me.Hide()
 	End Sub
 

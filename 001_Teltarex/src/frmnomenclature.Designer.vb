@@ -3,7 +3,7 @@ Partial Friend Class frmnomenclature
 
     Private majEcran As Boolean = False
     Private flg_protection_consult As Boolean = False
-    Private cprestation(5) As System.Windows.Forms.ComboBox
+    Public cprestation(5) As System.Windows.Forms.ComboBox
 
     <System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
         MyBase.New()

@@ -524,6 +524,8 @@ Namespace AxMSFlexGridLib
 
         Private Sub Ecrire(g As Graphics, cellule As Cellule, alignement As Short, zone As Rectangle, encre As Color)
             If cellule.Texte = "" Then Return
+            Dim couleur As Color
+            If encre = ForeColor AndAlso _encres.TryGetValue(cellule, couleur) Then encre = couleur
             Dim drapeaux = TextFormatFlags.VerticalCenter Or TextFormatFlags.SingleLine Or TextFormatFlags.EndEllipsis Or TextFormatFlags.NoPrefix
             Select Case alignement
                 Case 3, 4, 5 : drapeaux = drapeaux Or TextFormatFlags.HorizontalCenter
@@ -661,5 +663,41 @@ Namespace AxMSFlexGridLib
             MyBase.OnKeyPress(e)
             RaiseEvent KeyPressEvent(Me, New DMSFlexGridEvents_KeyPressEvent(CShort(AscW(e.KeyChar))))
         End Sub
+
+        '--- headers and cell colours
+
+        Private _formatString As String = ""
+        Private ReadOnly _encres As New Dictionary(Of Object, Color)
+
+        ''' <summary>Column headers separated by "|", written into row 0 (a leading ^ &lt; &gt; alignment mark
+        ''' is dropped); the grid gets the columns it needs, each as wide as its header.</summary>
+        Public Property FormatString As String
+            Get
+                Return _formatString
+            End Get
+            Set(value As String)
+                _formatString = If(value, "")
+                Dim entetes = _formatString.Split("|"c)
+                If Cols < entetes.Length Then Cols = entetes.Length
+                If Rows < 1 Then Rows = 1
+                For c = 0 To entetes.Length - 1
+                    Dim texte = entetes(c).TrimStart("^"c, "<"c, ">"c)
+                    _cellules(0)(c).Texte = texte
+                    _largeurs(c) = (TextRenderer.MeasureText(texte, Font).Width + 6) * TwipsParPixel
+                Next
+                Rafraichir()
+            End Set
+        End Property
+
+        ''' <summary>The text colour of the current cell (Row, Col).</summary>
+        Public Property CellForeColor As Color
+            Get
+                Dim couleur As Color
+                Return If(_encres.TryGetValue(Cell(_row, _col), couleur), couleur, ForeColor)
+            End Get
+            Set(value As Color)
+                _encres(Cell(_row, _col)) = value : Rafraichir()
+            End Set
+        End Property
     End Class
 End Namespace
