@@ -352,7 +352,7 @@ erreur_date:
         ' A new session or creation mode starts from a full "init" when no mode was requested.
         If mem_session <> session Or flg_creation_maquette = True Then
             mem_session = session
-            If tampon(0) = "" Then tampon(0) = "init"
+            If CStr(tampon(0)) = "" Then tampon(0) = "init"
         End If
 
         If flg_creation_maquette = True Then
@@ -368,7 +368,8 @@ erreur_date:
 
         ' tampon(0) selects the mode. "modif" and "edit" take the record and sheet from tampon(1)
         ' and tampon(2), which must be numeric for CInt.
-        Select Case tampon(0)
+        ' tampon(0) may still hold another screen's number or flag: it is read as text.
+        Select Case CStr(tampon(0))
             ' mode init initialisation complete
             ' sauf init en mode demo ou la maquette est déja lancée
             Case ""

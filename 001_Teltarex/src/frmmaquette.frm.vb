@@ -70,6 +70,8 @@ Partial Friend Class frmmaquette
             maj_ecran("maquette")
         Else
             commun_cnom_click((Me))
+            ' No dossier chosen (-1) reads the placeholder record, as 0 does in factivate.
+            If n_data < 0 Then n_data = 0
             maj_table("dossier")
             ' Zero here keeps the SelectedIndexChanged raised by setting the sheet index from
             ' saving the previous sheet.
