@@ -33,6 +33,16 @@ Public Class HandlersCTests
         Assert.That(r(1), [Is].EqualTo("J20|Angine"), p.Journal())
     End Sub
 
+    ' La caisse du médecin tapée dans sa fiche, la gestion CCAM (préférence 41) cochée dans le
+    ' paramétrage ; dans la consultation, « CCAM » ouvre la liste des actes CCAM (l'en-tête de la
+    ' grille écrit), OK la referme et rend la main à la consultation.
+    <Test, Order(3)>
+    Public Sub ActeCCAMChoisi()
+        Dim r() As String = p.ActeCCAMChoisi("751")
+        Assert.That(r(0), Does.Contain("Acte"), p.Journal())
+        Assert.That(r(1), [Is].EqualTo("frmconsult"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -76,6 +86,40 @@ Partial Public Class Pilote
         ClicJusquAuBout(f.bouton_doc_precedent)
         ClicJusquAuBout(f.bouton_doc_suivant)
         Return {titre, SurLeFil("écran", Function() If(f.n_data = n, "", "consultation " & f.n_data & " ") & String.Join(",", f.lcode.Items.Cast(Of Object).Select(Function(o) f.lcode.GetItemText(o))) & "|" & f.diagnostics.Text)}
+    End Function
+
+    ' Rend l'en-tête de la liste CCAM, puis l'écran actif après OK.
+    Public Function ActeCCAMChoisi(ByVal caisse As String) As String()
+        RepondreAuxMessages()
+        Dim m As frmdefmedecin = Ecran(100, "frmdefmedecin")
+        SurLeFil("caisse", Function()
+                               m.TCaisse.Text = caisse
+                               Return Nothing
+                           End Function)
+        Deverrouiller(m.protection)
+        ClicJusquAuBout(m.enregistre)
+        Dim prm As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("préférence CCAM", Function()
+                                       prm.c(41).Checked = True
+                                       Return Nothing
+                                   End Function)
+        ClicJusquAuBout(prm.enregistre)
+        Dim f As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("CCAM coché", Function()
+                                  f.SSccam.Checked = True
+                                  Return Nothing
+                              End Function)
+        Noter("Clic sur b_nomenCCAM")
+        SurLeFil("clic sur b_nomenCCAM", Function() Cliquer({f.b_nomenCCAM}))
+        AttendreQue("la liste CCAM", Function() Fenetre("frmNomenCCAM") IsNot Nothing AndAlso Fenetre("frmNomenCCAM").Visible)
+        Dim l As frmNomenCCAM = Fenetre("frmNomenCCAM")
+        Dim lu() As String = SurLeFil("liste", Function()
+                                                 Return New String() {l.GridCCAM.get_TextMatrix(0, 0), l.Cnom.Text}
+                                             End Function)
+        ClicJusquAuBout(l.ok)
+        AttendreQue("le retour de la liste CCAM", Function() Not enCours.Contains(f.b_nomenCCAM))
+        Noter("Liste CCAM : " & String.Join(" ; ", lu))
+        Return {lu(0), FenetreActive()}
     End Function
 
 End Class
