@@ -81,11 +81,11 @@ EXPORT int FISISV_RecupStruct(int index, char *buf, int len)
 
 /* The referential (SRT) as the consultation's act checks call it: an input
    zone opened, filled with groups, then a datum consulted or a rule applied.
-   The stand-in's referential holds no data: a datum or a rule asked for is
-   answered as absent from it, and no result block is left to fetch. */
+   The stand-in's referential holds no rows: a datum asked for is found with
+   no record, a rule applied finds no breach, and no result block is left to
+   fetch. */
 #define ORDRE_INCORRECT    (-5)   /* calls in the wrong order */
 #define TAILLE_BLOC        (-3)   /* wrong block size */
-#define DONNEE_ABSENTE     0xD002 /* datum absent from the referential */
 
 static int zone_srt; /* groups in the open input zone, -1 when none is open */
 
@@ -120,7 +120,7 @@ static int srt_question(void)
     int r = srt_pret();
     if (r) return r;
     if (zone_srt < 0) return ORDRE_INCORRECT;
-    return DONNEE_ABSENTE;
+    return 0;
 }
 
 EXPORT int FISISV_SRT_ConsulterDonnee(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }

@@ -108,8 +108,9 @@ Public Class EcransA
         Dim f As FrmOrdonnance = Ouvrir(300, "FrmOrdonnance")
         Sur(Sub() f.TNom.Text = recherche)
         Attendre(Function() f.lnom.Items.Count > 0, "la liste des médicaments")
+        Sur(Sub() Touche(f.TNom, Keys.Enter))
+        Attendre(Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0, "la posologie du médicament")
         Sur(Sub()
-                Touche(f.TNom, Keys.Enter)
                 f.CQuantitePoso.SelectedIndex = 0
                 f.NbUnitePoso.Text = quantite
                 f.NbFrequencePoso.Text = frequence
