@@ -42,11 +42,25 @@ Public Class HandlersATests
         Assert.That(r(1), Does.Contain("Vérification des impayés du").And.Contain("consultation(s) vérifiée(s)"), ecrans.Journal())
     End Sub
 
-    ' La synthèse du dossier du patient ouvert, puis imprimée par son bouton (relue dans le PDF).
+    ' La synthèse du dossier du patient ouvert, puis imprimée par son bouton : son titre, qui court
+    ' jusqu'à la date, se relit entier dans le PDF, et aucun mot ne passe la marge droite (le texte
+    ' est dessiné à l'échelle où il est mesuré).
     <Test>
     Public Sub SyntheseDuPatientImprimee()
         Assert.That(ecrans.Synthese(), Does.Contain("Synthèse du dossier de ESSAI Anne"), ecrans.Journal())
-        Assert.That(ecrans.SyntheseImprimee("ESSAI Anne"), Does.Contain("Synthèse du dossier de ESSAI Anne"), ecrans.Journal())
+        Dim texte As String = Text.RegularExpressions.Regex.Replace(ecrans.SyntheseImprimee("ESSAI Anne"), "\s+", " ")
+        Assert.That(texte, Does.Contain("Synthèse du dossier de ESSAI Anne au " & Today.ToString("dd/MM/yyyy")), ecrans.Journal())
+        Dim mots As String = ""
+        For Each pdf As String In Directory.GetFiles(Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), "*.pdf").OrderByDescending(Function(f) File.GetLastWriteTime(f))
+            Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-bbox """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+            mots = p.StandardOutput.ReadToEnd()
+            p.WaitForExit()
+            If mots.Contains(">ESSAI<") Then Exit For
+        Next
+        ' La page A4 fait 595 points de large, sa marge droite 72 (un pouce).
+        For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mots, "xMax=""([0-9.]+)"".*>(.*)</word>")
+            Assert.That(Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture), [Is].LessThanOrEqualTo(595 - 72), m.Groups(2).Value)
+        Next
     End Sub
 
 End Class
