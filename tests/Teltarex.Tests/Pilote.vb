@@ -86,11 +86,17 @@ Public Class Pilote
         Return Assembly.Load("Teltarex")
     End Function
 
+    ' Le fil du programme peut ouvrir une fenêtre pendant qu'on parcourt la liste : on la relit alors.
     Private Shared Function Fenetre(ByVal nom As String) As Form
-        For Each f As Form In Application.OpenForms
-            If String.Compare(f.Name, nom, True) = 0 Then Return f
-        Next
-        Return Nothing
+        Do
+            Try
+                For Each f As Form In Application.OpenForms
+                    If String.Compare(f.Name, nom, True) = 0 Then Return f
+                Next
+                Return Nothing
+            Catch ex As InvalidOperationException
+            End Try
+        Loop
     End Function
 
     ' Le dossier d'un patient fait à l'écran depuis l'accueil, puis retrouvé par son nom.
