@@ -1644,13 +1644,7 @@ gestion_erreur:
             Using ctxmem As New IO.MemoryStream()
                 Call courbe.SaveImage(ctxmem, System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Bmp)
                 Dim bmp As New Drawing.Bitmap(ctxmem)
-                ' The chart also goes as a PNG stream, a picture Excel pastes too: Mono's clipboard
-                ' keeps no bitmap.
-                Dim donnees As New DataObject(DataFormats.Bitmap, bmp)
-                Dim png As New IO.MemoryStream()
-                bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
-                donnees.SetData("PNG", png)
-                Call Clipboard.SetDataObject(donnees, True)
+                Call CopieCourbe(bmp)
             End Using
 
             export_stats(DialExportSave.FileName, tableau)
@@ -1665,6 +1659,16 @@ gestion_erreur:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation)
 
 
+    End Sub
+
+    ' The chart goes to the clipboard as a bitmap and as a PNG stream, a picture Excel pastes too and
+    ' the one Print_Graph reads where Mono's clipboard keeps no bitmap.
+    Private Sub CopieCourbe(ByVal bmp As Drawing.Bitmap)
+        Dim donnees As New DataObject(DataFormats.Bitmap, bmp)
+        Dim png As New IO.MemoryStream()
+        bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
+        donnees.SetData("PNG", png)
+        Call Clipboard.SetDataObject(donnees, True)
     End Sub
 
 #Region "Appel de la prochaine fiche"
@@ -1684,12 +1688,7 @@ gestion_erreur:
         Using ctxmem As New IO.MemoryStream()
             Call courbe.SaveImage(ctxmem, System.Windows.Forms.DataVisualization.Charting.ChartImageFormat.Bmp)
             Dim bmp As New Drawing.Bitmap(ctxmem)
-            ' As for the export, the chart also goes as a PNG stream (Mono's clipboard keeps no bitmap).
-            Dim donnees As New DataObject(DataFormats.Bitmap, bmp)
-            Dim png As New IO.MemoryStream()
-            bmp.Save(png, Drawing.Imaging.ImageFormat.Png)
-            donnees.SetData("PNG", png)
-            Call Clipboard.SetDataObject(donnees, True)
+            Call CopieCourbe(bmp)
         End Using
 
         Print_Graph(courbe.Visible, tableau)

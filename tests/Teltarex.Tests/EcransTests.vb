@@ -102,7 +102,8 @@ Partial Public Class Pilote
                                     Return mdi.menu_outil_administratif.Enabled
                                 End Function)
         mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_administratif.PerformClick()))
-        AttendreQue("l'administration", Function() Ouverte("frmadmin") IsNot Nothing)
+        ' Son chargement (qui remplit la date, puis choisit la consultation) fini.
+        AttendreQue("l'administration", Function() Ouverte("frmadmin") IsNot Nothing AndAlso CType(Fenetre("frmadmin"), frmadmin).cconsult.SelectedIndex >= 0)
         Dim a As frmadmin = Fenetre("frmadmin")
         SurLeFil("date", Function() Fixer(a.tdate, nouvelleDate))
         ClicJusquAuBout(a.ok)
