@@ -29,7 +29,7 @@ case "$prog" in
     if [ ! -d "$d/altybase" ]; then
       mkdir -p "$d/altybase"
       cp -rp "$data/etalon" "$data/Documentation" "$d/" && cp -p "$data"/altybase/* "$d/altybase/"
-      for b in basecom basepat baseconsult basedocu basevar; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
+      for b in basecom basepat baseconsult basedocu basevar baseloc; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
       cp "$data"/*.ini "$d/"
     fi
     cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"

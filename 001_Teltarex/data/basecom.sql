@@ -376,3 +376,5 @@ INSERT INTO pat_b_caisse (num, nom) VALUES (1, 'CPAM de Paris');
 INSERT INTO rec_b_banque (num, nom) VALUES (1, 'Banque postale');
 INSERT INTO med_b_titre (num, nom) VALUES (1, 'Docteur'), (2, 'Professeur');
 INSERT INTO glossaire_titre (num, nom, texte) VALUES (1, 'Général', 'Général');
+-- The doctors screen lists four conventions (ini_combo_convention): each has its tariff zones.
+INSERT INTO ssv_zone_tarif_base (num, nom, code_convention, code_zone) VALUES (3, 'Métropole', 0, 0), (4, 'Métropole', 3, 0);

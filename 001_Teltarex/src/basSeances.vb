@@ -33,7 +33,7 @@ Module basSeances
         Return grille.Cols = NbColTournee
     End Function
 
-    ' Vide la grille et pose ses titres ; lPreview (calendrier) perd ses jours marqués.
+    ' Vide la grille et pose ses titres ; lPreview (liste des dates, une par ligne) est vidée.
     Public Sub init_lseances(ByRef grille As Object, ByVal FlgTournee1 As Boolean, ByVal FlgTournee2 As Boolean, ByVal FlgSerie As Boolean, ByRef lPreview As Object)
         init_num_col_seance(FlgTournee1, FlgTournee2)
         Dim titres() As String
@@ -50,13 +50,7 @@ Module basSeances
             grille.TextMatrix(0, j) = titres(j)
         Next
         grille.ColWidth(0) = 0
-        If lPreview IsNot Nothing Then
-            Try
-                lPreview.RemoveAllBoldedDates()
-                lPreview.UpdateBoldedDates()
-            Catch ex As Exception
-            End Try
-        End If
+        If lPreview IsNot Nothing Then lPreview.Items.Clear()
     End Sub
 
     ' Ajoute une ligne (FlgAjout) ou réécrit la ligne NumLigne avec les valeurs d'une séance.
@@ -90,12 +84,8 @@ Module basSeances
         Else
             grille.TextMatrix(r, iColPrestation) = t(Etat)
         End If
-        If lPreview IsNot Nothing AndAlso IsDate(DateSeance) Then
-            Try
-                lPreview.AddBoldedDate(CDate(DateSeance))
-                lPreview.UpdateBoldedDates()
-            Catch ex As Exception
-            End Try
+        If lPreview IsNot Nothing Then
+            If FlgAjout Then lPreview.Items.Add(grille.TextMatrix(r, iColDate)) Else lPreview.Items(r - 1) = grille.TextMatrix(r, iColDate)
         End If
     End Sub
 
@@ -109,10 +99,9 @@ Module basSeances
         Return CStr(RemplaceNull(SelChampAvecNum(db_pat, "seance_data", "pointage", NumSeance, True), ""))
     End Function
 
-    ' Séries du patient, les clôturées seulement si FlgCloture ; "Nouvelle série" (0) en tête.
+    ' Séries du patient, les clôturées seulement si FlgCloture.
     Public Sub ini_combo_serie(ByRef c As ComboBox, ByVal NumPatient As Integer, ByVal FlgCloture As Boolean)
         c.Items.Clear()
-        c.Items.Add(New VB6.ListBoxItem("Nouvelle série", 0))
         Dim rs As DAO.Recordset = SqlSelect(db_pat, "serie_data", "where num_patient = " & NumPatient & If(FlgCloture, "", " and cloture = false"), "order by date_prescription DESC")
         Do While Not rs.EOF
             c.Items.Add(New VB6.ListBoxItem(CStr(RemplaceNull(rs.Fields("nom").Value, "")), rs.Fields("num").Value))

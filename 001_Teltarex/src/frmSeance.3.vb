@@ -92,9 +92,9 @@ Partial Friend Class frmSeance
                     If rs.RecordCount > 0 Then
                         Do Until rs.EOF
                             sDbPointage = rs.Fields("pointage").Value
-                            sDbSuivi = FormatSuivi(rs.Fields("suivi").Value)
+                            sDbSuivi = FormatSuivi((rs.Fields("suivi").Value))
 
-                            sDbNomPrestation = DecodeNomPrestation(rs.Fields("num_complement").Value)
+                            sDbNomPrestation = DecodeNomPrestation((rs.Fields("num_complement").Value))
 
                             ' A session with an empty act inherits the series act.
                             If Not rs.Fields("acte").Value = "" Then

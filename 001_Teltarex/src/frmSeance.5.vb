@@ -5,7 +5,7 @@ Option Explicit On
 Partial Friend Class frmSeance
     Inherits System.Windows.Forms.Form
 
-    Private Sub add_seance(ByVal tdatedeb As TextBox, ByVal tdatefin As TextBox, ByVal flgajout As Boolean, ByVal flgaddjour As Boolean, ByVal FlgAddListSeance As Boolean, ByVal bCtrlNbSeance As Boolean, ByRef lnumlignemodif As Integer)
+    Private Sub add_seance(ByVal tdatedeb As TextBox, ByVal tdatefin As TextBox, ByVal flgajout As Boolean, ByRef flgaddjour As Boolean, ByRef FlgAddListSeance As Boolean, ByVal bCtrlNbSeance As Boolean, ByRef lnumlignemodif As Integer)
         Dim dt1, dt2, d As Date
         Dim i, idx, nbseanceGeneree As Integer
         Dim [lib] As String = ""

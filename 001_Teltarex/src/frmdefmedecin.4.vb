@@ -391,6 +391,11 @@ Partial Friend Class frmdefmedecin
         maj_bouton()
     End Sub
 
+    ' Un cabinet auxiliaire n'a que les spécialités des auxiliaires (init_cspecialite).
+    Private Sub CheckAux_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CheckAux.CheckedChanged
+        If Not bBloc Then init_cspecialite()
+    End Sub
+
     ' Généraliste récemment installé et zone sous-médicalisée s'excluent ; chacun a sa date de
     ' début.
     Private Sub SSNouvelleInstall_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles SSNouvelleInstall.CheckedChanged

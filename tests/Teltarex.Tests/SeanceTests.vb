@@ -1,0 +1,116 @@
+Option Strict Off
+
+''' <summary>
+''' La version auxiliaire (infirmière) : le cabinet auxiliaire coché dans la fiche du médecin, lu
+''' par la connexion ; puis, pour un patient fait à l'écran, « Série et séances » (201) : une série
+''' de séances planifiée, enregistrée, une séance pointée, le prescripteur ouvert et enregistré.
+''' Teltarex est mené par le Pilote ; chaque attente a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class SeanceTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    <Test, Order(1)>
+    Public Sub SerieDeSeancesEnregistreeEtPointee()
+        Dim r() As String = p.SerieDeSeances("SOINS", "Rose", "DURAND", 3)
+        Assert.That(r(0), [Is].EqualTo("True"), p.Journal())
+        Assert.That(r(1), [Is].EqualTo("3"), p.Journal())
+        Assert.That(r(2), [Is].EqualTo("X"), p.Journal())
+        Assert.That(r(3), [Is].EqualTo("DURAND"), p.Journal())
+    End Sub
+
+    ' Personnalisation, médecins, « Ajouter » : le médecin 200 écrit, affiché, sa base locale faite
+    ' du modèle ; sa convention (0) a ses zones de tarif.
+    <Test, Order(2)>
+    Public Sub MedecinAjoute()
+        Assert.That(p.MedecinAjoute(), [Is].EqualTo("1|200|True"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Rend « lignes du médecin 200|médecin affiché|sa base locale existe ».
+    Public Function MedecinAjoute() As String
+        RepondreAuxMessages()
+        ' Le modèle des bases locales des médecins, que start.sh pose dans altybase.
+        File.Copy(CheminLocal(RepertoireEtalon & "baseloc.mdb"), CheminLocal(RepertoireAltybaseServeur & "baseloc.mdb"), True)
+        Dim d As frmdefmedecin = Ecran(100, "frmdefmedecin")
+        Deverrouiller(d.protection)
+        ClicJusquAuBout(d.ajoute)
+        Return SurLeFil("nouveau", Function()
+                                       Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "medecin_base", "where num = 200")
+                                       Return rs.RecordCount & "|" & d.n_data & "|" & File.Exists(CheminLocal(RepertoireAltybaseServeur & "baseloc2.mdb"))
+                                   End Function)
+    End Function
+
+    ' Rend : la version auxiliaire lue à la connexion, le nombre de séances de la série écrites
+    ' dans la base, le pointage relu de la première, le nom du prescripteur écrit par sa fiche.
+    Public Function SerieDeSeances(ByVal nom As String, ByVal prenom As String, ByVal prescripteur As String, ByVal nb As Integer) As String()
+        RepondreAuxMessages()
+        Dim d As frmdefmedecin = Ecran(100, "frmdefmedecin")
+        Deverrouiller(d.protection)
+        SurLeFil("cabinet auxiliaire", Function()
+                                           d.CheckAux.Checked = True
+                                           bascombo.SelItem(24, d.Cspecialite, -1)
+                                           Return Nothing
+                                       End Function)
+        ClicJusquAuBout(d.enregistre)
+        ' La connexion suivante lit la fiche.
+        Dim aux As String = SurLeFil("connexion", Function()
+                                                      BasCommun.init_version_aux(BasCommun.Medecin.NumMedecin)
+                                                      Return CStr(BasCommun.FlgVersionAuxiliaire)
+                                                  End Function)
+        CreerPuisRetrouverPatient(nom, prenom, "05/06/1940")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim f As frmSeance = Ecran(201, "frmSeance")
+        Noter("Série : " & SurLeFil("série", Function()
+                                                 f.cMedecin.Text = prescripteur
+                                                 f.tNumIdMed.Text = "751234567"
+                                                 f.tDateP.Text = Today.ToString("dd/MM/yyyy")
+                                                 f.tDateDeb.Text = Today.ToString("dd/MM/yyyy")
+                                                 f.tNbSeance.Text = CStr(nb)
+                                                 f.cnomenclature.SelectedIndex = 0
+                                                 f.Filtre(2).Checked = True
+                                                 Return f.cserie.Text & " / " & f.cnomenclature.Text & " / " & f.LabInfo.Text
+                                             End Function))
+        ' « Ajout » est un bouton d'option (un bouton graphique de VB6).
+        SurLeFil("ajout des séances", Function()
+                                          f.BAjoutSeance.PerformClick()
+                                          Return Nothing
+                                      End Function)
+        ClicJusquAuBout(f.enregistre)
+        Dim serie As Integer = SurLeFil("la série", Function() CInt(Microsoft.VisualBasic.Compatibility.VB6.GetItemData(f.cserie, f.cserie.SelectedIndex)))
+        SurLeFil("séance choisie", Function()
+                                       f.lSeances.Row = 1
+                                       f.lSeances.RowSel = 1
+                                       Return Nothing
+                                   End Function)
+        ClicJusquAuBout(f.BPointe)
+        ' La fiche du prescripteur : modale, enregistrée par son bouton.
+        SurLeFil("détails", Function() Cliquer({f.BDetailsMed}))
+        AttendreQue("la fiche du prescripteur", Function() Ouverte("frmfprescripteur") IsNot Nothing)
+        ClicJusquAuBout(CType(Fenetre("frmfprescripteur"), frmfprescripteur).enregistre)
+        AttendreQue("le retour à la série", Function() Not enCours.Contains(f.BDetailsMed))
+        Return SurLeFil("relecture", Function()
+                                         Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_pat, "seance_data", "where num_serie = " & serie, "order by num")
+                                         Dim n As Integer = 0
+                                         Dim pointage As String = ""
+                                         Do While Not rs.EOF
+                                             If n = 0 Then pointage = CStr(rs.Fields("pointage").Value)
+                                             n += 1
+                                             rs.MoveNext()
+                                         Loop
+                                         rs.Close()
+                                         Dim pr As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "prescripteur_base", "where nom = '" & prescripteur & "'")
+                                         Return New String() {aux, CStr(n), pointage, If(pr.EOF, "", CStr(pr.Fields("nom").Value))}
+                                     End Function)
+    End Function
+
+End Class
