@@ -223,7 +223,8 @@ Module basSeances
     End Sub
 
     ' Enregistre la ligne Ligne de la grille d'une série comme séance de la série NumSerie ; une
-    ' ligne nouvelle reçoit son numéro dans la colonne N°.
+    ' ligne nouvelle reçoit son numéro dans la colonne N°. L'acte propre d'une séance n'est écrit que
+    ' par « Complément / Acte » : vide, c'est celui de la série.
     Public Sub frm_enr_seance(ByRef grille As Object, ByVal Ligne As Integer, ByVal NumSerie As Integer)
         init_num_col_seance(False, False)
         Dim num As Integer = Val(grille.TextMatrix(Ligne, iColNumSeance))
@@ -235,7 +236,6 @@ Module basSeances
         SqlAjout("compheure", CStr(grille.TextMatrix(Ligne, iColcompHeure)))
         SqlAjout("heure_seance", CStr(grille.TextMatrix(Ligne, iColHeure)))
         SqlAjout("duree", CStr(grille.TextMatrix(Ligne, iColDuree)))
-        SqlAjout("acte", CStr(grille.TextMatrix(Ligne, iColActe)))
         SqlAjout("num_exec", renvoi_num_exec(grille.TextMatrix(Ligne, iColExecutant)))
         SqlAjout("pointage", CStr(grille.TextMatrix(Ligne, iColPointage)))
         If num > 0 AndAlso SqlTestPresenceEnr(db_pat, "seance_data", num) Then
