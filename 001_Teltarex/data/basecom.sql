@@ -378,3 +378,5 @@ INSERT INTO med_b_titre (num, nom) VALUES (1, 'Docteur'), (2, 'Professeur');
 INSERT INTO glossaire_titre (num, nom, texte) VALUES (1, 'Général', 'Général');
 -- The doctors screen lists four conventions (ini_combo_convention): each has its tariff zones.
 INSERT INTO ssv_zone_tarif_base (num, nom, code_convention, code_zone) VALUES (3, 'Métropole', 0, 0), (4, 'Métropole', 3, 0);
+-- Prescribers: 0 and 1 are reserved (the series screen and the prescriber's card take num 1 and below for a new one).
+INSERT INTO prescripteur_base (num) VALUES (0), (1);

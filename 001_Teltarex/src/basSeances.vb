@@ -122,10 +122,10 @@ Module basSeances
         bascombo.SelItem(Medecin.NumMedecin, c, -1)
     End Sub
 
-    ' Prescripteurs de prescripteur_base.
+    ' Prescripteurs de prescripteur_base (0 et 1 réservés).
     Public Sub init_cprescripteur(ByRef c As ComboBox, Optional ByVal NumSelection As Object = Nothing)
         c.Items.Clear()
-        Dim rs As DAO.Recordset = SqlSelect(db_com, "prescripteur_base", "", "order by nom")
+        Dim rs As DAO.Recordset = SqlSelect(db_com, "prescripteur_base", "where num > 1", "order by nom")
         Do While Not rs.EOF
             c.Items.Add(New VB6.ListBoxItem(Trim(CStr(RemplaceNull(rs.Fields("nom").Value, "")) & " " & CStr(RemplaceNull(rs.Fields("prenom").Value, ""))), rs.Fields("num").Value))
             rs.MoveNext()

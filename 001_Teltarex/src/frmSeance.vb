@@ -115,8 +115,10 @@ Partial Friend Class frmSeance
         tampon(4) = tTelMed.Text
 
         AffichageFrm(frmfprescripteur, Nothing, False)
-        ' Values from frmfprescripteur are copied back only while cMedecin is enabled.
+        ' Values from frmfprescripteur are copied back only while cMedecin is enabled; the list
+        ' then holds the prescriber the card has just written.
         If cMedecin.Enabled = True Then
+            init_cprescripteur(cMedecin)
             cMedecin.Text = tampon(2)
             tNumIdMed.Text = tampon(3)
             ' Setting cMedecin.Text raises cmedecin_TextChanged, which blanks tNumIdMed and

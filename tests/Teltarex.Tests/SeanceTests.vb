@@ -22,7 +22,7 @@ Public Class SeanceTests
         Assert.That(r(0), [Is].EqualTo("True"), p.Journal())
         Assert.That(r(1), [Is].EqualTo("3"), p.Journal())
         Assert.That(r(2), [Is].EqualTo("X"), p.Journal())
-        Assert.That(r(3), [Is].EqualTo("DURAND"), p.Journal())
+        Assert.That(r(3), [Is].EqualTo("DURAND|751234567"), p.Journal())
     End Sub
 
     ' Personnalisation, médecins, « Ajouter » : le médecin 200 écrit, affiché, sa base locale faite
@@ -51,7 +51,8 @@ Partial Public Class Pilote
     End Function
 
     ' Rend : la version auxiliaire lue à la connexion, le nombre de séances de la série écrites
-    ' dans la base, le pointage relu de la première, le nom du prescripteur écrit par sa fiche.
+    ' dans la base, le pointage relu de la première, « nom|numéro » : le nom du prescripteur écrit
+    ' par sa fiche, son numéro affiché au retour dans la série.
     Public Function SerieDeSeances(ByVal nom As String, ByVal prenom As String, ByVal prescripteur As String, ByVal nb As Integer) As String()
         RepondreAuxMessages()
         Dim d As frmdefmedecin = Ecran(100, "frmdefmedecin")
@@ -109,7 +110,7 @@ Partial Public Class Pilote
                                          Loop
                                          rs.Close()
                                          Dim pr As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "prescripteur_base", "where nom = '" & prescripteur & "'")
-                                         Return New String() {aux, CStr(n), pointage, If(pr.EOF, "", CStr(pr.Fields("nom").Value))}
+                                         Return New String() {aux, CStr(n), pointage, If(pr.EOF, "", CStr(pr.Fields("nom").Value)) & "|" & f.tNumIdMed.Text}
                                      End Function)
     End Function
 
