@@ -984,6 +984,24 @@ Partial Friend Class FrmOrdonnance
         eventArgs.Handled = True
     End Sub
 
+    ' L'ancienne ordonnance choisie est relue et mise à l'écran en modification (mode 2, comme
+    ' « modif ») ; une ePrescription de la liste est demandée au service.
+    Private Sub COrdoAnc_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles COrdoAnc.SelectedIndexChanged
+        If Not FormPrete OrElse COrdoAnc.SelectedIndex < 0 Then Exit Sub
+        If COrdoAnc.couleurs(COrdoAnc.SelectedIndex) = Color.LightBlue Then ePrescription.ouvrirEPrescription(itemDataOrdoAnc(COrdoAnc.SelectedIndex), AddressOf chargerEPrescriptionMethode) : Exit Sub
+        OrdonnanceEnCours = TransfertOrdonnanceBaseMemoire(CInt(Val(itemDataOrdoAnc(COrdoAnc.SelectedIndex))), patient)
+        OrdonnanceEnCours.FlgEnCours = True
+        MajOrdonnanceEnVersion8(OrdonnanceEnCours, patient)
+        MajOrdonnance(OrdonnanceEnCours)
+        ModeForm = 2
+        MedicamentEnCours = RazMedicament()
+        TransfertMedicamentMemoireEcran(MedicamentEnCours)
+        CompacteAvecOrdonnanceTraitement(OrdonnanceEnCours)
+        CalculInteractionsOrdonnance(Me, OrdonnanceTraitement, patient)
+        Feuille.Refresh()
+        MajBoutonsFrm()
+    End Sub
+
     Private Sub COrdoStandard_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles COrdoStandard.KeyDown
         If eventArgs.KeyCode <> Keys.Delete Or COrdoStandard.SelectedIndex < 0 Then Exit Sub
         EffaceOrdonnanceChoisie(VB6.GetItemData(COrdoStandard, COrdoStandard.SelectedIndex))

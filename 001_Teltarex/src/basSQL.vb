@@ -130,6 +130,8 @@ Module basSQL
         Dim debut As Date = Now
         Try
             SqlRecordset = db.OpenRecordset(Requete, DAO.RecordsetTypeEnum.dbOpenDynaset)
+            ' Les appelants parcourent RecordCount lignes : il les compte toutes.
+            If Not SqlRecordset.EOF Then SqlRecordset.MoveLast() : SqlRecordset.MoveFirst()
         Catch ex As Exception
             AjouteJournal("SqlRecordset : " & Requete & vbCrLf & ex.Message, True)
             SqlRecordset = Nothing

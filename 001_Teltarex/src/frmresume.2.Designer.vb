@@ -30,9 +30,6 @@ Partial Class frmresume
         '
         'tout
         '
-        Me.tout.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.tout.Controls.Add(Me.ccomplet)
         Me.tout.Controls.Add(Me.cconsult)
         Me.tout.Controls.Add(Me.cdocument)
@@ -123,8 +120,6 @@ Partial Class frmresume
         '
         'mot_clef
         '
-        Me.mot_clef.Anchor = CType(((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.mot_clef.Location = New System.Drawing.Point(812, 14)
         Me.mot_clef.Name = "mot_clef"
         Me.mot_clef.Size = New System.Drawing.Size(172, 20)
@@ -133,9 +128,6 @@ Partial Class frmresume
         '
         'lDossierRTF
         '
-        Me.lDossierRTF.Anchor = CType((((System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom) _
-            Or System.Windows.Forms.AnchorStyles.Left) _
-            Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.lDossierRTF.BackColor = System.Drawing.Color.White
         Me.lDossierRTF.Font = New System.Drawing.Font("Arial", 9.75!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.lDossierRTF.Location = New System.Drawing.Point(8, 44)
@@ -156,7 +148,6 @@ Partial Class frmresume
         '
         'BDetail
         '
-        Me.BDetail.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.BDetail.Location = New System.Drawing.Point(8, 638)
         Me.BDetail.Name = "BDetail"
         Me.BDetail.Size = New System.Drawing.Size(97, 33)
@@ -166,7 +157,6 @@ Partial Class frmresume
         '
         'BPrintFSP
         '
-        Me.BPrintFSP.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left), System.Windows.Forms.AnchorStyles)
         Me.BPrintFSP.Location = New System.Drawing.Point(108, 638)
         Me.BPrintFSP.Name = "BPrintFSP"
         Me.BPrintFSP.Size = New System.Drawing.Size(97, 33)
@@ -176,7 +166,6 @@ Partial Class frmresume
         '
         'annule
         '
-        Me.annule.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.annule.Location = New System.Drawing.Point(587, 638)
         Me.annule.Name = "annule"
         Me.annule.Size = New System.Drawing.Size(97, 33)
@@ -185,7 +174,6 @@ Partial Class frmresume
         '
         'efface
         '
-        Me.efface.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.efface.Location = New System.Drawing.Point(687, 638)
         Me.efface.Name = "efface"
         Me.efface.Size = New System.Drawing.Size(97, 33)
@@ -195,7 +183,6 @@ Partial Class frmresume
         '
         'imprime
         '
-        Me.imprime.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.imprime.Location = New System.Drawing.Point(787, 638)
         Me.imprime.Name = "imprime"
         Me.imprime.Size = New System.Drawing.Size(97, 33)
@@ -204,7 +191,6 @@ Partial Class frmresume
         '
         'retour
         '
-        Me.retour.Anchor = CType((System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
         Me.retour.Location = New System.Drawing.Point(887, 638)
         Me.retour.Name = "retour"
         Me.retour.Size = New System.Drawing.Size(97, 33)
