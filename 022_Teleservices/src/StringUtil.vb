@@ -10,7 +10,7 @@ Option Compare Binary
 ''' </summary>
 Public Module StringUtil
 
-    Public Const sep0 As String = "¤"
+    Public Const sep0 As String = ChrW(2)
     Public Const Sep1 As String = "$"
     Public Const Sep2 As String = "|"
     ''' <summary>
