@@ -29,6 +29,25 @@ Public Class OrdonnanceTests
         Assert.That(ecrans.OrdonnanceImprimee("Isidore"), Does.Contain("PARACETAMOL"), ecrans.Journal())
     End Sub
 
+    ' Deux ordonnances enregistrées, toutes deux dans la liste des anciennes ; la première, choisie
+    ' dans la liste, revient à l'écran : c'est elle qu'Imprimer imprime.
+    <Test>
+    Public Sub AncienneOrdonnanceChoisieRevientEtSImprime()
+        ecrans.Ordonnance("PARA", "2", "3", "5")
+        ecrans.Nouvelle()
+        ecrans.Ordonnance("IBU", "1", "2", "3")
+        Assert.That(ecrans.Ancienne("PARACETAMOL"), [Is].EqualTo(2), ecrans.Journal())
+        Assert.That(ecrans.OrdonnanceImprimee("Isidore"), Does.Contain("PARACETAMOL").And.Not.Contain("IBUPROFENE"), ecrans.Journal())
+        ecrans.Nouvelle()
+    End Sub
+
+    ' La synthèse ouverte : ses boutons sont dans la fenêtre, pas sous son bord.
+    <Test>
+    Public Sub SyntheseBoutonsDansLaFenetre()
+        Assert.That(ecrans.Synthese(), Does.Contain("Synthèse du dossier de VERDIER"), ecrans.Journal())
+        Assert.That(ecrans.BoutonsHorsDeLaSynthese(), [Is].Empty)
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -36,6 +55,44 @@ End Class
 ''' </summary>
 Public Class EcransOrdonnance
     Inherits EcransA
+
+    ' Sur le fil des fenêtres de l'écran d'ordonnance ouvert.
+    Private Function SurOrdonnance(ByVal action As Func(Of Object, Object)) As Object
+        Dim f As Form = Nothing, mdi As Form = Nothing
+        For Each o As Form In Application.OpenForms
+            If o.Name = "FrmMdi" Then mdi = o
+            If o.Name = "FrmOrdonnance" Then f = o
+        Next
+        Dim r As IAsyncResult = mdi.BeginInvoke(New Func(Of Object)(Function() action(f)))
+        If Not r.AsyncWaitHandle.WaitOne(60000) Then Throw New TimeoutException("l'ordonnance ne rend pas la main" & vbLf & Journal())
+        Return mdi.EndInvoke(r)
+    End Function
+
+    ' Annuler : une ordonnance nouvelle, vide.
+    Public Sub Nouvelle()
+        SurOrdonnance(Function(f) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.BAnnuler, New Object() {EventArgs.Empty}))
+    End Sub
+
+    ' L'ancienne ordonnance dont la ligne nomme ce médicament, choisie dans la liste ; rend le
+    ' nombre de lignes de la liste.
+    Public Function Ancienne(ByVal medicament As String) As Integer
+        Return SurOrdonnance(Function(f)
+                                 For i As Integer = 0 To f.COrdoAnc.Items.Count - 1
+                                     If f.COrdoAnc.Items(i).ToString().Contains(medicament) Then f.COrdoAnc.SelectedIndex = i
+                                 Next
+                                 Return f.COrdoAnc.Items.Count
+                             End Function)
+    End Function
+
+    ' Les boutons de la synthèse ouverte qui sortent de sa zone cliente.
+    Public Function BoutonsHorsDeLaSynthese() As String()
+        Dim f As Form = Nothing, mdi As Form = Nothing
+        For Each o As Form In Application.OpenForms
+            If o.Name = "FrmMdi" Then mdi = o
+            If o.Name = "frmresume" Then f = o
+        Next
+        Return CType(mdi.Invoke(New Func(Of String())(Function() CType(CObj(f).tout, Control).Controls.OfType(Of Button)().Where(Function(b) b.Visible AndAlso Not f.ClientRectangle.Contains(f.RectangleToClient(b.RectangleToScreen(b.ClientRectangle)))).Select(Function(b) b.Name).ToArray())), String())
+    End Function
 
     ' Imprimer (avec consentement) sur l'ordonnance ouverte : le texte du PDF nouveau de ~/PDF qui nomme le patient.
     Public Function OrdonnanceImprimee(ByVal patient As String) As String
@@ -71,3 +128,4 @@ Public Class EcransOrdonnance
     End Function
 
 End Class
+
