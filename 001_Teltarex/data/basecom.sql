@@ -376,3 +376,9 @@ INSERT INTO pat_b_caisse (num, nom) VALUES (1, 'CPAM de Paris');
 INSERT INTO rec_b_banque (num, nom) VALUES (1, 'Banque postale');
 INSERT INTO med_b_titre (num, nom) VALUES (1, 'Docteur'), (2, 'Professeur');
 INSERT INTO glossaire_titre (num, nom, texte) VALUES (1, 'Général', 'Général');
+-- Letters: control rows 0 and 1 of the rubriques and correspondents (the lists show num above 1; their
+-- screens create a record for num 1), and rubrique 2, "Autres", the letters screen's default that lists
+-- every correspondent and that the set-up screen keeps (frmdefcour, frmcourrier).
+INSERT INTO "cour_rubrique" ("num", "annule") VALUES (0, -1), (1, -1);
+INSERT INTO "cour_rubrique" ("num", "nom") VALUES (2, 'Autres');
+INSERT INTO "repertoire_base" ("num", "annule") VALUES (0, -1), (1, -1);

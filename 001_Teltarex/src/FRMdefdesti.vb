@@ -58,6 +58,7 @@ Friend Class frmdefdesti
         ' UpdateEnr gives the record number, which a new entry only receives here. The links below
         ' must be written with this number, not the old one.
         n_data = BaseUtil.UpdateEnr(desti)
+        SelEnrTb(n_data, desti)
         ajout_n(n_data, mem_n)
 
         BaseUtil.IndexEnr(relation, "num1-num2-type")
@@ -578,6 +579,7 @@ Friend Class frmdefdesti
         n_data = -1
 
         SelItem(tampon(1), CNom)
+        If cnom.SelectedIndex = -1 Then maj_ecran()
 
         FinFormActivate(Me, False)
         maj_boutons_frm()

@@ -8,6 +8,12 @@ Public Class ListBoxTypeAhead
     Private saisie As String = ""
     Private derniereTouche As Date = Date.MinValue
 
+    ' Le clic donne le clavier à la liste, comme sous Windows (Mono le laisse au contrôle d'avant).
+    Protected Overrides Sub OnMouseDown(ByVal e As MouseEventArgs)
+        Focus()
+        MyBase.OnMouseDown(e)
+    End Sub
+
     Protected Overrides Sub OnKeyPress(ByVal e As KeyPressEventArgs)
         MyBase.OnKeyPress(e)
         If e.Handled OrElse Char.IsControl(e.KeyChar) Then Exit Sub

@@ -287,7 +287,7 @@ Partial Module bascommun_frm
 			' bBloc is True only while the list item is written into the text box. Letter keys
 			' processed during that time skip the search.
 			BasCommun.bBloc = True
-			Text1.Text = VB6.GetItemString(list1, list1.SelectedIndex)
+			Text1.Text = If(list1.SelectedIndex < 0, "", VB6.GetItemString(list1, list1.SelectedIndex))
 			BasCommun.bBloc = False
 		End If
 	End Sub

@@ -62,13 +62,13 @@ Partial Module bascommun_frm
         End With
     End Sub
 
-    ' Prépare la saisie d'un nouvel enregistrement.
+    ' Prépare la saisie d'un nouvel enregistrement : n_data 1, que maj_enr des fenêtres crée.
     Public Sub commun_ajoute_click(ByRef f As Object)
         With f
             If Not .ajoute.Enabled Then Exit Sub
             AjouteJournal("- - - - - Ajoute : " & .Name & " - - - - - - -" & CrLf, False)
             .cnom.SelectedIndex = -1
-            .n_data = -1
+            .n_data = 1
             .maj_ecran()
         End With
     End Sub

@@ -146,7 +146,7 @@ Friend Class frmcourrier
             'mode edition:
             itx = CType(BasCommun.docu.Fields.Item("num_destinataire").Value, String)
             Dim tabDest As String() = itx.Split(",")
-            n = CInt(tabDest(0))
+            n = Val(tabDest(0))
 
             i = bascombo.SelItemNew(n, ldestinataire, -1)
             If i > -1 Then

@@ -122,6 +122,7 @@ Friend Class frmdefcour
                 Me.Hide()
                 bascommun_frm.AffichageFrm(frmdefdesti, Nothing, False)
         End Select
+        Me.Show()
         maj_ecran()
     End Sub
 

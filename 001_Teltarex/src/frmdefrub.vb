@@ -106,11 +106,11 @@ Partial Friend Class frmdefrub
         Dim n_Items As Short
         Dim n As Integer
 
-        ' n_data of 1 creates a new record, above 1 edits the current one, and 0 or -1 saves
-        ' nothing. Editing requires the cursor already on record n_data.
-        If n_data > 0 Then
+        ' n_data of 1 or -1 (the screen opened for a new rubrique) creates a new record, above 1
+        ' edits the current one, and 0 saves nothing. Editing requires the cursor already on record n_data.
+        If n_data <> 0 Then
             If n_data > 1 And rub.Fields("num").Value <> n_data Then sp_arret(1, "maj_enr")
-            If n_data = 1 Then
+            If n_data <= 1 Then
                 BaseUtil.AddNewEnr(rub)
             Else
                 BaseUtil.EditEnr(rub, n_data)
@@ -120,6 +120,7 @@ Partial Friend Class frmdefrub
             ' n_data takes the key returned by the update, so a new record keeps its real number
             ' from here on. ajout_n records it in mem_n as created during this session.
             n_data = BaseUtil.UpdateEnr(rub)
+            SelEnrTb(n_data, rub)
 
             ajout_n(n_data, mem_n)
 
@@ -539,6 +540,7 @@ Partial Friend Class frmdefrub
         ' -1 stops maj_ecran from loading a record until the selection made below sets one.
         n_data = -1
         SelItem(tampon(1), cnom)
+        If cnom.SelectedIndex = -1 Then maj_ecran()
         FinFormActivate(Me)
 
     End Sub

@@ -118,7 +118,7 @@ namespace DAO
             ecrituresLues = F.Ecritures;
         }
 
-        // A table-type Recordset shows what SQL wrote in its table since it was read, as Jet's does.
+        // A table-type Recordset shows what SQL or another Recordset wrote in its file since it was read, as Jet's does.
         void Actualiser()
         {
             if (table != null && type == (short)RecordsetTypeEnum.dbOpenTable && mode == 0 && ecrituresLues != F.Ecritures) Charger();
@@ -566,6 +566,7 @@ namespace DAO
             if (mode == 1) Ecrire(Courante());
             else Inserer();
             mode = 0; tampon = null; modifie = null;
+            Ecrit();
         }
 
         public void Update(UpdateCriteriaEnum UpdateCriteria, bool forceUpdate = false) { Update(1, forceUpdate); }
@@ -631,7 +632,10 @@ namespace DAO
             if (d.Tables.Count == 0) throw Erreur.Nouvelle(Erreur.LectureSeule, "Cannot update. Database or object is read-only.");
             F.Executer("DELETE FROM " + JetSql.Nom(d.Tables[0]) + " WHERE rowid = @p0", l.Rid[0]);
             l.Supprimee = true;
+            Ecrit();
         }
+
+        void Ecrit() { F.Ecritures++; ecrituresLues = F.Ecritures; }
 
         public void CancelUpdate() { mode = 0; tampon = null; }
 
