@@ -206,6 +206,7 @@ erreur:
         ' UpdateEnr returns the saved record number, which replaces 1 for a new record. ajout_n
         ' then records it in mem_n.
         n_data = BaseUtil.UpdateEnr(modele, False)
+        SelEnrTb(n_data, modele)
 
         ajout_n(n_data, mem_n)
 
@@ -681,13 +682,13 @@ erreur:
         tampon(0) = ""
 
         n_data = -1
-        ' n_data is set to -1 before the search. A number not found in cnom leaves 0, which
-        ' maj_ecran shows as record 0 with an empty name.
+        ' n_data is set to -1 before the search. A number not found in cnom gives 1, the new
+        ' record (row 1, with an empty name), which Enregistrer creates.
         i = bascombo.SelItemNew(Val(tampon(1)), cnom, -1)
         If i > -1 Then
             n_data = GetItemData(cnom, i)
         Else
-            n_data = 0
+            n_data = 1
         End If
         maj_ecran()
 

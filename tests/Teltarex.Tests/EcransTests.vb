@@ -38,9 +38,86 @@ Public Class EcransTests
         Assert.That(r(2), [Is].EqualTo("01/03/2026"), p.Journal())
     End Sub
 
+    ' Courriers : une spécialité et un correspondant faits par leurs boutons, listés par l'écran
+    ' (« Ca » tapé dans la liste choisit la spécialité) ; une lettre écrite d'un modèle, enregistrée
+    ' et imprimée.
+    <Test>
+    Public Sub CourrierEcritEtImprime()
+        Dim r As String() = p.Courrier("Cardiologie", "DURAND", "Avis", "Cher ami, je vous adresse ce patient.")
+        Assert.That(r(0), [Is].EqualTo("Cardiologie"), p.Journal())
+        Assert.That(r(1), Does.Contain("DURAND Jean"), p.Journal())
+        Assert.That(r(2), Does.Contain("je vous adresse ce patient"), p.Journal())
+        Assert.That(r(3), Does.Contain("je vous adresse ce patient"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend la spécialité choisie en tapant ses deux premières lettres, les correspondants listés, le
+    ' texte de la lettre lu dans docu_data et celui du PDF imprimé.
+    Public Function Courrier(ByVal rubrique As String, ByVal nom As String, ByVal modele As String, ByVal texte As String) As String()
+        RepondreAuxMessages()
+        SurLeFil("modèle", Function()
+                               basSQL.SqlInit()
+                               basSQL.SqlAjout("nom", modele)
+                               Return basSQL.SqlInsert(BasCommun.db_com, "cour_base")
+                           End Function)
+        Dim f As frmcourrier = Ecran(207, "frmcourrier")
+        Poster(f.b_specialite)
+        AttendreQue("les spécialités", Function() Ouverte("frmdefrub") IsNot Nothing)
+        Dim s As frmdefrub = Fenetre("frmdefrub")
+        ClicJusquAuBout(s.ajoute)
+        SurLeFil("spécialité", Function() Fixer(s.tnom, rubrique))
+        ClicJusquAuBout(s.enregistre)
+        ClicJusquAuBout(s.retour)
+        Poster(f.b_correspondant)
+        AttendreQue("les correspondants", Function() Ouverte("frmdefdesti") IsNot Nothing)
+        Dim d As frmdefdesti = Fenetre("frmdefdesti")
+        SurLeFil("correspondant", Function()
+                                      d.tnom.Text = nom
+                                      d.tprenom.Text = "Jean"
+                                      d.lrubrique.SetSelected(d.lrubrique.FindStringExact(rubrique), True)
+                                      Return Nothing
+                                  End Function)
+        ClicJusquAuBout(d.enregistre)
+        ClicJusquAuBout(d.retour)
+        AttendreQue("le retour aux courriers", Function() Ouverte("frmdefdesti") Is Nothing)
+        Dim r(3) As String
+        r(0) = CStr(SurLeFil("saisie dans la liste", Function()
+                                                        f.lrubrique.SelectedIndex = f.lrubrique.FindStringExact("Autres")
+                                                        For Each c As Char In Left(rubrique, 2)
+                                                            GetType(Control).GetMethod("OnKeyPress", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lrubrique, New Object() {New KeyPressEventArgs(c)})
+                                                        Next
+                                                        Return f.lrubrique.Text
+                                                    End Function))
+        r(1) = CStr(SurLeFil("correspondants", Function() String.Join("|", f.ldestinataire.Items.Cast(Of Object)().Select(Function(o) f.ldestinataire.GetItemText(o)))))
+        SurLeFil("modèle", Function()
+                               f.ldestinataire.SetSelected(0, True)
+                               f.lmodele.SelectedIndex = f.lmodele.FindStringExact(modele)
+                               Return Nothing
+                           End Function)
+        Poster(f.b_courrier_envoye)
+        AttendreQue("la lettre", Function() Ouverte("EDITRTF") IsNot Nothing)
+        Dim e As EDITRTF = Fenetre("EDITRTF")
+        Dim n As Integer = CInt(SurLeFil("la lettre", Function() f.n_data))
+        SurLeFil("texte", Function() Fixer(e.texte, texte))
+        ClicJusquAuBout(e.enregistre)
+        r(2) = CStr(SurLeFil("docu_data", Function() BasChaine.DeCompresseChaine(SelEnrNum(db_docu, "docu_data", n).Fields("texte").Value)))
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        ClicJusquAuBout(e.imprime)
+        Dim limite As Date = Now.AddSeconds(60)
+        Do
+            For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {})
+                If avant.Contains(pdf) Then Continue For
+                r(3) = TextePdf(pdf)
+                If r(3).Contains(Left(texte, 10)) Then Return r
+            Next
+            If Now > limite Then Throw New TimeoutException("pas de PDF de la lettre dans " & dossier & vbLf & Journal())
+            Thread.Sleep(500)
+        Loop
+    End Function
 
     ' Le bon ouvert par AffichageFrm comme le font le bouton Editions des règlements et celui de la
     ' consultation ; rend le texte (pdftotext) du PDF nouveau qui porte le nom du patient.
@@ -111,6 +188,11 @@ Partial Public Class Pilote
         r(2) = CStr(SurLeFil("docu_data", Function() Format(SelEnrNum(db_docu, "docu_data", OrdonnanceEnCours.NumOrdo).Fields("date").Value, "dd/MM/yyyy")))
         Return r
     End Function
+
+    ' Un clic posté sur le fil, qui rend la main pendant qu'il ouvre une fenêtre modale.
+    Private Shared Sub Poster(ByVal b As Control)
+        Fenetre("FrmMdi").BeginInvoke(New MethodInvoker(Sub() GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(b, New Object() {EventArgs.Empty})))
+    End Sub
 
     Private Shared Function Fixer(ByVal c As Control, ByVal texte As String) As Object
         c.Text = texte
