@@ -380,3 +380,9 @@ INSERT INTO glossaire_titre (num, nom, texte) VALUES (1, 'Général', 'Général
 INSERT INTO ssv_zone_tarif_base (num, nom, code_convention, code_zone) VALUES (3, 'Métropole', 0, 0), (4, 'Métropole', 3, 0);
 -- Prescribers: 0 and 1 are reserved (the series screen and the prescriber's card take num 1 and below for a new one).
 INSERT INTO prescripteur_base (num) VALUES (0), (1);
+-- Letters: control rows 0 and 1 of the rubriques and correspondents (the lists show num above 1; their
+-- screens create a record for num 1), and rubrique 2, "Autres", the letters screen's default that lists
+-- every correspondent and that the set-up screen keeps (frmdefcour, frmcourrier).
+INSERT INTO "cour_rubrique" ("num", "annule") VALUES (0, -1), (1, -1);
+INSERT INTO "cour_rubrique" ("num", "nom") VALUES (2, 'Autres');
+INSERT INTO "repertoire_base" ("num", "annule") VALUES (0, -1), (1, -1);
