@@ -1767,7 +1767,8 @@ err_affiche_bordereau_transmission:
         frm_child_courante = Me
         texte.Text = ""
         'init des fichiers
-        frmconsult.n_data = -2
+        ' (l'écran de consultation seulement s'il est ouvert : le créer ici désactive, donc ferme, celui-ci)
+        If Application.OpenForms("frmconsult") IsNot Nothing Then frmconsult.n_data = -2
         IndexEnr(consult, "num")
         IndexEnr(tbPatient, "num")
 
