@@ -34,7 +34,7 @@
         Me.Command1.TabIndex = 1
         Me.Command1.Text = "&Rechercher"
         Me.ListView1.Anchor = CType(System.Windows.Forms.AnchorStyles.Top Or System.Windows.Forms.AnchorStyles.Bottom Or System.Windows.Forms.AnchorStyles.Left Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
-        For Each titre As String In {"Contrat", "Signataire", "Libellé signataire", "Organisme", "Type", "Routage", "Domaine", "Hôte", "Critère secondaire"}
+        For Each titre As String In {"Contrat", "Signataire", "Libellé signataire", "Organisme", "Type", "Type prestation", "Prestation", "Aiguillage STS", "Critère secondaire"}
             Me.ListView1.Columns.Add(titre, 90)
         Next
         Me.ListView1.FullRowSelect = True

@@ -17,7 +17,7 @@ Friend Class fmajcomp
         Dim rs As DAO.Recordset = qd.OpenRecordset(DAO.RecordsetTypeEnum.dbOpenSnapshot)
         Do Until rs.EOF
             Dim ligne As New ListViewItem(CStr(rs.Fields("numcontrat").Value & ""))
-            For Each champ As String In {"identsignataire", "libellesignataire", "libelleorganisme", "typeconvention", "routage", "domaine", "hote", "criteresecondaire"}
+            For Each champ As String In {"identsignataire", "libellesignataire", "libelleorganisme", "typecontrat", "typepresta", "presta", "aiguillagests", "criteresecondaire"}
                 ligne.SubItems.Add(CStr(rs.Fields(champ).Value & ""))
             Next
             ListView1.Items.Add(ligne)
