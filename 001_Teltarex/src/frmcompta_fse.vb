@@ -1772,7 +1772,7 @@ err_affiche_bordereau_transmission:
         IndexEnr(consult, "num")
         IndexEnr(tbPatient, "num")
 
-        Select Case tampon(0)
+        Select Case CStr(tampon(0))
             Case "" 'si la tampon(0) est vide = ouverture normale
             Case "init"
                 'init de l'appel de la facturette
