@@ -71,3 +71,6 @@ INSERT INTO __dao_meta VALUES
   ('impaye_data', '', 'max_demo', 4, 100),
   ('impaye_data', '', 'reparation', 3, 1),
   ('sam', 'i:num', 'Primary', 1, -1);
+-- The other NGAP sets the consultation offers (G, V, CS), written as set C is, at their price in saisie_actesE.
+INSERT INTO "nomen_base" ("num", "nom", "detail", "montant", "montant_ss", "ccam") VALUES (7, 'G', '$G$G$¤1¤G¤1¤3000¤¤$¤0¤0¤$0$', 3000, 3000, 0),
+  (8, 'V', '$V$V$¤1¤V¤1¤3000¤¤$¤0¤0¤$0$', 3000, 3000, 0), (9, 'CS', '$CS$CS$¤1¤CS¤1¤3000¤¤$¤0¤0¤$0$', 3000, 3000, 0);
