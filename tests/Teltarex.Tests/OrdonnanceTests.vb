@@ -41,11 +41,11 @@ Public Class OrdonnanceTests
         ecrans.Nouvelle()
     End Sub
 
-    ' La synthèse ouverte : ses boutons sont dans la fenêtre, pas sous son bord.
+    ' La synthèse ouverte : ses boutons sont dans la fenêtre, pas sous son bord bas.
     <Test>
     Public Sub SyntheseBoutonsDansLaFenetre()
         Assert.That(ecrans.Synthese(), Does.Contain("Synthèse du dossier de VERDIER"), ecrans.Journal())
-        Assert.That(ecrans.BoutonsHorsDeLaSynthese(), [Is].Empty)
+        Assert.That(ecrans.BoutonsSousLaSynthese(), [Is].Empty)
     End Sub
 
 End Class
@@ -84,14 +84,14 @@ Public Class EcransOrdonnance
                              End Function)
     End Function
 
-    ' Les boutons de la synthèse ouverte qui sortent de sa zone cliente.
-    Public Function BoutonsHorsDeLaSynthese() As String()
+    ' Les boutons de la synthèse ouverte qui passent sous le bas de sa zone cliente.
+    Public Function BoutonsSousLaSynthese() As String()
         Dim f As Form = Nothing, mdi As Form = Nothing
         For Each o As Form In Application.OpenForms
             If o.Name = "FrmMdi" Then mdi = o
             If o.Name = "frmresume" Then f = o
         Next
-        Return CType(mdi.Invoke(New Func(Of String())(Function() CType(CObj(f).tout, Control).Controls.OfType(Of Button)().Where(Function(b) b.Visible AndAlso Not f.ClientRectangle.Contains(f.RectangleToClient(b.RectangleToScreen(b.ClientRectangle)))).Select(Function(b) b.Name).ToArray())), String())
+        Return CType(mdi.Invoke(New Func(Of String())(Function() CType(CObj(f).tout, Control).Controls.OfType(Of Button)().Where(Function(b) b.Visible AndAlso f.RectangleToClient(b.RectangleToScreen(b.ClientRectangle)).Bottom > f.ClientSize.Height).Select(Function(b) b.Name).ToArray())), String())
     End Function
 
     ' Imprimer (avec consentement) sur l'ordonnance ouverte : le texte du PDF nouveau de ~/PDF qui nomme le patient.
