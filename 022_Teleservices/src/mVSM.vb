@@ -1042,7 +1042,12 @@ Public Module mVSM
         pathoLoc = patho
         identPatientLoc = numPatient
 
-        measurementGraphicsVSM = PrintDocumentVSM.PrinterSettings.CreateMeasurementGraphics()
+        Try
+            measurementGraphicsVSM = PrintDocumentVSM.PrinterSettings.CreateMeasurementGraphics()
+        Catch ex As NotImplementedException
+            ' Mono gives no printer measurement surface: an image's stands in.
+            measurementGraphicsVSM = System.Drawing.Graphics.FromImage(New System.Drawing.Bitmap(1, 1))
+        End Try
 
 
         If vsmfont Is Nothing Then
