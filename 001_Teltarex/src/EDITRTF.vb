@@ -62,6 +62,7 @@ Partial Friend Class EDITRTF
         DebutFormActivate(Me)
         Dim mode As String = CStr(RemplaceNull(tampon(0), ""))
         NumEnr = CInt(Val(RemplaceNull(tampon(1), 0)))
+        tampon(0) = "" ' la demande est prise (l'écran ouvert ensuite n'y lit pas la sienne)
         texte.ReadOnly = False
         ModeForm = 1
         Select Case mode

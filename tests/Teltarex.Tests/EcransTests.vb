@@ -107,6 +107,7 @@ Partial Public Class Pilote
         Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
         ClicJusquAuBout(e.imprime)
+        ClicJusquAuBout(e.retour)
         Dim limite As Date = Now.AddSeconds(60)
         Do
             For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {})
