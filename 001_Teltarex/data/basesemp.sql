@@ -2,7 +2,7 @@
 -- the tables tNN (num and f0 to fu, text); here their typed fields, the other tables and the rows.
 -- A drug: t4b is the speciality (f0 its code, f1 its form t25.f0, f2 its name), t00 its packs (num ends
 -- with 0: type 0; f0 the speciality, f1 the pack code that t01, t0k and t63 key on, f3 the short name,
--- fg the name, f7 and f8 the unit (t24) and count of one intake, fj the form t25.f2, fk the class t14),
+-- fg the name, f7 and f8 the unit (t24) and the units in the pack, fj the form t25.f2, fk the class t14),
 -- cor the number of the drug (t00.num \ 10) for the old prescriptions, t01 the price and t1d its
 -- refund mode.
 
@@ -109,9 +109,9 @@ INSERT INTO t4b (num, "gé", f0, f1, f2, f3, f7, fp, fs, fclassesemp, flibelledc
   (2, 2, '100002', '02', 'AMOXICILLINE 1 g, comprimé dispersible', '60000002', '0', '0', 'AMOXICILLINE 1 g, comprimé dispersible', '1', 'AMOXICILLINE'),
   (3, 3, '100003', '01', 'IBUPROFENE 200 mg, comprimé enrobé', '60000003', '0', '0', 'IBUPROFENE 200 mg, comprimé enrobé', '1', 'IBUPROFENE');
 INSERT INTO t00 (num, f0, f1, f2, f3, fg, fs, f7, f8, fj, fk, fclassesemp, fprix, fprixrmbt, fprixucd, fnbucd) VALUES
-  (10010, '100001', '1000101', '3400900000011', 'PARACETAMOL 500MG CPR B/16', 'PARACETAMOL 500 mg, comprimé, boîte de 16', 'PARACETAMOL 500 mg, comprimé, boîte de 16', '1', '1', '01', '1', '1', 2.18, 1.42, 0.14, 16),
-  (10020, '100002', '1000201', '3400900000028', 'AMOXICILLINE 1G CPR DISP B/6', 'AMOXICILLINE 1 g, comprimé dispersible, boîte de 6', 'AMOXICILLINE 1 g, comprimé dispersible, boîte de 6', '1', '1', '02', '1', '1', 2.92, 1.9, 0.49, 6),
-  (10030, '100003', '1000301', '3400900000035', 'IBUPROFENE 200MG CPR B/20', 'IBUPROFENE 200 mg, comprimé enrobé, boîte de 20', 'IBUPROFENE 200 mg, comprimé enrobé, boîte de 20', '1', '1', '01', '1', '1', 1.94, 1.26, 0.1, 20);
+  (10010, '100001', '1000101', '3400900000011', 'PARACETAMOL 500MG CPR B/16', 'PARACETAMOL 500 mg, comprimé, boîte de 16', 'PARACETAMOL 500 mg, comprimé, boîte de 16', '1', '16', '01', '1', '1', 2.18, 1.42, 0.14, 16),
+  (10020, '100002', '1000201', '3400900000028', 'AMOXICILLINE 1G CPR DISP B/6', 'AMOXICILLINE 1 g, comprimé dispersible, boîte de 6', 'AMOXICILLINE 1 g, comprimé dispersible, boîte de 6', '1', '6', '02', '1', '1', 2.92, 1.9, 0.49, 6),
+  (10030, '100003', '1000301', '3400900000035', 'IBUPROFENE 200MG CPR B/20', 'IBUPROFENE 200 mg, comprimé enrobé, boîte de 20', 'IBUPROFENE 200 mg, comprimé enrobé, boîte de 20', '1', '20', '01', '1', '1', 1.94, 1.26, 0.1, 20);
 INSERT INTO cor (num, nom, nomred, unite_vente) VALUES (0, '', '', '10');
 INSERT INTO cor (num, nom, nomred, unite_vente, cip, NumMedv8) VALUES
   (1001, 'PARACETAMOL 500 mg, comprimé, boîte de 16', 'PARACETAMOL 500MG CPR B/16', '1000101', '3400900000011', 10010),

@@ -344,7 +344,7 @@ Public Class Pilote
         Dim programmes As String = Path.GetDirectoryName(Directory.GetFiles(Path.Combine(depot, "001_Teltarex", "src", "bin"), "Teltarex.exe", SearchOption.AllDirectories)(0))
         If Directory.Exists(install) Then Directory.Delete(install, True)
         Copier(donnees, install)
-        For Each b As String In {"basecom", "basepat", "baseconsult", "basedocu", "basevar"}
+        For Each b As String In {"basecom", "basepat", "baseconsult", "basedocu", "basevar", "baseloc"}
             File.Copy(Path.Combine(install, "etalon", b & ".mdb"), Path.Combine(install, "altybase", b & ".mdb"))
         Next
         Copier(programmes, install)

@@ -39,8 +39,6 @@ Partial Public Class Pilote
     ' Rend « lignes du médecin 200|médecin affiché|sa base locale existe ».
     Public Function MedecinAjoute() As String
         RepondreAuxMessages()
-        ' Le modèle des bases locales des médecins, que start.sh pose dans altybase.
-        File.Copy(CheminLocal(RepertoireEtalon & "baseloc.mdb"), CheminLocal(RepertoireAltybaseServeur & "baseloc.mdb"), True)
         Dim d As frmdefmedecin = Ecran(100, "frmdefmedecin")
         Deverrouiller(d.protection)
         ClicJusquAuBout(d.ajoute)
