@@ -332,6 +332,7 @@ Partial Class frmractes
             Me.Gridresults.Location = New System.Drawing.Point(8, 128)
             Me.Gridresults.Name = "Gridresults"
             Me.Gridresults.OcxState = CType(resources.GetObject("Gridresults.OcxState"), System.Windows.Forms.AxHost.State)
+            Me.Gridresults.Cols = 3
             Me.Gridresults.Size = New System.Drawing.Size(763, 345)
             Me.Gridresults.TabIndex = 19
             '

@@ -127,3 +127,5 @@ CREATE UNIQUE INDEX "ENVOI_LOT.ENV_CODE" ON "ENVOI_LOT" ("ENV_CODE");
 -- The other acts the practice enters (G, V, CS), at the price of their rows in ssv_prestation_base.
 INSERT INTO saisie_actesE (SPECIALITE, ACTE_SAISI, ACTE, ACTE_EQUIV, COEF_AUTORISE, COMPLEMENT_PREST, QUALIF_DEPENSE, PRIX_ACTE) VALUES
   ('ALL', 'G', 'G', 'G', '0', ' ', ' ', 30), ('ALL', 'V', 'V', 'V', '0', ' ', ' ', 30), ('ALL', 'CS', 'CS', 'CS', '0', ' ', ' ', 30);
+-- A CCAM act the practice bills outside the referential (the referential's engine lists none here).
+INSERT INTO ActesCCAM (CodeActeCCAM, Libelle, PrixUnitaire, CodeRegroupement) VALUES ('DEQP003', 'Électrocardiographie sur au moins 12 dérivations', 14.26, 'ATM');
