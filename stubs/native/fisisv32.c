@@ -126,3 +126,6 @@ static int srt_question(void)
 EXPORT int FISISV_SRT_ConsulterDonnee(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
 EXPORT int FISISV_SRT_ControlerDonnees(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
 EXPORT int FISISV_SRT_AppliquerRegle(const char *id) { (void)id; return srt_question(); }
+/* The referential's act searches (by filter, by keyword): no act is found. */
+EXPORT int FISISV_SRT_RechercherParFiltre(const char *filtre) { (void)filtre; return srt_pret(); }
+EXPORT int FISISV_SRT_RechercherParMotCle(const char *mot, int cadre) { (void)mot; (void)cadre; return srt_pret(); }
