@@ -34,13 +34,12 @@ Public Class HandlersCTests
     End Sub
 
     ' La caisse du médecin tapée dans sa fiche, la gestion CCAM (préférence 41) cochée dans le
-    ' paramétrage ; dans la consultation, « CCAM » ouvre la liste des actes CCAM (l'en-tête de la
-    ' grille écrit), OK la referme et rend la main à la consultation.
+    ' paramétrage ; dans la consultation, « Liste CCAM » : un jeu créé (son nom, l'acte tapé dans
+    ' la recherche), enregistré, OK ; la case CCAM cliquée, le jeu choisi (le montant le suit),
+    ' Enregistrer : la cotation CCAM relue dans la base.
     <Test, Order(3)>
     Public Sub ActeCCAMChoisi()
-        Dim r() As String = p.ActeCCAMChoisi("751")
-        Assert.That(r(0), Does.Contain("Acte"), p.Journal())
-        Assert.That(r(1), [Is].EqualTo("frmconsult"), p.Journal())
+        Assert.That(p.ActeCCAMChoisi("751", "ECG", "DEQP003"), [Is].EqualTo("ECG|True|1426"), p.Journal())
     End Sub
 
 End Class
@@ -88,8 +87,8 @@ Partial Public Class Pilote
         Return {titre, SurLeFil("écran", Function() If(f.n_data = n, "", "consultation " & f.n_data & " ") & String.Join(",", f.lcode.Items.Cast(Of Object).Select(Function(o) f.lcode.GetItemText(o))) & "|" & f.diagnostics.Text)}
     End Function
 
-    ' Rend l'en-tête de la liste CCAM, puis l'écran actif après OK.
-    Public Function ActeCCAMChoisi(ByVal caisse As String) As String()
+    ' Rend « cotation|ccam|montant en centimes » de la consultation enregistrée.
+    Public Function ActeCCAMChoisi(ByVal caisse As String, ByVal jeu As String, ByVal acte As String) As String
         RepondreAuxMessages()
         Dim m As frmdefmedecin = Ecran(100, "frmdefmedecin")
         SurLeFil("caisse", Function()
@@ -105,21 +104,47 @@ Partial Public Class Pilote
                                    End Function)
         ClicJusquAuBout(prm.enregistre)
         Dim f As frmconsult = Ecran(204, "frmconsult")
-        SurLeFil("CCAM coché", Function()
-                                  f.SSccam.Checked = True
+        Dim avant As Integer = SurLeFil("consultation", Function() f.n_data)
+        ClicJusquAuBout(f.ajoute)
+        AttendreQue("la nouvelle consultation", Function() f.n_data > avant)
+        SurLeFil("clic sur b_nomenCCAM", Function() Cliquer({f.b_nomenCCAM}))
+        AttendreQue("la liste CCAM", Function() Fenetre("frmNomenCCAM") IsNot Nothing AndAlso Fenetre("frmNomenCCAM").Visible AndAlso Not basnomen_frm.protect)
+        Dim l As frmNomenCCAM = Fenetre("frmNomenCCAM")
+        SurLeFil("clic sur ajoute", Function() Cliquer({l.ajoute}))
+        Dim saisie As Form = Nothing
+        AttendreQue("la saisie du nom du jeu", Function()
+                                                   saisie = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(g) g.GetType() Is GetType(Form) AndAlso g.Visible)
+                                                   Return saisie IsNot Nothing
+                                               End Function)
+        SurLeFil("nom du jeu", Function()
+                                   saisie.Controls.OfType(Of TextBox).First().Text = jeu
+                                   Return Cliquer({saisie.AcceptButton})
+                               End Function)
+        AttendreQue("la recherche d'actes", Function() Fenetre("frmractes") IsNot Nothing AndAlso Fenetre("frmractes").Visible)
+        Dim r As frmractes = Fenetre("frmractes")
+        SurLeFil("acte tapé", Function()
+                                  r.tacte.Text = acte
+                                  GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r.tacte, New Object() {New KeyEventArgs(Keys.D3)})
                                   Return Nothing
                               End Function)
-        Noter("Clic sur b_nomenCCAM")
-        SurLeFil("clic sur b_nomenCCAM", Function() Cliquer({f.b_nomenCCAM}))
-        AttendreQue("la liste CCAM", Function() Fenetre("frmNomenCCAM") IsNot Nothing AndAlso Fenetre("frmNomenCCAM").Visible)
-        Dim l As frmNomenCCAM = Fenetre("frmNomenCCAM")
-        Dim lu() As String = SurLeFil("liste", Function()
-                                                 Return New String() {l.GridCCAM.get_TextMatrix(0, 0), l.Cnom.Text}
-                                             End Function)
+        AttendreQue("l'acte trouvé", Function() r.Gridresults.Rows > 0)
+        ClicJusquAuBout(r.retour)
+        AttendreQue("la fin de l'ajout du jeu", Function() Not enCours.Contains(l.ajoute))
+        ClicJusquAuBout(l.enregistre)
         ClicJusquAuBout(l.ok)
         AttendreQue("le retour de la liste CCAM", Function() Not enCours.Contains(f.b_nomenCCAM))
-        Noter("Liste CCAM : " & String.Join(" ; ", lu))
-        Return {lu(0), FenetreActive()}
+        SurLeFil("jeu choisi", Function()
+                                   GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.SSccam, New Object() {EventArgs.Empty})
+                                   For i As Integer = 0 To f.cnomenCCAM.Items.Count - 1
+                                       If f.cnomenCCAM.GetItemText(f.cnomenCCAM.Items(i)) = jeu Then f.cnomenCCAM.SelectedIndex = i
+                                   Next
+                                   Return Nothing
+                               End Function)
+        ClicJusquAuBout(f.enregistre)
+        Return SurLeFil("relecture", Function()
+                                         Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_consult, "consult_data", "num = " & f.n_data)
+                                         Return rs.Fields("nomenclature").Value & "|" & rs.Fields("ccam").Value & "|" & rs.Fields("montant").Value
+                                     End Function)
     End Function
 
 End Class
