@@ -338,7 +338,11 @@ Public Class Pilote
 
     ' Le dossier C:\teltarex d'un premier démarrage (start.sh) : programmes, Teltarex.ini,
     ' tcsoin.ini, les modèles etalon\ et altybase\ avec les bases de travail copiées des modèles.
+    ' Les programmes des tests d'avant quittent d'abord : ils tiennent encore ce dossier.
     Public Shared Sub Installer(ByVal install As String)
+        For Each p As Pilote In Lances
+            p.QuitterLeFil()
+        Next
         Dim depot As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(Pilote).Assembly.Location), "..", "..", "..", ".."))
         Dim donnees As String = Path.Combine(depot, "001_Teltarex", "data", "bin")
         Dim programmes As String = Path.GetDirectoryName(Directory.GetFiles(Path.Combine(depot, "001_Teltarex", "src", "bin"), "Teltarex.exe", SearchOption.AllDirectories)(0))
