@@ -292,9 +292,8 @@ Partial Friend Class EDITRTF
     End Sub
 
     Private Sub ImprimePage(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        ' Mono's printer Graphics (its clip is empty) draws text in points: in points scaled by 0.72 it
-        ' goes in hundredths of an inch, where it is measured and placed (as clImpressionStandard does).
-        If e.Graphics.VisibleClipBounds.IsEmpty Then e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+        ' The page at the scale Mono's printer needs, as clImpressionStandard sets it for the other prints.
+        Dim echelle As New clImpressionStandard With {.ev = e}
         debutImpression = texte.Print(debutImpression, texte.TextLength, e)
         e.HasMorePages = debutImpression < texte.TextLength
     End Sub

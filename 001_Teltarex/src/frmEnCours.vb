@@ -160,9 +160,8 @@ Partial Friend Class frmEnCours
         Dim textToPrint As String
         Dim printFont = New Font(Imprimante.FontName, 10, FontStyle.Regular)
         textToPrint = printerTmpText
-        ' Mono's printer Graphics (its clip is empty) draws text in points: in points scaled by 0.72 it
-        ' goes in hundredths of an inch, where it is measured and placed (as clImpressionStandard does).
-        If ev.Graphics.VisibleClipBounds.IsEmpty Then ev.Graphics.PageUnit = GraphicsUnit.Point : ev.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+        ' The page at the scale Mono's printer needs, as clImpressionStandard sets it for the other prints.
+        Dim echelle As New clImpressionStandard With {.ev = ev}
         ev.Graphics.DrawString(textToPrint, printFont, printerPen.Brush, 0, 0)
     End Sub
 	

@@ -238,9 +238,8 @@ Partial Friend Class frmcompta
 #Disable Warning BC40026 ' Le champ 'frmcompta.PrintDocument1' étant marqué comme 'ReadOnly', il est recommandé de le convertir en propriété de Lecture seule
 #Enable Warning BC40026 ' Le champ 'frmcompta.PrintDocument1' étant marqué comme 'ReadOnly', il est recommandé de le convertir en propriété de Lecture seule
     Public Sub PrintDocument1_PrintPage(sender As Object, e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocument1.PrintPage
-        ' Mono's printer Graphics (its clip is empty) draws text in points: in points scaled by 0.72 it
-        ' goes in hundredths of an inch, where it is measured and placed (as clImpressionStandard does).
-        If e.Graphics.VisibleClipBounds.IsEmpty Then e.Graphics.PageUnit = GraphicsUnit.Point : e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+        ' The page at the scale Mono's printer needs, as clImpressionStandard sets it for the other prints.
+        Dim echelle As New clImpressionStandard With {.ev = e}
         ' The text list is drawn on one page only, each line moved down by its measured height
         ' from a start of 50,50.
         If Liste.Visible Then
