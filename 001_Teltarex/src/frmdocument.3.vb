@@ -349,7 +349,7 @@ Partial Friend Class frmdocument
 
             Try ' On lance en exception dans le cas ou le Scroll n'est pas actif
 
-                ascenseur.Value = ascenseur.Minimum
+                ascenseur.Minimum = 1 ' Rows run from 1 (tedi(0) holds the count); the Value follows the Minimum.
 
             Catch ex As Exception
 

@@ -408,14 +408,15 @@ Partial Friend Class frmdocument
         Next
     End Sub
 
-    ' Un élément de posologie des champs à l'écran : quantité, unité, fréquence, durée.
+    ' Un élément de posologie des champs à l'écran : quantité, unité, fréquence, durée (une
+    ' fréquence ou une durée sans son unité choisie vaut 0 : la feuille lit l'unité de chacune).
     Private Function element_poso() As String
         Dim s As String = Trim(nb_unite_poso.Text) & Sep1
-        s = s & IIf(unite_poso.SelectedIndex > -1, CStr(VB6.GetItemData(unite_poso, unite_poso.SelectedIndex)), "0") & Sep1
-        s = s & CStr(Val(nb_frequence_poso.Text)) & Sep1
-        s = s & IIf(frequence_poso.SelectedIndex > -1, CStr(VB6.GetItemData(frequence_poso, frequence_poso.SelectedIndex)), "0") & Sep1
-        s = s & CStr(Val(nb_duree_poso.Text)) & Sep1
-        s = s & IIf(duree_poso.SelectedIndex > -1, CStr(VB6.GetItemData(duree_poso, duree_poso.SelectedIndex)), "0") & Sep1
+        s = s & If(unite_poso.SelectedIndex > -1, CStr(VB6.GetItemData(unite_poso, unite_poso.SelectedIndex)), "0") & Sep1
+        s = s & CStr(If(frequence_poso.SelectedIndex > -1, Val(nb_frequence_poso.Text), 0)) & Sep1
+        s = s & If(frequence_poso.SelectedIndex > -1, CStr(VB6.GetItemData(frequence_poso, frequence_poso.SelectedIndex)), "0") & Sep1
+        s = s & CStr(If(duree_poso.SelectedIndex > -1, Val(nb_duree_poso.Text), 0)) & Sep1
+        s = s & If(duree_poso.SelectedIndex > -1, CStr(VB6.GetItemData(duree_poso, duree_poso.SelectedIndex)), "0") & Sep1
         s = s & "" & Sep1
         Return s
     End Function
@@ -739,7 +740,9 @@ Partial Friend Class frmdocument
             elements_poso.Insert(0, courant)
         End If
         Dim reste As New List(Of String)(elements_poso)
+        flg_maj_ecran = True
         decomp_poso(Sep1 & "1" & Sep1 & premier & CStr(renouv_poso) & Sep1)
+        flg_maj_ecran = False
         elements_poso = reste
         nposo.Text = CStr(elements_poso.Count + 1)
     End Sub
