@@ -80,7 +80,10 @@ L0:
 
         'initialisation et affichage de la première page,
         'les procédures de click des boutons tes-ment
-        NumFrmRetour = FrmMdi.maj_frm(Me, -1, CStr(FrmMdi.menu_medical_resume.Enabled), True)
+        ' Shown and the dispatcher both call factivate: the second call would name this screen
+        ' itself as the one Retour goes back to.
+        Dim retour As Short = FrmMdi.maj_frm(Me, -1, CStr(FrmMdi.menu_medical_resume.Enabled), True)
+        If retour <> Val(Me.Tag) Then NumFrmRetour = retour
 
 
         n_dossier = 0
