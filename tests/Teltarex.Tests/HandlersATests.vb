@@ -34,6 +34,13 @@ Public Class HandlersATests
         Assert.That(nom, Does.Contain("PARACETAMOL").And.Contain("3 fois par jour").And.Contain("5 jours"), ecrans.Journal())
     End Sub
 
+    ' Biologie : un acte cherché par son nom, choisi par Entrée, une fréquence tapée sans son unité,
+    ' l'acte posé sur la feuille par Entrée (la feuille se dessine), puis le document enregistré.
+    <Test>
+    Public Sub BiologiePrescriteEstEnregistree()
+        Assert.That(ecrans.Biologie("GLY", "3"), Does.Contain("GLYCEMIE A JEUN"), ecrans.Journal())
+    End Sub
+
     ' Les deux éditions des recettes : tiers payants non pointés, vérification des impayés.
     <Test>
     Public Sub RecettesTiersPayantsNonPointesEtImpayes()
@@ -61,6 +68,8 @@ Public Class HandlersATests
         For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mots, "xMax=""([0-9.]+)"".*>(.*)</word>")
             Assert.That(Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture), [Is].LessThanOrEqualTo(595 - 72), m.Groups(2).Value)
         Next
+        ' Retour quitte la synthèse pour l'écran d'où elle a été ouverte.
+        Assert.That(ecrans.SyntheseRetour(), [Is].Not.EqualTo("frmresume"), ecrans.Journal())
     End Sub
 
 End Class
@@ -141,6 +150,30 @@ Public Class EcransA
                    End Function)
     End Function
 
+    ' Biologie (écran 301) : le nom tapé, la liste attendue, Entrée ; la fréquence ; Entrée pose
+    ' l'acte ; Enregistrer. Rend le nom du dernier document de biologie du patient.
+    Public Function Biologie(ByVal recherche As String, ByVal frequence As String) As String
+        Dim f As Form = Ouvrir(301, "frmdocument")
+        Dim c As Func(Of String, Control) = Function(n) f.Controls.Find(n, True)(0)
+        Sur(Sub()
+                c("tnom").Text = recherche
+                CType(c("tnom"), TextBox).SelectionStart = recherche.Length
+                GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c("tnom"), New Object() {New KeyEventArgs(Keys.Y)})
+            End Sub)
+        Attendre(Function() CType(c("lnom"), ListBox).Items.Count > 0, "la liste des actes")
+        Sur(Sub()
+                Touche(c("tnom"), Keys.Enter)
+                c("nb_frequence_poso").Text = frequence
+                Touche(c("nb_frequence_poso"), Keys.Enter)
+                c("feuille").Refresh()
+                Cliquer(CType(c("enregistre"), Button))
+            End Sub)
+        Return Sur(Function()
+                       Dim rs As DAO.Recordset = db_docu.OpenRecordset("SELECT nom FROM docu_data WHERE classe = 13 AND num_patient = " & patient.NumPatient & " ORDER BY num DESC")
+                       Return If(rs.EOF, "", CStr(rs.Fields("nom").Value))
+                   End Function)
+    End Function
+
     ' Recettes : « Tiers payants non pointés » puis « Vérification des impayés » ; rend chaque texte.
     Public Function Recettes() As String()
         Dim f As frmcompta = Ouvrir(400, "frmcompta")
@@ -179,6 +212,14 @@ Public Class EcransA
                      Return texte <> ""
                  End Function, "le PDF de la synthèse", 60, False)
         Return texte
+    End Function
+
+    ' Retour sur la synthèse ouverte : rend le nom de l'écran actif ensuite.
+    Public Function SyntheseRetour() As String
+        Dim f As frmresume = Ouvrir(203, "frmresume")
+        Sur(Sub() Cliquer(f.retour))
+        Thread.Sleep(1000)
+        Return Sur(Function() mdi.ActiveMdiChild.Name)
     End Function
 
     ' L'écran d'un numéro ouvert comme par son bouton de la barre d'outils, rendu une fois visible.
