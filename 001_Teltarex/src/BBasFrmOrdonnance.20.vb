@@ -254,8 +254,8 @@ L1:
             CtrlEffaceOrdo = ctrl_medecin(rs, NumOrdo, True)
         End If
 
-        ' Number 1 and below, and the number held in the sep_demo property, can never be deleted.
-        If NumOrdo <= 1 Or NumOrdo = rs.Properties("sep_demo").Value Then
+        ' Number 1 and below, and the number held in the table's sep_demo property (a query's recordset has none), can never be deleted.
+        If NumOrdo <= 1 Or NumOrdo = db_docu.TableDefs("docu_data").Properties("sep_demo").Value Then
             CtrlEffaceOrdo = False
         End If
     End Function
