@@ -263,6 +263,7 @@ Partial Friend Class frmconsult
             lcode.Height = ImprimanteUtil._TwipsToPixelsY(ImprimanteUtil._PixelsToTwipsY(scode.Height) - ImprimanteUtil._PixelsToTwipsY(lcode.Top))
             scode.Top = ImprimanteUtil._TwipsToPixelsY(9120)
             scode.Top = ImprimanteUtil._TwipsToPixelsY(ImprimanteUtil._PixelsToTwipsY(_z_2.Top) + ImprimanteUtil._PixelsToTwipsY(_z_2.Height))
+            scode.Visible = True
             scode.BringToFront()
         End If
         ' Focus goes back to the combo in both branches.

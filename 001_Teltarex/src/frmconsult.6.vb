@@ -168,15 +168,16 @@ Partial Friend Class frmconsult
         n_data = -2
         If mem_session <> session Then
             mem_session = session
-            If tampon(0) = "" Then tampon(0) = "init"
+            If CStr(tampon(0)) = "" Then tampon(0) = "init"
         End If
-        If (tampon(0) = "" Or tampon(0) = "init") And num_consult <= 0 Then
+        If (CStr(tampon(0)) = "" Or CStr(tampon(0)) = "init") And num_consult <= 0 Then
             init_consult_jour()
             n_data_courant = num_consult
         End If
         init_combo(Me)
 
-        Select Case tampon(0)
+        ' tampon(0) may still hold another screen's number (Antériorité's variable): it is read as text.
+        Select Case CStr(tampon(0))
             Case "", "init"
                 ModeForm = 1
             Case "modif"
@@ -623,7 +624,9 @@ Partial Friend Class frmconsult
     End Sub
 
     Private Sub ledition_DoubleClick(ByVal sender As Object, ByVal e As EventArgs) Handles ledition.DoubleClick
-        If ledition.SelectedIndex > -1 Then ouvre_edition(VB6.GetItemData(ledition, ledition.SelectedIndex))
+        ' La liste est à choix multiples : le double clic a déjà ôté la sélection qu'il avait mise.
+        Dim i As Integer = ledition.IndexFromPoint(ledition.PointToClient(Control.MousePosition))
+        If i > -1 Then ouvre_edition(VB6.GetItemData(ledition, i))
     End Sub
 
     Private Sub ledition_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles ledition.Enter

@@ -124,11 +124,8 @@ Friend Class frmractes
                         acte_valide = True
                         Recherche_Acte()
                     Else
-                        If listeActes.Count = 0 Then
-                            actes_select(1) = listeActesHorsCabinet(0)
-                        Else
-                            actes_select(1) = listeActes(0)
-                        End If
+                        ' Position 0: the first act found, of listeActes or else of listeActesHorsCabinet.
+                        actes_select(1) = "0"
                     End If
                 Else
                     MsgBox("Aucun acte n'est sélectionné !", MsgBoxStyle.Exclamation)
