@@ -275,6 +275,7 @@ Partial Friend Class frmcompta
                 rs = qd.OpenRecordset()
                 Do While Not rs.EOF
                     nb = nb + 1
+                    serr = ""
                     If Not CtrlConsultImpaye(rs.Fields("num").Value, db_pat, db_consult, tbPatient, serr) Or serr <> "" Then
                         nbErreur = nbErreur + 1
                         texte = serr

@@ -1217,6 +1217,7 @@ Partial Class frmconsult
         Me.montant.AcceptsReturn = True
         Me.montant.BackColor = System.Drawing.Color.White
         Me.montant.Cursor = System.Windows.Forms.Cursors.IBeam
+        Me.montant.Enabled = False
         Me.montant.Font = New System.Drawing.Font("Microsoft Sans Serif", 12.0!, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, CType(0, Byte))
         Me.montant.ForeColor = System.Drawing.SystemColors.WindowText
         Me.montant.Location = New System.Drawing.Point(275, 20)

@@ -245,7 +245,8 @@ Partial Friend Class frmconsult
 		Else
 			bdepasse.ForeColor = System.Drawing.Color.Black
 		End If
-		' gestion du grisage statut NGAP
+		' gestion du grisage statut NGAP : le montant n'est grisé que sur une consultation en attente.
+		montant.Enabled = True
 		If (SSngap.Checked And cnomenclature.Text = "Consultation en attente" Or SSccam.Checked And cnomenCCAM.Text = "Consultation en attente") Then
 			montant.Enabled = False
 			montant.Text = PrixCadre(0, Nothing, Nothing, Nothing, Nothing, "")

@@ -42,6 +42,13 @@ Public Class HandlersCTests
         Assert.That(p.ActeCCAMChoisi("751", "ECG", "DEQP003"), [Is].EqualTo("ECG|True|1426"), p.Journal())
     End Sub
 
+    ' Antériorité (la courbe fermée par OK), Protocoles, puis Retour des protocoles : la
+    ' consultation revient à l'écran.
+    <Test, Order(4)>
+    Public Sub RetourDesProtocolesApresAnteriorite()
+        Assert.That(p.RetourDesProtocoles(), [Is].EqualTo("frmconsult"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -85,6 +92,19 @@ Partial Public Class Pilote
         ClicJusquAuBout(f.bouton_doc_precedent)
         ClicJusquAuBout(f.bouton_doc_suivant)
         Return {titre, SurLeFil("écran", Function() If(f.n_data = n, "", "consultation " & f.n_data & " ") & String.Join(",", f.lcode.Items.Cast(Of Object).Select(Function(o) f.lcode.GetItemText(o))) & "|" & f.diagnostics.Text)}
+    End Function
+
+    ' Rend le nom de l'écran actif au retour des protocoles.
+    Public Function RetourDesProtocoles() As String
+        Dim f As frmconsult = Fenetre("frmconsult")
+        SurLeFil("clic sur Anteriorite", Function() Cliquer({f.Anteriorite}))
+        AttendreQue("la courbe", Function() Fenetre("frmcourbe1") IsNot Nothing AndAlso Fenetre("frmcourbe1").Visible)
+        ClicJusquAuBout(CType(Fenetre("frmcourbe1"), frmcourbe1).ok)
+        AttendreQue("la fin d'Antériorité", Function() Not enCours.Contains(f.Anteriorite))
+        ClicJusquAuBout(f.protocole)
+        AttendreQue("les protocoles", Function() FenetreActive() = "frmmaquette")
+        ClicJusquAuBout(CType(Fenetre("frmmaquette"), frmmaquette).retour)
+        Return SurLeFil("écran actif", Function() FenetreActive())
     End Function
 
     ' Rend « cotation|ccam|montant en centimes » de la consultation enregistrée.
