@@ -349,7 +349,10 @@ Partial Friend Class frmdefmedecin
 
     ' ---------------------------------------------------------------- navigation
     Public Sub cnom_SelectionChangeCommitted(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cnom.SelectionChangeCommitted
+        Dim choix As Integer = cnom.SelectedIndex
+        ' maj_enr remet dans cnom le médecin enregistré : le choix fait est repris ensuite.
         If enregistre.Enabled Then enregistre_Click()
+        cnom.SelectedIndex = choix
         commun_cnom_click(Me)
         maj_ecran()
     End Sub
@@ -536,7 +539,7 @@ Partial Friend Class frmdefmedecin
         num_code_key = BasChaine.Reduc(tbMedecin.Fields("code_key").Value, 0)
         If num_code_key = "" Then num_code_key = StringUtil.sep0
         frmkey.retour = ""
-        frmkey.ShowDialog()
+        AffichageFrm(frmkey)
         If frmkey.retour = "ok" AndAlso SelEnrTb(n_data, tbMedecin, 0, "") Then
             EditEnr(tbMedecin)
             tbMedecin.Fields("num_compte").Value = num_serie
