@@ -278,6 +278,11 @@ Partial Friend Class frmrecherche
         maj_bouton()
     End Sub
 
+    ' Sur l'onglet de la question, son nom se tape dans CNom : nom(0) reste caché.
+    Private Sub CNom_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CNom.TextChanged
+        If num_onglet = 0 And Not flg_maj_ecran Then nom(0).Text = CNom.Text
+    End Sub
+
     ' ---------------------------------------------------------------- enregistrement
     Public Sub ajoute_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ajoute.Click
         If Not ajoute.Enabled Then Exit Sub

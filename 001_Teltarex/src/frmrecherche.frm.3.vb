@@ -12,6 +12,10 @@ Partial Friend Class frmrecherche
             y(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(If(FlgActif, &HC0, &H808080))
         End If
         controlsUtil.maj_y_allControls(Me.Controls, y)
+        ' maj_y_allControls montre aussi (par Control.Visible) la page de chaque groupe : seule la page choisie le reste.
+        For Each p As TabPage In onglet.TabPages
+            CType(p, Control).Visible = p Is onglet.SelectedTab
+        Next
     End Sub
 
 End Class
