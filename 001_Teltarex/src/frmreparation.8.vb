@@ -259,14 +259,15 @@ pas_num:
         r_base(6).Visible = Not FlgMachineClient
         r_base(7).Visible = Not FlgMachineClient
 
-        'Positionnement du checkbox des bases
-		r_base(0).CheckState = LecIniBool("reparation", "base_pat", , , ) And r_base(0).Visible
-		r_base(2).CheckState = LecIniBool("reparation", "base_com", , , ) And r_base(2).Visible
-		r_base(3).CheckState = LecIniBool("reparation", "base_loc", , , ) And r_base(3).Visible
-		r_base(4).CheckState = LecIniBool("reparation", "base_compta", , , ) And r_base(4).Visible
-		r_base(5).CheckState = LecIniBool("reparation", "base_consult", , , ) And r_base(5).Visible
-        r_base(6).CheckState = LecIniBool("reparation", "base_docu", , , ) And r_base(6).Visible
-        r_base(7).CheckState = LecIniBool("reparation", "base_var", , , ) And r_base(7).Visible
+        'Positionnement du checkbox des bases (la règle d'affichage ci-dessus : tout reste caché
+        ' jusqu'à la fin de factivate, Visible y est faux)
+		r_base(0).Checked = LecIniBool("reparation", "base_pat", , , ) And Not FlgMachineClient
+		r_base(2).Checked = LecIniBool("reparation", "base_com", , , ) And Not FlgMachineClient
+		r_base(3).Checked = LecIniBool("reparation", "base_loc", , , )
+		r_base(4).Checked = LecIniBool("reparation", "base_compta", , , )
+		r_base(5).Checked = LecIniBool("reparation", "base_consult", , , ) And Not FlgMachineClient
+        r_base(6).Checked = LecIniBool("reparation", "base_docu", , , ) And Not FlgMachineClient
+        r_base(7).Checked = LecIniBool("reparation", "base_var", , , ) And Not FlgMachineClient
 
     End Sub
 End Class
