@@ -366,9 +366,9 @@ INSERT INTO ssv_zone_tarif_base (num, nom, code_convention, code_zone) VALUES (1
 INSERT INTO ssv_convention_base (num, nom) VALUES (0, 'Non conventionné'), (1, 'Conventionné'), (2, 'Conventionné avec dépassement');
 INSERT INTO ssv_zone_ik_base (num, nom) VALUES (0, 'Plaine'), (1, 'Montagne');
 INSERT INTO ssv_jour_ferie (num, date_f, fixe) VALUES (1, '01/01', -1), (2, '01/05', -1), (3, '08/05', -1), (4, '14/07', -1), (5, '15/08', -1), (6, '01/11', -1), (7, '11/11', -1), (8, '25/12', -1);
-INSERT INTO ssv_prestation_base (num, nom, libelle, num_prestation, num_specialite, coeff, montant_ss_ap) VALUES
-  (2, 'G', 'Consultation de médecine générale', 1, 1, 1, 3000), (3, 'V', 'Visite', 2, 1, 1, 3000), (4, 'CS', 'Consultation spécialiste', 3, 1, 1, 3000),
-  (5, 'B', 'Biologie', 4, 1, 1, 27);
+INSERT INTO ssv_prestation_base (num, nom, libelle, num_prestation, num_specialite, coeff, montant_ss_ap, datefin_ssv) VALUES
+  (2, 'G', 'Consultation de médecine générale', 1, 1, 1, 3000, '1900-01-01 00:00:00'), (3, 'V', 'Visite', 2, 1, 1, 3000, '1900-01-01 00:00:00'),
+  (4, 'CS', 'Consultation spécialiste', 3, 1, 1, 3000, '1900-01-01 00:00:00'), (5, 'B', 'Biologie', 4, 1, 1, 27, '1900-01-01 00:00:00');
 
 -- Short lists of the patient file.
 INSERT INTO pat_b_profession (num, nom) VALUES (1, 'Employé'), (2, 'Enseignant'), (3, 'Retraité'), (4, 'Sans profession');
