@@ -36,13 +36,43 @@ Public Class HandlersBTests
 
     ' Une base des patients abîmée (un nom entouré de blancs, la consultation d'un patient absent) :
     ' le chaînage reconstruit la base, répare le nom, recrée le patient et garde l'ancienne en .old.
-    <Test, Order(3)>
+    <Test, Order(7)>
     Public Sub ChainageRepareUneBaseAbimee()
         Dim r() As String = p.ChainageBaseAbimee("  BLANC  ", 987654)
         Assert.That(r(0), [Is].EqualTo("BLANC"), p.Journal())
         Assert.That(r(1), [Is].EqualTo("@Patient récupéré"), p.Journal())
         Assert.That(r(2), Does.Contain("Champ nom avec des blancs"), p.Journal())
         Assert.That(File.Exists(r(3)), [Is].True, r(3))
+    End Sub
+
+    ' Un second médecin (200) dans la base, la fiche déverrouillée : « < » montre le second médecin,
+    ' « >> » le premier (l'enregistrement fait avant de changer ne reprend pas l'ancien choix).
+    <Test, Order(3)>
+    Public Sub NavigationEntreMedecins()
+        Dim r() As String = p.NavigationMedecins("SECOND")
+        Assert.That(r(0), [Is].EqualTo("200|SECOND"), p.Journal())
+        Assert.That(r(1), Does.StartWith("100|"), p.Journal())
+    End Sub
+
+    ' Le nom de la question tapé dans sa liste, le critère « Femmes » choisi, Enregistrer : la
+    ' question est dans la base sous ce nom.
+    <Test, Order(4)>
+    Public Sub QuestionEnregistreeSousSonNom()
+        Dim r As String = p.QuestionEnregistree("Question des femmes", "Femmes")
+        Assert.That(r, Does.StartWith(Teleservices.StringUtil.sep0 & "0" & Teleservices.StringUtil.sep0), p.Journal())
+    End Sub
+
+    ' L'onglet Consultation choisi : la page de l'état civil n'est plus montrée par-dessus.
+    <Test, Order(5)>
+    Public Sub OngletMontreSaSeulePage()
+        Assert.That(p.PagesVisiblesApres(2), [Is].EqualTo("2"), p.Journal())
+    End Sub
+
+    ' Les bases cochées la dernière fois (Teltarex.ini) le sont de nouveau à l'ouverture de la
+    ' réparation.
+    <Test, Order(6)>
+    Public Sub ReparationRetrouveSesBases()
+        Assert.That(p.BasesCochees(), [Is].EqualTo("5"), p.Journal())
     End Sub
 
 End Class
@@ -148,6 +178,71 @@ Partial Public Class Pilote
                                          db.Close()
                                          Return lu
                                      End Function)
+    End Function
+
+    ' Le médecin 200 ajouté à la base ; « < » puis « >> ». Rend « numéro|nom » affichés après
+    ' chacun.
+    Public Function NavigationMedecins(ByVal nom As String) As String()
+        RepondreAuxMessages()
+        SurLeFil("second médecin", Function()
+                                       basSQL.SqlInit()
+                                       basSQL.SqlAjout("num", 200)
+                                       basSQL.SqlAjout("nom", nom)
+                                       basSQL.SqlAjout("annule", False)
+                                       basSQL.SqlInsert(BasCommun.db_com, "medecin_base")
+                                       Return Nothing
+                                   End Function)
+        Dim f As frmdefmedecin = Ecran(100, "frmdefmedecin")
+        Deverrouiller(f.protection)
+        ClicJusquAuBout(f.bouton_doc_precedent)
+        Dim second As String = SurLeFil("second", Function() f.n_data & "|" & f.nom.Text)
+        ClicJusquAuBout(f.bouton_doc_fin)
+        Return {second, SurLeFil("premier", Function() f.n_data & "|" & f.nom.Text)}
+    End Function
+
+    ' Onglet de la question : son nom tapé dans CNom, le critère d'état civil choisi, Enregistrer.
+    ' Rend le texte de la question lu dans la base ("" si elle n'y est pas).
+    Public Function QuestionEnregistree(ByVal nom As String, ByVal critere As String) As String
+        RepondreAuxMessages()
+        Dim f As frmrecherche = Ecran(111, "frmrecherche")
+        SurLeFil("question", Function()
+                                 f.onglet.SelectedIndex = 0
+                                 f.CNom.SelectedIndex = -1
+                                 f.CNom.Text = nom
+                                 f.critere(1).SelectedIndex = f.critere(1).FindStringExact(critere)
+                                 Return Nothing
+                             End Function)
+        ClicJusquAuBout(f.enregistre)
+        Return SurLeFil("relecture", Function()
+                                         Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "recherche_critere", "nom = '" & nom & "'")
+                                         Return If(rs.EOF, "", CStr(rs.Fields("texte").Value))
+                                     End Function)
+    End Function
+
+    ' L'onglet numéro choisi sur la recherche : les numéros des pages visibles.
+    Public Function PagesVisiblesApres(ByVal onglet As Integer) As String
+        Dim f As frmrecherche = Fenetre("frmrecherche")
+        Return SurLeFil("onglet", Function()
+                                      f.onglet.SelectedIndex = onglet
+                                      Dim vues As New List(Of String)
+                                      For i As Integer = 0 To f.onglet.TabCount - 1
+                                          If CType(f.onglet.TabPages(i), Control).Visible Then vues.Add(CStr(i))
+                                      Next
+                                      Return String.Join(",", vues)
+                                  End Function)
+    End Function
+
+    ' Teltarex.ini : base des consultations cochée, base des variables non ; la réparation
+    ' ouverte. Rend les numéros des cases cochées parmi celles des consultations et des variables.
+    Public Function BasesCochees() As String
+        RepondreAuxMessages()
+        SurLeFil("choix enregistré", Function()
+                                         BasSysteme.EcritureFichierIni(True, "reparation", "base_consult")
+                                         BasSysteme.EcritureFichierIni(False, "reparation", "base_var")
+                                         Return Nothing
+                                     End Function)
+        Dim f As frmreparation = Ecran(102, "frmreparation")
+        Return SurLeFil("cases", Function() If(f.r_base(5).Checked, "5", "") & If(f.r_base(7).Checked, "7", ""))
     End Function
 
     ' ---------------------------------------------------------------- outils
