@@ -41,6 +41,16 @@ Public Class OrdonnanceTests
         ecrans.Nouvelle()
     End Sub
 
+    ' Une ancienne ordonnance choisie, puis Supprimer (le message confirmé) : elle quitte docu_data.
+    <Test>
+    Public Sub AncienneOrdonnanceSupprimee()
+        ecrans.Ordonnance("PARA", "2", "3", "5")
+        ecrans.Nouvelle()
+        ecrans.Ancienne("PARACETAMOL")
+        Assert.That(ecrans.Supprimer(), [Is].True, ecrans.Journal())
+        ecrans.Nouvelle()
+    End Sub
+
     ' La synthèse ouverte : ses boutons sont dans la fenêtre, pas sous son bord bas.
     <Test>
     Public Sub SyntheseBoutonsDansLaFenetre()
@@ -82,6 +92,13 @@ Public Class EcransOrdonnance
                                  Next
                                  Return f.COrdoAnc.Items.Count
                              End Function)
+    End Function
+
+    ' Supprimer sur l'ordonnance choisie : vrai si elle n'est plus dans docu_data.
+    Public Function Supprimer() As Boolean
+        Dim num As Integer = SurOrdonnance(Function(f) OrdonnanceEnCours.NumOrdo)
+        SurOrdonnance(Function(f) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.BSupprimer, New Object() {EventArgs.Empty}))
+        Return num > 1 AndAlso CBool(SurOrdonnance(Function(f) SelEnrNum(db_docu, "docu_data", num).EOF))
     End Function
 
     ' Les boutons de la synthèse ouverte qui passent sous le bas de sa zone cliente.
