@@ -74,3 +74,6 @@ INSERT INTO __dao_meta VALUES
 -- The other NGAP sets the consultation offers (G, V, CS), written as set C is, at their price in saisie_actesE.
 INSERT INTO "nomen_base" ("num", "nom", "detail", "montant", "montant_ss", "ccam") VALUES (7, 'G', '$G$G$¤1¤G¤1¤3000¤¤$¤0¤0¤$0$', 3000, 3000, 0),
   (8, 'V', '$V$V$¤1¤V¤1¤3000¤¤$¤0¤0¤$0$', 3000, 3000, 0), (9, 'CS', '$CS$CS$¤1¤CS¤1¤3000¤¤$¤0¤0¤$0$', 3000, 3000, 0);
+-- med_posologie: row 1 is the new-posology line of the posology lists (enr_poso reads it before it inserts a
+-- posology), row 0 the control row; neither belongs to a drug, so no list shows them.
+INSERT INTO "med_posologie" ("num") VALUES (0), (1);
