@@ -75,7 +75,7 @@ CREATE INDEX "impaye_data.num_origine" ON "impaye_data" ("num_origine");
 CREATE INDEX "impaye_data.type_origine-num_origine" ON "impaye_data" ("type_origine", "num_origine");
 CREATE INDEX "impaye_data.num_medecin-date-num_recette" ON "impaye_data" ("num_medecin", "date", "num_recette");
 INSERT INTO "impaye_data" ("num") VALUES (0), (1), (100);
-CREATE TABLE "paiement_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_recette" LONG DEFAULT 0, "num_patient" LONG DEFAULT 0, "num_medecin" LONG DEFAULT 0, "montant" LONG DEFAULT 0, "mode" SHORT DEFAULT 0, "date_depot" DATETIME, "paye" BIT DEFAULT 0, "s" SHORT DEFAULT 0, "compta" BIT DEFAULT 0);
+CREATE TABLE "paiement_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_recette" LONG DEFAULT 0, "num_patient" LONG DEFAULT 0, "num_medecin" LONG DEFAULT 0, "montant" LONG DEFAULT 0, "mode" SHORT DEFAULT 0, "date_depot" DATETIME, "paye" BIT DEFAULT 0, "s" MEMO COLLATE NOCASE DEFAULT '', "compta" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "paiement_data.num" ON "paiement_data" ("num");
 CREATE INDEX "paiement_data.num_recette" ON "paiement_data" ("num_recette");
 CREATE INDEX "paiement_data.num_patient" ON "paiement_data" ("num_patient");

@@ -22,9 +22,13 @@ Partial Module bascommun_frm
         If code <> "" Then f.Tag = code
         Try
             If f.MdiParent IsNot Nothing Then
+                ' Activate d'abord : Mono ne change de fenêtre active (Deactivate, Activated) que pour une
+                ' fenêtre qui n'est pas déjà devant ; il la met alors en tête de liste sans la passer devant
+                ' à l'écran, d'où SendToBack puis BringToFront.
                 f.Show()
-                f.BringToFront()
                 f.Activate()
+                f.SendToBack()
+                f.BringToFront()
                 AppelFactivate(f)
             ElseIf FlgNongModale Then
                 f.Show()

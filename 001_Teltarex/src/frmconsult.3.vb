@@ -82,8 +82,6 @@ Partial Friend Class frmconsult
                                 num_med.Fields("prenom").Value
             End If
 
-            ' Relu sur la fiche du patient : l'enregistrement vient de l'écrire par SQL.
-            SelEnrTb(patient.NumPatient, tbPatient, 0, "")
             post_it.Text = Reduc(tbPatient.Fields("post_it").Value, 0)
 
             Call decomp("texte")

@@ -53,6 +53,8 @@ namespace DAO
         List<Ligne> vue;
         int versionVue = -1;
         int ecrituresLues;
+        Ligne relue;            // the current record re-read since the writes counted in relueA
+        int relueA = -1;
         int pos, atteint;
         InfoIndex index;
         int mode;
@@ -259,7 +261,26 @@ namespace DAO
             var v = Vue();
             if (pos < 0 || pos >= v.Count) throw Erreur.Nouvelle(Erreur.PasEnregistrementCourant, "No current record.");
             if (v[pos].Supprimee) throw Erreur.Nouvelle(3167, "Record is deleted.");
+            // A table-type Recordset's current record shows what SQL wrote in it since, as Jet's does.
+            if (table != null && ecrituresLues != F.Ecritures && (v[pos] != relue || relueA != F.Ecritures))
+            {
+                Relire(v[pos], 0);
+                relue = v[pos]; relueA = F.Ecritures;
+            }
             return v[pos];
+        }
+
+        void Relire(Ligne l, int t)
+        {
+            var lu = F.Lignes("SELECT * FROM " + JetSql.Nom(d.Tables[t]) + " WHERE rowid = @p0", l.Rid[t]);
+            var it = F.Table(d.Tables[t]);
+            if (lu.Count == 1 && it != null)
+                for (int i = 0; i < d.Cols.Count; i++)
+                    if (d.Cols[i].Rid == t)
+                    {
+                        int o = it.Colonnes.IndexOf(it.Colonne(d.Cols[i].ColBase));
+                        if (o >= 0) l.V[i] = Valeurs.VersDao(lu[0][o], d.Cols[i].Type);
+                    }
         }
 
         internal object LireValeur(int ord)
@@ -606,16 +627,7 @@ namespace DAO
                 for (int i = 0; i < vals.Count; i++) ps.Add("@p" + i);
                 F.Executer("INSERT INTO " + JetSql.Nom(d.Tables[t]) + (cols.Count == 0 ? " DEFAULT VALUES" : " (" + string.Join(", ", cols) + ") VALUES (" + string.Join(", ", ps) + ")"), vals.ToArray());
                 l.Rid[t] = Convert.ToInt64(F.Scalaire("SELECT last_insert_rowid()"));
-                // what SQLite stored (defaults included)
-                var lu = F.Lignes("SELECT * FROM " + JetSql.Nom(d.Tables[t]) + " WHERE rowid = @p0", l.Rid[t]);
-                var it = F.Table(d.Tables[t]);
-                if (lu.Count == 1 && it != null)
-                    for (int i = 0; i < d.Cols.Count; i++)
-                        if (d.Cols[i].Rid == t)
-                        {
-                            int o = it.Colonnes.IndexOf(it.Colonne(d.Cols[i].ColBase));
-                            if (o >= 0) l.V[i] = Valeurs.VersDao(lu[0][o], d.Cols[i].Type);
-                        }
+                Relire(l, t);   // what SQLite stored (defaults included)
             }
             d.Lignes.Add(l);
             d.Version++;
