@@ -386,3 +386,8 @@ INSERT INTO prescripteur_base (num) VALUES (0), (1);
 INSERT INTO "cour_rubrique" ("num", "annule") VALUES (0, -1), (1, -1);
 INSERT INTO "cour_rubrique" ("num", "nom") VALUES (2, 'Autres');
 INSERT INTO "repertoire_base" ("num", "annule") VALUES (0, -1), (1, -1);
+-- The qualifiers of the expense (nums 200 to 210: the care sheet's and the nomenclature's cqualificatif list them; nom is
+-- the code the sheet's act carries as qualifdep).
+INSERT INTO ssv_prestation_base (num, nom, libelle) VALUES (201, 'D', 'Entente directe'), (202, 'E', 'Exigence particulière'),
+  (203, 'F', 'Déplacement non prescrit'), (204, 'G', 'Acte gratuit'), (205, 'N', 'Acte non remboursable'),
+  (206, 'L', 'Prestation soumise à un accord de prise en charge SMG');

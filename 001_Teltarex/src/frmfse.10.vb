@@ -101,6 +101,14 @@ Partial Friend Class frmfse
         majBoutonRetour()
     End Sub
 
+    ' Nature d'assurance choisie (0 maladie, 1 maternité, 2 accident du travail, 3 prévention, 4 SMG).
+    Private Sub nature_CheckedChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles nature.CheckedChanged
+        If flg_maj_ecran Or enchargement Or Not eventSender.Checked Then Exit Sub
+        ssv_ecrans.setNatureAssurance(nature.GetIndex(eventSender))
+        maj_nature()
+        Recalcule()
+    End Sub
+
     ' Accident de droit commun : facture marquée, date de l'accident demandée.
     Private Sub accident_droit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles accident_droit.Click
         facfse.ident.accfse = If(accident_droit.Checked, "O", "N")
@@ -108,6 +116,14 @@ Partial Friend Class frmfse
         If accident_droit.Checked And ddate(0).Text = "" Then ddate(0).Text = facfse.ident.dateaccmat
         majBoutonRetour()
         Recalcule()
+    End Sub
+
+    ' Date de l'accident (0) ou de la maternité (1) de la nature en cours : prise par la facture.
+    Private Sub ddate_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ddate.Leave
+        Dim Index As Short = ddate.GetIndex(eventSender)
+        date_lostfocus(ddate(Index), True, Nothing, Nothing)
+        If Index = ssv_ecrans.getIdNatureAssurance() And IsDate(ddate(Index).Text) Then facfse.ident.dateaccmat = ddate(Index).Text
+        majBoutonRetour()
     End Sub
 
     ' Forçage de la date de fin de droits à exonération au titre de la maternité (code M).
@@ -342,7 +358,7 @@ Partial Friend Class frmfse
                     .set_TextMatrix(r, id_col_amo, VB6.Format(facfse.prest(p).rembamo, "0.00"))
                     .set_TextMatrix(r, id_col_AMC, VB6.Format(facfse.prest(p).rembcomp, "0.00"))
                     .set_TextMatrix(r, id_col_exo, CStr(facfse.prest(p).codjustif))
-                    .set_TextMatrix(r, id_col_prev, If(saisiefse(l).preventioncommune, "O", "N"))
+                    .set_TextMatrix(r, id_col_prev, If(saisiefse(l - 1).preventioncommune, "O", "N"))
                     .set_TextMatrix(r, id_col_qualif, facfse.prest(p).qualifdep)
                     .set_TextMatrix(r, id_col_formule, If(facfse.prest(p).nbChoixFormuleSTSacte > 0, "...", ""))
                 End If
@@ -382,9 +398,9 @@ Partial Friend Class frmfse
         Recalcule()
     End Sub
 
-    ' Prévention commune AMO/AMC d'une ligne.
+    ' Prévention commune AMO/AMC d'une ligne (la ligne 1 de la facture est la saisie 0).
     Private Sub maj_prevention_amo_amc(ByRef num_presta As Short, ByVal flg As Boolean)
-        saisiefse(num_presta).preventioncommune = flg
+        saisiefse(num_presta - 1).preventioncommune = flg
         Recalcule()
     End Sub
 
@@ -485,6 +501,8 @@ Partial Friend Class frmfse
             End If
         Next
         If Not trouve Then TIdAT.Text = C_AT.Text
+        BModifAT.Enabled = True
+        BSupprAT.Enabled = True
         maj_organisme_at()
     End Sub
 

@@ -129,3 +129,8 @@ INSERT INTO saisie_actesE (SPECIALITE, ACTE_SAISI, ACTE, ACTE_EQUIV, COEF_AUTORI
   ('ALL', 'G', 'G', 'G', '0', ' ', ' ', 30), ('ALL', 'V', 'V', 'V', '0', ' ', ' ', 30), ('ALL', 'CS', 'CS', 'CS', '0', ' ', ' ', 30);
 -- A CCAM act the practice bills outside the referential (the referential's engine lists none here).
 INSERT INTO ActesCCAM (CodeActeCCAM, Libelle, PrixUnitaire, CodeRegroupement) VALUES ('DEQP003', 'Électrocardiographie sur au moins 12 dérivations', 14.26, 'ATM');
+-- The care sheet's SNCF prescriber speciality reads its RATP opening (Yes/No) from specialites.
+ALTER TABLE specialites ADD COLUMN "ouvratp" BIT DEFAULT 0;
+-- The acts subject to prior approval (the care sheet's "Entente préalable" reads it for each NGAP act); the referential
+-- that fills it is not here: no act is listed, the chosen approval then goes on every line.
+CREATE TABLE "entente" ("codeprestation" TEXT(5) COLLATE NOCASE, "coefficient" DOUBLE, "specialite" SHORT);
