@@ -52,6 +52,8 @@ Partial Friend Class frmfse
 
     Public Sub frmfse_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         feuillechargee = False
+        ' tampon(0), lu ici comme Booléen, est relu comme texte par les écrans activés ensuite.
+        tampon(0) = ""
         FinFormUnload(Me)
     End Sub
 
