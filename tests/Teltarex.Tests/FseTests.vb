@@ -39,9 +39,39 @@ Public Class FseTests
         Assert.That(p.SesamVitaleDepuisLAccueil(), [Is].EqualTo("frmcompta_fse|True"), p.Journal())
     End Sub
 
+    ' La feuille de soins en maternité : la nature cochée, sa date saisie, la qualification « G »
+    ' et l'entente préalable « 4 » choisies ; Retour rend la date à la consultation.
+    <Test, Order(4)>
+    Public Sub FeuilleDeSoinsEnMaternite()
+        Assert.That(p.FeuilleEnMaternite("01/12/2026", "G"), [Is].EqualTo("True|O|01/12/2026|G|4|01/12/2026"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend « Retour permis|matfse|date|qualification|entente|date de maternité du patient ».
+    Public Function FeuilleEnMaternite(ByVal jour As String, ByVal qualif As String) As String
+        Dim c As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("clic sur b_fse", Function() Cliquer({c.b_fse}))
+        AttendreQue("la feuille de soins", Function() Ouverte("frmfse") IsNot Nothing AndAlso CObj(Fenetre("frmfse")).ss_fse.Visible)
+        Dim f As frmfse = Fenetre("frmfse")
+        Dim lu As String = SurLeFil("maternité", Function()
+                                                   f.ss_fse.SelectedIndex = 1
+                                                   GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f._nature_1, New Object() {EventArgs.Empty})
+                                                   f.ddate(1).Text = jour
+                                                   GetType(Control).GetMethod("OnLeave", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.ddate(1), New Object() {EventArgs.Empty})
+                                                   For i As Integer = 0 To f.cqualificatif.Items.Count - 1
+                                                       If f.cqualificatif.GetItemText(f.cqualificatif.Items(i)).StartsWith(qualif & " ") Then f.cqualificatif.SelectedIndex = i
+                                                   Next
+                                                   f.centente.SelectedIndex = 2
+                                                   Return f.retour.Enabled & "|" & ZenveLio.Strfse.facfse.ident.matfse & "|" & ZenveLio.Strfse.facfse.ident.dateaccmat & "|" &
+                                                          ZenveLio.Strfse.facfse.prest(1).qualifdep & "|" & ZenveLio.Strfse.facfse.prest(1).ep
+                                               End Function)
+        ClicJusquAuBout(f.retour)
+        AttendreQue("le retour à la consultation", Function() Not enCours.Contains(c.b_fse))
+        Return lu & "|" & SurLeFil("date du patient", Function() interface_generale_TransCAM.preferencesPatient.date_maternite)
+    End Function
 
     ' Rend « contrat|nombre de conventions listées ».
     Public Function ConventionsListees(ByVal nom As String, ByVal prenom As String, ByVal organisme As String) As String
