@@ -41,6 +41,8 @@ Partial Friend Class frmfse
         ' tampon(0) : la saisie est permise (consultation non protégée).
         flg_verrou = Not (TypeOf tampon(0) Is Boolean AndAlso CBool(tampon(0)))
         maj_ecran()
+        ' Les actes CCAM de la facture dans leur onglet (grille, nom de la nomenclature).
+        If ssv_ecrans.nb_presta(2) > 0 Then maj_ecran_nomen(Me)
         ' Les onglets, cachés pendant le remplissage, sont montrés la feuille affichée.
         ss_fse.Visible = True
         feuillechargee = True
