@@ -19,9 +19,9 @@ Partial Module basnomen_frm
         'Tant que le message d'input n'est pas ferme
         If b_flag = False Then
             'Si le choix de l'exo tm ne provient pas de la combo box
-            If f1.cexo_tmCCAM.ListIndex > -1 Then
+            If f1.cexo_tmCCAM.SelectedIndex > -1 Then
                 'Recuperer le code
-                Code = CStr(f1.cexo_tmCCAM.ItemData(f1.cexo_tmCCAM.ListIndex))
+                Code = CStr(Microsoft.VisualBasic.Compatibility.VB6.GetItemData(f1.cexo_tmCCAM, f1.cexo_tmCCAM.SelectedIndex))
                 'Si on vient juste de passer en lot provenant de la fse
                 If f1.Name = "frmfse" Then
                     If confirm_forcage(2, "code justificatif d'exonération pour tous les actes") Then

@@ -28,6 +28,7 @@ Partial Friend Class frmfse
         init_combos_prestation(cprestation, sDateJour)
         init_complement(Ccomplement, True)
         init_qualificatif(cqualificatif, Nothing)
+        init_cexo(cexo_tmCCAM)
         init_idk(Me, True)
         init_idf(cidf, True)
         init_combo_entente(centente, True)

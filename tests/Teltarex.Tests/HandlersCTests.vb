@@ -15,12 +15,13 @@ Public Class HandlersCTests
         p = Pilote.JusquALAccueil()
     End Sub
 
-    ' L'observation et la conclusion tapées, la cotation choisie dans la liste (le montant la
-    ' suit), Enregistrer : la consultation du jour du patient relue dans la base.
+    ' L'observation, la conclusion et le post-it tapés, la cotation choisie dans la liste (le
+    ' montant la suit), Enregistrer : la consultation du jour du patient relue dans la base, le
+    ' post-it toujours à l'écran.
     <Test, Order(1)>
     Public Sub ConsultationEnregistree()
         Dim r As String = p.ConsultationEnregistree("CONSULTE", "Luc", "Toux depuis trois jours", "Bronchite aigue", "C")
-        Assert.That(r, Does.StartWith("Bronchite aigue|C|2500|").And.Contain("Toux depuis trois jours"), p.Journal())
+        Assert.That(r, Does.StartWith("Bronchite aigue|C|2500|").And.Contain("Toux depuis trois jours").And.EndWith("|Allergie"), p.Journal())
     End Sub
 
     ' Une nouvelle consultation : un code posé dans la liste des codes (Inser) et la conclusion
@@ -53,7 +54,7 @@ End Class
 
 Partial Public Class Pilote
 
-    ' Rend « titre|cotation|montant en centimes|texte » de la consultation enregistrée.
+    ' Rend « titre|cotation|montant en centimes|texte » de la consultation enregistrée, puis le post-it affiché.
     Public Function ConsultationEnregistree(ByVal nom As String, ByVal prenom As String, ByVal observation As String, ByVal conclusion As String, ByVal cotation As String) As String
         CreerPuisRetrouverPatient(nom, prenom, "03/04/1980")
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
@@ -61,6 +62,7 @@ Partial Public Class Pilote
         SurLeFil("saisie", Function()
                                f.observation.Text = observation
                                f.diagnostics.Text = conclusion
+                               f.post_it.Text = "Allergie"
                                For i As Integer = 0 To f.cnomenclature.Items.Count - 1
                                    If f.cnomenclature.GetItemText(f.cnomenclature.Items(i)).StartsWith(cotation & " ") Then f.cnomenclature.SelectedIndex = i
                                Next
@@ -69,7 +71,7 @@ Partial Public Class Pilote
         ClicJusquAuBout(f.enregistre)
         Return SurLeFil("relecture", Function()
                                          Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_consult, "consult_data", "num = " & f.n_data)
-                                         Return rs.Fields("nom").Value & "|" & rs.Fields("nomenclature").Value & "|" & rs.Fields("montant").Value & "|" & rs.Fields("texte").Value
+                                         Return rs.Fields("nom").Value & "|" & rs.Fields("nomenclature").Value & "|" & rs.Fields("montant").Value & "|" & rs.Fields("texte").Value & "|" & f.post_it.Text
                                      End Function)
     End Function
 
