@@ -136,3 +136,5 @@ INSERT INTO PosoFrequence (num, nom, nom_edition, FlgAvecUnite, UniteJour, FlgMu
   (101, 'par jour', '¤ fois par jour', -1, 1, -1), (102, 'le matin', 'le matin', 0, 1, 0),
   (103, 'matin, midi et soir', 'le matin, le midi et le soir', 0, 0.33, -1), (104, 'matin et soir', 'le matin et le soir', 0, 0.5, -1);
 INSERT INTO PosoDuree (num, nom, nom_edition, UniteJour) VALUES (1, 'jour(s)', 'pendant ¤ jour(s)', 1), (2, 'semaine(s)', 'pendant ¤ semaine(s)', 7), (3, 'mois', 'pendant ¤ mois', 30.5);
+-- The packs' CIP13 also in fd, where the prescription reads it (CIPACL13: saved posologies, coded lines).
+UPDATE t00 SET fd = f2;

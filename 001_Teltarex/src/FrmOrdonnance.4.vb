@@ -265,6 +265,12 @@ Partial Friend Class FrmOrdonnance
 		CalculSw()
 		RelanceRecherche()
 	End Sub
+	' Mode de recherche choisi (nom, classe ATC, substance, intention) : gardé et la recherche relancée.
+	Private Sub SSRecherche_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles _SSRecherche_0.Click, _SSRecherche_1.Click, _SSRecherche_2.Click, _SSRecherche_3.Click
+		CalculSw()
+		EcritureFichierIni(IndexRecherche, "init", "IndexRecherche")
+		RelanceRecherche()
+	End Sub
 
 	Private Sub FlgAncien_MouseDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FlgAncien.MouseDown
 
