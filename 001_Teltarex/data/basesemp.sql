@@ -138,3 +138,8 @@ INSERT INTO PosoFrequence (num, nom, nom_edition, FlgAvecUnite, UniteJour, FlgMu
 INSERT INTO PosoDuree (num, nom, nom_edition, UniteJour) VALUES (1, 'jour(s)', 'pendant ¤ jour(s)', 1), (2, 'semaine(s)', 'pendant ¤ semaine(s)', 7), (3, 'mois', 'pendant ¤ mois', 30.5);
 -- The packs' CIP13 also in fd, where the prescription reads it (CIPACL13: saved posologies, coded lines).
 UPDATE t00 SET fd = f2;
+-- A substance (t54: code f0, name f2) in the first drug (t07: speciality f0, product f1, substance f2; t08 the same
+-- product, fb 0), for the search by substance.
+INSERT INTO t54 (num, f0, f2, f3) VALUES (1, '500001', 'PARACETAMOL', '0');
+INSERT INTO t07 (f0, f1, f2) VALUES ('100001', '1', '500001');
+INSERT INTO t08 (f0, f1, fb) VALUES ('100001', '1', '0');

@@ -95,6 +95,11 @@ Partial Class FrmOrdonnance
             Case Else
                 StopDev("")
         End Select
+        ' Substances, intentions thérapeutiques : leur liste en haut, celle des médicaments dessous.
+        Dim bas As Integer = lnom.Bottom
+        lnom.IntegralHeight = False
+        lnom.Top = If(BBasFrmOrdonnance.IndexRecherche >= 3, LRubrique.Bottom, LRubrique.Top)
+        lnom.Height = bas - lnom.Top
 
         If flg_debug Then
             QueryPerformanceCounter(t1)
