@@ -155,9 +155,10 @@ Partial Public Class Pilote
         RepondreAuxMessages()
         Dim f As FrmOrdonnance = Ecran(300, "FrmOrdonnance")
         SurLeFil("recherche", Function() Fixer(f.TNom, recherche))
-        AttendreQue("la liste des médicaments", Function() f.lnom.Items.Count > 0)
+        AttendreQue("la liste des médicaments", Function() f.lnom.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours)
+        SurLeFil("le médicament", Function() Touche(f.TNom, Keys.Enter))
+        AttendreQue("la posologie du médicament", Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0)
         SurLeFil("posologie", Function()
-                                  Touche(f.TNom, Keys.Enter)
                                   f.CQuantitePoso.SelectedIndex = 0
                                   f.NbUnitePoso.Text = "1"
                                   f.NbFrequencePoso.Text = "2"

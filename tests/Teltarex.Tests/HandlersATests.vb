@@ -130,7 +130,7 @@ Public Class EcransA
     Public Function Ordonnance(ByVal recherche As String, ByVal quantite As String, ByVal frequence As String, ByVal duree As String) As String
         Dim f As FrmOrdonnance = Ouvrir(300, "FrmOrdonnance")
         Sur(Sub() f.TNom.Text = recherche)
-        Attendre(Function() f.lnom.Items.Count > 0, "la liste des médicaments")
+        Attendre(Function() f.lnom.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours, "la liste des médicaments")
         Sur(Sub() Touche(f.TNom, Keys.Enter))
         Attendre(Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0, "la posologie du médicament")
         Sur(Sub()
