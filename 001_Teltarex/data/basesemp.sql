@@ -69,10 +69,12 @@ ALTER TABLE t4b ADD COLUMN "flibelledci" TEXT(255) COLLATE NOCASE;
 ALTER TABLE t4b ADD COLUMN "fprixucd" DOUBLE DEFAULT 0;
 ALTER TABLE t4b ADD COLUMN "fCache1" BIT DEFAULT 0;
 CREATE INDEX "t4b.gé" ON t4b ("gé");
-ALTER TABLE t25 ADD COLUMN "fflgdci" BIT DEFAULT 0;
-ALTER TABLE t25 ADD COLUMN "fclassesemp" TEXT(255) COLLATE NOCASE;
-ALTER TABLE t25 ADD COLUMN "flibelledci" TEXT(255) COLLATE NOCASE;
-ALTER TABLE t25 ADD COLUMN "fprixucd" DOUBLE DEFAULT 0;
+-- t25, the forms, has only the fields f0 to f4: the drug load joins it with t4b and reads t4b's other fields unqualified.
+DROP TABLE t25;
+CREATE TABLE t25 ("num" LONG, "f0" TEXT(255) COLLATE NOCASE, "f1" TEXT(255) COLLATE NOCASE, "f2" TEXT(255) COLLATE NOCASE,
+  "f3" TEXT(255) COLLATE NOCASE, "f4" TEXT(255) COLLATE NOCASE);
+CREATE INDEX "t25.num" ON t25 (num);
+CREATE INDEX "t25.f0" ON t25 (f0);
 
 CREATE TABLE cor ("num" LONG DEFAULT 0, "nom" MEMO COLLATE NOCASE DEFAULT '', "nomred" TEXT(255) COLLATE NOCASE DEFAULT '', "unite_vente" TEXT(255) COLLATE NOCASE DEFAULT '', "cip" TEXT(255) COLLATE NOCASE DEFAULT '', "agrement" SHORT DEFAULT 0, "NumMedv7" LONG DEFAULT 0, "NumMedv8" LONG DEFAULT 0);
 CREATE UNIQUE INDEX "cor.num" ON cor ("num");
@@ -143,3 +145,8 @@ UPDATE t00 SET fd = f2;
 INSERT INTO t54 (num, f0, f2, f3) VALUES (1, '500001', 'PARACETAMOL', '0');
 INSERT INTO t07 (f0, f1, f2) VALUES ('100001', '1', '500001');
 INSERT INTO t08 (f0, f1, fb) VALUES ('100001', '1', '0');
+-- What the drug load (MajSpecialiteDansMedicament) reads of a speciality: its short name f8, its flags ff, fg, fj;
+-- and the route of the first drug (t0a: speciality f0, route f1; t15: route f0, name f1, code f2).
+UPDATE t4b SET f8 = substr(f2, 1, instr(f2, ',') - 1), ff = '0', fg = '0', fj = '0';
+INSERT INTO t15 (f0, f1, f2) VALUES ('1', 'orale', '1');
+INSERT INTO t0a (f0, f1) VALUES ('100001', '1');

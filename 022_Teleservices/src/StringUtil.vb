@@ -103,7 +103,7 @@ Public Module StringUtil
     ''' </summary>
     Public Function MiseEnFormeChaine(ByVal s As Object, ByVal retrait As Integer) As String
         If s Is Nothing OrElse IsDBNull(s) Then Return ""
-        Dim lignes() As String = Replace(CStr(s), vbCrLf, vbLf).Split(ControlChars.Lf)
+        Dim lignes() As String = CStr(s).Replace(vbCrLf, vbLf).Split(ControlChars.Lf)
         Return String.Join(vbCrLf & Space(retrait), lignes)
     End Function
 
