@@ -126,14 +126,18 @@ Public Class EcransA
     End Sub
 
     ' L'ordonnance : le nom tapé, Entrée choisit le premier médicament ; quantité, fréquence par
-    ' jour, durée en jours ; Entrée le pose sur la feuille, Enregistrer. Rend le nom enregistré.
-    Public Function Ordonnance(ByVal recherche As String, ByVal quantite As String, ByVal frequence As String, ByVal duree As String) As String
+    ' jour, durée en jours (et la voie, si elle est donnée) ; Entrée le pose sur la feuille, Enregistrer.
+    ' Rend le nom enregistré.
+    Public Function Ordonnance(ByVal recherche As String, ByVal quantite As String, ByVal frequence As String, ByVal duree As String, Optional ByVal voie As String = "") As String
         Dim f As FrmOrdonnance = Ouvrir(300, "FrmOrdonnance")
         Sur(Sub() f.TNom.Text = recherche)
         Attendre(Function() f.lnom.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours, "la liste des médicaments")
         Sur(Sub() Touche(f.TNom, Keys.Enter))
         Attendre(Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0, "la posologie du médicament")
         Sur(Sub()
+                ' Une voie seule est montrée d'office (son numéro, sans son nom) : la choisir, c'est
+                ' passer d'aucune voie à elle.
+                If voie <> "" Then f.CVoiePoso.SelectedIndex = -1 : f.CVoiePoso.SelectedIndex = f.CVoiePoso.FindStringExact(voie)
                 f.CQuantitePoso.SelectedIndex = 0
                 f.NbUnitePoso.Text = quantite
                 f.NbFrequencePoso.Text = frequence

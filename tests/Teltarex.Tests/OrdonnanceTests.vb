@@ -85,45 +85,16 @@ Public Class EcransOrdonnance
         Return mdi.EndInvoke(r)
     End Function
 
-    ' Jusqu'à ce que la condition, sur l'écran d'ordonnance, soit vraie (60 s au plus).
-    Private Sub JusquA(ByVal condition As Func(Of Object, Object), ByVal quoi As String)
-        Dim limite As Date = Now.AddSeconds(60)
-        Do Until CBool(SurOrdonnance(condition))
-            If Now > limite Then Throw New TimeoutException("pas venu : " & quoi & vbLf & Journal())
-            Thread.Sleep(200)
-        Loop
-    End Sub
-
-    ' L'écran d'ordonnance (300) ouvert, une ordonnance nouvelle, un médicament cherché et choisi par
-    ' Entrée, la voie choisie dans sa liste (CVoiePoso), 2 unités 3 fois pendant 5, la ligne posée par
-    ' Entrée, puis Enregistrer : rend la voie de la première ligne de l'ordonnance enregistrée, relue de
+    ' Une ordonnance nouvelle, le médicament cherché, la voie choisie dans sa liste (CVoiePoso), la
+    ' ligne posée, Enregistrer : rend la voie de la ligne de l'ordonnance enregistrée, relue de
     ' docu_data par DecompOrdo.
     Public Function OrdonnanceParVoie(ByVal recherche As String, ByVal voie As String) As String
         SurOrdonnance(Function(f)
                           appel_frm_outil(300)
                           Return Nothing
                       End Function)
-        JusquA(Function(f) f IsNot Nothing AndAlso f.Visible, "l'ordonnance")
         Nouvelle()
-        SurOrdonnance(Function(f) CallByName(f.TNom, "Text", CallType.Let, recherche))
-        JusquA(Function(f) f.lnom.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours, "la liste des médicaments")
-        Dim touche As Func(Of Control, Object) = Function(c) GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(Keys.Enter)})
-        SurOrdonnance(Function(f) touche(f.TNom))
-        JusquA(Function(f) f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0, "la posologie du médicament")
-        SurOrdonnance(Function(f)
-                          ' Une voie seule est montrée d'office (son numéro, sans son nom) : la choisir, c'est
-                          ' passer d'aucune voie à elle.
-                          f.CVoiePoso.SelectedIndex = -1
-                          f.CVoiePoso.SelectedIndex = f.CVoiePoso.FindStringExact(voie)
-                          f.CQuantitePoso.SelectedIndex = 0
-                          f.NbUnitePoso.Text = "2"
-                          f.NbFrequencePoso.Text = "3"
-                          f.CFrequencePoso.SelectedIndex = 0
-                          f.NbDureePoso.Text = "5"
-                          f.CDureePoso.SelectedIndex = 0
-                          touche(f.NbDureePoso)
-                          Return GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.BEnregistrer, New Object() {EventArgs.Empty})
-                      End Function)
+        Ordonnance(recherche, "2", "3", "5", voie)
         Return SurOrdonnance(Function(f)
                                  Dim relue As New TypeOrdonnance
                                  DecompOrdo(DeCompresseChaine(SelEnrNum(db_docu, "docu_data", OrdonnanceEnCours.NumOrdo).Fields("texte").Value), relue, patient)
