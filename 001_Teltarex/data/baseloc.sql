@@ -77,3 +77,6 @@ INSERT INTO "nomen_base" ("num", "nom", "detail", "montant", "montant_ss", "ccam
 -- med_posologie: row 1 is the new-posology line of the posology lists (enr_poso reads it before it inserts a
 -- posology), row 0 the control row; neither belongs to a drug, so no list shows them.
 INSERT INTO "med_posologie" ("num") VALUES (0), (1);
+-- pat_b_ald: the ALD lists of the patient's rights (frmiris); codeALD is the ALD's number in ../src/tables/ALD_CIM10.csv.
+INSERT INTO "pat_b_ald" ("num", "nom", "codeALD") VALUES (1, 'Insuffisance cardiaque grave', 5),
+  (2, 'Diabète de type 1 et diabète de type 2', 8), (3, 'Maladie d''Alzheimer et autres démences', 15), (4, 'Maladie de Parkinson', 16);
