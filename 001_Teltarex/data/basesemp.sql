@@ -150,3 +150,7 @@ INSERT INTO t08 (f0, f1, fb) VALUES ('100001', '1', '0');
 UPDATE t4b SET f8 = substr(f2, 1, instr(f2, ',') - 1), ff = '0', fg = '0', fj = '0';
 INSERT INTO t15 (f0, f1, f2) VALUES ('1', 'orale', '1');
 INSERT INTO t0a (f0, f1) VALUES ('100001', '1');
+-- t4n, the CIM-10 codes (f0 its number, f2 its name, f3 its code) that the patient's ALD lists by the codes of
+-- ../src/tables/ALD_CIM10.csv.
+INSERT INTO t4n (num, f0, f2, f3) VALUES (1, '1', 'Insuffisance cardiaque', 'I50'), (2, '2', 'Diabète sucré de type 1', 'E10'),
+  (3, '3', 'Diabète sucré de type 2', 'E11'), (4, '4', 'Maladie d''Alzheimer', 'G30'), (5, '5', 'Maladie de Parkinson', 'G20');
