@@ -1,7 +1,5 @@
 Option Strict Off
 
-Imports System.IO
-
 ''' <summary>
 ''' L'ALD d'un patient choisie par son code dans l'écran de ses droits (frmiris, onglet AMO - ALD),
 ''' dans Teltarex que le Pilote mène jusqu'à l'accueil, sans lecteur de cartes. Chaque attente a sa
@@ -33,13 +31,7 @@ Partial Public Class Pilote
         ' La table ALD - CIM-10 est lue près du programme lancé, ici le lanceur des tests.
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "tables"))
         File.Copy(Path.Combine(Dossier(), "tables", "ALD_CIM10.csv"), Path.Combine(Application.StartupPath, "tables", "ALD_CIM10.csv"), True)
-        CreerPuisRetrouverPatient(nom, prenom, "01/02/1970")
-        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
-        Dim fiche As Form = Fenetre("frmfpatient")
-        Noter("Clic sur securite")
-        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
-        AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
-        Dim f As Object = Fenetre("frmiris")
+        Dim f As Object = EcranDesDroits(nom, prenom)
         Dim choisi As String = SurLeFil("ALD 1", Function()
                                                       f.tabSesam.SelectedIndex = 1
                                                       Dim c As ComboBox = f.cald(0)

@@ -28,15 +28,20 @@ End Class
 
 Partial Public Class Pilote
 
-    ' Rend la colonne ssv de la fiche relue dans la base et le mode de la feuille de soins.
-    Public Function DroitsEnregistres(ByVal nom As String, ByVal prenom As String, ByVal numSS As String) As String()
+    ' Un patient fait à l'écran, puis « Sécu / Mutuelle » sur sa fiche : rend l'écran des droits.
+    Private Function EcranDesDroits(ByVal nom As String, ByVal prenom As String) As Object
         CreerPuisRetrouverPatient(nom, prenom, "01/02/1970")
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
         Dim fiche As Form = Fenetre("frmfpatient")
         Noter("Clic sur securite")
         SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
         AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
-        Dim f As Object = Fenetre("frmiris")
+        Return Fenetre("frmiris")
+    End Function
+
+    ' Rend la colonne ssv de la fiche relue dans la base et le mode de la feuille de soins.
+    Public Function DroitsEnregistres(ByVal nom As String, ByVal prenom As String, ByVal numSS As String) As String()
+        Dim f As Object = EcranDesDroits(nom, prenom)
         SurLeFil("saisie", Function()
                                f.t_num_ss.Text = numSS
                                Return Nothing
