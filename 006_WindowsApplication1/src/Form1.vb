@@ -826,6 +826,10 @@ Public Class Form1
         Close()
     End Sub
 
+    Private Sub AnnulerBt_Click(sender As Object, e As EventArgs) Handles AnnulerBt.Click
+        Close()
+    End Sub
+
     Private Sub serialCb_CheckedChanged(sender As Object, e As EventArgs) Handles serialCb.CheckedChanged
         refreshDevicesList()
     End Sub

@@ -98,4 +98,16 @@ Public Class ChoixLecteurTests
         Assert.That(Lire(galss, "CANAL1", "Index"), [Is].EqualTo("11"))
         Assert.That(Lire(galss, "CANAL2", "Index"), [Is].EqualTo("12"))
     End Sub
+
+    <Test>
+    Public Sub AnnulerFermeSansRienEcrire()
+        EcrireGalss(Canal(1, 1, "", "CPS", "Log_SV"))
+        Dim f As New WindowsApplication1.Form1()
+        f.Show()
+        Application.DoEvents()
+        CType(f.Controls.Find("AnnulerBt", True)(0), Button).PerformClick()
+        Application.DoEvents()
+        Assert.That(f.IsDisposed, "the window closes")
+        Assert.That(Lire(appIni, "general", "lecteurId"), [Is].EqualTo("ancien"))
+    End Sub
 End Class
