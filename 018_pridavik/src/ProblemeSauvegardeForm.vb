@@ -216,7 +216,7 @@ Public Class ProblemeSauvegardeForm
     Private Sub LecteursLocauxCb_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LecteursLocauxCb.CheckedChanged
 
         If LecteursLocauxCb.Checked Then
-            MessageBox.Show("", "attention, il est déconseillé d'effectuer une sauvegarde sur un dossier local")
+            MessageBox.Show("attention, il est déconseillé d'effectuer une sauvegarde sur un dossier local", "")
         End If
 
         ' The list is rebuilt because the filter above depends on this box.
