@@ -96,7 +96,7 @@ Module Module1
             Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
         End If
         ' The folder checked is the real Windows folder, wherever it is installed.
-        If File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows) & "\tcsoin.ini") Then
+        If File.Exists(DossierSpecial(System.Environment.SpecialFolder.Windows) & "\tcsoin.ini") Then
             maligne1 = "Fichier OK  C:\Windows\tcsoin.ini" & vbCrLf
             Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
         Else
@@ -119,7 +119,7 @@ Module Module1
         Dim resultat1 As Int32
         ' If the Windows copy of fisisv32.ini is absent, nothing is checked, written or reported,
         ' not even the VirtualStore copy.
-        If File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini") Then
+        If File.Exists(DossierSpecial(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini") Then
             ' fisisv32.ini de Windows
             ligneini1 = Space(255)
             ' This exit skips everything after it, including the Repdll repair. Without the
@@ -133,7 +133,7 @@ Module Module1
             val1 = ""
             ' The return value is the number of characters copied. It is 0 when the key is missing
             ' and also when it is present but empty, so both cases trigger the rewrite below.
-            resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
+            resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, DossierSpecial(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
             If resultat1 = 0 Then
                 ' La vache on a un pb on change le log vers Transcam dans fin de la loi
                 cle = dossiertranscam & "\fisisv32.log"
@@ -142,7 +142,7 @@ Module Module1
 
                 ' The roles of the variables are swapped here: val1 holds the key name and cle
                 ' holds the value, the log file path under dossiertranscam.
-                resultat1 = WritePrivateProfileString(section, val1, cle, System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
+                resultat1 = WritePrivateProfileString(section, val1, cle, DossierSpecial(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
                 tb.Text = tb.Text & "Correction du log de fisisv32 de windows avec " & dossiertranscam & "\fisisv32.log" & vbCrLf
             Else
                 tb.Text = tb.Text & "Log de fisisv32 de windows défini vers " & Mid(ligneini1, 1, resultat1) & vbCrLf
@@ -172,7 +172,7 @@ Module Module1
             section = "options"
             cle = "Repdll"
             val1 = ""
-            resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
+            resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, DossierSpecial(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
             ' Only the returned characters are compared. Any difference from the expected path,
             ' including a missing key (length 0), rewrites Repdll. For example, on a 64-bit system
             ' the expected value would be C:\Program Files (x86)\santesocial\fsv\1.40.13\lib.
@@ -182,7 +182,7 @@ Module Module1
                 cle = "Repdll"
                 section = "options"
 
-                resultat1 = WritePrivateProfileString(section, cle, val1, System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
+                resultat1 = WritePrivateProfileString(section, cle, val1, DossierSpecial(System.Environment.SpecialFolder.Windows) & "\fisisv32.ini")
                 tb.Text = tb.Text & "Correction du repertoire des librairies fisisv32 de windows avec " & dossierx86santesocial() & "\fsv\" & ssvVersion & "\lib" & vbCrLf
             End If
             ' fisisv32.ini de VirtualStore
@@ -299,9 +299,9 @@ Module Module1
 
         If Environment.Is64BitOperatingSystem Then
             '  est-ce que c'est du 64 bits
-            dossierx86santesocial = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFilesX86) & "\santesocial"
+            dossierx86santesocial = DossierSpecial(System.Environment.SpecialFolder.ProgramFilesX86) & "\santesocial"
         Else
-            dossierx86santesocial = System.Environment.GetFolderPath(System.Environment.SpecialFolder.ProgramFiles) & "\santesocial"
+            dossierx86santesocial = DossierSpecial(System.Environment.SpecialFolder.ProgramFiles) & "\santesocial"
         End If
     End Function
     ''' <summary>
@@ -310,7 +310,7 @@ Module Module1
     Public Function dossierprogdatasantesocial() As String
         ' This takes the first three characters of the Windows folder, the drive root. For
         ' example, C:\Windows gives C:\programdata\santesocial.
-        dossierprogdatasantesocial = Mid(System.Environment.GetFolderPath(System.Environment.SpecialFolder.Windows), 1, 3) & "programdata\santesocial"
+        dossierprogdatasantesocial = Mid(DossierSpecial(System.Environment.SpecialFolder.Windows), 1, 3) & "programdata\santesocial"
 
     End Function
     Public Function donnerdroits(ByVal dins As String) As Boolean
@@ -473,4 +473,9 @@ Module Module1
         controlerunfichier(dossier & "\fsv\" & ssvVersion & "\sts\tablesu.sts", tb)
         controlerunfichier(dossier & "\fsv\" & ssvVersion & "\dradavio.txt", tb)
     End Sub
+    ' Mono answers "" for the Windows and program folders: they are then the ones the environment names.
+    Public Function DossierSpecial(ByVal dossier As System.Environment.SpecialFolder) As String
+        DossierSpecial = System.Environment.GetFolderPath(dossier)
+        If DossierSpecial = "" Then DossierSpecial = System.Environment.GetEnvironmentVariable(If(dossier = System.Environment.SpecialFolder.Windows, "windir", If(dossier = System.Environment.SpecialFolder.ProgramFiles, "ProgramFiles", "ProgramFiles(x86)")))
+    End Function
 End Module

@@ -1,5 +1,5 @@
-' 014's job: Form1's Load runs the checks and shows their report. With Mono the Windows and
-' Program Files folders are empty names, so "\santesocial" and "\fisisv32.ini" lie on drive C:.
+' 014's job: Form1's Load runs the checks and shows their report. The Windows and Program Files
+' folders are those the run's environment names (env.sh), on drive C:.
 <TestFixture>
 Public Class ReportTests
     Private c As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c")
@@ -13,7 +13,7 @@ Public Class ReportTests
 
     <Test>
     Public Sub ReportsPresentMissingAndMisdatedFiles()
-        Dim lib1 As String = Path.Combine(c, "santesocial", "fsv", "1.40.13", "lib")
+        Dim lib1 As String = Path.Combine(c, "Program Files (x86)", "santesocial", "fsv", "1.40.13", "lib")
         Directory.CreateDirectory(lib1)
         File.WriteAllText(Path.Combine(lib1, "sgdw32.dll"), "x")
         File.WriteAllText(Path.Combine(lib1, "libEAY32.dll"), "x")
@@ -21,21 +21,34 @@ Public Class ReportTests
         File.WriteAllText(Path.Combine(lib1, "sjsw32.dll"), "x")
         File.SetLastWriteTime(Path.Combine(lib1, "sjsw32.dll"), New Date(2015, 1, 2))
         Dim text As String = Report()
-        StringAssert.Contains("Fichier OK \santesocial\fsv\1.40.13\lib\sgdw32.dll" & vbCrLf, text)
-        StringAssert.Contains("Fichier OK \santesocial\fsv\1.40.13\lib\libEAY32.dll Date contrôlée : 09/12/2008", text)
-        StringAssert.Contains("Date invalide pour Fichier \santesocial\fsv\1.40.13\lib\sjsw32.dll attendue : 02/05/2016 date du fichier : 02/01/2015", text)
-        StringAssert.Contains("Manque fichier \santesocial\fsv\1.40.13\lib\smcw32.dll", text)
+        StringAssert.Contains("Fichier OK C:\Program Files (x86)\santesocial\fsv\1.40.13\lib\sgdw32.dll" & vbCrLf, text)
+        StringAssert.Contains("Fichier OK C:\Program Files (x86)\santesocial\fsv\1.40.13\lib\libEAY32.dll Date contrôlée : 09/12/2008", text)
+        StringAssert.Contains("Date invalide pour Fichier C:\Program Files (x86)\santesocial\fsv\1.40.13\lib\sjsw32.dll attendue : 02/05/2016 date du fichier : 02/01/2015", text)
+        StringAssert.Contains("Manque fichier C:\Program Files (x86)\santesocial\fsv\1.40.13\lib\smcw32.dll", text)
+    End Sub
+
+    <Test>
+    Public Sub FindsTcsoinIniInTheWindowsFolder()
+        Directory.CreateDirectory(Path.Combine(c, "windows"))
+        File.WriteAllText(Path.Combine(c, "windows", "tcsoin.ini"), "[general]" & vbCrLf)
+        ' This check writes to the program's own window, Form1's default instance.
+        Dim formes As Object = GetType(Verifinstall.Form1).Assembly.GetType("Verifinstall.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Using f As Verifinstall.Form1 = CType(formes.GetType().GetProperty("Form1").GetValue(formes), Verifinstall.Form1)
+            f.Show()
+            StringAssert.Contains("Fichier OK  C:\Windows\tcsoin.ini", f.TextBox1.Text)
+        End Using
     End Sub
 
     <Test>
     Public Sub RedirectsTheFisisv32LogAndLibraryFolder()
         Directory.CreateDirectory(Path.Combine(c, "teltarex"))
-        File.WriteAllText(Path.Combine(c, "fisisv32.ini"), "[options]" & vbCrLf & "Repdll=c:\old" & vbCrLf)
+        Directory.CreateDirectory(Path.Combine(c, "windows"))
+        File.WriteAllText(Path.Combine(c, "windows", "fisisv32.ini"), "[options]" & vbCrLf & "Repdll=c:\old" & vbCrLf)
         Dim text As String = Report()
         StringAssert.Contains("Correction du log de fisisv32 de windows avec c:\Teltarex\fisisv32.log", text)
-        Dim ini As String = File.ReadAllText(Path.Combine(c, "fisisv32.ini"))
+        Dim ini As String = File.ReadAllText(Path.Combine(c, "windows", "fisisv32.ini"))
         StringAssert.Contains("fisisv32log=c:\Teltarex\fisisv32.log", ini)
-        StringAssert.Contains("Repdll=\santesocial\fsv\1.40.13\lib", ini)
+        StringAssert.Contains("Repdll=C:\Program Files (x86)\santesocial\fsv\1.40.13\lib", ini)
         StringAssert.Contains("Log de fisisv32 de windows défini vers c:\Teltarex\fisisv32.log", Report())
     End Sub
 End Class
