@@ -199,7 +199,7 @@ namespace DAO
                         break;
                     case TypeJeton.Mot:
                         if (j.Est("DISTINCTROW")) { k = Math.Max(k, Suivant(t, k) - 1); break; }
-                        if (Precede(t, k, ".") || Suit(t, k, "(")) { sb.Append(j.Texte); break; }
+                        if (Precede(t, k, ".") || Suit(t, k, "(") && !j.Est("MOD")) { sb.Append(j.Texte); break; }
                         if (ps.Contains(j.Texte)) { sb.Append('@').Append(NomParametre(j.Texte)); break; }
                         if (j.Est("True") || j.Est("Yes")) sb.Append("-1");
                         else if (j.Est("False") || j.Est("No")) sb.Append("0");
