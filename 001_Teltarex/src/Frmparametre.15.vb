@@ -29,6 +29,8 @@ Partial Friend Class Frmparametre
 
         EcritureFichierIni(item_data_combo(qualite(0)), "Feuille_de_soins", "qualite")
         EcritureFichierIni(ModeleCerfa.Checked, "Feuille_de_soins", "Cerfa")
+        EcritureFichierIni(Val(xoff_feuille_soins.Text), "Feuille_de_soins", "xoff")
+        EcritureFichierIni(Val(yoff_feuille_soins.Text), "Feuille_de_soins", "yoff")
 
         EcritureEtat("Ordonnance", 1)
         EcritureFichierIni(item_data_combo(zoom), "Ordonnance", "zoom")

@@ -95,10 +95,9 @@ Partial Friend Class Frmparametre
         SelItem(wfont.Size, taille(0), -1)
         SelItem(LecIniVal("Feuille_de_soins", "qualite", wvaldefaut, wvalnonrep), qualite(0), qualite(0).ListCount - 1)
 
-        ' Example: a stored vmargeg of 8505 shows as 10, since 8505 / 56.7 / 15 = 10; the format
-        ' keeps at most two decimals.
-        xoff_feuille_soins.Text = VB6.Format(CDbl(donfds.vmargeg) * 1 / 56.7 / 15, "###0.##")
-        yoff_feuille_soins.Text = VB6.Format(CDbl(donfds.vmargeh) * 1 / 56.7 / 15, "###0.##")
+        ' The offsets in mm that the care-sheet print reads (imprimanteTeltarex).
+        xoff_feuille_soins.Text = LecIniVal("Feuille_de_soins", "xoff", wvaldefaut, wvalnonrep)
+        yoff_feuille_soins.Text = LecIniVal("Feuille_de_soins", "yoff", wvaldefaut, wvalnonrep)
 
         ModeleCerfa.Checked = LecIniBool("Feuille_de_soins", "Cerfa", wvaldefaut, wvalnonrep)
 

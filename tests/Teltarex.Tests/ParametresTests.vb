@@ -22,6 +22,13 @@ Public Class ParametresTests
         Assert.That(p.Journal(), Does.Not.Contain("init_txt_licences"))
     End Sub
 
+    ' Onglet Editions : les réglages de la feuille de soins (en mm) tapés, Enregistrer ; Teltarex.ini
+    ' les garde là où l'impression de la feuille les lit, et l'écran rouvert les montre.
+    <Test>
+    Public Sub ReglagesDeLaFeuilleDeSoinsRelus()
+        Assert.That(p.ReglagesFeuilleDeSoins("12", "7"), [Is].EqualTo("12|7|12|7"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -30,6 +37,26 @@ Partial Public Class Pilote
         RepondreAuxMessages()
         Dim f As Form = Ecran(101, "Frmparametre")
         Return SurLeFil("licences", Function() f.Controls.Find("txt_licence", True)(0).Text)
+    End Function
+
+    ' Les réglages tapés, Enregistrer, les cases vidées, l'écran rouvert : rend les valeurs de
+    ' [Feuille_de_soins] xoff et yoff, puis celles de l'écran.
+    Public Function ReglagesFeuilleDeSoins(ByVal x As String, ByVal y As String) As String
+        RepondreAuxMessages()
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("réglages", Function()
+                                 f.xoff_feuille_soins.Text = x
+                                 f.yoff_feuille_soins.Text = y
+                                 Return Nothing
+                             End Function)
+        ClicJusquAuBout(f.enregistre)
+        SurLeFil("cases vidées", Function()
+                                     f.xoff_feuille_soins.Text = ""
+                                     f.yoff_feuille_soins.Text = ""
+                                     Return Nothing
+                                 End Function)
+        Ecran(101, "Frmparametre")
+        Return SurLeFil("relecture", Function() BasSysteme.LecIniVal("Feuille_de_soins", "xoff") & "|" & BasSysteme.LecIniVal("Feuille_de_soins", "yoff") & "|" & f.xoff_feuille_soins.Text & "|" & f.yoff_feuille_soins.Text)
     End Function
 
 End Class
