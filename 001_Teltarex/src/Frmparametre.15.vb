@@ -5,6 +5,9 @@ Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
 
 Partial Friend Class Frmparametre
 
+    ' La section du praticien dans fisisv32.ini, que lec_teltarex_dat_para a lue.
+    Private cleidentfac As String
+
     ''' <summary>
     ''' Ecrit dans Teltarex.ini les réglages que lec_teltarex_dat_para a chargés dans l'écran,
     ''' sous les mêmes sections et clés. Comme à la lecture, un contrôle absent est passé.
@@ -93,6 +96,19 @@ Partial Friend Class Frmparametre
         EcritureFichierIni(cbDegrade.Checked, "logiciel", "degradeDefaut")
         EcritureFichierIni(Val(TKLoupe.Text), "Affichage", "KLoupe")
         EcritureFichierIni(CheckPSC.Checked, "logiciel", "PSC")
+
+        ' Les options Sesam-Vitale, dans tcsoin.ini et fisisv32.ini où lec_teltarex_dat_para les lit.
+        Teleservices.declare32.WritePrivateProfileString("options", "tiersPayantAMO", CStr(CInt(tpamo.CheckState)), tcecini)
+        If rbtpCoord.Checked Or rbtpContrat.Checked Then Interface_entree_librairie.setOptionTpAcs(rbtpCoord.Checked)
+        For j = 0 To 3
+            If Option1(j).Checked Then Teleservices.declare32.WritePrivateProfileString("options", "oprecu", CStr(j), tcecini)
+            If j < 2 AndAlso optttx(j).Checked Then Teleservices.declare32.WritePrivateProfileString("options", "utittx", CStr(j), tcecini)
+            If j < 3 AndAlso OptionsLancement(j).Checked Then Teleservices.declare32.WritePrivateProfileString("general", "appelAuto_Adr", CStr(j), tcecini)
+        Next j
+        Teleservices.declare32.WritePrivateProfileString("options", "parcoursParDefaut", CStr(cbParcoursDefaut.SelectedIndex + 1), tcecini)
+        Teleservices.declare32.WritePrivateProfileString("tableausuivitierspayants", "moisChargement", tb_moisTP.Text, tcecini)
+        Teleservices.declare32.WritePrivateProfileString(cleidentfac, "telephone", TelTxt.Text, fisisv32ini)
+        Teleservices.declare32.WritePrivateProfileString(cleidentfac, "mail", MailTxt.Text, fisisv32ini)
     End Sub
 
     ' Police, taille et qualité d'un état (listes d'indice Index).

@@ -16,7 +16,6 @@ Partial Friend Class Frmparametre
 
         Dim j As Short
         Dim oprecu, utittx As Short
-        Dim cleidentfac As String
         Dim liste_prat As List(Of Teleservices.structures_publiques_generales.infoPraticien)
         Dim indexcourant As Integer
         Dim rstpraticien As DAO.Recordset

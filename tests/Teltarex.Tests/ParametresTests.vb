@@ -29,6 +29,14 @@ Public Class ParametresTests
         Assert.That(p.ReglagesFeuilleDeSoins("12", "7"), [Is].EqualTo("12|7|12|7"), p.Journal())
     End Sub
 
+    ' Onglet Options Sesam-Vitale : tiers payant AMO coché, le 2e choix du reçu, le 2e de
+    ' l'éditeur, le 1er parcours par défaut, Enregistrer ; tcsoin.ini les garde et l'écran rouvert
+    ' les montre.
+    <Test>
+    Public Sub OptionsSesamVitaleRelues()
+        Assert.That(p.OptionsSesamVitale(), [Is].EqualTo("1|1|1|1|True|True|True|0"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -57,6 +65,39 @@ Partial Public Class Pilote
                                  End Function)
         Ecran(101, "Frmparametre")
         Return SurLeFil("relecture", Function() BasSysteme.LecIniVal("Feuille_de_soins", "xoff") & "|" & BasSysteme.LecIniVal("Feuille_de_soins", "yoff") & "|" & f.xoff_feuille_soins.Text & "|" & f.yoff_feuille_soins.Text)
+    End Function
+
+    ' Les options choisies, Enregistrer, d'autres choisies, l'écran rouvert : rend tiersPayantAMO,
+    ' oprecu, utittx et parcoursParDefaut de tcsoin.ini, puis les choix de l'écran.
+    Public Function OptionsSesamVitale() As String
+        RepondreAuxMessages()
+        ' La bibliothèque a pris pour tcsoin.ini la ligne de commande du lanceur : celui de
+        ' C:\teltarex, comme quand Teltarex est lancé sans argument.
+        SurLeFil("tcsoin.ini", Function()
+                                   Teleservices.structures_publiques_generales.tcecini = Path.Combine(Dossier(), "tcsoin.ini")
+                                   Return Nothing
+                               End Function)
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("options", Function() Choisir(f, True, 1, 1, 0))
+        ClicJusquAuBout(f.enregistre)
+        SurLeFil("autres options", Function() Choisir(f, False, 3, 0, 2))
+        Ecran(101, "Frmparametre")
+        Return SurLeFil("relecture", Function()
+                                         Dim ini As String = Teleservices.structures_publiques_generales.tcecini
+                                         Dim l As New List(Of String)
+                                         For Each c As String() In {({"options", "tiersPayantAMO"}), ({"options", "oprecu"}), ({"options", "utittx"}), ({"options", "parcoursParDefaut"})}
+                                             l.Add(CStr(Teleservices.declare32.GetPrivateProfileint(c(0), c(1), -1, ini)))
+                                         Next
+                                         Return String.Join("|", l) & "|" & f.tpamo.Checked & "|" & f.Option1(1).Checked & "|" & f.optttx(1).Checked & "|" & f.cbParcoursDefaut.SelectedIndex
+                                     End Function)
+    End Function
+
+    Private Shared Function Choisir(ByVal f As Object, ByVal amo As Boolean, ByVal recu As Integer, ByVal editeur As Integer, ByVal parcours As Integer) As Object
+        f.tpamo.Checked = amo
+        f.Option1(recu).Checked = True
+        f.optttx(editeur).Checked = True
+        CType(f.Controls.Find("cbParcoursDefaut", True)(0), ComboBox).SelectedIndex = parcours
+        Return Nothing
     End Function
 
 End Class
