@@ -1,0 +1,103 @@
+Option Strict Off
+
+''' <summary>
+''' L'écran des paramètres (Personnalisation > Paramétrage, écran 101) dans Teltarex que le Pilote
+''' mène jusqu'à l'accueil. Chaque attente a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class ParametresTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' Les licences listent les médecins de numéro multiple de 100 (num MOD(100) = 0), sans message.
+    <Test>
+    Public Sub LicencesListees()
+        Dim licences As String = p.LicencesListees()
+        Assert.That(licences, Does.StartWith("DEMONSTRATION Docteur"), p.Journal())
+        Assert.That(p.Journal(), Does.Not.Contain("init_txt_licences"))
+    End Sub
+
+    ' Onglet Editions : les réglages de la feuille de soins (en mm) tapés, Enregistrer ; Teltarex.ini
+    ' les garde là où l'impression de la feuille les lit, et l'écran rouvert les montre.
+    <Test>
+    Public Sub ReglagesDeLaFeuilleDeSoinsRelus()
+        Assert.That(p.ReglagesFeuilleDeSoins("12", "7"), [Is].EqualTo("12|7|12|7"), p.Journal())
+    End Sub
+
+    ' Onglet Options Sesam-Vitale : tiers payant AMO coché, le 2e choix du reçu, le 2e de
+    ' l'éditeur, le 1er parcours par défaut, Enregistrer ; tcsoin.ini les garde et l'écran rouvert
+    ' les montre.
+    <Test>
+    Public Sub OptionsSesamVitaleRelues()
+        Assert.That(p.OptionsSesamVitale(), [Is].EqualTo("1|1|1|1|True|True|True|0"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    Public Function LicencesListees() As String
+        RepondreAuxMessages()
+        Dim f As Form = Ecran(101, "Frmparametre")
+        Return SurLeFil("licences", Function() f.Controls.Find("txt_licence", True)(0).Text)
+    End Function
+
+    ' Les réglages tapés, Enregistrer, les cases vidées, l'écran rouvert : rend les valeurs de
+    ' [Feuille_de_soins] xoff et yoff, puis celles de l'écran.
+    Public Function ReglagesFeuilleDeSoins(ByVal x As String, ByVal y As String) As String
+        RepondreAuxMessages()
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("réglages", Function()
+                                 f.xoff_feuille_soins.Text = x
+                                 f.yoff_feuille_soins.Text = y
+                                 Return Nothing
+                             End Function)
+        ClicJusquAuBout(f.enregistre)
+        SurLeFil("cases vidées", Function()
+                                     f.xoff_feuille_soins.Text = ""
+                                     f.yoff_feuille_soins.Text = ""
+                                     Return Nothing
+                                 End Function)
+        Ecran(101, "Frmparametre")
+        Return SurLeFil("relecture", Function() BasSysteme.LecIniVal("Feuille_de_soins", "xoff") & "|" & BasSysteme.LecIniVal("Feuille_de_soins", "yoff") & "|" & f.xoff_feuille_soins.Text & "|" & f.yoff_feuille_soins.Text)
+    End Function
+
+    ' Les options choisies, Enregistrer, d'autres choisies, l'écran rouvert : rend tiersPayantAMO,
+    ' oprecu, utittx et parcoursParDefaut de tcsoin.ini, puis les choix de l'écran.
+    Public Function OptionsSesamVitale() As String
+        RepondreAuxMessages()
+        ' La bibliothèque a pris pour tcsoin.ini la ligne de commande du lanceur : celui de
+        ' C:\teltarex, comme quand Teltarex est lancé sans argument.
+        SurLeFil("tcsoin.ini", Function()
+                                   Teleservices.structures_publiques_generales.tcecini = Path.Combine(Dossier(), "tcsoin.ini")
+                                   Return Nothing
+                               End Function)
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("options", Function() Choisir(f, True, 1, 1, 0))
+        ClicJusquAuBout(f.enregistre)
+        SurLeFil("autres options", Function() Choisir(f, False, 3, 0, 2))
+        Ecran(101, "Frmparametre")
+        Return SurLeFil("relecture", Function()
+                                         Dim ini As String = Teleservices.structures_publiques_generales.tcecini
+                                         Dim l As New List(Of String)
+                                         For Each c As String() In {({"options", "tiersPayantAMO"}), ({"options", "oprecu"}), ({"options", "utittx"}), ({"options", "parcoursParDefaut"})}
+                                             l.Add(CStr(Teleservices.declare32.GetPrivateProfileint(c(0), c(1), -1, ini)))
+                                         Next
+                                         Return String.Join("|", l) & "|" & f.tpamo.Checked & "|" & f.Option1(1).Checked & "|" & f.optttx(1).Checked & "|" & f.cbParcoursDefaut.SelectedIndex
+                                     End Function)
+    End Function
+
+    Private Shared Function Choisir(ByVal f As Object, ByVal amo As Boolean, ByVal recu As Integer, ByVal editeur As Integer, ByVal parcours As Integer) As Object
+        f.tpamo.Checked = amo
+        f.Option1(recu).Checked = True
+        f.optttx(editeur).Checked = True
+        CType(f.Controls.Find("cbParcoursDefaut", True)(0), ComboBox).SelectedIndex = parcours
+        Return Nothing
+    End Function
+
+End Class
