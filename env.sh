@@ -4,6 +4,9 @@ TOP="$(cd "$(dirname "${BASH_SOURCE[0]}")" && pwd)"
 NATIVE="$TOP/stubs/native/lib"
 export WIN_DRIVE_ROOT="${WIN_DRIVE_ROOT:-$TOP/.run/root}"
 mkdir -p "$WIN_DRIVE_ROOT/c"
+# Mono's own registry (Microsoft.Win32.Registry): the key of the .NET 4.8 that Mono implements.
+export MONO_REGISTRY_PATH="$TOP/.run/mono-registry"; K="$MONO_REGISTRY_PATH/LocalMachine/software/microsoft/net framework setup/ndp/v4/full"
+[ -f "$K/values.xml" ] || { mkdir -p "$K"; printf '<values>\n<value name="Release" type="int">528040</value>\n</values>\n' > "$K/values.xml"; }
 export LD_LIBRARY_PATH="$NATIVE${LD_LIBRARY_PATH:+:$LD_LIBRARY_PATH}"
 RUNENV=(env)
 # Mono takes the profile folders (AppData) from the XDG variables: Windows-style folders on drive C:,
