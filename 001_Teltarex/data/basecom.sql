@@ -122,6 +122,8 @@ CREATE TABLE "ssv_regime_caisse_centre" ("num" INTEGER PRIMARY KEY AUTOINCREMENT
 CREATE UNIQUE INDEX "ssv_regime_caisse_centre.num" ON "ssv_regime_caisse_centre" ("num");
 CREATE INDEX "ssv_regime_caisse_centre.num_regime" ON "ssv_regime_caisse_centre" ("num_regime");
 CREATE INDEX "ssv_regime_caisse_centre.num_regime-num_caisse-num_centre" ON "ssv_regime_caisse_centre" ("num_regime", "num_caisse", "num_centre");
+CREATE TABLE "ssv_centre_service_AMC" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '');
+CREATE UNIQUE INDEX "ssv_centre_service_AMC.num" ON "ssv_centre_service_AMC" ("num");
 CREATE TABLE "ssv_zone_tarif_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "code_convention" SHORT DEFAULT 0, "code_zone" SHORT DEFAULT 0);
 CREATE UNIQUE INDEX "ssv_zone_tarif_base.num" ON "ssv_zone_tarif_base" ("num");
 CREATE INDEX "ssv_zone_tarif_base.code_convention-code_zone" ON "ssv_zone_tarif_base" ("code_convention", "code_zone");
@@ -270,6 +272,8 @@ INSERT INTO __dao_meta VALUES
   ('ssv_regime_base', '', 'reparation', 3, 0),
   ('ssv_regime_caisse_centre', 'i:num', 'Primary', 1, -1),
   ('ssv_regime_caisse_centre', '', 'reparation', 3, 0),
+  ('ssv_centre_service_AMC', 'i:num', 'Primary', 1, -1),
+  ('ssv_centre_service_AMC', '', 'reparation', 3, 0),
   ('ssv_zone_tarif_base', 'i:num', 'Primary', 1, -1),
   ('ssv_zone_tarif_base', '', 'reparation', 3, 0),
   ('ssv_zone_ik_base', 'i:num', 'Primary', 1, -1),

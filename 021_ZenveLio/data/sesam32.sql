@@ -134,3 +134,60 @@ ALTER TABLE specialites ADD COLUMN "ouvratp" BIT DEFAULT 0;
 -- The acts subject to prior approval (the care sheet's "Entente préalable" reads it for each NGAP act); the referential
 -- that fills it is not here: no act is listed, the chosen approval then goes on every line.
 CREATE TABLE "entente" ("codeprestation" TEXT(5) COLLATE NOCASE, "coefficient" DOUBLE, "specialite" SHORT);
+-- The signed and unsigned blocks of each stored care sheet (stockage_FSE, by SFSE_CODE_STOCK = SDES_CODE) and
+-- the tariff formulas of its acts (stockage_STS); the sending, the archive and the purge read them.
+CREATE TABLE "stockage_FSE" ("SFSE_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "SFSE_CODE_STOCK" LONG, "SFSE_SIGNEE" BIT DEFAULT 0,
+  "SFSE_SSVBLOC" MEMO COLLATE NOCASE);
+CREATE INDEX "stockage_FSE.SFSE_CODE_STOCK" ON "stockage_FSE" ("SFSE_CODE_STOCK");
+CREATE TABLE "stockage_STS" ("SSTS_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "SSTS_CODE_STOCK" LONG, "SSTS_TYPE" TEXT(1) COLLATE NOCASE,
+  "SSTS_SSVBLOC" MEMO COLLATE NOCASE);
+-- A lot's number of sendings (the lots' list tells a first sending from a resending by it).
+ALTER TABLE ENVOI_LOT ADD COLUMN "NB_TRANS" SHORT DEFAULT 0;
+-- The return files received (RECEPTION_ARL: mailbox, file, its path), the acknowledgements read from them
+-- (ARL, one row a lot, joined to ENVOI_LOT by ENV_CODE_ARL) and the processing errors of lots and care
+-- sheets (ERREURS_RSP, the "messages de service" screen). Empty at the start.
+CREATE TABLE "RECEPTION_ARL" ("REC_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "REC_CODEBAL" TEXT(50) COLLATE NOCASE,
+  "REC_NOM_FICHIER" TEXT(255) COLLATE NOCASE, "REC_CHEMIN_FICHIER" TEXT(255) COLLATE NOCASE, "REC_DATE_RECEPT" DATETIME);
+CREATE INDEX "RECEPTION_ARL.REC_CODEBAL" ON "RECEPTION_ARL" ("REC_CODEBAL", "REC_NOM_FICHIER");
+CREATE TABLE "ARL" ("ARL_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "ARL_CODE_RECEPTION" LONG, "ARL_NUMERO" LONG, "ARL_DATE_CREATION" DATETIME,
+  "ARL_TYPE_EMETTEUR" SHORT, "ARL_EMETTEUR" TEXT(50) COLLATE NOCASE, "ARL_NO_DESTINATAIRE" TEXT(50) COLLATE NOCASE, "ARL_NO_LOT" LONG,
+  "ARL_DATE_RECEPT" DATETIME, "ARL_TYPE_CODE_TRAIT" TEXT(10) COLLATE NOCASE, "ARL_CODE_TRAIT" TEXT(50) COLLATE NOCASE,
+  "ARL_LIBELLE_TRAIT" TEXT(255) COLLATE NOCASE, "ARL_LOT_MAJ" BIT DEFAULT 0, "ARL_FSE_MAJ" BIT DEFAULT 0);
+CREATE INDEX "ARL.ARL_CODE_RECEPTION" ON "ARL" ("ARL_CODE_RECEPTION");
+CREATE TABLE "ERREURS_RSP" ("ERSP_IDENT" INTEGER PRIMARY KEY AUTOINCREMENT, "ERSP_DATE_RSP" DATETIME, "ERSP_NO_FSE" LONG,
+  "ERSP_NO_LOT" TEXT(30) COLLATE NOCASE, "ERSP_NO_LOT_RSP" TEXT(30) COLLATE NOCASE, "ERSP_NO_LOT_TRANS" TEXT(30) COLLATE NOCASE,
+  "ERSP_LIBELLE" TEXT(255) COLLATE NOCASE, "ERSP_REMARQUES" MEMO COLLATE NOCASE, "ERSP_CODEBAL" TEXT(50) COLLATE NOCASE,
+  "ERSP_NOM_FICHIER" TEXT(255) COLLATE NOCASE, "ERSP_CHEMIN_FICHIER" TEXT(255) COLLATE NOCASE, "ERSP_CORRIGEE" BIT DEFAULT 0,
+  "ERSP_DATE_CORR" DATETIME, "ERSP_SIGNALEE" BIT DEFAULT 0, "ERSP_DATE_SIGN" DATETIME);
+-- The payments of each care sheet (paiements: the patient's, and the third-party shares still due, "Suivi des
+-- Tiers Payant"), the acts billed (actes, the acts' statistics) and the payment returns read from the RSP
+-- files (retourpaiements, one row a paid line, identRSP = REC_CODE). Empty at the start.
+CREATE TABLE "paiements" ("identpaiement" LONG, "nofse" LONG, "novisite" LONG, "identps" LONG, "identpatient" LONG,
+  "patient" TEXT(255) COLLATE NOCASE, "payeur" TEXT(50) COLLATE NOCASE, "banquepayeur" TEXT(50) COLLATE NOCASE,
+  "montantpaye" DOUBLE, "montantdu" DOUBLE, "montanttotal" DOUBLE, "devise" TEXT(1) COLLATE NOCASE, "hp" TEXT(1) COLLATE NOCASE,
+  "modereglement" TEXT(2) COLLATE NOCASE, "typetierspayant" TEXT(4) COLLATE NOCASE, "remisenbanque" TEXT(50) COLLATE NOCASE,
+  "datefds" DATETIME, "datepaiement" DATETIME, "datevisite" DATETIME);
+CREATE INDEX "paiements.nofse" ON "paiements" ("nofse");
+CREATE TABLE "actes" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "nofse" LONG, "DateFSE" DATETIME, "IdPS" LONG, "idpatient" LONG,
+  "Prestation" TEXT(5) COLLATE NOCASE, "prixacte" DOUBLE, "monnaie" TEXT(1) COLLATE NOCASE, "coefficient" DOUBLE, "quantite" SHORT,
+  "diviseur" SHORT, "patient" TEXT(255) COLLATE NOCASE);
+CREATE INDEX "actes.nofse" ON "actes" ("nofse");
+CREATE TABLE "retourpaiements" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "identRSP" LONG, "fsecreation" LONG, "facture" TEXT(50) COLLATE NOCASE,
+  "datecreation" DATETIME, "dernieredate" DATETIME, "nompatient" TEXT(50) COLLATE NOCASE, "prenompatient" TEXT(50) COLLATE NOCASE,
+  "regimeemetteur" TEXT(2) COLLATE NOCASE, "caisseemetteur" TEXT(3) COLLATE NOCASE, "centreemetteur" TEXT(4) COLLATE NOCASE,
+  "numeroemetteur" TEXT(20) COLLATE NOCASE, "archivage" TEXT(50) COLLATE NOCASE, "destinataire" TEXT(50) COLLATE NOCASE,
+  "datecomptable" DATETIME, "libellevir1" TEXT(255) COLLATE NOCASE, "libellevir2" TEXT(255) COLLATE NOCASE, "payeur" TEXT(50) COLLATE NOCASE,
+  "typeretour" TEXT(10) COLLATE NOCASE, "lieuexecution" TEXT(10) COLLATE NOCASE, "complementfacture" TEXT(10) COLLATE NOCASE,
+  "lot" TEXT(20) COLLATE NOCASE, "datecreationlot" DATETIME, "typefacturePS" TEXT(10) COLLATE NOCASE, "datefacturation" DATETIME,
+  "traitementAMC" TEXT(10) COLLATE NOCASE, "Natureass" TEXT(10) COLLATE NOCASE, "immatass" TEXT(15) COLLATE NOCASE,
+  "cleimmatass" TEXT(2) COLLATE NOCASE, "nomass" TEXT(50) COLLATE NOCASE, "nomusageass" TEXT(50) COLLATE NOCASE,
+  "prenomass" TEXT(50) COLLATE NOCASE, "NIRindiv" TEXT(15) COLLATE NOCASE, "cleNIRindiv" TEXT(2) COLLATE NOCASE,
+  "bendnaiss" TEXT(10) COLLATE NOCASE, "benrnaiss" TEXT(10) COLLATE NOCASE, "bennom" TEXT(50) COLLATE NOCASE,
+  "benprenom" TEXT(50) COLLATE NOCASE, "benunitegest" TEXT(10) COLLATE NOCASE, "Dateprescription" DATETIME, "datedessoins" DATETIME,
+  "montantact" DOUBLE, "montantsup" DOUBLE, "depense" DOUBLE, "mtamodemande" DOUBLE, "mtamcdemande" DOUBLE, "tpcomp" DOUBLE,
+  "mtcomp" DOUBLE, "basecomp" DOUBLE, "tcalsace" TEXT(1) COLLATE NOCASE, "mtalsace" DOUBLE, "AMCDEST" TEXT(10) COLLATE NOCASE,
+  "IDENTAMC" TEXT(15) COLLATE NOCASE, "montantdu" DOUBLE, "montantpaye" DOUBLE, "typetierspayant" TEXT(4) COLLATE NOCASE,
+  "detlibelle" TEXT(80) COLLATE NOCASE, "detperiode" TEXT(1) COLLATE NOCASE, "detdeb" TEXT(8) COLLATE NOCASE, "detfin" TEXT(8) COLLATE NOCASE,
+  "detcodif" TEXT(5) COLLATE NOCASE, "retourtraite" TEXT(1) COLLATE NOCASE, "devise" TEXT(1) COLLATE NOCASE, "remarques" MEMO COLLATE NOCASE);
+CREATE INDEX "retourpaiements.identRSP" ON "retourpaiements" ("identRSP");
+CREATE INDEX "retourpaiements.fsecreation" ON "retourpaiements" ("fsecreation");
