@@ -353,11 +353,24 @@ INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, nu
   num_specialite, secteur, zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins)
   VALUES (100, 'DEMONSTRATION', 'Docteur', 'DD', '', '1 rue de la Santé' || char(13, 10) || '75000 PARIS', 0, 'Démo', '-1', 'Démo', 'Démo',
   1, 1, 0, 0, '0', -1, -1);
+-- The other doctors the demonstration selects (maj_numero_teltarex: the edition of the demonstration is the
+-- hundred of the doctor's num: 100 edition 4, 200 3, 300 1, 400 2, 500 0, 600 -1; "Simuler la présence d'un lecteur
+-- de carte Sesam Vitale" selects 300), the same doctor under his other editions, with the same access code.
+INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, num_compte, num_radiation, code, code_2035,
+  num_specialite, secteur, zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins)
+  SELECT n, nom, 'Docteur ' || n, initiale, situation, adr, annule, num_compte, num_radiation, code, code_2035, num_specialite, secteur,
+  zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins FROM medecin_base, (SELECT 200 AS n UNION SELECT 300 UNION SELECT 400
+  UNION SELECT 500 UNION SELECT 600) WHERE num = 100;
 
 -- SESAM-Vitale reference rows the start and the patient file read.
 INSERT INTO ssv_specialite_base (num, nom, cps_valide, num_specialite) VALUES
   (1, 'Médecine générale', -1, 1), (22, 'Médecin généraliste (SESAM)', -1, 22), (24, 'Infirmier', -1, 24), (26, 'Masseur kinésithérapeute', -1, 26);
-INSERT INTO ssv_regime_base (num, nom, phase) VALUES (1, 'Régime général', 1), (2, 'Régime agricole', 1), (3, 'Indépendants', 1), (8, 'Mines', 1), (91, 'Mutuelle générale de l''Education nationale', 1);
+-- The regimes offered (phase True: the rights screen and the message to an organism list them), and their
+-- organisms (fund and centre; row 0 gives the label of a fund not listed).
+INSERT INTO ssv_regime_base (num, nom, phase) VALUES (1, 'Régime général', -1), (2, 'Régime agricole', -1), (3, 'Indépendants', -1), (8, 'Mines', -1), (91, 'Mutuelle générale de l''Education nationale', -1);
+INSERT INTO ssv_regime_caisse_centre (num, num_regime, num_caisse, num_centre, num_organisme, num_informatique, libelle) VALUES
+  (0, 0, 0, 0, '', '', ''), (1, 1, 751, 0, '751', '1', 'CPAM de Paris'), (2, 1, 921, 0, '921', '1', 'CPAM des Hauts-de-Seine'),
+  (3, 2, 751, 0, '751', '2', 'MSA d''Ile-de-France');
 INSERT INTO ssv_qualite_base (num, nom, phase) VALUES (0, 'Assuré', 1), (1, 'Ascendant, descendant, collatéraux', 1), (2, 'Conjoint', 1), (6, 'Enfant', 1);
 -- The rights screen (frmiris) lists them: treatment indicators of the complementary (the codes the
 -- library sets: 00, 01, 02, 62) and the STS code it sets (U).

@@ -191,3 +191,40 @@ CREATE TABLE "retourpaiements" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "iden
   "detcodif" TEXT(5) COLLATE NOCASE, "retourtraite" TEXT(1) COLLATE NOCASE, "devise" TEXT(1) COLLATE NOCASE, "remarques" MEMO COLLATE NOCASE);
 CREATE INDEX "retourpaiements.identRSP" ON "retourpaiements" ("identRSP");
 CREATE INDEX "retourpaiements.fsecreation" ON "retourpaiements" ("fsecreation");
+-- The template's acts in the referential: their nomenclature (prestations), their rules (prestadiv: natures of
+-- insurance allowed, O/N, and the theoretical rates; prestaqual: qualities of the beneficiary and expense
+-- qualifiers allowed) and their Social Security price for every specialty (prixprestE, numero: the price's
+-- number). The sheet's S.S. tariff is the price, its rate the theoretical rate of the patient's regime.
+ALTER TABLE prestations ADD COLUMN "libelle" TEXT(255) COLLATE NOCASE;
+ALTER TABLE prestations ADD COLUMN "forcage" TEXT(10) COLLATE NOCASE;
+ALTER TABLE prixprestE ADD COLUMN "numero" LONG;
+CREATE TABLE "prestadiv" ("codeprestation" TEXT(10) COLLATE NOCASE, "actnatass" TEXT(1) COLLATE NOCASE, "actnatasm" TEXT(1) COLLATE NOCASE,
+  "actnatasat" TEXT(1) COLLATE NOCASE, "prescription" TEXT(1) COLLATE NOCASE, "coefficient" TEXT(1) COLLATE NOCASE, "coefmin" SINGLE,
+  "coefmax" SINGLE, "inddepl" TEXT(1) COLLATE NOCASE, "majnuit" TEXT(1) COLLATE NOCASE, "trtheorRGA" SINGLE, "TRtheorAMPIN3" SINGLE,
+  "TRtheorAMPI" SINGLE, "trtheorCRPCEN" SINGLE, "SDSMG" BIT DEFAULT 0, "actnatassmg" BIT DEFAULT 0);
+CREATE INDEX "prestadiv.codeprestation" ON "prestadiv" ("codeprestation");
+CREATE TABLE "prestaqual" ("codeprestation" TEXT(10) COLLATE NOCASE, "assure" BIT DEFAULT 0, "conjoint" BIT DEFAULT 0,
+  "conjointdivorce" BIT DEFAULT 0, "concubin" BIT DEFAULT 0, "conjointsepare" BIT DEFAULT 0, "conjointveuf" BIT DEFAULT 0,
+  "enfant" BIT DEFAULT 0, "collateral" BIT DEFAULT 0, "autreayantdroit" BIT DEFAULT 0, "actegratuit" BIT DEFAULT 0,
+  "entente" BIT DEFAULT 0, "exigence" BIT DEFAULT 0, "nonremb" BIT DEFAULT 0, "deplanp" BIT DEFAULT 0, "da" BIT DEFAULT 0,
+  "dm" BIT DEFAULT 0, "daed" BIT DEFAULT 0, "dmde" BIT DEFAULT 0, "ageminm" SHORT, "agemina" SHORT, "agemaxm" SHORT, "agemaxa" SHORT,
+  "T2Bis_NC_BS_CMU_ACS" SHORT, "T2Bis_NC_BS_Autres" SHORT, "T2Bis_S1_Contrat_Optam" SHORT, "T2Bis_S1_Contrat_Aucun" SHORT,
+  "T2Bis_S2_Contrat_Optam" SHORT, "T2Bis_S2_Contrat_Aucun_BS_CMU_ACS" SHORT, "T2Bis_S2_Contrat_Aucun_BS_Autres" SHORT);
+CREATE INDEX "prestaqual.codeprestation" ON "prestaqual" ("codeprestation");
+-- The acts the replacing practitioners may not bill and the exemptions of the care pathway (T153): none.
+CREATE TABLE "T153" ("prestation" TEXT(10) COLLATE NOCASE, "acteCCAM" TEXT(13) COLLATE NOCASE, "justifexo" TEXT(2) COLLATE NOCASE,
+  "natureassu" TEXT(1) COLLATE NOCASE);
+INSERT INTO prestations (code, libelle, Type, typenomenclature, groupefonctgeneral, groupefonctdetail, codageaffine, nonsoumisemtm) VALUES
+  ('C', 'Consultation', 'A', 'NGAP', '', '', 0, 0), ('G', 'Consultation de médecine générale', 'A', 'NGAP', '', '', 0, 0),
+  ('V', 'Visite', 'A', 'NGAP', '', '', 0, 0), ('CS', 'Consultation spécialiste', 'A', 'NGAP', '', '', 0, 0);
+INSERT INTO prestadiv (codeprestation, actnatass, actnatasm, actnatasat, prescription, coefficient, inddepl, majnuit, trtheorRGA, TRtheorAMPIN3,
+  TRtheorAMPI, trtheorCRPCEN) VALUES ('C', 'O', 'O', 'O', 'N', 'N', 'N', 'O', 70, 70, 70, 70), ('G', 'O', 'O', 'O', 'N', 'N', 'N', 'O', 70, 70, 70, 70),
+  ('V', 'O', 'O', 'O', 'N', 'N', 'O', 'O', 70, 70, 70, 70), ('CS', 'O', 'O', 'O', 'N', 'N', 'N', 'O', 70, 70, 70, 70);
+INSERT INTO prestaqual (codeprestation, assure, conjoint, conjointdivorce, concubin, conjointsepare, conjointveuf, enfant, collateral,
+  autreayantdroit, actegratuit, entente, exigence, nonremb, deplanp, da, dm, daed, dmde)
+  SELECT code, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1 FROM prestations;
+INSERT INTO prixprestE (numero, prestation, specia, zonetarif, convention, debutvalid, finvalid, prixconv, prixauto, Majordjf, Majornuit) VALUES
+  (1, 'C', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 25, 25, 0, 0),
+  (2, 'G', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
+  (3, 'V', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
+  (4, 'CS', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0);
