@@ -103,7 +103,7 @@ CREATE UNIQUE INDEX "ssv_prestation_base.num" ON "ssv_prestation_base" ("num");
 CREATE INDEX "ssv_prestation_base.nom" ON "ssv_prestation_base" ("nom");
 INSERT INTO "ssv_prestation_base" ("num", "datefin_ssv") VALUES (0, '1900-01-01 00:00:00'), (1, '1900-01-01 00:00:00');
 CREATE INDEX "ssv_prestation_base.num_specialite-num_prestation" ON "ssv_prestation_base" ("num_specialite", "num_prestation");
-CREATE TABLE "ssv_specialite_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "cps_valide" BIT DEFAULT 0, "date_ssv" DATETIME, "num_prestation" LONG DEFAULT 0, "num_specialite" SHORT DEFAULT 0, "nuit_av" TEXT(255) COLLATE NOCASE DEFAULT '', "nuit_ap" TEXT(255) COLLATE NOCASE DEFAULT '', "dimanche_av" TEXT(255) COLLATE NOCASE DEFAULT '', "dimanche_ap" TEXT(255) COLLATE NOCASE DEFAULT '');
+CREATE TABLE "ssv_specialite_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "cps_valide" BIT DEFAULT 0, "date_ssv" DATETIME, "num_prestation" LONG DEFAULT 0, "num_specialite" SHORT DEFAULT 0, "nuit_av" LONG DEFAULT 0, "nuit_ap" LONG DEFAULT 0, "dimanche_av" LONG DEFAULT 0, "dimanche_ap" LONG DEFAULT 0);
 CREATE UNIQUE INDEX "ssv_specialite_base.num" ON "ssv_specialite_base" ("num");
 CREATE INDEX "ssv_specialite_base.nom" ON "ssv_specialite_base" ("nom");
 CREATE INDEX "ssv_specialite_base.num_specialite-num_prestation" ON "ssv_specialite_base" ("num_specialite", "num_prestation");
@@ -115,7 +115,7 @@ CREATE TABLE "ssv_remboursement_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, 
 CREATE UNIQUE INDEX "ssv_remboursement_base.num" ON "ssv_remboursement_base" ("num");
 CREATE TABLE "ssv_remboursement_base_aux" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "num_prestation" LONG DEFAULT 0, "num_regime" LONG DEFAULT 0, "taux" DOUBLE DEFAULT 0);
 CREATE UNIQUE INDEX "ssv_remboursement_base_aux.num" ON "ssv_remboursement_base_aux" ("num");
-CREATE TABLE "ssv_regime_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "phase" SHORT DEFAULT 0, "perso" BIT DEFAULT 0, "type_destinataire" SHORT DEFAULT 0);
+CREATE TABLE "ssv_regime_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "phase" SHORT DEFAULT 0, "perso" BIT DEFAULT 0, "type_destinataire" TEXT(255) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "ssv_regime_base.num" ON "ssv_regime_base" ("num");
 CREATE INDEX "ssv_regime_base.nom" ON "ssv_regime_base" ("nom");
 CREATE TABLE "ssv_regime_caisse_centre" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_regime" LONG DEFAULT 0, "num_caisse" LONG DEFAULT 0, "num_centre" LONG DEFAULT 0, "num_organisme" TEXT(255) COLLATE NOCASE DEFAULT '', "num_informatique" TEXT(255) COLLATE NOCASE DEFAULT '', "libelle" TEXT(255) COLLATE NOCASE DEFAULT '', "message" MEMO COLLATE NOCASE DEFAULT '');
@@ -363,11 +363,13 @@ INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, nu
   UNION SELECT 500 UNION SELECT 600) WHERE num = 100;
 
 -- SESAM-Vitale reference rows the start and the patient file read.
-INSERT INTO ssv_specialite_base (num, nom, cps_valide, num_specialite) VALUES
-  (1, 'Médecine générale', -1, 1), (22, 'Médecin généraliste (SESAM)', -1, 22), (24, 'Infirmier', -1, 24), (26, 'Masseur kinésithérapeute', -1, 26);
+-- (their night and Sunday supplements in cents, before and after date_ssv)
+INSERT INTO ssv_specialite_base (num, nom, cps_valide, num_specialite, date_ssv) VALUES
+  (1, 'Médecine générale', -1, 1, '1900-01-01 00:00:00'), (22, 'Médecin généraliste (SESAM)', -1, 22, '1900-01-01 00:00:00'),
+  (24, 'Infirmier', -1, 24, '1900-01-01 00:00:00'), (26, 'Masseur kinésithérapeute', -1, 26, '1900-01-01 00:00:00');
 -- The regimes offered (phase True: the rights screen and the message to an organism list them), and their
--- organisms (fund and centre; row 0 gives the label of a fund not listed).
-INSERT INTO ssv_regime_base (num, nom, phase) VALUES (1, 'Régime général', -1), (2, 'Régime agricole', -1), (3, 'Indépendants', -1), (8, 'Mines', -1), (91, 'Mutuelle générale de l''Education nationale', -1);
+-- organisms (fund and centre; row 0 gives the label of a fund not listed). Row 0 of each: the set-up screen's "new" entry.
+INSERT INTO ssv_regime_base (num, nom, phase) VALUES (0, '', 0), (1, 'Régime général', -1), (2, 'Régime agricole', -1), (3, 'Indépendants', -1), (8, 'Mines', -1), (91, 'Mutuelle générale de l''Education nationale', -1);
 INSERT INTO ssv_regime_caisse_centre (num, num_regime, num_caisse, num_centre, num_organisme, num_informatique, libelle) VALUES
   (0, 0, 0, 0, '', '', ''), (1, 1, 751, 0, '751', '1', 'CPAM de Paris'), (2, 1, 921, 0, '921', '1', 'CPAM des Hauts-de-Seine'),
   (3, 2, 751, 0, '751', '2', 'MSA d''Ile-de-France');

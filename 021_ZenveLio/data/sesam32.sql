@@ -45,7 +45,7 @@ CREATE INDEX "mutuelles4.numcontrat" ON "mutuelles4" ("numcontrat");
 -- The acts offered when entering a care sheet, by specialty (its code without leading zero, or ALL),
 -- with the practitioner's own price (table saisie_actesE: prices in euros).
 CREATE TABLE "saisie_actesE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "SPECIALITE" TEXT(3) COLLATE NOCASE, "ACTE_SAISI" TEXT(10) COLLATE NOCASE,
-  "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" TEXT(1) COLLATE NOCASE, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
+  "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" BIT DEFAULT 0, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
   "QUALIF_DEPENSE" TEXT(1) COLLATE NOCASE, "PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_DATE_FIN" DATETIME, "PASLISTE" BIT DEFAULT 0);
 CREATE INDEX "saisie_actesE.SPECIALITE" ON "saisie_actesE" ("SPECIALITE");
 -- The consultation (C) at the practice's price, for every specialty.
@@ -193,8 +193,8 @@ CREATE INDEX "retourpaiements.identRSP" ON "retourpaiements" ("identRSP");
 CREATE INDEX "retourpaiements.fsecreation" ON "retourpaiements" ("fsecreation");
 -- The template's acts in the referential: their nomenclature (prestations), their rules (prestadiv: natures of
 -- insurance allowed, O/N, and the theoretical rates; prestaqual: qualities of the beneficiary and expense
--- qualifiers allowed) and their Social Security price for every specialty (prixprestE, numero: the price's
--- number). The sheet's S.S. tariff is the price, its rate the theoretical rate of the patient's regime.
+-- qualifiers allowed) and their Social Security price for the doctors' specialty, 1 (prixprestE, numero: the
+-- price's number). The sheet's S.S. tariff is the price, its rate the theoretical rate of the patient's regime.
 ALTER TABLE prestations ADD COLUMN "libelle" TEXT(255) COLLATE NOCASE;
 ALTER TABLE prestations ADD COLUMN "forcage" TEXT(10) COLLATE NOCASE;
 ALTER TABLE prixprestE ADD COLUMN "numero" LONG;
@@ -224,7 +224,12 @@ INSERT INTO prestaqual (codeprestation, assure, conjoint, conjointdivorce, concu
   autreayantdroit, actegratuit, entente, exigence, nonremb, deplanp, da, dm, daed, dmde)
   SELECT code, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1 FROM prestations;
 INSERT INTO prixprestE (numero, prestation, specia, zonetarif, convention, debutvalid, finvalid, prixconv, prixauto, Majordjf, Majornuit) VALUES
-  (1, 'C', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 25, 25, 0, 0),
-  (2, 'G', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
-  (3, 'V', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
-  (4, 'CS', 0, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0);
+  (1, 'C', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 25, 25, 0, 0),
+  (2, 'G', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
+  (3, 'V', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
+  (4, 'CS', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0);
+-- The offline readers (TLA) configured, with their serial number and the range of care sheet numbers they
+-- use (enteteNumeroFse); the Sesam Vitale set-up screen lists them. None at first.
+CREATE TABLE "TLA" ("codeTLA" INTEGER PRIMARY KEY AUTOINCREMENT, "identTLA" TEXT(20) COLLATE NOCASE, "versionLogiciel" TEXT(20) COLLATE NOCASE,
+  "numeroSerie" TEXT(30) COLLATE NOCASE, "enteteNumeroFse" LONG, "typeFonct" TEXT(10) COLLATE NOCASE, "nbreIdentFact" SHORT,
+  "supprime" BIT DEFAULT 0);
