@@ -12,7 +12,7 @@ Partial Public Module ServiceCommon
             lireCartePS(G_resCPS, G_resVitale, codePin)
             Return True
         End If
-        TrapError(ret)
+        TrapSSVError(ret)
         Return False
     End Function
 

@@ -587,10 +587,12 @@ Public Module ServiceCommon
     End Function
 
     ''' <summary>
-    ''' Shows the error of a call to the SESAM-Vitale API (see Fisisv32.TrapSSVError).
+    ''' Logs the error of a call to the SESAM-Vitale API and keeps its text (see
+    ''' Fisisv32.TrapSSVError), without showing it: the callers show their own message for the
+    ''' codes that stop them, and pass it the results of FISISV_RecupStruct too (block types).
     ''' </summary>
     Public Function TrapError(ByVal ret As Integer) As Integer
-        Return TrapSSVError(ret, 1)
+        Return TrapSSVError(ret, 0)
     End Function
 
 End Module

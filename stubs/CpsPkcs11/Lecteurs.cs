@@ -7,6 +7,7 @@
 //   CARTE_VITALE    the read counter of a Vitale card in that reader. Unset: no Vitale card.
 using System;
 using System.IO;
+using System.Security.Cryptography.X509Certificates;
 
 namespace CpsPkcs11
 {
@@ -30,6 +31,15 @@ namespace CpsPkcs11
                 string f = Environment.GetEnvironmentVariable("CARTE_CPS");
                 return (string.IsNullOrEmpty(f) || !File.Exists(f)) ? null : f;
             }
+        }
+
+        /// <summary>
+        /// Ouvre la CPS (le fichier PKCS#12) avec le code porteur : CryptographicException si le
+        /// code est faux.
+        /// </summary>
+        public static X509Certificate2 OuvrirCarteCps(string fichier, string code)
+        {
+            return new X509Certificate2(fichier, code, X509KeyStorageFlags.Exportable);
         }
 
         /// <summary>Compteur de la carte Vitale insérée, -1 sans carte.</summary>

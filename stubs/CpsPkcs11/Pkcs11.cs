@@ -132,7 +132,7 @@ namespace CpsPkcs11
             if (rv != CKR_OK) return rv;
             try
             {
-                s.cert = new X509Certificate2(s.carte, pin, X509KeyStorageFlags.Exportable);
+                s.cert = Lecteurs.OuvrirCarteCps(s.carte, pin);
             }
             catch (CryptographicException)
             {

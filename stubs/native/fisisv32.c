@@ -1,15 +1,25 @@
 /* Stand-in for FISISV32.DLL, the SESAM-Vitale engine (a vendor library that
    drives the card readers through the reader manager and holds the coding
-   referential), as 022's Fisisv32 module declares it: the functions that the
-   start of the ZenveLio library calls. No card reader is reachable through
-   it: reading the reader's configuration answers that the reader does not
-   reply, and no result block is left to fetch.
+   referential), as 022's Fisisv32 module declares it: the functions that
+   ZenveLio's jobs call.
+   The readers are those the settings name: LECTEUR_CPS and LECTEUR_VITALE
+   (the names stubs/CpsPkcs11 gives them; the callers pass tcsoin.ini's rescps
+   and resvitale). With none named, reading the readers' configuration
+   answers that the reader does not reply. The CPS card is stubs/CpsPkcs11's:
+   the PKCS#12 file named by CARTE_CPS, read through its CarteCps class (the
+   engine runs inside a Mono program and calls it through Mono's embedding
+   functions); its code is the file's password. A call's results are the
+   blocks FISISV_RecupStruct hands back, laid out as the callers read them:
+   a block type of six digits, then each field after a "<#F>" separator and
+   a last separator.
    The engine sets itself up when it is loaded, as its callers expect: a
    later start of the referential (SRT) or of the tariff modules (STS)
    answers that they are already in memory, the codes the callers take as
    a clean start. After FISISV_TermLIB every call but FISISV_InitLIB and the
    version answers that the library is not started. */
 #include "win32.h"
+#include <dlfcn.h>
+#include <time.h>
 
 /* Codes as 022's TrapSSVError reads them. */
 #define SSV_LECTEUR_MUET   0x0400 /* the reader does not answer */
@@ -18,6 +28,11 @@
 #define LIB_NON_INITIALISEE 0xF600 /* library not started, or ended */
 #define LIB_DEJA_INITIALISEE 0xF388 /* library already started */
 #define STRUCTURE_ABSENTE  (-4)  /* no such result block */
+#define BUFFER_TROP_PETIT  (-2)  /* the caller's buffer is too small */
+#define CPS_ABSENTE        0xF001 /* no CPS in the reader */
+#define CODE_FAUX          0xF003 /* wrong code */
+#define DELAI_CODE         0xF031 /* no code typed on the reader */
+#define RESSOURCE_INCONNUE 0xF101 /* no reader of that name */
 
 /* Version 4.00 in the callers' reading (major times 10000). */
 #define VERSION 40000
@@ -66,17 +81,164 @@ EXPORT int FISISV_STS_InitLIB(void)
     return 0;
 }
 
-EXPORT int FISISV_LireConfiguration(void)
+/* The result blocks of the last call that gives some. */
+#define NB_BLOCS 256
+static char *blocs[NB_BLOCS];
+static int types_blocs[NB_BLOCS], nb_blocs;
+
+static void sortie_vider(void)
 {
-    if (!lib_ok) return LIB_NON_INITIALISEE;
-    return SSV_LECTEUR_MUET;
+    for (int i = 0; i < nb_blocs; i++) free(blocs[i]);
+    nb_blocs = 0;
 }
 
-/* The result blocks of the last call: none, since no call reaches a reader. */
+/* A block of the type given; its fields are the n texts that follow. */
+static void sortie_bloc(int type, int n, const char **champs)
+{
+    size_t len = 7;
+    for (int i = 0; i < n; i++) len += strlen(champs[i] ? champs[i] : "") + 4;
+    if (nb_blocs == NB_BLOCS) return;
+    char *b = malloc(len + 4);
+    int k = sprintf(b, "%06d", type);
+    for (int i = 0; i < n; i++) k += sprintf(b + k, "<#F>%s", champs[i] ? champs[i] : "");
+    strcpy(b + k, "<#F>");
+    types_blocs[nb_blocs] = type;
+    blocs[nb_blocs++] = b;
+}
+
 EXPORT int FISISV_RecupStruct(int index, char *buf, int len)
 {
-    (void)index; (void)buf; (void)len;
-    return STRUCTURE_ABSENTE;
+    if (index < 0 || index >= nb_blocs) return STRUCTURE_ABSENTE;
+    size_t n = strlen(blocs[index]);
+    if (!buf || (size_t)len <= n) return BUFFER_TROP_PETIT;
+    memcpy(buf, blocs[index], n + 1);
+    vb_clean_after(buf, n, (size_t)len);
+    return types_blocs[index];
+}
+
+/* The readers the settings name (one reader when both names are the same). */
+static int lecteurs(const char **noms)
+{
+    int n = 0;
+    const char *cps = getenv("LECTEUR_CPS"), *vit = getenv("LECTEUR_VITALE");
+    if (cps && *cps) noms[n++] = cps;
+    if (vit && *vit && !(n && !strcmp(vit, cps))) noms[n++] = vit;
+    return n;
+}
+
+static int lecteur_nomme(const char *res, const char *env)
+{
+    const char *nom = getenv(env);
+    return res && nom && *nom && !strcmp(res, nom);
+}
+
+/* The reader's clock: this machine's, moved by what FISISV_MajDateLecteur set. */
+static time_t decalage_lecteur;
+
+static void date_lecteur(char *d)
+{
+    time_t t = time(NULL) + decalage_lecteur;
+    strftime(d, 13, "%Y%m%d%H%M", localtime(&t));
+}
+
+/* The configuration: block 60, the versions of the stand-in's SSV, GALSS and
+   PSS; then one block 61 per reader: its maker, type (its name), serial
+   number (its rank), system, its one software (name, version, date and hour
+   of the reader, checksum). */
+EXPORT int FISISV_LireConfiguration(void)
+{
+    const char *noms[2];
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    int n = lecteurs(noms);
+    if (!n) return SSV_LECTEUR_MUET;
+    sortie_bloc(60, 3, (const char *[]){ "1400", "0400", "0400" });
+    for (int i = 0; i < n; i++) {
+        char serie[8], date[16];
+        sprintf(serie, "%04d", i + 1);
+        date_lecteur(date);
+        sortie_bloc(61, 9, (const char *[]){ "PC/SC", noms[i], serie, "07", "1", "SESAM-Vitale PC/SC", "0400", date, "0000" });
+    }
+    return 0;
+}
+
+/* stubs/CpsPkcs11's CarteCps.<methode>(a[, b]) in the program's domain: its
+   text (to free), NULL when it gives none or cannot be reached. */
+static char *carte_cps(const char *methode, int n, const char *a, const char *b)
+{
+    static void *(*charger)(const char *, int *), *(*image)(void *), *(*classe)(void *, const char *, const char *),
+        *(*methode_de)(void *, const char *, int), *(*domaine)(void), *(*chaine)(void *, const char *),
+        *(*invoquer)(void *, void *, void **, void **);
+    static char *(*en_utf8)(void *);
+    static void (*liberer)(void *);
+    if (!charger) {
+        *(void **)&image = dlsym(RTLD_DEFAULT, "mono_assembly_get_image");
+        *(void **)&classe = dlsym(RTLD_DEFAULT, "mono_class_from_name");
+        *(void **)&methode_de = dlsym(RTLD_DEFAULT, "mono_class_get_method_from_name");
+        *(void **)&domaine = dlsym(RTLD_DEFAULT, "mono_domain_get");
+        *(void **)&chaine = dlsym(RTLD_DEFAULT, "mono_string_new");
+        *(void **)&invoquer = dlsym(RTLD_DEFAULT, "mono_runtime_invoke");
+        *(void **)&en_utf8 = dlsym(RTLD_DEFAULT, "mono_string_to_utf8");
+        *(void **)&liberer = dlsym(RTLD_DEFAULT, "mono_free");
+        *(void **)&charger = dlsym(RTLD_DEFAULT, "mono_assembly_load_with_partial_name");
+    }
+    if (!charger || !image || !classe || !methode_de || !domaine || !chaine || !invoquer || !en_utf8 || !liberer) return NULL;
+    int etat;
+    void *assemblage = charger("CpsPkcs11", &etat), *k, *m, *exc = NULL;
+    if (!assemblage || !(k = classe(image(assemblage), "CpsPkcs11", "CarteCps")) || !(m = methode_de(k, methode, n))) return NULL;
+    void *args[2] = { chaine(domaine(), a), n > 1 ? chaine(domaine(), b) : NULL };
+    void *r = invoquer(m, NULL, args, &exc);
+    if (exc || !r) return NULL;
+    char *u = en_utf8(r), *t = strdup(u);
+    liberer(u);
+    return t;
+}
+
+/* The card whose code was given right, and that code: the card stays open to
+   a read with no code until it is removed or changed. */
+static char carte_ouverte[WP_MAX], code_ouvert[64];
+
+/* Reads the CPS in the reader resCPS with its code (an empty code reads the
+   card opened before): block 1, the holder (type of card, type, number and
+   key of the national identification, civility, name, given name,
+   category); then one block 2 per situation, its number (a byte) first. */
+EXPORT int FISISV_LireCartePS(const char *resCPS, const char *resVitale, const char *code)
+{
+    (void)resVitale;
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!lecteurs((const char *[2]){ 0 })) return SSV_LECTEUR_MUET;
+    if (!lecteur_nomme(resCPS, "LECTEUR_CPS")) return RESSOURCE_INCONNUE;
+    const char *f = getenv("CARTE_CPS");
+    struct stat st;
+    if (!f || !*f || stat(f, &st)) return CPS_ABSENTE;
+    if (!code || !*code) {
+        if (strcmp(carte_ouverte, f)) return DELAI_CODE;
+        code = code_ouvert;
+    }
+    char *texte = carte_cps("Lire", 1, code, NULL);
+    if (!texte) return CPS_ABSENTE;
+    if (!*texte) {
+        carte_ouverte[0] = 0;
+        free(texte);
+        return CODE_FAUX;
+    }
+    if (code != code_ouvert) snprintf(code_ouvert, sizeof code_ouvert, "%s", code);
+    snprintf(carte_ouverte, sizeof carte_ouverte, "%s", f);
+    char *ligne = strtok(texte, "\n"), *champs[24];
+    for (int situation = 0; ligne; situation++, ligne = strtok(NULL, "\n")) {
+        int n = 0;
+        char numero[2] = { (char)situation, 0 };
+        if (situation) champs[n++] = numero;
+        for (char *p = ligne, *fin; n < 24; p = fin + 1) {
+            champs[n++] = p;
+            if (!(fin = strchr(p, situation ? ';' : '\t'))) break;
+            *fin = 0;
+        }
+        sortie_bloc(situation ? 2 : 1, n, (const char **)champs);
+    }
+    free(texte);
+    return 0;
 }
 
 /* The referential (SRT) as the consultation's act checks call it: an input
@@ -118,6 +280,7 @@ EXPORT int FISISV_SRT_CompleterZoneEntree(const char *bloc, int len)
 static int srt_question(void)
 {
     int r = srt_pret();
+    sortie_vider();
     if (r) return r;
     if (zone_srt < 0) return ORDRE_INCORRECT;
     return 0;
