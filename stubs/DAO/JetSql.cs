@@ -194,6 +194,8 @@ namespace DAO
                         break;
                     case TypeJeton.Symbole:
                         if (j.Texte == "&") sb.Append("||");
+                        // x <> Null: the rows where x is filled, as the code's queries ask for them.
+                        else if (j.Texte == "<>" && Suivant(t, k) >= 0 && t[Suivant(t, k)].Est("Null")) sb.Append("IS NOT");
                         else if (j.Texte == ";" && Suivant(t, k) < 0) { }
                         else sb.Append(j.Texte);
                         break;

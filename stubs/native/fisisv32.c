@@ -33,9 +33,17 @@
 #define CODE_FAUX          0xF003 /* wrong code */
 #define DELAI_CODE         0xF031 /* no code typed on the reader */
 #define RESSOURCE_INCONNUE 0xF101 /* no reader of that name */
+#define SRT_ABSENT         0xDF00 /* referential not loaded */
+#define STS_ABSENT         0xD600 /* STS modules not started */
 
 /* Version 4.00 in the callers' reading (major times 10000). */
 #define VERSION 40000
+/* The versions of its parts: the referential (SRT) and its software, the one
+   tariff module (STS: its one-character identifier) and its tables. */
+#define SRT_VERSION_LOGICIEL "04.00"
+#define SRT_VERSION_REFERENTIEL "0400"
+#define STS_MODULE "1"
+#define STS_VERSION "0400"
 
 static int lib_ok, srt_ok, sts_ok;
 
@@ -238,6 +246,28 @@ EXPORT int FISISV_LireCartePS(const char *resCPS, const char *resVitale, const c
         sortie_bloc(situation ? 2 : 1, n, (const char **)champs);
     }
     free(texte);
+    return 0;
+}
+
+/* The versions of the referential (block 3600: referential, CCAM base, date
+   of the practice's changes, variant, comment, revision, software) and of
+   the tariff modules (one block 3780 a module: identifier, version, tables'
+   version, variant, comment). The referential holds no act and no change. */
+EXPORT int FISISV_SRT_LireVersion(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!srt_ok) return SRT_ABSENT;
+    sortie_bloc(3600, 7, (const char *[]){ SRT_VERSION_REFERENTIEL, "0000", "", "00", "Référentiel sans acte", "00", SRT_VERSION_LOGICIEL });
+    return 0;
+}
+
+EXPORT int FISISV_STS_LireVersion(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!sts_ok) return STS_ABSENT;
+    sortie_bloc(3780, 5, (const char *[]){ STS_MODULE, STS_VERSION, STS_VERSION, "00", "Tarification" });
     return 0;
 }
 

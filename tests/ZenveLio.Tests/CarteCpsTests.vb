@@ -72,6 +72,19 @@ Public Class CarteCpsTests
         Assert.AreEqual("CABINET DE DEMONSTRATION", Valeur("select raisonsocstruc from praticien where noidentfac = '99100001'"))
     End Sub
 
+    ' "A propos" > "Infos SSV" after the card's read: the practitioner's billing identification, the
+    ' reader, and the versions of the referential (SRT) and of the tariff module (STS).
+    <Test>
+    Public Sub LesInfosSsvDonnentLesVersions()
+        codepin = "1234"
+        Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
+        Dim infos As List(Of String) = Interface_entree_librairie.getInfos()
+        Assert.Contains("[BAL] Identification de facturation : 99100001", infos)
+        Assert.Contains("[SSV] Type Lecteur : Lecteur CPS", infos)
+        Assert.Contains("[SRT] Version partie logicielle : 04.00", infos)
+        Assert.Contains("[STS]     Version module : 0400", infos)
+    End Sub
+
     ' A wrong code, then no card: nothing is read.
     <Test>
     Public Sub UnCodeFauxPuisSansCarte()
