@@ -45,7 +45,7 @@ CREATE INDEX "mutuelles4.numcontrat" ON "mutuelles4" ("numcontrat");
 -- The acts offered when entering a care sheet, by specialty (its code without leading zero, or ALL),
 -- with the practitioner's own price (table saisie_actesE: prices in euros).
 CREATE TABLE "saisie_actesE" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "SPECIALITE" TEXT(3) COLLATE NOCASE, "ACTE_SAISI" TEXT(10) COLLATE NOCASE,
-  "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" TEXT(1) COLLATE NOCASE, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
+  "ACTE" TEXT(10) COLLATE NOCASE, "ACTE_EQUIV" TEXT(10) COLLATE NOCASE, "COEF_AUTORISE" BIT DEFAULT 0, "COMPLEMENT_PREST" TEXT(10) COLLATE NOCASE,
   "QUALIF_DEPENSE" TEXT(1) COLLATE NOCASE, "PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_ACTE" DOUBLE, "ANCIEN_PRIX_DATE_FIN" DATETIME, "PASLISTE" BIT DEFAULT 0);
 CREATE INDEX "saisie_actesE.SPECIALITE" ON "saisie_actesE" ("SPECIALITE");
 -- The consultation (C) at the practice's price, for every specialty.
@@ -134,3 +134,102 @@ ALTER TABLE specialites ADD COLUMN "ouvratp" BIT DEFAULT 0;
 -- The acts subject to prior approval (the care sheet's "Entente préalable" reads it for each NGAP act); the referential
 -- that fills it is not here: no act is listed, the chosen approval then goes on every line.
 CREATE TABLE "entente" ("codeprestation" TEXT(5) COLLATE NOCASE, "coefficient" DOUBLE, "specialite" SHORT);
+-- The signed and unsigned blocks of each stored care sheet (stockage_FSE, by SFSE_CODE_STOCK = SDES_CODE) and
+-- the tariff formulas of its acts (stockage_STS); the sending, the archive and the purge read them.
+CREATE TABLE "stockage_FSE" ("SFSE_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "SFSE_CODE_STOCK" LONG, "SFSE_SIGNEE" BIT DEFAULT 0,
+  "SFSE_SSVBLOC" MEMO COLLATE NOCASE);
+CREATE INDEX "stockage_FSE.SFSE_CODE_STOCK" ON "stockage_FSE" ("SFSE_CODE_STOCK");
+CREATE TABLE "stockage_STS" ("SSTS_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "SSTS_CODE_STOCK" LONG, "SSTS_TYPE" TEXT(1) COLLATE NOCASE,
+  "SSTS_SSVBLOC" MEMO COLLATE NOCASE);
+-- A lot's number of sendings (the lots' list tells a first sending from a resending by it).
+ALTER TABLE ENVOI_LOT ADD COLUMN "NB_TRANS" SHORT DEFAULT 0;
+-- The return files received (RECEPTION_ARL: mailbox, file, its path), the acknowledgements read from them
+-- (ARL, one row a lot, joined to ENVOI_LOT by ENV_CODE_ARL) and the processing errors of lots and care
+-- sheets (ERREURS_RSP, the "messages de service" screen). Empty at the start.
+CREATE TABLE "RECEPTION_ARL" ("REC_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "REC_CODEBAL" TEXT(50) COLLATE NOCASE,
+  "REC_NOM_FICHIER" TEXT(255) COLLATE NOCASE, "REC_CHEMIN_FICHIER" TEXT(255) COLLATE NOCASE, "REC_DATE_RECEPT" DATETIME);
+CREATE INDEX "RECEPTION_ARL.REC_CODEBAL" ON "RECEPTION_ARL" ("REC_CODEBAL", "REC_NOM_FICHIER");
+CREATE TABLE "ARL" ("ARL_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "ARL_CODE_RECEPTION" LONG, "ARL_NUMERO" LONG, "ARL_DATE_CREATION" DATETIME,
+  "ARL_TYPE_EMETTEUR" SHORT, "ARL_EMETTEUR" TEXT(50) COLLATE NOCASE, "ARL_NO_DESTINATAIRE" TEXT(50) COLLATE NOCASE, "ARL_NO_LOT" LONG,
+  "ARL_DATE_RECEPT" DATETIME, "ARL_TYPE_CODE_TRAIT" TEXT(10) COLLATE NOCASE, "ARL_CODE_TRAIT" TEXT(50) COLLATE NOCASE,
+  "ARL_LIBELLE_TRAIT" TEXT(255) COLLATE NOCASE, "ARL_LOT_MAJ" BIT DEFAULT 0, "ARL_FSE_MAJ" BIT DEFAULT 0);
+CREATE INDEX "ARL.ARL_CODE_RECEPTION" ON "ARL" ("ARL_CODE_RECEPTION");
+CREATE TABLE "ERREURS_RSP" ("ERSP_IDENT" INTEGER PRIMARY KEY AUTOINCREMENT, "ERSP_DATE_RSP" DATETIME, "ERSP_NO_FSE" LONG,
+  "ERSP_NO_LOT" TEXT(30) COLLATE NOCASE, "ERSP_NO_LOT_RSP" TEXT(30) COLLATE NOCASE, "ERSP_NO_LOT_TRANS" TEXT(30) COLLATE NOCASE,
+  "ERSP_LIBELLE" TEXT(255) COLLATE NOCASE, "ERSP_REMARQUES" MEMO COLLATE NOCASE, "ERSP_CODEBAL" TEXT(50) COLLATE NOCASE,
+  "ERSP_NOM_FICHIER" TEXT(255) COLLATE NOCASE, "ERSP_CHEMIN_FICHIER" TEXT(255) COLLATE NOCASE, "ERSP_CORRIGEE" BIT DEFAULT 0,
+  "ERSP_DATE_CORR" DATETIME, "ERSP_SIGNALEE" BIT DEFAULT 0, "ERSP_DATE_SIGN" DATETIME);
+-- The payments of each care sheet (paiements: the patient's, and the third-party shares still due, "Suivi des
+-- Tiers Payant"), the acts billed (actes, the acts' statistics) and the payment returns read from the RSP
+-- files (retourpaiements, one row a paid line, identRSP = REC_CODE). Empty at the start.
+CREATE TABLE "paiements" ("identpaiement" LONG, "nofse" LONG, "novisite" LONG, "identps" LONG, "identpatient" LONG,
+  "patient" TEXT(255) COLLATE NOCASE, "payeur" TEXT(50) COLLATE NOCASE, "banquepayeur" TEXT(50) COLLATE NOCASE,
+  "montantpaye" DOUBLE, "montantdu" DOUBLE, "montanttotal" DOUBLE, "devise" TEXT(1) COLLATE NOCASE, "hp" TEXT(1) COLLATE NOCASE,
+  "modereglement" TEXT(2) COLLATE NOCASE, "typetierspayant" TEXT(4) COLLATE NOCASE, "remisenbanque" TEXT(50) COLLATE NOCASE,
+  "datefds" DATETIME, "datepaiement" DATETIME, "datevisite" DATETIME);
+CREATE INDEX "paiements.nofse" ON "paiements" ("nofse");
+CREATE TABLE "actes" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "nofse" LONG, "DateFSE" DATETIME, "IdPS" LONG, "idpatient" LONG,
+  "Prestation" TEXT(5) COLLATE NOCASE, "prixacte" DOUBLE, "monnaie" TEXT(1) COLLATE NOCASE, "coefficient" DOUBLE, "quantite" SHORT,
+  "diviseur" SHORT, "patient" TEXT(255) COLLATE NOCASE);
+CREATE INDEX "actes.nofse" ON "actes" ("nofse");
+CREATE TABLE "retourpaiements" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "identRSP" LONG, "fsecreation" LONG, "facture" TEXT(50) COLLATE NOCASE,
+  "datecreation" DATETIME, "dernieredate" DATETIME, "nompatient" TEXT(50) COLLATE NOCASE, "prenompatient" TEXT(50) COLLATE NOCASE,
+  "regimeemetteur" TEXT(2) COLLATE NOCASE, "caisseemetteur" TEXT(3) COLLATE NOCASE, "centreemetteur" TEXT(4) COLLATE NOCASE,
+  "numeroemetteur" TEXT(20) COLLATE NOCASE, "archivage" TEXT(50) COLLATE NOCASE, "destinataire" TEXT(50) COLLATE NOCASE,
+  "datecomptable" DATETIME, "libellevir1" TEXT(255) COLLATE NOCASE, "libellevir2" TEXT(255) COLLATE NOCASE, "payeur" TEXT(50) COLLATE NOCASE,
+  "typeretour" TEXT(10) COLLATE NOCASE, "lieuexecution" TEXT(10) COLLATE NOCASE, "complementfacture" TEXT(10) COLLATE NOCASE,
+  "lot" TEXT(20) COLLATE NOCASE, "datecreationlot" DATETIME, "typefacturePS" TEXT(10) COLLATE NOCASE, "datefacturation" DATETIME,
+  "traitementAMC" TEXT(10) COLLATE NOCASE, "Natureass" TEXT(10) COLLATE NOCASE, "immatass" TEXT(15) COLLATE NOCASE,
+  "cleimmatass" TEXT(2) COLLATE NOCASE, "nomass" TEXT(50) COLLATE NOCASE, "nomusageass" TEXT(50) COLLATE NOCASE,
+  "prenomass" TEXT(50) COLLATE NOCASE, "NIRindiv" TEXT(15) COLLATE NOCASE, "cleNIRindiv" TEXT(2) COLLATE NOCASE,
+  "bendnaiss" TEXT(10) COLLATE NOCASE, "benrnaiss" TEXT(10) COLLATE NOCASE, "bennom" TEXT(50) COLLATE NOCASE,
+  "benprenom" TEXT(50) COLLATE NOCASE, "benunitegest" TEXT(10) COLLATE NOCASE, "Dateprescription" DATETIME, "datedessoins" DATETIME,
+  "montantact" DOUBLE, "montantsup" DOUBLE, "depense" DOUBLE, "mtamodemande" DOUBLE, "mtamcdemande" DOUBLE, "tpcomp" DOUBLE,
+  "mtcomp" DOUBLE, "basecomp" DOUBLE, "tcalsace" TEXT(1) COLLATE NOCASE, "mtalsace" DOUBLE, "AMCDEST" TEXT(10) COLLATE NOCASE,
+  "IDENTAMC" TEXT(15) COLLATE NOCASE, "montantdu" DOUBLE, "montantpaye" DOUBLE, "typetierspayant" TEXT(4) COLLATE NOCASE,
+  "detlibelle" TEXT(80) COLLATE NOCASE, "detperiode" TEXT(1) COLLATE NOCASE, "detdeb" TEXT(8) COLLATE NOCASE, "detfin" TEXT(8) COLLATE NOCASE,
+  "detcodif" TEXT(5) COLLATE NOCASE, "retourtraite" TEXT(1) COLLATE NOCASE, "devise" TEXT(1) COLLATE NOCASE, "remarques" MEMO COLLATE NOCASE);
+CREATE INDEX "retourpaiements.identRSP" ON "retourpaiements" ("identRSP");
+CREATE INDEX "retourpaiements.fsecreation" ON "retourpaiements" ("fsecreation");
+-- The template's acts in the referential: their nomenclature (prestations), their rules (prestadiv: natures of
+-- insurance allowed, O/N, and the theoretical rates; prestaqual: qualities of the beneficiary and expense
+-- qualifiers allowed) and their Social Security price for the doctors' specialty, 1 (prixprestE, numero: the
+-- price's number). The sheet's S.S. tariff is the price, its rate the theoretical rate of the patient's regime.
+ALTER TABLE prestations ADD COLUMN "libelle" TEXT(255) COLLATE NOCASE;
+ALTER TABLE prestations ADD COLUMN "forcage" TEXT(10) COLLATE NOCASE;
+ALTER TABLE prixprestE ADD COLUMN "numero" LONG;
+CREATE TABLE "prestadiv" ("codeprestation" TEXT(10) COLLATE NOCASE, "actnatass" TEXT(1) COLLATE NOCASE, "actnatasm" TEXT(1) COLLATE NOCASE,
+  "actnatasat" TEXT(1) COLLATE NOCASE, "prescription" TEXT(1) COLLATE NOCASE, "coefficient" TEXT(1) COLLATE NOCASE, "coefmin" SINGLE,
+  "coefmax" SINGLE, "inddepl" TEXT(1) COLLATE NOCASE, "majnuit" TEXT(1) COLLATE NOCASE, "trtheorRGA" SINGLE, "TRtheorAMPIN3" SINGLE,
+  "TRtheorAMPI" SINGLE, "trtheorCRPCEN" SINGLE, "SDSMG" BIT DEFAULT 0, "actnatassmg" BIT DEFAULT 0);
+CREATE INDEX "prestadiv.codeprestation" ON "prestadiv" ("codeprestation");
+CREATE TABLE "prestaqual" ("codeprestation" TEXT(10) COLLATE NOCASE, "assure" BIT DEFAULT 0, "conjoint" BIT DEFAULT 0,
+  "conjointdivorce" BIT DEFAULT 0, "concubin" BIT DEFAULT 0, "conjointsepare" BIT DEFAULT 0, "conjointveuf" BIT DEFAULT 0,
+  "enfant" BIT DEFAULT 0, "collateral" BIT DEFAULT 0, "autreayantdroit" BIT DEFAULT 0, "actegratuit" BIT DEFAULT 0,
+  "entente" BIT DEFAULT 0, "exigence" BIT DEFAULT 0, "nonremb" BIT DEFAULT 0, "deplanp" BIT DEFAULT 0, "da" BIT DEFAULT 0,
+  "dm" BIT DEFAULT 0, "daed" BIT DEFAULT 0, "dmde" BIT DEFAULT 0, "ageminm" SHORT, "agemina" SHORT, "agemaxm" SHORT, "agemaxa" SHORT,
+  "T2Bis_NC_BS_CMU_ACS" SHORT, "T2Bis_NC_BS_Autres" SHORT, "T2Bis_S1_Contrat_Optam" SHORT, "T2Bis_S1_Contrat_Aucun" SHORT,
+  "T2Bis_S2_Contrat_Optam" SHORT, "T2Bis_S2_Contrat_Aucun_BS_CMU_ACS" SHORT, "T2Bis_S2_Contrat_Aucun_BS_Autres" SHORT);
+CREATE INDEX "prestaqual.codeprestation" ON "prestaqual" ("codeprestation");
+-- The acts the replacing practitioners may not bill and the exemptions of the care pathway (T153): none.
+CREATE TABLE "T153" ("prestation" TEXT(10) COLLATE NOCASE, "acteCCAM" TEXT(13) COLLATE NOCASE, "justifexo" TEXT(2) COLLATE NOCASE,
+  "natureassu" TEXT(1) COLLATE NOCASE);
+INSERT INTO prestations (code, libelle, Type, typenomenclature, groupefonctgeneral, groupefonctdetail, codageaffine, nonsoumisemtm) VALUES
+  ('C', 'Consultation', 'A', 'NGAP', '', '', 0, 0), ('G', 'Consultation de médecine générale', 'A', 'NGAP', '', '', 0, 0),
+  ('V', 'Visite', 'A', 'NGAP', '', '', 0, 0), ('CS', 'Consultation spécialiste', 'A', 'NGAP', '', '', 0, 0);
+INSERT INTO prestadiv (codeprestation, actnatass, actnatasm, actnatasat, prescription, coefficient, inddepl, majnuit, trtheorRGA, TRtheorAMPIN3,
+  TRtheorAMPI, trtheorCRPCEN) VALUES ('C', 'O', 'O', 'O', 'N', 'N', 'N', 'O', 70, 70, 70, 70), ('G', 'O', 'O', 'O', 'N', 'N', 'N', 'O', 70, 70, 70, 70),
+  ('V', 'O', 'O', 'O', 'N', 'N', 'O', 'O', 70, 70, 70, 70), ('CS', 'O', 'O', 'O', 'N', 'N', 'N', 'O', 70, 70, 70, 70);
+INSERT INTO prestaqual (codeprestation, assure, conjoint, conjointdivorce, concubin, conjointsepare, conjointveuf, enfant, collateral,
+  autreayantdroit, actegratuit, entente, exigence, nonremb, deplanp, da, dm, daed, dmde)
+  SELECT code, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1, -1 FROM prestations;
+INSERT INTO prixprestE (numero, prestation, specia, zonetarif, convention, debutvalid, finvalid, prixconv, prixauto, Majordjf, Majornuit) VALUES
+  (1, 'C', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 25, 25, 0, 0),
+  (2, 'G', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
+  (3, 'V', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0),
+  (4, 'CS', 1, 0, 1, '2000-01-01 00:00:00', '3999-12-31 00:00:00', 30, 30, 0, 0);
+-- The offline readers (TLA) configured, with their serial number and the range of care sheet numbers they
+-- use (enteteNumeroFse); the Sesam Vitale set-up screen lists them. None at first.
+CREATE TABLE "TLA" ("codeTLA" INTEGER PRIMARY KEY AUTOINCREMENT, "identTLA" TEXT(20) COLLATE NOCASE, "versionLogiciel" TEXT(20) COLLATE NOCASE,
+  "numeroSerie" TEXT(30) COLLATE NOCASE, "enteteNumeroFse" LONG, "typeFonct" TEXT(10) COLLATE NOCASE, "nbreIdentFact" SHORT,
+  "supprime" BIT DEFAULT 0);
