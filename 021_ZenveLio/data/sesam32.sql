@@ -233,3 +233,7 @@ INSERT INTO prixprestE (numero, prestation, specia, zonetarif, convention, debut
 CREATE TABLE "TLA" ("codeTLA" INTEGER PRIMARY KEY AUTOINCREMENT, "identTLA" TEXT(20) COLLATE NOCASE, "versionLogiciel" TEXT(20) COLLATE NOCASE,
   "numeroSerie" TEXT(30) COLLATE NOCASE, "enteteNumeroFse" LONG, "typeFonct" TEXT(10) COLLATE NOCASE, "nbreIdentFact" SHORT,
   "supprime" BIT DEFAULT 0);
+-- The Vitale cards in opposition (their serial number on 20 digits), from the opposition list; a card read is
+-- checked against it. None at first.
+CREATE TABLE "oppositionvitale" ("noserie" TEXT(20) COLLATE NOCASE);
+CREATE INDEX "oppositionvitale.noserie" ON "oppositionvitale" ("noserie");
