@@ -237,3 +237,7 @@ CREATE TABLE "TLA" ("codeTLA" INTEGER PRIMARY KEY AUTOINCREMENT, "identTLA" TEXT
 -- checked against it. None at first.
 CREATE TABLE "oppositionvitale" ("noserie" TEXT(20) COLLATE NOCASE);
 CREATE INDEX "oppositionvitale.noserie" ON "oppositionvitale" ("noserie");
+-- The patients outside the care pathway (T152: by scheme, fund, centre, age range, NIR or complementary
+-- contract), which the rights screen checks for a Vitale card's beneficiary; none at first.
+CREATE TABLE "T152" ("regime" SHORT, "caisse" SHORT, "centre" SHORT, "agemina" SHORT, "agemaxa" SHORT,
+  "NIR" TEXT(15) COLLATE NOCASE, "mutuelle" TEXT(10) COLLATE NOCASE, "libelle" TEXT(255) COLLATE NOCASE);
