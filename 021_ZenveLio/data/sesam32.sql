@@ -241,3 +241,9 @@ CREATE INDEX "oppositionvitale.noserie" ON "oppositionvitale" ("noserie");
 -- contract), which the rights screen checks for a Vitale card's beneficiary; none at first.
 CREATE TABLE "T152" ("regime" SHORT, "caisse" SHORT, "centre" SHORT, "agemina" SHORT, "agemaxa" SHORT,
   "NIR" TEXT(15) COLLATE NOCASE, "mutuelle" TEXT(10) COLLATE NOCASE, "libelle" TEXT(255) COLLATE NOCASE);
+-- The ages of direct access (and out of direct access) to a specialty, which the rights screen's care pathway
+-- reads for a Vitale card's beneficiary; none set: no direct-access rule.
+ALTER TABLE specialites ADD COLUMN "adsagemin" SHORT;
+ALTER TABLE specialites ADD COLUMN "adsagemax" SHORT;
+ALTER TABLE specialites ADD COLUMN "hadsagemin" SHORT;
+ALTER TABLE specialites ADD COLUMN "hadsagemax" SHORT;
