@@ -233,3 +233,17 @@ INSERT INTO prixprestE (numero, prestation, specia, zonetarif, convention, debut
 CREATE TABLE "TLA" ("codeTLA" INTEGER PRIMARY KEY AUTOINCREMENT, "identTLA" TEXT(20) COLLATE NOCASE, "versionLogiciel" TEXT(20) COLLATE NOCASE,
   "numeroSerie" TEXT(30) COLLATE NOCASE, "enteteNumeroFse" LONG, "typeFonct" TEXT(10) COLLATE NOCASE, "nbreIdentFact" SHORT,
   "supprime" BIT DEFAULT 0);
+-- The Vitale cards in opposition (their serial number on 20 digits), from the opposition list; a card read is
+-- checked against it. None at first.
+CREATE TABLE "oppositionvitale" ("noserie" TEXT(20) COLLATE NOCASE);
+CREATE INDEX "oppositionvitale.noserie" ON "oppositionvitale" ("noserie");
+-- The patients outside the care pathway (T152: by scheme, fund, centre, age range, NIR or complementary
+-- contract), which the rights screen checks for a Vitale card's beneficiary; none at first.
+CREATE TABLE "T152" ("regime" SHORT, "caisse" SHORT, "centre" SHORT, "agemina" SHORT, "agemaxa" SHORT,
+  "NIR" TEXT(15) COLLATE NOCASE, "mutuelle" TEXT(10) COLLATE NOCASE, "libelle" TEXT(255) COLLATE NOCASE);
+-- The ages of direct access (and out of direct access) to a specialty, which the rights screen's care pathway
+-- reads for a Vitale card's beneficiary; none set: no direct-access rule.
+ALTER TABLE specialites ADD COLUMN "adsagemin" SHORT;
+ALTER TABLE specialites ADD COLUMN "adsagemax" SHORT;
+ALTER TABLE specialites ADD COLUMN "hadsagemin" SHORT;
+ALTER TABLE specialites ADD COLUMN "hadsagemax" SHORT;
