@@ -37,4 +37,6 @@ case "$prog" in
   *) echo "unknown program: $prog"; exit 2 ;;
 esac
 [ -f "$exe" ] || bash build.sh || exit 1
+# The insurer's tele-services platform (stand-in stubs/ServeurLPS), on loopback as the programs' .config say.
+(echo >/dev/tcp/127.0.0.1/18031) 2>/dev/null || { setsid mono stubs/ServeurLPS/bin/Debug/ServeurLPS.exe >/dev/null 2>&1 & }
 exec "${XRUN[@]}" "${RUNENV[@]}" mono "$exe" "$@"

@@ -6,6 +6,8 @@ source ./env.sh
 bash stubs/printing/setup-cups.sh
 # The smart-card service (pcsc-lite) that the WinScard stand-in talks to.
 pgrep -x pcscd >/dev/null || { mkdir -p /run/pcscd; /usr/sbin/pcscd; }
+# The insurer's tele-services platform (stand-in stubs/ServeurLPS), on loopback as the programs' .config say.
+(echo >/dev/tcp/127.0.0.1/18031) 2>/dev/null || { setsid mono stubs/ServeurLPS/bin/Debug/ServeurLPS.exe >/dev/null 2>&1 & }
 export WIN_DRIVE_ROOT="$TOP/.run/test-root"
 rm -rf "$WIN_DRIVE_ROOT"; mkdir -p "$WIN_DRIVE_ROOT/c"
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')nunit.consolerunner/3.22.0/tools/nunit3-console.exe"

@@ -21,6 +21,8 @@ Module Demarrage
         If ZenveLio.interface_entree_generale_librairie.initialiser_librairie(New Interface_pour_library_transCAM_entree, "", "TELTAREX") Then
             interface_generale_TransCAM.initialiserLibrairieTransCAMPourTeltarex()
         End If
+        ' Le dossier patient, pour les téléservices (traces INS, DMP).
+        Structures_publiques_services.teleservices_dossier_patient = New Interface_pour_teleservices_dossier_patient
 
         FrmMdi.Show()
 

@@ -106,13 +106,14 @@ Public Module ServiceCommon
             End If
             GetMessageFault = "erreur lors de l'appel : (" & erreurCode & ", " & vbNewLine & "reason = " & msg.Reason.ToString & ","
         Else
-            GetMessageFault = code_ns & vbNewLine & code_name & vbNewLine & exceptionMsg & vbNewLine & "erreur lors de l'appel : (" & msg.Code.SubCode.Name & ")" & vbNewLine & "reason = " & msg.Reason.ToString & vbNewLine
+            ' A SOAP 1.1 fault carries no subcode: its own code names the error.
+            GetMessageFault = code_ns & vbNewLine & code_name & vbNewLine & exceptionMsg & vbNewLine & "erreur lors de l'appel : (" & If(msg.Code.SubCode, msg.Code).Name & ")" & vbNewLine & "reason = " & msg.Reason.ToString & vbNewLine
         End If
         For Each [error] As KeyValuePair(Of String, String) In errors
             GetMessageFault = GetMessageFault & [error].Value & Environment.NewLine
         Next
 
-        returnCode = msg.Code.SubCode.Name
+        returnCode = If(msg.Code.SubCode, msg.Code).Name
 
 
         Return GetMessageFault
