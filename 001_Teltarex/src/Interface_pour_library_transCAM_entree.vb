@@ -454,6 +454,8 @@ L0:
         patientCourantLoc.cp = tbPatientLoc.Fields("cp").Value
         patientCourantLoc.ville = tbPatientLoc.Fields("ville").Value
         patientCourantLoc.datenais = cvdatejjmmaaaa(carteVLoc.benef(1).Fields(VITALE_DATE_NAISSANCE))
+        ' A file without card data has its birth date in the civil status only.
+        If patientCourantLoc.datenais = "" Then patientCourantLoc.datenais = videsinull(tbPatientLoc.Fields("date_nais"))
 
         patientCourantLoc.numeroimm = carteVLoc.assure.Fields(VITALE_NUMERO_IMMAT)
         patientCourantLoc.qualite = "1"
