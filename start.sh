@@ -33,8 +33,12 @@ case "$prog" in
       cp "$data"/*.ini "$d/"
     fi
     cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
+    # The CPS card manager that the DMP part starts (stubs/CCM), where the card-reader software puts it.
+    mkdir -p "$WIN_DRIVE_ROOT/c/Program Files/santesocial/CPS" && cp -u stubs/CCM/bin/Debug/CCM.exe "$_/"
     exe="$d/$prog.exe" ;;
   *) echo "unknown program: $prog"; exit 2 ;;
 esac
 [ -f "$exe" ] || bash build.sh || exit 1
+# The stand-in DMP server (stubs/ServeurDMP) on loopback, its records under the drive root.
+(: </dev/tcp/127.0.0.1/18032) 2>/dev/null || { setsid mono stubs/ServeurDMP/bin/Debug/ServeurDMP.exe http://127.0.0.1:18032/ "$WIN_DRIVE_ROOT/ServeurDMP" >/dev/null 2>&1 & }
 exec "${XRUN[@]}" "${RUNENV[@]}" mono "$exe" "$@"

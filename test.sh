@@ -17,6 +17,9 @@ if [ -z "${DISPLAY:-}" ]; then
   for _ in $(seq 100); do [ -s "$TOP/.run/xdisplay" ] && break; sleep 0.1; done
   export DISPLAY=":$(cat "$TOP/.run/xdisplay")"
 fi
+# The stand-in DMP server (stubs/ServeurDMP) on loopback, its records under the test drive root.
+mono stubs/ServeurDMP/bin/Debug/ServeurDMP.exe http://127.0.0.1:18032/ "$WIN_DRIVE_ROOT/ServeurDMP" >/dev/null 2>&1 &
+trap "kill $! ${xpid:-} 2>/dev/null" EXIT
 passed=0; failed=0
 for proj in $(dotnet sln Teltarex.sln list | grep '^tests/'); do
   name=$(basename "$proj"); name=${name%.*}

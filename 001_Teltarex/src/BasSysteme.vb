@@ -128,9 +128,10 @@ Module BasSysteme
         Return CStr(Fichier)
     End Function
 
-    Public Function LectureFichierIni(ByVal Section As String, ByVal Cle As String, Optional ByVal Defaut As Object = "", Optional ByVal Fichier As Object = Nothing) As String
+    ' Sans défaut, une clé absente vaut "0" : ces appelants la comparent à 1 (activationDMP...).
+    Public Function LectureFichierIni(ByVal Section As String, ByVal Cle As String, Optional ByVal Defaut As Object = Nothing, Optional ByVal Fichier As Object = Nothing) As String
         Dim tampon As String = Space(2048)
-        Dim n As Integer = Teleservices.declare32.GetPrivateProfileString(Section, Cle, CStr(RemplaceNull(Defaut, "")), tampon, 2048, NomFichierIni(Fichier))
+        Dim n As Integer = Teleservices.declare32.GetPrivateProfileString(Section, Cle, CStr(RemplaceNull(Defaut, "0")), tampon, 2048, NomFichierIni(Fichier))
         Return Left(tampon, n)
     End Function
 
@@ -149,7 +150,7 @@ Module BasSysteme
     End Function
 
     Public Function LecIniString(ByVal Section As String, ByVal Cle As String, Optional ByVal Defaut As Object = "", Optional ByVal Fichier As Object = Nothing) As String
-        Return LectureFichierIni(Section, Cle, Defaut, Fichier)
+        Return LectureFichierIni(Section, Cle, RemplaceNull(Defaut, ""), Fichier)
     End Function
 
     Public Function LecIniVal(ByVal Section As String, ByVal Cle As String, Optional ByVal Defaut As Object = 0, Optional ByVal Fichier As Object = Nothing) As Double

@@ -315,7 +315,8 @@ Public Class Pilote
     Public Shared Function JusquALAccueil() As Pilote
         Dim install As String = Dossier()
         Installer(install)
-        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install})
+        ' Le .config du programme : les adresses des services y mènent aux remplaçants de cette machine.
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install, .ConfigurationFile = Path.Combine(install, "Teltarex.exe.config")})
         Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
         p.Lancer()
         Lances.Add(p)
