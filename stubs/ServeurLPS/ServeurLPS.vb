@@ -11,7 +11,7 @@
 '                                with CR 00 (one identity found), 01 (none), 02 (several)
 '   Requete (INSiVerif)          INSi check of a stored INS against its traits: CrUnitaire, Cr 00
 '                                (confirmed), 01 (INS unknown), 02 (traits differ)
-'   Requete (urn:adr)            rights acquisition (ADR): Reponse with the insured's rights
+'   Requete (BeneficiaireDeSoins) rights acquisition (ADR): Reponse with the insured's rights
 '   Numero                       consultation of an electronic prescription: INFOPRESCRIPTION,
 '                                INFOMODIFICATION, INFOEXECUTION
 ' What it cannot answer (unknown person for ADR, unknown prescription, unknown operation, unreadable
@@ -22,7 +22,7 @@ Public Module ServeurLPS
     ReadOnly INSI_RESULTAT As XNamespace = "http://www.cnamts.fr/INSiResultat"
     ReadOnly INSI_VITALE As XNamespace = "http://www.cnamts.fr/INSiRecVit"
     ReadOnly INSI_VERIF As XNamespace = "http://www.cnamts.fr/INSiVerif"
-    ReadOnly ADR As XNamespace = "urn:adr"
+    ReadOnly ADR As XNamespace = "urn:ir:se_info_adr"
     ReadOnly ERREUR As XNamespace = "urn:siram"
 
     ' OIDs of the INS: the NIR, or the NIA of a person without NIR (a NIR of 7 or 8 first).
@@ -96,7 +96,7 @@ Public Module ServeurLPS
                                                         (nom = "" OrElse Egal(a.@nomNaissance, nom) OrElse Egal(a.@nomUsuel, nom))))
             Case "Requete"
                 If requete.Element(INSI_VERIF + "IndividuVerifie") IsNot Nothing Then Return Verification(requete.Element(INSI_VERIF + "IndividuVerifie"))
-                If requete.Element(ADR + "BeneficiaireDeSoins") IsNot Nothing Then Return Droits(requete)
+                If requete.Elements().Any(Function(e) e.Name.LocalName = "BeneficiaireDeSoins") Then Return Droits(requete)
             Case "Numero"
                 Return EPrescriptionConsultee(requete.Value.Trim())
         End Select
@@ -191,9 +191,9 @@ Public Module ServeurLPS
     ' The rights of the beneficiary (certified NIR, or insured NIR with birth date and rank) at
     ' the reference date.
     Private Function Droits(ByVal requete As XElement) As XElement
-        Dim benef As XElement = requete.Element(ADR + "BeneficiaireDeSoins")
-        Dim nir As String = Texte(benef.Element(ADR + "NIRcertifie"), "Num")
-        Dim ouvrant As String = Texte(benef.Element(ADR + "Assure"), "Num")
+        Dim benef As XElement = requete.Elements().First(Function(e) e.Name.LocalName = "BeneficiaireDeSoins")
+        Dim nir As String = Texte(benef.Elements().FirstOrDefault(Function(e) e.Name.LocalName = "NIRcertifie"), "Num")
+        Dim ouvrant As String = Texte(benef.Elements().FirstOrDefault(Function(e) e.Name.LocalName = "Assure"), "Num")
         Dim a As XElement = Assures().FirstOrDefault(Function(x) If(nir <> "", x.@nir = nir, x.@nirOuvrantDroit = ouvrant AndAlso x.@dateNaissance = Texte(benef, "DatedeNaissance") AndAlso Val(x.@rang) = Val(Texte(benef, "RangdeNaissance"))))
         If a Is Nothing Then Throw New Faute("ADR_BENEFICIAIRE_INCONNU", "Bénéficiaire inconnu de l'assurance maladie")
         Dim reference As String = Texte(requete, "DatedeReference")
