@@ -6,6 +6,8 @@ source ./env.sh
 bash stubs/printing/setup-cups.sh
 # The smart-card service (pcsc-lite) that the WinScard stand-in talks to.
 pgrep -x pcscd >/dev/null || { mkdir -p /run/pcscd; /usr/sbin/pcscd; }
+# The insurer's tele-services platform (stand-in stubs/ServeurLPS), on loopback as the programs' .config say.
+(echo >/dev/tcp/127.0.0.1/18031) 2>/dev/null || { setsid mono stubs/ServeurLPS/bin/Debug/ServeurLPS.exe >/dev/null 2>&1 & }
 export WIN_DRIVE_ROOT="$TOP/.run/test-root"
 rm -rf "$WIN_DRIVE_ROOT"; mkdir -p "$WIN_DRIVE_ROOT/c"
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')nunit.consolerunner/3.22.0/tools/nunit3-console.exe"
@@ -17,6 +19,9 @@ if [ -z "${DISPLAY:-}" ]; then
   for _ in $(seq 100); do [ -s "$TOP/.run/xdisplay" ] && break; sleep 0.1; done
   export DISPLAY=":$(cat "$TOP/.run/xdisplay")"
 fi
+# The stand-in DMP server (stubs/ServeurDMP) on loopback, its records under the test drive root.
+mono stubs/ServeurDMP/bin/Debug/ServeurDMP.exe http://127.0.0.1:18032/ "$WIN_DRIVE_ROOT/ServeurDMP" >/dev/null 2>&1 &
+trap "kill $! ${xpid:-} 2>/dev/null" EXIT
 passed=0; failed=0
 for proj in $(dotnet sln Teltarex.sln list | grep '^tests/'); do
   name=$(basename "$proj"); name=${name%.*}
