@@ -1038,7 +1038,8 @@ Public Module dmp
             service.visibiliteDocument = New String() {}
         End If
         Dim titre As DMPLibrary.VIHF.Role = structures_publiques_generales.getTypeDocFromCode(codeTypeDoc)
-        setDMPParameter("titreDocument", titre.displayName)
+        ' A type that the loaded types do not list (SYNTH of the VSM) keeps the title its caller set.
+        If titre IsNot Nothing Then setDMPParameter("titreDocument", titre.displayName)
         service.classeDocument = classeDocument
 
         If (codeTypeDoc.Length > 0) Then
