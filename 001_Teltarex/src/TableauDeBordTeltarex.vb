@@ -3,7 +3,7 @@ Option Strict Off
 Option Explicit On
 ''' <summary>
 ''' Tableau de bord du médecin connecté : dossiers actifs, consultations du jour et du mois,
-''' impayés en cours.
+''' impayés en cours, échanges avec le DMP et par MSSanté.
 ''' </summary>
 Public Class TableauDeBordTeltarex
 
@@ -16,7 +16,22 @@ Public Class TableauDeBordTeltarex
         Ligne("Consultations du jour", Compte(db_consult, "SELECT Count(*) FROM consult_data WHERE num_medecin = pMedecin AND [date] >= pDebut AND [date] < pFin", Medecin.NumMedecin, jour, jour.AddDays(1)))
         Ligne("Consultations du mois", Compte(db_consult, "SELECT Count(*) FROM consult_data WHERE num_medecin = pMedecin AND [date] >= pDebut AND [date] < pFin", Medecin.NumMedecin, debutMois, jour.AddDays(1)))
         Ligne("Impayés en cours", Compte(db_pat, "SELECT Count(*) FROM impaye_data WHERE num_medecin = pMedecin AND montant <> 0", Medecin.NumMedecin))
+        ' Les échanges de la base du DMP : les dépôts accessibles dans le DMP (un par instance, ses
+        ' lignes de documents partageant sa date) et les messages MSSanté.
+        Ligne("Dépôts dans le DMP", CompteDmp("SELECT Count(*) FROM (SELECT DISTINCT identifiant_dmp FROM Elements_Dmp WHERE etat_document_dmp = 1)"))
+        Ligne("Messages MSSanté envoyés", CompteDmp("SELECT Count(*) FROM Historique_MsSante"))
     End Sub
+
+    Private Function CompteDmp(ByVal sql As String) As String
+        Try
+            Dim rs As DAO.Recordset = DMP.structures_publiques_dmp.dbaseDMP.OpenRecordset(sql, DAO.RecordsetTypeEnum.dbOpenSnapshot)
+            CompteDmp = CStr(RemplaceNull(rs.Fields(0).Value, 0))
+            rs.Close()
+        Catch ex As Exception
+            AjouteJournal("TableauDeBordTeltarex : " & ex.Message, True)
+            CompteDmp = "?"
+        End Try
+    End Function
 
     Private Sub Ligne(ByVal Libelle As String, ByVal Valeur As String)
         ltableau.Items.Add(New ListViewItem(New String() {Libelle, Valeur}))

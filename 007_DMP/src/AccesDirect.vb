@@ -155,7 +155,7 @@ Public Class AccesDirect
 
     End Sub
     Private Sub bt_fermer_Click(sender As Object, e As EventArgs) Handles bt_fermer.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub AccesDirect_Load(sender As Object, e As EventArgs) Handles Me.Load

@@ -6,7 +6,7 @@ Imports DMPLibrary
 Public Class frmAjoutAutorisation
     Public infosdmp As DMPLibrary.ServicesDMP.CreationPatient.tInfosDMP
     Private Sub bt_fermer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_fermer.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
     Private Sub btEnvoyer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btEnvoyer.Click
 

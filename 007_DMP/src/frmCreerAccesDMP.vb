@@ -4,7 +4,7 @@ Imports DMPLibrary
 Public Class frmCreerAccesDMP
 
     Private Sub bt_fermer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_fermer.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub btEnvoyer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btEnvoyer.Click

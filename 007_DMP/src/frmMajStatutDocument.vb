@@ -165,6 +165,6 @@ Public Class frmMajStatutDocument
     End Sub
 
     Private Sub bt_fermer_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles bt_fermer.Click
-        Me.Dispose()
+        Me.Close()
     End Sub
 End Class

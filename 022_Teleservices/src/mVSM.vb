@@ -1010,7 +1010,12 @@ Public Module mVSM
 
         ' Text is measured against the default printer's settings, even though the output is a
         ' PDF.
-        measurementGraphicsVSM = (New Printing.PrinterSettings).CreateMeasurementGraphics()
+        Try
+            measurementGraphicsVSM = (New Printing.PrinterSettings).CreateMeasurementGraphics()
+        Catch ex As NotImplementedException
+            ' Mono gives no printer measurement surface: an image's stands in.
+            measurementGraphicsVSM = System.Drawing.Graphics.FromImage(New System.Drawing.Bitmap(1, 1))
+        End Try
         pathoLoc = patho
         identPatientLoc = numPatient
         Dim myDoc As New PdfNewDocument

@@ -195,6 +195,9 @@ namespace DAO
                     case TypeJeton.Symbole:
                         if (j.Texte == "&") sb.Append("||");
                         else if (j.Texte == ";" && Suivant(t, k) < 0) { }
+                        // "<> Null" reads as "Is Not Null": the code's "noidentfac <> null" lists the
+                        // practitioners that have a billing number.
+                        else if (j.Texte == "<>" && Suivant(t, k) >= 0 && t[Suivant(t, k)].Est("NULL")) sb.Append("IS NOT");
                         else sb.Append(j.Texte);
                         break;
                     case TypeJeton.Mot:
