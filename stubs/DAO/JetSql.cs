@@ -197,6 +197,9 @@ namespace DAO
                         // x <> Null: the rows where x is filled, as the code's queries ask for them.
                         else if (j.Texte == "<>" && Suivant(t, k) >= 0 && t[Suivant(t, k)].Est("Null")) sb.Append("IS NOT");
                         else if (j.Texte == ";" && Suivant(t, k) < 0) { }
+                        // "<> Null" reads as "Is Not Null": the code's "noidentfac <> null" lists the
+                        // practitioners that have a billing number.
+                        else if (j.Texte == "<>" && Suivant(t, k) >= 0 && t[Suivant(t, k)].Est("NULL")) sb.Append("IS NOT");
                         else sb.Append(j.Texte);
                         break;
                     case TypeJeton.Mot:
