@@ -3,6 +3,7 @@
 cd "$(dirname "$0")"
 source ./env.sh
 bash stubs/printing/setup-cups.sh
+bash stubs/mail/setup-mail.sh
 # The smart-card service (pcsc-lite) that the WinScard stand-in talks to.
 pgrep -x pcscd >/dev/null || { mkdir -p /run/pcscd; /usr/sbin/pcscd; }
 prog="$1"; shift
@@ -28,7 +29,7 @@ case "$prog" in
     [ -f "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit 2>/dev/null)" ] && [ -d "$data" ] || bash build.sh || exit 1
     if [ ! -d "$d/altybase" ]; then
       mkdir -p "$d/altybase"
-      cp -rp "$data/etalon" "$data/Documentation" "$d/" && cp -p "$data"/altybase/* "$d/altybase/"
+      cp -rp "$data/etalon" "$data/Documentation" "$data/kermyse" "$d/" && cp -rp "$data"/altybase/* "$d/altybase/"
       for b in basecom basepat baseconsult basedocu basevar baseloc; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
       cp "$data"/*.ini "$d/"
     fi

@@ -8,6 +8,7 @@ bash stubs/printing/setup-cups.sh
 pgrep -x pcscd >/dev/null || { mkdir -p /run/pcscd; /usr/sbin/pcscd; }
 export WIN_DRIVE_ROOT="$TOP/.run/test-root"
 rm -rf "$WIN_DRIVE_ROOT"; mkdir -p "$WIN_DRIVE_ROOT/c"
+bash stubs/mail/setup-mail.sh
 RUNNER="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')nunit.consolerunner/3.22.0/tools/nunit3-console.exe"
 # One X server for the whole run, where no display is set.
 if [ -z "${DISPLAY:-}" ]; then

@@ -5,7 +5,8 @@
 #   etalon/   basecom basepat baseconsult basedocu basevar baseloc compta medecin (.mdb)
 #   altybase/ Teltarex.mda (the empty system base), basesemp.mdb, BasePoso.mdb, BaseSempAbstract.mdb, DMP.mdb
 #   altybase/ sesam32.mdb, the ZenveLio library's base (../../021_ZenveLio/data/sesam32.sql), and its CCAM.mdb (CCAM.sql)
-#   Teltarex.ini, tcsoin.ini, fisisv32.ini
+#   altybase/annuaire/ the health directory's extracts (annuaire/*.txt, a sample)
+#   Teltarex.ini, tcsoin.ini, fisisv32.ini, kermyse/Kermyse.ini (the secure mail's settings)
 #   Documentation/LienDocumentation.ini (the help texts of the menu ?, Aide)
 # The version rows hold the program's version (its AssemblyVersion attribute in ../src, else 0.0) as
 # MainCommun computes it: the major, then the minor (0 counts as 1, below 100 times 100).
@@ -35,6 +36,7 @@ for b in BasePoso BaseSempAbstract DMP; do fais $b "$out.tmp/altybase/$b.mdb"; d
 : > "$out.tmp/altybase/Teltarex.mda"
 sqlite3 -bail "$out.tmp/altybase/sesam32.mdb" ".read ../../021_ZenveLio/data/sesam32.sql"
 sqlite3 -bail "$out.tmp/altybase/CCAM.mdb" ".read ../../021_ZenveLio/data/CCAM.sql"
-cp Teltarex.ini tcsoin.ini fisisv32.ini "$out.tmp/"
+cp Teltarex.ini tcsoin.ini fisisv32.ini "$out.tmp/" && cp -r kermyse "$out.tmp/"
+mkdir "$out.tmp/altybase/annuaire" && cp annuaire/*.txt "$out.tmp/altybase/annuaire/"
 mkdir "$out.tmp/Documentation" && cp LienDocumentation.ini "$out.tmp/Documentation/"
 rm -rf "$out"; mv "$out.tmp" "$out"

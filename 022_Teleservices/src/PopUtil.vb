@@ -81,7 +81,7 @@ Public Class PopUtil
         Try
             Dim wr As System.Net.HttpWebRequest
             If True Then
-                url = "https://autoconfig.medecin.mssante.fr/mail/config-v1.1.xml?emailaddress=" + emailSender
+                url = ServiceCommon.adresseService("https://autoconfig.medecin.mssante.fr/mail/config-v1.1.xml") + "?emailaddress=" + emailSender
                 wr = System.Net.WebRequest.Create(url)
             End If
             ' GET

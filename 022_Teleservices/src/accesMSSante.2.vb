@@ -130,6 +130,7 @@ Partial Public Module accesMSSante
         Try
             Dim expediteur As String = adresseMsSante(numMedecin)
             If expediteur.Length = 0 Then Throw New ApplicationException("aucune adresse MSSanté n'est paramétrée pour ce praticien")
+            If authCertificate Is Nothing Then initialiserService(getConfigIniMsSante(), Nothing, Nothing, Nothing)
             If authCertificate Is Nothing Then Throw New ApplicationException("le certificat de la structure n'est pas chargé")
             Dim serveur As PopUtil.autoConfigInfos = PopUtil.getAutoconfigInfosFromMail(expediteur, False)
             Using message As New MailMessage()

@@ -53,7 +53,8 @@ Public Module declare32
     ''' </summary>
     Friend Function lireChaineIni(ByVal section As String, ByVal cle As String, ByVal fichier As String) As String
         Dim buffer As String = Space(1024)
-        Return Left(buffer, GetPrivateProfileString(section, cle, "", buffer, 1024, fichier))
+        Dim n As Integer = GetPrivateProfileString(section, cle, "", buffer, 1024, fichier)
+        Return Left(buffer, n)
     End Function
 
     Public Function GetWindowsDir() As String
