@@ -27,7 +27,8 @@ certmgr -list -c -m My | grep 810000000017 >/dev/null || {
   certmgr -add -c -m -p demo My structure.p12
   certmgr -importKey -m -p demo My structure.p12
   cert-sync ac.pem; } >/dev/null
-# The mailboxes: postfix delivers them (as the user mail), dovecot serves them.
+# The mailboxes: postfix delivers them (as the user mail), dovecot serves them. Mail for other
+# domains (the transmission's) is accepted and held in the queue: nothing leaves this machine.
 install -d -o mail -g mail "$boites"
 : > virtual; : > utilisateurs
 for a in $(awk -F'|' 'FNR > 1 { print $2 }' "$annuaire"/Extraction_Correspondance_MSSante*.txt); do
@@ -36,7 +37,8 @@ done
 postconf -e "inet_interfaces = loopback-only" "inet_protocols = ipv4" "mynetworks = 127.0.0.0/8" \
   "smtpd_tls_cert_file = $etat/serveur.pem" "smtpd_tls_key_file = $etat/serveur.key" "smtpd_tls_security_level = may" \
   "virtual_mailbox_domains = medecin.mssante.fr" "virtual_mailbox_base = $boites" "virtual_mailbox_maps = texthash:$etat/virtual" \
-  "virtual_uid_maps = static:8" "virtual_gid_maps = static:8" "virtual_minimum_uid = 8" "maillog_file = /var/log/postfix.log"
+  "virtual_uid_maps = static:8" "virtual_gid_maps = static:8" "virtual_minimum_uid = 8" "maillog_file = /var/log/postfix.log" \
+  "default_transport = smtp" "defer_transports = smtp"
 postconf -M "submission/inet = submission inet n - n - - smtpd"
 postconf -P "submission/inet/smtpd_tls_security_level = encrypt"
 postconf -F "smtp/inet/chroot = n"
