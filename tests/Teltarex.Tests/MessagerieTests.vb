@@ -3,17 +3,31 @@ Option Strict Off
 ''' <summary>
 ''' Le diagnostic de la transmission (menu Sesam Vitale) avec le serveur de messagerie de ce poste
 ''' (stubs/mail/setup-mail.sh, lancé par test.sh) et la boîte aux lettres du modèle (fisisv32.ini
-''' [ToutPraticien]), dans Teltarex que le Pilote mène jusqu'à l'accueil.
+''' [ToutPraticien]) ; l'annuaire santé de l'exemple (altybase\annuaire) depuis la fiche d'un
+''' correspondant ; dans Teltarex que le Pilote mène jusqu'à l'accueil.
 ''' </summary>
 <TestFixture, Category("LanceLeProgramme")>
 Public Class MessagerieTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
 
     ' « Tester la Boite aux lettres (POP3) » puis « Tester le serveur d'envoi (SMTP) » : leurs
     ' voyants passent au vert.
     <Test>
     Public Sub DiagnosticDeLaBoiteEtDuServeurDEnvoi()
-        Dim p As Pilote = Pilote.JusquALAccueil()
         Assert.That(p.DiagnosticTransmission(), [Is].EqualTo("True|True"), p.Journal())
+    End Sub
+
+    ' « Rechercher » sur la fiche d'un correspondant nommé MARTIN Jean : l'annuaire le trouve, et
+    ' son choix porte son identifiant national sur la fiche.
+    <Test>
+    Public Sub CorrespondantTrouveDansLAnnuaire()
+        Assert.That(p.CorrespondantDeLAnnuaire("MARTIN", "Jean"), [Is].EqualTo("MARTIN Jean 810000000025|810000000025"), p.Journal())
     End Sub
 
 End Class
@@ -35,6 +49,36 @@ Partial Public Class Pilote
                                Return Nothing
                            End Function)
         Return r
+    End Function
+
+    ' Rend « lignes de l'annuaire (nom prénom identifiant)|identifiant de la fiche après le choix ».
+    Public Function CorrespondantDeLAnnuaire(ByVal nom As String, ByVal prenom As String) As String
+        RepondreAuxMessages()
+        Dim f As frmcourrier = Ecran(207, "frmcourrier")
+        SurLeFil("spécialité", Function()
+                                   f.lrubrique.SelectedIndex = f.lrubrique.FindStringExact("Autres")
+                                   Return Nothing
+                               End Function)
+        Poster(f.b_correspondant)
+        AttendreQue("les correspondants", Function() Ouverte("frmdefdesti") IsNot Nothing)
+        Dim d As frmdefdesti = Fenetre("frmdefdesti")
+        SurLeFil("nom", Function()
+                            d.tnom.Text = nom
+                            d.tprenom.Text = prenom
+                            Return Nothing
+                        End Function)
+        Poster(d.btRechercher)
+        Dim annuaire = Function() Application.OpenForms.OfType(Of Teleservices.rechercheAnnuaire)().FirstOrDefault()
+        AttendreQue("l'annuaire", Function() annuaire() IsNot Nothing AndAlso annuaire().lvResultats.Items.Count > 0)
+        Dim a As Teleservices.rechercheAnnuaire = SurLeFil("l'annuaire", annuaire)
+        Dim lignes As String = SurLeFil("résultats", Function() String.Join(" / ", a.lvResultats.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text & " " & i.SubItems(1).Text & " " & i.SubItems(5).Text)))
+        SurLeFil("choix", Function()
+                              a.lvResultats.Items(0).Selected = True
+                              Return Nothing
+                          End Function)
+        ClicJusquAuBout(a.Controls.OfType(Of Button)().First(Function(b) b.Text = "Choisir"))
+        AttendreQue("la fiche remplie", Function() annuaire() Is Nothing AndAlso d.tbRPPS.Text <> "")
+        Return lignes & "|" & CStr(SurLeFil("identifiant", Function() d.tbRPPS.Text))
     End Function
 
 End Class
