@@ -469,8 +469,8 @@ Module bascontrole
 					Else
 						sr = MsgBox("date postérieure à la date de la Consultation", MsgBoxStyle.Critical)
 						If ctrl_sct = False Then
-							If ct.Visible Then ct.Focus()
 							ct.Text = CStr(ct.Tag)
+							If ct.Visible Then ct.Focus()
 							ct.SelectionLength = 9999 'met en surbrillance la zone de saisie
 						End If
 						date_cntl = 0
@@ -488,8 +488,8 @@ Module bascontrole
 				sr = MsgBox("Saisir à nouveau la date" & CrLf & CrLf & "( Exemple : 01/01/1999 )", MsgBoxStyle.Critical, "Erreur de saisie d'une date")
 			End If
 			If ctrl_sct = False Then
-				ct.Focus()
 				ct.Text = CStr(ct.Tag)
+				ct.Focus()
 				ct.SelectionLength = 9999 'met en surbrillance la zone de saisie
 			End If
 			date_cntl = 0
