@@ -389,8 +389,8 @@ Partial Friend Class frmiris
                 eventSender.ForeColor = Color.Red
                 controlRef.ForeColor = Color.Red
             Else
-                eventSender.ForeColor = Color.FromName(CStr(26))
-                controlRef.ForeColor = Color.FromName(CStr(26))
+                eventSender.ForeColor = Color.Black
+                controlRef.ForeColor = Color.Black
             End If
         End If
     End Sub
@@ -462,8 +462,8 @@ Partial Friend Class frmiris
                 eventSender.ForeColor = Color.Red
                 controlRef.ForeColor = Color.Red
             Else
-                eventSender.ForeColor = Color.FromName(CStr(26))
-                controlRef.ForeColor = Color.FromName(CStr(26))
+                eventSender.ForeColor = Color.Black
+                controlRef.ForeColor = Color.Black
             End If
         End If
 
