@@ -363,10 +363,10 @@ Partial Friend Class frmantecedent
         ' This is the reverse of parseAntecedent. A line gets SepExtr and its code only when a
         ' non-empty code sits at the same index. Lines past the end of the list are saved as plain
         ' text. Blank lines are left out.
-        Dim lines As String() = ctr.Text.Split(vbCrLf)
+        Dim lines As String() = ctr.Text.Split(vbLf)
         compAntecedent = ""
         For i As Int16 = 0 To lines.Length - 1
-            lines(i) = lines(i).Replace("" & Chr(10) & "", "")
+            lines(i) = lines(i).Replace(vbCr, "")
             If (lines(i).Length > 0) Then
                 If (i > 0) Then compAntecedent = compAntecedent & vbCrLf
                 If (i < listeCodesAntecedents(index).Count) Then
