@@ -1050,7 +1050,8 @@ Friend Class frmblocnote
 
     Private Sub GridParamGauche_KeyUp(sender As Object, e As KeyEventArgs) Handles GridParamGauche.KeyUp
 
-        ' The deletion prompt opens on every key release in the grid.
+        ' The deletion prompt opens on the release of the Delete key in the grid.
+        If e.KeyCode <> Keys.Delete Then Exit Sub
         Dim rowIndex As Integer = GridParamGauche.SelectedCells.Item(0).RowIndex
 
         If rowIndex < 0 Then Exit Sub
