@@ -3,6 +3,7 @@
    no receiver here and answer 0. */
 #include "win32.h"
 #include <strings.h>
+#include <dlfcn.h>
 #include "winx11.h"
 
 #define WM_CLOSE 0x10
@@ -97,8 +98,32 @@ EXPORT intptr_t SendMessage(intptr_t w, int msg, intptr_t wp, intptr_t lp) { ret
 
 #define SWP_NOSIZE 1
 #define SWP_NOMOVE 2
+#define SWP_SHOWWINDOW 0x40
+#define SWP_HIDEWINDOW 0x80
 
-/* Moves and sizes the window; HWND_TOPMOST (-1) / HWND_NOTOPMOST (-2) set "above others". */
+/* Mono's toolkit paints only the windows it has shown itself: the Visible of the toolkit's
+   control that owns the window (Control.FromHandle), through Mono's embedding API; 0 when the
+   caller is no Mono program or the window no control of it. */
+static int toolkit_visible(intptr_t w, int visible)
+{
+    void *(*image)(const char *) = dlsym(RTLD_DEFAULT, "mono_image_loaded");
+    void *(*klass)(void *, const char *, const char *) = dlsym(RTLD_DEFAULT, "mono_class_from_name");
+    void *(*method)(void *, const char *, int) = dlsym(RTLD_DEFAULT, "mono_class_get_method_from_name");
+    void *(*invoke)(void *, void *, void **, void **) = dlsym(RTLD_DEFAULT, "mono_runtime_invoke");
+    void *img = image && klass && method && invoke ? image("System.Windows.Forms") : NULL;
+    void *c = img ? klass(img, "System.Windows.Forms", "Control") : NULL;
+    void *from = c ? method(c, "FromHandle", 1) : NULL, *set = c ? method(c, "set_Visible", 1) : NULL;
+    void *exc = NULL, *arg[1] = {&w};
+    void *control = from && set ? invoke(from, NULL, arg, &exc) : NULL;
+    if (!control || exc) return 0;
+    int32_t v = visible != 0;
+    arg[0] = &v;
+    invoke(set, control, arg, &exc);
+    return !exc;
+}
+
+/* Moves and sizes the window; HWND_TOPMOST (-1) / HWND_NOTOPMOST (-2) set "above others";
+   SWP_SHOWWINDOW / SWP_HIDEWINDOW show or hide it (ShowWindow where the toolkit does not). */
 EXPORT int SetWindowPos(intptr_t w, intptr_t after, int x, int y, int cx, int cy, int flags)
 {
     Display *d = x_dpy();
@@ -117,6 +142,8 @@ EXPORT int SetWindowPos(intptr_t w, intptr_t after, int x, int y, int cx, int cy
         XSendEvent(d, DefaultRootWindow(d), False, SubstructureRedirectMask | SubstructureNotifyMask, &e);
     }
     XFlush(d);
+    if ((flags & (SWP_SHOWWINDOW | SWP_HIDEWINDOW)) && !toolkit_visible(w, flags & SWP_SHOWWINDOW))
+        ShowWindow((int)w, flags & SWP_SHOWWINDOW ? 5 : 0);
     return 1;
 }
 
