@@ -408,6 +408,7 @@ Friend Class frmtransfert
         transfert.Enabled = False
         FinFormDeactivate(Me, CStr(FrmMdi.menu_document_bio.Enabled))
         InitTablesEtMedecin(False)
+        appel_frm_menu(NumFrmRetour, False)
         Me.Close()
 
     End Sub
