@@ -31,6 +31,7 @@ Partial Friend Class frmconsult
 		Dim Flg_fse_enregistree As Boolean
 		Dim i As Short
 		Dim chaine As String
+		Dim detail_nomenclature As String = ""
 		' This is a one-element array holding the unpaid record number passed to
 		' ctrl_impaye_fse_dre.
 		Dim tmumerr(0) As Integer
@@ -236,11 +237,11 @@ Fin_Controle_Vitale:
 
                 If flg_protection = 0 Then
                     If Me.SSngap.Checked = True Then  'new 4.60.003
-                        CompNomenFse(facfse.prest, False) 'new 6.0.020
+                        detail_nomenclature = CompNomenFse(facfse.prest, False) 'new 6.0.020
 
                     Else
                         ' The second argument is True for CCAM coding and False for NGAP coding.
-                        CompNomenFse(facfse.prest, True)
+                        detail_nomenclature = CompNomenFse(facfse.prest, True)
                     End If
                 End If
 
@@ -299,6 +300,7 @@ Fin_Controle_Vitale:
                         Call SqlAjout("nomenclature", Me.cnomenCCAM.Text)
                         Call SqlAjout("ccam", True)
                     End If
+                    Call SqlAjout("detail_nomenclature", detail_nomenclature)
                 End If
 
                 Call AjouteJournal("majenr6")
