@@ -29,6 +29,9 @@ Partial Friend Class frmfse
         init_complement(Ccomplement, True)
         init_qualificatif(cqualificatif, Nothing)
         init_cexo(cexo_tmCCAM)
+        For Each cexo As ComboBox In cexo_tm
+            init_cexo(cexo)
+        Next
         init_idk(Me, True)
         init_idf(cidf, True)
         init_combo_entente(centente, True)
