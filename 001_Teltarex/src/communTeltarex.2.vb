@@ -125,8 +125,8 @@ Partial Module communTeltarex
             'verification sur la recette associée via impaye.num_recette
             If tbif.Fields("num_recette").Value > 0 Then
                 set_consult(tbif, tbc)
-                ' Codes 0 and 1 are unpaid, so a receipt link on their invoice is cleared.
-                If tbc.Fields("code_consult").Value <= 1 And tbc.Fields("code_consult").Value > -1 Then
+                ' Code 1 is an unpaid care sheet, so a receipt link on its invoice is cleared.
+                If tbc.Fields("code_consult").Value = 1 Then
                     serr = serr & "la fse" & numImp & " n'est pas payée , mais est reliée avec la recette n°" & tbif.Fields("num_recette").Value & vbCrLf
                     SqlInit()
                     SqlAjout("num_recette", 0)
