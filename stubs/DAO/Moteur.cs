@@ -345,7 +345,11 @@ namespace DAO
 
         // ---- schema ----
         internal int VersionSchema;
-        internal void Invalider() { tables = null; VersionSchema++; }
+        internal void Invalider() { tables = null; origines.Clear(); VersionSchema++; }
+
+        // The table and field each column of a query comes from, by the query's SQL: SQLite's schema
+        // table (GetSchemaTable) reads the whole base's index list for each column, on each open.
+        internal readonly Dictionary<string, string[][]> origines = new Dictionary<string, string[][]>(StringComparer.Ordinal);
 
         internal IEnumerable<string> NomsTables()
         {

@@ -135,7 +135,15 @@ namespace DAO
                 using (var r = cmd.ExecuteReader())
                 {
                     int k = avecRid ? nd.Tables.Count : 0;
-                    DataTable schema = avecRid ? r.GetSchemaTable() : null;
+                    string[][] origine = null;
+                    if (avecRid && !F.origines.TryGetValue(sql, out origine))
+                    {
+                        DataTable schema = r.GetSchemaTable();
+                        origine = new string[r.FieldCount][];
+                        for (int i = 0; i < r.FieldCount; i++)
+                            origine[i] = new[] { Convert.ToString(schema.Rows[i]["BaseTableName"]), Convert.ToString(schema.Rows[i]["BaseColumnName"]) };
+                        F.origines[sql] = origine;
+                    }
                     var vus = new Dictionary<string, int>(StringComparer.OrdinalIgnoreCase);
                     for (int i = k; i < r.FieldCount; i++)
                     {
@@ -143,9 +151,9 @@ namespace DAO
                         int taille;
                         c.Type = JetSql.TypeDao(r.GetDataTypeName(i), out taille);
                         c.Taille = taille;
-                        if (schema != null)
+                        if (origine != null)
                         {
-                            string bt = Convert.ToString(schema.Rows[i]["BaseTableName"]), bc = Convert.ToString(schema.Rows[i]["BaseColumnName"]);
+                            string bt = origine[i][0], bc = origine[i][1];
                             int trouve = -1, n = 0;
                             for (int t = 0; t < nd.Tables.Count; t++)
                                 if (string.Equals(nd.Tables[t], bt, StringComparison.OrdinalIgnoreCase)) { trouve = t; n++; }

@@ -74,7 +74,7 @@ Public Class EcransOrdonnance
     Inherits EcransA
 
     ' Sur le fil des fenêtres de l'écran d'ordonnance ouvert.
-    Private Function SurOrdonnance(ByVal action As Func(Of Object, Object)) As Object
+    Protected Function SurOrdonnance(ByVal action As Func(Of Object, Object)) As Object
         Dim f As Form = Nothing, mdi As Form = Nothing
         For Each o As Form In Application.OpenForms
             If o.Name = "FrmMdi" Then mdi = o
