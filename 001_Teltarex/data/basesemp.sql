@@ -154,3 +154,13 @@ INSERT INTO t0a (f0, f1) VALUES ('100001', '1');
 -- ../src/tables/ALD_CIM10.csv.
 INSERT INTO t4n (num, f0, f2, f3) VALUES (1, '1', 'Insuffisance cardiaque', 'I50'), (2, '2', 'Diabète sucré de type 1', 'E10'),
   (3, '3', 'Diabète sucré de type 2', 'E11'), (4, '4', 'Maladie d''Alzheimer', 'G30'), (5, '5', 'Maladie de Parkinson', 'G20');
+-- The ATC classes (t42: code f0, name f2) of the three drugs (t4b.fa), from the group to the substance: the
+-- search by ATC class lists a level's classes under the one chosen above it, and the drugs of the finest one.
+INSERT INTO t42 (num, f0, f2) VALUES (1, 'J', 'Anti-infectieux généraux à usage systémique'),
+  (2, 'J01', 'Antibactériens à usage systémique'), (3, 'J01C', 'Bêtalactamines : pénicillines'),
+  (4, 'J01CA', 'Pénicillines à large spectre'), (5, 'J01CA04', 'Amoxicilline'), (6, 'M', 'Muscle et squelette'),
+  (7, 'M01', 'Anti-inflammatoires et antirhumatismaux'), (8, 'M01A', 'Anti-inflammatoires non stéroïdiens'),
+  (9, 'M01AE', 'Dérivés de l''acide propionique'), (10, 'M01AE01', 'Ibuprofène'), (11, 'N', 'Système nerveux'),
+  (12, 'N02', 'Analgésiques'), (13, 'N02B', 'Autres analgésiques et antipyrétiques'), (14, 'N02BE', 'Anilides'),
+  (15, 'N02BE01', 'Paracétamol');
+UPDATE t4b SET fa = CASE f0 WHEN '100001' THEN 'N02BE01' WHEN '100002' THEN 'J01CA04' ELSE 'M01AE01' END;

@@ -538,6 +538,7 @@ Partial Friend Class FrmOrdonnance
 			End If
 			' The class combos are editable only when IndexRecherche is 2.
 			tcclasse(i).Enabled = (IndexRecherche = 2)
+			tcclasse(i).Visible = True
 
 		Next i
 

@@ -255,6 +255,8 @@ Partial Friend Class FrmOrdonnance
                     tsstri(0).checked = True
                 End If
             End If
+            ' The class search fills its class lists again (RazCClasse emptied them above).
+            RelanceRecherche()
 
             FinFormActivate(Me, False)
 

@@ -72,6 +72,15 @@ Partial Class FrmOrdonnance
                 End If
 
             Case 2 ' par classe
+                ' Les cinq niveaux de la classe ATC, remplis une fois ; la plus fine classe choisie
+                ' liste ses médicaments, du type de résultat choisi (unité de vente, spécialité, D.C.).
+                If _CClasse_0.Items.Count = 0 Then MajCClasse(MedicamentEnCours.CodeClasseATC)
+                Dim n As Short = UBound(tcclasse)
+                Do While n >= 0 AndAlso tcclasse(n).SelectedIndex = -1
+                    n = n - 1
+                Loop
+                If n >= 0 Then i = vidal.interface_vidal.RechercheMedicamentParClasseId(Support.GetItemData(tcclasse(n), tcclasse(n).SelectedIndex), lnom, Choose(BBasFrmOrdonnance.IdTypeMed, DotnetTYPEGENERALEANESTHESIE, DotnetTYPESERINGUE, DotnetTYPEMEDICAMENT, DotnetTYPEGENERALEANESTHESIE), tsstri(1).checked)
+                FNom.Text = "Recherche par Classe ATC ( " & AfficheNbRecord(i) & " " & BBasFrmOrdonnance.LibelleTypeResultat(BBasFrmOrdonnance.IdTypeMed, i) & " )"
 
             Case 3 ' substance
                 FNom.Text = "Recherche Substances ( Recherche en cours . . . . . )"

@@ -351,6 +351,27 @@ Partial Friend Class FrmOrdonnance
         If lnom.Items.Count > 0 Then EtatFeuille = IdEtatFeuilleSaisieNomMedicament
     End Sub
 
+    ' Une classe ATC choisie : la suivante prend ses sous-classes, les plus fines sont vidées, et
+    ' ses médicaments viennent dans la liste.
+    Private Sub CClasse_SelectedIndexChanged(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles _CClasse_0.SelectedIndexChanged, _CClasse_1.SelectedIndexChanged, _CClasse_2.SelectedIndexChanged, _CClasse_3.SelectedIndexChanged, _CClasse_4.SelectedIndexChanged
+        If Not FormPrete OrElse flg_selitem_click Or IndexRecherche <> 2 Then Exit Sub
+        flg_selitem_click = True
+        For i As Short = CShort(Strings.Right(eventSender.Name, 1)) + 1 To UBound(tcclasse)
+            vidal.interface_vidal.InitCClasse(tcclasse, i)
+        Next
+        flg_selitem_click = False
+        rechercheNom()
+    End Sub
+
+    ' Liste ATC : la recherche par classe ATC, depuis la classe du médicament en saisie.
+    Private Sub BListeAtc_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BListeAtc.Click
+        _SSRecherche_1.Checked = True
+        CalculSw()
+        EcritureFichierIni(IndexRecherche, "init", "IndexRecherche")
+        MajCClasse(MedicamentEnCours.CodeClasseATC)
+        rechercheNom()
+    End Sub
+
 #End Region
 
 #Region "Posologie du médicament en saisie"

@@ -26,6 +26,15 @@ Public Class PrescriptionTests
         If ecrans IsNot Nothing Then ecrans.Arreter()
     End Sub
 
+    ' Recherche par classe ATC, la classe N choisie dans la première liste : ses médicaments dans
+    ' la liste, ses sous-classes dans la suivante.
+    <Test>
+    Public Sub ClasseChoisieListeSesMedicaments()
+        Dim r As String() = ecrans.ClasseAtc("N ")
+        Assert.That(r(0), Does.Contain("PARACETAMOL").And.Not.Contain("IBUPROFENE"), ecrans.Journal())
+        Assert.That(r(1), Does.StartWith("N02 "), ecrans.Journal())
+    End Sub
+
     ' Trois ordonnances enregistrées : Annuler, qui relit le traitement du patient, et le choix
     ' d'une ancienne rendent la main en quelques secondes.
     <Test>
@@ -60,5 +69,21 @@ Public Class EcransPrescription
     Private Shared Sub Clic(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
     End Sub
+
+    ' La recherche par classe, la classe dont le texte commence ainsi choisie dans la première
+    ' liste : rend la liste des médicaments et celle des sous-classes ; la recherche par nom
+    ' reprend ensuite.
+    Public Function ClasseAtc(ByVal classe As String) As String()
+        Return SurOrdonnance(Function(o)
+                                 Dim f As FrmOrdonnance = o
+                                 Clic(f._SSRecherche_1)
+                                 For i As Integer = 0 To f._CClasse_0.Items.Count - 1
+                                     If f._CClasse_0.Items(i).ToString().StartsWith(classe) Then f._CClasse_0.SelectedIndex = i
+                                 Next
+                                 Dim r As String() = {String.Join("|", f.lnom.Items.Cast(Of Object)()), String.Join("|", f._CClasse_1.Items.Cast(Of Object)())}
+                                 Clic(f._SSRecherche_0)
+                                 Return r
+                             End Function)
+    End Function
 
 End Class
