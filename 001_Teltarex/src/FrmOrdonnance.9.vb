@@ -699,6 +699,20 @@ Partial Friend Class FrmOrdonnance
         PosologieModifiee()
     End Sub
 
+    ' Renouvellement de toute l'ordonnance : 1 à 5 fois, puis « à ne pas renouveler » (6), puis rien.
+    Private Sub BRenouvelementOrdo_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BRenouvelementOrdo.Click
+        With OrdonnanceEnCours
+            If .NbRenouvellement >= 6 Then
+                .NbRenouvellement = 0
+            Else
+                .NbRenouvellement = .NbRenouvellement + 1
+            End If
+            .FlgModifiee = True
+        End With
+        Feuille.Refresh()
+        MajBoutonsFrm()
+    End Sub
+
     ' Chaînage : une posologie simple reçoit une suite (« puis », trois au plus) ; une posologie
     ' chaînée revient à sa première période.
     Private Sub BChainage_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BChainage.Click

@@ -35,6 +35,16 @@ Public Class PrescriptionTests
         Assert.That(r(1), Does.StartWith("N02 "), ecrans.Journal())
     End Sub
 
+    ' Une ordonnance enregistrée, Renouvellement cliqué deux fois : l'ordonnance imprimée le dit.
+    <Test>
+    Public Sub RenouvellementImprime()
+        ecrans.Nouvelle()
+        ecrans.Ordonnance("AMOX", "1", "2", "3")
+        ecrans.Cliquer("BRenouvelementOrdo", 2)
+        Assert.That(ecrans.OrdonnanceImprimee("Octave"), Does.Contain("Ordonnance à renouveler 2 fois"), ecrans.Journal())
+        ecrans.Nouvelle()
+    End Sub
+
     ' Trois ordonnances enregistrées : Annuler, qui relit le traitement du patient, et le choix
     ' d'une ancienne rendent la main en quelques secondes.
     <Test>
@@ -68,6 +78,16 @@ Public Class EcransPrescription
 
     Private Shared Sub Clic(ByVal c As Control)
         GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
+    End Sub
+
+    ' Le bouton de ce nom cliqué n fois.
+    Public Sub Cliquer(ByVal nom As String, ByVal n As Integer)
+        SurOrdonnance(Function(f)
+                          For i As Integer = 1 To n
+                              Clic(f.Controls.Find(nom, True)(0))
+                          Next
+                          Return Nothing
+                      End Function)
     End Sub
 
     ' La recherche par classe, la classe dont le texte commence ainsi choisie dans la première
