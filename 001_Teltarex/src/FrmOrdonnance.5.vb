@@ -49,6 +49,10 @@ Partial Friend Class FrmOrdonnance
         Dim i As Short
         Dim tamponCopie() As Object
 
+        ' Tout slid to the right by BDecale4_3 slides back with its button, before the activation
+        ' puts Tout back in place (the button would stay where the slide put it, off the screen).
+        If BDecale4_3.Text = "<" Then BDecale4_3_Click(BDecale4_3, EventArgs.Empty)
+
         Kfeuille = CDbl(LecIniVal("Font.Size", NomFrmControleIndex(Feuille) & "-Feuille", 1, NomCompletControleIni))
 
         time = New System.Windows.Forms.Timer

@@ -45,6 +45,13 @@ Public Class PrescriptionTests
         ecrans.Nouvelle()
     End Sub
 
+    ' L'écran glissé par « > », un autre écran puis celui-ci de nouveau : le bouton est revenu à « > »,
+    ' dans la fenêtre.
+    <Test>
+    Public Sub BoutonDeGlissementRevient()
+        Assert.That(ecrans.GlisseEtRevient(), [Is].EqualTo(">|True"), ecrans.Journal())
+    End Sub
+
     ' Trois ordonnances enregistrées : Annuler, qui relit le traitement du patient, et le choix
     ' d'une ancienne rendent la main en quelques secondes.
     <Test>
@@ -103,6 +110,18 @@ Public Class EcransPrescription
                                  Dim r As String() = {String.Join("|", f.lnom.Items.Cast(Of Object)()), String.Join("|", f._CClasse_1.Items.Cast(Of Object)())}
                                  Clic(f._SSRecherche_0)
                                  Return r
+                             End Function)
+    End Function
+
+    ' « > » cliqué, l'état civil puis l'ordonnance ouverts : le texte du bouton, et s'il est dans
+    ' la fenêtre.
+    Public Function GlisseEtRevient() As String
+        Return SurOrdonnance(Function(f)
+                                 Clic(f.BDecale4_3)
+                                 appel_frm_outil(200)
+                                 appel_frm_outil(300)
+                                 Dim b As Control = f.BDecale4_3
+                                 Return b.Text & "|" & f.ClientRectangle.Contains(f.RectangleToClient(b.RectangleToScreen(b.ClientRectangle)))
                              End Function)
     End Function
 
