@@ -36,11 +36,11 @@ Partial Module BBasFrmOrdonnance
             Ordonnance.NumMedecin = rs.Fields("num_medecin").Value
             Ordonnance.NumPatient = rs.Fields("num_patient").Value
             Ordonnance.Numconsult = rs.Fields("num_consult").Value
-            ' No patient and no consultation means a standard prescription. A patient without a
-            ' consultation means a chronic one.
+            ' No patient and no consultation means a standard prescription. A chronic one is the
+            ' patient's as saved (chronique): one made outside a consultation has none either.
             Ordonnance.FlgStandard = Ordonnance.NumPatient = 0 And Ordonnance.Numconsult = 0
             Ordonnance.FlgAutreMedecin = Ordonnance.NumMedecin = enumMed.AutreMedecin
-            Ordonnance.FlgChronique = Ordonnance.NumPatient <> 0 And Ordonnance.Numconsult = 0
+            Ordonnance.FlgChronique = Ordonnance.NumPatient <> 0 And rs.Fields("chronique").Value
             If Ordonnance.FlgStandard Or Ordonnance.FlgChronique Then
                 ' Standard and chronic prescriptions take today's date on load.
                 Ordonnance.DatePrescription = CDate(sDateJour)

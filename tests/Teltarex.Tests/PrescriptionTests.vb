@@ -52,6 +52,19 @@ Public Class PrescriptionTests
         Assert.That(ecrans.GlisseEtRevient(), [Is].EqualTo(">|True"), ecrans.Journal())
     End Sub
 
+    ' Une ordonnance faite la case Chronique décochée, imprimée (l'impression la relit et
+    ' l'enregistre), puis rechoisie dans les anciennes : elle n'est pas chronique.
+    <Test>
+    Public Sub ChroniqueSuitLaCase()
+        ecrans.Nouvelle()
+        ecrans.Ordonnance("IBU", "1", "2", "3")
+        ecrans.OrdonnanceImprimee("Octave")
+        Dim r As String() = ecrans.Chronique("IBUPROFENE")
+        Assert.That(r(0), Does.Not.StartWith("Chronique"), ecrans.Journal())
+        Assert.That(r(1), [Is].EqualTo("False|False"), ecrans.Journal())
+        ecrans.Nouvelle()
+    End Sub
+
     ' Trois ordonnances enregistrées : Annuler, qui relit le traitement du patient, et le choix
     ' d'une ancienne rendent la main en quelques secondes.
     <Test>
@@ -123,6 +136,16 @@ Public Class EcransPrescription
                                  Dim b As Control = f.BDecale4_3
                                  Return b.Text & "|" & f.ClientRectangle.Contains(f.RectangleToClient(b.RectangleToScreen(b.ClientRectangle)))
                              End Function)
+    End Function
+
+    ' L'ordonnance enregistrée : son nom dans docu_data ; puis, rechoisie dans les anciennes, la
+    ' case Chronique et le drapeau de l'ordonnance.
+    Public Function Chronique(ByVal medicament As String) As String()
+        Dim num As Integer = SurOrdonnance(Function(f) OrdonnanceEnCours.NumOrdo)
+        Dim nom As String = SurOrdonnance(Function(f) SelEnrNum(db_docu, "docu_data", num).Fields("nom").Value)
+        Nouvelle()
+        Ancienne(medicament)
+        Return {nom, SurOrdonnance(Function(f) f.FlgChronique.Checked & "|" & OrdonnanceEnCours.FlgChronique)}
     End Function
 
 End Class
