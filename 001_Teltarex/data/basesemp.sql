@@ -164,3 +164,5 @@ INSERT INTO t42 (num, f0, f2) VALUES (1, 'J', 'Anti-infectieux généraux à usa
   (12, 'N02', 'Analgésiques'), (13, 'N02B', 'Autres analgésiques et antipyrétiques'), (14, 'N02BE', 'Anilides'),
   (15, 'N02BE01', 'Paracétamol');
 UPDATE t4b SET fa = CASE f0 WHEN '100001' THEN 'N02BE01' WHEN '100002' THEN 'J01CA04' ELSE 'M01AE01' END;
+-- The monograph of each drug (t5e: speciality f0, its monograph f1 in BaseSempAbstract's t5c), for its details.
+INSERT INTO t5e (num, f0, f1) VALUES (1, '100001', '1'), (2, '100002', '2'), (3, '100003', '3');

@@ -153,10 +153,13 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
                 WebBrowser.Visible = True
                 ' This waits for the page to reach at least Interactive before its body is read.
                 ' DoEvents lets other UI events run during the wait, so this method can be
-                ' re-entered.
-                While WebBrowser.ReadyState < WebBrowserReadyState.Interactive
+                ' re-entered. A browser with no engine (Mono's on Linux) never loads the page: after
+                ' three seconds it is hidden and False returned, the details open on another page.
+                Dim limite As Date = Now.AddSeconds(3)
+                While WebBrowser.ReadyState < WebBrowserReadyState.Interactive And Now < limite
                     Application.DoEvents()
                 End While
+                If WebBrowser.ReadyState < WebBrowserReadyState.Interactive Then WebBrowser.Visible = False : GoTo fin
                 Dim txtRange
                 txtRange = WebBrowser.Document.DomDocument.BODY.createTextRange
                 ' repositionner la première fois sur l'élément
@@ -175,6 +178,7 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
                 WebBrowser.Visible = True
                 Initialized = True
             End If
+fin:
             rs2.Close()
             rs2 = Nothing
         End If

@@ -256,9 +256,10 @@ Friend Class frmabstract
     End Function
     ''' <summary>
     ''' This runs on every activation, so the medicine data is reloaded and the first page is
-    ''' selected again each time the form regains focus.
+    ''' selected again each time the form regains focus; and once shown (Mono raises no Activated
+    ''' for this modal window).
     ''' </summary>
-    Sub frmabstract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
+    Sub frmabstract_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated, Me.Shown
 
         Dim ResultatBrowser As Boolean
         Dim i As Short

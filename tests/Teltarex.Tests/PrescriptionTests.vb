@@ -80,6 +80,15 @@ Public Class PrescriptionTests
         ecrans.Nouvelle()
     End Sub
 
+    ' Le médicament choisi dans la liste, Informations : la fiche nomme le médicament et montre
+    ' une de ses pages.
+    <Test>
+    Public Sub DetailsDuMedicament()
+        Dim r As String() = ecrans.Details("N ")
+        Assert.That(r(0), Does.Contain("PARACETAMOL"), ecrans.Journal())
+        Assert.That(r(1), Does.Contain("PARACETAMOL"), ecrans.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -146,6 +155,37 @@ Public Class EcransPrescription
         Nouvelle()
         Ancienne(medicament)
         Return {nom, SurOrdonnance(Function(f) f.FlgChronique.Checked & "|" & OrdonnanceEnCours.FlgChronique)}
+    End Function
+
+    ' Le premier médicament de la classe choisi dans la liste, Informations : le nom et le texte de
+    ' la fiche ouverte, qui est refermée.
+    Public Function Details(ByVal classe As String) As String()
+        ClasseAtc(classe)
+        Dim mdi As Form = Application.OpenForms("FrmMdi")
+        SurOrdonnance(Function(o)
+                          Dim f As FrmOrdonnance = o
+                          Clic(f._SSRecherche_1)
+                          f.lnom.SelectedIndex = 0
+                          mdi.BeginInvoke(New MethodInvoker(Sub() Clic(f.BInformation)))
+                          Return Nothing
+                      End Function)
+        Dim limite As Date = Now.AddSeconds(60)
+        Dim r As String() = Nothing
+        Do While r Is Nothing
+            If Now > limite Then Throw New TimeoutException("la fiche du médicament" & vbLf & Journal())
+            Thread.Sleep(500)
+            r = SurOrdonnance(Function(o)
+                                  Dim a As frmabstract = Application.OpenForms("frmabstract")
+                                  If a Is Nothing OrElse Not a.Visible OrElse a.Texte.Text = "" Then Return Nothing
+                                  Dim t As String() = {a.nom.Text, a.Texte.Text}
+                                  Clic(a.ok)
+                                  ' La recherche par nom reprend, sa liste vide : celle des tests suivants se fait attendre.
+                                  Clic(CType(o, FrmOrdonnance)._SSRecherche_0)
+                                  CType(o, FrmOrdonnance).lnom.Items.Clear()
+                                  Return t
+                              End Function)
+        Loop
+        Return r
     End Function
 
 End Class
