@@ -6,31 +6,83 @@ Public Class RichTextBoxPrintCtrl
     ''' charFrom for the next page.
     ''' </summary>
     Public Function Print(ByVal charFrom As Integer, ByVal charTo As Integer, ByVal e As System.Drawing.Printing.PrintPageEventArgs) As Integer
-        ' Each paragraph is drawn with the font, colour and alignment of its first character,
-        ' wrapped in the margins, for as many characters as fit before the bottom margin.
+        ' Each run of characters is drawn in its own font and colour, each paragraph in the alignment
+        ' of its first character and wrapped after a space within the margins, for as many lines as
+        ' fit before the bottom margin. Fonts and colours are read in a copy of the text, unwrapped
+        ' (Mono's SelectionFont fails at some wrapped line ends); the alignment, which Mono's Rtf
+        ' leaves out, at the paragraph's start, with no SelectionChanged and the selection put back.
         Dim texte As String = Text
-        Dim selDebut As Integer = SelectionStart, selLongueur As Integer = SelectionLength
         Dim y As Single = e.MarginBounds.Top
+        Dim selDebut As Integer = SelectionStart, selLongueur As Integer = SelectionLength
+        Dim format As StringFormat = CType(StringFormat.GenericTypographic.Clone(), StringFormat)
+        format.FormatFlags = format.FormatFlags Or StringFormatFlags.MeasureTrailingSpaces
         charTo = Math.Min(charTo, texte.Length)
-        Do While charFrom < charTo
-            Dim fin As Integer = texte.IndexOf(ControlChars.Lf, charFrom, charTo - charFrom)
-            If fin < 0 Then fin = charTo
-            Me.Select(charFrom, 1)
-            Dim police As Font = If(SelectionFont, Font)
-            Dim format As New StringFormat With {.Alignment = {StringAlignment.Near, StringAlignment.Far, StringAlignment.Center}(MyBase.SelectionAlignment)}
-            Dim zone As New RectangleF(e.MarginBounds.Left, y, e.MarginBounds.Width, e.MarginBounds.Bottom - y)
-            Dim nbCar, nbLignes As Integer
-            ' The space stands for the paragraph end, so that an empty paragraph takes a line.
-            y += e.Graphics.MeasureString(texte.Substring(charFrom, fin - charFrom) & " ", police, zone.Size, format, nbCar, nbLignes).Height
-            If nbLignes = 0 Then Exit Do
-            Using pinceau As New SolidBrush(SelectionColor)
-                e.Graphics.DrawString(texte.Substring(charFrom, Math.Min(nbCar, fin - charFrom)), police, pinceau, zone, format)
+        impression = True
+        Try
+            Using copie As New RichTextBox With {.WordWrap = False, .Rtf = Rtf}
+                Dim police As Font = Font
+                Do While charFrom < charTo
+                    Dim fin As Integer = texte.IndexOf(ControlChars.Lf, charFrom, charTo - charFrom)
+                    If fin < 0 Then fin = charTo
+                    Me.Select(charFrom, 0)
+                    Dim alignement As Integer = MyBase.SelectionAlignment
+                    ' The paragraph's pieces (first character, text, font, colour), cut after each space.
+                    Dim morceaux As New List(Of Tuple(Of Integer, String, Font, Color))
+                    For k As Integer = charFrom To fin - 1
+                        copie.Select(k, 1)
+                        police = If(copie.SelectionFont, police)
+                        Dim m = If(morceaux.Count > 0, morceaux(morceaux.Count - 1), Nothing)
+                        If m IsNot Nothing AndAlso m.Item3.Equals(police) AndAlso m.Item4 = copie.SelectionColor AndAlso Not m.Item2.EndsWith(" ") Then
+                            morceaux(morceaux.Count - 1) = Tuple.Create(m.Item1, m.Item2 & texte(k), police, m.Item4)
+                        Else
+                            morceaux.Add(Tuple.Create(k, CStr(texte(k)), police, copie.SelectionColor))
+                        End If
+                    Next
+                    ' Its lines: the pieces that fit in the width, one at least; an empty paragraph is
+                    ' one line high. The pieces of a line stand on one baseline.
+                    Dim i As Integer = 0
+                    Do
+                        Dim j As Integer = i, largeur As Single = 0, hauteur As Single = police.GetHeight(e.Graphics), haut As Single = 0
+                        Dim largeurs As New List(Of Single)
+                        Do While j < morceaux.Count
+                            largeurs.Add(e.Graphics.MeasureString(morceaux(j).Item2, morceaux(j).Item3, PointF.Empty, format).Width)
+                            If j > i And largeur + largeurs(j - i) > e.MarginBounds.Width Then Exit Do
+                            largeur += largeurs(j - i)
+                            If j = i Then hauteur = 0
+                            hauteur = Math.Max(hauteur, morceaux(j).Item3.GetHeight(e.Graphics))
+                            haut = Math.Max(haut, Ascendant(morceaux(j).Item3, e.Graphics))
+                            j += 1
+                        Loop
+                        If y + hauteur > e.MarginBounds.Bottom And y > e.MarginBounds.Top Then Return If(i < morceaux.Count, morceaux(i).Item1, charFrom)
+                        Dim x As Single = e.MarginBounds.Left + {0, e.MarginBounds.Width - largeur, (e.MarginBounds.Width - largeur) / 2}(alignement)
+                        For n As Integer = i To j - 1
+                            Using pinceau As New SolidBrush(morceaux(n).Item4)
+                                e.Graphics.DrawString(morceaux(n).Item2, morceaux(n).Item3, pinceau, x, y + haut - Ascendant(morceaux(n).Item3, e.Graphics), format)
+                            End Using
+                            x += largeurs(n - i)
+                        Next
+                        y += hauteur
+                        i = j
+                    Loop While i < morceaux.Count
+                    charFrom = Math.Min(fin + 1, charTo)
+                Loop
             End Using
-            If nbCar <= fin - charFrom Then charFrom += nbCar : Exit Do
-            charFrom = Math.Min(fin + 1, charTo)
-        Loop
-        Me.Select(selDebut, selLongueur)
-        Return charFrom
+            Return charFrom
+        Finally
+            Me.Select(selDebut, selLongueur)
+            impression = False
+        End Try
+    End Function
+
+    ' True while Print reads the alignments: their selections raise no SelectionChanged.
+    Private impression As Boolean
+    Protected Overrides Sub OnSelectionChanged(ByVal e As EventArgs)
+        If Not impression Then MyBase.OnSelectionChanged(e)
+    End Sub
+
+    ' The height of a font above its baseline, in the units of g.
+    Private Shared Function Ascendant(ByVal police As Font, ByVal g As Graphics) As Single
+        Return police.GetHeight(g) * police.FontFamily.GetCellAscent(police.Style) / police.FontFamily.GetLineSpacing(police.Style)
     End Function
 
     Private _selColor As Color = Color.Black

@@ -49,7 +49,7 @@ Public Class RichTextBoxPrintCtrlTests
         Loop
     End Function
 
-    Private Shared Function Encre(ByVal b As Bitmap, ByVal x1 As Integer, ByVal x2 As Integer, ByVal y1 As Integer, ByVal y2 As Integer) As Integer
+    Friend Shared Function Encre(ByVal b As Bitmap, ByVal x1 As Integer, ByVal x2 As Integer, ByVal y1 As Integer, ByVal y2 As Integer) As Integer
         For x As Integer = x1 To x2 - 1
             For y As Integer = y1 To y2 - 1
                 Dim c = b.GetPixel(x, y)
