@@ -33,6 +33,8 @@ case "$prog" in
       cp "$data"/*.ini "$d/"
     fi
     cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
+    # The backup destination that Teltarex.ini names ([sauvegarde]): a folder on drive D:.
+    mkdir -p "$WIN_DRIVE_ROOT/d/sauvegarde"
     exe="$d/$prog.exe" ;;
   *) echo "unknown program: $prog"; exit 2 ;;
 esac

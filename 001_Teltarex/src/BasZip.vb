@@ -83,7 +83,6 @@ Module BasZip
             ChDir(Repertoire)
             ChDrive(Repertoire)
             zip.CreateEntryFromFile(NomFichier, NomFichier)
-            CurDir(RepertoireCourant)
             ChDir(RepertoireCourant)
         Else
             zip.CreateEntryFromFile(NomCompletFichier, NomCompletFichier)

@@ -39,6 +39,16 @@ Friend Module WindowsFileNames
         FileSystem.Kill(NomLinux(PathName))
     End Sub
 
+    ' VB's ChDrive knows no drive letters on Linux. Here the drive (first letter of Drive) becomes
+    ' current: its root, unless the current folder is already on it (Windows keeps the folder of
+    ' each drive). A missing drive fails as ChDir does.
+    Public Sub ChDrive(ByVal Drive As String)
+        If Drive = "" Then Return
+        Dim courant As String = CurDir()
+        ChDir(Drive.Substring(0, 1) & ":\")
+        If (courant & "/").StartsWith(CurDir() & "/") Then ChDir(courant)
+    End Sub
+
     Private Function NomLinux(ByVal PathName As String) As String
         If PathName Is Nothing Then Return PathName
         If PathName.StartsWith("\\") Then Return "\\" & PathName.Substring(2).Replace("\"c, "/"c)

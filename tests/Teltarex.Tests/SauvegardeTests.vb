@@ -1,0 +1,41 @@
+Option Strict Off
+
+''' <summary>
+''' La sauvegarde des données (écran 500, frmsauve) dans Teltarex que le Pilote mène jusqu'à
+''' l'accueil, vers la destination que Teltarex.ini nomme ([sauvegarde] : D:\sauvegarde, un dossier
+''' que start.sh fait). Chaque attente a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class SauvegardeTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+        Directory.CreateDirectory(Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "d", "sauvegarde"))
+    End Sub
+
+    ' « Sauvegarde des données », confirmée : le zip est sur D:\sauvegarde avec les bases.
+    <Test, Order(1)>
+    Public Sub SauvegardeEcriteSurLaDestination()
+        Dim zip As String = p.Sauvegarde()
+        Assert.That(File.Exists(zip), [Is].True, p.Journal())
+        ' Les noms des fichiers sont en clair dans le répertoire du zip.
+        Assert.That(Text.Encoding.ASCII.GetString(File.ReadAllBytes(zip)), Does.Contain("altybase\basecom.mdb"))
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' L'écran de sauvegarde, « Sauvegarde des données » et ses messages confirmés ; rend le chemin
+    ' de ce système du zip sur D:\sauvegarde.
+    Public Function Sauvegarde() As String
+        RepondreAuxMessages()
+        Dim f As Form = Ecran(500, "frmsauve")
+        ClicJusquAuBout(f.Controls.Find("sauve", True)(0), 300)
+        Return Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "d", "sauvegarde", SurLeFil("machine", Function() BasSysteme.NomMachine) & "_teltarex.zip")
+    End Function
+
+End Class
