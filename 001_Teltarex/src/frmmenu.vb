@@ -42,16 +42,25 @@ Partial Friend Class frmmenu
     End Sub
 
     ''' <summary>
-    ''' Rend les boutons utilisables ; Sesam Vitale seulement une fois la librairie initialisée,
-    ''' la base de médicaments hors des éditions 0, 3 et 4.
+    ''' Rend les boutons de l'accueil ouvert utilisables ; Sesam Vitale seulement une fois la
+    ''' librairie initialisée, la base de médicaments hors des éditions 0, 3 et 4. Partagée :
+    ''' ToutFermer l'appelle aussi dans les programmes sans accueil (Sauve Recup), où elle ne crée
+    ''' pas l'écran (Mono rend aussitôt active une fenêtre fille créée : l'écran de devant se
+    ''' désactivait et se fermait).
     ''' </summary>
-    Public Sub libererBoutons()
-        For Each b As Button In Boutons
-            b.Enabled = True
+    Public Shared Sub libererBoutons()
+        For Each f As Form In Application.OpenForms
+            If TypeOf f Is frmmenu Then
+                With CType(f, frmmenu)
+                    For Each b As Button In .Boutons
+                        b.Enabled = True
+                    Next
+                    ._Bouton_7.Enabled = flg_ssv_ini
+                    ._Bouton_9.Enabled = (VersionTeltarex <> 0) And (VersionTeltarex <> 3) And (VersionTeltarex <> 4)
+                    .LMessage.Visible = False
+                End With
+            End If
         Next
-        _Bouton_7.Enabled = flg_ssv_ini
-        _Bouton_9.Enabled = (VersionTeltarex <> 0) And (VersionTeltarex <> 3) And (VersionTeltarex <> 4)
-        LMessage.Visible = False
     End Sub
 
     Private Sub Bouton_ClickEvent(ByVal sender As Object, ByVal e As System.EventArgs) Handles _Bouton_0.Click, _Bouton_1.Click, _Bouton_2.Click, _Bouton_3.Click, _Bouton_4.Click, _Bouton_5.Click, _Bouton_6.Click, _Bouton_7.Click, _Bouton_8.Click, _Bouton_9.Click, _Bouton_10.Click, _Bouton_11.Click, _Bouton_12.Click

@@ -19,20 +19,35 @@ Public Class SauvegardeTests
     ' « Sauvegarde des données », confirmée : le zip est sur D:\sauvegarde avec les bases.
     <Test, Order(1)>
     Public Sub SauvegardeEcriteSurLaDestination()
-        Dim zip As String = p.Sauvegarde()
+        Dim zip As String = p.Sauvegarde(False)
         Assert.That(File.Exists(zip), [Is].True, p.Journal())
         ' Les noms des fichiers sont en clair dans le répertoire du zip.
         Assert.That(Text.Encoding.ASCII.GetString(File.ReadAllBytes(zip)), Does.Contain("altybase\basecom.mdb"))
+    End Sub
+
+    ' Sans accueil ouvert (comme dans Sauve Recup), la sauvegarde ne crée pas l'accueil : l'écran
+    ' de sauvegarde reste devant, sans message. Une sauvegarde par lancement : celle-ci dans un
+    ' Teltarex relancé.
+    <Test, Order(2)>
+    Public Sub SauvegardeSansAccueilGardeSonEcran()
+        p = Pilote.JusquALAccueil()
+        p.Sauvegarde(True)
+        Assert.That(p.FenetreActive(), [Is].EqualTo("frmsauve"), p.Journal())
+        Assert.That(p.Journal(), Does.Not.Contain("introuvable"))
     End Sub
 
 End Class
 
 Partial Public Class Pilote
 
-    ' L'écran de sauvegarde, « Sauvegarde des données » et ses messages confirmés ; rend le chemin
-    ' de ce système du zip sur D:\sauvegarde.
-    Public Function Sauvegarde() As String
+    ' L'écran de sauvegarde (l'accueil d'abord fermé si sansAccueil), « Sauvegarde des données » et
+    ' ses messages confirmés ; rend le chemin de ce système du zip sur D:\sauvegarde.
+    Public Function Sauvegarde(ByVal sansAccueil As Boolean) As String
         RepondreAuxMessages()
+        If sansAccueil Then SurLeFil("accueil fermé", Function()
+                                                          Fenetre("frmmenu").Close()
+                                                          Return Nothing
+                                                      End Function)
         Dim f As Form = Ecran(500, "frmsauve")
         ClicJusquAuBout(f.Controls.Find("sauve", True)(0), 300)
         Return Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "d", "sauvegarde", SurLeFil("machine", Function() BasSysteme.NomMachine) & "_teltarex.zip")
