@@ -108,10 +108,10 @@ Friend Class frmtrf_cpt
         IndexEnr(paiement, "num_recette")
         IndexEnr(recette, "num_medecin-date-num")
         ' Covers the hundred doctor numbers starting at Medecin.NumMedecin; numbers with no record
-        ' or with annule True are skipped.
+        ' (silently on record 0, which is cancelled) or with annule True are skipped.
         For num_pat = Medecin.NumMedecin To Medecin.NumMedecin + 99
             i_med = num_pat
-            If SelEnrTb(num_pat, tbMedecin) And tbMedecin.Fields("annule").Value = False Then
+            If SelEnrTb(num_pat, tbMedecin, IdErreurSelEnrTbEnr0) And tbMedecin.Fields("annule").Value = False Then
 
                 ' Seeks the first key at or after (doctor, start date, 0) on the
                 ' "num_medecin-date-num" index; the loop stops at the first record of another

@@ -1,0 +1,67 @@
+Option Strict Off
+
+''' <summary>
+''' L'export des recettes vers la comptabilité CIEL (Compta, Export vers > Comptabilité Ciel,
+''' frmtrf_cpt) dans Teltarex que le Pilote mène jusqu'à l'accueil. Chaque attente a sa limite et
+''' échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class ExportComptaTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' Une recette du jour du médecin de démonstration, les codes CIEL tapés, Lister puis
+    ' Transferer : le fichier a la ligne de la recette, et les numéros de médecin absents après le
+    ' sien sont passés sans message.
+    <Test>
+    Public Sub ExportCielEcritSonFichier()
+        Dim fichier As String = p.ExportCiel("CIEL", "Anne")
+        Assert.That(fichier, Does.Contain(vbTab & "706000" & vbTab & "CIEL Anne" & vbTab).And.Contain(vbTab & "411000" & vbTab & "ANA" & vbTab), p.Journal())
+        Assert.That(p.Journal(), Does.Not.Contain("introuvable"))
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Un patient, sa recette du jour (25 €) et son paiement en espèces écrits dans la base ; l'écran
+    ' Compta, son export Ciel : les codes, Lister, Transferer. Rend le fichier écrit.
+    Public Function ExportCiel(ByVal nom As String, ByVal prenom As String) As String
+        RepondreAuxMessages()
+        SurLeFil("recette", Function()
+                                basSQL.SqlInit()
+                                basSQL.SqlAjout("nom", nom)
+                                basSQL.SqlAjout("prenom", prenom)
+                                Dim numPatient As Integer = basSQL.SqlInsert(BasCommun.db_pat, "patient_data")
+                                basSQL.SqlInit()
+                                For Each c As Object() In {({"num_patient", numPatient}), ({"num_medecin", BasCommun.Medecin.NumMedecin}), ({"date", Today}), ({"montant", 2500}), ({"nom", nom}), ({"prenom", prenom})}
+                                    basSQL.SqlAjout(c(0), c(1))
+                                Next
+                                Dim numRecette As Integer = basSQL.SqlInsert(BasCommun.db_pat, "rec_data")
+                                basSQL.SqlInit()
+                                For Each c As Object() In {({"num_recette", numRecette}), ({"num_patient", numPatient}), ({"num_medecin", BasCommun.Medecin.NumMedecin}), ({"montant", 2500}), ({"mode", 1}), ({"date_depot", Today}), ({"paye", True})}
+                                    basSQL.SqlAjout(c(0), c(1))
+                                Next
+                                Return basSQL.SqlInsert(BasCommun.db_pat, "paiement_data")
+                            End Function)
+        Dim compta As Form = Ecran(400, "frmcompta")
+        compta.BeginInvoke(New MethodInvoker(Sub() CObj(compta).export_ciel()))
+        AttendreQue("l'export", Function() Ouverte("frmtrf_cpt") IsNot Nothing)
+        Dim f As frmtrf_cpt = Fenetre("frmtrf_cpt")
+        SurLeFil("codes", Function()
+                              f.code_compta.Text = "706000"
+                              f.code_tiers.Text = "411000"
+                              f.code_analytique.Text = "ANA"
+                              Return Nothing
+                          End Function)
+        ClicJusquAuBout(f.liste)
+        ClicJusquAuBout(f.transfere)
+        Return SurLeFil("fichier", Function() File.ReadAllText(BasCommun.RepertoireAltybaseServeur & f.nom_fichier.Text))
+    End Function
+
+End Class
