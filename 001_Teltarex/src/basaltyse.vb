@@ -97,6 +97,9 @@ Module basaltyse
             Exit Sub
         End If
         Select Case NumFrm
+            ' La création des variables depuis le menu : toutes les classes, aucune variable ni
+            ' dossier pointés (frmdefvar1 lit sa demande dans tampon).
+            Case 104 : tampon(0) = "def_var" : tampon(1) = "" : tampon(2) = ""
             Case 301 : frmdocument.NumClasseDoc = 13
             Case 302 : frmdocument.NumClasseDoc = 16
             Case 303 : frmdocument.NumClasseDoc = 14

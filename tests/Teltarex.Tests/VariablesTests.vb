@@ -1,0 +1,47 @@
+Option Strict Off
+
+''' <summary>
+''' La création des variables (Outils > Création de variables, écran 104, frmdefvar1) ouverte par
+''' l'aiguillage comme le fait le menu, dans Teltarex que le Pilote mène jusqu'à l'accueil.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class VariablesTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' Depuis le menu, l'écran offre toutes les classes, se place sur les variables générales et
+    ' les liste (celles de la base modèle).
+    <Test>
+    Public Sub EcranDesVariablesDepuisLeMenu()
+        Assert.That(p.VariablesDuMenu(), [Is].EqualTo("True|True|True|Poids,Taille"), p.Journal())
+        Assert.That(p.Erreurs(), [Is].EqualTo(0), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Rend « biologie offerte|générales offertes|générales choisies|Poids et Taille s'ils sont
+    ' listés », puis ferme l'écran par Retour.
+    Public Function VariablesDuMenu() As String
+        RepondreAuxMessages()
+        SurLeFil("menu 104", Function() AppelMenu(104))
+        AttendreQue("l'écran des variables", Function() Ouverte("frmdefvar1") IsNot Nothing AndAlso Not enCours.Any())
+        Dim f As frmdefvar1 = Fenetre("frmdefvar1")
+        Dim r As String = SurLeFil("classes", Function()
+                                                   Dim noms As New List(Of String)
+                                                   For Each o As Object In f.cnom.Items
+                                                       If {"Poids", "Taille"}.Contains(f.cnom.GetItemText(o)) Then noms.Add(f.cnom.GetItemText(o))
+                                                   Next
+                                                   Return f._classe_4.Enabled & "|" & f._classe_9.Enabled & "|" & f._classe_9.Checked & "|" & String.Join(",", noms)
+                                               End Function)
+        ClicJusquAuBout(f.retour)
+        Return r
+    End Function
+
+End Class
