@@ -35,6 +35,8 @@ case "$prog" in
     cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
     # The backup destination that Teltarex.ini names ([sauvegarde]): a folder on drive D:.
     mkdir -p "$WIN_DRIVE_ROOT/d/sauvegarde"
+    # The remote-assistance programs that "?" starts beside the programs: the stand-in under both names.
+    for n in Tele_Assistance_Teltarex AnyDesk; do cp -u stubs/TeleAssistance/bin/Debug/TeleAssistance.exe "$d/$n.exe"; done
     exe="$d/$prog.exe" ;;
   *) echo "unknown program: $prog"; exit 2 ;;
 esac
