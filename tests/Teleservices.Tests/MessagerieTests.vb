@@ -30,7 +30,13 @@ Public Class MessagerieTests
         For i As Integer = 1 To 100
             If Directory.Exists(boite) Then
                 For Each f As String In Directory.GetFiles(boite, "*", SearchOption.AllDirectories)
-                    Dim texte As String = File.ReadAllText(f)
+                    ' Dovecot moves a message from tmp/ to new/ to cur/ as it is delivered and read.
+                    Dim texte As String
+                    Try
+                        texte = File.ReadAllText(f)
+                    Catch ex As IOException
+                        Continue For
+                    End Try
                     If texte.Contains(marque) Then Return texte
                 Next
             End If
