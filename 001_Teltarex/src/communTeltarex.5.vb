@@ -198,7 +198,13 @@ Partial Module communTeltarex
             ' last.
             If tbPatient.Fields("ssv").Value <> "" Then interface_generale_TransCAM.decomp_patient(tbPatient.Fields("ssv").Value, structures_publiques_cartevitale.VITALE, preferencesPatient)
         End If
+        initialisationPatientDMP()
+    End Sub
 
+    ''' <summary>
+    ''' The current patient chosen for the DMP and the tele-services, once the CPS is read.
+    ''' </summary>
+    Public Sub initialisationPatientDMP()
         ' DMP and teleservice setup need all of these: sync mode, a selected CPS situation (situec
         ' > 0), a reader, no CPS read in progress, and the doctor's CPS flag.
         If (Strfse.facfse.ident.mode_desynchro = False And structures_publiques_cps.situec > 0) And Not Vitale_declaration.pasdelecteur And Not structures_publiques_cps.enlecturecps And Medecin.flg_cps Then

@@ -335,6 +335,9 @@ Partial Module ssv_ecrans
             ' have data.
             If VITALE.assure.Fields Is Nothing Then
                 initialisationPatientCourant()
+            Else
+                ' The card structures are there: the patient is still chosen for the DMP.
+                initialisationPatientDMP()
             End If
             ' Insured number, key and fund are kept as they stood when the file was opened.
             nirOriginalPatient = VITALE.assure.Fields(VITALE_NUMERO_IMMAT)

@@ -689,25 +689,26 @@ Public Module dmpInterface
     End Sub
 
     ''' <summary>
-    ''' The practitioner's situation for the DMP calls (structures_publiques_cps.situec): kept when
-    ''' valid, else picked among his card's situations; -1 without a card (the calls then go
-    ''' without the CPS). False when none is picked.
+    ''' The practitioner's situation for the DMP calls (structures_publiques_cps.situec, numbered
+    ''' from 1 as the card's situations in structures_publiques_cps.situcps): kept when valid, else
+    ''' picked among his card's situations; -1 without a card (the calls then go without the CPS).
+    ''' False when none is picked.
     ''' </summary>
     Public Function initialiserSituCPS() As Boolean
         If cps_values Is Nothing OrElse cps_values.situcps.Count = 0 Then
             structures_publiques_cps.situec = -1
             Return True
         End If
-        For i As Integer = 0 To Math.Min(cps_values.situcps.Count, structures_publiques_cps.situcps.Length) - 1
-            structures_publiques_cps.situcps(i) = cps_values.situcps(i)
+        For i As Integer = 0 To Math.Min(cps_values.situcps.Count, structures_publiques_cps.situcps.Length - 1) - 1
+            structures_publiques_cps.situcps(i + 1) = cps_values.situcps(i)
         Next
-        If structures_publiques_cps.situec < 0 OrElse structures_publiques_cps.situec >= cps_values.situcps.Count Then
+        If structures_publiques_cps.situec < 1 OrElse structures_publiques_cps.situec > cps_values.situcps.Count Then
             Dim choix As New choixsitucps2
             choix.situcps = cps_values.situcps
             choix.numSituation = -1
             choix.ShowDialog()
             If choix.numSituation < 0 Then Return False
-            structures_publiques_cps.situec = choix.numSituation
+            structures_publiques_cps.situec = choix.numSituation + 1
         End If
         Return True
     End Function

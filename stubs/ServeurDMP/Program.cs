@@ -135,14 +135,13 @@ static class Program
         return XElement.Load(Fichier(patient));
     }
 
-    // The record, opened when absent, with the patient's identity as the call gives it.
+    // The record, opened when absent, with the patient's identity as far as the call gives it.
     static XElement Ouvrir(string patient, XElement requete)
     {
         XElement d = Lire(patient) ?? new XElement("dossier", new XAttribute("ins", patient), new XAttribute("statut", "Actif"),
             new XAttribute("autorisation", "NonAutorise"), new XAttribute("medecinTraitant", "false"));
-        d.SetAttributeValue("nom", Champ(requete, "nom_Usuel"));
-        d.SetAttributeValue("prenom", Champ(requete, "prenom_Beneficiaire"));
-        d.SetAttributeValue("dateNaissance", Champ(requete, "date_Naissance"));
+        foreach (string[] c in new[] { new[] { "nom", "nom_Usuel" }, new[] { "prenom", "prenom_Beneficiaire" }, new[] { "dateNaissance", "date_Naissance" } })
+            if (Champ(requete, c[1]).Length > 0) d.SetAttributeValue(c[0], Champ(requete, c[1]));
         return d;
     }
 
