@@ -335,8 +335,9 @@ Partial Module ssv_ecrans
             ' have data.
             If VITALE.assure.Fields Is Nothing Then
                 initialisationPatientCourant()
-            Else
-                ' The card structures are there: the patient is still chosen for the DMP.
+            ElseIf Not nouveauPatient Then
+                ' The card structures are there: the patient is still chosen for the DMP (a new
+                ' file has no identity yet).
                 initialisationPatientDMP()
             End If
             ' Insured number, key and fund are kept as they stood when the file was opened.
