@@ -1,9 +1,9 @@
 Imports Teleservices
 
 ''' <summary>
-''' Remplissage de l'écran des paramètres : à l'ouverture depuis fhprim.ini et la base Jalnozo, les
-''' associations à la première entrée dans leur cadre ; à la fermeture le module relit ses
-''' paramètres.
+''' Remplissage de l'écran des paramètres : à l'ouverture depuis fhprim.ini, la base Jalnozo et
+''' Kermyse.ini (les boîtes MSSanté), les associations à la première entrée dans leur cadre ; à la
+''' fermeture le module relit ses paramètres.
 ''' </summary>
 Partial Class param
 
@@ -44,35 +44,31 @@ Partial Class param
         ' Convertisseurs
         OF_ReadTab()
         OF_ChargerCombo(ListOF)
+        AfficherMSSante()
         enchargement = False
     End Sub
 
     ''' <summary>
     ''' Associations : les listes et la première association (ordre laboratoire, cabinet, médecin),
-    ''' la première fois seulement.
+    ''' la première fois seulement, à l'entrée dans leur cadre ou au choix de leur onglet (le cadre
+    ''' n'est entré qu'au premier clic dans un de ses contrôles).
     ''' </summary>
     Private Sub _Frame1_4_Enter(ByVal sender As Object, ByVal e As EventArgs) Handles _Frame1_4.Enter
         If premfois <> 0 Then Exit Sub
         premfois = 1
+        enchargement = True
         ChargerListe(List2, "select nomlabo from laboratoire order by nomlabo")
         ChargerListe(List3, "select nomcab from cabinet order by nomcab")
         ChargerListe(List4, "select nommed from medecin order by nommed")
         bAutoCreate.Checked = GetPrivateProfileint("LCM", "autocreate", 1, Filenameini) <> 0
         TextDalneriaIni.Text = ixranixini
-        Dim rs As DAO.Recordset = JalnozoDb.OpenRecordset("select * from parametres order by laboratoire, cabinet, medecin", DAO.RecordsetTypeEnum.dbOpenSnapshot)
-        If Not rs.EOF Then
-            Dim l As String = videsinull(rs.Fields("laboratoire")), c As String = videsinull(rs.Fields("cabinet")), m As String = videsinull(rs.Fields("medecin"))
-            List2.SelectedItem = l
-            List3.SelectedItem = c
-            List4.SelectedItem = m
-            Text2.Text = videsinull(rs.Fields("motpas"))
-            Text5.Text = videsinull(rs.Fields("bdd"))
-            Text7.Text = videsinull(rs.Fields("chemdata"))
-            Text11.Text = videsinull(rs.Fields("prescripteurBio"))
-            Check6.Checked = videsinull(rs.Fields("genererBio")) = CStr(True)
-            Combo7.SelectedIndex = Val(LireParametreLCM(l, c, m, "ModeObjetConsult", "0"))
-        End If
-        rs.Close()
+        enchargement = False
+        Dim associations As List(Of String()) = ListeAssociations()
+        If associations.Count > 0 Then ChoisirAssociation(associations(0))
+    End Sub
+
+    Private Sub Taboptions_SelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Taboptions.SelectedIndexChanged
+        If Taboptions.SelectedTab Is TabPage5 Then _Frame1_4_Enter(sender, e)
     End Sub
 
     Private Sub param_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed

@@ -9,9 +9,9 @@ Public Class ReceptionTests
     ''' Chaque test a son dossier (c:\Ixranix-n) : le module laisse des bases ouvertes.
     ''' </summary>
     Private Shared numero As Integer
-    Private racine, Recus As String
+    Friend racine, Recus As String
 
-    Private Class HoteDeTest
+    Friend Class HoteDeTest
         Implements Communication_Interface
         Public ReadOnly Journal As New List(Of String)
         Public Sub addLog(chaine As String) Implements Communication_Interface.addLog
@@ -45,7 +45,7 @@ Public Class ReceptionTests
         End Sub
     End Class
 
-    Private hote As HoteDeTest
+    Friend hote As HoteDeTest
 
     <SetUp>
     Public Sub Preparer()
@@ -101,7 +101,7 @@ Public Class ReceptionTests
     ''' <summary>
     ''' Les lignes de l'historique Jalnozo, par numéro.
     ''' </summary>
-    Private Shared Function Historique() As List(Of Dictionary(Of String, Object))
+    Friend Shared Function Historique() As List(Of Dictionary(Of String, Object))
         Dim lignes As New List(Of Dictionary(Of String, Object))
         Dim rs As DAO.Recordset = Outils.JalnozoDb.OpenRecordset("select * from historique order by numero")
         Do While Not rs.EOF
