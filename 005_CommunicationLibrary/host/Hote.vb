@@ -1,9 +1,11 @@
 ''' <summary>
 ''' Exemple d'hôte du module de communication : il ouvre la base Jalnozo, se déclare comme
-''' Communication_librairie, analyse le dossier de réception (general.rep) et montre les paramètres.
-''' Argument : le fichier fhprim.ini (c:\Ixranix\fhprim.ini par défaut). Au premier démarrage, il
-''' crée les bases d'exemple (jalnozo.sql, ixranix.sql : un patient connu), fhprim.ini et dépose
-''' exemple.hpr dans le dossier surveillé.
+''' Communication_librairie, analyse le dossier de réception (general.rep), relève les boîtes MSSanté
+''' et montre les paramètres. Argument : le fichier fhprim.ini (c:\Ixranix\fhprim.ini par défaut).
+''' Kermyse.ini et l'annuaire santé sont dans c:\Ixranix. Au premier démarrage, il crée les bases
+''' d'exemple (jalnozo.sql, ixranix.sql : un patient connu), fhprim.ini, Kermyse.ini (la boîte du
+''' praticien de démonstration sur le serveur de ce poste), charge l'annuaire et dépose exemple.hpr
+''' dans le dossier surveillé.
 ''' </summary>
 Public Module Hote
 
@@ -11,6 +13,8 @@ Public Module Hote
         Vitale_declaration.Filenameini = If(args.Length > 0, args(0), "c:\Ixranix\fhprim.ini")
         ModuleIni.cheminMainIni = Vitale_declaration.Filenameini
         modJalnozo.ixranixini = "c:\Ixranix\ixranix.ini"
+        accesMSSante.RepertoireKermyse = "c:\Ixranix"
+        ePrescription.basePath = "c:\Ixranix"
         If Not IO.File.Exists(Vitale_declaration.Filenameini) Then PreparerExemple()
         Application.Run(New FenetreHote)
     End Sub
@@ -24,6 +28,11 @@ Public Module Hote
         CreerBase("c:\Ixranix\bd\ixranix.mdb", source & "ixranix.sql")
         Outils.WritePrivateProfileString("database", "chemin", "c:\Ixranix\bd\jalnozo.mdb", Vitale_declaration.Filenameini)
         Outils.WritePrivateProfileString("path", "mdb", "c:\Ixranix\bd\ixranix.mdb", modJalnozo.ixranixini)
+        Outils.WritePrivateProfileString("MsSante", "active", "1", accesMSSante.getConfigIniMsSante())
+        Outils.WritePrivateProfileString("MsSante", "emails", "docteur.demonstration@medecin.mssante.fr:1", accesMSSante.getConfigIniMsSante())
+        Outils.WritePrivateProfileString("MsSante", "certificat", "810000000017", accesMSSante.getConfigIniMsSante())
+        Outils.WritePrivateProfileString("MsSante", "motdepasse", "demo", accesMSSante.getConfigIniMsSante())
+        ePrescription.chargerFichierAnnuaire(False)
         IO.File.Copy(source & "exemple.hpr", "c:\Ixranix\recus\exemple.hpr")
     End Sub
 
@@ -63,6 +72,7 @@ Public Class FenetreHote
         OuvrirBaseJalnozo()
         OF_ReadTab()
         AnalyseRepertoire()
+        ReceptionMSSante()
         showParam()
     End Sub
 

@@ -6,6 +6,73 @@ Public Module traiterMessage
     Public CDAEnCours As CDAReader.CDAFile
     Public forcerIdentPatientCDA As Integer = -1
 
+    ''' <summary>
+    ''' Réception MSSanté, quand Kermyse.ini l'active ([MsSante] active) : chaque boîte cochée
+    ''' ([MsSante] emails) est relevée par IMAP sur le serveur que donne l'autoconfiguration de son
+    ''' adresse, avec le certificat de la structure ([MsSante] certificat) et le mot de passe
+    ''' [MsSante] motdepasse ; chaque message est rangé (RangerMessageMSSante) puis retiré de la boîte.
+    ''' </summary>
+    Public Sub ReceptionMSSante()
+        Dim ini As String = accesMSSante.getConfigIniMsSante()
+        If declare32.GetPrivateProfileint("MsSante", "active", 0, ini) <> 1 Then Exit Sub
+        accesMSSante.initialiserService(ini, Nothing, Nothing, Nothing)
+        For Each boite As String In (GetIni("MsSante", "emails", ini) & "").Split(","c)
+            Dim parties() As String = Trim(boite).Split(":"c)
+            If parties(0).Length = 0 OrElse (parties.Length > 1 AndAlso parties(1) <> "1") Then Continue For
+            Log("Réception MSSanté de la boîte " & parties(0))
+            Dim client As New PopUtil
+            Try
+                Dim serveur As PopUtil.autoConfigInfos = PopUtil.getAutoconfigInfosFromMail(parties(0), False)
+                client.initialiserClientIMAP(serveur.in_hostname, serveur.in_port, True, parties(0), GetIni("MsSante", "motdepasse", ini) & "", OpenPop.Pop3.AuthenticationMethod.Auto)
+                For numero As Integer = 1 To client.imap_recevoir()
+                    RangerMessageMSSante(parties(0), client.popClient, numero)
+                    client.popClient.DeleteMessage(numero)
+                Next
+            Catch ex As Exception
+                Log("     ERREUR : " & ex.Message)
+            End Try
+            client.disposeClient()
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Le message devient un dossier du dossier temporaire, nommé comme interpreteMessageDossierLoc
+    ''' l'attend : entete.txt (boîte, expéditeur, sujet, date, texte) et ses pièces jointes. Il est
+    ''' inscrit dans l'historique (fichier : le dossier, patient non spécifié) puis traité.
+    ''' </summary>
+    Private Sub RangerMessageMSSante(ByVal boite As String, ByVal client As OpenPop.Pop3.Pop3Client, ByVal numero As Integer)
+        Dim lEntete As OpenPop.Mime.Header.MessageHeader = client.GetMessageHeaders(numero)
+        Dim message As OpenPop.Mime.Message = client.GetMessage(numero)
+        Dim dossier As String
+        Do
+            dossier = Path.Combine(repertoiretemp, Now.ToString("yyyyMMddmmssffffff", Globalization.CultureInfo.InvariantCulture))
+        Loop While Directory.Exists(dossier)
+        Directory.CreateDirectory(dossier)
+        Dim texte As String = If(message.MessagePart.Body Is Nothing, "", Text.Encoding.UTF8.GetString(message.MessagePart.Body))
+        File.WriteAllText(dossier & "/entete.txt", String.Join(vbCrLf, {boite, lEntete.From.Address, lEntete.Subject, lEntete.Date, texte}))
+        For Each pj As OpenPop.Mime.MessagePart In message.FindAllAttachments()
+            File.WriteAllBytes(Path.Combine(dossier, Path.GetFileName(pj.FileName)), pj.Body)
+        Next
+        Dim rs As DAO.Recordset = JalnozoDb.OpenRecordset("select * from historique", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        rs.AddNew()
+        rs.Fields("Date").Value = Today
+        rs.Fields("heure").Value = TimeOfDay
+        rs.Fields("emetteur").Value = Left(lEntete.From.Address, 100)
+        rs.Fields("ldest").Value = Left(boite, 100)
+        rs.Fields("statut").Value = LIB_PATIENT_NON_SPECIFIE
+        rs.Fields("sujetmessage").Value = Left(lEntete.Subject & "", 100)
+        rs.Fields("etat").Value = 2
+        rs.Fields("DansFM").Value = False
+        rs.Fields("patient").Value = 0
+        rs.Fields("Type").Value = "Message MSSanté"
+        rs.Fields("fichier").Value = dossier
+        aj_numero_historique = rs.Fields("numero").Value
+        rs.Update()
+        rs.Close()
+        Log("     Message de " & lEntete.From.Address & " : " & lEntete.Subject)
+        interpreteMessageDossierLoc(dossier, False)
+    End Sub
+
     Sub interpreteMessageDossierLoc(fol As String, Optional ajoutHistorique As Boolean = True)
         Dim dateDossier As Date
         ' Only folders named exactly in this 18-digit form are handled; any other name is ignored

@@ -23,7 +23,7 @@ Namespace OpenPop.Pop3
     End Class
 
     ''' <summary>
-    ''' A POP3 client; with estIMAP set, it counts the messages of the folder its IMAP client has
+    ''' A POP3 client; with estIMAP set, it reads the messages of the folder its IMAP client has
     ''' opened instead. Messages are numbered from 1.
     ''' </summary>
     Public Class Pop3Client
@@ -70,6 +70,7 @@ Namespace OpenPop.Pop3
         ''' The message as received (RFC 822 bytes).
         ''' </summary>
         Public Function GetMessageAsBytes(ByVal numero As Integer) As Byte()
+            If estIMAP Then Return imapClient.Octets(numero - 1)
             Using flux = pop.GetStream(numero - 1), copie As New IO.MemoryStream()
                 flux.CopyTo(copie)
                 Return copie.ToArray()
@@ -80,6 +81,7 @@ Namespace OpenPop.Pop3
         ''' Marks the message; the server deletes it when the session ends (Dispose).
         ''' </summary>
         Public Sub DeleteMessage(ByVal numero As Integer)
+            If estIMAP Then imapClient.Supprimer(numero - 1) : Exit Sub
             pop.DeleteMessage(numero - 1)
         End Sub
 
@@ -228,7 +230,27 @@ Namespace Joshi.Utils.Imap
             Return dossier.Count
         End Function
 
+        ''' <summary>
+        ''' The message at this index of the open folder, as received.
+        ''' </summary>
+        Friend Function Octets(ByVal index As Integer) As Byte()
+            Using copie As New IO.MemoryStream()
+                dossier.GetMessage(index).WriteTo(copie)
+                Return copie.ToArray()
+            End Using
+        End Function
+
+        ''' <summary>
+        ''' Marks the message deleted (the folder is opened read-write for it); the server removes it
+        ''' when the folder is closed (Dispose).
+        ''' </summary>
+        Friend Sub Supprimer(ByVal index As Integer)
+            If dossier.Access <> MailKit.FolderAccess.ReadWrite Then dossier.Open(MailKit.FolderAccess.ReadWrite)
+            dossier.Store(index, New MailKit.StoreFlagsRequest(MailKit.StoreAction.Add, MailKit.MessageFlags.Deleted) With {.Silent = True})
+        End Sub
+
         Public Sub Dispose() Implements IDisposable.Dispose
+            If dossier IsNot Nothing AndAlso dossier.Access = MailKit.FolderAccess.ReadWrite Then dossier.Close(True)
             If client.IsConnected Then client.Disconnect(True)
             client.Dispose()
         End Sub
