@@ -247,3 +247,10 @@ ALTER TABLE specialites ADD COLUMN "adsagemin" SHORT;
 ALTER TABLE specialites ADD COLUMN "adsagemax" SHORT;
 ALTER TABLE specialites ADD COLUMN "hadsagemin" SHORT;
 ALTER TABLE specialites ADD COLUMN "hadsagemax" SHORT;
+-- The care pathway's rules that the rights screen and the care sheet read for a Vitale card's beneficiary: the
+-- periods after the practitioner's installation (t18), the rates out of the pathway (T14), the coordination
+-- surcharges by convention (T17BIS); none at first: no rule applies.
+CREATE TABLE "t18" ("contexte" SHORT, "specialite" SHORT, "durval" SHORT);
+CREATE TABLE "T14" ("natureassu" TEXT(1) COLLATE NOCASE, "regime" SHORT, "caisse" SHORT, "Prestation" TEXT(10) COLLATE NOCASE,
+  "justifexo" TEXT(2) COLLATE NOCASE, "parcours" TEXT(50) COLLATE NOCASE, "topMT" TEXT(1) COLLATE NOCASE, "tauxhorsparcours" DOUBLE);
+CREATE TABLE "T17BIS" ("convention" SHORT, "coord" BIT DEFAULT 0, "acte" TEXT(10) COLLATE NOCASE, "encmu" BIT DEFAULT 0, "horscmu" BIT DEFAULT 0);
