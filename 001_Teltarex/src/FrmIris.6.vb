@@ -274,10 +274,10 @@ Partial Friend Class frmiris
 
         '--- si fse actif ....pas de saisie!!!
 
-        If (ssv_ecrans.mode_fse_patient <> structures_publiques_fse.eMode_fse.Teletransmission) And (ssv_ecrans.mode_fse_patient <> structures_publiques_fse.eMode_fse.FSE_Degradee) And Not Strfse.facfse.ident.avecAdr Then
-            ' Outside teletransmission and degraded mode, and with no address, all controls are
-            ' switched. Then only the claim-mode choices, ALD and AMO are turned back on. Paper is
-            ' always allowed, and electronic needs a CPS card.
+        If (ssv_ecrans.mode_fse_patient <> structures_publiques_fse.eMode_fse.Teletransmission) And (ssv_ecrans.mode_fse_patient <> structures_publiques_fse.eMode_fse.FSE_Degradee) And Not Strfse.facfse.ident.avecAdr And Not structures_publiques_cartevitale.vitale_presente Then
+            ' Outside teletransmission and degraded mode, with no rights from the ADR service or a
+            ' Vitale card read, all controls are switched. Then only the claim-mode choices, ALD and
+            ' AMO are turned back on. Paper is always allowed, and electronic needs a CPS card.
             controlsUtil.switchAllControls(Me.Controls)
             fse_secu.Enabled = False
             fse_iris.Enabled = Medecin.flg_cps

@@ -224,6 +224,18 @@ L0:
     End Sub
 
     Public Sub menu_outil_sesam_vitale_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_outil_sesam_vitale.Click
+        ' Lit la carte Vitale du lecteur et liste ses bénéficiaires.
+        Dim minuterie As System.Windows.Forms.Timer = Nothing
+        If Not interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True) Then Exit Sub
+        If Not structures_publiques_cartevitale.vitale_presente Then Exit Sub
+        Dim texte As String = "  Bénéficiaires de la carte Vitale" & vbCrLf & vbCrLf
+        For Each b As interface_entree_vitale.infosGeneralesBeneficiaire In interface_entree_vitale.getListBeneficiairesVitale()
+            texte &= " " & b.nom & " " & b.prenom & "   né(e) le " & b.dateNaissance & vbCrLf
+        Next
+        tampon(0) = "vitale"
+        tampon(1) = texte
+        tampon(2) = "Informations Carte Vitale"
+        AffichageFrm(frmtexte, Nothing, False)
     End Sub
 
     Public Sub menu_fichier_zoom_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_fichier_zoom.Click

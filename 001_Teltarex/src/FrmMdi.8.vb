@@ -183,9 +183,9 @@ Partial Friend Class FrmMdi
         If VersionTeltarex = 4 Then
             menu_outil_loupetexte.Enabled = False
         End If
-        ' These lines replace the values set above, so the final state of the Vitale and CPS
-        ' entries depends only on vitale_presente and Medecin.flg_cps, whatever flg_debug holds.
-        menu_outil_sesam_vitale.Enabled = vitale_presente
+        ' These lines replace the values set above, whatever flg_debug holds: the CPS entry follows
+        ' Medecin.flg_cps, the Vitale entry a card read or, once the CPS is read, the reader's card.
+        menu_outil_sesam_vitale.Enabled = vitale_presente Or (Medecin.flg_cps And Vitale_declaration.pasdelecteur = 0)
         menu_outil_sesam_cps.Enabled = Medecin.flg_cps
 
         menu_outil_pensebete.Checked = FlgPensebeteActif

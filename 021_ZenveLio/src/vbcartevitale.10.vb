@@ -277,7 +277,8 @@ next_buf:     'on passe ici lorsque un bloc invalide a été reconnu
 
         currentAdrBeneficiaire = 0
 
-        If indbvit = 0 Then
+        ' indbvit is one past the last beneficiary read here: above 1, the card had one at least.
+        If indbvit > 1 Then
             ' une carte VITALE a ete lue dans le lecteur ou
             ' elle a ete chargee
 

@@ -4,7 +4,9 @@
 //   CARTE_CPS       a PKCS#12 file: the CPS card in that reader; the file's password is the
 //                   card's secret code. Unset or missing file: no CPS card (the default).
 //   LECTEUR_VITALE  name of the Vitale reader (default "Lecteur Vitale")
-//   CARTE_VITALE    the read counter of a Vitale card in that reader. Unset: no Vitale card.
+//   CARTE_VITALE    a text file: the Vitale card in that reader (the SESAM-Vitale engine's stand-in,
+//                   stubs/native/fisisv32.c, reads its groups; its line "compteur = n" is the card's
+//                   read counter). Unset or missing file: no Vitale card.
 using System;
 using System.IO;
 using System.Security.Cryptography.X509Certificates;
@@ -47,8 +49,15 @@ namespace CpsPkcs11
         {
             get
             {
-                int c;
-                return int.TryParse(Environment.GetEnvironmentVariable("CARTE_VITALE"), out c) ? c : -1;
+                string f = Environment.GetEnvironmentVariable("CARTE_VITALE");
+                if (string.IsNullOrEmpty(f) || !File.Exists(f)) return -1;
+                foreach (string ligne in File.ReadAllLines(f))
+                {
+                    string[] l = ligne.Split('=');
+                    int c;
+                    if (l.Length == 2 && l[0].Trim() == "compteur" && int.TryParse(l[1].Trim(), out c)) return c;
+                }
+                return 0;
             }
         }
 

@@ -33,6 +33,7 @@
 #define CODE_FAUX          0xF003 /* wrong code */
 #define DELAI_CODE         0xF031 /* no code typed on the reader */
 #define RESSOURCE_INCONNUE 0xF101 /* no reader of that name */
+#define VITALE_ABSENTE     0xF011 /* no Vitale card in the reader */
 #define SRT_ABSENT         0xDF00 /* referential not loaded */
 #define STS_ABSENT         0xD600 /* STS modules not started */
 
@@ -246,6 +247,90 @@ EXPORT int FISISV_LireCartePS(const char *resCPS, const char *resVitale, const c
         sortie_bloc(situation ? 2 : 1, n, (const char **)champs);
     }
     free(texte);
+    return 0;
+}
+
+/* The Vitale card: the text file CARTE_VITALE names. Each "[group]" line
+   opens one of the card's groups, in the card's order (the insured, then
+   each beneficiary followed by his rights); each "name = value" line below
+   it gives a field of that group, by the name the callers' constants give
+   it (022's structures_publiques_cartevitale, VITALE_* in lower case); a
+   field not given is empty; "#" starts a comment. */
+static const struct groupe_vitale { const char *nom; int type; const char *champs[18]; } groupes_vitale[] = {
+    { "assure", 101, { "type_carte", "numero_serie", "date_fin_validite", "donnees_ruf1", "donnees_ruf2", "donnees_ruf",
+                       "type_identification", "numero_immat", "cle_matricule", "code_regime", "caisse_gestionnaire",
+                       "centre_gestionnaire", "code_gestion", "ruf_famille" } },
+    { "beneficiaire", 104, { "nom_patro", "nom_usuel", "prenom", "adresse", "adresse2", "adresse3", "adresse4", "adresse5",
+                             "nir_certifie", "cle_nir_certifie", "date_nir_certifie", "date_naissance", "rang_gemellaire",
+                             "qualite", "service_amo", "debut_service_amo", "fin_service_amo", "ruf_amo" } },
+    /* AMO rights: their period, then each coverage (period, ALD, situation) */
+    { "periode_amo", 105, { "debut", "fin" } },
+    { "couverture", 106, { "debut", "fin", "ald", "situation" } },
+    /* AMC: the mutual insurer, its rights' period, the complementary data */
+    { "mutuelle", 107, { "mut_ident", "mut_garanties", "mut_indictrt", "mut_typservsts", "mut_servicessts", "mut_aiguillagests" } },
+    { "periode_mutuelle", 108, { "debut", "fin" } },
+    { "complementaire", 109, { "compl_compb2", "compl_compedi", "compl_adherent", "compl_indictrt", "compl_debutvalid",
+                               "compl_finvalid", "compl_routage", "compl_identhote", "compl_domaine", "compl_aiguillagests",
+                               "compl_typservsts", "compl_servicessts" } },
+};
+
+static char *blanc(char *p)
+{
+    while (*p == ' ' || *p == '\t') p++;
+    char *f = p + strlen(p);
+    while (f > p && (f[-1] == ' ' || f[-1] == '\t' || f[-1] == '\r' || f[-1] == '\n')) *--f = 0;
+    return p;
+}
+
+/* Lays the card's groups out as result blocks; 0 when the file cannot be read. */
+static int lire_fichier_vitale(const char *fichier)
+{
+    char ligne[1024], champs[18][256];
+    const struct groupe_vitale *g = NULL;
+    FILE *f = fopen(fichier, "r");
+    if (!f) return 0;
+    for (int fin = 0; !fin;) {
+        fin = !fgets(ligne, sizeof ligne, f);
+        char *l = fin ? "[" : blanc(ligne), *egal;
+        if (*l == '#' || !*l) continue;
+        if (*l == '[') {
+            if (g) {
+                const char *c[18];
+                int n = 0;
+                while (n < 18 && g->champs[n]) { c[n] = champs[n]; n++; }
+                sortie_bloc(g->type, n, c);
+            }
+            g = NULL;
+            for (size_t i = 0; i < sizeof groupes_vitale / sizeof *groupes_vitale; i++)
+                if (!strncmp(l + 1, groupes_vitale[i].nom, strlen(groupes_vitale[i].nom)) && l[1 + strlen(groupes_vitale[i].nom)] == ']')
+                    g = &groupes_vitale[i];
+            memset(champs, 0, sizeof champs);
+        } else if (g && (egal = strchr(l, '='))) {
+            *egal = 0;
+            char *nom = blanc(l), *valeur = blanc(egal + 1);
+            for (int i = 0; i < 18 && g->champs[i]; i++)
+                if (!strcmp(nom, g->champs[i])) snprintf(champs[i], sizeof champs[i], "%s", valeur);
+        }
+    }
+    fclose(f);
+    return 1;
+}
+
+/* Reads the rights on the Vitale card in the reader resVitale, the CPS
+   being in its reader resCPS: the card's groups as result blocks (block 101
+   the insured, then for each beneficiary block 104 and the blocks of his
+   rights). */
+EXPORT int FISISV_LireDroitsVitale(const char *resCPS, const char *resVitale, const char *code, const char *date)
+{
+    (void)code; (void)date;
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!lecteurs((const char *[2]){ 0 })) return SSV_LECTEUR_MUET;
+    if (!lecteur_nomme(resCPS, "LECTEUR_CPS") || !lecteur_nomme(resVitale, "LECTEUR_VITALE")) return RESSOURCE_INCONNUE;
+    const char *cps = getenv("CARTE_CPS"), *vitale = getenv("CARTE_VITALE");
+    struct stat st;
+    if (!cps || !*cps || stat(cps, &st)) return CPS_ABSENTE;
+    if (!vitale || !*vitale || !lire_fichier_vitale(vitale)) return VITALE_ABSENTE;
     return 0;
 }
 

@@ -5,12 +5,13 @@ Imports Teleservices.structures_publiques_cps
 Imports Teleservices.structures_publiques_generales
 
 ''' <summary>
-''' The CPS card read by the engine (Interface_entree_cps.lire_carte_ps, as Teltarex's start reads it)
-''' through the SESAM-Vitale engine's stand-in: the card is stubs/CpsPkcs11/carte-cps-demo.p12 (code
-''' 1234) in the reader the settings name, the base the template's sesam32.mdb.
+''' The cards read by the engine through the SESAM-Vitale engine's stand-in, in the readers the
+''' settings name: the CPS (Interface_entree_cps.lire_carte_ps, as Teltarex's start reads it),
+''' stubs/CpsPkcs11/carte-cps-demo.p12 (code 1234), and the Vitale card, carte-vitale-demo.txt beside
+''' it; the base is the template's sesam32.mdb.
 ''' </summary>
 <TestFixture, NonParallelizable>
-Public Class CarteCpsTests
+Public Class CartesTests
     Inherits BaseEssai
 
     Private Shared ReadOnly depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
@@ -43,14 +44,21 @@ Public Class CarteCpsTests
         G_resCPS = "Lecteur CPS"
         G_resVitale = "Lecteur Vitale"
         Vitale_declaration.pasdelecteur = 0
+        ' As the start finds the readers' software (VerificationSysteme): a reader of SESAM-Vitale 1.40.
+        Vitale_declaration.lecteurunquarante = True
         cpspresente = False
         enlecturecps = False
+        structures_publiques_cartevitale.enlecturevit = False
+        ' The patients the card fills, as the library's start makes them.
+        For i As Integer = 0 To 19
+            structures_publiques_cartevitale.patient(i) = New donnpatass
+        Next
         nomcps = ""
     End Sub
 
     <TearDown>
     Public Sub RetirerLaCarte()
-        For Each v As String In {"LECTEUR_CPS", "LECTEUR_VITALE", "CARTE_CPS"}
+        For Each v As String In {"LECTEUR_CPS", "LECTEUR_VITALE", "CARTE_CPS", "CARTE_VITALE"}
             Environment.SetEnvironmentVariable(v, Nothing)
         Next
         codepin = Chr(0)
@@ -83,6 +91,25 @@ Public Class CarteCpsTests
         Assert.Contains("[SSV] Type Lecteur : Lecteur CPS", infos)
         Assert.Contains("[SRT] Version partie logicielle : 04.00", infos)
         Assert.Contains("[STS]     Version module : 0400", infos)
+    End Sub
+
+    ' The Vitale card read for the FSE (interface_entree_vitale.lectureCarteVitale, the CPS read):
+    ' the insured and his two beneficiaries, the card present, the child's mutual insurer.
+    <Test>
+    Public Sub LaCarteVitaleEtSesBeneficiaires()
+        codepin = "1234"
+        Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        Dim minuterie As System.Windows.Forms.Timer = Nothing
+        Assert.IsTrue(interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True))
+        Assert.IsTrue(CBool(structures_publiques_cartevitale.vitale_presente))
+        Assert.AreEqual("1800375123456", structures_publiques_cartevitale.VITALE.assure.Fields(structures_publiques_cartevitale.VITALE_NUMERO_IMMAT))
+        Dim noms As New List(Of String)
+        For Each b As interface_entree_vitale.infosGeneralesBeneficiaire In interface_entree_vitale.getListBeneficiairesVitale()
+            noms.Add(b.nom & " " & b.prenom & " " & b.dateNaissance)
+        Next
+        Assert.AreEqual({"VITALE PIERRE 15/03/1980", "VITALE LUCIE 02/06/2012"}, noms.ToArray())
+        Assert.AreEqual("11111119", structures_publiques_cartevitale.VITALE.cbenef(2).mutuelle(1).Fields(0))
     End Sub
 
     ' A wrong code, then no card: nothing is read.
