@@ -254,3 +254,7 @@ CREATE TABLE "t18" ("contexte" SHORT, "specialite" SHORT, "durval" SHORT);
 CREATE TABLE "T14" ("natureassu" TEXT(1) COLLATE NOCASE, "regime" SHORT, "caisse" SHORT, "Prestation" TEXT(10) COLLATE NOCASE,
   "justifexo" TEXT(2) COLLATE NOCASE, "parcours" TEXT(50) COLLATE NOCASE, "topMT" TEXT(1) COLLATE NOCASE, "tauxhorsparcours" DOUBLE);
 CREATE TABLE "T17BIS" ("convention" SHORT, "coord" BIT DEFAULT 0, "acte" TEXT(10) COLLATE NOCASE, "encmu" BIT DEFAULT 0, "horscmu" BIT DEFAULT 0);
+-- The acts of emergency care, out of the care pathway (T05BIS: the act, its CCAM code and modifier, its
+-- complement), which the consultation's care pathway checks; none at first.
+CREATE TABLE "T05BIS" ("Prestation" TEXT(10) COLLATE NOCASE, "ccam" TEXT(13) COLLATE NOCASE, "modCCAM" TEXT(4) COLLATE NOCASE,
+  "complement" TEXT(4) COLLATE NOCASE);
