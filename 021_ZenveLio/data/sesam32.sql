@@ -268,3 +268,7 @@ INSERT INTO tauremb1 (regimepat, typeps, codecouverture, debutvalid, finvalid, t
   (1, 'R', '0100', '2000-01-01 00:00:00', '3999-12-31 00:00:00', 70, 0);
 -- A stored care sheet's beneficiary's birth date (dd/mm/yyyy), which the sheet's storing writes and its print reads.
 ALTER TABLE stockage_DES ADD COLUMN "SDES_NAISSBENEF" TEXT(10) COLLATE NOCASE;
+-- The payment modes a care sheet's payment offers (modereglement: identifiers below 10 by default).
+CREATE TABLE "modereglement" ("ident" SHORT, "libelle" TEXT(50) COLLATE NOCASE);
+INSERT INTO modereglement (ident, libelle) VALUES (0, 'Espèces'), (1, 'Chèque'), (2, 'Carte bancaire'), (3, 'Virement'),
+  (4, 'Tiers payant'), (5, 'Autre');
