@@ -56,7 +56,8 @@ Public Module interface_entree_Transmission
     End Sub
 
     ''' <summary>
-    ''' Kind of sheet the host is making (its eMode_fse value), kept for the screens.
+    ''' Kind of sheet the host is making (its eMode_fse value), kept for the screens; the secured
+    ''' mode (teletransmission) makes the sheets secured by the cards.
     ''' </summary>
     Public Function getModeFseEnCours() As Integer
         Return modeFseEnCours
@@ -64,6 +65,7 @@ Public Module interface_entree_Transmission
 
     Public Sub setModeFseEnCours(ByVal mode As Integer)
         modeFseEnCours = mode
+        Strfse.facfse.ident.mode_securisee = (mode = structures_publiques_fse.eMode_fse.securise)
     End Sub
 
     Private reglagesImpression As System.Drawing.Printing.PrinterSettings

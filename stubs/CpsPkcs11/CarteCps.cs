@@ -1,5 +1,5 @@
 // Stand-in for the CPS card's content as the SESAM-Vitale engine reads it (stubs/native/fisisv32.c
-// calls it): the card is the PKCS#12 file of Lecteurs.cs, opened with the code
+// calls it, and has the card sign): the card is the PKCS#12 file of Lecteurs.cs, opened with the code
 // given as Pkcs11.C_Login opens it. The content is the subject of the card's certificate:
 //   CN           the national identification: its type (first character), then the number, key last
 //   SN, G        the holder's name and given name; T (title) the civility code
@@ -52,6 +52,20 @@ namespace CpsPkcs11
             var texte = new StringBuilder(string.Join("\t", porteur));
             foreach (string s in situations) texte.Append('\n').Append(s);
             return texte.ToString();
+        }
+
+        /// <summary>
+        /// La signature (RSA, SHA-256, PKCS#1 v1.5) du texte par la clé de la carte, en base 64 ;
+        /// null sans carte ou si le code est faux.
+        /// </summary>
+        public static string Signer(string code, string texte)
+        {
+            X509Certificate2 cert;
+            if (Ouvrir(code, out cert) != 0) return null;
+            using (RSA cle = cert.GetRSAPrivateKey())
+            {
+                return Convert.ToBase64String(cle.SignData(Encoding.UTF8.GetBytes(texte), HashAlgorithmName.SHA256, RSASignaturePadding.Pkcs1));
+            }
         }
 
         // -1 sans carte, 1 code faux, 0 carte ouverte.

@@ -29,11 +29,16 @@
 #define LIB_DEJA_INITIALISEE 0xF388 /* library already started */
 #define STRUCTURE_ABSENTE  (-4)  /* no such result block */
 #define BUFFER_TROP_PETIT  (-2)  /* the caller's buffer is too small */
+#define TAILLE_BLOC        (-3)  /* wrong block size */
+#define ORDRE_INCORRECT    (-5)  /* calls in the wrong order */
 #define CPS_ABSENTE        0xF001 /* no CPS in the reader */
 #define CODE_FAUX          0xF003 /* wrong code */
 #define DELAI_CODE         0xF031 /* no code typed on the reader */
 #define RESSOURCE_INCONNUE 0xF101 /* no reader of that name */
 #define VITALE_ABSENTE     0xF011 /* no Vitale card in the reader */
+#define CODE_A_DONNER      0xFF21 /* the CPS's code is not known: ask it */
+#define SITUATION_ABSENTE  0xF025 /* no such situation on the CPS */
+#define DONNEES_INCOHERENTES 0xFB04 /* the invoices given do not hold together */
 #define SRT_ABSENT         0xDF00 /* referential not loaded */
 #define STS_ABSENT         0xD600 /* STS modules not started */
 
@@ -316,6 +321,10 @@ static int lire_fichier_vitale(const char *fichier)
     return 1;
 }
 
+/* The insured block of the last Vitale card read: its organism is where its
+   invoices go (the lots' grouping). */
+static char assure_lu[2048];
+
 /* Reads the rights on the Vitale card in the reader resVitale, the CPS
    being in its reader resCPS: the card's groups as result blocks (block 101
    the insured, then for each beneficiary block 104 and the blocks of his
@@ -331,6 +340,200 @@ EXPORT int FISISV_LireDroitsVitale(const char *resCPS, const char *resVitale, co
     struct stat st;
     if (!cps || !*cps || stat(cps, &st)) return CPS_ABSENTE;
     if (!vitale || !*vitale || !lire_fichier_vitale(vitale)) return VITALE_ABSENTE;
+    for (int i = 0; i < nb_blocs; i++)
+        if (types_blocs[i] == 101) snprintf(assure_lu, sizeof assure_lu, "%s", blocs[i]);
+    return 0;
+}
+
+/* Field i (from 0) of a block's text (to free), NULL when it has none. */
+static char *champ_bloc(const char *bloc, int i)
+{
+    const char *p = strstr(bloc, "<#F>"), *f;
+    for (; p && i > 0; i--) p = strstr(p + 4, "<#F>");
+    if (!p || !(f = strstr(p + 4, "<#F>"))) return NULL;
+    return strndup(p + 4, (size_t)(f - p - 4));
+}
+
+/* The same, copied to out (empty when it has none). */
+static void champ(const char *bloc, int i, char *out, size_t n)
+{
+    char *c = champ_bloc(bloc, i);
+    snprintf(out, n, "%s", c ? c : "");
+    free(c);
+}
+
+static char *base64(const char *s, size_t n)
+{
+    static const char t[] = "ABCDEFGHIJKLMNOPQRSTUVWXYZabcdefghijklmnopqrstuvwxyz0123456789+/";
+    char *r = malloc(n / 3 * 4 + 8), *o = r;
+    for (size_t i = 0; i < n; i += 3) {
+        unsigned v = (unsigned char)s[i] << 16 | (i + 1 < n ? (unsigned char)s[i + 1] << 8 : 0) | (i + 2 < n ? (unsigned char)s[i + 2] : 0);
+        *o++ = t[v >> 18]; *o++ = t[v >> 12 & 63];
+        *o++ = i + 1 < n ? t[v >> 6 & 63] : '=';
+        *o++ = i + 2 < n ? t[v & 63] : '=';
+    }
+    *o = 0;
+    return r;
+}
+
+/* The care sheet's input zone: the groups given since FISISV_CommencerFSE. */
+#define NB_GROUPES 512
+static char *zone_fse[NB_GROUPES];
+static int nb_zone_fse = -1;
+
+EXPORT int FISISV_CommencerFSE(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    for (int i = 0; i < nb_zone_fse; i++) free(zone_fse[i]);
+    nb_zone_fse = 0;
+    return 0;
+}
+
+/* One group (its text, or its bytes through FISISV_CompleterFSE_bt), up to
+   its last separator: the callers pass whole buffers padded with spaces. */
+EXPORT int FISISV_CompleterFSE(const char *bloc, int len)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    if (nb_zone_fse < 0) return ORDRE_INCORRECT;
+    if (!bloc || len <= 0) return TAILLE_BLOC;
+    size_t n = strnlen(bloc, (size_t)len);
+    while (n >= 4 && strncmp(bloc + n - 4, "<#F>", 4)) n--;
+    if (n < 10 || nb_zone_fse == NB_GROUPES) return TAILLE_BLOC;
+    zone_fse[nb_zone_fse++] = strndup(bloc, n);
+    return 0;
+}
+
+/* The invoices of the zone: blocks 15x (care sheet) and 16x (claim to the
+   complementary insurer). Their fields: the lots' grouping (organism, billing
+   identification, flow, mode), the invoice number, the invoice's kind, the
+   mode, the invoice (its groups, in base 64), then the Vitale card's serial
+   number and the CPS's signature once they signed it. */
+static int factures_zone(void)
+{
+    int n = 0;
+    if (nb_zone_fse < 0) return ORDRE_INCORRECT;
+    for (int i = 0; i < nb_zone_fse; i++)
+        if (atoi(zone_fse[i]) / 10 == 15 || atoi(zone_fse[i]) / 10 == 16) n++;
+    return n;
+}
+
+/* Invoice i of the zone again as a result block of the type given, with a
+   last field added when ajout is given. */
+static void facture_sortie(int i, int type, const char *ajout)
+{
+    char *c[17];
+    int n = 0;
+    while (n < 16 && (c[n] = champ_bloc(zone_fse[i], n))) n++;
+    if (ajout) c[n++] = strdup(ajout);
+    sortie_bloc(type, n, (const char **)c);
+    while (n > 0) free(c[--n]);
+}
+
+/* Formats the zone's groups into the invoices asked (1 care sheet, 2 claim,
+   3 both), for the flow and the mode of the cards (R real, T test CPS, D
+   both test cards). */
+EXPORT int FISISV_SSV_FormaterFactures(int factures, int securisation, char flux)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    if (nb_zone_fse < 0) return ORDRE_INCORRECT;
+    if (factures < 1 || factures > 3 || !nb_zone_fse) return DONNEES_INCOHERENTES;
+    char numero[64] = "", ident[64] = "", regime[8] = "00", caisse[8] = "000", centre[8] = "0000", crl[96], type[4], mode[2] = { flux, 0 };
+    size_t taille = 0;
+    for (int i = 0; i < nb_zone_fse; i++) {
+        taille += strlen(zone_fse[i]);
+        if (atoi(zone_fse[i]) == 1110) champ(zone_fse[i], 0, numero, sizeof numero);
+        if (atoi(zone_fse[i]) == 1120) champ(zone_fse[i], 0, ident, sizeof ident);
+    }
+    if (!*numero || !*ident) return DONNEES_INCOHERENTES;
+    if (*assure_lu) {
+        champ(assure_lu, 9, regime, sizeof regime);
+        champ(assure_lu, 10, caisse, sizeof caisse);
+        champ(assure_lu, 11, centre, sizeof centre);
+    }
+    char *groupes = malloc(taille + 1);
+    *groupes = 0;
+    for (int i = 0; i < nb_zone_fse; i++) strcat(groupes, zone_fse[i]);
+    char *texte = base64(groupes, taille);
+    snprintf(crl, sizeof crl, "%s%s%s%s%d%c", regime, caisse, centre, ident, securisation, flux);
+    sortie_vider();
+    for (int f = 1; f <= 2; f++)
+        if (factures & f) {
+            snprintf(type, sizeof type, "%d", f);
+            sortie_bloc(f == 1 ? 150 : 160, 5, (const char *[]){ crl, numero, type, mode, texte });
+        }
+    free(groupes);
+    free(texte);
+    return 0;
+}
+
+/* Encrypts the zone's invoices for their organism (blocks 151, 161). */
+EXPORT int FISISV_SSV_ChiffrerFacture(void)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    int n = factures_zone();
+    if (n <= 0) return n < 0 ? n : DONNEES_INCOHERENTES;
+    sortie_vider();
+    for (int i = 0; i < nb_zone_fse; i++)
+        if (atoi(zone_fse[i]) / 10 == 15 || atoi(zone_fse[i]) / 10 == 16) facture_sortie(i, atoi(zone_fse[i]) / 10 * 10 + 1, NULL);
+    return 0;
+}
+
+/* The Vitale card in the reader resVitale signs the zone's invoices: its
+   serial number is added. */
+EXPORT int FISISV_SSV_SignerFactureVitale(const char *resVitale)
+{
+    char serie[64] = "";
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    int n = factures_zone();
+    if (n <= 0) return n < 0 ? n : DONNEES_INCOHERENTES;
+    if (!lecteur_nomme(resVitale, "LECTEUR_VITALE")) return RESSOURCE_INCONNUE;
+    const char *vitale = getenv("CARTE_VITALE");
+    if (!vitale || !*vitale || !lire_fichier_vitale(vitale)) return VITALE_ABSENTE;
+    for (int i = 0; i < nb_blocs; i++)
+        if (types_blocs[i] == 101) champ(blocs[i], 1, serie, sizeof serie);
+    sortie_vider();
+    for (int i = 0; i < nb_zone_fse; i++)
+        if (atoi(zone_fse[i]) / 10 == 15 || atoi(zone_fse[i]) / 10 == 16) facture_sortie(i, atoi(zone_fse[i]), serie);
+    return 0;
+}
+
+/* The CPS in the reader resCPS signs the zone's invoices in the situation
+   given (its number, a byte): the signature of each invoice's groups by the
+   card's key is added (blocks 152, 162). With no code, the card opened before
+   signs; never opened, the code is asked. */
+EXPORT int FISISV_SSV_SignerFactureCPS(const char *resCPS, const char *resVitale, const char *code, char situation)
+{
+    (void)resVitale;
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    int n = factures_zone();
+    if (n <= 0) return n < 0 ? n : DONNEES_INCOHERENTES;
+    if (!lecteur_nomme(resCPS, "LECTEUR_CPS")) return RESSOURCE_INCONNUE;
+    const char *f = getenv("CARTE_CPS");
+    struct stat st;
+    if (!f || !*f || stat(f, &st)) return CPS_ABSENTE;
+    if (!code || !*code) {
+        if (strcmp(carte_ouverte, f)) return CODE_A_DONNER;
+        code = code_ouvert;
+    }
+    char *carte = carte_cps("Lire", 1, code, NULL);
+    if (!carte) return CPS_ABSENTE;
+    int situations = 0;
+    for (char *p = carte; (p = strchr(p, '\n')); p++) situations++;
+    int faux = !*carte;
+    free(carte);
+    if (faux) return CODE_FAUX;
+    if ((unsigned char)situation < 1 || (unsigned char)situation > situations) return SITUATION_ABSENTE;
+    sortie_vider();
+    for (int i = 0; i < nb_zone_fse; i++) {
+        int t = atoi(zone_fse[i]);
+        if (t / 10 != 15 && t / 10 != 16) continue;
+        char *texte = champ_bloc(zone_fse[i], 4);
+        char *signature = texte ? carte_cps("Signer", 2, code, texte) : NULL;
+        free(texte);
+        if (!signature) return DONNEES_INCOHERENTES;
+        facture_sortie(i, t / 10 * 10 + 2, signature);
+        free(signature);
+    }
     return 0;
 }
 
@@ -361,9 +564,6 @@ EXPORT int FISISV_STS_LireVersion(void)
    The stand-in's referential holds no rows: a datum asked for is found with
    no record, a rule applied finds no breach, and no result block is left to
    fetch. */
-#define ORDRE_INCORRECT    (-5)   /* calls in the wrong order */
-#define TAILLE_BLOC        (-3)   /* wrong block size */
-
 static int zone_srt; /* groups in the open input zone, -1 when none is open */
 
 __attribute__((constructor)) static void zone_fermee(void) { zone_srt = -1; }
@@ -404,6 +604,7 @@ static int srt_question(void)
 EXPORT int FISISV_SRT_ConsulterDonnee(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
 EXPORT int FISISV_SRT_ControlerDonnees(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
 EXPORT int FISISV_SRT_AppliquerRegle(const char *id) { (void)id; return srt_question(); }
+EXPORT int FISISV_SRT_ControleComplet(void) { return srt_question(); }
 /* The referential's act searches (by filter, by keyword): no act is found. */
 EXPORT int FISISV_SRT_RechercherParFiltre(const char *filtre) { (void)filtre; return srt_pret(); }
 EXPORT int FISISV_SRT_RechercherParMotCle(const char *mot, int cadre) { (void)mot; (void)cadre; return srt_pret(); }

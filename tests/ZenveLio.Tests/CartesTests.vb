@@ -112,6 +112,37 @@ Public Class CartesTests
         Assert.AreEqual("11111119", structures_publiques_cartevitale.VITALE.cbenef(2).mutuelle(1).Fields(0))
     End Sub
 
+    ' A care sheet stored by the engine (its groups unsigned) is formatted, encrypted and signed by
+    ' the Vitale card and the CPS, its code given at the CPS's read (Stockage.SignerFSEStockee, as
+    ' the care sheet's save and the FSE screen sign it): the signed invoice is stored, its lot's
+    ' grouping (organism and billing identification) noted, the sheet marked signed.
+    <Test>
+    Public Sub UneFseSigneeEtStockee()
+        codepin = "1234"
+        Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
+        codepin = Chr(0)
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        Dim minuterie As System.Windows.Forms.Timer = Nothing
+        interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True)
+        Dim rs As DAO.Recordset = db.OpenRecordset("stockage_DES", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        rs.AddNew()
+        rs.Fields("SDES_CODE").Value = 7
+        rs.Fields("SDES_TYPE_FSE").Value = "E"
+        rs.Fields("SDES_TYPE_FACTURE").Value = 1
+        rs.Update()
+        rs.Close()
+        Dim groupes(2) As Teleservices.Structures_publiques_services.SSVBloc
+        groupes(0).Type = 1110 : groupes(0).Fields = {"000000007", "", Today.ToString("yyyyMMdd") & "0000", Chr(1)} : groupes(0).FieldsCount = 4
+        groupes(1).Type = 1120 : groupes(1).Fields = {"99100001", "3", "DEMONSTRATION", "DOCTEUR"} : groupes(1).FieldsCount = 4
+        Assert.AreNotEqual(0, Stockage.Stocker(db, "stockage", 7, groupes))
+
+        Assert.AreEqual(0, Stockage.SignerFSEStockee(db, "stockage", 7), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
+        Dim signee As String = Valeur("select SFSE_SSVBLOC from stockage_FSE where SFSE_CODE_STOCK = 7 and SFSE_SIGNEE = true")
+        Assert.AreEqual(152, InterfaceSSV.SSVBuffer2Bloc(signee).Type)
+        Assert.AreEqual("01751000199100001", Left(Valeur("select SDES_REGROUP_LOT from stockage_DES where SDES_CODE = 7"), 17))
+        Assert.IsTrue(CBool(Valeur("select SDES_FSE_SIGNEE from stockage_DES where SDES_CODE = 7")))
+    End Sub
+
     ' A wrong code, then no card: nothing is read.
     <Test>
     Public Sub UnCodeFauxPuisSansCarte()
