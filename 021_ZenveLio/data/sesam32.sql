@@ -84,7 +84,7 @@ INSERT INTO orgadest (regime, caisse, centre, libelle, destinataire, centreinfo,
 
 -- The care sheets stored by the library (stockage_DES: one row a sheet, its state flags, its lot) and
 -- the lots sent (ENVOI_LOT); the Sesam Vitale screen lists them. Empty at the start.
-CREATE TABLE "stockage_DES" ("SDES_CODE" LONG, "SDES_DATFSE" DATETIME, "SDES_NOPATIENT" LONG, "SDES_NOMPATIENT" TEXT(50) COLLATE NOCASE,
+CREATE TABLE "stockage_DES" ("SDES_CODE" INTEGER PRIMARY KEY AUTOINCREMENT, "SDES_DATFSE" DATETIME, "SDES_NOPATIENT" LONG, "SDES_NOMPATIENT" TEXT(50) COLLATE NOCASE,
   "SDES_PRENOMPATIENT" TEXT(50) COLLATE NOCASE, "SDES_NOSECU" TEXT(15) COLLATE NOCASE,
   "SDES_ALDFSE" TEXT(1) COLLATE NOCASE, "SDES_ACCFSE" TEXT(1) COLLATE NOCASE, "SDES_TPAMO" TEXT(1) COLLATE NOCASE,
   "SDES_TPCOMP" TEXT(1) COLLATE NOCASE, "SDES_LIEUEXEC" SHORT, "SDES_CARNETM" TEXT(1) COLLATE NOCASE,
@@ -247,3 +247,28 @@ ALTER TABLE specialites ADD COLUMN "adsagemin" SHORT;
 ALTER TABLE specialites ADD COLUMN "adsagemax" SHORT;
 ALTER TABLE specialites ADD COLUMN "hadsagemin" SHORT;
 ALTER TABLE specialites ADD COLUMN "hadsagemax" SHORT;
+-- The care pathway's rules that the rights screen and the care sheet read for a Vitale card's beneficiary: the
+-- periods after the practitioner's installation (t18), the rates out of the pathway (T14), the coordination
+-- surcharges by convention (T17BIS); none at first: no rule applies.
+CREATE TABLE "t18" ("contexte" SHORT, "specialite" SHORT, "durval" SHORT);
+CREATE TABLE "T14" ("natureassu" TEXT(1) COLLATE NOCASE, "regime" SHORT, "caisse" SHORT, "Prestation" TEXT(10) COLLATE NOCASE,
+  "justifexo" TEXT(2) COLLATE NOCASE, "parcours" TEXT(50) COLLATE NOCASE, "topMT" TEXT(1) COLLATE NOCASE, "tauxhorsparcours" DOUBLE);
+CREATE TABLE "T17BIS" ("convention" SHORT, "coord" BIT DEFAULT 0, "acte" TEXT(10) COLLATE NOCASE, "encmu" BIT DEFAULT 0, "horscmu" BIT DEFAULT 0);
+-- The acts of emergency care, out of the care pathway (T05BIS: the act, its CCAM code and modifier, its
+-- complement), which the consultation's care pathway checks; none at first.
+CREATE TABLE "T05BIS" ("Prestation" TEXT(10) COLLATE NOCASE, "ccam" TEXT(13) COLLATE NOCASE, "modCCAM" TEXT(4) COLLATE NOCASE,
+  "complement" TEXT(4) COLLATE NOCASE);
+-- The rates of reimbursement by scheme, kind of practitioner and coverage code (tauremb1), which a care sheet's
+-- act reads: the general scheme's 70 % for a prescriber and the common coverage (code 0100, as the demo Vitale
+-- card stubs/CpsPkcs11/carte-vitale-demo.txt gives it).
+CREATE TABLE "tauremb1" ("regimepat" SHORT, "typeps" TEXT(1) COLLATE NOCASE, "codecouverture" TEXT(5) COLLATE NOCASE,
+  "debutvalid" DATETIME, "finvalid" DATETIME, "ald" TEXT(1) COLLATE NOCASE, "accident" TEXT(1) COLLATE NOCASE,
+  "prest" TEXT(10) COLLATE NOCASE, "tauxremb" SHORT, "justifexo" SHORT);
+INSERT INTO tauremb1 (regimepat, typeps, codecouverture, debutvalid, finvalid, tauxremb, justifexo) VALUES
+  (1, 'R', '0100', '2000-01-01 00:00:00', '3999-12-31 00:00:00', 70, 0);
+-- A stored care sheet's beneficiary's birth date (dd/mm/yyyy), which the sheet's storing writes and its print reads.
+ALTER TABLE stockage_DES ADD COLUMN "SDES_NAISSBENEF" TEXT(10) COLLATE NOCASE;
+-- The payment modes a care sheet's payment offers (modereglement: identifiers below 10 by default).
+CREATE TABLE "modereglement" ("ident" SHORT, "libelle" TEXT(50) COLLATE NOCASE);
+INSERT INTO modereglement (ident, libelle) VALUES (0, 'Espèces'), (1, 'Chèque'), (2, 'Carte bancaire'), (3, 'Virement'),
+  (4, 'Tiers payant'), (5, 'Autre');

@@ -5,12 +5,13 @@ Imports Teleservices.structures_publiques_cps
 Imports Teleservices.structures_publiques_generales
 
 ''' <summary>
-''' The CPS card read by the engine (Interface_entree_cps.lire_carte_ps, as Teltarex's start reads it)
-''' through the SESAM-Vitale engine's stand-in: the card is stubs/CpsPkcs11/carte-cps-demo.p12 (code
-''' 1234) in the reader the settings name, the base the template's sesam32.mdb.
+''' The cards read by the engine through the SESAM-Vitale engine's stand-in, in the readers the
+''' settings name: the CPS (Interface_entree_cps.lire_carte_ps, as Teltarex's start reads it),
+''' stubs/CpsPkcs11/carte-cps-demo.p12 (code 1234), and the Vitale card, carte-vitale-demo.txt beside
+''' it; the base is the template's sesam32.mdb.
 ''' </summary>
 <TestFixture, NonParallelizable>
-Public Class CarteCpsTests
+Public Class CartesTests
     Inherits BaseEssai
 
     Private Shared ReadOnly depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
@@ -43,14 +44,21 @@ Public Class CarteCpsTests
         G_resCPS = "Lecteur CPS"
         G_resVitale = "Lecteur Vitale"
         Vitale_declaration.pasdelecteur = 0
+        ' As the start finds the readers' software (VerificationSysteme): a reader of SESAM-Vitale 1.40.
+        Vitale_declaration.lecteurunquarante = True
         cpspresente = False
         enlecturecps = False
+        structures_publiques_cartevitale.enlecturevit = False
+        ' The patients the card fills, as the library's start makes them.
+        For i As Integer = 0 To 19
+            structures_publiques_cartevitale.patient(i) = New donnpatass
+        Next
         nomcps = ""
     End Sub
 
     <TearDown>
     Public Sub RetirerLaCarte()
-        For Each v As String In {"LECTEUR_CPS", "LECTEUR_VITALE", "CARTE_CPS"}
+        For Each v As String In {"LECTEUR_CPS", "LECTEUR_VITALE", "CARTE_CPS", "CARTE_VITALE"}
             Environment.SetEnvironmentVariable(v, Nothing)
         Next
         codepin = Chr(0)
@@ -83,6 +91,56 @@ Public Class CarteCpsTests
         Assert.Contains("[SSV] Type Lecteur : Lecteur CPS", infos)
         Assert.Contains("[SRT] Version partie logicielle : 04.00", infos)
         Assert.Contains("[STS]     Version module : 0400", infos)
+    End Sub
+
+    ' The Vitale card read for the FSE (interface_entree_vitale.lectureCarteVitale, the CPS read):
+    ' the insured and his two beneficiaries, the card present, the child's mutual insurer.
+    <Test>
+    Public Sub LaCarteVitaleEtSesBeneficiaires()
+        codepin = "1234"
+        Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        Dim minuterie As System.Windows.Forms.Timer = Nothing
+        Assert.IsTrue(interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True))
+        Assert.IsTrue(CBool(structures_publiques_cartevitale.vitale_presente))
+        Assert.AreEqual("1800375123456", structures_publiques_cartevitale.VITALE.assure.Fields(structures_publiques_cartevitale.VITALE_NUMERO_IMMAT))
+        Dim noms As New List(Of String)
+        For Each b As interface_entree_vitale.infosGeneralesBeneficiaire In interface_entree_vitale.getListBeneficiairesVitale()
+            noms.Add(b.nom & " " & b.prenom & " " & b.dateNaissance)
+        Next
+        Assert.AreEqual({"VITALE PIERRE 15/03/1980", "VITALE LUCIE 02/06/2012"}, noms.ToArray())
+        Assert.AreEqual("11111119", structures_publiques_cartevitale.VITALE.cbenef(2).mutuelle(1).Fields(0))
+    End Sub
+
+    ' A care sheet stored by the engine (its groups unsigned) is formatted, encrypted and signed by
+    ' the Vitale card and the CPS, its code given at the CPS's read (Stockage.SignerFSEStockee, as
+    ' the care sheet's save and the FSE screen sign it): the signed invoice is stored, its lot's
+    ' grouping (organism and billing identification) noted, the sheet marked signed.
+    <Test>
+    Public Sub UneFseSigneeEtStockee()
+        codepin = "1234"
+        Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
+        codepin = Chr(0)
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        Dim minuterie As System.Windows.Forms.Timer = Nothing
+        interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True)
+        Dim rs As DAO.Recordset = db.OpenRecordset("stockage_DES", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        rs.AddNew()
+        rs.Fields("SDES_CODE").Value = 7
+        rs.Fields("SDES_TYPE_FSE").Value = "E"
+        rs.Fields("SDES_TYPE_FACTURE").Value = 1
+        rs.Update()
+        rs.Close()
+        Dim groupes(2) As Teleservices.Structures_publiques_services.SSVBloc
+        groupes(0).Type = 1110 : groupes(0).Fields = {"000000007", "", Today.ToString("yyyyMMdd") & "0000", Chr(1)} : groupes(0).FieldsCount = 4
+        groupes(1).Type = 1120 : groupes(1).Fields = {"99100001", "3", "DEMONSTRATION", "DOCTEUR"} : groupes(1).FieldsCount = 4
+        Assert.AreNotEqual(0, Stockage.Stocker(db, "stockage", 7, groupes))
+
+        Assert.AreEqual(0, Stockage.SignerFSEStockee(db, "stockage", 7), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
+        Dim signee As String = Valeur("select SFSE_SSVBLOC from stockage_FSE where SFSE_CODE_STOCK = 7 and SFSE_SIGNEE = true")
+        Assert.AreEqual(152, InterfaceSSV.SSVBuffer2Bloc(signee).Type)
+        Assert.AreEqual("01751000199100001", Left(Valeur("select SDES_REGROUP_LOT from stockage_DES where SDES_CODE = 7"), 17))
+        Assert.IsTrue(CBool(Valeur("select SDES_FSE_SIGNEE from stockage_DES where SDES_CODE = 7")))
     End Sub
 
     ' A wrong code, then no card: nothing is read.
