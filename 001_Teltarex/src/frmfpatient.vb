@@ -258,6 +258,8 @@ Partial Friend Class frmfpatient
             Label_ADR.Text = "Service ADR indisponible (carte CPS absente ou service désactivé)."
             Exit Sub
         End If
+        ' Les données de carte du patient courant (celles de sa fiche sans carte Vitale).
+        initialisationPatientCourant()
         If lancer Then appel_adr_preparation(Me, Teleservices.structures_publiques_cartevitale.benec)
     End Sub
 
@@ -270,6 +272,8 @@ Partial Friend Class frmfpatient
         Label_ADR.Visible = True
         Label_ADR.Text = "ADR : " & Teleservices.Structures_publiques_services.statutAdr.ToString() & If(degrade, " (mode dégradé)", "")
         adrErreurToolTip.SetToolTip(Label_ADR, Label_ADR.Text)
+        ' Les droits rendus par l'ADR, tels que la bibliothèque les a lus.
+        If Teleservices.Structures_publiques_services.statutAdr = Teleservices.Structures_publiques_services.statutAdrType.valeurs_recuperees_adr Or Teleservices.Structures_publiques_services.statutAdr = Teleservices.Structures_publiques_services.statutAdrType.difference_adr_vitale Then MsgBox(Teleservices.mDifferencesAdr.donneesADRAMOText, MsgBoxStyle.Information, "Droits (ADR)")
         maj_ecran()
     End Sub
 

@@ -28,8 +28,8 @@ Partial Public Module accesAdr
     ''' <summary>
     ''' Asks the rights of beneficiary benec at the date dateReference (from his card when
     ''' useVitale, else from the card data the host filled), then runs retour on the thread of
-    ''' parentForm with statutAdr derouleADR (answer kept) or Erreur. False when the request
-    ''' could not be started.
+    ''' parentForm with statutAdr valeurs_recuperees_adr (answer kept and read) or Erreur. False
+    ''' when the request could not be started.
     ''' </summary>
     Public Function appel_adr(ByVal parentForm As Form, ByVal retour As BasicCallbackMethode, ByVal benec As Integer, ByVal dateReference As Date, ByVal useVitale As Boolean) As Boolean
         Try
@@ -41,7 +41,7 @@ Partial Public Module accesAdr
         synchronizingObject = parentForm
         statutAdr = statutAdrType.derouleADR
         Dim t As New Thread(Sub()
-                                statutAdr = If(interrogerADR(dateReference, useVitale), statutAdrType.derouleADR, statutAdrType.Erreur)
+                                statutAdr = If(interrogerADR(dateReference, useVitale), statutAdrType.valeurs_recuperees_adr, statutAdrType.Erreur)
                                 Try
                                     If synchronizingObject Is Nothing Then
                                         retour()
@@ -59,7 +59,8 @@ Partial Public Module accesAdr
 
     ''' <summary>
     ''' One ADR request with the patient fields of ServiceCommon; the answer is written to
-    ''' TLSI/ADRResponse.xml. False (logged in FisiADR.log) when it failed.
+    ''' TLSI/ADRResponse.xml and read into the rights of the engine (ADR_*). False (logged in
+    ''' FisiADR.log) when it failed.
     ''' </summary>
     Private Function interrogerADR(ByVal dateReference As Date, ByVal useVitale As Boolean) As Boolean
         Dim journal As String = My.Application.Info.DirectoryPath & "/TLSI/FisiADR.log"
@@ -86,11 +87,63 @@ Partial Public Module accesAdr
             Dim reponse As acquerirLesDroitsResponse = fabrique.CreateChannel().acquerirLesDroits(New acquerirLesDroitsRequest With {.ContexteLPS = contexte, .ContexteBAM = Create_Bam(type_Id_National & id_National), .MessageID = createMessageID(), .Requete = requete.DocumentElement})
             If reponse.Reponse Is Nothing Then Return False
             My.Computer.FileSystem.WriteAllText(My.Application.Info.DirectoryPath & "/TLSI/ADRResponse.xml", "<ADRResponse>" & reponse.Reponse.OuterXml & "</ADRResponse>", False)
+            lireReponseAdr(XElement.Parse(reponse.Reponse.OuterXml), dateReference)
             Return True
         Catch ex As Exception
             My.Computer.FileSystem.WriteAllText(journal, Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") & ";REQUETE;ERR;" & ex.Message & vbNewLine, True)
             Return False
         End Try
     End Function
+
+    ''' <summary>
+    ''' The answer as the engine compares and takes it: the beneficiary asked (benec) with the
+    ''' identity and office of the answer (ADR_beneficiaire, ADR_assure, ADR_infos) and his periods
+    ''' of AMO rights, beside the card's own data (ADR_VITALE_*; its fields left unset become ""). Dates
+    ''' in the card's aaaammjj.
+    ''' </summary>
+    Private Sub lireReponseAdr(ByVal reponse As XElement, ByVal dateReference As Date)
+        Dim ns As XNamespace = reponse.Name.Namespace
+        Dim benef As XElement = reponse.Element(ns + "BeneficiaireDeSoins")
+        Dim assure As XElement = benef.Element(ns + "Assure")
+        Dim amo As XElement = assure.Element(ns + "OrganismeAMO")
+        Dim aaaammjj = Function(d As String) Replace(d, "-", "")
+        structures_publiques_cartevitale.currentAdrBeneficiaire = structures_publiques_cartevitale.benec
+        initializeADRMutuelleFromVitale(False)
+        ADR_infos = New structures_publiques_cartevitale.infosGeneralesPatient With {
+            .nomFamille = benef.Element(ns + "NomFamille").Value, .nomUsuel = benef.Element(ns + "NomUsuel").Value, .prenom = benef.Element(ns + "Prenom").Value,
+            .dateDeNaissance = benef.Element(ns + "DatedeNaissance").Value, .rang = benef.Element(ns + "RangdeNaissance").Value, .qualite = benef.Element(ns + "Qualite").Value,
+            .regime = amo.Element(ns + "CodeRegime").Value, .caisse = amo.Element(ns + "CodeCaisseGestionnaire").Value, .centre = amo.Element(ns + "CodeCentreGestionnaire").Value}
+        ADR_beneficiaire = ADR_VITALE_beneficiaire
+        ADR_beneficiaire.Fields = Array.ConvertAll(ADR_VITALE_beneficiaire.Fields, Function(f) If(f, ""))
+        ADR_beneficiaire.Fields(VITALE_NOM_PATRO) = ADR_infos.nomFamille
+        ADR_beneficiaire.Fields(VITALE_NOM_USUEL) = ADR_infos.nomUsuel
+        ADR_beneficiaire.Fields(VITALE_PRENOM) = ADR_infos.prenom
+        ADR_beneficiaire.Fields(VITALE_QUALITE) = ADR_infos.qualite
+        ADR_beneficiaire.Fields(VITALE_DATE_NAISSANCE) = aaaammjj(ADR_infos.dateDeNaissance)
+        ADR_beneficiaire.Fields(VITALE_RANG_GEMELLAIRE) = ADR_infos.rang
+        ADR_beneficiaire.Fields(VITALE_NIR_CERTIFIE) = benef.Element(ns + "NIRcertifie").Element(ns + "Num").Value
+        ADR_beneficiaire.Fields(VITALE_CLE_NIR_CERTIFIE) = benef.Element(ns + "NIRcertifie").Element(ns + "Cle").Value
+        ADR_assure = ADR_VITALE_assure
+        ADR_assure.Fields = Array.ConvertAll(ADR_VITALE_assure.Fields, Function(f) If(f, ""))
+        ADR_assure.Fields(VITALE_NUMERO_IMMAT) = assure.Element(ns + "NIRassure").Element(ns + "Num").Value
+        ADR_assure.Fields(VITALE_CLE_MATRICULE) = assure.Element(ns + "NIRassure").Element(ns + "Cle").Value
+        ADR_assure.Fields(VITALE_CODE_REGIME) = ADR_infos.regime
+        ADR_assure.Fields(VITALE_CAISSE_GESTIONNAIRE) = ADR_infos.caisse
+        ADR_assure.Fields(VITALE_CENTRE_GESTIONNAIRE) = ADR_infos.centre
+        ADR_amoFamille = ADR_VITALE_amoFamille
+        ' The periods of AMO rights the answer holds, from 1 as on the card.
+        Dim periodes As List(Of XElement) = benef.Elements(ns + "AMO").ToList()
+        ADR_nbPerAmo = CShort(periodes.Count)
+        ReDim ADR_perdAmo(periodes.Count)
+        For i As Integer = 1 To periodes.Count
+            ADR_perdAmo(i).Fields = {aaaammjj(periodes(i - 1).Element(ns + "DateDebut").Value), aaaammjj(periodes(i - 1).Element(ns + "DateFin").Value), periodes(i - 1).Element(ns + "Code").Value}
+            ADR_perdAmo(i).FieldsCount = 3
+            ADR_infos.DroitsAMO = True
+            ADR_infos.dateFinDroitsAMO = ADR_perdAmo(i).Fields(1)
+        Next
+        ADR_nbPerCc = 0
+        ADR_infosComplementaires = New structures_publiques_cartevitale.infosComplementairesBase
+        ADR_refDate = dateReference.ToString("dd/MM/yyyy")
+    End Sub
 
 End Module

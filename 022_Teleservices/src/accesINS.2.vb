@@ -12,6 +12,8 @@ Partial Public Module accesINS
     ''' The traits of the patient as the INSi services take them (sexe "M", "F" or "").
     ''' </summary>
     Private Sub preparerTraits(ByVal numPatient As Integer, ByVal nom As String, ByVal prenom As String, ByVal dateNaissance As Date, ByVal sexe As String, ByVal lieuNaissance As String)
+        ' No card data: the practitioner of the CPS card only (the call's issuer, the traces' practitioner).
+        initialiserServiceDeStructure(New appelTeleserviceStructure)
         INSservice.numPatientBase = CStr(numPatient)
         INSservice.useVitale = False
         INSservice.prenoms = Trim(prenom).Split({" "c}, StringSplitOptions.RemoveEmptyEntries)
@@ -37,6 +39,8 @@ Partial Public Module accesINS
     Public Sub verifINS_preparation(ByVal numPatient As Integer, ByVal nom As String, ByVal prenom As String, ByVal dateNaissance As Date, ByVal sexe As String,
                                     ByVal methode As BasicCallbackMethode, ByVal frmSync As Form, ByVal bar As ProgressBar)
         preparerTraits(numPatient, nom, prenom, dateNaissance, sexe, "")
+        ' The stored identity (the DMP base's StatutINS) has no birth date: the patient file's.
+        INSservice.ins_verif.TraitsIdentiteIndividu.DateNaissance = INSservice.insBENEC.DateNaissance
         INSservice.verifierINS(methode, frmSync, bar)
     End Sub
 

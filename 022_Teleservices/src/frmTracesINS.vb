@@ -86,14 +86,15 @@ Public Class frmTracesINS
         End If
         ' The automatic log is one ';'-separated stream read by position. From a date field at i:
         ' i+1 is the time, i+3 and i+4 are the change, i+5 is the practitioner, i+6 is the patient
-        ' identifier, i+7 is the call mode and i+8 is a block.
+        ' identifier, i+7 is the call mode and i+8 is a block. The requests the service logs in the
+        ' same file (date;time;REQUETE;..., then their result's lines) are no changes: skipped.
         Dim lignesFichier As String() = contenuFichier.Split(";")
         Dim lignesFichierHisto As String() = contenuFichierHIsto.Split(vbNewLine)
         Dim i As Integer = 0
         lignesFichier(0) = lignesFichier(0).Replace(vbLf, "")
         Dim ligne As String = lignesFichier(0)
         While True
-            If IsDate(ligne) Then
+            If IsDate(ligne) AndAlso lignesFichier(i + 2) <> "REQUETE" Then
                 Dim dateHisto As Date = ligne ' datee et heure traces fichier
                 Dim datPeration As String = lignesFichier(i + 1)
                 Dim newDate As DateTime = Nothing
@@ -165,7 +166,7 @@ Public Class frmTracesINS
                 If (i >= (lignesFichier.Length - 5)) Then
                     Exit While
                 End If
-                ligne = lignesFichier(i).Replace(vbLf, "").Replace(vbCr, "")
+                ligne = lignesFichier(i).Split(ControlChars.Lf).Last().Replace(vbCr, "")
             End If
             If i >= (lignesFichier.Length - 5) Then
                 Exit While
