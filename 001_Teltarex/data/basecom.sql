@@ -87,7 +87,7 @@ CREATE INDEX "cour_marque.nom" ON "cour_marque" ("nom");
 CREATE TABLE "maquette_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "annule" BIT DEFAULT 0, "date" DATETIME, "composition_dossier" MEMO COLLATE NOCASE DEFAULT '', "composition_feuillet" MEMO COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "maquette_base.num" ON "maquette_base" ("num");
 CREATE INDEX "maquette_base.nom" ON "maquette_base" ("nom");
-INSERT INTO "maquette_base" ("num", "annule") VALUES (0, -1), (1, -1);
+INSERT INTO "maquette_base" ("num", "annule") VALUES (0, -1), (1, 0);
 CREATE TABLE "repertoire_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "prenom" TEXT(255) COLLATE NOCASE DEFAULT '', "titre" TEXT(255) COLLATE NOCASE DEFAULT '', "adr" MEMO COLLATE NOCASE DEFAULT '', "adr2" TEXT(255) COLLATE NOCASE DEFAULT '', "tel_buro" TEXT(255) COLLATE NOCASE DEFAULT '', "tel_pers" TEXT(255) COLLATE NOCASE DEFAULT '', "numidentification" TEXT(255) COLLATE NOCASE DEFAULT '', "numidfacture" TEXT(255) COLLATE NOCASE DEFAULT '', "identifiant" TEXT(20) COLLATE NOCASE DEFAULT '', "siren" TEXT(255) COLLATE NOCASE DEFAULT '', "divers" MEMO COLLATE NOCASE DEFAULT '', "comm" MEMO COLLATE NOCASE DEFAULT '', "annule" BIT DEFAULT 0);
 CREATE UNIQUE INDEX "repertoire_base.num" ON "repertoire_base" ("num");
 CREATE INDEX "repertoire_base.nom" ON "repertoire_base" ("nom");

@@ -291,6 +291,8 @@ erreur_date:
 
         Me.WindowState = FormWindowState.Maximized
         Call DebutFormActivate(Me)
+        ' Opened as screen 105 (Création des protocoles), the screen makes the protocol templates.
+        flg_creation_maquette = (Val(Tag) = 105)
 
         OuvertureTable(db_com, maquette, "maquette_base", 0, False, "")
         OuvertureTable(db_com, para_base, "para_base", 0, False, "")
