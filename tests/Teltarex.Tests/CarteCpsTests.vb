@@ -1,0 +1,41 @@
+Option Strict Off
+
+''' <summary>
+''' Les informations de la carte CPS (bouton « CPS » de la fiche du médecin, comme Outils > Sésam
+''' Vitale > Carte CPS), dans Teltarex que le Pilote mène jusqu'à l'accueil, sans lecteur de cartes.
+''' Chaque attente a sa limite et échoue avec le journal.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class CarteCpsTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' Les informations mémorisées du médecin s'affichent, avec son type d'identification et sa civilité.
+    <Test>
+    Public Sub InformationsDeLaCarteAffichees()
+        Assert.That(p.InformationsCps(), Does.Contain("Type Identification").And.Contain("Code civilite"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Rend le texte affiché, fermé ensuite par OK.
+    Public Function InformationsCps() As String
+        RepondreAuxMessages()
+        Dim d As frmdefmedecin = Ecran(100, "frmdefmedecin")
+        SurLeFil("clic sur b_carte_cps", Function() Cliquer({d.b_carte_cps}))
+        AttendreQue("les informations", Function() Ouverte("frmtexte") IsNot Nothing Or Not enCours.Contains(d.b_carte_cps))
+        Dim t As frmtexte = Ouverte("frmtexte")
+        If t Is Nothing Then Return ""
+        Dim texte As String = SurLeFil("texte", Function() t.Texte.Text)
+        ClicJusquAuBout(t.ok)
+        Return texte
+    End Function
+
+End Class
