@@ -1,7 +1,8 @@
 Option Compare Text
 ''' <summary>
-''' Options of the TransCAM installation: the paths Text1(0) to Text1(6) and Check1(0), checked by
-''' setupo.controle_ok. OK sets okformop, Annuler sets setupo.abandon.
+''' Options of the TransCAM installation: the paths Text1(0) to Text1(6), keys of tcsoin.ini [general]
+''' (setupo.filenameini), and Check1(0), checked by setupo.controle_ok. OK writes them back and sets
+''' okformop, Annuler sets setupo.abandon.
 ''' </summary>
 Friend Class formop
 	Inherits System.Windows.Forms.Form
@@ -10,12 +11,13 @@ Friend Class formop
 	Public Check1 As Microsoft.VisualBasic.Compatibility.VB6.CheckBoxArray
 	Public WithEvents Command1 As System.Windows.Forms.Button
 	Public WithEvents Command2 As System.Windows.Forms.Button
+	Private ReadOnly cles() As String = {"transcamini", "basefactu", "basebrouillon", "baseenvoi", "basepatient", "basedetail", "balpath"}
 	Public Sub New()
 		MyBase.New()
 		InitializeComponent()
 	End Sub
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-		Dim libelles() As String = {"Définition des écrans", "Chemin 1", "Chemin 2", "Chemin 3", "Base patients IxraNix", "Chemin 5", "Chemin 6"}
+		Dim libelles() As String = {"Définition des écrans", "Base de facturation", "Base brouillon", "Base d'envoi", "Base patients IxraNix", "Base détail", "Boîtes aux lettres"}
 		Dim i As Short
 		Dim lbl As System.Windows.Forms.Label
 		Dim txt As System.Windows.Forms.TextBox
@@ -63,8 +65,19 @@ Friend Class formop
 		Me.Text = "Options de l'installation TransCAM"
 		Me.ResumeLayout(False)
 	End Sub
+	Private Sub formop_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+		Dim i As Short
+		For i = 0 To 6
+			Text1(i).Text = ReadIniFile(setupo.filenameini, "general", cles(i))
+		Next
+		If Text1(4).Text <> "" Then Check1(0).CheckState = System.Windows.Forms.CheckState.Checked
+	End Sub
 	Private Sub Command1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command1.Click
+		Dim i As Short
 		If controle_ok() Then
+			For i = 0 To 6
+				WritePrivateProfileString("general", cles(i), Text1(i).Text, setupo.filenameini)
+			Next
 			okformop = True
 			Me.Close()
 		End If
