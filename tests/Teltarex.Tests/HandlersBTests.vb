@@ -185,11 +185,10 @@ Partial Public Class Pilote
     Public Function NavigationMedecins(ByVal nom As String) As String()
         RepondreAuxMessages()
         SurLeFil("second médecin", Function()
+                                       ' Le médecin 200 du modèle, qui suit le 100, prend ce nom.
                                        basSQL.SqlInit()
-                                       basSQL.SqlAjout("num", 200)
                                        basSQL.SqlAjout("nom", nom)
-                                       basSQL.SqlAjout("annule", False)
-                                       basSQL.SqlInsert(BasCommun.db_com, "medecin_base")
+                                       basSQL.SqlUpdate(BasCommun.db_com, "medecin_base", "num = 200")
                                        Return Nothing
                                    End Function)
         Dim f As frmdefmedecin = Ecran(100, "frmdefmedecin")
