@@ -311,10 +311,13 @@ Public Class Pilote
         Loop
     End Sub
 
-    ' Teltarex démarré sur un C:\teltarex neuf, la connexion de démonstration faite sans erreur.
-    Public Shared Function JusquALAccueil() As Pilote
+    ' Teltarex démarré sur un C:\teltarex neuf, la connexion de démonstration faite sans erreur ;
+    ' medecin : le médecin de la session précédente (Teltarex.ini), que la connexion ouvre.
+    Public Shared Function JusquALAccueil(Optional ByVal medecin As Integer = 0) As Pilote
         Dim install As String = Dossier()
         Installer(install)
+        Dim ini As String = Path.Combine(install, "Teltarex.ini")
+        If medecin > 0 Then File.WriteAllText(ini, File.ReadAllText(ini).Replace("num_medecin=100", "num_medecin=" & medecin))
         Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install})
         Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
         p.Lancer()
