@@ -45,7 +45,7 @@ Public Class HandlersBTests
         Assert.That(File.Exists(r(3)), [Is].True, r(3))
     End Sub
 
-    ' Un second médecin (200) dans la base, la fiche déverrouillée : « < » montre le second médecin,
+    ' Le second médecin (200, de la démonstration) renommé, la fiche déverrouillée : « < » montre le second médecin,
     ' « >> » le premier (l'enregistrement fait avant de changer ne reprend pas l'ancien choix).
     <Test, Order(3)>
     Public Sub NavigationEntreMedecins()
@@ -180,16 +180,14 @@ Partial Public Class Pilote
                                      End Function)
     End Function
 
-    ' Le médecin 200 ajouté à la base ; « < » puis « >> ». Rend « numéro|nom » affichés après
+    ' Le médecin 200 renommé ; « < » puis « >> ». Rend « numéro|nom » affichés après
     ' chacun.
     Public Function NavigationMedecins(ByVal nom As String) As String()
         RepondreAuxMessages()
         SurLeFil("second médecin", Function()
                                        basSQL.SqlInit()
-                                       basSQL.SqlAjout("num", 200)
                                        basSQL.SqlAjout("nom", nom)
-                                       basSQL.SqlAjout("annule", False)
-                                       basSQL.SqlInsert(BasCommun.db_com, "medecin_base")
+                                       basSQL.SqlUpdate(BasCommun.db_com, "medecin_base", "where num = 200", 0, False)
                                        Return Nothing
                                    End Function)
         Dim f As frmdefmedecin = Ecran(100, "frmdefmedecin")

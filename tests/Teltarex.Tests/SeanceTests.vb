@@ -25,26 +25,26 @@ Public Class SeanceTests
         Assert.That(r(3), [Is].EqualTo("DURAND|751234567"), p.Journal())
     End Sub
 
-    ' Personnalisation, médecins, « Ajouter » : le médecin 200 écrit, affiché, sa base locale faite
+    ' Personnalisation, médecins, « Ajouter » : le médecin 700 (après ceux de la démonstration) écrit, affiché, sa base locale faite
     ' du modèle ; sa convention (0) a ses zones de tarif.
     <Test, Order(2)>
     Public Sub MedecinAjoute()
-        Assert.That(p.MedecinAjoute(), [Is].EqualTo("1|200|True"), p.Journal())
+        Assert.That(p.MedecinAjoute(), [Is].EqualTo("1|700|True"), p.Journal())
     End Sub
 
 End Class
 
 Partial Public Class Pilote
 
-    ' Rend « lignes du médecin 200|médecin affiché|sa base locale existe ».
+    ' Rend « lignes du médecin 700|médecin affiché|sa base locale existe ».
     Public Function MedecinAjoute() As String
         RepondreAuxMessages()
         Dim d As frmdefmedecin = Ecran(100, "frmdefmedecin")
         Deverrouiller(d.protection)
         ClicJusquAuBout(d.ajoute)
         Return SurLeFil("nouveau", Function()
-                                       Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "medecin_base", "where num = 200")
-                                       Return rs.RecordCount & "|" & d.n_data & "|" & File.Exists(CheminLocal(RepertoireAltybaseServeur & "baseloc2.mdb"))
+                                       Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "medecin_base", "where num = 700")
+                                       Return rs.RecordCount & "|" & d.n_data & "|" & File.Exists(CheminLocal(RepertoireAltybaseServeur & "baseloc7.mdb"))
                                    End Function)
     End Function
 
