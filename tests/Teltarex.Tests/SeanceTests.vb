@@ -25,7 +25,7 @@ Public Class SeanceTests
         Assert.That(r(3), [Is].EqualTo("DURAND|751234567"), p.Journal())
     End Sub
 
-    ' Personnalisation, médecins, « Ajouter » : le médecin 700 (après ceux du modèle) écrit, affiché, sa base locale faite
+    ' Personnalisation, médecins, « Ajouter » : le médecin 700 (après ceux de la démonstration) écrit, affiché, sa base locale faite
     ' du modèle ; sa convention (0) a ses zones de tarif.
     <Test, Order(2)>
     Public Sub MedecinAjoute()
