@@ -9,7 +9,6 @@ Imports Teleservices.UpgradeSupport
 ''' </summary>
 Partial Module BasBase
 
-    Public zzzWork As DAO.Workspace
     Public CptErrDao As Integer
 
     Public Sub InitConst()

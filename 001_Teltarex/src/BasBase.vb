@@ -1428,9 +1428,9 @@ finRoutine:
     End Sub
 
     ''' <summary>
-    ''' Returns the name of the first database open in the engine (OuvertureBase opens them there)
-    ''' holding a table of that name (case ignored), or "" when none does. The inner Exit For leaves
-    ''' i below the count, which ends the outer loop.
+    ''' Returns the name of the first open database in zzzWork holding a table of that name (case
+    ''' ignored), or "" when none does. The inner Exit For leaves i below the count, which ends the
+    ''' outer loop.
     ''' </summary>
     Public Function RechercheNomBase(ByVal NomTable As String) As String
         Dim i As Short
@@ -1438,7 +1438,7 @@ finRoutine:
 
         RechercheNomBase = ""
 
-        With DAODBEngine_definst
+        With zzzWork
 
             For j = 0 To .Databases.Count - 1
 

@@ -13,6 +13,13 @@ Public Module BaseUtil
     Public MaxCptErrDao As Integer = 10
     Public FlgBeepAttenteReseau As Boolean = False
 
+    ''' <summary>
+    ''' The program's DAO workspace (Teltarex's InitWorkTeltarex creates it, FermeWork closes it):
+    ''' OuvertureBase opens the bases in it, so that closing it closes them; in the engine's
+    ''' default workspace while there is none.
+    ''' </summary>
+    Public zzzWork As DAO.Workspace
+
     Public Enum checkChampEnum
         exist
         differentType
@@ -35,7 +42,11 @@ Public Module BaseUtil
                 If Not FlgSansMessage Then MssgErreur("Base introuvable : " & NomBase)
                 Return False
             End If
-            db = UpgradeSupport.DAODBEngine_definst.OpenDatabase(NomBase, FlgOuvExclusive, False, connect)
+            If zzzWork Is Nothing Then
+                db = UpgradeSupport.DAODBEngine_definst.OpenDatabase(NomBase, FlgOuvExclusive, False, connect)
+            Else
+                db = zzzWork.OpenDatabase(NomBase, FlgOuvExclusive, False, connect)
+            End If
             Return True
         Catch ex As Exception
             If Not FlgSansMessage Then MssgErreur("Ouverture de la base " & NomBase & " impossible : " & ex.Message)

@@ -27,7 +27,6 @@ namespace DAO
         public string IniPath { get; set; }
         // The Jet system database (users and rights): kept, without effect on SQLite files.
         public string SystemDB { get; set; }
-        public Databases Databases { get { return defaut.Databases; } }
         public string DefaultUser { get; set; }
         public string DefaultPassword { get; set; }
         public Properties Properties { get { return proprietes; } }
@@ -155,7 +154,8 @@ namespace DAO
             foreach (var f in Fichier.Ouverts()) if (f.Niveau > niveau) f.Annuler();
         }
 
-        public void Close() { }
+        // Closing a workspace closes the databases opened in it.
+        public void Close() { foreach (var db in new List<Database>(Databases.Liste)) db.Close(); }
     }
 
     // One open SQLite file, shared by the Database objects opened on it.

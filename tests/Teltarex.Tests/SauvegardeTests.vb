@@ -36,6 +36,34 @@ Public Class SauvegardeTests
         Assert.That(p.Journal(), Does.Not.Contain("introuvable"))
     End Sub
 
+    ' Une base changée après la sauvegarde : « Restauration des données » dans Teltarex la rend
+    ' telle que la sauvegarde l'a prise, écrit la date de version dans la base locale rouverte, et
+    ' l'écran reste devant.
+    <Test, Order(3)>
+    Public Sub RestaurationRendLaBaseSauvegardee()
+        Dim basecom As String = Path.Combine(Pilote.Dossier(), "altybase", "basecom.mdb")
+        Assert.That(NomDuMedecin(basecom, "CHANGE"), [Is].EqualTo("DEMONSTRATION"))
+        p.Restauration()
+        Assert.That(NomDuMedecin(basecom), [Is].EqualTo("DEMONSTRATION"), p.Journal())
+        Assert.That(p.FenetreActive(), [Is].EqualTo("frmsauve"), p.Journal())
+    End Sub
+
+    ' Le nom du médecin 100 de la base, remplacé par nouveau s'il est donné.
+    Private Shared Function NomDuMedecin(ByVal base As String, Optional ByVal nouveau As String = "") As String
+        Dim db As DAO.Database = Nothing
+        Teleservices.BaseUtil.OuvertureBase(db, base)
+        Dim rs As DAO.Recordset = Teltarex.basSQL.SqlSelect(db, "medecin_base", "num = 100")
+        Dim nom As String = rs.Fields("nom").Value
+        rs.Close()
+        If nouveau <> "" Then
+            Teltarex.basSQL.SqlInit()
+            Teltarex.basSQL.SqlAjout("nom", nouveau)
+            Teltarex.basSQL.SqlUpdate(db, "medecin_base", "where num = 100")
+        End If
+        db.Close()
+        Return nom
+    End Function
+
 End Class
 
 Partial Public Class Pilote
@@ -52,5 +80,11 @@ Partial Public Class Pilote
         ClicJusquAuBout(f.Controls.Find("sauve", True)(0), 300)
         Return Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "d", "sauvegarde", SurLeFil("machine", Function() BasSysteme.NomMachine) & "_teltarex.zip")
     End Function
+
+    ' « Restauration des données » de l'écran de sauvegarde, ses messages confirmés.
+    Public Sub Restauration()
+        RepondreAuxMessages()
+        ClicJusquAuBout(Fenetre("frmsauve").Controls.Find("restaure", True)(0), 300)
+    End Sub
 
 End Class
