@@ -55,11 +55,12 @@ Partial Module bascommun_frm
         If m IsNot Nothing Then m.Invoke(f, Nothing)
     End Sub
 
-    ' Nouvel enregistrement choisi dans la liste cnom : n_data prend son numéro (-1 sans choix).
+    ' Nouvel enregistrement choisi dans la liste cnom : n_data prend son numéro (1 sans choix : un
+    ' nouvel enregistrement, comme le veut la seconde touche « - » de commun_cnom_keydown).
     Public Sub commun_cnom_click(ByRef f As Object)
         With f
             If .cnom.SelectedIndex < 0 Then
-                .n_data = -1
+                .n_data = 1
             Else
                 .n_data = VB6.GetItemData(.cnom, .cnom.SelectedIndex)
             End If

@@ -15,11 +15,13 @@ Public Class VariablesTests
     End Sub
 
     ' Depuis le menu, l'écran offre toutes les classes, se place sur les variables générales et
-    ' les liste (celles de la base modèle).
+    ' les liste (celles de la base modèle), sur une nouvelle variable : sans message
+    ' « Enregistrement introuvable ».
     <Test>
     Public Sub EcranDesVariablesDepuisLeMenu()
         Assert.That(p.VariablesDuMenu(), [Is].EqualTo("True|True|True|Poids,Taille"), p.Journal())
         Assert.That(p.Erreurs(), [Is].EqualTo(0), p.Journal())
+        Assert.That(p.Journal(), Does.Not.Contain("introuvable"))
     End Sub
 
 End Class
