@@ -8,3 +8,4 @@ make -s -C stubs/FISIMAIL
 make -s -C stubs/dllapi
 dotnet build Teltarex.sln -nologo -v q -clp:ErrorsOnly
 bash 001_Teltarex/data/make-data.sh
+bash 017_DradaVio/data/make-data.sh

@@ -19,7 +19,11 @@ case "$prog" in
     f="$WIN_DRIVE_ROOT/c/Windows/galss.ini"
     [ -f "$f" ] || { mkdir -p "${f%/*}"; printf '[CONFIG]\r\nNbCanaux=1\r\n[PROTOCOLE1]\r\nNomLib=PSS\r\n[CANAL1]\r\nProtocole=1\r\nIndex=1\r\nNbPAD=1\r\n[CANAL1.PAD1]\r\nNbLAD=2\r\n[CANAL1.PAD1.LAD1]\r\nNomLAD=CPS\r\n[CANAL1.PAD1.LAD2]\r\nNomLAD=Log_SV\r\n' > "$f"; } ;;
   Welrenex) exe=016_Welrenex/src/bin/Debug/Welrenex.exe ;;
-  DradaVio) exe=017_DradaVio/src/bin/Debug/DradaVio.exe ;;
+  DradaVio) exe=017_DradaVio/src/bin/Debug/DradaVio.exe
+    # IxraNix's sample install media (017_DradaVio/data), as on its CD-ROM in drive D: (D:\IxraNix); C:\FISI,
+    # the practice's settings folder, where IxraNix keeps its copy of fisim32.ini.
+    [ -d 017_DradaVio/data/bin ] || bash build.sh || exit 1
+    mkdir -p "$WIN_DRIVE_ROOT/d" "$WIN_DRIVE_ROOT/c/FISI" && cp -ru 017_DradaVio/data/bin/IxraNix "$WIN_DRIVE_ROOT/d/" ;;
   HoteCommunication) exe=005_CommunicationLibrary/host/bin/Debug/HoteCommunication.exe ;;
   LanceurTeleAssistance) exe=020_LanceurTeleAssistance/src/bin/Debug/LanceurTeleAssistance.exe ;;
   Teltarex|Compta|Comptabilite|Paramétrage|"Sauve Recup"|"Réparation Base"|"Maj Pgm")

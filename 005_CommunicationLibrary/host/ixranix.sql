@@ -1,3 +1,14 @@
 CREATE TABLE patient (identifiant LONG, nom TEXT(50), prenom TEXT(50), dnaiss DATETIME, datelunaire TEXT(8), secu TEXT(20), secuassu TEXT(20), archivage SHORT);
 CREATE TABLE correspondance (identcorrespondance LONG, identifiant LONG, nom TEXT(50), nomfichier TEXT(255), datemaj DATETIME);
 INSERT INTO patient VALUES (1, 'DUPONT', 'Jean', #02/01/1960#, '19600201', '1600275123456', '1600275123456', 0);
+CREATE TABLE version (version LONG);
+INSERT INTO version VALUES (9030000);
+CREATE TABLE utilisateurs (nom TEXT(50), ini TEXT(255));
+CREATE TABLE comboordo (identcomboordo LONG, texte TEXT(255), cip TEXT(13), rmo SHORT, etat SHORT, codermo TEXT(10));
+CREATE TABLE typeobjet (identtypeobjet LONG, typeobjet TEXT(20), soustype SHORT, nomcour TEXT(50), nomcomplet TEXT(100), nomecran TEXT(50), nomexeread TEXT(255), nomexecreate TEXT(255), modegestion TEXT(20), pathdefaut TEXT(255), extension TEXT(10), titrewindow TEXT(100), classwindow TEXT(100), nomicone TEXT(255), parametre1 TEXT(255), parametre2 TEXT(255), tjs SHORT, poste TEXT(10));
+CREATE TABLE objet (identobjet LONG, typeobjet TEXT(20), attachobjet TEXT(50), identattach LONG, identpatient LONG, nomfichier TEXT(255), dateobjet DATETIME, chemin TEXT(255), datemaj DATETIME);
+CREATE TABLE combocertif (identcombocertif LONG, nom TEXT(50), NomFichier TEXT(255));
+CREATE TABLE courriertype (nom TEXT(50), NomFichier TEXT(255));
+CREATE TABLE crotype (nom TEXT(50), NomFichier TEXT(255));
+CREATE TABLE flashtype (nom TEXT(50), NomFichier TEXT(255));
+CREATE TABLE biorapports (nom TEXT(50), Fichier TEXT(255));

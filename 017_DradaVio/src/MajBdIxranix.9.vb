@@ -143,7 +143,7 @@ errdeleteTable:
         Try
             If Right(filessource, 1) <> "\" Then filessource = filessource & "\"
             If Right(filesdest, 1) <> "\" Then filesdest = filesdest & "\"
-            For Each file As String In My.Computer.FileSystem.GetFiles(filessource)
+            For Each file As String In System.IO.Directory.GetFiles(filessource)
                 Try
                     ' Dir on an existing full path returns just the file name.
                     Dim Filenameinrep As String = Dir(file)

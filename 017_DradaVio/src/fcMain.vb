@@ -47,6 +47,9 @@ Friend Class fcMain
         If lance Then Exit Sub
         lance = True
         Me.Refresh()
+        ' IxraNix's first dialogs clear an old installation, its ref\ folder included, before the
+        ' script copies the media there.
+        If UCase(argLogiciel) = "IXRANIX" Then PreInstallIxraNix()
         If Len(argLogiciel) > 0 And Dir(script) <> "" Then
             Log("Mise à jour " & argLogiciel & " par " & script)
             gNbFichiers = CompterLignes(script)
@@ -54,7 +57,6 @@ Friend Class fcMain
         End If
         Select Case UCase(argLogiciel)
             Case "IXRANIX"
-                PreInstallIxraNix()
                 InstallIxraNix()
             Case "TRANSCAM", "TELTAREX"
                 InstallTransCAM()

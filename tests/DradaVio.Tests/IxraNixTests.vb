@@ -1,0 +1,108 @@
+' IxraNix's install, update and module, from its sample media (017_DradaVio/data/bin/IxraNix, made by
+' make-data.sh), run by fcMain; the dialogs are answered as a user does (a single post, a
+' practitioner's name, update, the module's wizard to its end).
+<TestFixture>
+Public Class IxraNixTests
+    Private c As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c")
+    Private media As String = Path.GetFullPath(Path.Combine(Path.GetDirectoryName(GetType(IxraNixTests).Assembly.Location), "..", "..", "..", "..", "017_DradaVio", "data", "bin", "IxraNix"))
+    Private WithEvents minuteur As New Timer With {.Interval = 200}
+    Private nbFrmmaj As Integer
+    Private dest As String
+
+    <SetUp>
+    Public Sub Preparer()
+        ' A folder of its own for each test: the update leaves its base open (LoadListIniSplit), as
+        ' the program does until it ends.
+        dest = TestContext.CurrentContext.Test.MethodName
+        For Each f As String In {dest, "FISI"}
+            If Directory.Exists(Path.Combine(c, f)) Then Directory.Delete(Path.Combine(c, f), True)
+        Next
+        Directory.CreateDirectory(Path.Combine(c, "FISI"))
+        Directory.CreateDirectory(Path.Combine(c, "Windows"))
+        File.Delete(Path.Combine(c, "Windows", "fisim32.ini"))
+        ' fcMain reads its command line when first shown (here the test runner's): it is shown once
+        ' beforehand, on drive C: (its log then goes there) and without closing, then the run is set
+        ' as fcMain sets it.
+        Dim courant As String = Environment.CurrentDirectory
+        Environment.CurrentDirectory = c
+        AddHandler Global.DradaVio.My.MyProject.Forms.fcMain.FormClosing, Sub(s, e) e.Cancel = True
+        Global.DradaVio.My.MyProject.Forms.fcMain.Show()
+        Application.DoEvents()
+        Environment.CurrentDirectory = courant
+        argDestinationDir = "C:\" & dest
+        argDestinationDirWithAntislash = argDestinationDir & "\"
+        pOrigineDir = media
+        lLogFile = argDestinationDirWithAntislash & "DradaVio.log"
+        varmaj = 0
+        gstrposte = ""
+        minuteur.Start()
+    End Sub
+
+    <TearDown>
+    Public Sub Nettoyer()
+        minuteur.Stop()
+        With Global.DradaVio.My.MyProject.Forms
+            .fcMain.Dispose() : .Frmmaj.Dispose() : .namebox.Dispose() : .instobj.Dispose()
+        End With
+    End Sub
+
+    ' The dialogs: the first installation dialog chooses a single post, the second (an installation
+    ' is there) the update; the practitioner is named; the module's wizard goes on to its end.
+    Private Sub minuteur_Tick(sender As Object, e As EventArgs) Handles minuteur.Tick
+        Dim f As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso Not TypeOf x Is fcMain)
+        minuteur.Stop()
+        If TypeOf f Is Frmmaj Then
+            nbFrmmaj += 1
+            If nbFrmmaj = 1 Then CType(f, Frmmaj).Command1.PerformClick() Else CType(f, Frmmaj).Command2.PerformClick()
+        ElseIf TypeOf f Is namebox Then
+            CType(f, namebox).Text1.Text = "DEMONSTRATION"
+            CType(f, namebox).Text2.Text = "Docteur"
+            CType(f, namebox).Command1.PerformClick()
+        ElseIf TypeOf f Is instobj Then
+            CType(f, instobj).Command1.PerformClick()
+        End If
+        minuteur.Start()
+    End Sub
+
+    ' "DradaVio <logiciel> C:\<dest> <media>": fcMain's run once shown; the last box is the end's message.
+    Private Sub Lancer(logiciel As String, ParamArray reponses() As String)
+        argLogiciel = logiciel
+        nbFrmmaj = 0
+        Using boites As New Boites(reponses)
+            Dim principal As New fcMain()
+            GetType(fcMain).GetMethod("fcMain_Shown", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(principal, {principal, EventArgs.Empty})
+            Assert.AreEqual(0, boites.Restantes)
+            Assert.AreEqual(0, boites.Inattendues)
+        End Using
+    End Sub
+
+    Private Function Lire(base As String, sql As String) As Object
+        Dim db As DAO.Database = DAODBEngine_definst.OpenDatabase(Path.Combine(c, dest, "bd", base))
+        Dim v As Object = db.OpenRecordset(sql).Fields(0).Value
+        db.Close()
+        Return v
+    End Function
+
+    <Test>
+    Public Sub InstalleEtMetAJour()
+        Lancer("IxraNix", "OK")
+        Assert.AreEqual("PARACETAMOL 500 mg, comprimé", Lire("ixranix.mdb", "select texte from comboordo"))
+        Dim ini As String = File.ReadAllText(Path.Combine(c, "Windows", "fisim32.ini"))
+        StringAssert.Contains("mdbc=C:\" & dest & "\bd\ixranixc.mdb", ini)
+        StringAssert.Contains("nom=DEMONSTRATION", ini)
+
+        ' Network warning, backup advice, then the end.
+        Lancer("IxraNix", "Yes", "Yes", "OK")
+        Assert.AreEqual(100, Lire("ixranixc.mdb", "select count(*) from actes"))
+    End Sub
+
+    <Test>
+    Public Sub InstalleLeModuleVaccins()
+        Lancer("IxraNix", "OK")
+        ' The module's definition, as Setup writes it.
+        File.WriteAllText(Path.Combine(c, "Windows", "fisetup2.ini"), "[setupixranix]" & vbCrLf &
+                          "objet=vaccin*Vaccins*Vaccinations*vaccins.exe*vaccins.exe*1*vac*VACCINS*Installation du module Vaccins" & vbCrLf)
+        Lancer("VACCINS")
+        Assert.AreEqual("fichedescriptive", Lire("ixranix.mdb", "select nomecran from typeobjet where typeobjet = 'vaccin'"))
+    End Sub
+End Class
