@@ -87,6 +87,9 @@ erreurDeleteFse:
 		PositionnerBoutons(False)
 	End Sub
 	
+	''' <summary>The button whose click closes the form once done ([signfse] BoutonDef).</summary>
+	Private boutonFermeture As System.Windows.Forms.Button
+
 	Private Sub bEnvoi_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bEnvoi.Click
 		
 		Dim retour As Short
@@ -115,6 +118,7 @@ erreurDeleteFse:
 		Timer1.Enabled = True
 		bEnvoi.Enabled = True
 		Cursor.Current = System.Windows.Forms.Cursors.Default
+		If bEnvoi Is boutonFermeture Then Me.DialogResult = System.Windows.Forms.DialogResult.Yes
 	End Sub
 	
 	Private Sub bImpARL_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bImpARL.Click
@@ -145,6 +149,7 @@ erreurDeleteFse:
 			bSelectChange = True 'recharger la page
 		End If
 		Cursor = System.Windows.Forms.Cursors.Default
+		If bSigner Is boutonFermeture Then Me.DialogResult = System.Windows.Forms.DialogResult.Yes
 	End Sub
 	
 	Private Sub bTLA1_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bTLA1.Click

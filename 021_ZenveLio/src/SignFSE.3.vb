@@ -469,14 +469,14 @@ Partial Public Class SignFSE
         If iSelectAuto Then Call bAuto_Click(bAuto, New System.EventArgs())
         If ListeFS.RowCount > 0 Then ListeFS.ClearSelection()
         Call PositionnerBoutons(False)
-        ' A button with a DialogResult sets the form's DialogResult when clicked, which closes the
-        ' form if it was shown modally. A value of 2 puts this on bSigner, and any other value
-        ' puts it on bEnvoi.
+        ' The default button closes the form (shown modally) once its work is done: 2 is bSigner,
+        ' any other value bEnvoi. Its handler sets the form's DialogResult at its end (Mono closes
+        ' a form as soon as a button's DialogResult is applied, before the button's handler runs).
         Select Case iBoutonDef
             Case 2
-                bSigner.DialogResult = System.Windows.Forms.DialogResult.Yes
+                boutonFermeture = bSigner
             Case Else
-                bEnvoi.DialogResult = System.Windows.Forms.DialogResult.Yes
+                boutonFermeture = bEnvoi
         End Select
         LoadOK = True
         ' The change flag was held at 0 during initialisation and is raised only now, whatever the

@@ -18,27 +18,27 @@ Public Module creationLot
     Public forcerCodeSituation As Boolean
 
     ''' <summary>
-    ''' Puts the sheets of rs (signed, not yet in a batch, in sending) into batches, one per
-    ''' grouping (SDES_REGROUP_LOT): each batch is written to ENVOI_LOT "to send" and its sheets
-    ''' get its number. Returns False when nothing was put in a batch.
+    ''' Puts the sheets of rs (signed, not yet in a batch, in sending; one row a signed block) into
+    ''' batches, one per grouping (SDES_REGROUP_LOT): the engine builds each batch from its signed
+    ''' blocks and signs it with the CPS (FISISV_TerminerLot, the code typed in codepinFSE); the
+    ''' batch is written to ENVOI_LOT "to send" with its identification and text, its file is left
+    ''' in the practitioner's outbox folder, and its sheets get its number. A batch the engine
+    ''' refuses is not made (its sheets stay out of any batch). Returns False when a batch could
+    ''' not be made (the host then does not connect to the centre); with no sheet to put in a
+    ''' batch, the batches already waiting go, True.
     ''' </summary>
     Public Function EnvoyerFSE(ByRef rs As DAO.Recordset) As Boolean
         If rs Is Nothing Then Return False
-        Dim nbLots As Integer = 0
+        Dim echec As Boolean = False
         Dim regroupement As String = Nothing
         Dim lot As DAO.Recordset = Nothing
         Dim nbFse As Integer
         Do While Not rs.EOF
             Dim r As String = videsinull(rs.Fields("SDES_REGROUP_LOT"))
             If lot Is Nothing OrElse r <> regroupement Then
-                If lot IsNot Nothing Then
-                    lot.Fields("ENV_NBRE_FSE").Value = nbFse
-                    lot.Update()
-                    lot.Close()
-                End If
+                If lot IsNot Nothing AndAlso Not terminerLot(lot, regroupement, nbFse) Then echec = True
                 regroupement = r
                 nbFse = 0
-                nbLots += 1
                 Dim codeLot As Integer = prochainCodeLot()
                 lot = ouvrirRequete(base_envoi, "select * from ENVOI_LOT where ENV_CODE = [p0]", DAO.RecordsetTypeEnum.dbOpenDynaset, codeLot)
                 lot.AddNew()
@@ -49,10 +49,16 @@ Public Module creationLot
                 lot.Fields("ENV_NOM_PRAT").Value = videsinull(rs.Fields("SDES_NOM_PRAT"))
                 lot.Fields("ENV_TYPE_FLUX").Value = videsinull(rs.Fields("SDES_TYPE_FLUX"))
                 lot.Fields("ENV_TYPE_FACTURE").Value = videsinull(rs.Fields("SDES_TYPE_FACTURE"))
+                lot.Fields("ENV_CENTREINFO").Value = videsinull(rs.Fields("SDES_CENTREINFO"))
                 lot.Fields("ENV_ARL_NO_LOT").Value = codeLot
                 lot.Fields("ENV_DATE_LOT").Value = Today
                 lot.Fields("NB_TRANS").Value = 0
+                Teleservices.Fisisv32.FISISV_CommencerLot()
+                Dim entete As String = "000100<#F>" & codeLot & "<#F>"
+                Teleservices.Fisisv32.FISISV_CompleterLot(entete, Len(entete))
             End If
+            Dim bloc As String = videsinull(rs.Fields("SFSE_SSVBLOC"))
+            Teleservices.Fisisv32.FISISV_CompleterLot(bloc, Len(bloc))
             rs.Edit()
             rs.Fields("SDES_NO_LOT").Value = lot.Fields("ENV_CODE").Value
             rs.Fields("SDES_TRANS_EN_COURS").Value = False
@@ -61,13 +67,43 @@ Public Module creationLot
             nbFse += 1
             rs.MoveNext()
         Loop
-        If lot IsNot Nothing Then
+        If lot IsNot Nothing AndAlso Not terminerLot(lot, regroupement, nbFse) Then echec = True
+        rs.Close()
+        Return Not echec
+    End Function
+
+    ''' <summary>
+    ''' Ends the batch being added (lot, nbFse sheets of grouping regroupement) through the engine:
+    ''' on success the row is saved with the engine's identification (block 200) and text (block
+    ''' 210), and the text is written to LOTnnnnnn.txt in the outbox folder; otherwise the engine's
+    ''' error is shown, the row is dropped and its sheets leave it.
+    ''' </summary>
+    Private Function terminerLot(ByVal lot As DAO.Recordset, ByVal regroupement As String, ByVal nbFse As Integer) As Boolean
+        Dim codeLot As Integer = lot.Fields("ENV_CODE").Value
+        Dim ret As Integer = Teleservices.Fisisv32.FISISV_TerminerLot(Teleservices.structures_publiques_generales.G_resCPS, Teleservices.structures_publiques_generales.G_resVitale, codepinFSE)
+        Dim ident As String = Space(32000), texte As String = Space(320000)
+        If ret = 0 AndAlso Teleservices.Fisisv32.FISISV_RecupStruct(0, ident, Len(ident)) = 200 AndAlso Teleservices.Fisisv32.FISISV_RecupStruct(1, texte, Len(texte)) = 210 Then
+            Dim b As Teleservices.Structures_publiques_services.SSVBloc = InterfaceSSV.SSVBuffer2Bloc(ident)
+            lot.Fields("ENV_IDENT_LOT").Value = Trim(ident)
+            lot.Fields("ENV_BLOC").Value = Trim(texte)
+            lot.Fields("ENV_TYPE_EMETTEUR").Value = b.Fields(1)
+            lot.Fields("ENV_ARL_TYPE_EMET").Value = CStr(Val(b.Fields(1)))
+            lot.Fields("ENV_ARL_EMETTEUR").Value = b.Fields(2)
+            lot.Fields("ENV_ARL_NO_DEST").Value = Mid(b.Fields(3), 7)
+            lot.Fields("ENV_ARL_NO_DEST_2").Value = Mid(b.Fields(3), 7)
             lot.Fields("ENV_NBRE_FSE").Value = nbFse
             lot.Update()
             lot.Close()
+            Dim dossier As String = TransGetBALPath(regroupement, 0)
+            System.IO.Directory.CreateDirectory(dossier)
+            System.IO.File.WriteAllText(dossier & "LOT" & codeLot.ToString("000000") & ".txt", InterfaceSSV.SSVBuffer2Bloc(texte).Fields(0), System.Text.Encoding.Default)
+            Return True
         End If
-        rs.Close()
-        Return nbLots > 0
+        Teleservices.Fisisv32.TrapSSVError(If(ret = 0, -4, ret))
+        lot.CancelUpdate()
+        lot.Close()
+        executerRequete(base_envoi, "update stockage_DES set SDES_NO_LOT = 0, SDES_TRANS_DEMANDEE = False where SDES_NO_LOT = [p0]", codeLot)
+        Return False
     End Function
 
     Private Function prochainCodeLot() As Integer

@@ -321,10 +321,6 @@ static int lire_fichier_vitale(const char *fichier)
     return 1;
 }
 
-/* The insured block of the last Vitale card read: its organism is where its
-   invoices go (the lots' grouping). */
-static char assure_lu[2048];
-
 /* Reads the rights on the Vitale card in the reader resVitale, the CPS
    being in its reader resCPS: the card's groups as result blocks (block 101
    the insured, then for each beneficiary block 104 and the blocks of his
@@ -340,8 +336,6 @@ EXPORT int FISISV_LireDroitsVitale(const char *resCPS, const char *resVitale, co
     struct stat st;
     if (!cps || !*cps || stat(cps, &st)) return CPS_ABSENTE;
     if (!vitale || !*vitale || !lire_fichier_vitale(vitale)) return VITALE_ABSENTE;
-    for (int i = 0; i < nb_blocs; i++)
-        if (types_blocs[i] == 101) snprintf(assure_lu, sizeof assure_lu, "%s", blocs[i]);
     return 0;
 }
 
@@ -376,38 +370,49 @@ static char *base64(const char *s, size_t n)
     return r;
 }
 
-/* The care sheet's input zone: the groups given since FISISV_CommencerFSE. */
+/* An input zone: the groups given since it was opened (-1 groups: none open). */
 #define NB_GROUPES 512
-static char *zone_fse[NB_GROUPES];
-static int nb_zone_fse = -1;
+struct zone { char *groupes[NB_GROUPES]; int n; };
 
-EXPORT int FISISV_CommencerFSE(void)
+static int zone_ouvrir(struct zone *z)
 {
     if (!lib_ok) return LIB_NON_INITIALISEE;
-    for (int i = 0; i < nb_zone_fse; i++) free(zone_fse[i]);
-    nb_zone_fse = 0;
+    for (int i = 0; i < z->n; i++) free(z->groupes[i]);
+    z->n = 0;
     return 0;
 }
 
-/* One group (its text, or its bytes through FISISV_CompleterFSE_bt), up to
-   its last separator: the callers pass whole buffers padded with spaces. */
-EXPORT int FISISV_CompleterFSE(const char *bloc, int len)
+/* One group (its text, or its bytes through the _bt declarations), up to its
+   last separator: the callers pass whole buffers padded with spaces. */
+static int zone_completer(struct zone *z, const char *bloc, int len)
 {
     if (!lib_ok) return LIB_NON_INITIALISEE;
-    if (nb_zone_fse < 0) return ORDRE_INCORRECT;
+    if (z->n < 0) return ORDRE_INCORRECT;
     if (!bloc || len <= 0) return TAILLE_BLOC;
     size_t n = strnlen(bloc, (size_t)len);
     while (n >= 4 && strncmp(bloc + n - 4, "<#F>", 4)) n--;
-    if (n < 10 || nb_zone_fse == NB_GROUPES) return TAILLE_BLOC;
-    zone_fse[nb_zone_fse++] = strndup(bloc, n);
+    if (n < 10 || z->n == NB_GROUPES) return TAILLE_BLOC;
+    z->groupes[z->n++] = strndup(bloc, n);
     return 0;
 }
 
+/* The care sheet's input zone. */
+static struct zone fse = { .n = -1 };
+#define zone_fse fse.groupes
+#define nb_zone_fse fse.n
+
+EXPORT int FISISV_CommencerFSE(void) { return zone_ouvrir(&fse); }
+EXPORT int FISISV_CompleterFSE(const char *bloc, int len) { return zone_completer(&fse, bloc, len); }
+
 /* The invoices of the zone: blocks 15x (care sheet) and 16x (claim to the
-   complementary insurer). Their fields: the lots' grouping (organism, billing
-   identification, flow, mode), the invoice number, the invoice's kind, the
-   mode, the invoice (its groups, in base 64), then the Vitale card's serial
-   number and the CPS's signature once they signed it. */
+   complementary insurer). Their fields: the lots' grouping criterion (CRL),
+   the invoice number, the invoice's kind, the mode, the invoice (its groups,
+   in base 64), then the Vitale card's serial number and the CPS's signature
+   once they signed it. The CRL, as the callers cut it: the organism's fund
+   (3 characters) and centre (4), the billing identification (8, then its
+   key), the organism's regime (2), the invoice's kind (2: 01 care sheet, 02
+   claim), the flow (R, T or D) and the securing mode (a digit); a claim's
+   CRL goes on with zeros to its flow again at character 43. */
 static int factures_zone(void)
 {
     int n = 0;
@@ -437,27 +442,30 @@ EXPORT int FISISV_SSV_FormaterFactures(int factures, int securisation, char flux
     if (!lib_ok) return LIB_NON_INITIALISEE;
     if (nb_zone_fse < 0) return ORDRE_INCORRECT;
     if (factures < 1 || factures > 3 || !nb_zone_fse) return DONNEES_INCOHERENTES;
-    char numero[64] = "", ident[64] = "", regime[8] = "00", caisse[8] = "000", centre[8] = "0000", crl[96], type[4], mode[2] = { flux, 0 };
+    char numero[64] = "", ident[64] = "", cle[8] = "", regime[8] = "", caisse[8] = "", centre[8] = "", crl[96], type[4], mode[2] = { flux, 0 };
     size_t taille = 0;
     for (int i = 0; i < nb_zone_fse; i++) {
         taille += strlen(zone_fse[i]);
-        if (atoi(zone_fse[i]) == 1110) champ(zone_fse[i], 0, numero, sizeof numero);
-        if (atoi(zone_fse[i]) == 1120) champ(zone_fse[i], 0, ident, sizeof ident);
+        int t = atoi(zone_fse[i]);
+        if (t == 1110) champ(zone_fse[i], 0, numero, sizeof numero);
+        if (t == 1120) { champ(zone_fse[i], 0, ident, sizeof ident); champ(zone_fse[i], 1, cle, sizeof cle); }
+        if (t == 1310) {
+            champ(zone_fse[i], 0, regime, sizeof regime);
+            champ(zone_fse[i], 1, caisse, sizeof caisse);
+            champ(zone_fse[i], 2, centre, sizeof centre);
+        }
     }
-    if (!*numero || !*ident) return DONNEES_INCOHERENTES;
-    if (*assure_lu) {
-        champ(assure_lu, 9, regime, sizeof regime);
-        champ(assure_lu, 10, caisse, sizeof caisse);
-        champ(assure_lu, 11, centre, sizeof centre);
-    }
+    if (!*numero || strlen(ident) != 8 || strlen(cle) != 1 || !*regime || !*caisse) return DONNEES_INCOHERENTES;
     char *groupes = malloc(taille + 1);
     *groupes = 0;
     for (int i = 0; i < nb_zone_fse; i++) strcat(groupes, zone_fse[i]);
     char *texte = base64(groupes, taille);
-    snprintf(crl, sizeof crl, "%s%s%s%s%d%c", regime, caisse, centre, ident, securisation, flux);
     sortie_vider();
     for (int f = 1; f <= 2; f++)
         if (factures & f) {
+            int k = snprintf(crl, sizeof crl, "%03d%04d%s%s%02d%02d%c%d", atoi(caisse) % 1000, atoi(centre) % 10000, ident, cle,
+                             atoi(regime) % 100, f, flux, securisation % 10);
+            if (f == 2) snprintf(crl + k, sizeof crl - (size_t)k, "%0*d%c", 42 - k, 0, flux);
             snprintf(type, sizeof type, "%d", f);
             sortie_bloc(f == 1 ? 150 : 160, 5, (const char *[]){ crl, numero, type, mode, texte });
         }
@@ -501,27 +509,35 @@ EXPORT int FISISV_SSV_SignerFactureVitale(const char *resVitale)
    given (its number, a byte): the signature of each invoice's groups by the
    card's key is added (blocks 152, 162). With no code, the card opened before
    signs; never opened, the code is asked. */
-EXPORT int FISISV_SSV_SignerFactureCPS(const char *resCPS, const char *resVitale, const char *code, char situation)
+/* The CPS in the reader resCPS, ready to sign with its code (*code; with no
+   code, the card opened before signs, and a card never opened asks it): 0
+   and its number of situations, or the card's answer. */
+static int cps_prete(const char *resCPS, const char **code, int *situations)
 {
-    (void)resVitale;
-    if (!lib_ok) return LIB_NON_INITIALISEE;
-    int n = factures_zone();
-    if (n <= 0) return n < 0 ? n : DONNEES_INCOHERENTES;
     if (!lecteur_nomme(resCPS, "LECTEUR_CPS")) return RESSOURCE_INCONNUE;
     const char *f = getenv("CARTE_CPS");
     struct stat st;
     if (!f || !*f || stat(f, &st)) return CPS_ABSENTE;
-    if (!code || !*code) {
+    if (!*code || !**code) {
         if (strcmp(carte_ouverte, f)) return CODE_A_DONNER;
-        code = code_ouvert;
+        *code = code_ouvert;
     }
-    char *carte = carte_cps("Lire", 1, code, NULL);
+    char *carte = carte_cps("Lire", 1, *code, NULL);
     if (!carte) return CPS_ABSENTE;
-    int situations = 0;
-    for (char *p = carte; (p = strchr(p, '\n')); p++) situations++;
+    *situations = 0;
+    for (char *p = carte; (p = strchr(p, '\n')); p++) ++*situations;
     int faux = !*carte;
     free(carte);
-    if (faux) return CODE_FAUX;
+    return faux ? CODE_FAUX : 0;
+}
+
+EXPORT int FISISV_SSV_SignerFactureCPS(const char *resCPS, const char *resVitale, const char *code, char situation)
+{
+    (void)resVitale;
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    int n = factures_zone(), situations, r;
+    if (n <= 0) return n < 0 ? n : DONNEES_INCOHERENTES;
+    if ((r = cps_prete(resCPS, &code, &situations))) return r;
     if ((unsigned char)situation < 1 || (unsigned char)situation > situations) return SITUATION_ABSENTE;
     sortie_vider();
     for (int i = 0; i < nb_zone_fse; i++) {
@@ -534,6 +550,106 @@ EXPORT int FISISV_SSV_SignerFactureCPS(const char *resCPS, const char *resVitale
         facture_sortie(i, t / 10 * 10 + 2, signature);
         free(signature);
     }
+    return 0;
+}
+
+/* A lot: its input zone holds a group 100 (the lot's number given by the
+   caller) and the signed invoices to send (blocks 152, 162, as signed), all
+   of one grouping criterion. */
+static struct zone lot = { .n = -1 };
+
+EXPORT int FISISV_CommencerLot(void) { return zone_ouvrir(&lot); }
+EXPORT int FISISV_CompleterLot(const char *bloc, int len) { return zone_completer(&lot, bloc, len); }
+
+static void ajouter(char **texte, size_t *n, const char *s)
+{
+    size_t l = strlen(s);
+    *texte = realloc(*texte, *n + l + 1);
+    memcpy(*texte + *n, s, l + 1);
+    *n += l;
+}
+
+/* Ends the lot, signed by the CPS in the reader resCPS with its code (none:
+   the card opened before). Its text, the lot file sent to the organism, has
+   one line a part, fields separated by ";":
+     LOT;emitter's type;emitter;addressee;lot number;date AAAAMMJJhhmm;invoices;CRL
+     FAC;invoice number;kind;mode;invoice;...;signature   (one an invoice)
+     FIN;the CPS's signature of the lines above
+   the emitter being "00000" and the billing identification with its key, the
+   addressee "000000" and the organism's regime, fund and centre. Blocks:
+   200, the lot's identification (number, emitter's type, emitter, addressee,
+   invoices, date); 210, the lot's text. */
+EXPORT int FISISV_TerminerLot(const char *resCPS, const char *resVitale, const char *code)
+{
+    (void)resVitale;
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    if (lot.n < 0) return ORDRE_INCORRECT;
+    char numero[32] = "", crl[96] = "", c[96], ligne[256], date[16], emetteur[32], destinataire[32], nb[16];
+    int factures = 0, situations, r;
+    for (int i = 0; i < lot.n; i++) {
+        int t = atoi(lot.groupes[i]);
+        if (t == 100) champ(lot.groupes[i], 0, numero, sizeof numero);
+        if (t != 152 && t != 162) continue;
+        factures++;
+        champ(lot.groupes[i], 0, c, sizeof c);
+        if (!*crl) strcpy(crl, c);
+        if (strcmp(c, crl)) return DONNEES_INCOHERENTES;
+    }
+    if (!*numero || !factures || strlen(crl) < 22) return DONNEES_INCOHERENTES;
+    if ((r = cps_prete(resCPS, &code, &situations))) return r;
+    time_t t = time(NULL);
+    strftime(date, sizeof date, "%Y%m%d%H%M", localtime(&t));
+    snprintf(emetteur, sizeof emetteur, "00000%.9s", crl + 7);
+    snprintf(destinataire, sizeof destinataire, "000000%.2s%.7s", crl + 16, crl);
+    snprintf(nb, sizeof nb, "%d", factures);
+    char *texte = NULL;
+    size_t n = 0;
+    snprintf(ligne, sizeof ligne, "LOT;PS;%s;%s;%s;%s;%d;%s\r\n", emetteur, destinataire, numero, date, factures, crl);
+    ajouter(&texte, &n, ligne);
+    for (int i = 0; i < lot.n; i++) {
+        int type = atoi(lot.groupes[i]);
+        if (type != 152 && type != 162) continue;
+        ajouter(&texte, &n, "FAC");
+        char *f;
+        for (int k = 1; (f = champ_bloc(lot.groupes[i], k)); k++) {
+            ajouter(&texte, &n, ";");
+            ajouter(&texte, &n, f);
+            free(f);
+        }
+        ajouter(&texte, &n, "\r\n");
+    }
+    char *signature = carte_cps("Signer", 2, code, texte);
+    if (!signature) { free(texte); return DONNEES_INCOHERENTES; }
+    ajouter(&texte, &n, "FIN;");
+    ajouter(&texte, &n, signature);
+    ajouter(&texte, &n, "\r\n");
+    free(signature);
+    sortie_vider();
+    sortie_bloc(200, 6, (const char *[]){ numero, "PS", emetteur, destinataire, nb, date });
+    sortie_bloc(210, 1, (const char *[]){ texte });
+    free(texte);
+    return 0;
+}
+
+/* The head and the end of a file of lots, from the caller's blocks: 10 (90
+   for claims) the grouping, 12 (92) the date, the file's number, its lots
+   and invoices and, for care sheets, the addressee's application, type and
+   number; 14 (94) the emitter's type, number and message. Blocks 20 and 21
+   (25, 26): the file's first and last lines. */
+EXPORT int FISISV_FormaterFichier(const char *b10, int l10, const char *b12, int l12, const char *b14, int l14)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!b10 || !b12 || !b14 || l10 <= 0 || l12 <= 0 || l14 <= 0) return TAILLE_BLOC;
+    int claims = atoi(b10) == 90;
+    if (atoi(b10) != (claims ? 90 : 10) || atoi(b12) != atoi(b10) + 2 || atoi(b14) != atoi(b10) + 4) return DONNEES_INCOHERENTES;
+    char f12[7][64], f14[3][64], tete[640], fin[128];
+    for (int i = 0; i < 7; i++) champ(b12, i, f12[i], sizeof f12[i]);
+    for (int i = 0; i < 3; i++) champ(b14, i, f14[i], sizeof f14[i]);
+    snprintf(tete, sizeof tete, "FIC;%s;%s;%s;%s;%s;%s;%s;%s;%s;%s", f12[0], f12[1], f12[2], f12[3], f12[4], f12[5], f12[6], f14[0], f14[1], f14[2]);
+    snprintf(fin, sizeof fin, "FFI;%s;%s;%s", f12[1], f12[2], f12[3]);
+    sortie_bloc(claims ? 25 : 20, 1, (const char *[]){ tete });
+    sortie_bloc(claims ? 26 : 21, 1, (const char *[]){ fin });
     return 0;
 }
 

@@ -118,6 +118,15 @@ Public Class CartesTests
     ' grouping (organism and billing identification) noted, the sheet marked signed.
     <Test>
     Public Sub UneFseSigneeEtStockee()
+        UneFseSignee(7)
+        Dim signee As String = Valeur("select SFSE_SSVBLOC from stockage_FSE where SFSE_CODE_STOCK = 7 and SFSE_SIGNEE = true")
+        Assert.AreEqual(152, InterfaceSSV.SSVBuffer2Bloc(signee).Type)
+        Assert.AreEqual("75100019910000130101", Left(Valeur("select SDES_REGROUP_LOT from stockage_DES where SDES_CODE = 7"), 20))
+        Assert.IsTrue(CBool(Valeur("select SDES_FSE_SIGNEE from stockage_DES where SDES_CODE = 7")))
+    End Sub
+
+    ' Care sheet no, signed as above.
+    Private Sub UneFseSignee(no As Integer)
         codepin = "1234"
         Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
         codepin = Chr(0)
@@ -126,21 +135,49 @@ Public Class CartesTests
         interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True)
         Dim rs As DAO.Recordset = db.OpenRecordset("stockage_DES", DAO.RecordsetTypeEnum.dbOpenDynaset)
         rs.AddNew()
-        rs.Fields("SDES_CODE").Value = 7
+        rs.Fields("SDES_CODE").Value = no
         rs.Fields("SDES_TYPE_FSE").Value = "E"
         rs.Fields("SDES_TYPE_FACTURE").Value = 1
+        rs.Fields("SDES_NO_EMETTEUR").Value = "991000013"
+        rs.Fields("SDES_NO_LOT").Value = 0
         rs.Update()
         rs.Close()
-        Dim groupes(2) As Teleservices.Structures_publiques_services.SSVBloc
-        groupes(0).Type = 1110 : groupes(0).Fields = {"000000007", "", Today.ToString("yyyyMMdd") & "0000", Chr(1)} : groupes(0).FieldsCount = 4
+        Dim groupes(3) As Teleservices.Structures_publiques_services.SSVBloc
+        groupes(0).Type = 1110 : groupes(0).Fields = {no.ToString("000000000"), "", Today.ToString("yyyyMMdd") & "0000", Chr(1)} : groupes(0).FieldsCount = 4
         groupes(1).Type = 1120 : groupes(1).Fields = {"99100001", "3", "DEMONSTRATION", "DOCTEUR"} : groupes(1).FieldsCount = 4
-        Assert.AreNotEqual(0, Stockage.Stocker(db, "stockage", 7, groupes))
+        groupes(2).Type = 1310 : groupes(2).Fields = {"01", "751", "0001"} : groupes(2).FieldsCount = 3
+        Assert.AreNotEqual(0, Stockage.Stocker(db, "stockage", no, groupes))
+        Assert.AreEqual(0, Stockage.SignerFSEStockee(db, "stockage", no), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
+    End Sub
 
-        Assert.AreEqual(0, Stockage.SignerFSEStockee(db, "stockage", 7), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
-        Dim signee As String = Valeur("select SFSE_SSVBLOC from stockage_FSE where SFSE_CODE_STOCK = 7 and SFSE_SIGNEE = true")
-        Assert.AreEqual(152, InterfaceSSV.SSVBuffer2Bloc(signee).Type)
-        Assert.AreEqual("01751000199100001", Left(Valeur("select SDES_REGROUP_LOT from stockage_DES where SDES_CODE = 7"), 17))
-        Assert.IsTrue(CBool(Valeur("select SDES_FSE_SIGNEE from stockage_DES where SDES_CODE = 7")))
+    ' The practitioner's mailbox folders (C:\TransCAM\BAL\99100001), emptied.
+    Private Shared Function BoiteVide() As String
+        Dim bal As String = "C:\TransCAM\BAL\99100001"
+        If Directory.Exists(bal) Then Directory.Delete(bal, True)
+        Return bal
+    End Function
+
+    ' "Préparer les fact. sélectionnées" (SignFSE.EnvoyerFseSelection, the code typed): the signed
+    ' sheet goes in a lot that the engine builds and signs with the CPS; the lot to send, its text
+    ' and its file in the practitioner's outbox.
+    <Test>
+    Public Sub UnLotEtSonFichier()
+        Dim bal As String = BoiteVide()
+        UneFseSignee(8)
+        UnLot()
+        Assert.AreEqual(1, Valeur("select ENV_ETAT from ENVOI_LOT where ENV_CODE = 1"))
+        Assert.AreEqual(1, Valeur("select SDES_NO_LOT from stockage_DES where SDES_CODE = 8"))
+        Dim texte As String = InterfaceSSV.SSVBuffer2Bloc(Valeur("select ENV_BLOC from ENVOI_LOT where ENV_CODE = 1")).Fields(0)
+        StringAssert.StartsWith("LOT;PS;00000991000013;000000017510001;1;", texte)
+        StringAssert.Contains("FAC;000000008;1;", texte)
+        Assert.AreEqual(texte, File.ReadAllText(bal & "\Out\LOT000001.txt", System.Text.Encoding.Default))
+    End Sub
+
+    Private Sub UnLot()
+        executerRequete(db, "update stockage_DES set SDES_TRANS_EN_COURS = True")
+        Dim rs As DAO.Recordset = db.OpenRecordset("SELECT DISTINCTROW * FROM stockage_DES LEFT JOIN stockage_FSE ON stockage_DES.SDES_CODE = stockage_FSE.SFSE_CODE_STOCK Where (((stockage_DES.SDES_NO_LOT) = 0) And ((stockage_DES.SDES_TRANS_EN_COURS) = Yes) And ((stockage_FSE.SFSE_SIGNEE) = Yes)) ORDER BY stockage_DES.SDES_REGROUP_LOT, SDES_ANCIEN_NO_LOT, stockage_DES.SDES_CODE;", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        Declarat.codepinFSE = "1234"
+        Assert.IsTrue(creationLot.EnvoyerFSE(rs), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
     End Sub
 
     ' A wrong code, then no card: nothing is read.
