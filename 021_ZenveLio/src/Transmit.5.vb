@@ -457,7 +457,10 @@ Partial Public Module Transmit
     Public Function setCheminFinalFichier(ByVal pPathName As String) As String
         Dim nomdos As String
         Dim mdl As String
-        mdl = System.IO.Path.GetDirectoryName(pPathName)
+        ' The path is a Windows one (C:\TransCAM\BAL\...): its folder and name are cut at its last
+        ' separator, "\" or "/", which System.IO.Path does not do for "\" under Mono.
+        Dim separateur As Integer = InStrRev(Replace(pPathName, "/", "\"), "\")
+        mdl = Left(pPathName, separateur - 1)
         ' The last three characters are removed to undo the "TMP" suffix added to the inbox
         ' folder. For example, ...\X\InTMP becomes ...\X\In.
         nomdos = Left(mdl, mdl.Length - 3)
@@ -466,9 +469,9 @@ Partial Public Module Transmit
         End If
 
         ' File.Move throws if a file with that name already exists in the target folder.
-        File.Move(pPathName, nomdos + "/" + System.IO.Path.GetFileName(pPathName))
+        File.Move(pPathName, nomdos + "/" + Mid(pPathName, separateur + 1))
 
-        Return nomdos + "/" + System.IO.Path.GetFileName(pPathName)
+        Return nomdos + "/" + Mid(pPathName, separateur + 1)
 
     End Function
 

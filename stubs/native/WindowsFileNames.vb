@@ -18,9 +18,13 @@ Friend Module WindowsFileNames
         If Not System.IO.Directory.Exists(dossier) Then Return ""
         Dim avecDossiers As Boolean = (Attributes And FileAttribute.Directory) <> 0
         Dim noms As New System.Collections.Generic.List(Of String)
+        ' As on Windows, a pattern ending in ".*" also takes the names with no extension ("*.*"
+        ' every name, a folder "99100001" too).
+        Dim motif As String = modele.Replace("[", "[[]").Replace("#", "[#]").ToUpperInvariant()
+        Dim sansExtension As String = If(motif.EndsWith(".*"), motif.Substring(0, motif.Length - 2), Nothing)
         For Each entree As String In System.IO.Directory.GetFileSystemEntries(dossier)
             Dim nom As String = System.IO.Path.GetFileName(entree)
-            If Not (nom.ToUpperInvariant() Like modele.Replace("[", "[[]").Replace("#", "[#]").ToUpperInvariant()) Then Continue For
+            If Not (nom.ToUpperInvariant() Like motif OrElse (sansExtension IsNot Nothing AndAlso Not nom.Contains(".") AndAlso nom.ToUpperInvariant() Like sansExtension)) Then Continue For
             If System.IO.Directory.Exists(entree) AndAlso Not avecDossiers Then Continue For
             noms.Add(nom)
         Next

@@ -631,6 +631,47 @@ EXPORT int FISISV_TerminerLot(const char *resCPS, const char *resVitale, const c
     return 0;
 }
 
+/* Fields of a line cut at its ";" (at most n; the line is cut in place). */
+static int couper(char *ligne, char **champs, int n)
+{
+    int k = 0;
+    for (char *p = ligne; k < n; ) {
+        champs[k++] = p;
+        if (!(p = strchr(p, ';'))) break;
+        *p++ = 0;
+    }
+    return k;
+}
+
+/* Translates an acknowledgement (ARL) that the organism returns for lots,
+   the whole file given as the field of a block 30. Its lines:
+     ARL;ARL number;date AAAAMMJJhhmm
+     LOT;emitter's type;emitter;addressee;lot number;received AAAAMMJJhhmm;kind of code;code;label
+   one line LOT a lot acknowledged, its first four fields those of the lot
+   file's first line, an empty code for a lot accepted. One block 31 a lot:
+   ARL number, its date, the lot's emitter's type, emitter, addressee and
+   number, date received, kind of code, code, label. */
+EXPORT int FISISV_TraduireARL(const char *buf, int len)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!buf || len <= 0) return TAILLE_BLOC;
+    char *bloc = strndup(buf, (size_t)len), *texte = atoi(bloc) == 30 ? champ_bloc(bloc, 0) : NULL, *arl[3] = { 0 }, *l[9];
+    free(bloc);
+    if (!texte) return DONNEES_INCOHERENTES;
+    for (char *ligne = strtok(texte, "\r\n"); ligne; ligne = strtok(NULL, "\r\n")) {
+        if (!strncmp(ligne, "ARL;", 4) && !arl[0]) {
+            couper(ligne, arl, 3);
+        } else if (!strncmp(ligne, "LOT;", 4) && arl[0]) {
+            int k = couper(ligne, l, 9);
+            while (k < 9) l[k++] = "";
+            sortie_bloc(31, 10, (const char *[]){ arl[1], arl[2] ? arl[2] : "", l[1], l[2], l[3], l[4], l[5], l[6], l[7], l[8] });
+        }
+    }
+    free(texte);
+    return nb_blocs ? 0 : DONNEES_INCOHERENTES;
+}
+
 /* The head and the end of a file of lots, from the caller's blocks: 10 (90
    for claims) the grouping, 12 (92) the date, the file's number, its lots
    and invoices and, for care sheets, the addressee's application, type and

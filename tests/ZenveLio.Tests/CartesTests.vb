@@ -180,6 +180,24 @@ Public Class CartesTests
         Assert.IsTrue(creationLot.EnvoyerFSE(rs), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
     End Sub
 
+    ' The organism's acknowledgement of that lot (ARL), put in the mailbox, read by "Retraitement
+    ' des fichiers RSP" (Transmit.TransTraiterTousARLetRSP_BALin): the file received, its ARL, the
+    ' lot and its sheet accepted.
+    <Test>
+    Public Sub UnAccuseDeReceptionPourLeLot()
+        Dim bal As String = BoiteVide()
+        UneFseSignee(9)
+        UnLot()
+        Directory.CreateDirectory(bal & "\InTMP")
+        File.WriteAllText(bal & "\InTMP\ARL000001.txt", "ARL;1;202612170800" & vbCrLf & "LOT;PS;00000991000013;000000017510001;1;202612170800;;;" & vbCrLf)
+        Transmit.TransTraiterTousARLetRSP_BALin(True)
+        Assert.AreEqual("ARL000001.txt", Valeur("select REC_NOM_FICHIER from RECEPTION_ARL"))
+        Assert.AreEqual(1, Valeur("select ARL_NO_LOT from ARL"))
+        Assert.AreEqual(CInt(EtatLot.ETATLOT_ARLRECU), CInt(Valeur("select ENV_ETAT from ENVOI_LOT where ENV_CODE = 1")))
+        Assert.IsTrue(CBool(Valeur("select SDES_ACCEPTEE from stockage_DES where SDES_CODE = 9")))
+        Assert.IsTrue(File.Exists(bal & "\In\ARL000001.txt"))
+    End Sub
+
     ' A wrong code, then no card: nothing is read.
     <Test>
     Public Sub UnCodeFauxPuisSansCarte()
