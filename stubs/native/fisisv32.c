@@ -158,7 +158,8 @@ static void date_lecteur(char *d)
 /* The configuration: block 60, the versions of the stand-in's SSV, GALSS and
    PSS; then one block 61 per reader: its maker, type (its name), serial
    number (its rank), system, its one software (name, version, date and hour
-   of the reader, checksum). */
+   of the reader, checksum): the SESAM-Vitale reader application, "EI96" in
+   its name as the callers look for it. */
 EXPORT int FISISV_LireConfiguration(void)
 {
     const char *noms[2];
@@ -171,7 +172,7 @@ EXPORT int FISISV_LireConfiguration(void)
         char serie[8], date[16];
         sprintf(serie, "%04d", i + 1);
         date_lecteur(date);
-        sortie_bloc(61, 9, (const char *[]){ "PC/SC", noms[i], serie, "07", "1", "SESAM-Vitale PC/SC", "0400", date, "0000" });
+        sortie_bloc(61, 9, (const char *[]){ "PC/SC", noms[i], serie, "07", "1", "EI96 SESAM-Vitale", "0400", date, "0000" });
     }
     return 0;
 }
@@ -691,6 +692,36 @@ EXPORT int FISISV_FormaterFichier(const char *b10, int l10, const char *b12, int
     snprintf(fin, sizeof fin, "FFI;%s;%s;%s", f12[1], f12[2], f12[3]);
     sortie_bloc(claims ? 25 : 20, 1, (const char *[]){ tete });
     sortie_bloc(claims ? 26 : 21, 1, (const char *[]){ fin });
+    return 0;
+}
+
+/* The date and hour of the reader res (AAAAMMJJhhmm): its clock, set by
+   FISISV_MajDateLecteur. The result blocks are left as they are. */
+EXPORT int FISISV_LireDateLecteur(const char *res, char *buf, int len)
+{
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    if (!lecteurs((const char *[2]){ 0 })) return SSV_LECTEUR_MUET;
+    if (!lecteur_nomme(res, "LECTEUR_VITALE") && !lecteur_nomme(res, "LECTEUR_CPS")) return RESSOURCE_INCONNUE;
+    if (!buf || len < 13) return BUFFER_TROP_PETIT;
+    date_lecteur(buf);
+    vb_clean_after(buf, 12, (size_t)len);
+    return 0;
+}
+
+EXPORT int FISISV_MajDateLecteur(const char *res, const char *buf, int len)
+{
+    struct tm tm = { 0 };
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    if (!lecteurs((const char *[2]){ 0 })) return SSV_LECTEUR_MUET;
+    if (!lecteur_nomme(res, "LECTEUR_VITALE") && !lecteur_nomme(res, "LECTEUR_CPS")) return RESSOURCE_INCONNUE;
+    if (!buf || len < 12 || sscanf(buf, "%4d%2d%2d%2d%2d", &tm.tm_year, &tm.tm_mon, &tm.tm_mday, &tm.tm_hour, &tm.tm_min) != 5)
+        return DONNEES_INCOHERENTES;
+    tm.tm_year -= 1900;
+    tm.tm_mon--;
+    tm.tm_isdst = -1;
+    time_t t = mktime(&tm);
+    if (t == (time_t)-1) return DONNEES_INCOHERENTES;
+    decalage_lecteur = t - time(NULL);
     return 0;
 }
 

@@ -198,6 +198,24 @@ Public Class CartesTests
         Assert.IsTrue(File.Exists(bal & "\In\ARL000001.txt"))
     End Sub
 
+    ' Diagnostic Transmission's reader test (mDiagnostic.DiagLecteur) after the reader's clock was
+    ' set a day ahead (majDateLecteur): the readers and that date reported, the test failed.
+    <Test>
+    Public Sub LaDateDuLecteur()
+        Dim demain As Date = Now.AddDays(1)
+        Assert.AreEqual("", Interface_entree_librairie.majDateLecteur(demain))
+        Dim rapport As String = Path.Combine(dossier, "lecteur.log")
+        mDiagnostic.DiagFichier = rapport
+        Try
+            Assert.IsFalse(mDiagnostic.DiagLecteur())
+        Finally
+            Interface_entree_librairie.majDateLecteur(Now)
+        End Try
+        Dim texte As String = File.ReadAllText(rapport, System.Text.Encoding.Default)
+        StringAssert.Contains("Type de lecteur : Lecteur Vitale", texte)
+        StringAssert.Contains("Lecteur : " & demain.ToString("dd/MM/yyyy"), texte)
+    End Sub
+
     ' A wrong code, then no card: nothing is read.
     <Test>
     Public Sub UnCodeFauxPuisSansCarte()
