@@ -20,6 +20,8 @@
 #include "win32.h"
 #include <dlfcn.h>
 #include <time.h>
+#include <stdint.h>
+#include <zlib.h>
 
 /* Codes as 022's TrapSSVError reads them. */
 #define SSV_LECTEUR_MUET   0x0400 /* the reader does not answer */
@@ -723,6 +725,66 @@ EXPORT int FISISV_MajDateLecteur(const char *res, const char *buf, int len)
     if (t == (time_t)-1) return DONNEES_INCOHERENTES;
     decalage_lecteur = t - time(NULL);
     return 0;
+}
+
+/* Compression (gzip) as the e-mails of lots and returns use it: zlib's. */
+EXPORT int FISISV_ZLIB_Get_Taille_Decompressee_buffer_GZIP(const unsigned char *src, int n)
+{
+    if (!src || n < 18) return -1;
+    return (int)(src[n - 4] | src[n - 3] << 8 | src[n - 2] << 16 | (unsigned)src[n - 1] << 24);
+}
+
+EXPORT int FISISV_ZLIB_Decompresser_buffer_GZIP(unsigned char *dest, int *destLen, const unsigned char *src, int n)
+{
+    z_stream z = { .next_in = (Bytef *)src, .avail_in = (uInt)n, .next_out = dest, .avail_out = (uInt)*destLen };
+    if (inflateInit2(&z, 16 + MAX_WBITS) != Z_OK) return -1;
+    int r = inflate(&z, Z_FINISH);
+    *destLen = (int)z.total_out;
+    inflateEnd(&z);
+    return r == Z_STREAM_END ? 0 : -1;
+}
+
+EXPORT int FISISV_ZLIB_Compresser_buffer_GZIP_Name(unsigned char *dest, int *destLen, const unsigned char *src, int n, const char *nom)
+{
+    z_stream z = { .next_in = (Bytef *)src, .avail_in = (uInt)n, .next_out = dest, .avail_out = (uInt)*destLen };
+    gz_header h = { .name = (Bytef *)(nom && *nom ? nom : NULL), .os = 255, .time = (uLong)time(NULL) };
+    if (deflateInit2(&z, Z_DEFAULT_COMPRESSION, Z_DEFLATED, 16 + MAX_WBITS, 8, Z_DEFAULT_STRATEGY) != Z_OK) return -1;
+    deflateSetHeader(&z, &h);
+    int r = deflate(&z, Z_FINISH);
+    *destLen = (int)z.total_out;
+    deflateEnd(&z);
+    return r == Z_STREAM_END ? 0 : -1;
+}
+
+EXPORT void FISISV_ZLIB_Compresser_GZIP(const char *fichier, const char *sortie)
+{
+    char b[8192];
+    size_t n;
+    FILE *f = fopen(fichier, "rb");
+    gzFile g = f ? gzopen(sortie, "wb") : NULL;
+    if (g)
+        while ((n = fread(b, 1, sizeof b, f)) > 0) gzwrite(g, b, (unsigned)n);
+    if (g) gzclose(g);
+    if (f) fclose(f);
+}
+
+/* Unpacks the file in place (a file not compressed stays as it is). */
+EXPORT int64_t FISISV_ZLIB_Decompresser_GZIP(const char *fichier)
+{
+    char b[8192], tmp[WP_MAX];
+    int n, r = -1;
+    snprintf(tmp, sizeof tmp, "%s.gz~", fichier);
+    gzFile g = gzopen(fichier, "rb");
+    FILE *f = g ? fopen(tmp, "wb") : NULL;
+    if (f) {
+        while ((n = gzread(g, b, sizeof b)) > 0) fwrite(b, 1, (size_t)n, f);
+        r = n < 0 ? -1 : 0;
+        fclose(f);
+        if (!r) r = rename(tmp, fichier);
+        else remove(tmp);
+    }
+    if (g) gzclose(g);
+    return r;
 }
 
 /* The versions of the referential (block 3600: referential, CCAM base, date

@@ -216,6 +216,16 @@ Public Class CartesTests
         StringAssert.Contains("Lecteur : " & demain.ToString("dd/MM/yyyy"), texte)
     End Sub
 
+    ' The e-mails' compression (SMTPUtil, through the engine's ZLIB functions): gzip and back.
+    <Test>
+    Public Sub LaCompressionDesMessages()
+        Dim donnees As Byte() = System.Text.Encoding.ASCII.GetBytes(New String("L"c, 500) & "OT")
+        Dim gz As Byte() = Teleservices.SMTPUtil.CompressZLIB_FisiSV32_data_nom(donnees, "lot.txt")
+        Assert.Less(gz.Length, 100)
+        Dim retour As Byte() = Teleservices.SMTPUtil.DecompressZLIB_FisiSV32_data(gz)
+        Assert.AreEqual(donnees, retour.Take(donnees.Length).ToArray())
+    End Sub
+
     ' A wrong code, then no card: nothing is read.
     <Test>
     Public Sub UnCodeFauxPuisSansCarte()
