@@ -18,7 +18,7 @@ Partial Friend Class FrmOrdonnance
     Inherits System.Windows.Forms.Form
 
     Private components As System.ComponentModel.IContainer
-    Public ToolTip1 As System.Windows.Forms.ToolTip
+    Public ToolTip1 As New System.Windows.Forms.ToolTip
     ''' <summary>
     ''' These fields are WithEvents, so assigning another control to one moves its Handles methods
     ''' from the old instance to the new one, and setting it to Nothing leaves those handlers

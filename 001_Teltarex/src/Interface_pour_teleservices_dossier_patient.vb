@@ -11,10 +11,11 @@ Public Class Interface_pour_teleservices_dossier_patient
     Implements Teleservices_interface_dossier_patient
 
     ''' <summary>
-    ''' Le dossier du logiciel qui tient la base patients (celui d'altybase\), sans \ final.
+    ''' Le dossier du logiciel de la base patients : celui du programme, où ses téléservices
+    ''' écrivent leurs traces (TLSI\).
     ''' </summary>
     Public Function getBasePatientSoftwareDirectory() As String Implements Teleservices_interface_dossier_patient.getBasePatientSoftwareDirectory
-        Return RepertoireServeur.TrimEnd("\"c)
+        Return Application.StartupPath
     End Function
 
     ''' <summary>

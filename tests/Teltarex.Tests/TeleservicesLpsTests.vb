@@ -1,0 +1,247 @@
+Option Strict Off
+
+''' <summary>
+''' Les téléservices de l'assurance maladie (INSi, ADR, ePrescription) dans Teltarex que le Pilote
+''' mène jusqu'à l'accueil, avec la carte CPS de démonstration (stubs/CpsPkcs11, code 1234) lue
+''' comme au démarrage, sur la plateforme remplaçante stubs/ServeurLPS (que test.sh lance) et ses
+''' assurés (assures.xml). Les tests se suivent dans le même programme.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class TeleservicesLpsTests
+
+    Private p As Pilote
+    Private Shared ReadOnly lecteurs As String(,) = {{"LECTEUR_CPS", "Lecteur CPS"}, {"LECTEUR_VITALE", "Lecteur Vitale"}, {"CARTE_CPS", ""}}
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
+        lecteurs(2, 1) = Path.Combine(depot, "stubs", "CpsPkcs11", "carte-cps-demo.p12")
+        p = Pilote.JusquALAccueil()
+        ' Les téléservices écrivent leurs réponses près du programme lancé, ici le lanceur des tests,
+        ' et les relisent dans le dossier du programme : c'est le même dossier.
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "TLSI"))
+        Process.Start("ln", "-sfn """ & Path.Combine(Application.StartupPath, "TLSI") & """ """ & Path.Combine(Pilote.Dossier(), "TLSI") & """").WaitForExit()
+        ' La carte mise dans son lecteur une fois l'accueil venu.
+        For i As Integer = 0 To 2
+            Environment.SetEnvironmentVariable(lecteurs(i, 0), lecteurs(i, 1))
+        Next
+        Assert.That(p.LireLaCarteCps("1234"), [Is].True, p.Journal())
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RetirerLaCarte()
+        For i As Integer = 0 To 2
+            Environment.SetEnvironmentVariable(lecteurs(i, 0), Nothing)
+        Next
+    End Sub
+
+    ' Interroger INS d'une assurée de la plateforme : son INS affiché, gardé dans StatutINS ; puis
+    ' Vérifier INS confirme l'INS gardé.
+    <Test, Order(1)>
+    Public Sub InterrogerPuisVerifierINS()
+        Dim r() As String = p.InterrogerINS("MARTIN", "JEANNE", "12/03/1975", True)
+        Assert.That(r(0), Does.Contain("INS : 2750375056123 11"), p.Journal())
+        Assert.That(r(1), [Is].EqualTo("275037505612311"), p.Journal())
+        Assert.That(p.VerifierINS(), Does.Contain("Identité confirmée (code: 00)"))
+    End Sub
+
+    ' Une patiente que la plateforme ne connaît pas : « Aucune identité trouvée », et la liste de
+    ' travail la montre avec sa date de naissance (sa fiche ne porte pas de nom de naissance).
+    <Test, Order(2)>
+    Public Sub InconnueDansLaListeDeTravail()
+        Dim r() As String = p.InterrogerINS("INCONNUE", "MARIE", "05/06/1990", False)
+        Assert.That(r(0), Does.Contain("Aucune identité trouvée (code: 01)"), p.Journal())
+        Assert.That(p.ListeINS("ListeDeTravailToolStripMenuItem", "frmListeDeTravailINS"), Does.Contain("|MARIE|05/06/1990|"), p.Journal())
+    End Sub
+
+    ' Les traces INS du jour : le changement de statut de la patiente trouvée.
+    <Test, Order(3)>
+    Public Sub TracesDuJour()
+        Assert.That(p.ListeINS("TracesINSToolStripMenuItem", "frmTracesINS"), Does.Contain("Le " & Today.ToString("dd/MM/yyyy")).And.Contain("Recuperee|MARTIN|JEANNE"), p.Journal())
+    End Sub
+
+    ' Droits (ADR) d'un patient dont la fiche porte le NIR : les droits que la plateforme rend.
+    <Test, Order(4)>
+    Public Sub DroitsADR()
+        Assert.That(p.DroitsADR("PETIT", "LOUIS", "14/11/1986", "1 86 11 69 123 111", "45"), Does.Contain("caisse gestionnaire : 691").And.Contain("droits du 01/01/2026 au 30/06/2027"))
+    End Sub
+
+    ' Une ePrescription de la plateforme ouverte par son numéro dans l'écran des prescriptions.
+    <Test, Order(5)>
+    Public Sub EPrescriptionOuverte()
+        Assert.That(p.OuvrirEPrescription("202612010930150009"), [Is].EqualTo("1|3400900000011|1 comprimé 3 fois par jour"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' La carte CPS lue comme au démarrage : le moteur Sesam Vitale lit le porteur et ses
+    ' situations, la fenêtre du code ouvre la carte pour signer. Les choix du premier passage de la
+    ' carte (options du praticien, sa caisse) reçoivent leur premier bouton.
+    Public Function LireLaCarteCps(ByVal code As String) As Boolean
+        Dim lue As Object = Nothing
+        RepondreAuxMessages()
+        Fenetre("FrmMdi").BeginInvoke(New MethodInvoker(
+            Sub()
+              Try
+                ' Les lecteurs que tcsoin.ini nomme (la bibliothèque lit ici celui du lanceur des tests).
+                Teleservices.structures_publiques_generales.G_resCPS = "Lecteur CPS"
+                Teleservices.structures_publiques_generales.G_resVitale = "Lecteur Vitale"
+                Teleservices.Vitale_declaration.pasdelecteur = 0
+                Teleservices.structures_publiques_cps.codepin = code
+                Dim carte As Boolean = ZenveLio.Interface_entree_cps.lire_carte_ps(False, False, 0)
+                Dim signature As Boolean = Teleservices.ServiceCommon.lireCartePS_CodePin(code, Nothing)
+                Noter("Carte CPS : lue " & carte & ", ouverte " & signature & ", présente " & Teleservices.structures_publiques_cps.cpspresente & " (" & Teleservices.structures_publiques_generales.G_resCPS & ")")
+                lue = carte And signature
+              Catch ex As Exception
+                Noter("Carte CPS : " & ex.ToString())
+                lue = False
+              End Try
+            End Sub))
+        Dim limite As Date = Now.AddMinutes(2)
+        Do While lue Is Nothing And Now < limite
+            Thread.Sleep(500)
+            SurLeFil("les choix", Function()
+                                      For Each f As Form In Application.OpenForms
+                                          If f.Modal And f.Visible And f.GetType().Name <> "MessageBoxForm" Then
+                                              Dim boutons As New List(Of Control)
+                                              TousLesBoutons(f, boutons)
+                                              boutons.Sort(Function(x, y) x.Left.CompareTo(y.Left))
+                                              Noter("Choix « " & f.Text & " »")
+                                              Cliquer(boutons)
+                                          End If
+                                      Next
+                                      Return Nothing
+                                  End Function)
+        Loop
+        Return CBool(lue)
+    End Function
+
+    ' Un patient fait à l'écran, puis Administratif > Fonction INS > Interroger INS et OK : rend le
+    ' texte de l'identité trouvée (ou du message) et l'INS gardé dans StatutINS.
+    Public Function InterrogerINS(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal trouve As Boolean) As String()
+        If FenetreActive() <> "frmmenu" Then
+            SurLeFil("l'accueil", Function() AppelMenu(112))
+            AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        End If
+        CreerPuisRetrouverPatient(nom, prenom, naissance)
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim avant As Integer = Journal().Length
+        MenuINS("InterrogerINSToolStripMenuItem")
+        Bouton(Dialogue("Recherche de l'INS"), "OK")
+        Dim texte As String
+        If trouve Then
+            Dim resultat As Form = Dialogue("Identité nationale de santé")
+            texte = CStr(SurLeFil("l'identité", Function() resultat.Controls.OfType(Of Label)().First().Text))
+            Bouton(resultat, "OK")
+        Else
+            AttendreQue("le message", Function() Journal().IndexOf("Message", avant) >= 0)
+            texte = Journal().Substring(avant)
+        End If
+        Return {texte, CStr(SurLeFil("StatutINS", Function()
+                                                      Dim rs As DAO.Recordset = basSQL.SqlSelect(DMP.structures_publiques_dmp.dbaseDMP, "StatutINS", "idPatient = " & BasCommun.patient.NumPatient & " and StatutIns = 1")
+                                                      Return If(rs.EOF, "", CStr(rs.Fields("NirIndividu").Value))
+                                                  End Function))}
+    End Function
+
+    ' Vérifier INS du patient ouvert et OK : rend le message du service.
+    Public Function VerifierINS() As String
+        Dim avant As Integer = Journal().Length
+        MenuINS("VérifierINSToolStripMenuItem")
+        Bouton(Dialogue("Vérification de l'INS"), "OK")
+        AttendreQue("le message", Function() Journal().IndexOf("Message", avant) >= 0)
+        Return Journal().Substring(avant)
+    End Function
+
+    ' La liste d'une fenêtre de la Fonction INS, une ligne par élément (colonnes séparées par |).
+    Public Function ListeINS(ByVal menu As String, ByVal nom As String) As String
+        MenuINS(menu)
+        AttendreQue("la fenêtre " & nom, Function() Ouverte(nom) IsNot Nothing)
+        Dim f As Form = Fenetre(nom)
+        Dim lignes As String = CStr(SurLeFil("la liste", Function()
+                                                            Dim l As New List(Of String)
+                                                            For Each i As ListViewItem In CType(f.Controls.Find("ListView1", True)(0), ListView).Items
+                                                                l.Add(String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text)))
+                                                            Next
+                                                            Return String.Join(vbLf, l)
+                                                        End Function))
+        Bouton(f, "OK")
+        Noter(nom & " :" & vbLf & lignes)
+        Return lignes
+    End Function
+
+    ' Un patient fait à l'écran, son NIR donné dans l'écran des droits, puis « Droits (ADR) » :
+    ' rend le message des droits.
+    Public Function DroitsADR(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal nir As String, ByVal cle As String) As String
+        SurLeFil("l'accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        Dim f As Object = EcranDesDroits(nom, prenom)
+        SurLeFil("saisie", Function()
+                               f.t_num_ss.Text = nir
+                               f.t_num_ss_cle.Text = cle
+                               f.date_naiss.Text = naissance
+                               f.t_rang.Text = "1"
+                               Return Nothing
+                           End Function)
+        ClicJusquAuBout(f.BRetour)
+        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        Dim avant As Integer = Journal().Length
+        ClicJusquAuBout(Fenetre("frmfpatient").Controls.Find("bADR", True)(0))
+        AttendreQue("les droits", Function() Journal().IndexOf("Message « Droits (ADR) »", avant) >= 0)
+        Return Journal().Substring(Journal().IndexOf("Message « Droits (ADR) »", avant))
+    End Function
+
+    ' L'écran des prescriptions du patient ouvert, puis Prescriptions > ePrescriptions, le numéro et
+    ' Ouvrir : rend « nombre de lignes|CIP|posologie » de la première ligne de l'ordonnance en cours.
+    Public Function OuvrirEPrescription(ByVal numero As String) As String
+        Ecran(300, "FrmOrdonnance")
+        MenuINS("EPrescriptionsToolStripMenuItem")
+        Dim d As Form = Dialogue("ePrescription")
+        SurLeFil("le numéro", Function()
+                                  d.Controls.OfType(Of TextBox)().First().Text = numero
+                                  Return Nothing
+                              End Function)
+        Bouton(d, "Ouvrir")
+        AttendreQue("l'ePrescription", Function() Not d.Visible)
+        Return CStr(SurLeFil("l'ordonnance", Function()
+                                                 With BBasFrmOrdonnance.OrdonnanceEnCours
+                                                     Return .NbMedicament & "|" & .Medicament(0).CIP & "|" & .Medicament(0).Posologie.LibellePosologie
+                                                 End With
+                                             End Function))
+    End Function
+
+    ' Un article de menu de la fenêtre principale, cliqué sur le fil des fenêtres.
+    Private Sub MenuINS(ByVal article As String)
+        Dim mdi As Object = Fenetre("FrmMdi")
+        Noter("Menu " & article)
+        Dim item As Object = mdi.GetType().GetProperty(article, BindingFlags.NonPublic Or BindingFlags.Public Or BindingFlags.Instance).GetValue(mdi)
+        mdi.BeginInvoke(New MethodInvoker(Sub()
+                                              Try
+                                                  GetType(ToolStripItem).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(item, New Object() {EventArgs.Empty})
+                                              Catch ex As Exception
+                                                  Noter("Menu " & article & " : " & ex.ToString())
+                                              End Try
+                                          End Sub))
+    End Sub
+
+    ' La fenêtre visible de ce titre, attendue.
+    Private Function Dialogue(ByVal titre As String) As Form
+        Dim f As Form = Nothing
+        AttendreQue("la fenêtre « " & titre & " »", Function()
+                                                       For Each g As Form In Application.OpenForms
+                                                           If g.Text = titre And g.Visible Then f = g
+                                                       Next
+                                                       Return f IsNot Nothing
+                                                   End Function)
+        Return f
+    End Function
+
+    Private Sub Bouton(ByVal f As Form, ByVal texte As String)
+        Dim boutons As New List(Of Control)
+        TousLesBoutons(f, boutons)
+        Noter("Clic sur " & texte & " de « " & f.Text & " »")
+        SurLeFil("clic sur " & texte, Function() Cliquer(boutons.Where(Function(b) b.Text = texte)))
+    End Sub
+
+End Class
