@@ -146,8 +146,21 @@ namespace DAO
             if (p >= 0 && t[p].Est("DELETE"))
             {
                 int f = p + 1;
-                while (f < t.Count && !t[f].Est("FROM")) f++;
+                string cible = null;
+                for (; f < t.Count && !t[f].Est("FROM"); f++)
+                    if (t[f].Texte == "*" && Precede(t, f, ".")) cible = t[Precedent(t, Precedent(t, f))].Texte;
                 if (f < t.Count) { t.RemoveRange(p + 1, f - p - 1); t.Insert(p + 1, new Jeton(TypeJeton.Espace, " ")); }
+                // DELETE t.* FROM t LEFT JOIN u ON ... WHERE ...: Jet deletes the rows of t that the join selects.
+                if (t.Exists(j => j.Est("JOIN")))
+                {
+                    f = p + 2;
+                    if (cible == null) cible = t[Suivant(t, f)].Texte;
+                    int fin = t.Count;
+                    while (Precedent(t, fin) >= 0 && t[Precedent(t, fin)].Texte == ";") fin = Precedent(t, fin);
+                    t.Insert(fin, new Jeton(TypeJeton.Symbole, ")"));
+                    t.InsertRange(f, new[] { new Jeton(TypeJeton.Mot, "FROM "), new Jeton(TypeJeton.Crochet, cible), new Jeton(TypeJeton.Mot, " WHERE rowid IN (SELECT "),
+                        new Jeton(TypeJeton.Crochet, cible), new Jeton(TypeJeton.Symbole, "."), new Jeton(TypeJeton.Mot, "rowid"), new Jeton(TypeJeton.Espace, " ") });
+                }
             }
             // SELECT ... INTO t FROM ...  ->  CREATE TABLE t AS SELECT ... FROM ...
             string creeTable = null;
