@@ -360,10 +360,10 @@ erreur:
         ' padding from the 255-space buffer. The default "0" gives OLE colour 0, black.
         Me.BackColor = System.Drawing.ColorTranslator.FromOle(VB.Left(wnettemp, retcode))
 
-        ' Sizes are stored in twips, with defaults of 629 × 404. These keys are under "inbox" and
+        ' Sizes are stored in twips, with defaults of 629 × 404 pixels. These keys are under "inbox" and
         ' must match the ones written in OutBox_FormClosed.
-        Me.Width = ImprimanteUtil._TwipsToPixelsX(GetPrivateProfileint("inbox", "widthn", 629, tcecini))
-        Me.Height = ImprimanteUtil._TwipsToPixelsY(GetPrivateProfileint("inbox", "heightn", 404, tcecini))
+        Me.Width = ImprimanteUtil._TwipsToPixelsX(GetPrivateProfileint("inbox", "widthn", ImprimanteUtil._PixelsToTwipsX(629), tcecini))
+        Me.Height = ImprimanteUtil._TwipsToPixelsY(GetPrivateProfileint("inbox", "heightn", ImprimanteUtil._PixelsToTwipsY(404), tcecini))
         Me.Top = ImprimanteUtil._TwipsToPixelsY(GetPrivateProfileint("inbox", "topn", 0, tcecini))
         Me.Left = ImprimanteUtil._TwipsToPixelsX(GetPrivateProfileint("inbox", "leftn", 0, tcecini))
         ' A saved position that is negative is clamped to the screen origin.
