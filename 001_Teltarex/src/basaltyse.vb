@@ -13,6 +13,7 @@ Module basaltyse
     ' Fenêtre d'un numéro d'écran, Nothing quand aucune fenêtre n'y répond.
     Private Function FormPourCode(ByVal NumFrm As Short) As Form
         Select Case NumFrm
+            Case 95 : Return FrmOrdonnance ' une ePrescription ouverte de l'accueil (FrmMdi.chargerEPrescriptionDirectMethode)
             Case 0 To 99 : Return frmmenu
             Case 100 : Return frmdefmedecin
             Case 101 : Return Frmparametre
@@ -43,7 +44,9 @@ Module basaltyse
         Return Nothing
     End Function
 
-    ' Ouvre l'écran d'un numéro ; FlgForce relance son factivate même s'il est déjà actif.
+    ' Ouvre l'écran d'un numéro ; FlgForce relance son factivate même s'il est déjà actif. Sans
+    ' FlgForce (menus, barre d'outils, Retour), l'écran s'ouvre sans demande : tampon(0) vide, où
+    ' une fenêtre de dialogue laisse sa réponse (frmcodecps le code de la carte CPS).
     Public Sub appel_frm_menu(ByVal NumFrm As Short, Optional ByVal FlgForce As Boolean = False)
         Select Case NumFrm
             Case 112, 212
@@ -74,6 +77,7 @@ Module basaltyse
             Case 115, 215, 315
                 My.Forms.FrmMdi.menu_aide_aide.PerformClick()
             Case Else
+                If Not FlgForce Then tampon(0) = ""
                 Dim f As Form = FormPourCode(NumFrm)
                 If f IsNot Nothing AndAlso f Is My.Forms.FrmMdi.ActiveMdiChild AndAlso Val(f.Tag) = NumFrm AndAlso Not FlgForce Then
                     f.BringToFront()
