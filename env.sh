@@ -14,7 +14,7 @@ RUNENV=(env)
 [ -f "$NATIVE/libwinpath.so" ] && RUNENV=(env "LD_PRELOAD=$NATIVE/libwinpath.so" LANG=fr_FR.UTF-8
   'XDG_CONFIG_HOME=C:\Users\Teltarex\AppData\Roaming' 'XDG_DATA_HOME=C:\Users\Teltarex\AppData\Local'
   'APPDATA=C:\Users\Teltarex\AppData\Roaming' 'LOCALAPPDATA=C:\Users\Teltarex\AppData\Local' 'windir=C:\Windows' 'ProgramFiles=C:\Program Files' 'ProgramFiles(x86)=C:\Program Files (x86)')
-RUNENV+=("PATH=$TOP/stubs/shutdown:$PATH")  # Windows' shutdown: a stand-in that only records the request
+RUNENV+=("PATH=$TOP/stubs/shutdown:$TOP/stubs/notepad:$PATH")  # Windows' shutdown (only records the request) and notepad
 # Windows run under Xvfb where no display is set.
 XRUN=()
 [ -z "${DISPLAY:-}" ] && XRUN=(xvfb-run -a -s "-screen 0 1280x1024x24")
