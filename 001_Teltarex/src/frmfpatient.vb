@@ -253,6 +253,9 @@ Partial Friend Class frmfpatient
     Private Sub bADR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles bADR.Click
         Dim adrActive, lancer As Boolean
         If enregistre.Enabled Then maj_enr()
+        ' Une demande pour le patient ouvert : la réponse d'une demande précédente (initialiserAdr
+        ' ne lance l'ADR que d'un statut pasInit) ne l'empêche pas.
+        Teleservices.Structures_publiques_services.statutAdr = Teleservices.Structures_publiques_services.statutAdrType.pasInit
         initialiserAdr(adrActive, False, lancer)
         If Not adrActive Then
             Label_ADR.Text = "Service ADR indisponible (carte CPS absente ou service désactivé)."

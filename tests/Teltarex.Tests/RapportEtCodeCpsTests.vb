@@ -69,3 +69,14 @@ Partial Public Class Pilote
     End Function
 
 End Class
+
+Partial Public Class TeleservicesLpsTests
+
+    ' « Droits (ADR) » d'un second patient, après celui de DroitsADR dans le même programme : ses
+    ' droits à lui (la réponse de la première demande empêchait toute autre).
+    <Test, Order(6)>
+    Public Sub DroitsADRDUnSecondPatient()
+        Assert.That(p.DroitsADR("DURAND", "PIERRE", "05/11/1948", "1 48 11 69 123 045", "33"), Does.Contain("droits du 01/01/2024 au 31/12/2028"), p.Journal())
+    End Sub
+
+End Class
