@@ -80,7 +80,10 @@ Public Class ScriptTests
         FileAssert.AreEqual(versionnee, Path.Combine(dest, "plusrecent.dll"))
         FileAssert.AreEqual(versionnee, Path.Combine(dest, "moinsrecent.dll"))
         Assert.AreEqual("local", Lire("param.ini"))
-        StringAssert.Contains("basefactu=C:\dest\sesam32.mdb", File.ReadAllText(Path.Combine(c, "Windows", "tcsoin.ini")))
+        ' Getpathini prend C:\teltarex\tcsoin.ini quand un autre test y a installé le programme.
+        Dim ini As String = Path.Combine(c, "teltarex", "tcsoin.ini")
+        If Not File.Exists(ini) Then ini = Path.Combine(c, "Windows", "tcsoin.ini")
+        StringAssert.Contains("basefactu=C:\dest\sesam32.mdb", File.ReadAllText(ini))
         Assert.IsFalse(File.Exists(Path.Combine(dest, "obsolete.txt")))
         StringAssert.Contains("Fichier C:\dest\vieux.txt non modifié", Lire("DradaVio.log"))
     End Sub
