@@ -18,9 +18,14 @@ Public Class TeleservicesLpsTests
         lecteurs(2, 1) = Path.Combine(depot, "stubs", "CpsPkcs11", "carte-cps-demo.p12")
         p = Pilote.JusquALAccueil()
         ' Les téléservices écrivent leurs réponses près du programme lancé, ici le lanceur des tests,
-        ' et les relisent dans le dossier du programme : c'est le même dossier.
+        ' et les relisent dans le dossier de Teleservices.dll, celui du programme ou, quand Mono la
+        ' charge d'abord pour le Pilote, celui des tests : c'est le même dossier.
         Directory.CreateDirectory(Path.Combine(Application.StartupPath, "TLSI"))
-        Process.Start("ln", "-sfn """ & Path.Combine(Application.StartupPath, "TLSI") & """ """ & Path.Combine(Pilote.Dossier(), "TLSI") & """").WaitForExit()
+        For Each d As String In {Pilote.Dossier(), TestContext.CurrentContext.TestDirectory}
+            Dim tlsi As String = Path.Combine(d, "TLSI")
+            If Directory.Exists(tlsi) AndAlso (File.GetAttributes(tlsi) And FileAttributes.ReparsePoint) = 0 Then Directory.Delete(tlsi, True)
+            Process.Start("ln", "-sfn """ & Path.Combine(Application.StartupPath, "TLSI") & """ """ & tlsi & """").WaitForExit()
+        Next
         ' La carte mise dans son lecteur une fois l'accueil venu.
         For i As Integer = 0 To 2
             Environment.SetEnvironmentVariable(lecteurs(i, 0), lecteurs(i, 1))
