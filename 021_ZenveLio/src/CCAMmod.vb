@@ -1589,6 +1589,7 @@ L0:
         If Not CCAM_Init(tcecini, "general", "baseccam") Then
             Return False
         End If
+        interface_entree_CCAM.ouvrirBaseCCAM()
 
         Return True
 

@@ -37,7 +37,7 @@ Partial Public Class FormCreateActeCCAM
 		info.prixUnitaire = CDec(Text4.Text)
 		' Both searches position the rows miseAJourActeCCAMBase then writes.
 		interface_entree_CCAM.rechercheActeCCAMBase(info.codeActe)
-		If Check1.Checked Then interface_entree_CCAM.estActePersonnel(info.codeActe, info.prixUnitaire)
+		interface_entree_CCAM.estActePersonnel(info.codeActe, info.prixUnitaire)
 		interface_entree_CCAM.miseAJourActeCCAMBase(Check1.Checked, info)
 		okRetour = True
 		Me.DialogResult = System.Windows.Forms.DialogResult.OK

@@ -22,9 +22,79 @@ Public Class SesamVitaleTests
         Assert.That(p.TailleDesLots(), [Is].EqualTo("629x404"), p.Journal())
     End Sub
 
+    ' La gestion CCAM cochée dans les préférences, la caisse du médecin saisie : dans la
+    ' consultation d'un patient, « Liste CCAM », une nomenclature nouvelle où l'acte JKHD001 est
+    ' cherché par son code ; hors du référentiel et des actes du cabinet, il est créé d'après les
+    ' actes hors cabinet (tables\CcamHorsCabinet.tab) avec son prix, puis la nomenclature
+    ' enregistrée est choisie en CCAM et la consultation enregistrée avec elle et son montant.
+    <Test, Order(2)>
+    Public Sub ActeCcamCoteEtEnregistre()
+        Assert.That(p.MedecinEnregistre("DEMONSTRATION", "Docteur", "751")(0), [Is].EqualTo("DEMONSTRATION|Docteur|751"), p.Journal())
+        Assert.That(p.ActeCcamCote("CCAM", "JKHD001", "Frottis"), [Is].EqualTo("JKHD001|Prélèvement cervicovaginal|12,46#Frottis|True|1246|True"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend « code|libellé|prix » de la création de l'acte, puis « nomenclature|ccam|montant|acte
+    ' dans le détail » de la consultation enregistrée.
+    Public Function ActeCcamCote(ByVal patient As String, ByVal code As String, ByVal nom As String) As String
+        RepondreAuxMessages()
+        Dim prm As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("gestion CCAM", Function()
+                                     prm.c(41).Checked = True
+                                     Return Nothing
+                                 End Function)
+        ClicJusquAuBout(prm.enregistre)
+        CreerPuisRetrouverPatient(patient, "Paul", "01/02/1970")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim c As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("clic sur b_nomenCCAM", Function() Cliquer({c.b_nomenCCAM}))
+        AttendreQue("la liste CCAM", Function() Ouverte("frmNomenCCAM") IsNot Nothing AndAlso Valeur("basnomen_frm", "protect") = "False")
+        Dim n As frmNomenCCAM = Fenetre("frmNomenCCAM")
+        SurLeFil("clic sur ajoute", Function() Cliquer({n.ajoute}))
+        ' La question du nom (InputBox) est sous Mono une fenêtre sans classe propre, prise par son titre.
+        Dim q As Form = Nothing
+        AttendreQue("le nom de la nomenclature", Function()
+                                                     q = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(g) g.Text = "Création d'une nomenclature CCAM" AndAlso g.Visible)
+                                                     Return q IsNot Nothing
+                                                 End Function)
+        SurLeFil("nom", Function()
+                            ControlesDe(q).OfType(Of TextBox).First().Text = nom
+                            Return Cliquer(ControlesDe(q).OfType(Of Button).Where(Function(b) b.Text.Contains("OK")).ToList())
+                        End Function)
+        AttendreQue("la recherche d'actes", Function() Ouverte("frmractes") IsNot Nothing)
+        Dim r As Object = Fenetre("frmractes")
+        SurLeFil("code", Function()
+                             r.tacte.Text = code
+                             Return Cliquer({r.retour})
+                         End Function)
+        Dim f As Form = Nothing
+        AttendreQue("la création de l'acte", Function()
+                                                 f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(g) g.GetType().Name = "FormCreateActeCCAM" AndAlso g.Visible)
+                                                 Return f IsNot Nothing
+                                             End Function)
+        Dim champ As Func(Of String, Control) = Function(nm) CType(f.GetType().GetProperty(nm, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Control)
+        Dim lu As String = SurLeFil("acte", Function() champ("Text1").Text & "|" & champ("Text2").Text & "|" & champ("Text4").Text)
+        SurLeFil("clic sur Command1", Function() Cliquer({champ("Command1")}))
+        AttendreQue("la fin de la recherche", Function() Ouverte("frmractes") Is Nothing, 30)
+        ClicJusquAuBout(n.enregistre)
+        ClicJusquAuBout(n.ok)
+        AttendreQue("la fin de la liste CCAM", Function() Not enCours.Contains(c.b_nomenCCAM))
+        SurLeFil("consultation CCAM", Function()
+                                          GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c.SSccam, New Object() {EventArgs.Empty})
+                                          For i As Integer = 0 To c.cnomenCCAM.Items.Count - 1
+                                              If c.cnomenCCAM.GetItemText(c.cnomenCCAM.Items(i)).StartsWith(nom) Then c.cnomenCCAM.SelectedIndex = i
+                                          Next
+                                          Return Nothing
+                                      End Function)
+        ClicJusquAuBout(c.enregistre)
+        Return lu & "#" & SurLeFil("consult_data", Function()
+                                                        Dim rs As DAO.Recordset = BasCommun.db_consult.OpenRecordset("select * from consult_data where num_patient = " & CObj(Fenetre("frmfpatient")).n_data)
+                                                        Return rs.Fields("nomenclature").Value & "|" & rs.Fields("ccam").Value & "|" & rs.Fields("montant").Value & "|" & CStr(rs.Fields("detail_nomenclature").Value).Contains(code)
+                                                    End Function)
+    End Function
 
     ' Rend « largeur x hauteur » de la fenêtre des lots ouverte de l'écran Sesam Vitale, puis la ferme.
     Public Function TailleDesLots() As String
