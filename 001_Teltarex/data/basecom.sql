@@ -355,11 +355,12 @@ INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, nu
   1, 1, 0, 0, '0', -1, -1);
 -- The other doctors the demonstration selects (maj_numero_teltarex: the edition of the demonstration is the
 -- hundred of the doctor's num: 100 edition 4, 200 3, 300 1, 400 2, 500 0, 600 -1; "Simuler la présence d'un lecteur
--- de carte Sesam Vitale" selects 300), the same doctor under his other editions, with the same access code.
+-- de carte Sesam Vitale" selects 300), the same doctor under his other editions, with the same access code and
+-- his own billing number (his card in sesam32's praticien).
 INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, num_compte, num_radiation, code, code_2035,
-  num_specialite, secteur, zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins)
+  num_specialite, secteur, zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins, numidfacture)
   SELECT n, nom, 'Docteur ' || n, initiale, situation, adr, annule, num_compte, num_radiation, code, code_2035, num_specialite, secteur,
-  zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins FROM medecin_base, (SELECT 200 AS n UNION SELECT 300 UNION SELECT 400
+  zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins, '9910000' || (n / 100) || '0' FROM medecin_base, (SELECT 200 AS n UNION SELECT 300 UNION SELECT 400
   UNION SELECT 500 UNION SELECT 600) WHERE num = 100;
 
 -- SESAM-Vitale reference rows the start and the patient file read.

@@ -246,6 +246,7 @@ Friend Class frmInfofond
                     If .bCheckUtilisateur Then
                         flg_ssv_ini = True
                         Medecin.NumMedecin = 300
+                        NumMedecinSaisie = Medecin.NumMedecin
                         SelEnrTb(Medecin.NumMedecin, tbMedecin, 0, "")
                     End If
                 End With
@@ -423,6 +424,7 @@ Friend Class frmInfofond
             Medecin.NumMedecin = Val(Arguments)
             If Medecin.NumMedecin > 0 Then
                 FlgAccesDirectFrm = True
+                NumMedecinSaisie = Medecin.NumMedecin
             End If
         End If
 

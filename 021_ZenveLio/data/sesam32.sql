@@ -6,7 +6,7 @@
 CREATE TABLE "parametres" ("nom" TEXT(50) COLLATE NOCASE, "valeur" TEXT(255) COLLATE NOCASE);
 CREATE UNIQUE INDEX "parametres.nom" ON "parametres" ("nom");
 
--- The practitioners known to the library (a CPS read adds its situation). The one row is the
+-- The practitioners known to the library (a CPS read adds its situation). The first row is the
 -- demonstration doctor of 001 (medecin_base num 100), loaded by name at the demo login.
 CREATE TABLE "praticien" ("IdPS" INTEGER PRIMARY KEY AUTOINCREMENT, "nomps" TEXT(50) COLLATE NOCASE, "prenomps" TEXT(50) COLLATE NOCASE,
   "password" TEXT(50) COLLATE NOCASE, "codecivilite" TEXT(2) COLLATE NOCASE, "typcarteps" TEXT(2) COLLATE NOCASE,
@@ -30,6 +30,15 @@ INSERT INTO praticien (IdPS, nomps, prenomps, password, codecivilite, typcarteps
   modeexercice, statutexercice, secteuractivite, typidentfacps, noidentfac, codconventionnel, specialite, zonetarifaire, zoneik,
   agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination)
   VALUES (1, 'DEMONSTRATION', 'Docteur', '', '', '0', '8', '', 1, '0', '1', '31', 0, '', '1', '01', '00', '00', '0', '0', '0', '1', '1', 751, 'N');
+-- The cards of basecom's other demonstration doctors (200 to 600), each chosen by his billing number
+-- (chargeCPSManuelle) and matched back to him by his name.
+INSERT INTO praticien (nomps, prenomps, password, codecivilite, typcarteps, typidentnat, noidentnat, numerosituation,
+  modeexercice, statutexercice, secteuractivite, typidentfacps, noidentfac, cleidentfac, codconventionnel, specialite, zonetarifaire,
+  zoneik, agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination)
+  SELECT nomps, 'Docteur ' || n, password, codecivilite, typcarteps, typidentnat, noidentnat, numerosituation, modeexercice,
+  statutexercice, secteuractivite, typidentfacps, '9910000' || (n / 100), '0', codconventionnel, specialite, zonetarifaire, zoneik,
+  agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination
+  FROM praticien, (SELECT 200 AS n UNION SELECT 300 UNION SELECT 400 UNION SELECT 500 UNION SELECT 600) WHERE IdPS = 1;
 
 -- Who replaces whom (identremplacant replaces identremplace, each with its situation).
 CREATE TABLE "remplacant" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "idps" LONG, "identremplacant" TEXT(9) COLLATE NOCASE,

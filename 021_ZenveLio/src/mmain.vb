@@ -719,8 +719,9 @@ risque:
 
         message = Space(255)
 
-        ' A non-empty command line is taken whole as the tcsoin ini path, except under FISIWEB.
-        If Command() = "" Or nomApplication = "FISIWEB" Then
+        ' A non-empty command line is taken whole as the tcsoin ini path, except under FISIWEB and
+        ' when it is a number (Teltarex's doctor to start on, frmInfofond).
+        If Command() = "" Or nomApplication = "FISIWEB" Or IsNumeric(Command()) Then
 
             tcecini = "tcsoin.ini"
 
@@ -1729,7 +1730,7 @@ erreur:
         ' FISIWEB test used in recupererCheminTcSoinIni. Then the NGAP flag is checked.
         If Not faitdirection Then
 
-            If Command() = "" Then
+            If Command() = "" Or IsNumeric(Command()) Then
 
                 tcecini = "tcsoin.ini"
 
