@@ -46,12 +46,14 @@ Module mCommunication
       Dim lg As Integer
       l_idPraticien = ""
       Dim l_listePraticiens As List(Of infoPraticien) = teleservices_librairie.getListePraticiens()
-      Dim l_index As Integer = Interface_entree_cps.getIndexPraticien(teleservices_librairie.getInfosPraticienCourant)
-      ' l_index is used as an offset into this recordset, so its row order must match the
-      ' practitioner list. MoveFirst raises an error if no row comes back.
+      ' The current practitioner's row among those with a billing number (a practitioner without
+      ' one, such as the template's, comes before him in the full list). MoveFirst raises an
+      ' error if no row comes back.
       Dim l_rs As DAO.Recordset = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null")
       l_rs.MoveFirst()
-      l_rs.Move(l_index)
+      Do While l_rs.Fields("IdPS").Value <> structures_publiques_cps.identtableprat
+        l_rs.MoveNext()
+      Loop
       ' The ini section is "0" followed by the national id when iprotocole is 1, otherwise by
       ' noidentfac and its key; l_idPraticien is always empty here.
       If iprotocole = 1 Then

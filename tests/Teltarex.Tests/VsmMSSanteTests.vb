@@ -1,0 +1,103 @@
+Option Strict Off
+
+''' <summary>
+''' Le volet de synthèse médicale (VSM) envoyé à l'adresse MSSanté d'un correspondant dans Teltarex
+''' que le Pilote mène jusqu'à l'accueil, avec la carte CPS de démonstration (stubs/CpsPkcs11, code
+''' 1234), une patiente dont la plateforme remplaçante (stubs/ServeurLPS) donne l'INS, et le serveur
+''' de messagerie de ce poste (stubs/mail/setup-mail.sh, que test.sh lance).
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class VsmMSSanteTests
+
+    Private p As Pilote
+    Private Shared ReadOnly lecteurs As String(,) = {{"LECTEUR_CPS", "Lecteur CPS"}, {"LECTEUR_VITALE", "Lecteur Vitale"}, {"CARTE_CPS", ""}}
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
+        lecteurs(2, 1) = Path.Combine(depot, "stubs", "CpsPkcs11", "carte-cps-demo.p12")
+        p = Pilote.JusquALAccueil()
+        ' Les réponses de l'INSi, écrites près du lanceur des tests et relues près de Teleservices.dll
+        ' (celle du programme ou celle des tests), comme pour TeleservicesLpsTests.
+        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "TLSI"))
+        For Each d As String In {Pilote.Dossier(), TestContext.CurrentContext.TestDirectory}
+            Dim tlsi As String = Path.Combine(d, "TLSI")
+            If Directory.Exists(tlsi) AndAlso (File.GetAttributes(tlsi) And FileAttributes.ReparsePoint) = 0 Then Directory.Delete(tlsi, True)
+            Process.Start("ln", "-sfn """ & Path.Combine(Application.StartupPath, "TLSI") & """ """ & tlsi & """").WaitForExit()
+        Next
+        For i As Integer = 0 To 2
+            Environment.SetEnvironmentVariable(lecteurs(i, 0), lecteurs(i, 1))
+        Next
+        Assert.That(p.LireLaCarteCps("1234"), [Is].True, p.Journal())
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RetirerLaCarte()
+        For i As Integer = 0 To 2
+            Environment.SetEnvironmentVariable(lecteurs(i, 0), Nothing)
+        Next
+    End Sub
+
+    ' Administratif > Volet de Synthèse Médicale > Vers adresse MSSanté pour la patiente : le message
+    ' arrive dans la boîte du correspondant, et son IHE_XDM.ZIP porte le document CDA de son INS.
+    <Test>
+    Public Sub VsmArriveDansLaBoiteDuCorrespondant()
+        Dim depuis As Date = Now.AddSeconds(-1)
+        p.EnvoyerVsmMSSante("MARTIN", "JEANNE", "12/03/1975", "jean.martin@medecin.mssante.fr")
+        Dim message As String = ""
+        For i As Integer = 1 To 100
+            For Each f As String In Directory.GetFiles("/var/mail/teltarex/medecin.mssante.fr/jean.martin", "*", SearchOption.AllDirectories)
+                If File.GetLastWriteTime(f) >= depuis AndAlso File.ReadAllText(f).Contains("filename=IHE_XDM.ZIP") Then message = File.ReadAllText(f)
+            Next
+            If message <> "" Then Exit For
+            Thread.Sleep(200)
+        Next
+        StringAssert.Contains("XDM/1.0/DDM+Synth=C3=A8se=20MARTIN=20JEANNE=2019750312", message, p.Journal())
+        Dim zip As String = Text.RegularExpressions.Regex.Match(message, "filename=IHE_XDM\.ZIP\r?\n\r?\n([A-Za-z0-9+/=\r\n]+)").Groups(1).Value
+        Using archive As New Compression.ZipArchive(New MemoryStream(Convert.FromBase64String(zip)))
+            Using cda As New StreamReader(archive.GetEntry("IHE_XDM/SUBSET01/DOC0001.XML").Open())
+                StringAssert.Contains("extension=""275037505612311""", cda.ReadToEnd())
+            End Using
+        End Using
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Le DMP activé et la simulation Sesam Vitale (menu ?) en marche, une patiente faite à l'écran et
+    ' son INS trouvé, le praticien du modèle tel qu'il est livré, puis Administratif > Volet de
+    ' Synthèse Médicale > Vers adresse MSSanté : le destinataire donné, et le téléphone du cabinet
+    ' quand il est demandé, jusqu'à « Message Envoyé » (ou une exception, dans le journal).
+    Public Sub EnvoyerVsmMSSante(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal destinataire As String)
+        SurLeFil("DMP activé", Function() EcritureFichierIni(1, "logiciel", "activationDMP"))
+        If Not CBool(SurLeFil("simulation", Function() Medecin.flg_cps)) Then MenuINS("menu_aide_simu")
+        InterrogerINS(nom, prenom, naissance, True)
+        ' Le praticien du modèle sans clé de facturation, comme le modèle le livre, avant celui de la carte.
+        SurLeFil("le praticien du modèle", Function()
+                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1")
+                                                Return Nothing
+                                            End Function)
+        Dim avant As Integer = Journal().Length
+        MenuINS("VersAdresseMSSantéToolStripMenuItem")
+        Dim d As Form = Dialogue("Envoi MSSanté")
+        SurLeFil("destinataire", Function()
+                                     CType(d, Teleservices.destinataireMsSante).tbDestinataire.Text = destinataire
+                                     Return Nothing
+                                 End Function)
+        Bouton(d, "Envoyer")
+        AttendreQue("le message envoyé", Function()
+                                             For Each f As Form In Application.OpenForms
+                                                 Dim saisie As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                                 If f.Visible And f.Text = "Teltarex" And saisie IsNot Nothing AndAlso saisie.Text = "" Then
+                                                     saisie.Text = "0102030405"
+                                                     Dim boutons As New List(Of Control)
+                                                     TousLesBoutons(f, boutons)
+                                                     Cliquer(boutons.Where(Function(b) b.Text = "OK"))
+                                                 End If
+                                             Next
+                                             Return Journal().IndexOf("Message Envoyé", avant) >= 0 OrElse Journal().IndexOf("Exception", avant) >= 0
+                                         End Function, 180)
+    End Sub
+
+End Class
