@@ -26,12 +26,12 @@ Public Module fonctionsCommunes
     End Function
 
     ''' <summary>
-    ''' A date field as text, "" when Null.
+    ''' A date field as a date (its callers format it), Nothing when Null.
     ''' </summary>
-    Public Function videsinulldate(ByVal champ As Object) As String
+    Public Function videsinulldate(ByVal champ As Object) As Date
         Dim v As Object = valeurDe(champ)
-        If v Is Nothing OrElse IsDBNull(v) Then Return ""
-        Return CStr(CDate(v))
+        If v Is Nothing OrElse IsDBNull(v) Then Return Nothing
+        Return CDate(v)
     End Function
 
     Public Function zerosinull(ByVal champ As Object) As Double
