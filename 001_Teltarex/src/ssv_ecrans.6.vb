@@ -331,9 +331,10 @@ Partial Module ssv_ecrans
                 End If
             End If
 
-            ' Build the current patient structures when none exist, so the three field reads below
+            ' Build the current patient structures when none exist, or when no beneficiary is chosen
+            ' (no card: the stored ones are set up in degraded mode), so the three field reads below
             ' have data.
-            If VITALE.assure.Fields Is Nothing Then
+            If VITALE.assure.Fields Is Nothing OrElse benec = 0 Then
                 initialisationPatientCourant()
             ElseIf Not nouveauPatient Then
                 ' The card structures are there: the patient is still chosen for the DMP (a new

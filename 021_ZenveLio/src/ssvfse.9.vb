@@ -20,9 +20,9 @@ Partial Public Module ssvfse
 
 		fsessv(indfsessv).Fields(0) = VITALE.assure.Fields(VITALE_TYPE_IDENTIFICATION)
 		fsessv(indfsessv).Fields(1) = VITALE.assure.Fields(VITALE_NUMERO_IMMAT)
-		' CInt drops any padding and "00" restores two digits, so "7" becomes "07". An empty or
-		' non-numeric key throws.
-		fsessv(indfsessv).Fields(2) = CInt(VITALE.assure.Fields(VITALE_CLE_MATRICULE)).ToString("00")
+		' Val drops any padding and "00" restores two digits, so "7" becomes "07". An empty key (a
+		' patient with no number yet) gives "00".
+		fsessv(indfsessv).Fields(2) = CInt(Val(VITALE.assure.Fields(VITALE_CLE_MATRICULE))).ToString("00")
 
 		fsessv(indfsessv).Fields(3) = VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE)
 		fsessv(indfsessv).Fields(4) = VITALE.benef(benec).Fields(VITALE_RANG_GEMELLAIRE)

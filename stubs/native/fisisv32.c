@@ -858,3 +858,59 @@ EXPORT int FISISV_SRT_ControleComplet(void) { return srt_question(); }
 /* The referential's act searches (by filter, by keyword): no act is found. */
 EXPORT int FISISV_SRT_RechercherParFiltre(const char *filtre) { (void)filtre; return srt_pret(); }
 EXPORT int FISISV_SRT_RechercherParMotCle(const char *mot, int cadre) { (void)mot; (void)cadre; return srt_pret(); }
+
+/* The tariff modules (STS) as the care sheet asks them for the
+   complementary insurer's share: an input zone opened and filled with the
+   sheet's groups, then the tariff (or the assistance, for the prestation
+   given, 0 for all). Each prestation group (1610 NGAP, 1620 and 1630 CCAM)
+   comes back with its complementary amount: the complementary total the
+   invoice asks (block 1910, its last field) shared out over the
+   prestations in their order, each taking at most what the compulsory
+   scheme leaves of its reimbursement base, and no more than its fees less
+   the compulsory amount. Amounts in hundredths. */
+static struct zone sts = { .n = -1 };
+
+EXPORT int FISISV_STS_CommencerZoneEntree(void) { return zone_ouvrir(&sts); }
+EXPORT int FISISV_STS_CompleterZoneEntree(const char *bloc, int len) { return zone_completer(&sts, bloc, len); }
+
+static int sts_tarifer(int prestation)
+{
+    /* Per group type: the fields of the fees, the base and the compulsory
+       amount; the complementary amount is the field after it. */
+    static const int prestations[][4] = { { 1610, 5, 11, 13 }, { 1620, 3, 6, 8 }, { 1630, 4, 6, 8 } };
+    if (!lib_ok) return LIB_NON_INITIALISEE;
+    sortie_vider();
+    if (!sts_ok) return STS_ABSENT;
+    if (sts.n < 0) return ORDRE_INCORRECT;
+    long reste = 0;
+    for (int i = 0; i < sts.n; i++)
+        if (atoi(sts.groupes[i]) == 1910) {
+            char *total = champ_bloc(sts.groupes[i], 5);
+            reste = total ? atol(total) : 0;
+            free(total);
+        }
+    for (int i = 0; i < sts.n; i++)
+        for (int p = 0; p < 3; p++) {
+            const int *t = prestations[p];
+            char *c[32], part_amc[24];
+            int n = 0;
+            if (atoi(sts.groupes[i]) != t[0]) continue;
+            while (n < 32 && (c[n] = champ_bloc(sts.groupes[i], n))) n++;
+            if (n > t[3] + 1 && (!prestation || atoi(c[0]) == prestation)) {
+                long amo = atol(c[t[3]]), part = atol(c[t[2]]) - amo;
+                if (part > atol(c[t[1]]) - amo) part = atol(c[t[1]]) - amo;
+                if (part > reste) part = reste;
+                if (part < 0) part = 0;
+                reste -= part;
+                snprintf(part_amc, sizeof part_amc, "%ld", part);
+                free(c[t[3] + 1]);
+                c[t[3] + 1] = strdup(part_amc);
+                sortie_bloc(t[0], n, (const char **)c);
+            }
+            while (n > 0) free(c[--n]);
+        }
+    return 0;
+}
+
+EXPORT int FISISV_STS_Tarification(const char *motif) { (void)motif; return sts_tarifer(0); }
+EXPORT int FISISV_STS_Assistance(const char *motif, int prestation) { (void)motif; return sts_tarifer(prestation); }

@@ -35,6 +35,30 @@ Public Class SesamVitaleTests
 
 End Class
 
+''' <summary>
+''' La feuille de soins d'un patient sans carte Vitale, dans Teltarex que le Pilote mène jusqu'à
+''' l'accueil, sans lecteur de cartes.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class TarifSecuSansCarteTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = Pilote.JusquALAccueil()
+    End Sub
+
+    ' Sans carte Vitale, la Sécu de la patiente saisie dans ses droits (immatriculation, clé,
+    ' régime général, caisse 751) : la feuille de soins de sa consultation cotée C a le tarif S.S.
+    ' de l'acte, son taux et le remboursement S.S. ; sans mutuelle, rien à la part complémentaire.
+    <Test>
+    Public Sub TarifSecuSansCarteVitale()
+        Assert.That(p.TarifSecuSansCarte("SECU", "Marie", "2750575123456", "28", "C"), [Is].EqualTo("25,00|70|17,50|0,00"), p.Journal())
+    End Sub
+
+End Class
+
 Partial Public Class Pilote
 
     ' Rend « code|libellé|prix » de la création de l'acte, puis « nomenclature|ccam|montant|acte
@@ -94,6 +118,43 @@ Partial Public Class Pilote
                                                         Dim rs As DAO.Recordset = BasCommun.db_consult.OpenRecordset("select * from consult_data where num_patient = " & CObj(Fenetre("frmfpatient")).n_data)
                                                         Return rs.Fields("nomenclature").Value & "|" & rs.Fields("ccam").Value & "|" & rs.Fields("montant").Value & "|" & CStr(rs.Fields("detail_nomenclature").Value).Contains(code)
                                                     End Function)
+    End Function
+
+    ' Rend « tarif S.S.|taux|remboursement S.S.|part de la mutuelle » de l'acte de la feuille de soins.
+    Public Function TarifSecuSansCarte(ByVal nom As String, ByVal prenom As String, ByVal immat As String, ByVal cle As String, ByVal cotation As String) As String
+        CreerPuisRetrouverPatient(nom, prenom, "12/05/1975")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim fiche As Form = Fenetre("frmfpatient")
+        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
+        AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
+        Dim d As Object = Fenetre("frmiris")
+        Dim choisir As Func(Of Object, String, Object) = Function(liste, debut)
+                                                            For k As Integer = 0 To liste.Items.Count - 1
+                                                                If liste.GetItemText(liste.Items(k)).StartsWith(debut) Then liste.SelectedIndex = k
+                                                            Next
+                                                            Return Nothing
+                                                        End Function
+        SurLeFil("Sécu", Function()
+                             d.tabSesam.SelectedIndex = 0
+                             d.t_num_ss.Text = immat
+                             d.t_num_ss_cle.Text = cle
+                             choisir(d.cregime, "01")
+                             Return choisir(d.ccaisse, "751")
+                         End Function)
+        ClicJusquAuBout(d.BRetour)
+        Dim c As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("cotation", Function() choisir(c.cnomenclature, cotation & " "))
+        SurLeFil("clic sur b_fse", Function() Cliquer({c.b_fse}))
+        AttendreQue("la feuille de soins", Function() Ouverte("frmfse") IsNot Nothing AndAlso CObj(Fenetre("frmfse")).ss_fse.Visible)
+        Dim f As frmfse = Fenetre("frmfse")
+        Dim lu As String = SurLeFil("acte", Function()
+                                               With ZenveLio.Strfse.facfse.prest(1)
+                                                   Return Format(.baseremb, "0.00") & "|" & .tauxremb & "|" & Format(.rembamo, "0.00") & "|" & Format(.rembcomp, "0.00")
+                                               End With
+                                           End Function)
+        ClicJusquAuBout(f.retour)
+        AttendreQue("le retour à la consultation", Function() Not enCours.Contains(c.b_fse))
+        Return lu
     End Function
 
     ' Rend « largeur x hauteur » de la fenêtre des lots ouverte de l'écran Sesam Vitale, puis la ferme.
