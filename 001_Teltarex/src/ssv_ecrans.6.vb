@@ -332,9 +332,9 @@ Partial Module ssv_ecrans
             End If
 
             ' Build the current patient structures when none exist, or when no beneficiary is chosen
-            ' (no card: the stored ones are set up in degraded mode), so the three field reads below
-            ' have data.
-            If VITALE.assure.Fields Is Nothing OrElse benec = 0 Then
+            ' in a stored file (no card: the stored ones are set up in degraded mode; a new file has
+            ' no identity yet for the DMP), so the three field reads below have data.
+            If VITALE.assure.Fields Is Nothing OrElse (benec = 0 AndAlso Not nouveauPatient) Then
                 initialisationPatientCourant()
             ElseIf Not nouveauPatient Then
                 ' The card structures are there: the patient is still chosen for the DMP (a new
