@@ -14,7 +14,7 @@ Public Class LecteurSimuleTests
     ' s'ouvre, la barre d'outils permet la création des variables et des courriers.
     <Test>
     Public Sub LeLecteurSimuleOuvreLeMedecin300()
-        Dim p As Pilote = Pilote.JusquALAccueilAuLecteurSimule()
+        Dim p As Pilote = Pilote.JusquALAccueil(auLecteurSimule:=True)
         Assert.That(p.Valeur("BasCommun", "Medecin.NumMedecin") & "|" & p.BaseDeMedicaments(), [Is].EqualTo("300|1|True|11|FrmOrdonnance"), p.Journal())
         Assert.That(p.Journal(), Does.Not.Contain("chargement manuel"))
     End Sub
@@ -22,24 +22,6 @@ Public Class LecteurSimuleTests
 End Class
 
 Partial Public Class Pilote
-
-    ' JusquALAccueil, la case du lecteur simulé cochée avant que Regarder ne choisisse
-    ' « Prescripteur ».
-    Public Shared Function JusquALAccueilAuLecteurSimule() As Pilote
-        Dim install As String = Dossier()
-        Installer(install)
-        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install, .ConfigurationFile = Path.Combine(install, "Teltarex.exe.config")})
-        Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
-        p.LancerAuLecteurSimule()
-        Lances.Add(p)
-        Dim limite As Date = Now.AddMinutes(4)
-        Do Until p.Termine() Or p.Arrete() Or Now > limite
-            Thread.Sleep(250)
-        Loop
-        Assert.That(p.Termine(), [Is].True, "l'accueil n'est pas venu :" & vbLf & p.Journal())
-        Assert.That(p.Erreurs(), [Is].EqualTo(0), p.Journal())
-        Return p
-    End Function
 
     ' Executer, dont la minuterie coche d'abord la case du choix de la démonstration.
     Public Sub LancerAuLecteurSimule()

@@ -14,9 +14,15 @@ Public Class TeleservicesLpsTests
 
     <OneTimeSetUp>
     Public Sub Demarrer()
+        p = AccueilAvecLaCarte()
+    End Sub
+
+    ' L'accueil, puis la carte de démonstration lue avec son code ; les réponses des téléservices
+    ' relues où elles sont écrites.
+    Public Shared Function AccueilAvecLaCarte() As Pilote
         Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
         lecteurs(2, 1) = Path.Combine(depot, "stubs", "CpsPkcs11", "carte-cps-demo.p12")
-        p = Pilote.JusquALAccueil()
+        Dim p As Pilote = Pilote.JusquALAccueil()
         ' Les téléservices écrivent leurs réponses près du programme lancé, ici le lanceur des tests,
         ' et les relisent dans le dossier de Teleservices.dll, celui du programme ou, quand Mono la
         ' charge d'abord pour le Pilote, celui des tests : c'est le même dossier.
@@ -31,10 +37,11 @@ Public Class TeleservicesLpsTests
             Environment.SetEnvironmentVariable(lecteurs(i, 0), lecteurs(i, 1))
         Next
         Assert.That(p.LireLaCarteCps("1234"), [Is].True, p.Journal())
-    End Sub
+        Return p
+    End Function
 
     <OneTimeTearDown>
-    Public Sub RetirerLaCarte()
+    Public Shared Sub RetirerLaCarte()
         For i As Integer = 0 To 2
             Environment.SetEnvironmentVariable(lecteurs(i, 0), Nothing)
         Next

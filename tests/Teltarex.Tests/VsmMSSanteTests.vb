@@ -10,32 +10,15 @@ Option Strict Off
 Public Class VsmMSSanteTests
 
     Private p As Pilote
-    Private Shared ReadOnly lecteurs As String(,) = {{"LECTEUR_CPS", "Lecteur CPS"}, {"LECTEUR_VITALE", "Lecteur Vitale"}, {"CARTE_CPS", ""}}
 
     <OneTimeSetUp>
     Public Sub Demarrer()
-        Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
-        lecteurs(2, 1) = Path.Combine(depot, "stubs", "CpsPkcs11", "carte-cps-demo.p12")
-        p = Pilote.JusquALAccueil()
-        ' Les réponses de l'INSi, écrites près du lanceur des tests et relues près de Teleservices.dll
-        ' (celle du programme ou celle des tests), comme pour TeleservicesLpsTests.
-        Directory.CreateDirectory(Path.Combine(Application.StartupPath, "TLSI"))
-        For Each d As String In {Pilote.Dossier(), TestContext.CurrentContext.TestDirectory}
-            Dim tlsi As String = Path.Combine(d, "TLSI")
-            If Directory.Exists(tlsi) AndAlso (File.GetAttributes(tlsi) And FileAttributes.ReparsePoint) = 0 Then Directory.Delete(tlsi, True)
-            Process.Start("ln", "-sfn """ & Path.Combine(Application.StartupPath, "TLSI") & """ """ & tlsi & """").WaitForExit()
-        Next
-        For i As Integer = 0 To 2
-            Environment.SetEnvironmentVariable(lecteurs(i, 0), lecteurs(i, 1))
-        Next
-        Assert.That(p.LireLaCarteCps("1234"), [Is].True, p.Journal())
+        p = TeleservicesLpsTests.AccueilAvecLaCarte()
     End Sub
 
     <OneTimeTearDown>
     Public Sub RetirerLaCarte()
-        For i As Integer = 0 To 2
-            Environment.SetEnvironmentVariable(lecteurs(i, 0), Nothing)
-        Next
+        TeleservicesLpsTests.RetirerLaCarte()
     End Sub
 
     ' Administratif > Volet de Synthèse Médicale > Vers adresse MSSanté pour la patiente : le message
