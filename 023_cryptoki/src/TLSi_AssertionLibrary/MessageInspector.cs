@@ -3,6 +3,7 @@ using System.ServiceModel;
 using System.ServiceModel.Channels;
 using System.ServiceModel.Description;
 using System.ServiceModel.Dispatcher;
+using System.Threading;
 using System.Xml;
 using System.Xml.Linq;
 
@@ -37,11 +38,17 @@ namespace TLSi_AssertionLibrary
                 if (vitale != null) securite.Add(new XElement(vitale.Root));
             }
             request.Headers.Add(new EnteteSecurite(securite));
-            return null;
+            // Sous Mono, la requête HTTP reprend sur le contexte de synchronisation de l'appelant :
+            // appelée depuis le fil des fenêtres, qui attend la réponse, elle ne la reçoit jamais
+            // (« The operation has timed out »). La requête part sans ce contexte, rendu à la réponse.
+            SynchronizationContext contexte = SynchronizationContext.Current;
+            SynchronizationContext.SetSynchronizationContext(null);
+            return contexte;
         }
 
         public void AfterReceiveReply(ref Message reply, object correlationState)
         {
+            SynchronizationContext.SetSynchronizationContext((SynchronizationContext)correlationState);
         }
 
         public void ApplyClientBehavior(ServiceEndpoint endpoint, ClientRuntime clientRuntime)
