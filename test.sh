@@ -19,6 +19,8 @@ if [ -z "${DISPLAY:-}" ]; then
   xpid=$!; trap 'kill $xpid 2>/dev/null' EXIT
   for _ in $(seq 100); do [ -s "$TOP/.run/xdisplay" ] && break; sleep 0.1; done
   export DISPLAY=":$(cat "$TOP/.run/xdisplay")"
+  # The display number is written before the server takes clients: wait until one is taken.
+  for _ in $(seq 100); do xdpyinfo >/dev/null 2>&1 && break; sleep 0.1; done
 fi
 # The stand-in DMP server (stubs/ServeurDMP) on loopback, its records under the test drive root.
 mono stubs/ServeurDMP/bin/Debug/ServeurDMP.exe http://127.0.0.1:18032/ "$WIN_DRIVE_ROOT/ServeurDMP" >/dev/null 2>&1 &

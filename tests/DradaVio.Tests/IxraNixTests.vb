@@ -96,6 +96,24 @@ Public Class IxraNixTests
         Assert.AreEqual(100, Lire("ixranixc.mdb", "select count(*) from actes"))
     End Sub
 
+    ' Sub Main first reconnects the remembered network drives: with one mapped, DradaVio read its
+    ' entries from the wrong address and ended (SIGSEGV) before installing.
+    <Test>
+    Public Sub InstalleAvecUnLecteurReseau()
+        Directory.CreateDirectory("\\serveur\dradavio")
+        File.WriteAllText("\\serveur\dradavio\a.txt", "partage")
+        Dim lecteur As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "y")
+        If File.Exists(lecteur) OrElse Directory.Exists(lecteur) Then File.Delete(lecteur)
+        Assert.AreEqual(-1, MapNetDriveA("\\SERVEUR\dradavio", "Y:", "", ""))
+        Try
+            VistaReconnect.VistaReconnectNetDrives()
+            Lancer("IxraNix", "OK")
+            Assert.AreEqual("partage", File.ReadAllText("Y:\a.txt"))
+        Finally
+            File.Delete(lecteur)
+        End Try
+    End Sub
+
     <Test>
     Public Sub InstalleLeModuleVaccins()
         Lancer("IxraNix", "OK")

@@ -74,6 +74,7 @@ Partial Public Class Pilote
         Poster(f.b_correspondant)
         AttendreQue("les correspondants", Function() Ouverte("frmdefdesti") IsNot Nothing)
         Dim d As frmdefdesti = Fenetre("frmdefdesti")
+        AttendreQue("la spécialité dans la liste", Function() d.lrubrique.FindStringExact(rubrique) >= 0)
         SurLeFil("correspondant", Function()
                                       d.tnom.Text = nom
                                       d.tprenom.Text = "Jean"
@@ -91,6 +92,7 @@ Partial Public Class Pilote
                                                         Next
                                                         Return f.lrubrique.Text
                                                     End Function))
+        AttendreQue("les correspondants listés", Function() f.ldestinataire.Items.Count > 0)
         r(1) = CStr(SurLeFil("correspondants", Function() String.Join("|", f.ldestinataire.Items.Cast(Of Object)().Select(Function(o) f.ldestinataire.GetItemText(o)))))
         SurLeFil("modèle", Function()
                                f.ldestinataire.SetSelected(0, True)
