@@ -27,9 +27,13 @@ Public Class RichTextBoxPrintCtrl
                     Me.Select(charFrom, 0)
                     Dim alignement As Integer = MyBase.SelectionAlignment
                     ' The paragraph's pieces (first character, text, font, colour), cut after each space.
+                    ' The copy has no CR where the text keeps one of a CRLF inserted: it is left out, and
+                    ' the copy's positions are the text's less the CRs before them.
                     Dim morceaux As New List(Of Tuple(Of Integer, String, Font, Color))
+                    Dim ecart As Integer = charFrom - texte.Substring(0, charFrom).Replace(ControlChars.Cr, "").Length
                     For k As Integer = charFrom To fin - 1
-                        copie.Select(k, 1)
+                        If texte(k) = ControlChars.Cr Then ecart += 1 : Continue For
+                        copie.Select(k - ecart, 1)
                         police = If(copie.SelectionFont, police)
                         Dim m = If(morceaux.Count > 0, morceaux(morceaux.Count - 1), Nothing)
                         If m IsNot Nothing AndAlso m.Item3.Equals(police) AndAlso m.Item4 = copie.SelectionColor AndAlso Not m.Item2.EndsWith(" ") Then

@@ -49,6 +49,15 @@ Public Class HandlersATests
         Assert.That(r(1), Does.Contain("Vérification des impayés du").And.Contain("consultation(s) vérifiée(s)"), ecrans.Journal())
     End Sub
 
+    ' Recettes > Listings > Dépots des chèques, Imprimer : le bordereau, une ligne un paragraphe, dans
+    ' le PDF (le texte inséré garde le CR de ses CRLF, que la copie relue du RTF n'a pas).
+    <Test>
+    Public Sub DepotDesChequesImprime()
+        Dim lignes As String() = ecrans.RecettesImprimees("dépot des chèques").Split(ChrW(10))
+        Assert.That(lignes, Has.Some.Match("^ *[0-9]+ chèques pour un total de : +[0-9 ,]+ €$"), ecrans.Journal())
+        Assert.That(lignes, Has.Some.Match("^ *Observation: dépot des chèques du "), ecrans.Journal())
+    End Sub
+
     ' La synthèse du dossier du patient ouvert, puis imprimée par son bouton : son titre, qui court
     ' jusqu'à la date, se relit entier dans le PDF, et aucun mot ne passe la marge droite (le texte
     ' est dessiné à l'échelle où il est mesuré).
@@ -200,21 +209,33 @@ Public Class EcransA
     ' Imprimer : le texte du PDF nouveau (dans ~/PDF, par la file d'impression) qui nomme le patient.
     Public Function SyntheseImprimee(ByVal patient As String) As String
         Dim f As frmresume = Ouvrir(203, "frmresume")
+        Return Imprime(f.imprime, patient, "de la synthèse")
+    End Function
+
+    ' Recettes > Listings > Dépots des chèques, puis Imprimer : le texte du PDF qui porte ce mot.
+    Public Function RecettesImprimees(ByVal mot As String) As String
+        Dim f As frmcompta = Ouvrir(400, "frmcompta")
+        Sur(Sub() Cliquer(f._bouton_0))
+        Return Imprime(f.imprime, mot, "du bordereau")
+    End Function
+
+    ' Le bouton cliqué : le texte (pdftotext -layout) du PDF nouveau qui porte ce mot.
+    Private Function Imprime(ByVal b As Button, ByVal mot As String, ByVal quoi As String) As String
         Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim avant As New List(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
-        Sur(Sub() Cliquer(f.imprime))
+        Sur(Sub() Cliquer(b))
         Dim texte As String = ""
         Attendre(Function()
                      For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier, "*.pdf"), New String() {})
                          If Not avant.Contains(pdf) Then
-                             Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", """" & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+                             Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
                              Dim t As String = p.StandardOutput.ReadToEnd()
                              p.WaitForExit()
-                             If t.Contains(patient) Then texte = t
+                             If t.Contains(mot) Then texte = t
                          End If
                      Next
                      Return texte <> ""
-                 End Function, "le PDF de la synthèse", 60, False)
+                 End Function, "le PDF " & quoi, 60, False)
         Return texte
     End Function
 
