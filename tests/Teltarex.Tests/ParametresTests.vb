@@ -37,9 +37,23 @@ Public Class ParametresTests
         Assert.That(p.OptionsSesamVitale(), [Is].EqualTo("1|1|1|1|True|True|True|0"), p.Journal())
     End Sub
 
+    ' Enregistrer : chaque état imprimé garde la police et la taille du modèle de Teltarex.ini (une
+    ' taille 0 arrête l'impression sur New Font).
+    <Test>
+    Public Sub PolicesEtTaillesDesEtatsGardees()
+        Assert.That(p.PolicesEtTaillesDesEtats(), [Is].EqualTo("DejaVu Sans 12|DejaVu Sans Mono 10|DejaVu Sans 12|DejaVu Sans 10"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Enregistrer : rend police et taille de [Ordonnance], [Recette], [Courrier] et [etiquette].
+    Public Function PolicesEtTaillesDesEtats() As String
+        RepondreAuxMessages()
+        ClicJusquAuBout(CType(Ecran(101, "Frmparametre"), Frmparametre).enregistre)
+        Return SurLeFil("relecture", Function() String.Join("|", From s In {"Ordonnance", "Recette", "Courrier", "etiquette"} Select BasSysteme.LecIniString(s, "police") & " " & BasSysteme.LecIniVal(s, "taille")))
+    End Function
 
     Public Function LicencesListees() As String
         RepondreAuxMessages()
