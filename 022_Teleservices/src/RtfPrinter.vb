@@ -1350,8 +1350,9 @@ Public Class RtfPrinter
 
         rtfTexte = rtfTexte.Replace("{\nonesttables" & vbCrLf & "\par }", "")
         rtfTexte = rtfTexte.Replace("\~", " ")
-        ' For TELTAREX, \line becomes a CRLF, which imprRTF then treats as the line break.
-        If structures_publiques_generales.nomApplication.ToUpper = "TELTAREX" Then rtfTexte = rtfTexte.Replace("\line", vbCrLf)
+        ' For TELTAREX, \line becomes a CRLF, which imprRTF then treats as the line break, as the
+        ' one after each \par (Mono's RichTextBox writes an LF there).
+        If structures_publiques_generales.nomApplication.ToUpper = "TELTAREX" Then rtfTexte = rtfTexte.Replace("\line", vbCrLf).Replace("\par" & vbLf, "\par" & vbCrLf)
 
         Dim tabCouleurs As Color()
         Dim rtfInfos As structureRtf = getInfosRtf(rtfTexte, tabCouleurs)

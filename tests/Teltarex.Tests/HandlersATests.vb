@@ -64,7 +64,8 @@ Public Class HandlersATests
     <Test>
     Public Sub SyntheseDuPatientImprimee()
         Assert.That(ecrans.Synthese(), Does.Contain("Synthèse du dossier de ESSAI Anne"), ecrans.Journal())
-        Dim texte As String = Text.RegularExpressions.Regex.Replace(ecrans.SyntheseImprimee("ESSAI Anne"), "\s+", " ")
+        Dim imprime As String = ecrans.SyntheseImprimee("ESSAI Anne")
+        Dim texte As String = Text.RegularExpressions.Regex.Replace(imprime, "\s+", " ")
         Assert.That(texte, Does.Contain("Synthèse du dossier de ESSAI Anne au " & Today.ToString("dd/MM/yyyy")), ecrans.Journal())
         Dim mots As String = ""
         For Each pdf As String In Directory.GetFiles(Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF"), "*.pdf").OrderByDescending(Function(f) File.GetLastWriteTime(f))
@@ -77,6 +78,8 @@ Public Class HandlersATests
         For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mots, "xMax=""([0-9.]+)"".*>(.*)</word>")
             Assert.That(Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture), [Is].LessThanOrEqualTo(595 - 72), m.Groups(2).Value)
         Next
+        ' Chaque paragraphe commence sa ligne : le titre y est seul.
+        Assert.That(imprime.Split(ChrW(10)), Has.Some.Match("^ *Synthèse du dossier de ESSAI Anne au " & Today.ToString("dd/MM/yyyy") & " *$"), imprime)
         ' Retour quitte la synthèse pour l'écran d'où elle a été ouverte.
         Assert.That(ecrans.SyntheseRetour(), [Is].Not.EqualTo("frmresume"), ecrans.Journal())
     End Sub
