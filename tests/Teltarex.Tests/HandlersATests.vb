@@ -78,8 +78,11 @@ Public Class HandlersATests
         For Each m As Text.RegularExpressions.Match In Text.RegularExpressions.Regex.Matches(mots, "xMax=""([0-9.]+)"".*>(.*)</word>")
             Assert.That(Double.Parse(m.Groups(1).Value, Globalization.CultureInfo.InvariantCulture), [Is].LessThanOrEqualTo(595 - 72), m.Groups(2).Value)
         Next
-        ' Chaque paragraphe commence sa ligne : le titre y est seul.
-        Assert.That(imprime.Split(ChrW(10)), Has.Some.Match("^ *Synthèse du dossier de ESSAI Anne au " & Today.ToString("dd/MM/yyyy") & " *$"), imprime)
+        ' Chaque paragraphe de l'écran commence une ligne du PDF.
+        Dim lignes As String() = imprime.Split(ChrW(10)).Select(Function(l) l.Trim()).ToArray()
+        For Each paragraphe As String In ecrans.Synthese().Split(ChrW(10)).Where(Function(l) l.Trim() <> "")
+            Assert.That(lignes, Has.Some.StartsWith(Left(paragraphe.Trim(), 20)), imprime)
+        Next
         ' Retour quitte la synthèse pour l'écran d'où elle a été ouverte.
         Assert.That(ecrans.SyntheseRetour(), [Is].Not.EqualTo("frmresume"), ecrans.Journal())
     End Sub
