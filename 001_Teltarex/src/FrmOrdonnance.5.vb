@@ -327,6 +327,10 @@ Partial Friend Class FrmOrdonnance
         End If
     End Sub
 
+    Private Sub BRetour_Click(sender As System.Object, e As System.EventArgs) Handles BRetour.Click
+        appel_frm_menu(NumFrmRetour, False)
+    End Sub
+
     Private Sub BEnregistrer_MouseDown(sender As Object, e As System.Windows.Forms.MouseEventArgs) Handles BEnregistrer.MouseDown
         ' MouseDown fires before Click, so the flag is already off when the save runs.
         OrdonnanceEnCours.FlgOrdoAValiderALaSortie = False

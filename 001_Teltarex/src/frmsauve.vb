@@ -574,9 +574,10 @@ SuiteSauve:
         commun_aide_keydown(KeyCode)
     End Sub
     Public Sub frmsauve_Deactivate(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Deactivate
-        ' The form closes as soon as it loses activation, unless it is already being disposed.
-        ' Exceptions from Close are ignored.
-        If Not Disposing Then
+        ' The form closes as soon as it loses activation, unless it is already being disposed or
+        ' closed with the others (fermeForms: FinPgm; Mono raises this event as the form closes,
+        ' before its Dispose). Exceptions from Close are ignored.
+        If Not Disposing And Not Fisisv32.fermeForms Then
             InitTablesEtMedecin(False)
             Try
                 Close()

@@ -578,9 +578,10 @@ Friend Module interface_generale_TransCAM
         preferencesPatientLoc.num_caisse_feuillet_AT = Extr(origine_s, 0)
         preferencesPatientLoc.nombre_jours_at = Extr(origine_s, 0)
 
-        ' Only rewritten when it is not already a date: an 8-character year-month-day string
-        ' becomes day/month/year, taken from the last 2, middle 2 and first 4 characters.
-        If Not IsDate(date_prescription) Then date_prescription = Right(date_prescription, 2) & "/" & Mid(date_prescription, 5, 2) & "/" & Left(date_prescription, 4)
+        ' Only rewritten when it is set and not already a date: an 8-character year-month-day string
+        ' becomes day/month/year, taken from the last 2, middle 2 and first 4 characters. Unset, it
+        ' stays Nothing, the "no date" CriterePatient looks for.
+        If date_prescription <> "" And Not IsDate(date_prescription) Then date_prescription = Right(date_prescription, 2) & "/" & Mid(date_prescription, 5, 2) & "/" & Left(date_prescription, 4)
 
         ' Forcing is never restored from the saved string; it always starts off.
         preferencesPatientLoc.force_fse = False

@@ -50,6 +50,13 @@ Public Class HandlersCTests
         Assert.That(p.RetourDesProtocoles(), [Is].EqualTo("frmconsult"), p.Journal())
     End Sub
 
+    ' Le poids tapé au mini protocole, Enregistrer : le patient relu a sa ligne de poids (le dossier
+    ' rouvert avait une date de prescription « // », et CriterePatient arrêtait le programme).
+    <Test, Order(5)>
+    Public Sub PoidsDuMiniProtocoleEnregistre()
+        Assert.That(p.PoidsEnregistre("80"), Does.Contain("Poids = 80Kg"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -107,6 +114,17 @@ Partial Public Class Pilote
         AttendreQue("les protocoles", Function() FenetreActive() = "frmmaquette")
         ClicJusquAuBout(CType(Fenetre("frmmaquette"), frmmaquette).retour)
         Return SurLeFil("écran actif", Function() FenetreActive())
+    End Function
+
+    ' Rend la ligne des critères du patient relu à l'enregistrement (InitPatientOrdo).
+    Public Function PoidsEnregistre(ByVal poids As String) As String
+        Dim f As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("poids", Function()
+                              f.v(0).Text = poids
+                              Return Nothing
+                          End Function)
+        ClicJusquAuBout(f.enregistre)
+        Return SurLeFil("critères", Function() BasCommun.patient.CriterePatient)
     End Function
 
     ' Rend « cotation|ccam|montant en centimes » de la consultation enregistrée.

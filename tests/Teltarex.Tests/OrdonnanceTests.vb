@@ -65,6 +65,12 @@ Public Class OrdonnanceTests
         Assert.That(ecrans.OrdonnanceParVoie("PARA", "orale"), [Is].EqualTo("orale"), ecrans.Journal())
     End Sub
 
+    ' L'état civil, puis l'ordonnance ouverte depuis lui : Retour rend l'état civil.
+    <Test>
+    Public Sub RetourRendLEcranPrecedent()
+        Assert.That(ecrans.RetourDeLOrdonnance(), [Is].EqualTo("frmfpatient"), ecrans.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -100,6 +106,18 @@ Public Class EcransOrdonnance
                                  DecompOrdo(DeCompresseChaine(SelEnrNum(db_docu, "docu_data", OrdonnanceEnCours.NumOrdo).Fields("texte").Value), relue, patient)
                                  Return If(relue.NbMedicament > 0, relue.Medicament(0).Posologie.LibelleVoie, "")
                              End Function)
+    End Function
+
+    ' L'état civil (écran 200) puis l'ordonnance (300), Retour : rend l'écran actif ensuite.
+    Public Function RetourDeLOrdonnance() As String
+        SurOrdonnance(Function(f)
+                          appel_frm_outil(200)
+                          appel_frm_outil(300)
+                          Return Nothing
+                      End Function)
+        SurOrdonnance(Function(f) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.BRetour, New Object() {EventArgs.Empty}))
+        Thread.Sleep(1000)
+        Return SurOrdonnance(Function(f) Application.OpenForms.Cast(Of Form).First(Function(o) o.Name = "FrmMdi").ActiveMdiChild.Name)
     End Function
 
     ' Annuler : une ordonnance nouvelle, vide.
