@@ -216,7 +216,9 @@ Partial Friend Class frmmaquette
                         If ts(i).num_var_ext > 0 And ts(i).modif Then
                             selenr_var_ext(ts(i).num_var_ext, var_base)
                             If var_base.Fields("suivie").Value Then
-                                enr_variable(ts(i).num_var_ext, calcul_num_doc_ext(20, n_feuillet), var_base.Fields("unique").Value, CDate(Feuillet.Fields("date").Value), ts(i).Texte)
+                                ' "unique" in parentheses: passed by value, the ByRef copy-back does not write
+                                ' the field of var_base, which is not being edited.
+                                enr_variable(ts(i).num_var_ext, calcul_num_doc_ext(20, n_feuillet), (var_base.Fields("unique").Value), CDate(Feuillet.Fields("date").Value), ts(i).Texte)
                             End If
                         End If
                     Next i
