@@ -48,6 +48,14 @@ Public Class SauvegardeTests
         Assert.That(p.FenetreActive(), [Is].EqualTo("frmsauve"), p.Journal())
     End Sub
 
+    ' Retour de Sauve Recup : FinPgm ferme les bases puis les fenêtres. L'écran de sauvegarde fermé
+    ' avec elles ne rouvre pas les bases (Sauve Recup, qui ne les a jamais ouvertes, en montrait
+    ' six messages avant de finir).
+    <Test, Order(4)>
+    Public Sub FinDuProgrammeNeRouvrePasLesBases()
+        Assert.That(p.FinDepuisLaSauvegarde(), [Is].True, p.Journal())
+    End Sub
+
     ' Le nom du médecin 100 de la base, remplacé par nouveau s'il est donné.
     Private Shared Function NomDuMedecin(ByVal base As String, Optional ByVal nouveau As String = "") As String
         Dim db As DAO.Database = Nothing
@@ -79,6 +87,22 @@ Partial Public Class Pilote
         Dim f As Form = Ecran(500, "frmsauve")
         ClicJusquAuBout(f.Controls.Find("sauve", True)(0), 300)
         Return Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "d", "sauvegarde", SurLeFil("machine", Function() BasSysteme.NomMachine) & "_teltarex.zip")
+    End Function
+
+    ' L'écran de sauvegarde seul ouvert, comme dans Sauve Recup, puis ce que FinPgm fait avant son
+    ' End (qui finirait aussi les tests) ; la fenêtre principale reste. Rend vrai si les bases sont
+    ' restées fermées.
+    Public Function FinDepuisLaSauvegarde() As Boolean
+        RepondreAuxMessages()
+        Return SurLeFil("fin", Function()
+                                   For Each g As Form In Fenetre("FrmMdi").MdiChildren
+                                       If g.Name <> "frmsauve" Then g.Close()
+                                   Next
+                                   Teleservices.Fisisv32.fermeForms = True
+                                   BasBase.FermerBases()
+                                   BasCommun.FermerForms("FrmMdi")
+                                   Return BasCommun.db_com Is Nothing
+                               End Function)
     End Function
 
     ' « Restauration des données » de l'écran de sauvegarde, ses messages confirmés.
