@@ -15,6 +15,8 @@ RUNENV=(env)
   'XDG_CONFIG_HOME=C:\Users\Teltarex\AppData\Roaming' 'XDG_DATA_HOME=C:\Users\Teltarex\AppData\Local'
   'APPDATA=C:\Users\Teltarex\AppData\Roaming' 'LOCALAPPDATA=C:\Users\Teltarex\AppData\Local' 'windir=C:\Windows' 'ProgramFiles=C:\Program Files' 'ProgramFiles(x86)=C:\Program Files (x86)')
 RUNENV+=("PATH=$TOP/stubs/shutdown:$TOP/stubs/notepad:$PATH")  # Windows' shutdown (only records the request) and notepad
+# Windows' printer "Microsoft Print to PDF" over CUPS (stubs/printing/mspdf.c, as the libcups the programs load).
+RUNENV+=("LD_LIBRARY_PATH=$TOP/stubs/printing/lib:$LD_LIBRARY_PATH")
 # Windows run under Xvfb where no display is set.
 XRUN=()
 [ -z "${DISPLAY:-}" ] && XRUN=(xvfb-run -a -s "-screen 0 1280x1024x24")

@@ -149,6 +149,11 @@ Partial Friend Class frmfpatient
 
         ' Le patient en mémoire (nom, âge, sexe des ordonnances) suit le dossier enregistré.
         InitPatientOrdo(n_data, patient)
+        ' Un nouveau dossier enregistré devient celui du DMP, comme un dossier ouvert (InitPatient).
+        If nouveauPatient Then
+            nouveauPatient = False
+            If structures_publiques_cartevitale.benec = 0 Then initialisationPatientCourant() Else initialisationPatientDMP()
+        End If
         maj_FrmMdi_caption()
         frmpensebete.maj_texte_pensebete()
         enregistre.Enabled = False

@@ -171,10 +171,11 @@ Module mCommunication
     Dim lg As Integer
     l_idPraticien = ""
     Dim l_listePraticiens As List(Of infoPraticien) = teleservices_librairie.getListePraticiens()
-    Dim l_index As Integer = Interface_entree_cps.getIndexPraticien(teleservices_librairie.getInfosPraticienCourant)
     Dim l_rs As DAO.Recordset = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null")
     l_rs.MoveFirst()
-    l_rs.Move(l_index)
+    Do While l_rs.Fields("IdPS").Value <> structures_publiques_cps.identtableprat
+      l_rs.MoveNext()
+    Loop
     If iprotocole = 1 Then
       Sv32ini = l_idPraticien & "0" & l_rs.Fields("noidentnat").Value
     Else

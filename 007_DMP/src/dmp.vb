@@ -977,6 +977,11 @@ Public Module dmp
 
         Dim service As DMPLibrary.ServicesDMP.Alimentation = New DMPLibrary.ServicesDMP.Alimentation
         fillStandardFields(service)
+        ' The document's author: the practitioner of the card read (type and number of his national identifier).
+        Try
+            service.ident_medecin_effectuant_acte = Teleservices.structures_publiques_cps.bloc1cps.Fields(Teleservices.structures_publiques_cps.CPS_TYPE_IDENT) & Teleservices.structures_publiques_cps.bloc1cps.Fields(Teleservices.structures_publiques_cps.CPS_NUMERO_IDENT)
+        Catch ex As Exception
+        End Try
 
         If (structures_publiques_dmp.date_naissance Is Nothing) Then
             If (afficherMessagesDMP) Then

@@ -39,6 +39,8 @@ Partial Public Module accesINS
     Public Sub verifINS_preparation(ByVal numPatient As Integer, ByVal nom As String, ByVal prenom As String, ByVal dateNaissance As Date, ByVal sexe As String,
                                     ByVal methode As BasicCallbackMethode, ByVal frmSync As Form, ByVal bar As ProgressBar)
         preparerTraits(numPatient, nom, prenom, dateNaissance, sexe, "")
+        ' The stored identity of this patient only (initVerifPatientINS fills it from his rows): none of the previous one's.
+        INSservice.ins_verif = New ServiceIDIR.Individu
         ' The stored identity (the DMP base's StatutINS) has no birth date: the patient file's.
         INSservice.ins_verif.TraitsIdentiteIndividu.DateNaissance = INSservice.insBENEC.DateNaissance
         INSservice.verifierINS(methode, frmSync, bar)

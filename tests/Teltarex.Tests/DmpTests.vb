@@ -97,3 +97,134 @@ Partial Public Class Pilote
     End Function
 
 End Class
+
+''' <summary>
+''' Le DMP avec la carte CPS de démonstration (stubs/CpsPkcs11, code 1234), sur le DMP remplaçant
+''' (stubs/ServeurDMP, que test.sh démarre) et la plateforme de l'INS (stubs/ServeurLPS). Les tests
+''' se suivent dans le même programme.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class DmpAvecLaCarteTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Pilote.InstallerDmp()
+        p = TeleservicesLpsTests.AccueilAvecLaCarte()
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RetirerLaCarte()
+        TeleservicesLpsTests.RetirerLaCarte()
+    End Sub
+
+    ' Administratif > Volet de Synthèse Médicale > Vers DMP Patient, le praticien du modèle sans clé
+    ' de facturation avant celui de la carte : le VSM est déposé dans le DMP de la patiente.
+    <Test, Order(1)>
+    Public Sub VsmDeposeDansLeDmp()
+        Assert.That(p.EnvoyerVsmDmp("MARTIN", "JEANNE", "12/03/1975"), Does.Contain("Document Envoyé avec Succès"), p.Journal())
+    End Sub
+
+    ' L'auteur du VSM déposé (C:\teltarex\VSM.xml, écrit avant l'envoi) : le praticien de la carte
+    ' (son identifiant national), avec le nom et la profession des réglages du DMP.
+    <Test, Order(2)>
+    Public Sub AuteurDuDocument()
+        Dim cda As Xml.Linq.XElement = Xml.Linq.XElement.Load(Path.Combine(Pilote.Dossier(), "VSM.xml"))
+        Dim s As String = cda.Descendants().First(Function(x) x.Name.LocalName = "assignedAuthor").ToString()
+        Assert.That(s, Does.Contain("extension=""899700000001""").And.Contain("code=""10""").And.Contain(">DEMONSTRATION<").And.Contain(">Docteur<"), s)
+    End Sub
+
+    ' Le courrier imprimé par « Maj DMP » (imprCourrier_Pdf) : un PDF sous le nom demandé.
+    <Test, Order(3)>
+    Public Sub CourrierEnPdf()
+        Dim nom As String = CStr(p.CourrierEnPdf("Lettre au confrère"))
+        Assert.That(nom, Does.EndWith("test.pdf"), p.Journal())
+        Using f As New StreamReader(Path.Combine(Pilote.Dossier(), "test.pdf"))
+            Assert.That(f.ReadLine(), Does.StartWith("%PDF"))
+        End Using
+    End Sub
+
+    ' Un nouveau dossier enregistré (sans être rouvert) est le patient du DMP.
+    <Test, Order(4)>
+    Public Sub NouveauDossierPatientDuDmp()
+        Assert.That(p.NouveauDossierEnregistre("DURAND", "PAUL", "02/02/1980"), [Is].EqualTo("DURAND"), p.Journal())
+    End Sub
+
+    ' Vérifier INS d'une patiente à l'INS gardé, puis d'un nouveau patient sans INS : la réponse est
+    ' la sienne, pas celle de la patiente d'avant.
+    <Test, Order(5)>
+    Public Sub VerifierINSSansINS()
+        p.InterrogerINS("MARTIN", "JEANNE", "12/03/1975", True)
+        Assert.That(p.VerifierINS(), Does.Contain("(code: 00)"))
+        p.NouveauDossierEnregistre("DUPONT", "MARC", "03/03/1983")
+        Assert.That(p.VerifierINSSansDialogue(), Does.Contain("Aucun INS stocké"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Le DMP activé, la simulation en marche, une patiente faite et son INS trouvé, puis Vers DMP
+    ' Patient, le téléphone du cabinet donné quand il est demandé : rend le journal depuis le menu.
+    Public Function EnvoyerVsmDmp(ByVal nom As String, ByVal prenom As String, ByVal naissance As String) As String
+        SurLeFil("DMP activé", Function() EcritureFichierIni(1, "logiciel", "activationDMP"))
+        If Not CBool(SurLeFil("simulation", Function() Medecin.flg_cps)) Then MenuINS("menu_aide_simu")
+        InterrogerINS(nom, prenom, naissance, True)
+        SurLeFil("le praticien du modèle", Function()
+                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1")
+                                                Return Nothing
+                                            End Function)
+        Dim avant As Integer = Journal().Length
+        MenuINS("VersDMPPatientToolStripMenuItem")
+        AttendreQue("le dépôt", Function()
+                                    For Each f As Form In Application.OpenForms
+                                        Dim saisie As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+                                        If f.Visible And f.Text = "Teltarex" And saisie IsNot Nothing AndAlso saisie.Text = "" Then
+                                            saisie.Text = "0102030405"
+                                            Dim boutons As New List(Of Control)
+                                            TousLesBoutons(f, boutons)
+                                            Cliquer(boutons.Where(Function(b) b.Text = "OK"))
+                                        End If
+                                    Next
+                                    Return Journal().IndexOf("Document Envoyé", avant) >= 0 OrElse Journal().IndexOf("Erreur", avant) >= 0 OrElse Journal().IndexOf("Exception", avant) >= 0 OrElse Arrete()
+                                End Function, 180)
+        Return Journal().Substring(avant)
+    End Function
+
+    ' Le courrier imprimé en PDF comme « Maj DMP » l'imprime (C:\teltarex\test.pdf) : rend le nom écrit.
+    Public Function CourrierEnPdf(ByVal texte As String) As String
+        Return CStr(SurLeFil("le courrier", Function()
+                                               Dim imp As New Teleservices.ImprimanteUtil.TypeImprimante
+                                               InitImprimante(imp, "frmcourrier")
+                                               texteLoc_imprimante = New RichTextBox With {.Text = texte}
+                                               Dim nom As String = RepertoireLoocal & "test"
+                                               imprCourrier_Pdf(nom, False, imp)
+                                               Return nom
+                                           End Function))
+    End Function
+
+    ' Depuis la fiche ouverte, « Nouveau », l'état civil saisi et enregistré : rend le nom du
+    ' patient du DMP.
+    Public Function NouveauDossierEnregistre(ByVal nom As String, ByVal prenom As String, ByVal naissance As String) As String
+        Dim f As Form = Fenetre("frmfpatient")
+        ClicJusquAuBout(Champ(f, "ajoute"))
+        SurLeFil("l'état civil", Function()
+                                     Champ(f, "nom").Text = nom
+                                     Champ(f, "prenom").Text = prenom
+                                     Champ(f, "date_nais").Text = naissance
+                                     Return Nothing
+                                 End Function)
+        ClicJusquAuBout(Champ(f, "enregistre"))
+        Return CStr(SurLeFil("le patient du DMP", Function() If(DMP.Mobjet.patient = CObj(f).n_data, DMP.structures_publiques_dmp.nom, "dossier " & DMP.Mobjet.patient)))
+    End Function
+
+    ' Vérifier INS du patient ouvert, sans INS gardé : rend le journal depuis le menu.
+    Public Function VerifierINSSansDialogue() As String
+        Dim avant As Integer = Journal().Length
+        MenuINS("VérifierINSToolStripMenuItem")
+        AttendreQue("le message", Function() Journal().IndexOf("Message", avant) >= 0 OrElse Application.OpenForms.Cast(Of Form)().Any(Function(g) g.Visible And g.Text = "Vérification de l'INS"))
+        Return Journal().Substring(avant)
+    End Function
+
+End Class
