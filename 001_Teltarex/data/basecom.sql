@@ -362,6 +362,9 @@ INSERT INTO medecin_base (num, nom, prenom, initiale, situation, adr, annule, nu
   SELECT n, nom, 'Docteur ' || n, initiale, situation, adr, annule, num_compte, num_radiation, code, code_2035, num_specialite, secteur,
   zone_tarif, zone_ik, exercice, autorisationins, autorisationserviceins, '9910000' || (n / 100) || '0' FROM medecin_base, (SELECT 200 AS n UNION SELECT 300 UNION SELECT 400
   UNION SELECT 500 UNION SELECT 600) WHERE num = 100;
+-- Each doctor's caisse gestionnaire (Personnalisation, caisse_ps), which a CCAM invoice asks (ControleCaissePS): the
+-- practice's fund, the CPAM de Paris (751), the caisseexecutant of their cards in sesam32's praticien.
+UPDATE medecin_base SET caisse_ps = '751' WHERE num > 0;
 
 -- SESAM-Vitale reference rows the start and the patient file read.
 -- (their night and Sunday supplements in cents, before and after date_ssv)

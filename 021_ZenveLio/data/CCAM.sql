@@ -1,6 +1,18 @@
 -- The ZenveLio library's CCAM base (tcsoin.ini [general] baseccam): the practitioner's acts that the act
 -- lists read (interface_entree_CCAM.getListeRechercheCCAM), none yet.
 CREATE TABLE "CCAM_praticien" ("id" INTEGER PRIMARY KEY AUTOINCREMENT, "idps" LONG, "code_acte" TEXT(13) COLLATE NOCASE, "activite" SHORT, "phase" SHORT, "montant" DOUBLE, "libelle" TEXT(255) COLLATE NOCASE, "libelle_long" MEMO COLLATE NOCASE, "acteperso" BIT DEFAULT 0, "frequence" LONG DEFAULT 0);
+-- The practitioner's saved entries (interface_entree_CCAM: a care sheet's line of acts kept under a label) and
+-- their acts, one row an act in idligne order; the start reads them all after an NGAP act's change or a CCAM
+-- update (CCAMmod.getListeSaisies), none yet.
+CREATE TABLE "CCAM_Saisie" ("id" INTEGER PRIMARY KEY AUTOINCREMENT, "idps" LONG, "libelle" TEXT(255) COLLATE NOCASE);
+CREATE TABLE "CCAM_SaisieLigne" ("id" INTEGER PRIMARY KEY AUTOINCREMENT, "idsaisie" LONG, "idligne" SHORT,
+  "acte" TEXT(13) COLLATE NOCASE, "montantpaye" DOUBLE, "modAMO" TEXT(4) COLLATE NOCASE, "activite" TEXT(1) COLLATE NOCASE,
+  "phasetraitement" TEXT(1) COLLATE NOCASE, "association" TEXT(1) COLLATE NOCASE, "remboursementexceptionnel" TEXT(1) COLLATE NOCASE,
+  "supplementcharge" TEXT(1) COLLATE NOCASE, "regroupement" TEXT(3) COLLATE NOCASE, "prixunitaire" DOUBLE,
+  "montantpersonnelpresta" DOUBLE, "donneeforcee" TEXT(6) COLLATE NOCASE, "baseremb" DOUBLE, "baserembhorsforfait" DOUBLE,
+  "cp" TEXT(10) COLLATE NOCASE, "qd" TEXT(1) COLLATE NOCASE, "detaildent" TEXT(50) COLLATE NOCASE, "rmo" TEXT(1) COLLATE NOCASE,
+  "qte" DOUBLE, "coefficient" DOUBLE, "diviseur" DOUBLE, "rembamo" DOUBLE, "forcageacteNGAP" TEXT(50) COLLATE NOCASE);
+CREATE INDEX "CCAM_SaisieLigne.idsaisie" ON "CCAM_SaisieLigne" ("idsaisie", "idligne");
 -- The index of the CCAM referential (the reindexation fills it from the referential: its tree, its acts with
 -- their labels and notes, its keywords, and the referential's versions in CCAM_Parametres) and each
 -- practitioner's CCAM settings (default activity and phase, search frame, minimum letters of a search). A

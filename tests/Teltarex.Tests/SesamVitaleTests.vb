@@ -22,14 +22,13 @@ Public Class SesamVitaleTests
         Assert.That(p.TailleDesLots(), [Is].EqualTo("629x404"), p.Journal())
     End Sub
 
-    ' La gestion CCAM cochée dans les préférences, la caisse du médecin saisie : dans la
+    ' La gestion CCAM cochée dans les préférences, la caisse du médecin celle des modèles : dans la
     ' consultation d'un patient, « Liste CCAM », une nomenclature nouvelle où l'acte JKHD001 est
     ' cherché par son code ; hors du référentiel et des actes du cabinet, il est créé d'après les
     ' actes hors cabinet (tables\CcamHorsCabinet.tab) avec son prix, puis la nomenclature
     ' enregistrée est choisie en CCAM et la consultation enregistrée avec elle et son montant.
     <Test, Order(2)>
     Public Sub ActeCcamCoteEtEnregistre()
-        Assert.That(p.MedecinEnregistre("DEMONSTRATION", "Docteur", "751")(0), [Is].EqualTo("DEMONSTRATION|Docteur|751"), p.Journal())
         Assert.That(p.ActeCcamCote("CCAM", "JKHD001", "Frottis"), [Is].EqualTo("JKHD001|Prélèvement cervicovaginal|12,46#Frottis|True|1246|True"), p.Journal())
     End Sub
 
@@ -71,6 +70,8 @@ Partial Public Class Pilote
                                      Return Nothing
                                  End Function)
         ClicJusquAuBout(prm.enregistre)
+        SurLeFil("retour", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
         CreerPuisRetrouverPatient(patient, "Paul", "01/02/1970")
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
         Dim c As frmconsult = Ecran(204, "frmconsult")
