@@ -270,16 +270,15 @@ Partial Friend Class Frmparametre
         ' indeterminate.
         tpamo.CheckState = CShort(declare32.GetPrivateProfileint("options", "tiersPayantAMO", 0, tcecini))
 
-        If situcps(situec).Fields IsNot Nothing Then
-            ' The key is prefixed with field 8 of the current card situation; with the default -1,
-            ' any value other than 0 or 1 leaves both radio buttons as they were.
-            If declare32.GetPrivateProfileint("options", situcps(situec).Fields(8) & "optionTPACS", -1, tcecini) = 0 Then
-                Me.rbtpCoord.Checked = True
-                Me.rbtpContrat.Checked = False
-            ElseIf declare32.GetPrivateProfileint("options", situcps(situec).Fields(8) & "optionTPACS", -1, tcecini) = 1 Then
-                Me.rbtpContrat.Checked = True
-                Me.rbtpCoord.Checked = False
-            End If
+        ' The key is prefixed with field 8 of the current card situation, unprefixed with none, as
+        ' setOptionTpAcs writes it; with the default -1, any value other than 0 or 1 leaves both
+        ' radio buttons as they were.
+        If declare32.GetPrivateProfileint("options", situcps(situec).Fields?(8) & "optionTPACS", -1, tcecini) = 0 Then
+            Me.rbtpCoord.Checked = True
+            Me.rbtpContrat.Checked = False
+        ElseIf declare32.GetPrivateProfileint("options", situcps(situec).Fields?(8) & "optionTPACS", -1, tcecini) = 1 Then
+            Me.rbtpContrat.Checked = True
+            Me.rbtpCoord.Checked = False
         End If
 
         oprecu = declare32.GetPrivateProfileint("options", "oprecu", 2, tcecini)

@@ -231,12 +231,12 @@ Public Module Interface_entree_librairie
     Public Sub setOptionTpAcs(tpAcsCoordonneParAmo As Boolean)
         If tpAcsCoordonneParAmo Then
             ' The key is prefixed with field 8 of the current situation, so each situation keeps
-            ' its own setting. 0 means coordinated by the AMO, 1 otherwise. optionTPACS is updated
-            ' too, so no re-read is needed.
-            Call WritePrivateProfileString("options", situcps(situec).Fields(8) & "optionTPACS", "0", tcecini)
+            ' its own setting; with no situation loaded, it is unprefixed. 0 means coordinated by
+            ' the AMO, 1 otherwise. optionTPACS is updated too, so no re-read is needed.
+            Call WritePrivateProfileString("options", situcps(situec).Fields?(8) & "optionTPACS", "0", tcecini)
             optionTPACS = 0
         Else
-            Call WritePrivateProfileString("options", situcps(situec).Fields(8) & "optionTPACS", "1", tcecini)
+            Call WritePrivateProfileString("options", situcps(situec).Fields?(8) & "optionTPACS", "1", tcecini)
             optionTPACS = 1
         End If
     End Sub

@@ -37,6 +37,14 @@ Public Class ParametresTests
         Assert.That(p.OptionsSesamVitale(), [Is].EqualTo("1|1|1|1|True|True|True|0"), p.Journal())
     End Sub
 
+    ' Onglet Options Sesam-Vitale, sans carte lue : « En gestion AMC avec Contrat » choisi,
+    ' Enregistrer, l'autre choix pris, l'écran rouvert : tcsoin.ini garde le choix (optionTPACS,
+    ' sans situation devant) et l'écran le montre.
+    <Test>
+    Public Sub TiersPayantAcsRelu()
+        Assert.That(p.TiersPayantAcs(), [Is].EqualTo("1|True|False"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -89,6 +97,34 @@ Partial Public Class Pilote
                                              l.Add(CStr(Teleservices.declare32.GetPrivateProfileint(c(0), c(1), -1, ini)))
                                          Next
                                          Return String.Join("|", l) & "|" & f.tpamo.Checked & "|" & f.Option1(1).Checked & "|" & f.optttx(1).Checked & "|" & f.cbParcoursDefaut.SelectedIndex
+                                     End Function)
+    End Function
+
+    ' Sans situation de carte chargée, comme dans le programme Paramétrage, qui ne lit pas la
+    ' carte : « En gestion AMC avec Contrat » choisi, Enregistrer, « En TP Coordonné » pris,
+    ' l'écran rouvert : rend optionTPACS de tcsoin.ini, puis les deux choix de l'écran.
+    Public Function TiersPayantAcs() As String
+        RepondreAuxMessages()
+        Dim situation As Short = Teleservices.structures_publiques_cps.situec
+        SurLeFil("tcsoin.ini", Function()
+                                   Teleservices.structures_publiques_generales.tcecini = Path.Combine(Dossier(), "tcsoin.ini")
+                                   Teleservices.structures_publiques_cps.situec = 0
+                                   Return Nothing
+                               End Function)
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("contrat", Function()
+                                f.rbtpContrat.Checked = True
+                                Return Nothing
+                            End Function)
+        ClicJusquAuBout(f.enregistre)
+        SurLeFil("coordonné", Function()
+                                  f.rbtpCoord.Checked = True
+                                  Return Nothing
+                              End Function)
+        Ecran(101, "Frmparametre")
+        Return SurLeFil("relecture", Function()
+                                         Teleservices.structures_publiques_cps.situec = situation
+                                         Return Teleservices.declare32.GetPrivateProfileint("options", "optionTPACS", -1, Teleservices.structures_publiques_generales.tcecini) & "|" & f.rbtpContrat.Checked & "|" & f.rbtpCoord.Checked
                                      End Function)
     End Function
 
