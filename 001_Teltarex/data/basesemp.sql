@@ -166,3 +166,10 @@ INSERT INTO t42 (num, f0, f2) VALUES (1, 'J', 'Anti-infectieux généraux à usa
 UPDATE t4b SET fa = CASE f0 WHEN '100001' THEN 'N02BE01' WHEN '100002' THEN 'J01CA04' ELSE 'M01AE01' END;
 -- The monograph of each drug (t5e: speciality f0, its monograph f1 in BaseSempAbstract's t5c), for its details.
 INSERT INTO t5e (num, f0, f1) VALUES (1, '100001', '1'), (2, '100002', '2'), (3, '100003', '3');
+-- The therapeutic intentions (t50: code f0, name f1, kind f4; 2 an intention the search by intention lists, 1 a group
+-- of drugs), the specialities of each group (t52: group f0, speciality f1, link f2 2994) and the intentions a group
+-- serves (t51: group f0, intention f1, link f2 2993): an intention chosen lists the drugs of its groups.
+INSERT INTO t50 (num, f0, f1, f4) VALUES (1, '1', 'Douleur', '2'), (2, '2', 'Fièvre', '2'), (3, '3', 'Infection bactérienne', '2'),
+  (4, '4', 'Antalgiques antipyrétiques', '1'), (5, '5', 'Anti-inflammatoires non stéroïdiens', '1'), (6, '6', 'Pénicillines', '1');
+INSERT INTO t52 (f0, f1, f2) VALUES ('4', '100001', '2994'), ('5', '100003', '2994'), ('6', '100002', '2994');
+INSERT INTO t51 (f0, f1, f2) VALUES ('4', '1', '2993'), ('5', '1', '2993'), ('4', '2', '2993'), ('5', '2', '2993'), ('6', '3', '2993');

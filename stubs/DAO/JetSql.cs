@@ -14,6 +14,7 @@ namespace DAO
     {
         internal TypeJeton Type;
         internal string Texte;
+        internal int Debut;
         internal Jeton(TypeJeton t, string s) { Type = t; Texte = s; }
         internal bool Est(string mot) { return Type == TypeJeton.Mot && string.Equals(Texte, mot, StringComparison.OrdinalIgnoreCase); }
         public override string ToString() { return Texte; }
@@ -88,6 +89,7 @@ namespace DAO
                         i++;
                     l.Add(new Jeton(TypeJeton.Symbole, sql.Substring(d, i - d)));
                 }
+                l[l.Count - 1].Debut = d;
             }
             return l;
         }

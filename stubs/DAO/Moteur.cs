@@ -347,9 +347,24 @@ namespace DAO
         internal int VersionSchema;
         internal void Invalider() { tables = null; origines.Clear(); VersionSchema++; }
 
-        // The table and field each column of a query comes from, by the query's SQL: SQLite's schema
-        // table (GetSchemaTable) reads the whole base's index list for each column, on each open.
+        // The table and field each column of a query comes from, by the query's SQL before its WHERE
+        // (CleOrigines): SQLite's schema table (GetSchemaTable) reads the whole base's index list for
+        // each column, on each open.
         internal readonly Dictionary<string, string[][]> origines = new Dictionary<string, string[][]>(StringComparer.Ordinal);
+
+        // The select list and the FROM clause alone say where the columns come from: queries that differ
+        // only in their criteria or order (each row's own literal) share one lookup.
+        internal static string CleOrigines(string sql)
+        {
+            int prof = 0;
+            foreach (var j in JetSql.Decouper(sql))
+            {
+                if (j.Type == TypeJeton.Symbole && j.Texte == "(") prof++;
+                else if (j.Type == TypeJeton.Symbole && j.Texte == ")") prof--;
+                else if (prof == 0 && (j.Est("WHERE") || j.Est("ORDER"))) return sql.Substring(0, j.Debut);
+            }
+            return sql;
+        }
 
         internal IEnumerable<string> NomsTables()
         {

@@ -136,13 +136,14 @@ namespace DAO
                 {
                     int k = avecRid ? nd.Tables.Count : 0;
                     string[][] origine = null;
-                    if (avecRid && !F.origines.TryGetValue(sql, out origine))
+                    string cle = avecRid ? Fichier.CleOrigines(sql) : null;
+                    if (avecRid && !F.origines.TryGetValue(cle, out origine))
                     {
                         DataTable schema = r.GetSchemaTable();
                         origine = new string[r.FieldCount][];
                         for (int i = 0; i < r.FieldCount; i++)
                             origine[i] = new[] { Convert.ToString(schema.Rows[i]["BaseTableName"]), Convert.ToString(schema.Rows[i]["BaseColumnName"]) };
-                        F.origines[sql] = origine;
+                        F.origines[cle] = origine;
                     }
                     var vus = new Dictionary<string, int>(StringComparer.OrdinalIgnoreCase);
                     for (int i = k; i < r.FieldCount; i++)

@@ -89,6 +89,56 @@ Public Class PrescriptionTests
         Assert.That(r(1), Does.Contain("PARACETAMOL"), ecrans.Journal())
     End Sub
 
+    ' Recherche par intention thérapeutique, « dou » tapé : l'intention Douleur listée ; choisie,
+    ' les médicaments de ses groupes dans la liste.
+    <Test>
+    Public Sub IntentionChoisieListeSesMedicaments()
+        Dim r As String() = ecrans.Intention("dou")
+        Assert.That(r(0), [Is].EqualTo("Douleur"), ecrans.Journal())
+        Assert.That(r(1), Does.Contain("PARACETAMOL").And.Contain("IBUPROFENE").And.Not.Contain("AMOXICILLINE"), ecrans.Journal())
+    End Sub
+
+End Class
+
+''' <summary>
+''' Le traitement d'un patient relu par l'écran d'ordonnance, dans une session neuve : les
+''' médicaments de ses ordonnances y sont lus pour la première fois.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class TraitementTests
+
+    Private ecrans As EcransPrescription
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim install As String = Pilote.Dossier()
+        Pilote.Installer(install)
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install})
+        ecrans = CType(domaine.CreateInstanceFromAndUnwrap(GetType(EcransPrescription).Assembly.Location, GetType(EcransPrescription).FullName), EcransPrescription)
+        ecrans.Demarrer("TRAITE", "Ursule")
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub Arreter()
+        If ecrans IsNot Nothing Then ecrans.Arreter()
+    End Sub
+
+    ' Une ordonnance de paracétamol, puis quatre autres dont deux médicaments neufs dans la
+    ' session, et le traitement des cinq relu par Annuler : en quelques secondes.
+    <Test>
+    Public Sub CinqOrdonnancesVite()
+        ecrans.Ordonnance("PARA", "1", "2", "3")
+        Dim chrono As Diagnostics.Stopwatch = Diagnostics.Stopwatch.StartNew()
+        For Each m As String In {"AMOX", "IBU", "PARA", "AMOX"}
+            ecrans.Nouvelle()
+            ecrans.Ordonnance(m, "1", "2", "3")
+        Next
+        ecrans.Nouvelle()
+        Dim secondes As Double = chrono.Elapsed.TotalSeconds
+        Assert.That(ecrans.Ancienne("IBUPROFENE"), [Is].EqualTo(5), ecrans.Journal())
+        Assert.That(secondes, [Is].LessThan(20), ecrans.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -155,6 +205,29 @@ Public Class EcransPrescription
         Nouvelle()
         Ancienne(medicament)
         Return {nom, SurOrdonnance(Function(f) f.FlgChronique.Checked & "|" & OrdonnanceEnCours.FlgChronique)}
+    End Function
+
+    ' La recherche par intention, le texte tapé, la liste des intentions attendue, la première
+    ' choisie : rend les intentions et les médicaments listés ; la recherche par nom reprend.
+    Public Function Intention(ByVal texte As String) As String()
+        SurOrdonnance(Function(o)
+                          Clic(CType(o, FrmOrdonnance)._SSRecherche_3)
+                          CType(o, FrmOrdonnance).TNom.Text = texte
+                          Return Nothing
+                      End Function)
+        Dim limite As Date = Now.AddSeconds(60)
+        Do Until CBool(SurOrdonnance(Function(o) CType(o, FrmOrdonnance).LRubrique.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours))
+            If Now > limite Then Throw New TimeoutException("la liste des intentions" & vbLf & Journal())
+            Thread.Sleep(500)
+        Loop
+        Return SurOrdonnance(Function(o)
+                                 Dim f As FrmOrdonnance = o
+                                 f.LRubrique.SelectedIndex = 0
+                                 Dim r As String() = {String.Join("|", f.LRubrique.Items.Cast(Of Object)()), String.Join("|", f.lnom.Items.Cast(Of Object)())}
+                                 Clic(f._SSRecherche_0)
+                                 f.TNom.Text = ""
+                                 Return r
+                             End Function)
     End Function
 
     ' Le premier médicament de la classe choisi dans la liste, Informations : le nom et le texte de
