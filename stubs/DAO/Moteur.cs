@@ -348,9 +348,13 @@ namespace DAO
         internal void Invalider() { tables = null; origines.Clear(); VersionSchema++; }
 
         // The table and field each column of a query comes from, by the query's SQL before its WHERE
-        // (CleOrigines): SQLite's schema table (GetSchemaTable) reads the whole base's index list for
-        // each column, on each open.
+        // (CleOrigines), read once from SQLite's schema table.
         internal readonly Dictionary<string, string[][]> origines = new Dictionary<string, string[][]>(StringComparer.Ordinal);
+
+        // The schema table without its key columns (Mono.Data.Sqlite's GetSchemaTable(false, false), not
+        // public): the public GetSchemaTable reads the whole base's index list for each column.
+        internal static readonly System.Reflection.MethodInfo SchemaSansCles = typeof(SqliteDataReader).GetMethod("GetSchemaTable",
+            System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic, null, new[] { typeof(bool), typeof(bool) }, null);
 
         // The select list and the FROM clause alone say where the columns come from: queries that differ
         // only in their criteria or order (each row's own literal) share one lookup.

@@ -139,7 +139,7 @@ namespace DAO
                     string cle = avecRid ? Fichier.CleOrigines(sql) : null;
                     if (avecRid && !F.origines.TryGetValue(cle, out origine))
                     {
-                        DataTable schema = r.GetSchemaTable();
+                        DataTable schema = (DataTable)Fichier.SchemaSansCles.Invoke(r, new object[] { false, false });
                         origine = new string[r.FieldCount][];
                         for (int i = 0; i < r.FieldCount; i++)
                             origine[i] = new[] { Convert.ToString(schema.Rows[i]["BaseTableName"]), Convert.ToString(schema.Rows[i]["BaseColumnName"]) };
