@@ -268,13 +268,13 @@ CREATE TABLE "T17BIS" ("convention" SHORT, "coord" BIT DEFAULT 0, "acte" TEXT(10
 CREATE TABLE "T05BIS" ("Prestation" TEXT(10) COLLATE NOCASE, "ccam" TEXT(13) COLLATE NOCASE, "modCCAM" TEXT(4) COLLATE NOCASE,
   "complement" TEXT(4) COLLATE NOCASE);
 -- The rates of reimbursement by scheme, kind of practitioner and coverage code (tauremb1), which a care sheet's
--- act reads: the general scheme's 70 % for a prescriber and the common coverage (code 0100, as the demo Vitale
--- card stubs/CpsPkcs11/carte-vitale-demo.txt gives it).
+-- act reads: the general scheme's 70 % for a prescriber and the common coverage (code 00100: the ALD flag 0 then
+-- the situation 0100, as the demo Vitale card stubs/CpsPkcs11/carte-vitale-demo.txt gives them).
 CREATE TABLE "tauremb1" ("regimepat" SHORT, "typeps" TEXT(1) COLLATE NOCASE, "codecouverture" TEXT(5) COLLATE NOCASE,
   "debutvalid" DATETIME, "finvalid" DATETIME, "ald" TEXT(1) COLLATE NOCASE, "accident" TEXT(1) COLLATE NOCASE,
   "prest" TEXT(10) COLLATE NOCASE, "tauxremb" SHORT, "justifexo" SHORT);
 INSERT INTO tauremb1 (regimepat, typeps, codecouverture, debutvalid, finvalid, tauxremb, justifexo) VALUES
-  (1, 'R', '0100', '2000-01-01 00:00:00', '3999-12-31 00:00:00', 70, 0);
+  (1, 'R', '00100', '2000-01-01 00:00:00', '3999-12-31 00:00:00', 70, 0);
 -- A stored care sheet's beneficiary's birth date (dd/mm/yyyy), which the sheet's storing writes and its print reads.
 ALTER TABLE stockage_DES ADD COLUMN "SDES_NAISSBENEF" TEXT(10) COLLATE NOCASE;
 -- The payment modes a care sheet's payment offers (modereglement: identifiers below 10 by default).

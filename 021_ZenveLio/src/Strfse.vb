@@ -229,7 +229,6 @@ Public Module Strfse
         Public avecAdrMutuelle As Boolean
         Public avecAPCV As Boolean
         Public avecOct As Boolean
-        Public mode_normal As Boolean
         Public mode_degrade As Boolean
         Public mode_desynchro As Boolean
         Public mode_sansVitale As Boolean

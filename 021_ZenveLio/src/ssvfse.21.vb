@@ -210,9 +210,9 @@ Partial Public Module ssvfse
             Return False
         End If
 
-        ' Signing happens only in normal mode, in desynchronised non-degraded mode, or for TLA
+        ' Signing happens only in secured mode, in desynchronised non-degraded mode, or for TLA
         ' claims.
-        If facfse.ident.mode_normal Or (facfse.ident.mode_desynchro And Not facfse.ident.mode_degrade) _
+        If facfse.ident.mode_securisee Or (facfse.ident.mode_desynchro And Not facfse.ident.mode_degrade) _
         Or facfse.ident.fseTLA Then
             Cursor.Current = Cursors.WaitCursor
             For indicefse = 1 To nombrefse

@@ -180,10 +180,10 @@ Public Module structures_publiques_fse
         Public regleAMC As String
     End Structure
 
-    Public Class tPresta
-        Public codePresta As String = ""
-        Public dateActe As String = ""
-    End Class
+    Public Structure tPresta
+        Public codePresta As String
+        Public dateActe As String
+    End Structure
 
     ''' <summary>
     ''' Extra criteria of the convention 2016 search of the sheets.

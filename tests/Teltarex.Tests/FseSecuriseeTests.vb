@@ -1,0 +1,104 @@
+Option Strict Off
+
+''' <summary>
+''' La feuille de soins sécurisée et sa suite (lot, retour), dans Teltarex que le Pilote mène
+''' jusqu'à l'accueil avec la carte CPS de démonstration lue au démarrage et la carte Vitale de
+''' démonstration (stubs/CpsPkcs11) dans son lecteur. Les tests se suivent dans le même programme.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class FseSecuriseeTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        p = TeleservicesLpsTests.AccueilAvecLaCarte()
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RetirerLesCartes()
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Nothing)
+        TeleservicesLpsTests.RetirerLaCarte()
+    End Sub
+
+    ' Le mode Sécurisé choisi sur l'onglet Sesam Vitale du patient de la carte, sa consultation
+    ' cotée C : la feuille de soins a le tarif, le taux du régime général et le remboursement ;
+    ' enregistrée, elle est signée (stockage_DES, ses groupes signés, ses groupes STS) et la
+    ' consultation la porte.
+    <Test, Order(1)>
+    Public Sub FeuilleSecuriseeSigneeALEnregistrement()
+        Assert.That(p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C"), [Is].EqualTo("25,00|70|17,50#E|True|True|True|True"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
+    ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
+    Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String) As String
+        ' La carte Vitale lue (Outils > Sésam Vitale > Carte Vitale), puis le dossier de son bénéficiaire.
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("carte Vitale", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_sesam_vitale.PerformClick())))
+        AttendreQue("les bénéficiaires", Function() Ouverte("frmtexte") IsNot Nothing)
+        SurLeFil("fermer", Function()
+                               Noter("Carte Vitale : " & Teleservices.structures_publiques_cartevitale.vitale_presente)
+                               Fenetre("frmtexte").Close()
+                               Return Nothing
+                           End Function)
+        CreerPuisRetrouverPatient(nom, prenom, naissance)
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim fiche As Form = Fenetre("frmfpatient")
+        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
+        AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
+        Dim d As Object = Fenetre("frmiris")
+        SurLeFil("onglet Sesam Vitale", Function()
+                                            d.tabSesam.SelectedIndex = 0
+                                            Return Nothing
+                                        End Function)
+        AttendreQue("le mode sécurisé permis", Function() d.fse_secu.Enabled)
+        ClicJusquAuBout(d.fse_secu)
+        ClicJusquAuBout(d.BRetour)
+        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        Dim c As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("cotation", Function()
+                                 For i As Integer = 0 To c.cnomenclature.Items.Count - 1
+                                     If c.cnomenclature.GetItemText(c.cnomenclature.Items(i)).StartsWith(cotation & " ") Then c.cnomenclature.SelectedIndex = i
+                                 Next
+                                 Return Nothing
+                             End Function)
+        SurLeFil("clic sur b_fse", Function() Cliquer({c.b_fse}))
+        AttendreQue("la feuille de soins", Function() Ouverte("frmfse") IsNot Nothing AndAlso CObj(Fenetre("frmfse")).ss_fse.Visible, 120)
+        Dim f As frmfse = Fenetre("frmfse")
+        Dim lu As String = SurLeFil("acte", Function()
+                                               With ZenveLio.Strfse.facfse.prest(1)
+                                                   Return Format(.baseremb, "0.00") & "|" & .tauxremb & "|" & Format(.rembamo, "0.00")
+                                               End With
+                                           End Function)
+        ' Pas d'accident de droit commun : la case cochée puis décochée répond à la question.
+        SurLeFil("accident", Function()
+                                 For k As Integer = 1 To 2
+                                     GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.accident_droit, New Object() {EventArgs.Empty})
+                                 Next
+                                 Return Nothing
+                             End Function)
+        ClicJusquAuBout(f.retour)
+        AttendreQue("le retour à la consultation", Function() Not enCours.Contains(c.b_fse))
+        ClicJusquAuBout(c.enregistre, 180)
+        Return lu & "#" & SurLeFil("feuille enregistrée", Function()
+                                                               Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+                                                               Dim rs As DAO.Recordset = s.OpenRecordset("select * from stockage_DES order by SDES_CODE desc")
+                                                               Dim code As Integer = rs.Fields("SDES_CODE").Value
+                                                               Dim r As String = rs.Fields("SDES_TYPE_FSE").Value & "|" & CBool(rs.Fields("SDES_FSE_SIGNEE").Value)
+                                                               rs = s.OpenRecordset("select count(*) from stockage_FSE where SFSE_SIGNEE = True and SFSE_CODE_STOCK = " & code)
+                                                               r &= "|" & (rs.Fields(0).Value > 0)
+                                                               rs = s.OpenRecordset("select count(*) from stockage_STS where SSTS_CODE_STOCK = " & code)
+                                                               r &= "|" & (rs.Fields(0).Value > 0)
+                                                               rs = BasCommun.db_consult.OpenRecordset("select num_fse from consult_data where num_patient = " & BasCommun.patient.NumPatient)
+                                                               Return r & "|" & (rs.Fields(0).Value = code)
+                                                           End Function)
+    End Function
+
+End Class
