@@ -15,6 +15,18 @@ Public Class Fisigrille
         selectionneLigne
     End Enum
 
+    ''' <summary>
+    ''' Mono raises CellClick at the mouse down before it selects the clicked cell, where Windows has
+    ''' selected it (its row, in FullRowSelect) first: the screens' handlers read the selection.
+    ''' </summary>
+    Protected Overrides Sub OnCellClick(ByVal e As DataGridViewCellEventArgs)
+        If e.RowIndex >= 0 AndAlso e.ColumnIndex >= 0 AndAlso Not Rows(e.RowIndex).Cells(e.ColumnIndex).Selected Then
+            If ModifierKeys = Keys.None Then ClearSelection()
+            If SelectionMode = DataGridViewSelectionMode.FullRowSelect Then Rows(e.RowIndex).Selected = True Else Rows(e.RowIndex).Cells(e.ColumnIndex).Selected = True
+        End If
+        MyBase.OnCellClick(e)
+    End Sub
+
     Public Function Get_ColWidth(ByVal colonne As Integer) As Integer
         Return Columns(colonne).Width
     End Function

@@ -32,9 +32,46 @@ Public Class FseSecuriseeTests
         Assert.That(p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C"), [Is].EqualTo("25,00|70|17,50#E|True|True|True|True"), p.Journal())
     End Sub
 
+    ' Sesam Vitale > « Etat des FSE/DRE » : la feuille signée est listée ; sa ligne cliquée est
+    ' sélectionnée et les boutons suivent la feuille (préparer, télétransmettre, l'annuler).
+    <Test, Order(2)>
+    Public Sub FeuilleListeeEtSelectionnee()
+        Assert.That(p.EtatDesFse(), [Is].EqualTo("1|1|True|True|Annuler la facture"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' L'écran « Etat des FSE/DRE » ouvert depuis l'écran Sesam Vitale de l'accueil.
+    Private Function EcranEtatDesFse() As Form
+        RepondreAuxMessages()
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        ' L'action du bouton Sesam Vitale (écran 600) : le bouton, lui, attend le lecteur lu au démarrage.
+        SurLeFil("Sesam Vitale", Function() AppelMenu(600))
+        AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
+        Dim bouton As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_2", True)(0)
+        SurLeFil("clic sur _bouton_2", Function() Cliquer({bouton}))
+        AttendreQue("Etat des FSE/DRE", Function() Ouverte("SignFSE") IsNot Nothing AndAlso CType(Champ(Fenetre("SignFSE"), "ListeFS"), DataGridView).Rows.Count > 0)
+        Return Fenetre("SignFSE")
+    End Function
+
+    ' Rend « lignes listées|lignes sélectionnées|préparer permis|préparer et télétransmettre permis »
+    ' après un clic de la souris sur la première ligne.
+    Public Function EtatDesFse() As String
+        Dim f As Form = EcranEtatDesFse()
+        Return SurLeFil("clic sur la ligne", Function()
+                                                 Dim g As DataGridView = Champ(f, "ListeFS")
+                                                 ' Le clic de la souris au milieu de la deuxième cellule, comme Mono le reçoit.
+                                                 Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(1, 0, False)
+                                                 Dim souris As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+                                                 For Each m As String In {"OnMouseDown", "OnMouseUp"}
+                                                     GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, New Object() {souris})
+                                                 Next
+                                                 Return g.Rows.Count & "|" & g.SelectedRows.Count & "|" & Champ(f, "bEnvoi").Enabled & "|" & Champ(f, "bTrans").Enabled & "|" & Champ(f, "bDelete").Text
+                                             End Function)
+    End Function
 
     ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
     ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
