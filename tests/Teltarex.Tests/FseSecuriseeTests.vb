@@ -39,6 +39,13 @@ Public Class FseSecuriseeTests
         Assert.That(p.EtatDesFse(), [Is].EqualTo("1|1|True|True|Annuler la facture"), p.Journal())
     End Sub
 
+    ' « Préparer les fact. sélectionnées », le code de la carte CPS donné : le lot de la feuille
+    ' (ENVOI_LOT, la feuille dans son lot) et son fichier dans la boîte d'envoi du praticien.
+    <Test, Order(3)>
+    Public Sub LotPrepare()
+        Assert.That(p.LotPrepare("1234"), [Is].EqualTo("1|True|1"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -136,6 +143,28 @@ Partial Public Class Pilote
                                                                rs = BasCommun.db_consult.OpenRecordset("select num_fse from consult_data where num_patient = " & BasCommun.patient.NumPatient)
                                                                Return r & "|" & (rs.Fields(0).Value = code)
                                                            End Function)
+    End Function
+
+    ' Rend « lots|feuille dans le lot|fichiers LOT de la boîte d'envoi » après le clic.
+    Public Function LotPrepare(ByVal code As String) As String
+        Dim f As Form = Fenetre("SignFSE")
+        Dim be As Control = Champ(f, "bEnvoi")
+        SurLeFil("clic sur bEnvoi", Function() Cliquer({be}))
+        ' Le code de la carte CPS demandé pour signer le lot.
+        AttendreQue("le code de la carte", Function() Ouverte("fcodepinFSE") IsNot Nothing, 120)
+        Dim saisie As Form = Fenetre("fcodepinFSE")
+        SurLeFil("code", Function()
+                             Champ(saisie, "Text1").Text = code
+                             Return Cliquer({Champ(saisie, "Command1")})
+                         End Function)
+        AttendreQue("la fin du clic sur bEnvoi", Function() Not enCours.Contains(be), 120)
+        Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+        Dim lot As Integer = Val(SurLeFil("lot", Function() s.OpenRecordset("select max(ENV_CODE) from ENVOI_LOT").Fields(0).Value).ToString())
+        Dim dans As Boolean = SurLeFil("feuille", Function() s.OpenRecordset("select SDES_NO_LOT from stockage_DES order by SDES_CODE desc").Fields(0).Value = lot)
+        Dim bal As String = Path.Combine(Path.GetDirectoryName(Dossier()), "TransCAM", "BAL")
+        Dim n As Integer = If(Directory.Exists(bal), Directory.GetFiles(bal, "LOT*.txt", SearchOption.AllDirectories).Length, 0)
+        Noter("Lot " & lot & " : " & String.Join(" ", If(Directory.Exists(bal), Directory.GetFiles(bal, "*", SearchOption.AllDirectories), New String() {})))
+        Return SurLeFil("lots", Function() s.OpenRecordset("select count(*) from ENVOI_LOT").Fields(0).Value) & "|" & dans & "|" & n
     End Function
 
 End Class
