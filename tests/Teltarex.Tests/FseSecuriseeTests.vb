@@ -46,6 +46,13 @@ Public Class FseSecuriseeTests
         Assert.That(p.LotPrepare("1234"), [Is].EqualTo("1|True|1"), p.Journal())
     End Sub
 
+    ' L'accusé de réception (ARL) du lot posé dans la boîte d'arrivée (InTMP), « Retraitement des
+    ' fichiers RSP » : le lot et sa feuille acceptés, le fichier rangé dans In.
+    <Test, Order(4)>
+    Public Sub RetourDuLotAccepte()
+        Assert.That(p.RetourDuLot(), [Is].EqualTo("True|True|True|True"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -165,6 +172,25 @@ Partial Public Class Pilote
         Dim n As Integer = If(Directory.Exists(bal), Directory.GetFiles(bal, "LOT*.txt", SearchOption.AllDirectories).Length, 0)
         Noter("Lot " & lot & " : " & String.Join(" ", If(Directory.Exists(bal), Directory.GetFiles(bal, "*", SearchOption.AllDirectories), New String() {})))
         Return SurLeFil("lots", Function() s.OpenRecordset("select count(*) from ENVOI_LOT").Fields(0).Value) & "|" & dans & "|" & n
+    End Function
+
+    ' Rend « lot accepté|feuille avec son ARL|feuille acceptée|fichier rangé dans In ».
+    Public Function RetourDuLot() As String
+        Dim sortie As String = Directory.GetFiles(Path.Combine(Path.GetDirectoryName(Dossier()), "transcam", "BAL"), "LOT*.txt", SearchOption.AllDirectories)(0)
+        Dim lot() As String = File.ReadAllLines(sortie)(0).Split(";"c)
+        Dim arrivee As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(sortie)), "InTMP")
+        Directory.CreateDirectory(arrivee)
+        File.WriteAllText(Path.Combine(arrivee, "ARL000001.txt"), "ARL;1;" & Now.ToString("yyyyMMddHHmm") & vbCrLf &
+                          String.Join(";", lot.Take(5)) & ";" & Now.ToString("yyyyMMddHHmm") & ";;;" & vbCrLf)
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("Retraitement des fichiers RSP", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.RetraitementDesFichiersRSPToolStripMenuItem.PerformClick())))
+        AttendreQue("l'ARL traité", Function() Not File.Exists(Path.Combine(arrivee, "ARL000001.txt")), 120)
+        Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+        Return SurLeFil("lot", Function()
+                                   Dim rs As DAO.Recordset = s.OpenRecordset("select ENV_ACCEPTE from ENVOI_LOT where ENV_CODE = " & Val(lot(4)))
+                                   Dim d As DAO.Recordset = s.OpenRecordset("select SDES_ARL, SDES_ACCEPTEE from stockage_DES where SDES_NO_LOT = " & Val(lot(4)))
+                                   Return CBool(rs.Fields(0).Value) & "|" & CBool(d.Fields(0).Value) & "|" & CBool(d.Fields(1).Value) & "|" & File.Exists(Path.Combine(Path.GetDirectoryName(arrivee), "In", "ARL000001.txt"))
+                               End Function)
     End Function
 
 End Class
