@@ -14,6 +14,9 @@ Public Class FseSecuriseeTests
     Public Sub Demarrer()
         Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
         Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        ' Les boîtes d'envoi et d'arrivée d'un passage précédent ôtées : la base des lots repart de son modèle.
+        Dim bal As String = Path.Combine(Path.GetDirectoryName(Pilote.Dossier()), "transcam", "BAL")
+        If Directory.Exists(bal) Then Directory.Delete(bal, True)
         p = TeleservicesLpsTests.AccueilAvecLaCarte()
     End Sub
 
