@@ -51,10 +51,10 @@ Public Class ModeleTests
         Interface_entree_librairie.recalculMontantsFse(True, False, False)
         Assert.AreEqual(25.0, Strfse.facfse.prest(1).baseremb, 0.001)
 
-        ' No ALD, no accident, the act alone, the common coverage (code 0100, as a Vitale card gives it).
+        ' No ALD, no accident, the act alone, the common coverage (code 00100: the ALD flag 0, then the situation 0100 a Vitale card gives).
         Dim taux As Short, tauxComplementaire As Object = Nothing, justificatif As Short
         Dim dateActe As Date = Today, dateFacture As Date = Today, dateReference As Date = Today
-        Assert.AreEqual(1, Tauremb.tauxremb(1, "R", 1, "0100", "N", "N", dateActe, "01/01/1970", "", dateFacture, dateReference, True, "C", 1, "", "N", "N", "N", taux, tauxComplementaire, justificatif))
+        Assert.AreEqual(1, Tauremb.tauxremb(1, "R", 1, "00100", "N", "N", dateActe, "01/01/1970", "", dateFacture, dateReference, True, "C", 1, "", "N", "N", "N", taux, tauxComplementaire, justificatif))
         Assert.AreEqual(70, taux)
     End Sub
 
