@@ -1,0 +1,199 @@
+Option Strict Off
+
+''' <summary>
+''' La feuille de soins sécurisée et sa suite (lot, retour), dans Teltarex que le Pilote mène
+''' jusqu'à l'accueil avec la carte CPS de démonstration lue au démarrage et la carte Vitale de
+''' démonstration (stubs/CpsPkcs11) dans son lecteur. Les tests se suivent dans le même programme.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class FseSecuriseeTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim depot As String = Path.GetFullPath(Path.Combine(TestContext.CurrentContext.TestDirectory, "..", "..", "..", ".."))
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        ' Les boîtes d'envoi et d'arrivée d'un passage précédent ôtées : la base des lots repart de son modèle.
+        Dim bal As String = Path.Combine(Path.GetDirectoryName(Pilote.Dossier()), "transcam", "BAL")
+        If Directory.Exists(bal) Then Directory.Delete(bal, True)
+        p = TeleservicesLpsTests.AccueilAvecLaCarte()
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RetirerLesCartes()
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Nothing)
+        TeleservicesLpsTests.RetirerLaCarte()
+    End Sub
+
+    ' Le mode Sécurisé choisi sur l'onglet Sesam Vitale du patient de la carte, sa consultation
+    ' cotée C : la feuille de soins a le tarif, le taux du régime général et le remboursement ;
+    ' enregistrée, elle est signée (stockage_DES, ses groupes signés, ses groupes STS) et la
+    ' consultation la porte.
+    <Test, Order(1)>
+    Public Sub FeuilleSecuriseeSigneeALEnregistrement()
+        Assert.That(p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C"), [Is].EqualTo("25,00|70|17,50#E|True|True|True|True"), p.Journal())
+    End Sub
+
+    ' Sesam Vitale > « Etat des FSE/DRE » : la feuille signée est listée ; sa ligne cliquée est
+    ' sélectionnée et les boutons suivent la feuille (préparer, télétransmettre, l'annuler).
+    <Test, Order(2)>
+    Public Sub FeuilleListeeEtSelectionnee()
+        Assert.That(p.EtatDesFse(), [Is].EqualTo("1|1|True|True|Annuler la facture"), p.Journal())
+    End Sub
+
+    ' « Préparer les fact. sélectionnées », le code de la carte CPS donné : le lot de la feuille
+    ' (ENVOI_LOT, la feuille dans son lot) et son fichier dans la boîte d'envoi du praticien.
+    <Test, Order(3)>
+    Public Sub LotPrepare()
+        Assert.That(p.LotPrepare("1234"), [Is].EqualTo("1|True|1"), p.Journal())
+    End Sub
+
+    ' L'accusé de réception (ARL) du lot posé dans la boîte d'arrivée (InTMP), « Retraitement des
+    ' fichiers RSP » : le lot et sa feuille acceptés, le fichier rangé dans In.
+    <Test, Order(4)>
+    Public Sub RetourDuLotAccepte()
+        Assert.That(p.RetourDuLot(), [Is].EqualTo("True|True|True|True"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' L'écran « Etat des FSE/DRE » ouvert depuis l'écran Sesam Vitale de l'accueil.
+    Private Function EcranEtatDesFse() As Form
+        RepondreAuxMessages()
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        ' L'action du bouton Sesam Vitale (écran 600) : le bouton, lui, attend le lecteur lu au démarrage.
+        SurLeFil("Sesam Vitale", Function() AppelMenu(600))
+        AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
+        Dim bouton As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_2", True)(0)
+        SurLeFil("clic sur _bouton_2", Function() Cliquer({bouton}))
+        AttendreQue("Etat des FSE/DRE", Function() Ouverte("SignFSE") IsNot Nothing AndAlso CType(Champ(Fenetre("SignFSE"), "ListeFS"), DataGridView).Rows.Count > 0)
+        Return Fenetre("SignFSE")
+    End Function
+
+    ' Rend « lignes listées|lignes sélectionnées|préparer permis|préparer et télétransmettre permis »
+    ' après un clic de la souris sur la première ligne.
+    Public Function EtatDesFse() As String
+        Dim f As Form = EcranEtatDesFse()
+        Return SurLeFil("clic sur la ligne", Function()
+                                                 Dim g As DataGridView = Champ(f, "ListeFS")
+                                                 ' Le clic de la souris au milieu de la deuxième cellule, comme Mono le reçoit.
+                                                 Dim r As Drawing.Rectangle = g.GetCellDisplayRectangle(1, 0, False)
+                                                 Dim souris As New MouseEventArgs(MouseButtons.Left, 1, r.X + r.Width \ 2, r.Y + r.Height \ 2, 0)
+                                                 For Each m As String In {"OnMouseDown", "OnMouseUp"}
+                                                     GetType(Control).GetMethod(m, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(g, New Object() {souris})
+                                                 Next
+                                                 Return g.Rows.Count & "|" & g.SelectedRows.Count & "|" & Champ(f, "bEnvoi").Enabled & "|" & Champ(f, "bTrans").Enabled & "|" & Champ(f, "bDelete").Text
+                                             End Function)
+    End Function
+
+    ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
+    ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
+    Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String) As String
+        ' La carte Vitale lue (Outils > Sésam Vitale > Carte Vitale), puis le dossier de son bénéficiaire.
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("carte Vitale", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_sesam_vitale.PerformClick())))
+        AttendreQue("les bénéficiaires", Function() Ouverte("frmtexte") IsNot Nothing)
+        SurLeFil("fermer", Function()
+                               Noter("Carte Vitale : " & Teleservices.structures_publiques_cartevitale.vitale_presente)
+                               Fenetre("frmtexte").Close()
+                               Return Nothing
+                           End Function)
+        CreerPuisRetrouverPatient(nom, prenom, naissance)
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim fiche As Form = Fenetre("frmfpatient")
+        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
+        AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
+        Dim d As Object = Fenetre("frmiris")
+        SurLeFil("onglet Sesam Vitale", Function()
+                                            d.tabSesam.SelectedIndex = 0
+                                            Return Nothing
+                                        End Function)
+        AttendreQue("le mode sécurisé permis", Function() d.fse_secu.Enabled)
+        ClicJusquAuBout(d.fse_secu)
+        ClicJusquAuBout(d.BRetour)
+        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        Dim c As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("cotation", Function()
+                                 For i As Integer = 0 To c.cnomenclature.Items.Count - 1
+                                     If c.cnomenclature.GetItemText(c.cnomenclature.Items(i)).StartsWith(cotation & " ") Then c.cnomenclature.SelectedIndex = i
+                                 Next
+                                 Return Nothing
+                             End Function)
+        SurLeFil("clic sur b_fse", Function() Cliquer({c.b_fse}))
+        AttendreQue("la feuille de soins", Function() Ouverte("frmfse") IsNot Nothing AndAlso CObj(Fenetre("frmfse")).ss_fse.Visible, 120)
+        Dim f As frmfse = Fenetre("frmfse")
+        Dim lu As String = SurLeFil("acte", Function()
+                                               With ZenveLio.Strfse.facfse.prest(1)
+                                                   Return Format(.baseremb, "0.00") & "|" & .tauxremb & "|" & Format(.rembamo, "0.00")
+                                               End With
+                                           End Function)
+        ' Pas d'accident de droit commun : la case cochée puis décochée répond à la question.
+        SurLeFil("accident", Function()
+                                 For k As Integer = 1 To 2
+                                     GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.accident_droit, New Object() {EventArgs.Empty})
+                                 Next
+                                 Return Nothing
+                             End Function)
+        ClicJusquAuBout(f.retour)
+        AttendreQue("le retour à la consultation", Function() Not enCours.Contains(c.b_fse))
+        ClicJusquAuBout(c.enregistre, 180)
+        Return lu & "#" & SurLeFil("feuille enregistrée", Function()
+                                                               Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+                                                               Dim rs As DAO.Recordset = s.OpenRecordset("select * from stockage_DES order by SDES_CODE desc")
+                                                               Dim code As Integer = rs.Fields("SDES_CODE").Value
+                                                               Dim r As String = rs.Fields("SDES_TYPE_FSE").Value & "|" & CBool(rs.Fields("SDES_FSE_SIGNEE").Value)
+                                                               rs = s.OpenRecordset("select count(*) from stockage_FSE where SFSE_SIGNEE = True and SFSE_CODE_STOCK = " & code)
+                                                               r &= "|" & (rs.Fields(0).Value > 0)
+                                                               rs = s.OpenRecordset("select count(*) from stockage_STS where SSTS_CODE_STOCK = " & code)
+                                                               r &= "|" & (rs.Fields(0).Value > 0)
+                                                               rs = BasCommun.db_consult.OpenRecordset("select num_fse from consult_data where num_patient = " & BasCommun.patient.NumPatient)
+                                                               Return r & "|" & (rs.Fields(0).Value = code)
+                                                           End Function)
+    End Function
+
+    ' Rend « lots|feuille dans le lot|fichiers LOT de la boîte d'envoi » après le clic.
+    Public Function LotPrepare(ByVal code As String) As String
+        Dim f As Form = Fenetre("SignFSE")
+        Dim be As Control = Champ(f, "bEnvoi")
+        SurLeFil("clic sur bEnvoi", Function() Cliquer({be}))
+        ' Le code de la carte CPS demandé pour signer le lot.
+        AttendreQue("le code de la carte", Function() Ouverte("fcodepinFSE") IsNot Nothing, 120)
+        Dim saisie As Form = Fenetre("fcodepinFSE")
+        SurLeFil("code", Function()
+                             Champ(saisie, "Text1").Text = code
+                             Return Cliquer({Champ(saisie, "Command1")})
+                         End Function)
+        AttendreQue("la fin du clic sur bEnvoi", Function() Not enCours.Contains(be), 120)
+        Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+        Dim lot As Integer = Val(SurLeFil("lot", Function() s.OpenRecordset("select max(ENV_CODE) from ENVOI_LOT").Fields(0).Value).ToString())
+        Dim dans As Boolean = SurLeFil("feuille", Function() s.OpenRecordset("select SDES_NO_LOT from stockage_DES order by SDES_CODE desc").Fields(0).Value = lot)
+        Dim bal As String = Path.Combine(Path.GetDirectoryName(Dossier()), "TransCAM", "BAL")
+        Dim n As Integer = If(Directory.Exists(bal), Directory.GetFiles(bal, "LOT*.txt", SearchOption.AllDirectories).Length, 0)
+        Noter("Lot " & lot & " : " & String.Join(" ", If(Directory.Exists(bal), Directory.GetFiles(bal, "*", SearchOption.AllDirectories), New String() {})))
+        Return SurLeFil("lots", Function() s.OpenRecordset("select count(*) from ENVOI_LOT").Fields(0).Value) & "|" & dans & "|" & n
+    End Function
+
+    ' Rend « lot accepté|feuille avec son ARL|feuille acceptée|fichier rangé dans In ».
+    Public Function RetourDuLot() As String
+        Dim sortie As String = Directory.GetFiles(Path.Combine(Path.GetDirectoryName(Dossier()), "transcam", "BAL"), "LOT*.txt", SearchOption.AllDirectories)(0)
+        Dim lot() As String = File.ReadAllLines(sortie)(0).Split(";"c)
+        Dim arrivee As String = Path.Combine(Path.GetDirectoryName(Path.GetDirectoryName(sortie)), "InTMP")
+        Directory.CreateDirectory(arrivee)
+        File.WriteAllText(Path.Combine(arrivee, "ARL000001.txt"), "ARL;1;" & Now.ToString("yyyyMMddHHmm") & vbCrLf &
+                          String.Join(";", lot.Take(5)) & ";" & Now.ToString("yyyyMMddHHmm") & ";;;" & vbCrLf)
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("Retraitement des fichiers RSP", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.RetraitementDesFichiersRSPToolStripMenuItem.PerformClick())))
+        AttendreQue("l'ARL traité", Function() Not File.Exists(Path.Combine(arrivee, "ARL000001.txt")), 120)
+        Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+        Return SurLeFil("lot", Function()
+                                   Dim rs As DAO.Recordset = s.OpenRecordset("select ENV_ACCEPTE from ENVOI_LOT where ENV_CODE = " & Val(lot(4)))
+                                   Dim d As DAO.Recordset = s.OpenRecordset("select SDES_ARL, SDES_ACCEPTEE from stockage_DES where SDES_NO_LOT = " & Val(lot(4)))
+                                   Return CBool(rs.Fields(0).Value) & "|" & CBool(d.Fields(0).Value) & "|" & CBool(d.Fields(1).Value) & "|" & File.Exists(Path.Combine(Path.GetDirectoryName(arrivee), "In", "ARL000001.txt"))
+                               End Function)
+    End Function
+
+End Class
