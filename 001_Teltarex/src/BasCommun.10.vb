@@ -299,7 +299,7 @@ Partial Module BasCommun
         rs.Close()
     End Function
 
-    ' Relit dans Med la carte CPS enregistrée par CompCarteCpsMedecin (titulaire et situation).
+    ' Relit dans Med la carte CPS enregistrée par CompCarteCpsMedecin (titulaire et situation, aussi en Situations(1)).
     Public Sub DecompCarteCpsMedecin(ByVal CarteCps As Object, ByRef Med As TypeMedecin)
         Dim s As String = CStr(RemplaceNull(CarteCps, ""))
         If s = "" Then Exit Sub
@@ -334,6 +334,31 @@ Partial Module BasCommun
             .code_agrement_3 = Teleservices.StringUtil.Extr(p)
             .habilitation_signer_fse = Teleservices.StringUtil.Extr(p)
             .habilitation_signer_lot = Teleservices.StringUtil.Extr(p)
+            ' The stored situation is also the file's situation 1, which TexteCps lists.
+            ReDim .Situations(1)
+            With .Situations(1)
+                .num_situation_ps = Med.num_situation_ps
+                .mode_exercice = Med.mode_exercice
+                .statut_exercice = Med.statut_exercice
+                .secteur_activite = Med.secteur_activite
+                .type_identification_structure = Med.type_identification_structure
+                .num_identification_structure = Med.num_identification_structure
+                .cle_num_identification_structure = Med.cle_num_identification_structure
+                .raison_sociale_structure = Med.raison_sociale_structure
+                .num_identification_ps = Med.num_identification_ps
+                .cle_num_identification_ps = Med.cle_num_identification_ps
+                .num_identification_ps_remplacant = Med.num_identification_ps_remplacant
+                .cle_num_identification_remplacant = Med.cle_num_identification_remplacant
+                .code_convention = Med.code_convention
+                .code_specialite = Med.code_specialite
+                .code_zone_tarif = Med.code_zone_tarif
+                .code_zone_ik = Med.code_zone_ik
+                .code_agrement_1 = Med.code_agrement_1
+                .code_agrement_2 = Med.code_agrement_2
+                .code_agrement_3 = Med.code_agrement_3
+                .habilitation_signer_fse = Med.habilitation_signer_fse
+                .habilitation_signer_lot = Med.habilitation_signer_lot
+            End With
         End With
     End Sub
 

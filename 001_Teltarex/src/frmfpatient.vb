@@ -205,6 +205,8 @@ Partial Friend Class frmfpatient
     ''' </summary>
     Public Sub ModifDansEcranIris(ByVal Onglet As String, Optional ByVal FlgEnregistre As Boolean = True)
         If FlgEnregistre AndAlso enregistre.Enabled Then maj_enr()
+        ' Le bénéficiaire de la carte Vitale lue que l'état civil du dossier désigne.
+        choisirBeneficiaireDuDossier(n_data)
         frmiris.NomOnglet = Onglet
         AffichageFrm(frmiris, Nothing, False)
         If Me.Visible Then maj_ecran()

@@ -44,6 +44,21 @@ Partial Module ssv_ecrans
     Private co As Integer
 
     ''' <summary>
+    ''' With the Vitale card read, benec becomes the card's beneficiary of file NumPatient: the one
+    ''' whose name, first name and birth date find the file (rechercher_patient_vitale, the library's
+    ''' look-up of a card's file). It stays as it was when none does.
+    ''' </summary>
+    Public Sub choisirBeneficiaireDuDossier(ByVal NumPatient As Integer)
+        If Not vitale_presente Then Exit Sub
+        Dim tbDossier As DAO.Recordset = tbPatient
+        For i As Short = 1 To interface_entree_vitale.getListBeneficiairesVitale().Count
+            If structures_publiques_librairie.interface_librairie.rechercher_patient_vitale(i) AndAlso tbPatient.Fields("num").Value = NumPatient Then benec = i
+            tbPatient.Close()
+        Next
+        tbPatient = tbDossier
+    End Sub
+
+    ''' <summary>
     ''' Opens or creates a patient file and returns its number. 0 creates a new file, and 1 is the
     ''' placeholder record meaning no patient, so every step guarded by "&gt; 1" is skipped for it.
     ''' </summary>
@@ -171,6 +186,7 @@ Partial Module ssv_ecrans
             Call SqlAjout("impaye", calcul_impaye_perso(NumPatient), False)
 
             If vitale_presente Then
+                choisirBeneficiaireDuDossier(NumPatient)
                 facfse.ident.code_piece_justificative = 4
                 Dim Cartvital2 As New cartevitale
                 decomp_patient(tbPatient.Fields("ssv").Value, Cartvital2, preferencesPatient)

@@ -7,7 +7,8 @@ CREATE TABLE "parametres" ("nom" TEXT(50) COLLATE NOCASE, "valeur" TEXT(255) COL
 CREATE UNIQUE INDEX "parametres.nom" ON "parametres" ("nom");
 
 -- The practitioners known to the library (a CPS read adds its situation). The first row is the
--- demonstration doctor of 001 (medecin_base num 100), loaded by name at the demo login.
+-- demonstration doctor of 001 (medecin_base num 100), loaded by name at the demo login, as his card
+-- (stubs/CpsPkcs11/carte-cps-demo.p12) reads: its billing identification is what Infos SSV shows.
 CREATE TABLE "praticien" ("IdPS" INTEGER PRIMARY KEY AUTOINCREMENT, "nomps" TEXT(50) COLLATE NOCASE, "prenomps" TEXT(50) COLLATE NOCASE,
   "password" TEXT(50) COLLATE NOCASE, "codecivilite" TEXT(2) COLLATE NOCASE, "typcarteps" TEXT(2) COLLATE NOCASE,
   "typidentnat" TEXT(1) COLLATE NOCASE, "noidentnat" TEXT(11) COLLATE NOCASE, "cleidentnat" TEXT(1) COLLATE NOCASE,
@@ -26,10 +27,11 @@ CREATE TABLE "praticien" ("IdPS" INTEGER PRIMARY KEY AUTOINCREMENT, "nomps" TEXT
   "gestionCCAM" BIT, "gestionNGAP" BIT, "gestionExecutant" BIT, "utilisationSTS" BIT, "STSassistanceAuto" BIT,
   "STSaffichageinformation" BIT, "traiterretours" BIT DEFAULT 0);
 CREATE INDEX "praticien.nomps" ON "praticien" ("nomps");
-INSERT INTO praticien (IdPS, nomps, prenomps, password, codecivilite, typcarteps, typidentnat, noidentnat, numerosituation,
-  modeexercice, statutexercice, secteuractivite, typidentfacps, noidentfac, codconventionnel, specialite, zonetarifaire, zoneik,
-  agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination)
-  VALUES (1, 'DEMONSTRATION', 'Docteur', '', '', '0', '8', '', 1, '0', '1', '31', 0, '', '1', '01', '00', '00', '0', '0', '0', '1', '1', 751, 'N');
+INSERT INTO praticien (IdPS, nomps, prenomps, password, codecivilite, typcarteps, typidentnat, noidentnat, cleidentnat, numerosituation,
+  modeexercice, statutexercice, secteuractivite, typidentstruc, noidentstruc, raisonsocstruc, typidentfacps, noidentfac, cleidentfac,
+  codconventionnel, specialite, zonetarifaire, zoneik, agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination)
+  VALUES (1, 'DEMONSTRATION', 'Docteur', '', '', '0', '8', '99700000001', '1', 1, '0', '1', '31', '4', '991000013', 'CABINET DE DEMONSTRATION',
+  0, '99100001', '3', '1', '01', '00', '00', '0', '0', '0', '1', '1', 751, 'N');
 -- The cards of basecom's other demonstration doctors (200 to 600), each chosen by his billing number
 -- (chargeCPSManuelle) and matched back to him by his name.
 INSERT INTO praticien (nomps, prenomps, password, codecivilite, typcarteps, typidentnat, noidentnat, numerosituation,

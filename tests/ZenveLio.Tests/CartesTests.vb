@@ -93,6 +93,14 @@ Public Class CartesTests
         Assert.Contains("[STS]     Version module : 0400", infos)
     End Sub
 
+    ' "Infos SSV" with no card read: the template doctor, loaded by name as the demonstration's
+    ' login loads him (chargeCPSManuelle), has his billing identification (no error box).
+    <Test, Timeout(60000)>
+    Public Sub LesInfosSsvSansCarte()
+        Assert.IsTrue(Interface_entree_cps.chargeCPSManuelle("DEMONSTRATION", ""))
+        Assert.Contains("[BAL] Identification de facturation : 99100001", Interface_entree_librairie.getInfos())
+    End Sub
+
     ' The Vitale card read for the FSE (interface_entree_vitale.lectureCarteVitale, the CPS read):
     ' the insured and his two beneficiaries, the card present, the child's mutual insurer.
     <Test>
