@@ -161,6 +161,18 @@ Public Class DmpAvecLaCarteTests
         Assert.That(p.VerifierINSSansDialogue(), Does.Contain("Aucun INS stocké"), p.Journal())
     End Sub
 
+    ' La patiente retrouvée et son VSM déposé, une lettre de Documents > Courriers déposée par « Maj
+    ' DMP » : Rechercher Documents DMP la liste avec le VSM, la liste des DMP accédés a la patiente,
+    ' le tableau de bord des échanges compte les trois dépôts (deux VSM, la lettre).
+    <Test, Order(6)>
+    Public Sub CourrierDeposeListeEtCompte()
+        Assert.That(p.EnvoyerVsmDmp("MARTIN", "JEANNE", "12/03/1975"), Does.Contain("Document Envoyé avec Succès"), p.Journal())
+        Assert.That(p.CourrierVersDmp(), Does.Contain("Document Envoyé avec Succès"), p.Journal())
+        Assert.That(p.DocumentsDuDmp(), Does.Contain("|Lettre|").And.Contain("|SYNTH|"), p.Journal())
+        Assert.That(p.PatientsDesDmpAccedes(), Does.Contain("MARTIN|JEANNE|"), p.Journal())
+        Assert.That(p.DepotsDuTableauDeBord(), [Is].EqualTo(3), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -225,6 +237,77 @@ Partial Public Class Pilote
         MenuINS("VérifierINSToolStripMenuItem")
         AttendreQue("le message", Function() Journal().IndexOf("Message", avant) >= 0 OrElse Application.OpenForms.Cast(Of Form)().Any(Function(g) g.Visible And g.Text = "Vérification de l'INS"))
         Return Journal().Substring(avant)
+    End Function
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Une lettre écrite à un correspondant fait par les boutons, choisie dans la liste (le bouton
+    ' « Courrier envoyé » pris au clavier la remplit), puis « Maj DMP » et « Envoyer le document » :
+    ' rend le journal depuis l'envoi, revenu de l'écran.
+    Public Function CourrierVersDmp() As String
+        Courrier("Cardiologie", "DURAND", "Lettre", "Cher confrère, voici le bilan.")
+        Dim f As frmcourrier = Fenetre("frmcourrier")
+        SurLeFil("la lettre", Function()
+                                  f.b_courrier_envoye.Focus()
+                                  f.lcourrier.SelectedIndex = f.lcourrier.Items.Count - 1
+                                  Return Nothing
+                              End Function)
+        Dim avant As Integer = Journal().Length
+        Poster(f.btEnvoyerDMP)
+        AttendreQue("l'envoi", Function() Ouverte("frmNouveauDocumentDmp") IsNot Nothing)
+        Poster(Fenetre("frmNouveauDocumentDmp").Controls.Find("btEnvoyer", True)(0))
+        AttendreQue("le dépôt", Function() Journal().IndexOf("Document Envoyé", avant) >= 0 OrElse Journal().IndexOf("Erreur", avant) >= 0 OrElse Arrete(), 120)
+        ClicJusquAuBout(f.retour)
+        Return Journal().Substring(avant)
+    End Function
+
+    ' Rechercher Documents DMP, la recherche lancée : rend les lignes listées.
+    Public Function DocumentsDuDmp() As String
+        MenuINS("RechercherDocumentsDMPToolStripMenuItem")
+        AttendreQue("la recherche", Function() Ouverte("RechercheDocumentsDMP") IsNot Nothing)
+        Dim r As Form = Fenetre("RechercheDocumentsDMP")
+        ClicJusquAuBout(r.Controls.Find("btRecherche", True)(0))
+        Dim lv As ListView = r.Controls.Find("ListView1", True)(0)
+        Dim s As String = CStr(SurLeFil("les lignes", Function() String.Join(vbLf, lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text))))))
+        SurLeFil("fermer", Function()
+                               r.Close()
+                               Return Nothing
+                           End Function)
+        Return s
+    End Function
+
+    ' Liste des DMP accédés : rend ses lignes.
+    Public Function PatientsDesDmpAccedes() As String
+        Dim mdi As Form = Fenetre("FrmMdi")
+        SurLeFil("menu", Function() mdi.BeginInvoke(New MethodInvoker(Sub() EntreeDeMenu("ListeDesDMPAccédésDansLesDerniersMoisToolStripMenuItem1").PerformClick())))
+        Dim liste As Form = Nothing
+        AttendreQue("la liste des DMP", Function()
+                                             liste = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) TypeOf f Is DMP.ListeDerniersPatientsDMP AndAlso f.Visible)
+                                             Return liste IsNot Nothing
+                                         End Function)
+        Dim lv As ListView = liste.Controls.OfType(Of ListView)().First()
+        Dim s As String = CStr(SurLeFil("les lignes", Function() String.Join(vbLf, lv.Items.Cast(Of ListViewItem)().Select(Function(i) String.Join("|", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(x) x.Text))))))
+        SurLeFil("fermer", Function()
+                               liste.Close()
+                               Return Nothing
+                           End Function)
+        Return s
+    End Function
+
+    ' Le tableau de bord des échanges : rend le nombre de dépôts dans le DMP.
+    Public Function DepotsDuTableauDeBord() As Integer
+        MenuINS("TableauDeBordToolStripMenuItemToolStripMenuItem")
+        AttendreQue("le tableau de bord", Function() Ouverte("TableauDeBordTeltarex") IsNot Nothing)
+        Dim t As Form = Fenetre("TableauDeBordTeltarex")
+        Dim lv As ListView = t.Controls.Find("ltableau", True)(0)
+        Dim s As String = CStr(SurLeFil("dépôts", Function() lv.Items.Cast(Of ListViewItem)().First(Function(i) i.Text = "Dépôts dans le DMP").SubItems(1).Text))
+        SurLeFil("fermer", Function()
+                               t.Close()
+                               Return Nothing
+                           End Function)
+        Return CInt(Val(s))
     End Function
 
 End Class
