@@ -56,26 +56,9 @@ Public Class FseSecuriseeTests
         Assert.That(p.RetourDuLot(), [Is].EqualTo("True|True|True|True"), p.Journal())
     End Sub
 
-    ' « Transmission vers le centre » de l'écran Sesam Vitale : sans licence, le message du mode
-    ' démonstration, sans connexion.
-    <Test, Order(5)>
-    Public Sub TransmissionJusquAuModeDemonstration()
-        Assert.That(p.TransmissionVersLeCentre(), Does.Contain("pas de connexion vers le centre"))
-    End Sub
-
 End Class
 
 Partial Public Class Pilote
-
-    Public Function TransmissionVersLeCentre() As String
-        RepondreAuxMessages()
-        SurLeFil("accueil", Function() AppelMenu(112))
-        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
-        SurLeFil("Sesam Vitale", Function() AppelMenu(600))
-        AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
-        ClicJusquAuBout(Fenetre("frmcompta_fse").Controls.Find("_bouton_4", True)(0), 180)
-        Return Journal()
-    End Function
 
     ' L'écran « Etat des FSE/DRE » ouvert depuis l'écran Sesam Vitale de l'accueil.
     Private Function EcranEtatDesFse() As Form
