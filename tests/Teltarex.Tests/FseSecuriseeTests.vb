@@ -51,7 +51,14 @@ Public Class FseSecuriseeTests
 
     ' L'accusé de réception (ARL) du lot posé dans la boîte d'arrivée (InTMP), « Retraitement des
     ' fichiers RSP » : le lot et sa feuille acceptés, le fichier rangé dans In.
+    ' « Transmission vers le centre » de l'écran Sesam Vitale, l'état des FSE fermé : sans licence,
+    ' le message du mode démonstration, sans connexion.
     <Test, Order(4)>
+    Public Sub TransmissionJusquAuModeDemonstration()
+        Assert.That(p.TransmissionVersLeCentre(), Does.Contain("pas de connexion vers le centre").And.Not.Contain("impossible"))
+    End Sub
+
+    <Test, Order(5)>
     Public Sub RetourDuLotAccepte()
         Assert.That(p.RetourDuLot(), [Is].EqualTo("True|True|True|True"), p.Journal())
     End Sub
@@ -59,6 +66,25 @@ Public Class FseSecuriseeTests
 End Class
 
 Partial Public Class Pilote
+
+    Public Function TransmissionVersLeCentre() As String
+        RepondreAuxMessages()
+        Dim s As Form = Ouverte("SignFSE")
+        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        AttendreQue("l'écran Sesam Vitale", Function() FenetreActive() = "frmcompta_fse")
+        Dim b As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_4", True)(0)
+        SurLeFil("clic sur _bouton_4", Function() Cliquer({b}))
+        ' Le code de la carte CPS, s'il est demandé pour signer un lot.
+        AttendreQue("la fin de la transmission", Function()
+                                                     Dim c As Object = Ouverte("frmcodecps")
+                                                     If c IsNot Nothing AndAlso c.Visible AndAlso c.code.Text = "" Then
+                                                         c.code.Text = "1234"
+                                                         Cliquer({c.ok})
+                                                     End If
+                                                     Return Not enCours.Contains(b)
+                                                 End Function, 180)
+        Return Journal()
+    End Function
 
     ' L'écran « Etat des FSE/DRE » ouvert depuis l'écran Sesam Vitale de l'accueil.
     Private Function EcranEtatDesFse() As Form
