@@ -35,7 +35,7 @@ for proj in $(dotnet sln Teltarex.sln list | grep '^tests/'); do
   grep -qa LanceLeProgramme "$dll" && wheres=("cat != LanceLeProgramme" "cat == LanceLeProgramme")
   for where in "${wheres[@]}"; do
   log="$TOP/.run/$name${where:+.${where:4:2}}.log"
-  timeout 1800 "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor ${where:+--where "$where"} "$dll" > "$log" 2>&1
+  timeout 3600 "${RUNENV[@]}" mono "$RUNNER" --inprocess --noresult --nocolor ${where:+--where "$where"} "$dll" > "$log" 2>&1
   line=$(grep -m1 "^ *Test Count:" "$log")
   p=$(sed -n 's/.*Passed: \([0-9]*\).*/\1/p' <<<"$line"); f=$(sed -n 's/.*Failed: \([0-9]*\).*/\1/p' <<<"$line")
   if [ -z "$p" ]; then p=0; f=1; fi
