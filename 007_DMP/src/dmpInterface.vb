@@ -454,6 +454,8 @@ Public Module dmpInterface
             MessageBox.Show("Impossible d'appeler le DMP : patient invalide ou carte CPS absente!")
             Exit Sub
         End If
+        ' The NIR read when the file was opened is refreshed with the INS found since.
+        Dim okinsc = dmp.recupererINSC()
 
         If nir Is Nothing Then
             MessageBox.Show("Impossible d'appeler le DMP : Numero de sécurité sociale non défini pour ce patient!")
@@ -472,7 +474,6 @@ Public Module dmpInterface
             dmp.estNouveauPatient = False
         End If
 
-        Dim okinsc = dmp.recupererINSC()
         If okinsc = False Then Exit Sub
         envoyerDocumentDMP_Interne(titreDocument, documentPath, idTableDocument, idDocumentDansTable, False, "", typeDocument)
 

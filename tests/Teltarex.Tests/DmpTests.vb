@@ -161,13 +161,27 @@ Public Class DmpAvecLaCarteTests
         Assert.That(p.VerifierINSSansDialogue(), Does.Contain("Aucun INS stocké"), p.Journal())
     End Sub
 
-    ' La patiente retrouvée et son VSM déposé, une lettre de Documents > Courriers déposée par « Maj
-    ' DMP » : Rechercher Documents DMP la liste avec le VSM, la liste des DMP accédés a la patiente,
-    ' le tableau de bord des échanges compte les trois dépôts (deux VSM, la lettre).
+    ' Un patient (sexe masculin, comme la plateforme de l'INS le connaît) et son VSM déposé : la
+    ' liste des DMP accédés a les deux patients.
     <Test, Order(6)>
-    Public Sub CourrierDeposeListeEtCompte()
-        Assert.That(p.EnvoyerVsmDmp("MARTIN", "JEANNE", "12/03/1975"), Does.Contain("Document Envoyé avec Succès"), p.Journal())
+    Public Sub DeuxPatientsDesDmpAccedes()
+        Assert.That(p.EnvoyerVsmDmp("PETIT", "LOUIS", "14/11/1986", True), Does.Contain("Document Envoyé avec Succès"), p.Journal())
+        Assert.That(p.PatientsDesDmpAccedes(), Does.Contain("MARTIN|JEANNE|").And.Contain("PETIT|LOUIS|"), p.Journal())
+    End Sub
+
+    ' Un nouveau dossier, son INS trouvé, puis tout de suite « Maj DMP » d'une lettre : le NIR est
+    ' celui de l'INS, la lettre est déposée.
+    <Test, Order(7)>
+    Public Sub CourrierApresINS()
+        p.InterrogerINS("MARTIN", "JEANNE", "12/03/1975", True)
         Assert.That(p.CourrierVersDmp(), Does.Contain("Document Envoyé avec Succès"), p.Journal())
+    End Sub
+
+    ' La lettre de Documents > Courriers déposée par « Maj DMP » (test d'avant) : Rechercher
+    ' Documents DMP la liste avec le VSM, la liste des DMP accédés a la patiente, le tableau de bord
+    ' des échanges compte les trois dépôts (deux VSM, la lettre).
+    <Test, Order(8)>
+    Public Sub CourrierDeposeListeEtCompte()
         Assert.That(p.DocumentsDuDmp(), Does.Contain("|Lettre|").And.Contain("|SYNTH|"), p.Journal())
         Assert.That(p.PatientsDesDmpAccedes(), Does.Contain("MARTIN|JEANNE|"), p.Journal())
         Assert.That(p.DepotsDuTableauDeBord(), [Is].EqualTo(3), p.Journal())
@@ -179,12 +193,12 @@ Partial Public Class Pilote
 
     ' Le DMP activé, la simulation en marche, une patiente faite et son INS trouvé, puis Vers DMP
     ' Patient, le téléphone du cabinet donné quand il est demandé : rend le journal depuis le menu.
-    Public Function EnvoyerVsmDmp(ByVal nom As String, ByVal prenom As String, ByVal naissance As String) As String
+    Public Function EnvoyerVsmDmp(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, Optional ByVal masculin As Boolean = False) As String
         SurLeFil("DMP activé", Function() EcritureFichierIni(1, "logiciel", "activationDMP"))
         If Not CBool(SurLeFil("simulation", Function() Medecin.flg_cps)) Then MenuINS("menu_aide_simu")
-        InterrogerINS(nom, prenom, naissance, True)
+        InterrogerINS(nom, prenom, naissance, True, masculin)
         SurLeFil("le praticien du modèle", Function()
-                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1")
+                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1 AND idps <> " & Teleservices.structures_publiques_cps.identtableprat)
                                                 Return Nothing
                                             End Function)
         Dim avant As Integer = Journal().Length

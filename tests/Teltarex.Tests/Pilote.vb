@@ -102,6 +102,7 @@ Public Class Pilote
     ' Le dossier d'un patient fait à l'écran depuis l'accueil, puis retrouvé par son nom.
     Private etape As Integer
     Private patientNom, patientPrenom, patientNaissance As String
+    Private patientMasculin As Boolean
     Private numCree, numRetrouve As Integer
     Private listeTrouvee, nomAffiche As String
 
@@ -109,8 +110,8 @@ Public Class Pilote
     ''' Depuis l'accueil : bouton Patient, « Nouveau patient », l'état civil saisi et enregistré ;
     ''' puis « Rechercher », le début du nom tapé, le patient choisi dans la liste.
     ''' </summary>
-    Public Sub CreerPuisRetrouverPatient(ByVal nom As String, ByVal prenom As String, ByVal naissance As String)
-        patientNom = nom : patientPrenom = prenom : patientNaissance = naissance
+    Public Sub CreerPuisRetrouverPatient(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, Optional ByVal masculin As Boolean = False)
+        patientNom = nom : patientPrenom = prenom : patientNaissance = naissance : patientMasculin = masculin
         etape = 1
     End Sub
 
@@ -161,7 +162,7 @@ Public Class Pilote
                 Champ(p, "nom").Text = patientNom
                 Champ(p, "prenom").Text = patientPrenom
                 Champ(p, "date_nais").Text = patientNaissance
-                CType(Champ(p, "_sexe_1"), RadioButton).Checked = True
+                CType(Champ(p, If(patientMasculin, "_sexe_0", "_sexe_1")), RadioButton).Checked = True
                 Noter("Etat civil du dossier " & n & " : enregistrer")
                 Cliquer({Champ(p, "enregistre")})
                 etape = 4

@@ -132,12 +132,12 @@ Partial Public Class Pilote
 
     ' Un patient fait à l'écran, puis Administratif > Fonction INS > Interroger INS et OK : rend le
     ' texte de l'identité trouvée (ou du message) et l'INS gardé dans StatutINS.
-    Public Function InterrogerINS(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal trouve As Boolean) As String()
+    Public Function InterrogerINS(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal trouve As Boolean, Optional ByVal masculin As Boolean = False) As String()
         If FenetreActive() <> "frmmenu" Then
             SurLeFil("l'accueil", Function() AppelMenu(112))
             AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
         End If
-        CreerPuisRetrouverPatient(nom, prenom, naissance)
+        CreerPuisRetrouverPatient(nom, prenom, naissance, masculin)
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
         Dim avant As Integer = Journal().Length
         MenuINS("InterrogerINSToolStripMenuItem")
