@@ -56,9 +56,9 @@ Partial Public Class Pilote
         SurLeFil("DMP activé", Function() EcritureFichierIni(1, "logiciel", "activationDMP"))
         If Not CBool(SurLeFil("simulation", Function() Medecin.flg_cps)) Then MenuINS("menu_aide_simu")
         InterrogerINS(nom, prenom, naissance, True)
-        ' Le praticien du modèle sans clé de facturation, comme le modèle le livre, avant celui de la carte.
+        ' Le praticien 1 sans clé de facturation avant celui de la carte, quand il n'est pas celui-ci.
         SurLeFil("le praticien du modèle", Function()
-                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1")
+                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1 AND idps <> " & Teleservices.structures_publiques_cps.identtableprat)
                                                 Return Nothing
                                             End Function)
         Dim avant As Integer = Journal().Length
