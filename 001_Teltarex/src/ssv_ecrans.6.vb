@@ -75,6 +75,8 @@ Partial Module ssv_ecrans
         Dim NumPatient As Integer
         NumPatient = NumPatientAInitialiser
         nouveauPatient = True
+        ' La consultation en cours est celle du patient d'avant : le dossier d'un autre patient n'en a pas encore.
+        If NumPatient <> patient.NumPatient Then num_consult = 0
 
 
         Dim msg As String

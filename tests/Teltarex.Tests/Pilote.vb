@@ -181,7 +181,8 @@ Public Class Pilote
                 listeTrouvee = String.Join(" / ", l)
                 Noter("Recherche « " & Left(patientNom, 4) & " » : " & listeTrouvee)
                 For i As Integer = 0 To lnom.Items.Count - 1
-                    If lnom.GetItemText(lnom.Items(i)).StartsWith(patientNom & " ") Then lnom.SelectedIndex = i
+                    ' Le dossier du même nom et prénom gardé, s'il est déjà pris.
+                    If lnom.GetItemText(lnom.Items(i)).StartsWith(patientNom & " ") AndAlso Not lnom.GetItemText(lnom.SelectedItem).StartsWith(patientNom & " " & patientPrenom & " ", StringComparison.OrdinalIgnoreCase) Then lnom.SelectedIndex = i
                 Next
                 Cliquer({Champ(r, "ok")})
                 etape = 6
