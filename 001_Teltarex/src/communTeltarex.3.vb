@@ -77,6 +77,8 @@ Partial Module communTeltarex
         ' Reached when no match was found or the user chose to create a new consultation.
         If num_consult <= 0 Then
             FlgCreationConsult = True
+            ' La nouvelle consultation n'a pas encore de feuille de soins enregistrée.
+            structuresGeneralesTeltarexTranscam.enr_fse = 0
             If flg_demo Then
                 ' The demo version allows at most 500 consultation records, and FinPgm ends the
                 ' program once that is exceeded.

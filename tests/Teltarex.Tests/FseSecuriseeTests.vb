@@ -35,30 +35,38 @@ Public Class FseSecuriseeTests
         Assert.That(p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C"), [Is].EqualTo("25,00|70|17,50#E|True|True|True|True"), p.Journal())
     End Sub
 
-    ' Sesam Vitale > « Etat des FSE/DRE » : la feuille signée est listée ; sa ligne cliquée est
-    ' sélectionnée et les boutons suivent la feuille (préparer, télétransmettre, l'annuler).
+    ' L'enfant de la carte sur son propre dossier : sa feuille, signée et portée par sa consultation,
+    ' est la sienne (son nom, sa date de naissance, son rang et sa qualité d'enfant signés).
     <Test, Order(2)>
-    Public Sub FeuilleListeeEtSelectionnee()
-        Assert.That(p.EtatDesFse(), [Is].EqualTo("1|1|True|True|Annuler la facture"), p.Journal())
+    Public Sub FeuilleDeLEnfantSigneeASonNom()
+        Assert.That(p.FeuilleSecurisee("VITALE", "Lucie", "02/06/2012", "C"), [Is].EqualTo("25,00|70|17,50#E|True|True|True|True"), p.Journal())
+        Assert.That(p.BeneficiaireDeLaFeuille(), [Is].EqualTo("VITALE|LUCIE|True"), p.Journal())
     End Sub
 
-    ' « Préparer les fact. sélectionnées », le code de la carte CPS donné : le lot de la feuille
-    ' (ENVOI_LOT, la feuille dans son lot) et son fichier dans la boîte d'envoi du praticien.
+    ' Sesam Vitale > « Etat des FSE/DRE » : les deux feuilles signées sont listées ; la ligne cliquée est
+    ' sélectionnée et les boutons suivent la feuille (préparer, télétransmettre, l'annuler).
     <Test, Order(3)>
+    Public Sub FeuilleListeeEtSelectionnee()
+        Assert.That(p.EtatDesFse(), [Is].EqualTo("2|1|True|True|Annuler la facture"), p.Journal())
+    End Sub
+
+    ' « Préparer les fact. sélectionnées », le code de la carte CPS donné : le lot des deux feuilles
+    ' (ENVOI_LOT, les feuilles dans leur lot) et son fichier dans la boîte d'envoi du praticien.
+    <Test, Order(4)>
     Public Sub LotPrepare()
-        Assert.That(p.LotPrepare("1234"), [Is].EqualTo("1|True|1"), p.Journal())
+        Assert.That(p.LotPrepare("1234"), [Is].EqualTo("1|2|1"), p.Journal())
     End Sub
 
     ' L'accusé de réception (ARL) du lot posé dans la boîte d'arrivée (InTMP), « Retraitement des
     ' fichiers RSP » : le lot et sa feuille acceptés, le fichier rangé dans In.
     ' « Transmission vers le centre » de l'écran Sesam Vitale, l'état des FSE fermé : sans licence,
     ' le message du mode démonstration, sans connexion.
-    <Test, Order(4)>
+    <Test, Order(5)>
     Public Sub TransmissionJusquAuModeDemonstration()
         Assert.That(p.TransmissionVersLeCentre(), Does.Contain("pas de connexion vers le centre").And.Not.Contain("impossible"))
     End Sub
 
-    <Test, Order(5)>
+    <Test, Order(6)>
     Public Sub RetourDuLotAccepte()
         Assert.That(p.RetourDuLot(), [Is].EqualTo("True|True|True|True"), p.Journal())
     End Sub
@@ -119,7 +127,10 @@ Partial Public Class Pilote
     ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
     ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
     Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String) As String
-        ' La carte Vitale lue (Outils > Sésam Vitale > Carte Vitale), puis le dossier de son bénéficiaire.
+        ' L'accueil, puis la carte Vitale lue (Outils > Sésam Vitale > Carte Vitale) et le dossier de son bénéficiaire.
+        RepondreAuxMessages()
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
         Dim mdi As FrmMdi = Fenetre("FrmMdi")
         SurLeFil("carte Vitale", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_sesam_vitale.PerformClick())))
         AttendreQue("les bénéficiaires", Function() Ouverte("frmtexte") IsNot Nothing)
@@ -181,7 +192,24 @@ Partial Public Class Pilote
                                                            End Function)
     End Function
 
-    ' Rend « lots|feuille dans le lot|fichiers LOT de la boîte d'envoi » après le clic.
+    ' Rend « nom|prénom|naissance, rang et qualité d'enfant signés » de la dernière feuille.
+    Public Function BeneficiaireDeLaFeuille() As String
+        Return SurLeFil("bénéficiaire de la feuille", Function()
+                                                          Dim s As DAO.Database = ZenveLio.accesbd32.bdd
+                                                          Dim rs As DAO.Recordset = s.OpenRecordset("select * from stockage_DES order by SDES_CODE desc")
+                                                          Dim r As String = rs.Fields("SDES_NOMPATIENT").Value & "|" & rs.Fields("SDES_PRENOMPATIENT").Value
+                                                          Dim g As String = ""
+                                                          Dim b As DAO.Recordset = s.OpenRecordset("select SFSE_SSVBLOC from stockage_FSE where SFSE_SIGNEE = True and SFSE_CODE_STOCK = " & rs.Fields("SDES_CODE").Value)
+                                                          Do Until b.EOF
+                                                              g &= Text.Encoding.Default.GetString(Convert.FromBase64String(CStr(b.Fields(0).Value).Split({"<#F>"}, StringSplitOptions.None)(5)))
+                                                              b.MoveNext()
+                                                          Loop
+                                                          ' Le groupe du bénéficiaire (001130) : naissance, rang, qualité.
+                                                          Return r & "|" & g.Contains("201206020000<#F>1<#F>06<#F>")
+                                                      End Function)
+    End Function
+
+    ' Rend « lots|feuilles dans le lot|fichiers LOT de la boîte d'envoi » après le clic.
     Public Function LotPrepare(ByVal code As String) As String
         Dim f As Form = Fenetre("SignFSE")
         Dim be As Control = Champ(f, "bEnvoi")
@@ -196,7 +224,7 @@ Partial Public Class Pilote
         AttendreQue("la fin du clic sur bEnvoi", Function() Not enCours.Contains(be), 120)
         Dim s As DAO.Database = ZenveLio.accesbd32.bdd
         Dim lot As Integer = Val(SurLeFil("lot", Function() s.OpenRecordset("select max(ENV_CODE) from ENVOI_LOT").Fields(0).Value).ToString())
-        Dim dans As Boolean = SurLeFil("feuille", Function() s.OpenRecordset("select SDES_NO_LOT from stockage_DES order by SDES_CODE desc").Fields(0).Value = lot)
+        Dim dans As Integer = SurLeFil("feuilles", Function() s.OpenRecordset("select count(*) from stockage_DES where SDES_NO_LOT = " & lot).Fields(0).Value)
         Dim bal As String = Path.Combine(Path.GetDirectoryName(Dossier()), "TransCAM", "BAL")
         Dim n As Integer = If(Directory.Exists(bal), Directory.GetFiles(bal, "LOT*.txt", SearchOption.AllDirectories).Length, 0)
         Noter("Lot " & lot & " : " & String.Join(" ", If(Directory.Exists(bal), Directory.GetFiles(bal, "*", SearchOption.AllDirectories), New String() {})))
