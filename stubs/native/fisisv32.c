@@ -790,13 +790,14 @@ EXPORT int64_t FISISV_ZLIB_Decompresser_GZIP(const char *fichier)
 /* The versions of the referential (block 3600: referential, CCAM base, date
    of the practice's changes, variant, comment, revision, software) and of
    the tariff modules (one block 3780 a module: identifier, version, tables'
-   version, variant, comment). The referential holds no act and no change. */
+   version, variant, comment). The referential holds the acts of its file
+   (below) and no change. */
 EXPORT int FISISV_SRT_LireVersion(void)
 {
     if (!lib_ok) return LIB_NON_INITIALISEE;
     sortie_vider();
     if (!srt_ok) return SRT_ABSENT;
-    sortie_bloc(3600, 7, (const char *[]){ SRT_VERSION_REFERENTIEL, "0000", "", "00", "Référentiel sans acte", "00", SRT_VERSION_LOGICIEL });
+    sortie_bloc(3600, 7, (const char *[]){ SRT_VERSION_REFERENTIEL, "0000", "", "00", "Référentiel de démonstration", "00", SRT_VERSION_LOGICIEL });
     return 0;
 }
 
@@ -811,16 +812,55 @@ EXPORT int FISISV_STS_LireVersion(void)
 
 /* The referential (SRT) as the consultation's act checks call it: an input
    zone opened, filled with groups, then a datum consulted or a rule applied.
-   The stand-in's referential holds no rows: a datum asked for is found with
-   no record, a rule applied finds no breach, and no result block is left to
-   fetch. */
+   Its acts are those of referentiel-ccam.txt beside this library (one act a
+   line: code;chapters from the root, parted by " / ";short label;label;
+   notes;keywords parted by spaces;grouping code;price in hundredths;first day
+   (AAAAMMJJ); "#" opens a comment). For the act that the zone's group 3100,
+   3101 or 3102 names (its first field), these data are found: its chapters
+   from the deepest (CCAM-16a: their count, then each), its short label
+   (CCAM-7), its label (CCAM-8) and its notes (CCAM-11), each in a block 3112
+   (a text); that it exists (CCAM-1: "O") in a block 3116 (a yes or no); its
+   first and last day (CCAM-18, CCAM-19: none) in a block 3113
+   (a date); its price in hundredths (CCAM-37) in a block 3117 (an amount);
+   its grouping code (CCAM-42) in a block 3118 (a code). With no act, the
+   list of keywords (TB21-1: their count, then each, block 3112). Any other
+   datum is found with no record, a rule applied finds no breach, and no
+   result block is left to fetch. */
 static int zone_srt; /* groups in the open input zone, -1 when none is open */
+static char acte_zone[16]; /* the act the zone names */
 
 __attribute__((constructor)) static void zone_fermee(void) { zone_srt = -1; }
+
+#define NB_ACTES 512
+static char *actes[NB_ACTES][9];
+static int nb_actes = -1;
+
+static void referentiel_lire(void)
+{
+    Dl_info moi;
+    char chemin[WP_MAX], ligne[8192];
+    if (nb_actes >= 0) return;
+    nb_actes = 0;
+    if (!dladdr((void *)referentiel_lire, &moi)) return;
+    snprintf(chemin, sizeof chemin, "%s", moi.dli_fname);
+    char *fin = strrchr(chemin, '/');
+    snprintf(fin ? fin + 1 : chemin, sizeof chemin - (size_t)(fin ? fin + 1 - chemin : 0), "referentiel-ccam.txt");
+    FILE *f = fopen(chemin, "r");
+    if (!f) return;
+    while (nb_actes < NB_ACTES && fgets(ligne, sizeof ligne, f)) {
+        char *c[9];
+        ligne[strcspn(ligne, "\r\n")] = 0;
+        if (*ligne == '#' || couper(ligne, c, 9) < 9) continue;
+        for (int k = 0; k < 9; k++) actes[nb_actes][k] = strdup(c[k]);
+        nb_actes++;
+    }
+    fclose(f);
+}
 
 static int srt_pret(void)
 {
     if (!lib_ok) return LIB_NON_INITIALISEE;
+    referentiel_lire();
     return 0;
 }
 
@@ -829,6 +869,7 @@ EXPORT int FISISV_SRT_CommencerZoneEntree(void)
     int r = srt_pret();
     if (r) return r;
     zone_srt = 0;
+    acte_zone[0] = 0;
     return 0;
 }
 
@@ -838,6 +879,11 @@ EXPORT int FISISV_SRT_CompleterZoneEntree(const char *bloc, int len)
     if (r) return r;
     if (zone_srt < 0) return ORDRE_INCORRECT;
     if (!bloc || len <= 0) return TAILLE_BLOC;
+    if (atoi(bloc) >= 3100 && atoi(bloc) <= 3102) {
+        char *code = champ_bloc(bloc, 0);
+        snprintf(acte_zone, sizeof acte_zone, "%s", code ? code : "");
+        free(code);
+    }
     zone_srt++;
     return 0;
 }
@@ -851,13 +897,89 @@ static int srt_question(void)
     return 0;
 }
 
-EXPORT int FISISV_SRT_ConsulterDonnee(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
+EXPORT int FISISV_SRT_ConsulterDonnee(const char *id, const char *date)
+{
+    (void)date;
+    int r = srt_question();
+    if (r || !id) return r;
+    char texte[8192], nombre[12];
+    const char *champs[256];
+    int n = 1;
+    if (!strcmp(id, "TB21-1") && !acte_zone[0]) {
+        size_t l = 0;
+        texte[0] = 0;
+        for (int a = 0; a < nb_actes && l < sizeof texte; a++) l += (size_t)snprintf(texte + l, sizeof texte - l, " %s", actes[a][5]);
+        for (char *m = strtok(texte, " "); m && n < 256; m = strtok(NULL, " ")) {
+            int k = 1;
+            while (k < n && strcmp(champs[k], m)) k++;
+            if (k == n) champs[n++] = m;
+        }
+        sprintf(nombre, "%d", n - 1);
+        champs[0] = nombre;
+        sortie_bloc(3112, n, champs);
+        return 0;
+    }
+    for (int a = 0; a < nb_actes; a++) {
+        if (strcmp(actes[a][0], acte_zone)) continue;
+        if (!strcmp(id, "CCAM-16a")) {
+            /* the chapters from the root, kept in order, are given back from the deepest */
+            const char *racine[64];
+            snprintf(texte, sizeof texte, "%s", actes[a][1]);
+            int k = 0;
+            for (char *c = strtok(texte, "/"); c && k < 64; c = strtok(NULL, "/")) {
+                while (*c == ' ') c++;
+                for (char *e = c + strlen(c); e > c && e[-1] == ' '; ) *--e = 0;
+                racine[k++] = c;
+            }
+            while (k) champs[n++] = racine[--k];
+            sprintf(nombre, "%d", n - 1);
+            champs[0] = nombre;
+            sortie_bloc(3112, n, champs);
+        }
+        else if (!strcmp(id, "CCAM-7")) sortie_bloc(3112, 1, (const char **)&actes[a][2]);
+        else if (!strcmp(id, "CCAM-8")) sortie_bloc(3112, 1, (const char **)&actes[a][3]);
+        else if (!strcmp(id, "CCAM-11")) sortie_bloc(3112, 1, (const char **)&actes[a][4]);
+        else if (!strcmp(id, "CCAM-1")) sortie_bloc(3116, 1, (const char *[]){ "O" });
+        else if (!strcmp(id, "CCAM-18")) sortie_bloc(3113, 1, (const char **)&actes[a][8]);
+        else if (!strcmp(id, "CCAM-19")) sortie_bloc(3113, 1, (const char *[]){ "" });
+        else if (!strcmp(id, "CCAM-42")) sortie_bloc(3118, 1, (const char **)&actes[a][6]);
+        else if (!strcmp(id, "CCAM-37")) sortie_bloc(3117, 1, (const char **)&actes[a][7]);
+        break;
+    }
+    return 0;
+}
 EXPORT int FISISV_SRT_ControlerDonnees(const char *id, const char *date) { (void)id; (void)date; return srt_question(); }
 EXPORT int FISISV_SRT_AppliquerRegle(const char *id) { (void)id; return srt_question(); }
 EXPORT int FISISV_SRT_ControleComplet(void) { return srt_question(); }
-/* The referential's act searches (by filter, by keyword): no act is found. */
-EXPORT int FISISV_SRT_RechercherParFiltre(const char *filtre) { (void)filtre; return srt_pret(); }
-EXPORT int FISISV_SRT_RechercherParMotCle(const char *mot, int cadre) { (void)mot; (void)cadre; return srt_pret(); }
+
+/* The referential's act searches, their answer one block 3000 (the count of
+   acts found, then their codes): by filter, the acts whose code starts with
+   it (all for an empty one); by keyword, those that hold a keyword starting
+   with it, in any search frame. */
+static int srt_rechercher(const char *filtre, int mot_cle)
+{
+    int r = srt_pret();
+    sortie_vider();
+    if (r) return r;
+    const char *champs[NB_ACTES + 1];
+    char nombre[12], mots[8192];
+    size_t l = filtre ? strlen(filtre) : 0;
+    int n = 1;
+    for (int a = 0; a < nb_actes; a++) {
+        int trouve = !mot_cle && !strncmp(actes[a][0], filtre ? filtre : "", l);
+        if (mot_cle) {
+            snprintf(mots, sizeof mots, "%s", actes[a][5]);
+            for (char *m = strtok(mots, " "); m && !trouve; m = strtok(NULL, " ")) trouve = !strncasecmp(m, filtre ? filtre : "", l);
+        }
+        if (trouve) champs[n++] = actes[a][0];
+    }
+    sprintf(nombre, "%d", n - 1);
+    champs[0] = nombre;
+    sortie_bloc(3000, n, champs);
+    return 0;
+}
+EXPORT int FISISV_SRT_RechercherParFiltre(const char *filtre) { return srt_rechercher(filtre, 0); }
+EXPORT int FISISV_SRT_RechercherParMotCle(const char *mot, int cadre) { (void)cadre; return srt_rechercher(mot, 1); }
 
 /* The tariff modules (STS) as the care sheet asks them for the
    complementary insurer's share: an input zone opened and filled with the

@@ -22,12 +22,33 @@ Public Class SesamVitaleTests
         Assert.That(p.TailleDesLots(), [Is].EqualTo("629x404"), p.Journal())
     End Sub
 
-    ' La gestion CCAM cochée dans les préférences, la caisse du médecin celle des modèles : dans la
-    ' consultation d'un patient, « Liste CCAM », une nomenclature nouvelle où l'acte JKHD001 est
-    ' cherché par son code ; hors du référentiel et des actes du cabinet, il est créé d'après les
-    ' actes hors cabinet (tables\CcamHorsCabinet.tab) avec son prix, puis la nomenclature
-    ' enregistrée est choisie en CCAM et la consultation enregistrée avec elle et son montant.
-    <Test, Order(2)>
+End Class
+
+''' <summary>
+''' La cotation CCAM dans Teltarex que le Pilote mène jusqu'à l'accueil avec la carte CPS de
+''' démonstration lue (sa situation donne au référentiel le contexte tarifaire de l'acte).
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class CotationCcamTests
+
+    Private p As Pilote
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        p = TeleservicesLpsTests.AccueilAvecLaCarte()
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub RetirerLaCarte()
+        TeleservicesLpsTests.RetirerLaCarte()
+    End Sub
+
+    ' La gestion CCAM cochée dans les préférences, rien d'autre changé aux données des modèles :
+    ' dans la consultation d'un patient, « Liste CCAM », une nomenclature nouvelle où l'acte
+    ' JKHD001 est cherché par son code ; trouvé dans le référentiel, il est pris avec son libellé et
+    ' son prix, puis la nomenclature enregistrée est choisie en CCAM et la consultation enregistrée
+    ' avec elle et son montant.
+    <Test>
     Public Sub ActeCcamCoteEtEnregistre()
         Assert.That(p.ActeCcamCote("CCAM", "JKHD001", "Frottis"), [Is].EqualTo("JKHD001|Prélèvement cervicovaginal|12,46#Frottis|True|1246|True"), p.Journal())
     End Sub
@@ -60,7 +81,7 @@ End Class
 
 Partial Public Class Pilote
 
-    ' Rend « code|libellé|prix » de la création de l'acte, puis « nomenclature|ccam|montant|acte
+    ' Rend « code|libellé|prix » de l'acte pris, puis « nomenclature|ccam|montant|acte
     ' dans le détail » de la consultation enregistrée.
     Public Function ActeCcamCote(ByVal patient As String, ByVal code As String, ByVal nom As String) As String
         RepondreAuxMessages()
@@ -95,15 +116,13 @@ Partial Public Class Pilote
                              r.tacte.Text = code
                              Return Cliquer({r.retour})
                          End Function)
-        Dim f As Form = Nothing
-        AttendreQue("la création de l'acte", Function()
-                                                 f = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(g) g.GetType().Name = "FormCreateActeCCAM" AndAlso g.Visible)
-                                                 Return f IsNot Nothing
-                                             End Function)
-        Dim champ As Func(Of String, Control) = Function(nm) CType(f.GetType().GetProperty(nm, BindingFlags.Public Or BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f), Control)
-        Dim lu As String = SurLeFil("acte", Function() champ("Text1").Text & "|" & champ("Text2").Text & "|" & champ("Text4").Text)
-        SurLeFil("clic sur Command1", Function() Cliquer({champ("Command1")}))
         AttendreQue("la fin de la recherche", Function() Ouverte("frmractes") Is Nothing, 30)
+        ' L'ajout rafraîchit l'écran (protect levé) après la recherche : l'enregistrer avant serait sans effet.
+        AttendreQue("la fin de l'ajout", Function() Not enCours.Contains(n.ajoute), 60)
+        Dim lu As String = SurLeFil("acte", Function()
+                                                Dim pr = ZenveLio.Strfse.facfse.prest.FirstOrDefault(Function(x) x.presta_Renamed = code)
+                                                Return code & "|" & ZenveLio.interface_entree_CCAM.CCAM_RecupLibelle(False, code) & "|" & pr.montantpaye.ToString("0.00")
+                                            End Function)
         ClicJusquAuBout(n.enregistre)
         ClicJusquAuBout(n.ok)
         AttendreQue("la fin de la liste CCAM", Function() Not enCours.Contains(c.b_nomenCCAM))

@@ -4,7 +4,7 @@ Option Explicit On
 ''' <summary>
 ''' The template CCAM base the build makes (001_Teltarex/data/bin/altybase/CCAM.mdb), opened as the
 ''' engine's CCAM_db: the practitioner's saved entries that the start lists after an NGAP act's
-''' change.
+''' change, and the reindexation from the SESAM-Vitale engine's stand-in and its referential.
 ''' </summary>
 <TestFixture, NonParallelizable>
 Public Class BaseCcamTests
@@ -37,5 +37,23 @@ Public Class BaseCcamTests
         interface_entree_tarifs.majActesModifies("C")
         Dim liste As Dictionary(Of Integer, String) = CCAMmod.getListeSaisies(True, "", Date.MinValue)
         Assert.AreEqual("C", liste(id))
+    End Sub
+
+    ' "Réindexation du référentiel CCAM": the acts, their chapters and keywords come back from the
+    ' referential, with its versions.
+    <Test>
+    Public Sub ReindexationRefaitLesActes()
+        Assert.IsTrue(CCAMmod.CCAM_Indexation(True, False))
+        Dim rs As DAO.Recordset = CCAMmod.CCAM_db.OpenRecordset("SELECT a.acte, a.libelle_court, r.libelle FROM CCAM_Acte a INNER JOIN CCAM_Arborescence r ON a.parent = r.id ORDER BY a.acte")
+        Dim lu As New List(Of String)
+        Do While Not rs.EOF
+            lu.Add(rs.Fields(0).Value & "|" & rs.Fields(1).Value & "|" & rs.Fields(2).Value)
+            rs.MoveNext()
+        Loop
+        rs.Close()
+        Assert.AreEqual({"DEQP003|ECG sur au moins 12 dérivations|Système circulatoire", "JKHD001|Prélèvement cervicovaginal|Appareil génital féminin"}, lu.ToArray())
+        rs = CCAMmod.CCAM_db.OpenRecordset("SELECT count(*) FROM CCAM_MotsCles")
+        Assert.AreEqual(2, rs.Fields(0).Value)
+        rs.Close()
     End Sub
 End Class
