@@ -28,7 +28,8 @@ public class LauncherTests
     static string Launched(string folder)
     {
         string log = Path.Combine(folder, "launched.txt");
-        for (int i = 0; i < 100 && !File.Exists(log); i++) System.Threading.Thread.Sleep(100);
+        // The module may have made the file and not yet written it.
+        for (int i = 0; i < 100 && !(File.Exists(log) && new FileInfo(log).Length > 0); i++) System.Threading.Thread.Sleep(100);
         return File.Exists(log) ? File.ReadAllText(log) : "";
     }
 
