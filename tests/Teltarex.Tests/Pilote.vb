@@ -323,12 +323,7 @@ Public Class Pilote
         If medecin > 0 Then File.WriteAllText(ini, File.ReadAllText(ini).Replace("num_medecin=100", "num_medecin=" & medecin))
         ' Le .config du programme : les adresses des services y mènent aux remplaçants de cette machine.
         Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install, .ConfigurationFile = Path.Combine(install, "Teltarex.exe.config")})
-        ' Le Pilote pris dans le dossier d'installation : Mono cherche près de lui les bibliothèques du
-        ' programme qu'il cite, qui n'y seraient alors pas celles du programme (leurs chemins, CCAM.mdb).
-        For Each f As String In {GetType(Pilote).Assembly.Location, GetType(Assert).Assembly.Location}
-            File.Copy(f, Path.Combine(install, Path.GetFileName(f)), True)
-        Next
-        Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(Path.Combine(install, Path.GetFileName(GetType(Pilote).Assembly.Location)), GetType(Pilote).FullName), Pilote)
+        Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
         If auLecteurSimule Then p.LancerAuLecteurSimule() Else p.Lancer()
         Lances.Add(p)
         Dim limite As Date = Now.AddMinutes(4)
