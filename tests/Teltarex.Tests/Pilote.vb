@@ -369,8 +369,12 @@ Public Class Pilote
         File.Delete(Path.Combine(Application.StartupPath, "fisisv32.ini"))
         Directory.CreateDirectory(Path.Combine(c, "transcam", "bd"))
         File.Copy(Path.Combine(donnees, "altybase", "sesam32.mdb"), Path.Combine(c, "transcam", "bd", "sesam32.mdb"), True)
-        Directory.CreateDirectory(Path.Combine(install, "bd"))
-        File.Copy(Path.Combine(donnees, "altybase", "CCAM.mdb"), Path.Combine(install, "bd", "CCAM.mdb"), True)
+        ' La base CCAM, au défaut de sa bibliothèque (bd\ près d'elle) : Mono la charge parfois d'abord
+        ' pour le Pilote, dans le dossier des tests.
+        For Each d As String In {install, Path.GetDirectoryName(GetType(Pilote).Assembly.Location)}
+            Directory.CreateDirectory(Path.Combine(d, "bd"))
+            File.Copy(Path.Combine(donnees, "altybase", "CCAM.mdb"), Path.Combine(d, "bd", "CCAM.mdb"), True)
+        Next
     End Sub
 
     Private Shared Sub Copier(ByVal source As String, ByVal destination As String)
