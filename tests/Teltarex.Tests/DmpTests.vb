@@ -194,6 +194,20 @@ Partial Public Class Pilote
     ' Le DMP activé, la simulation en marche, une patiente faite et son INS trouvé, puis Vers DMP
     ' Patient, le téléphone du cabinet donné quand il est demandé : rend le journal depuis le menu.
     Public Function EnvoyerVsmDmp(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, Optional ByVal masculin As Boolean = False) As String
+        PatienteAvecSonINS(nom, prenom, naissance, masculin)
+        Dim avant As Integer = Journal().Length
+        MenuINS("VersDMPPatientToolStripMenuItem")
+        AttendreQue("le dépôt", Function()
+                                    DonnerLeTelephone()
+                                    Return Journal().IndexOf("Document Envoyé", avant) >= 0 OrElse Journal().IndexOf("Erreur", avant) >= 0 OrElse Journal().IndexOf("Exception", avant) >= 0 OrElse Arrete()
+                                End Function, 180)
+        Return Journal().Substring(avant)
+    End Function
+
+    ' Le DMP activé, la simulation Sesam Vitale (menu ?) en marche, une patiente faite à l'écran et
+    ' son INS trouvé ; le praticien 1 sans clé de facturation avant celui de la carte, quand il
+    ' n'est pas celui-ci.
+    Private Sub PatienteAvecSonINS(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, Optional ByVal masculin As Boolean = False)
         SurLeFil("DMP activé", Function() EcritureFichierIni(1, "logiciel", "activationDMP"))
         If Not CBool(SurLeFil("simulation", Function() Medecin.flg_cps)) Then MenuINS("menu_aide_simu")
         InterrogerINS(nom, prenom, naissance, True, masculin)
@@ -201,22 +215,20 @@ Partial Public Class Pilote
                                                 ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1 AND idps <> " & Teleservices.structures_publiques_cps.identtableprat)
                                                 Return Nothing
                                             End Function)
-        Dim avant As Integer = Journal().Length
-        MenuINS("VersDMPPatientToolStripMenuItem")
-        AttendreQue("le dépôt", Function()
-                                    For Each f As Form In Application.OpenForms
-                                        Dim saisie As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                                        If f.Visible And f.Text = "Teltarex" And saisie IsNot Nothing AndAlso saisie.Text = "" Then
-                                            saisie.Text = "0102030405"
-                                            Dim boutons As New List(Of Control)
-                                            TousLesBoutons(f, boutons)
-                                            Cliquer(boutons.Where(Function(b) b.Text = "OK"))
-                                        End If
-                                    Next
-                                    Return Journal().IndexOf("Document Envoyé", avant) >= 0 OrElse Journal().IndexOf("Erreur", avant) >= 0 OrElse Journal().IndexOf("Exception", avant) >= 0 OrElse Arrete()
-                                End Function, 180)
-        Return Journal().Substring(avant)
-    End Function
+    End Sub
+
+    ' Le téléphone du cabinet donné à la fenêtre qui le demande (sur le fil du programme).
+    Private Sub DonnerLeTelephone()
+        For Each f As Form In Application.OpenForms
+            Dim saisie As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
+            If f.Visible And f.Text = "Teltarex" And saisie IsNot Nothing AndAlso saisie.Text = "" Then
+                saisie.Text = "0102030405"
+                Dim boutons As New List(Of Control)
+                TousLesBoutons(f, boutons)
+                Cliquer(boutons.Where(Function(b) b.Text = "OK"))
+            End If
+        Next
+    End Sub
 
     ' Le courrier imprimé en PDF comme « Maj DMP » l'imprime (C:\teltarex\test.pdf) : rend le nom écrit.
     Public Function CourrierEnPdf(ByVal texte As String) As String

@@ -53,14 +53,7 @@ Partial Public Class Pilote
     ' Synthèse Médicale > Vers adresse MSSanté : le destinataire donné, et le téléphone du cabinet
     ' quand il est demandé, jusqu'à « Message Envoyé » (ou une exception, dans le journal).
     Public Sub EnvoyerVsmMSSante(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal destinataire As String)
-        SurLeFil("DMP activé", Function() EcritureFichierIni(1, "logiciel", "activationDMP"))
-        If Not CBool(SurLeFil("simulation", Function() Medecin.flg_cps)) Then MenuINS("menu_aide_simu")
-        InterrogerINS(nom, prenom, naissance, True)
-        ' Le praticien 1 sans clé de facturation avant celui de la carte, quand il n'est pas celui-ci.
-        SurLeFil("le praticien du modèle", Function()
-                                                ZenveLio.accesbd32.bdd.Execute("UPDATE praticien SET cleidentfac = NULL WHERE idps = 1 AND idps <> " & Teleservices.structures_publiques_cps.identtableprat)
-                                                Return Nothing
-                                            End Function)
+        PatienteAvecSonINS(nom, prenom, naissance)
         Dim avant As Integer = Journal().Length
         MenuINS("VersAdresseMSSantéToolStripMenuItem")
         Dim d As Form = Dialogue("Envoi MSSanté")
@@ -70,15 +63,7 @@ Partial Public Class Pilote
                                  End Function)
         Bouton(d, "Envoyer")
         AttendreQue("le message envoyé", Function()
-                                             For Each f As Form In Application.OpenForms
-                                                 Dim saisie As TextBox = f.Controls.OfType(Of TextBox)().FirstOrDefault()
-                                                 If f.Visible And f.Text = "Teltarex" And saisie IsNot Nothing AndAlso saisie.Text = "" Then
-                                                     saisie.Text = "0102030405"
-                                                     Dim boutons As New List(Of Control)
-                                                     TousLesBoutons(f, boutons)
-                                                     Cliquer(boutons.Where(Function(b) b.Text = "OK"))
-                                                 End If
-                                             Next
+                                             DonnerLeTelephone()
                                              Return Journal().IndexOf("Message Envoyé", avant) >= 0 OrElse Journal().IndexOf("Exception", avant) >= 0
                                          End Function, 180)
     End Sub
