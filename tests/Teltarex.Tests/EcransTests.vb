@@ -182,13 +182,14 @@ Partial Public Class Pilote
                                     mdi.menu_outil.PerformClick()
                                     Return mdi.menu_outil_administratif.Enabled
                                 End Function)
-        mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_administratif.PerformClick()))
+        Dim menu As IAsyncResult = mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_administratif.PerformClick()))
         ' Son chargement (qui remplit la date, puis choisit la consultation) fini.
         AttendreQue("l'administration", Function() Ouverte("frmadmin") IsNot Nothing AndAlso CType(Fenetre("frmadmin"), frmadmin).cconsult.SelectedIndex >= 0)
         Dim a As frmadmin = Fenetre("frmadmin")
         SurLeFil("date", Function() Fixer(a.tdate, nouvelleDate))
         ClicJusquAuBout(a.ok)
-        AttendreQue("la fin de l'administration", Function() Ouverte("frmadmin") Is Nothing)
+        ' La fenêtre fermée, l'écran écrit encore la date : le clic du menu fini.
+        AttendreQue("la fin de l'administration", Function() menu.IsCompleted)
         r(1) = CStr(SurLeFil("la liste", Function() String.Join("|", f.COrdoAnc.Items.Cast(Of Object)().Select(Function(o) o.ToString()))))
         r(2) = CStr(SurLeFil("docu_data", Function() Format(SelEnrNum(db_docu, "docu_data", OrdonnanceEnCours.NumOrdo).Fields("date").Value, "dd/MM/yyyy")))
         Return r
