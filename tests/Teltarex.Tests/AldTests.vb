@@ -42,7 +42,7 @@ Partial Public Class Pilote
                                                       Return ""
                                                   End Function)
         ClicJusquAuBout(f.BRetour)
-        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        RetourALaFiche()
         Return choisi & "|" & SurLeFil("relecture", Function()
                                                        Dim s As String = BasChaine.Reduc(basSQL.SqlSelect(BasCommun.db_pat, "patient_data", "num = " & BasCommun.patient.NumPatient).Fields("ald").Value, 0)
                                                        Teleservices.StringUtil.Extr(s, 0)

@@ -142,8 +142,7 @@ Partial Public Class Pilote
         CreerPuisRetrouverPatient(nom, prenom, naissance)
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
         Dim fiche As Form = Fenetre("frmfpatient")
-        Dim securite As Control = fiche.Controls.Find("securite", True)(0)
-        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer({securite}))))
+        SurLeFil("Sécu / Mutuelle", Function() fiche.BeginInvoke(New MethodInvoker(Sub() Cliquer(fiche.Controls.Find("securite", True)))))
         AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
         Dim d As Object = Fenetre("frmiris")
         SurLeFil("onglet Sesam Vitale", Function()
@@ -153,9 +152,7 @@ Partial Public Class Pilote
         AttendreQue("le mode sécurisé permis", Function() d.fse_secu.Enabled)
         ClicJusquAuBout(d.fse_secu)
         ClicJusquAuBout(d.BRetour)
-        ' L'écran des droits caché, le clic de la fiche n'est pas fini : appelée avant, la consultation
-        ' s'ouvrirait dans sa boucle modale, protégée.
-        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing AndAlso Not enCours.Contains(securite))
+        RetourALaFiche()
         Dim c As frmconsult = Ecran(204, "frmconsult")
         SurLeFil("cotation", Function()
                                  For i As Integer = 0 To c.cnomenclature.Items.Count - 1

@@ -39,6 +39,13 @@ Partial Public Class Pilote
         Return Fenetre("frmiris")
     End Function
 
+    ' L'écran des droits caché, le clic « Sécu / Mutuelle » de la fiche fini : appelé avant, un
+    ' autre écran s'ouvrirait dans sa boucle modale (la consultation, protégée).
+    Private Sub RetourALaFiche()
+        Dim securite As Control = Fenetre("frmfpatient").Controls.Find("securite", True)(0)
+        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing AndAlso Not enCours.Contains(securite))
+    End Sub
+
     ' Rend la colonne ssv de la fiche relue dans la base et le mode de la feuille de soins.
     Public Function DroitsEnregistres(ByVal nom As String, ByVal prenom As String, ByVal numSS As String) As String()
         Dim f As Object = EcranDesDroits(nom, prenom)
@@ -48,7 +55,7 @@ Partial Public Class Pilote
                            End Function)
         ClicJusquAuBout(f.fse_papier)
         ClicJusquAuBout(f.BRetour)
-        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        RetourALaFiche()
         Return SurLeFil("relecture", Function()
                                          Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_pat, "patient_data", "num = " & BasCommun.patient.NumPatient)
                                          Return New String() {CStr(rs.Fields("ssv").Value), CStr(ssv_ecrans.mode_fse_patient)}

@@ -197,7 +197,7 @@ Partial Public Class Pilote
                                Return Nothing
                            End Function)
         ClicJusquAuBout(f.BRetour)
-        AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing)
+        RetourALaFiche()
         Dim avant As Integer = Journal().Length
         ClicJusquAuBout(Fenetre("frmfpatient").Controls.Find("bADR", True)(0))
         AttendreQue("les droits", Function() Journal().IndexOf("Message « Droits (ADR) »", avant) >= 0)
