@@ -3,7 +3,8 @@
 ' "c:\teltarex\*.ini" was looked for as a name in the current folder. Here
 ' '\' becomes '/' (past the "\\" of a share; "\x", the root of the current
 ' drive, is "C:/x"), the file-name layer (libwinpath.so) finds the folder,
-' and Dir matches the names without regard to case, as on Windows.
+' and Dir matches the names without regard to case, as on Windows. A bare
+' drive "Y:" is that drive's folder, as Windows takes it.
 ' Compiled into each Visual Basic project, whose own Dir and Kill it is then.
 Friend Module WindowsFileNames
     Private dirTrouves As New System.Collections.Generic.Queue(Of String)
@@ -11,6 +12,7 @@ Friend Module WindowsFileNames
     Public Function Dir(ByVal PathName As String, Optional ByVal Attributes As FileAttribute = FileAttribute.Normal) As String
         dirTrouves.Clear()
         Dim chemin As String = NomLinux(PathName)
+        If chemin Like "[A-Za-z]:" Then chemin &= "/"
         Dim dossier As String = If(chemin = "", "", System.IO.Path.GetDirectoryName(chemin))
         Dim modele As String = System.IO.Path.GetFileName(chemin)
         If dossier = "" Then dossier = "."

@@ -123,4 +123,34 @@ Public Class IxraNixTests
         Lancer("VACCINS")
         Assert.AreEqual("fichedescriptive", Lire("ixranix.mdb", "select nomecran from typeobjet where typeobjet = 'vaccin'"))
     End Sub
+
+    ' With a drive mapped and answering, Sub Main's reconnection leaves it alone: remapped, it left
+    ' an error in Err that the module's install showed in a box ("91").
+    <Test>
+    Public Sub InstalleLeModuleAvecUnLecteurReseau()
+        Lancer("IxraNix", "OK")
+        File.WriteAllText(Path.Combine(c, "Windows", "fisetup2.ini"), "[setupixranix]" & vbCrLf &
+                          "objet=vaccin*Vaccins*Vaccinations*vaccins.exe*vaccins.exe*1*vac*VACCINS*Installation du module Vaccins" & vbCrLf)
+        Directory.CreateDirectory("\\serveur\dradavio")
+        File.WriteAllText("\\serveur\dradavio\a.txt", "partage")
+        Dim lecteur As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "y")
+        If File.Exists(lecteur) OrElse Directory.Exists(lecteur) Then File.Delete(lecteur)
+        Assert.AreEqual(-1, MapNetDriveA("\\SERVEUR\dradavio", "Y:", "", ""))
+        Try
+            VistaReconnect.VistaReconnectNetDrives()
+            Lancer("VACCINS")
+        Finally
+            File.Delete(lecteur)
+        End Try
+    End Sub
+
+    ' The specialty chosen in Setup picks IxraNix's base: the specialty's base from the media becomes
+    ' bd\ixranix.mdb.
+    <Test>
+    Public Sub InstallePourUneSpecialite()
+        File.WriteAllText(Path.Combine(c, "Windows", "fisetup2.ini"), "[setupixranix]" & vbCrLf & "specia=Pédiatre" & vbCrLf)
+        Lancer("IxraNix", "OK")
+        Assert.AreEqual("PARACETAMOL 500 mg, comprimé", Lire("ixranix.mdb", "select texte from comboordo"))
+        Assert.IsFalse(File.Exists(Path.Combine(c, dest, "bd", "fisimep.mdb")))
+    End Sub
 End Class
