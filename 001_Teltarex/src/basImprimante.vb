@@ -323,7 +323,7 @@ Partial Module basImprimante
                     '=== crée un lecteur imprimante par défaut présente en pour l'ordonnance ============
                     Imprimante.num = LecIniVal(ss, "Imprimante", Imprimante.num, Nothing)
                     Imprimante.FontName = LecIniString(ss, "police", Imprimante.FontName, Nothing)
-                    Imprimante.FontSize = LecIniVal("ordonnance", "taille", Imprimante.FontSize, Nothing)
+                    Imprimante.FontSize = LecIniVal(ss, "taille", Imprimante.FontSize, Nothing)
                     Imprimante.qualite = LecIniVal(ss, "qualite", Imprimante.qualite, Nothing)
 
                     ' Shared-section margins are read as millimetres and converted; a missing key

@@ -58,6 +58,16 @@ Public Class HandlersATests
         Assert.That(lignes, Has.Some.Match("^ *Observation: dépot des chèques du "), ecrans.Journal())
     End Sub
 
+    ' Recettes > Listings > Modes de règlement, Imprimer à la taille de l'état Recette : l'en-tête
+    ' des huit colonnes et la ligne des totaux tiennent chacune sur une ligne du PDF.
+    <Test>
+    Public Sub ModesDeReglementImprimesALaTailleDesRecettes()
+        Dim imprime As String = ecrans.RecettesImprimees("Modes de règlement", "_bouton_1")
+        Dim lignes As String() = imprime.Split(ChrW(10))
+        Assert.That(lignes, Has.Some.Match("Espèces +Chèques +C\. B\. +1/3 Sécu\. +1/3 Mut\. +Impayés +Total *$"), imprime)
+        Assert.That(lignes, Has.Some.Match("^ *Total( +[0-9]+,[0-9]+){7} *$"), imprime)
+    End Sub
+
     ' La synthèse du dossier du patient ouvert, puis imprimée par son bouton : son titre, qui court
     ' jusqu'à la date, se relit entier dans le PDF, et aucun mot ne passe la marge droite (le texte
     ' est dessiné à l'échelle où il est mesuré).
@@ -218,10 +228,11 @@ Public Class EcransA
         Return Imprime(f.imprime, patient, "de la synthèse")
     End Function
 
-    ' Recettes > Listings > Dépots des chèques, puis Imprimer : le texte du PDF qui porte ce mot.
-    Public Function RecettesImprimees(ByVal mot As String) As String
+    ' Recettes > Listings > Dépots des chèques (ou le listing de ce bouton), puis Imprimer : le
+    ' texte du PDF qui porte ce mot.
+    Public Function RecettesImprimees(ByVal mot As String, Optional ByVal bouton As String = "_bouton_0") As String
         Dim f As frmcompta = Ouvrir(400, "frmcompta")
-        Sur(Sub() Cliquer(f._bouton_0))
+        Sur(Sub() Cliquer(CType(f.Controls.Find(bouton, True)(0), Button)))
         Return Imprime(f.imprime, mot, "du bordereau")
     End Function
 

@@ -74,6 +74,34 @@ Public Class OrdonnanceTests
 End Class
 
 ''' <summary>
+''' Le Paramétrage enregistré sur le Teltarex.ini du modèle, puis Teltarex démarré sur un dossier
+''' neuf qui garde ce Teltarex.ini : la première ordonnance imprimée (son écran prend le zoom de
+''' [Ordonnance]) nomme son médicament et sa posologie.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class OrdonnanceApresLeParametrageTests
+
+    <Test>
+    Public Sub OrdonnanceImprimee()
+        Dim ini As String = Path.Combine(Pilote.Dossier(), "Teltarex.ini")
+        Pilote.JusquALAccueil().PolicesEtTaillesDesEtats()
+        Dim enregistre As Byte() = File.ReadAllBytes(ini)
+        Pilote.Installer(Pilote.Dossier())
+        File.WriteAllBytes(ini, enregistre)
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = Pilote.Dossier()})
+        Dim ecrans As EcransOrdonnance = CType(domaine.CreateInstanceFromAndUnwrap(GetType(EcransOrdonnance).Assembly.Location, GetType(EcransOrdonnance).FullName), EcransOrdonnance)
+        Try
+            ecrans.Demarrer("VERDIER", "Isidore")
+            ecrans.Ordonnance("PARA", "2", "3", "5")
+            Assert.That(ecrans.OrdonnanceImprimee("Isidore"), Does.Contain("PARACETAMOL").And.Contain("3 fois par jour"), ecrans.Journal())
+        Finally
+            ecrans.Arreter()
+        End Try
+    End Sub
+
+End Class
+
+''' <summary>
 ''' Les écrans de EcransA, et l'impression de l'ordonnance ouverte.
 ''' </summary>
 Public Class EcransOrdonnance
