@@ -17,7 +17,10 @@ Public Class Interface_pour_library_transCAM_entree
 
 
     Public Sub visualiser_ARL() Implements Formsoin_interface.visualiser_ARL
-
+        ' The ARL of sheet lFSEvisuARL is shown by the report of Etat des FSE/DRE.
+        Dim f As New SignFSE
+        f.ImprimerARL(Vitale_declaration.lFSEvisuARL)
+        f.Dispose()
     End Sub
 
     Public Sub visualiser_alertes() Implements Formsoin_interface.visualiser_alertes

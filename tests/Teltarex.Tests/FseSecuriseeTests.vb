@@ -71,6 +71,14 @@ Public Class FseSecuriseeTests
         Assert.That(p.RetourDuLot(), [Is].EqualTo("True|True|True|True"), p.Journal())
     End Sub
 
+    ' « Etat des FSE/DRE », une feuille du lot accepté sélectionnée : « Imprimer l'accusé de réception »
+    ' puis « Visualiser l'accusé de réception » montrent chacun dans le bloc-notes le compte-rendu de
+    ' l'ARL de la feuille, qui nomme son lot et « Accepté ».
+    <Test, Order(7)>
+    Public Sub AccuseDeReceptionMontre()
+        Assert.That(p.AccuseDeReception(), [Is].EqualTo("True|True|True#True|True|True"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -229,6 +237,41 @@ Partial Public Class Pilote
         Dim n As Integer = If(Directory.Exists(bal), Directory.GetFiles(bal, "LOT*.txt", SearchOption.AllDirectories).Length, 0)
         Noter("Lot " & lot & " : " & String.Join(" ", If(Directory.Exists(bal), Directory.GetFiles(bal, "*", SearchOption.AllDirectories), New String() {})))
         Return SurLeFil("lots", Function() s.OpenRecordset("select count(*) from ENVOI_LOT").Fields(0).Value) & "|" & dans & "|" & n
+    End Function
+
+    ' « Etat des FSE/DRE » de l'écran Sesam Vitale resté ouvert, les feuilles « Transmises / Traitées »
+    ' affichées, la première sélectionnée : rend, pour « Imprimer l'accusé de réception » puis
+    ' « Visualiser l'accusé de réception », « le compte-rendu de sa feuille|son lot nommé|Accepté », lus
+    ' dans le fichier que le bloc-notes a reçu.
+    Public Function AccuseDeReception() As String
+        RepondreAuxMessages()
+        Dim e As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_2", True)(0)
+        SurLeFil("clic sur _bouton_2", Function() Cliquer({e}))
+        AttendreQue("Etat des FSE/DRE", Function() Ouverte("SignFSE") IsNot Nothing)
+        Dim f As Form = Fenetre("SignFSE")
+        Dim g As DataGridView = Champ(f, "ListeFS")
+        SurLeFil("Transmises / Traitées", Function()
+                                              CType(Champ(f, "CkFS8"), CheckBox).Checked = True
+                                              Return Nothing
+                                          End Function)
+        AttendreQue("les feuilles traitées", Function() g.Rows.Count > 0)
+        Dim code As Integer = SurLeFil("feuille", Function()
+                                                      g.Rows(0).Selected = True
+                                                      Return Val(g.Rows(0).Cells(0).Value)
+                                                  End Function)
+        Dim notes As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "notepad.txt")
+        Dim lot As Integer = SurLeFil("lot", Function() ZenveLio.accesbd32.bdd.OpenRecordset("select SDES_NO_LOT from stockage_DES where SDES_CODE = " & code).Fields(0).Value)
+        Dim r As New List(Of String)
+        For Each b As String In {"bImpARL", "bARL"}
+            File.Delete(notes)
+            ClicJusquAuBout(Champ(f, b))
+            AttendreQue("le bloc-notes", Function() File.Exists(notes))
+            Dim montre As String = Split(File.ReadAllLines(notes)(0), " ", 3)(2)
+            Dim texte As String = File.ReadAllText(montre)
+            Noter(b & " : " & montre & vbLf & texte)
+            r.Add((Path.GetFileName(montre) = "ARL_" & code.ToString("00000000") & ".log") & "|" & texte.Contains("Numéro de lot TransCAM : " & lot) & "|" & texte.Contains("Etat : Accepté"))
+        Next
+        Return String.Join("#", r)
     End Function
 
     ' Rend « lot accepté|feuille avec son ARL|feuille acceptée|fichier rangé dans In ».
