@@ -213,8 +213,7 @@ Partial Module communTeltarex
                 Try
                     'initialisation avec la derniere cps lue
                     DMP.dmpInterface.setCps(structures_publiques_cps.situcps, structures_publiques_cps.situec)
-                    ' An existing DMP connection is kept. db_pat is used only when none is set.
-                    If DMP.Mobjet.mydb1 Is Nothing Then DMP.Mobjet.mydb1 = db_pat
+                    DMP.Mobjet.mydb1 = db_pat
                     DMP.RechercheDocumentsDMP.dateDerniereModif = New DMP.RechercheDocumentsDMP.getDateDerniereModifMethod(AddressOf mCommunication.getDateDerniereModif)
                     DMP.RechercheDocumentsDMP.listeDocs = New List(Of DMPLibrary.ServicesDMP.XDSDocumentBaseService.tDocumentInfos)
                     If DMP.dmpInterface.selectionnerPatientDMP(tbPatient.Fields("num").Value, False) Then

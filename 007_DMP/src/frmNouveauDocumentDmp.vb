@@ -219,7 +219,7 @@ Public Class frmNouveauDocumentDmp
     End Sub
 
     Private Sub bt_fermer_Click(sender As Object, e As EventArgs) Handles bt_fermer.Click
-        MyBase.Dispose()
+        Me.Close()
     End Sub
 
     Private Sub frmNouveauDocumentDmp_Shown(sender As Object, e As EventArgs) Handles Me.Shown

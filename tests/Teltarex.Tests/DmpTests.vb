@@ -187,6 +187,20 @@ Public Class DmpAvecLaCarteTests
         Assert.That(p.DepotsDuTableauDeBord(), [Is].EqualTo(3), p.Journal())
     End Sub
 
+    ' Fermer de la fenêtre que « Maj DMP » a ouverte (test 7) : « Maj DMP » finit et Teltarex prend
+    ' les clics.
+    <Test, Order(9)>
+    Public Sub FermerApresMajDmp()
+        Assert.That(p.FermerApresMajDmp(), [Is].True, p.Journal())
+    End Sub
+
+    ' Le patient du test 6, son NIR donné, puis l'écran Sesam Vitale de l'accueil ouvert et quitté
+    ' (il rouvre les bases) : son dossier rouvert est celui du DMP, Autorisations DMP le nomme.
+    <Test, Order(10)>
+    Public Sub PatientDuDmpApresSesamVitale()
+        Assert.That(p.AutorisationApresSesamVitale("PETIT", "LOUIS", "14/11/1986", "1861169123111"), Does.Contain("M. PETIT"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -271,7 +285,7 @@ Partial Public Class Pilote
 
     ' Une lettre écrite à un correspondant fait par les boutons, choisie dans la liste (le bouton
     ' « Courrier envoyé » pris au clavier la remplit), puis « Maj DMP » et « Envoyer le document » :
-    ' rend le journal depuis l'envoi, revenu de l'écran.
+    ' rend le journal depuis l'envoi, la fenêtre du DMP laissée ouverte.
     Public Function CourrierVersDmp() As String
         Courrier("Cardiologie", "DURAND", "Lettre", "Cher confrère, voici le bilan.")
         Dim f As frmcourrier = Fenetre("frmcourrier")
@@ -281,12 +295,45 @@ Partial Public Class Pilote
                                   Return Nothing
                               End Function)
         Dim avant As Integer = Journal().Length
-        Poster(f.btEnvoyerDMP)
+        SurLeFil("Maj DMP", Function() Cliquer({f.btEnvoyerDMP}))
         AttendreQue("l'envoi", Function() Ouverte("frmNouveauDocumentDmp") IsNot Nothing)
         Poster(Fenetre("frmNouveauDocumentDmp").Controls.Find("btEnvoyer", True)(0))
         AttendreQue("le dépôt", Function() Journal().IndexOf("Document Envoyé", avant) >= 0 OrElse Journal().IndexOf("Erreur", avant) >= 0 OrElse Arrete(), 120)
-        ClicJusquAuBout(f.retour)
         Return Journal().Substring(avant)
+    End Function
+
+    ' Fermer de la fenêtre du DMP, « Maj DMP » attendu jusqu'au bout : rend si la fenêtre principale
+    ' est alors active pour X, puis quitte les courriers.
+    Public Function FermerApresMajDmp() As Boolean
+        Dim f As frmcourrier = Fenetre("frmcourrier")
+        ClicJusquAuBout(Fenetre("frmNouveauDocumentDmp").Controls.Find("bt_fermer", True)(0))
+        AttendreQue("la fin de Maj DMP", Function() Not enCours.Contains(f.btEnvoyerDMP))
+        Dim mdi As Form = Fenetre("FrmMdi")
+        Dim active As Boolean = CBool(SurLeFil("la fenêtre principale", Function() GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUI").GetMethod("IsEnabled", BindingFlags.NonPublic Or BindingFlags.Static).Invoke(Nothing, {mdi.Handle})))
+        ClicJusquAuBout(f.retour)
+        Return active
+    End Function
+
+    ' Le NIR des dossiers du nom, l'écran Sesam Vitale de l'accueil ouvert puis quitté par Retour, le
+    ' patient fait et rouvert, et Autorisations DMP : rend le texte de la fenêtre, fermée.
+    Public Function AutorisationApresSesamVitale(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal nir As String) As String
+        SurLeFil("le NIR", Function()
+                               Dim q As DAO.QueryDef = BasCommun.db_pat.CreateQueryDef("", "PARAMETERS pNir Text, pNom Text; UPDATE patient_data SET num_ss = pNir WHERE nom = pNom")
+                               q.Parameters("pNir").Value = nir
+                               q.Parameters("pNom").Value = nom
+                               q.Execute()
+                               Return Nothing
+                           End Function)
+        SurLeFil("Sesam Vitale", Function() AppelMenu(600))
+        AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
+        ClicJusquAuBout(Champ(Fenetre("frmcompta_fse"), "termine"))
+        PatienteAvecSonINS(nom, prenom, naissance, True)
+        MenuINS("AutorisationsDMPToolStripMenuItem")
+        AttendreQue("les autorisations", Function() Ouverte("frmMajAutorisation") IsNot Nothing)
+        Dim a As Form = Fenetre("frmMajAutorisation")
+        Dim texte As String = CStr(SurLeFil("le texte", Function() a.Controls.Find("TextBox1", True)(0).Text))
+        ClicJusquAuBout(a.Controls.Find("bt_fermer", True)(0))
+        Return texte
     End Function
 
     ' Rechercher Documents DMP, la recherche lancée : rend les lignes listées.
