@@ -1401,8 +1401,10 @@ Friend Class frmcompta_fse
         FinFormDeactivate(Me, FrmMdi.menu_vide.Name)
         InitTablesEtMedecin(False)
         ' Any loss of activation closes this screen, after the tables and the doctor have been
-        ' reloaded. Switching to another window therefore ends it.
-        Me.Close()
+        ' reloaded. Switching to another window therefore ends it. The close is posted: Mono also
+        ' raises Deactivate while this screen is being closed (Retour à l'accueil closes it), and a
+        ' second Close inside that one breaks its MDI window and the whole program.
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
     End Sub
 
     Private Sub frmcompta_fse_KeyDown(eventSender As Object, eventArgs As KeyEventArgs) Handles Me.KeyDown

@@ -79,6 +79,13 @@ Public Class FseSecuriseeTests
         Assert.That(p.AccuseDeReception(), [Is].EqualTo("True|True|True#True|True|True"), p.Journal())
     End Sub
 
+    ' « Etat des FSE/DRE » fermé, Fichier > Quitter de l'écran Sesam Vitale : l'accueil, l'écran
+    ' Sesam Vitale fermé (en se désactivant) et le programme toujours ouvert.
+    <Test, Order(8)>
+    Public Sub RetourALAccueil()
+        Assert.That(p.AccueilDepuisSesamVitale(), [Is].EqualTo("frmmenu|False"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -272,6 +279,18 @@ Partial Public Class Pilote
             r.Add((Path.GetFileName(montre) = "ARL_" & code.ToString("00000000") & ".log") & "|" & texte.Contains("Numéro de lot TransCAM : " & lot) & "|" & texte.Contains("Etat : Accepté"))
         Next
         Return String.Join("#", r)
+    End Function
+
+    ' Rend « écran actif|écran Sesam Vitale ouvert » une fois l'accueil revenu par Fichier > Quitter.
+    Public Function AccueilDepuisSesamVitale() As String
+        RepondreAuxMessages()
+        Dim s As Form = Ouverte("SignFSE")
+        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        AttendreQue("l'écran Sesam Vitale", Function() FenetreActive() = "frmcompta_fse")
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("Fichier > Quitter", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_fichier_quitter.PerformClick())))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        Return SurLeFil("écrans", Function() FenetreActive() & "|" & (Fenetre("frmcompta_fse") IsNot Nothing))
     End Function
 
     ' Rend « lot accepté|feuille avec son ARL|feuille acceptée|fichier rangé dans In ».
