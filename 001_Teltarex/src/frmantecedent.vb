@@ -206,8 +206,10 @@ Partial Friend Class frmantecedent
 	
     Public Sub frmantecedent_Deactivate(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Deactivate
         FinFormDeactivate(Me, CStr(FrmMdi.menu_medical_antecedent.Enabled))
-        ' Losing activation closes the form, after FinFormDeactivate has run.
-        Me.Close()
+        ' Losing activation closes the form, after FinFormDeactivate has run. The close is posted:
+        ' Mono also raises Deactivate while this form is being closed (Retour à l'accueil closes it),
+        ' and a second Close inside that one breaks its MDI window and the whole program.
+        Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
     End Sub
 	
     Private Sub Form_DragDrop(ByRef Source As System.Windows.Forms.Control, ByRef x As Single, ByRef y As Single)

@@ -49,6 +49,13 @@ Public Class HandlersATests
         Assert.That(r(1), Does.Contain("Vérification des impayés du").And.Contain("consultation(s) vérifiée(s)"), ecrans.Journal())
     End Sub
 
+    ' Fichier > Quitter des recettes : elles se ferment (en se désactivant), le programme reste
+    ' ouvert sur l'accueil.
+    <Test>
+    Public Sub RecettesQuitteesPourLAccueil()
+        Assert.That(ecrans.AccueilDepuisRecettes(), [Is].EqualTo("frmmenu"), ecrans.Journal())
+    End Sub
+
     ' Recettes > Listings > Dépots des chèques, Imprimer : le bordereau, une ligne un paragraphe, dans
     ' le PDF (le texte inséré garde le CR de ses CRLF, que la copie relue du RTF n'a pas).
     <Test>
@@ -214,6 +221,13 @@ Public Class EcransA
                 r(1) = f.TexteRTF.Text
             End Sub)
         Return r
+    End Function
+
+    ' Les recettes, écran actif, puis Fichier > Quitter.
+    Public Function AccueilDepuisRecettes() As String
+        Ouvrir(400, "frmcompta")
+        Attendre(Function() mdi.ActiveMdiChild.Name = "frmcompta", "les recettes actives")
+        Return pilote.AccueilParQuitter("frmcompta")
     End Function
 
     Public Function Synthese() As String
