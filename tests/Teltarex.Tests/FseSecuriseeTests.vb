@@ -83,7 +83,7 @@ Public Class FseSecuriseeTests
     ' Sesam Vitale fermé (en se désactivant) et le programme toujours ouvert.
     <Test, Order(8)>
     Public Sub RetourALAccueil()
-        Assert.That(p.AccueilDepuisSesamVitale(), [Is].EqualTo("frmmenu|False"), p.Journal())
+        Assert.That(p.AccueilDepuisSesamVitale(), [Is].EqualTo("frmmenu"), p.Journal())
     End Sub
 
 End Class
@@ -281,16 +281,13 @@ Partial Public Class Pilote
         Return String.Join("#", r)
     End Function
 
-    ' Rend « écran actif|écran Sesam Vitale ouvert » une fois l'accueil revenu par Fichier > Quitter.
+    ' « Etat des FSE/DRE » fermé, l'écran Sesam Vitale quitté par Fichier > Quitter (AccueilParQuitter).
     Public Function AccueilDepuisSesamVitale() As String
         RepondreAuxMessages()
         Dim s As Form = Ouverte("SignFSE")
         If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
         AttendreQue("l'écran Sesam Vitale", Function() FenetreActive() = "frmcompta_fse")
-        Dim mdi As FrmMdi = Fenetre("FrmMdi")
-        SurLeFil("Fichier > Quitter", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_fichier_quitter.PerformClick())))
-        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
-        Return SurLeFil("écrans", Function() FenetreActive() & "|" & (Fenetre("frmcompta_fse") IsNot Nothing))
+        Return AccueilParQuitter("frmcompta_fse")
     End Function
 
     ' Rend « lot accepté|feuille avec son ARL|feuille acceptée|fichier rangé dans In ».
