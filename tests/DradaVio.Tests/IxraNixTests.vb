@@ -100,6 +100,14 @@ Public Class IxraNixTests
     ' entries from the wrong address and ended (SIGSEGV) before installing.
     <Test>
     Public Sub InstalleAvecUnLecteurReseau()
+        AvecUnLecteurReseau(Sub()
+                                Lancer("IxraNix", "OK")
+                                Assert.AreEqual("partage", File.ReadAllText("Y:\a.txt"))
+                            End Sub)
+    End Sub
+
+    ' Y: mapped to a share that holds a file, Sub Main's reconnection run, then the action.
+    Private Sub AvecUnLecteurReseau(ByVal action As Action)
         Directory.CreateDirectory("\\serveur\dradavio")
         File.WriteAllText("\\serveur\dradavio\a.txt", "partage")
         Dim lecteur As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "y")
@@ -107,8 +115,7 @@ Public Class IxraNixTests
         Assert.AreEqual(-1, MapNetDriveA("\\SERVEUR\dradavio", "Y:", "", ""))
         Try
             VistaReconnect.VistaReconnectNetDrives()
-            Lancer("IxraNix", "OK")
-            Assert.AreEqual("partage", File.ReadAllText("Y:\a.txt"))
+            action()
         Finally
             File.Delete(lecteur)
         End Try
@@ -131,17 +138,7 @@ Public Class IxraNixTests
         Lancer("IxraNix", "OK")
         File.WriteAllText(Path.Combine(c, "Windows", "fisetup2.ini"), "[setupixranix]" & vbCrLf &
                           "objet=vaccin*Vaccins*Vaccinations*vaccins.exe*vaccins.exe*1*vac*VACCINS*Installation du module Vaccins" & vbCrLf)
-        Directory.CreateDirectory("\\serveur\dradavio")
-        File.WriteAllText("\\serveur\dradavio\a.txt", "partage")
-        Dim lecteur As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "y")
-        If File.Exists(lecteur) OrElse Directory.Exists(lecteur) Then File.Delete(lecteur)
-        Assert.AreEqual(-1, MapNetDriveA("\\SERVEUR\dradavio", "Y:", "", ""))
-        Try
-            VistaReconnect.VistaReconnectNetDrives()
-            Lancer("VACCINS")
-        Finally
-            File.Delete(lecteur)
-        End Try
+        AvecUnLecteurReseau(Sub() Lancer("VACCINS"))
     End Sub
 
     ' The specialty chosen in Setup picks IxraNix's base: the specialty's base from the media becomes
