@@ -89,12 +89,13 @@ Partial Friend Class frmcompta
     Public Sub frmcompta_Deactivate(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles Me.Deactivate
 
         ' Losing activation closes the form, after its export menu is hidden and the tables and
-        ' doctor are reset. The close is posted: Mono also raises Deactivate while this form is being
-        ' closed (Retour à l'accueil closes it), and a second Close inside that one breaks its MDI
-        ' window and the whole program.
+        ' doctor are reset.
         FrmMdi.menu_export.Visible = False
         FinFormDeactivate(Me, FrmMdi.menu_vide.Name)
         InitTablesEtMedecin(False)
+        ' The close is posted: Mono also raises Deactivate while this form is being closed (Retour à
+        ' l'accueil closes it), and a second Close inside that one breaks its MDI window and the
+        ' whole program.
         Try
             Me.BeginInvoke(New MethodInvoker(AddressOf Me.Close))
         Catch ex As Exception

@@ -267,7 +267,7 @@ Partial Public Class Pilote
                                                       Return Val(g.Rows(0).Cells(0).Value)
                                                   End Function)
         Dim notes As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "notepad.txt")
-        Dim lot As Integer = SurLeFil("lot", Function() ZenveLio.accesbd32.bdd.OpenRecordset("select SDES_NO_LOT from stockage_DES where SDES_CODE = " & code).Fields(0).Value)
+        Dim lot As Integer = SurLeFil("lot", Function() ZenveLio.accesbd32.bdd.OpenRecordset("select max(ENV_CODE) from ENVOI_LOT").Fields(0).Value)
         Dim r As New List(Of String)
         For Each b As String In {"bImpARL", "bARL"}
             File.Delete(notes)
