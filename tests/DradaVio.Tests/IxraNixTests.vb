@@ -150,4 +150,14 @@ Public Class IxraNixTests
         Assert.AreEqual("PARACETAMOL 500 mg, comprimé", Lire("ixranix.mdb", "select texte from comboordo"))
         Assert.IsFalse(File.Exists(Path.Combine(c, dest, "bd", "fisimep.mdb")))
     End Sub
+
+    ' ORL's first install copies the drugs of ORL's column of the media's drug list: with none
+    ' there, it ended at "No current record".
+    <Test>
+    Public Sub InstallePourOrl()
+        File.WriteAllText(Path.Combine(c, "Windows", "fisetup2.ini"), "[setupixranix]" & vbCrLf & "specia=ORL" & vbCrLf)
+        Lancer("IxraNix", "OK")
+        Assert.AreEqual("BETAHISTINE 24 mg, comprimé", Lire("ixranix.mdb", "select texte from comboordo where identcomboordo = 2"))
+        Assert.IsFalse(File.Exists(Path.Combine(c, dest, "bd", "planchel.mdb")))
+    End Sub
 End Class
