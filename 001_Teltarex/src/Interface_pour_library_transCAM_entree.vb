@@ -17,7 +17,14 @@ Public Class Interface_pour_library_transCAM_entree
 
 
     Public Sub visualiser_ARL() Implements Formsoin_interface.visualiser_ARL
-        ' The ARL of sheet lFSEvisuARL is shown by the report of Etat des FSE/DRE.
+        ' The ARL of sheet lFSEvisuARL is shown by the report of Etat des FSE/DRE; a sheet with no ARL
+        ' gets a box instead, since that report would call it accepted.
+        Dim q As DAO.QueryDef = ZenveLio.accesbd32.bdd.CreateQueryDef("", "PARAMETERS pCode Long; SELECT SDES_CODE FROM stockage_DES WHERE SDES_CODE = pCode AND SDES_ARL = 0")
+        q.Parameters("pCode").Value = Vitale_declaration.lFSEvisuARL
+        If Not q.OpenRecordset().EOF Then
+            MsgBox("La facture numéro " & Vitale_declaration.lFSEvisuARL & " n'a pas d'accusé de réception (ARL).", MsgBoxStyle.Information, "TransCAM")
+            Exit Sub
+        End If
         Dim f As New SignFSE
         f.ImprimerARL(Vitale_declaration.lFSEvisuARL)
         f.Dispose()

@@ -128,10 +128,10 @@ Partial Module basnomen_frm
                 End If
             End If
             If (f.Name <> "frmfse" And f.name <> "frmnomenclature") Then
-                f.prix_unit(11).text = BasChaine.PrixCadreDroite(facfse.ident.montanttotalregle)
+                f.prix_unit(11).text = BasChaine.PrixCadreDroite(facfse.ident.montanttotalregle * 100)
             Else
                 If f.Name = "frmfse" Then
-                    f._prix_unit_11.text = BasChaine.PrixCadreDroite(facfse.ident.montanttotalregle)
+                    f._prix_unit_11.text = BasChaine.PrixCadreDroite(facfse.ident.montanttotalregle * 100)
                 End If
             End If
             If flg = False Then

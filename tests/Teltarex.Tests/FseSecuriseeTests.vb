@@ -86,6 +86,22 @@ Public Class FseSecuriseeTests
         Assert.That(p.AccueilDepuisSesamVitale(), [Is].EqualTo("frmmenu"), p.Journal())
     End Sub
 
+    ' Une troisième feuille, de Pierre : sur « Détails fse/dre », le « Prix » de la ligne Total est le
+    ' montant réglé en euros (la part du patient, 7,50 des 25,00 remboursés à 70 %).
+    <Test, Order(9)>
+    Public Sub PrixTotalEnEuros()
+        p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C")
+        Assert.That(p.PrixTotal, Does.StartWith("7,50 "), p.Journal())
+    End Sub
+
+    ' « Etat des FSE/DRE », la troisième feuille, dans aucun lot, sélectionnée : « Visualiser l'accusé de
+    ' réception » dit dans une boîte qu'elle n'a pas d'ARL, au lieu d'un compte-rendu « Accepté ».
+    <Test, Order(10)>
+    Public Sub FeuilleSansArlDite()
+        p.EtatDesFse()
+        Assert.That(p.VisualiserLAccuse(), Does.Contain("n'a pas d'accusé de réception (ARL)"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -179,6 +195,7 @@ Partial Public Class Pilote
         AttendreQue("la feuille de soins", Function() Ouverte("frmfse") IsNot Nothing AndAlso CObj(Fenetre("frmfse")).ss_fse.Visible, 120)
         Dim f As frmfse = Fenetre("frmfse")
         Dim lu As String = SurLeFil("acte", Function()
+                                               PrixTotal = Trim(f._prix_unit_11.Text)
                                                With ZenveLio.Strfse.facfse.prest(1)
                                                    Return Format(.baseremb, "0.00") & "|" & .tauxremb & "|" & Format(.rembamo, "0.00")
                                                End With
@@ -205,6 +222,16 @@ Partial Public Class Pilote
                                                                rs = BasCommun.db_consult.OpenRecordset("select num_fse from consult_data where num_patient = " & BasCommun.patient.NumPatient)
                                                                Return r & "|" & (rs.Fields(0).Value = code)
                                                            End Function)
+    End Function
+
+    ' Le « Prix » de la ligne Total de la dernière feuille ouverte par FeuilleSecurisee.
+    Public Property PrixTotal As String
+
+    ' « Visualiser l'accusé de réception » de la feuille sélectionnée : rend le journal depuis le clic.
+    Public Function VisualiserLAccuse() As String
+        ClicJusquAuBout(Champ(Fenetre("SignFSE"), "bARL"))
+        Dim j As String = Journal()
+        Return j.Substring(j.LastIndexOf("Clic sur bARL"))
     End Function
 
     ' Rend « nom|prénom|naissance, rang et qualité d'enfant signés » de la dernière feuille.
