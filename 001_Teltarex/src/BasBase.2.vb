@@ -25,6 +25,7 @@ Partial Module BasBase
         BasChaine.CrLf = vbCrLf
         BasChaine.Lf = vbLf
         BasChaine.Tabul = vbTab
+        BasChaine.FlgPhaseEuro = BasChaine.CalculIdPhase(Today) = BasChaine.IdPhaseEuro
         BasSysteme.Parametres.Imprimante.NamePolice = "Arial"
         BasSysteme.Parametres.Imprimante.NamePoliceChasseFixe = "Courier new"
         BasSysteme.Parametres.KLoupe = 1

@@ -91,7 +91,7 @@ Public Class FseSecuriseeTests
     <Test, Order(9)>
     Public Sub PrixTotalEnEuros()
         p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C")
-        Assert.That(p.PrixTotal, Does.StartWith("7,50 "), p.Journal())
+        Assert.That(p.PrixTotal, [Is].EqualTo("7,50 €"), p.Journal())
     End Sub
 
     ' « Etat des FSE/DRE », la troisième feuille, dans aucun lot, sélectionnée : « Visualiser l'accusé de
