@@ -251,8 +251,9 @@ Partial Module BBasFrmOrdonnance
 
 	Function creerCommunEPrescription() As SE_CREEREPRESCR_SE_CREEREPRESCR
 
-    ' Without loaded card-situation fields there is no prescriber, and Nothing is returned.
-    If Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields Is Nothing Then
+    ' Without loaded card-situation fields there is no prescriber, and without a full birth date
+    ' (dd/mm/yyyy) no patient date: Nothing is returned.
+    If Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields Is Nothing OrElse Len(tbPatient.Fields("date_nais").Value) < 10 Then
       Return Nothing
     End If
 

@@ -328,11 +328,11 @@ Partial Module basImprimante
 
                     ' Shared-section margins are read as millimetres and converted; a missing key
                     ' gives 0.
-                    Imprimante.MargeHaut = CvMmTwips(LecIniString(ss, "marge_haut", 0, Nothing))
+                    Imprimante.MargeHaut = CvMmTwips(LecIniString(ss, "MargeHaut", 0, Nothing))
 
-                    Imprimante.MargeBas = CvMmTwips(LecIniString(ss, "marge_haut", 0, Nothing))
-                    Imprimante.MargeDroite = CvMmTwips(LecIniString(ss, "marge_gauche", 0, Nothing))
-                    Imprimante.MargeGauche = CvMmTwips(LecIniString(ss, "marge_droite", 0, Nothing))
+                    Imprimante.MargeBas = CvMmTwips(LecIniString(ss, "margebas", 0, Nothing))
+                    Imprimante.MargeDroite = CvMmTwips(LecIniString(ss, "MargeDroitee", 0, Nothing))
+                    Imprimante.MargeGauche = CvMmTwips(LecIniString(ss, "margegauche", 0, Nothing))
 
                     Imprimante.zoom = LecIniVal(ss, "zoom", Imprimante.zoom * 100, Nothing) / 100
                 End If

@@ -90,8 +90,10 @@ Partial Friend Class frmmenu
                 Case IdBoutonSesam : appel_frm_menu(600, FlgForce)
                 Case 8 : appel_frm_menu(700, FlgForce)
                 Case IdBoutondirect_medi
-                    ' Base de médicaments : l'écran d'ordonnance sans patient (dossier 1).
+                    ' Base de médicaments : l'écran d'ordonnance sans patient (dossier 1), ouvert
+                    ' avec ses données de carte comme un dossier ouvert.
                     NumPatientSaisie = InitPatient(1, Medecin.NumMedecin, False)
+                    initialisationPatientCourant()
                     appel_frm_menu(300, FlgForce)
                 Case IdBoutondirect_corresp : appel_frm_menu(106, FlgForce)
                 Case IdBoutondirect_agenda : appel_frm_menu(210, FlgForce)

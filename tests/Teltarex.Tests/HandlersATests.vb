@@ -107,6 +107,44 @@ Public Class HandlersATests
 End Class
 
 ''' <summary>
+''' Sur un dossier neuf, les marges de l'état Recette données au Paramétrage : le listing des
+''' recettes imprimé ensuite (son écran n'a pas d'imprimante à lui) les prend, chacune à son bord.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class MargesDesRecettesTests
+
+    ' Le bordereau des chèques, premier imprimé d'un dossier neuf, sans puis avec les marges
+    ' 15 (haut), 15 (gauche), 10 (droite) : ses lignes, alignées à droite, descendent de la marge
+    ' haute moins les 475 twips qu'ôte l'impression des recettes, et leur bout vient 10 mm à gauche.
+    <Test>
+    Public Sub DepotDesChequesImprimeDansLesMarges()
+        Dim positions As New List(Of Double())
+        For Each marges As Boolean In {False, True}
+            Pilote.Installer(Pilote.Dossier())
+            Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = Pilote.Dossier()})
+            Dim ecrans As EcransA = CType(domaine.CreateInstanceFromAndUnwrap(GetType(EcransA).Assembly.Location, GetType(EcransA).FullName), EcransA)
+            Try
+                ecrans.Demarrer("", "")
+                If marges Then ecrans.MargesDesRecettes("15", "15", "10")
+                positions.Add(Position(ecrans.RecettesImprimees("Observation:", "_bouton_0", "-bbox")))
+            Finally
+                ecrans.Arreter()
+            End Try
+        Next
+        ' En points, à 2 près : l'impression donne ses marges en pixels arrondis de 15 twips pour des centièmes de pouce.
+        Assert.That(positions(1)(0) - positions(0)(0), [Is].EqualTo((850 - 475) / 20).Within(2))
+        Assert.That(positions(0)(1) - positions(1)(1), [Is].EqualTo(10 * 72 / 25.4).Within(2))
+    End Sub
+
+    ' Dans le texte de pdftotext -bbox : le haut du mot « Observation: » et le bout droit des lignes, en points.
+    Private Shared Function Position(ByVal bbox As String) As Double()
+        Dim mots = Text.RegularExpressions.Regex.Matches(bbox, "yMin=""([0-9.]+)"" xMax=""([0-9.]+)"".*>(.*)</word>").Cast(Of Text.RegularExpressions.Match)()
+        Return {Val(mots.First(Function(m) m.Groups(3).Value = "Observation:").Groups(1).Value), mots.Max(Function(m) Val(m.Groups(2).Value))}
+    End Function
+
+End Class
+
+''' <summary>
 ''' Dans le domaine du programme : le Pilote mène jusqu'à l'accueil et fait le patient, puis
 ''' répond aux messages ; chaque action passe sur le fil des fenêtres, avec une limite de temps.
 ''' </summary>
@@ -135,6 +173,7 @@ Public Class EcransA
         End SyncLock
     End Sub
 
+    ' L'accueil, puis le dossier du patient (aucun sans nom).
     Public Sub Demarrer(ByVal nom As String, ByVal prenom As String)
         pilote = New Pilote
         pilote.Lancer()
@@ -144,7 +183,15 @@ Public Class EcransA
             If f.Name = "FrmMdi" Then mdi = f
         Next
         Sur(Sub() FlgJournal = True)
+        If nom = "" Then Exit Sub
         pilote.CreerPuisRetrouverPatient(nom, prenom, "01/02/1970")
+        Attendre(Function() pilote.PatientFait() Or pilote.Arrete(), "le dossier du patient", 120, False)
+    End Sub
+
+    ' Retour à l'accueil, puis un dossier fait à l'écran et retrouvé.
+    Public Sub NouveauDossier(ByVal nom As String, ByVal prenom As String, ByVal naissance As String)
+        Sur(Sub() appel_frm_menu(112))
+        pilote.CreerPuisRetrouverPatient(nom, prenom, naissance)
         Attendre(Function() pilote.PatientFait() Or pilote.Arrete(), "le dossier du patient", 120, False)
     End Sub
 
@@ -244,14 +291,30 @@ Public Class EcransA
 
     ' Recettes > Listings > Dépots des chèques (ou le listing de ce bouton), puis Imprimer : le
     ' texte du PDF qui porte ce mot.
-    Public Function RecettesImprimees(ByVal mot As String, Optional ByVal bouton As String = "_bouton_0") As String
+    Public Function RecettesImprimees(ByVal mot As String, Optional ByVal bouton As String = "_bouton_0", Optional ByVal options As String = "-layout") As String
         Dim f As frmcompta = Ouvrir(400, "frmcompta")
         Sur(Sub() Cliquer(CType(f.Controls.Find(bouton, True)(0), Button)))
-        Return Imprime(f.imprime, mot, "du bordereau")
+        Return Imprime(f.imprime, mot, "du bordereau", options)
     End Function
 
-    ' Le bouton cliqué : le texte (pdftotext -layout) du PDF nouveau qui porte ce mot.
-    Private Function Imprime(ByVal b As Button, ByVal mot As String, ByVal quoi As String) As String
+    ' Paramétrage, onglet Documents, cadre Recettes : les marges haute, gauche et droite (en mm), Enregistrer.
+    Public Sub MargesDesRecettes(ByVal haut As String, ByVal gauche As String, ByVal droite As String)
+        Dim f As Frmparametre = Ouvrir(101, "Frmparametre")
+        Sur(Sub()
+                f._marge_haut_4.Text = haut
+                f._marge_gauche_4.Text = gauche
+                f._marge_droite_4.Text = droite
+                Cliquer(f.enregistre)
+            End Sub)
+    End Sub
+
+    ' La biologie ouverte, Imprimer : le texte du PDF qui porte ce mot.
+    Public Function BiologieImprimee(ByVal mot As String) As String
+        Return Imprime(CType(Ouvrir(301, "frmdocument"), frmdocument).imprime, mot, "de la biologie")
+    End Function
+
+    ' Le bouton cliqué : le texte (pdftotext -layout, ou ces options) du PDF nouveau qui porte ce mot.
+    Private Function Imprime(ByVal b As Button, ByVal mot As String, ByVal quoi As String, Optional ByVal options As String = "-layout") As String
         Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim avant As New List(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
         Sur(Sub() Cliquer(b))
@@ -259,7 +322,7 @@ Public Class EcransA
         Attendre(Function()
                      For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier, "*.pdf"), New String() {})
                          If Not avant.Contains(pdf) Then
-                             Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", "-layout """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
+                             Dim p As Diagnostics.Process = Diagnostics.Process.Start(New Diagnostics.ProcessStartInfo("pdftotext", options & " """ & pdf & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True, .StandardOutputEncoding = Text.Encoding.UTF8})
                              Dim t As String = p.StandardOutput.ReadToEnd()
                              p.WaitForExit()
                              If t.Contains(mot) Then texte = t

@@ -74,6 +74,52 @@ Public Class OrdonnanceTests
 End Class
 
 ''' <summary>
+''' Teltarex du médecin 400 démarré, sans dossier ouvert : la base de médicaments de l'accueil
+''' (l'ordonnance sur le dossier 1, sans date de naissance) imprime, puis un dossier fait sans
+''' date de naissance.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class OrdonnanceSansDateDeNaissanceTests
+
+    Private ecrans As EcransOrdonnance
+
+    <OneTimeSetUp>
+    Public Sub Demarrer()
+        Dim ini As String = Path.Combine(Pilote.Dossier(), "Teltarex.ini")
+        Pilote.Installer(Pilote.Dossier())
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("num_medecin=100", "num_medecin=400"))
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = Pilote.Dossier()})
+        ecrans = CType(domaine.CreateInstanceFromAndUnwrap(GetType(EcransOrdonnance).Assembly.Location, GetType(EcransOrdonnance).FullName), EcransOrdonnance)
+        ecrans.Demarrer("", "")
+    End Sub
+
+    <OneTimeTearDown>
+    Public Sub Arreter()
+        If ecrans IsNot Nothing Then ecrans.Arreter()
+    End Sub
+
+    ' Accueil > Base de médicaments avant tout dossier ouvert : l'ordonnance, puis une biologie,
+    ' s'impriment.
+    <Test, Order(1)>
+    Public Sub BaseDeMedicamentsImprime()
+        ecrans.BaseDeMedicaments()
+        ecrans.Ordonnance("PARA", "2", "3", "5")
+        Assert.That(ecrans.OrdonnanceImprimee("PARACETAMOL"), Does.Contain("3 fois par jour"), ecrans.Journal())
+        ecrans.Biologie("GLY", "3")
+        Assert.That(ecrans.BiologieImprimee("GLYCEMIE"), Does.Contain("GLYCEMIE A JEUN"), ecrans.Journal())
+    End Sub
+
+    ' Un dossier fait sans date de naissance : son ordonnance s'imprime.
+    <Test, Order(2)>
+    Public Sub DossierSansDateDeNaissanceImprime()
+        ecrans.NouveauDossier("SANSDATE", "Zoé", "")
+        ecrans.Ordonnance("PARA", "2", "3", "5")
+        Assert.That(ecrans.OrdonnanceImprimee("Zoé"), Does.Contain("PARACETAMOL"), ecrans.Journal())
+    End Sub
+
+End Class
+
+''' <summary>
 ''' Le Paramétrage enregistré sur le Teltarex.ini du modèle, puis Teltarex démarré sur un dossier
 ''' neuf qui garde ce Teltarex.ini : la première ordonnance imprimée (son écran prend le zoom de
 ''' [Ordonnance]) nomme son médicament et sa posologie.
@@ -147,6 +193,14 @@ Public Class EcransOrdonnance
         Thread.Sleep(1000)
         Return SurOrdonnance(Function(f) Application.OpenForms.Cast(Of Form).First(Function(o) o.Name = "FrmMdi").ActiveMdiChild.Name)
     End Function
+
+    ' Accueil > Base de médicaments : l'écran d'ordonnance sur le dossier 1.
+    Public Sub BaseDeMedicaments()
+        SurOrdonnance(Function(f)
+                          CType(Application.OpenForms("frmmenu"), frmmenu).bouton_Click(IdBoutondirect_medi)
+                          Return Nothing
+                      End Function)
+    End Sub
 
     ' Annuler : une ordonnance nouvelle, vide.
     Public Sub Nouvelle()
