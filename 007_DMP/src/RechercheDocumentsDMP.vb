@@ -569,13 +569,14 @@ Public Class RechercheDocumentsDMP
         dmp.setDMPParameter("idTableDocument", "")
         dmp.setDMPParameter("idDocumentDansTable", "")
 
-        Dim nouveauDocumentDmpFenetre As New frmNouveauDocumentDmp
-        nouveauDocumentDmpFenetre.titreDocumentAModifier = listeDocs(listeIndex(ListView1.SelectedItems(0).Index)).nomDocument
-        nouveauDocumentDmpFenetre.infosDocument = listeDocs(listeIndex(ListView1.SelectedItems(0).Index))
-        ' purposeOfUse is shared on frmNouveauDocumentDmp and is set through the class, not the
-        ' instance.
-        frmNouveauDocumentDmp.purposeOfUse = DMPLibrary.VIHF.tPurposeOfUse.UC1_SimpleConsultation
-        nouveauDocumentDmpFenetre.ShowDialog()
+        Using nouveauDocumentDmpFenetre As New frmNouveauDocumentDmp
+            nouveauDocumentDmpFenetre.titreDocumentAModifier = listeDocs(listeIndex(ListView1.SelectedItems(0).Index)).nomDocument
+            nouveauDocumentDmpFenetre.infosDocument = listeDocs(listeIndex(ListView1.SelectedItems(0).Index))
+            ' purposeOfUse is shared on frmNouveauDocumentDmp and is set through the class, not the
+            ' instance.
+            frmNouveauDocumentDmp.purposeOfUse = DMPLibrary.VIHF.tPurposeOfUse.UC1_SimpleConsultation
+            nouveauDocumentDmpFenetre.ShowDialog()
+        End Using
         ' Reruns the last search so the list, and listeIndex with it, reflect changes made in the
         ' dialog.
         rechercheCommun(lastOptionRecherche)
@@ -591,13 +592,14 @@ Public Class RechercheDocumentsDMP
         dmp.setDMPParameter("idDocumentDansTable", "")
 
         ' DirectCast throws unless this form's ParentForm is a frmDocument.
-        Dim majStatut As New frmMajStatutDocument(DirectCast(Me.ParentForm, frmDocument))
-        majStatut.titreDocumentAModifier = listeDocs(listeIndex(ListView1.SelectedItems(0).Index)).nomDocument
-        majStatut.infosDocument = listeDocs(listeIndex(ListView1.SelectedItems(0).Index))
-        ' Set on frmNouveauDocumentDmp even though the status dialog is opened, since the value is
-        ' shared at class level.
-        frmNouveauDocumentDmp.purposeOfUse = DMPLibrary.VIHF.tPurposeOfUse.UC1_SimpleConsultation
-        majStatut.ShowDialog()
+        Using majStatut As New frmMajStatutDocument(DirectCast(Me.ParentForm, frmDocument))
+            majStatut.titreDocumentAModifier = listeDocs(listeIndex(ListView1.SelectedItems(0).Index)).nomDocument
+            majStatut.infosDocument = listeDocs(listeIndex(ListView1.SelectedItems(0).Index))
+            ' Set on frmNouveauDocumentDmp even though the status dialog is opened, since the value is
+            ' shared at class level.
+            frmNouveauDocumentDmp.purposeOfUse = DMPLibrary.VIHF.tPurposeOfUse.UC1_SimpleConsultation
+            majStatut.ShowDialog()
+        End Using
         rechercheCommun(lastOptionRecherche)
     End Sub
 

@@ -355,14 +355,15 @@ Public Module dmpInterface
 
         Dim creationPatientObj = New CreationPatient
         dmp.fillStandardFields(creationPatientObj)
-        Dim frm = New frmStatutDMP()
-        frm.infosdmp = creationPatientObj.getInfosPatient(True)
-        If Not (frm.infosdmp.erreur.CodeErreur = "DMPOk") Then
-            MessageBox.Show(frm.infosdmp.erreur.LibelleErreur, frm.infosdmp.erreur.CodeErreur, MessageBoxButtons.OK)
-            Exit Sub
-        End If
+        Using frm = New frmStatutDMP()
+            frm.infosdmp = creationPatientObj.getInfosPatient(True)
+            If Not (frm.infosdmp.erreur.CodeErreur = "DMPOk") Then
+                MessageBox.Show(frm.infosdmp.erreur.LibelleErreur, frm.infosdmp.erreur.CodeErreur, MessageBoxButtons.OK)
+                Exit Sub
+            End If
 
-        frm.ShowDialog()
+            frm.ShowDialog()
+        End Using
 
     End Sub
     Public Sub afficheListeDerniersPatientsDMP()
@@ -417,9 +418,10 @@ Public Module dmpInterface
         Dim okinsc = dmp.recupererINSC()
         If okinsc = False Then Exit Sub
 
-        Dim frm = New frmMajAutorisation()
+        Using frm = New frmMajAutorisation()
 
-        frm.ShowDialog()
+            frm.ShowDialog()
+        End Using
     End Sub
     Public Sub accesDirectWebPs()
         If patientInvalide = True Then
@@ -720,10 +722,11 @@ Public Module dmpInterface
     ''' </summary>
     Public Sub envoyerDocumentDMP_Interne(titreDocument As String, documentPath As String, idTableDocument As String, idDocumentDansTable As String, brisDeGlace As Boolean, raisonBrisDeGlace As String, typeDocument As String)
         preparerDocumentDMP(documentPath, idTableDocument, idDocumentDansTable, brisDeGlace, raisonBrisDeGlace)
-        Dim frm As New frmNouveauDocumentDmp
-        frm.titreDocument = titreDocument
-        frm.typeDocument = typeDocument
-        frm.ShowDialog()
+        Using frm As New frmNouveauDocumentDmp
+            frm.titreDocument = titreDocument
+            frm.typeDocument = typeDocument
+            frm.ShowDialog()
+        End Using
     End Sub
 
     ''' <summary>
@@ -732,8 +735,9 @@ Public Module dmpInterface
     ''' </summary>
     Public Sub majStatutDocumentDmp_Interne(documentPath As String, idTableDocument As String, idDocumentDansTable As String, brisDeGlace As Boolean, raisonBrisDeGlace As String, parentFrm As frmDocument)
         preparerDocumentDMP(documentPath, idTableDocument, idDocumentDansTable, brisDeGlace, raisonBrisDeGlace)
-        Dim frm As New frmMajStatutDocument(parentFrm)
-        frm.ShowDialog()
+        Using frm As New frmMajStatutDocument(parentFrm)
+            frm.ShowDialog()
+        End Using
     End Sub
 
     Private Sub preparerDocumentDMP(documentPath As String, idTableDocument As String, idDocumentDansTable As String, brisDeGlace As Boolean, raisonBrisDeGlace As String)

@@ -201,6 +201,16 @@ Public Class DmpAvecLaCarteTests
         Assert.That(p.AutorisationApresSesamVitale("PETIT", "LOUIS", "14/11/1986", "1861169123111"), Does.Contain("M. PETIT"), p.Journal())
     End Sub
 
+    ' Les fenêtres du DMP que Fermer a fermées (tests 9 et 10), libérées là où elles ont été ouvertes
+    ' et non laissées au ramasse-miettes : une collecte forcée laisse Teltarex en marche.
+    <Test, Order(11)>
+    Public Sub CollecteApresFermer()
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Assert.That(p.Arrete(), [Is].False, p.Journal())
+        Assert.That(p.FenetresLiberees(), [Is].EqualTo("frmNouveauDocumentDmp frmMajAutorisation"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -302,10 +312,18 @@ Partial Public Class Pilote
         Return Journal().Substring(avant)
     End Function
 
+    ' Les fenêtres du DMP libérées (Dispose), dans l'ordre.
+    Private ReadOnly liberees As New List(Of String)
+
+    Public Function FenetresLiberees() As String
+        Return CStr(SurLeFil("les fenêtres libérées", Function() String.Join(" ", liberees)))
+    End Function
+
     ' Fermer de la fenêtre du DMP, « Maj DMP » attendu jusqu'au bout : rend si la fenêtre principale
     ' est alors active pour X, puis quitte les courriers.
     Public Function FermerApresMajDmp() As Boolean
         Dim f As frmcourrier = Fenetre("frmcourrier")
+        AddHandler Fenetre("frmNouveauDocumentDmp").Disposed, Sub(o, e) liberees.Add(o.GetType().Name)
         ClicJusquAuBout(Fenetre("frmNouveauDocumentDmp").Controls.Find("bt_fermer", True)(0))
         AttendreQue("la fin de Maj DMP", Function() Not enCours.Contains(f.btEnvoyerDMP))
         Dim mdi As Form = Fenetre("FrmMdi")
@@ -331,6 +349,7 @@ Partial Public Class Pilote
         MenuINS("AutorisationsDMPToolStripMenuItem")
         AttendreQue("les autorisations", Function() Ouverte("frmMajAutorisation") IsNot Nothing)
         Dim a As Form = Fenetre("frmMajAutorisation")
+        AddHandler a.Disposed, Sub(o, e) liberees.Add(o.GetType().Name)
         Dim texte As String = CStr(SurLeFil("le texte", Function() a.Controls.Find("TextBox1", True)(0).Text))
         ClicJusquAuBout(a.Controls.Find("bt_fermer", True)(0))
         Return texte
