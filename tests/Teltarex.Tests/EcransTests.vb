@@ -83,7 +83,7 @@ Partial Public Class Pilote
                                   End Function)
         ClicJusquAuBout(d.enregistre)
         ClicJusquAuBout(d.retour)
-        AttendreQue("le retour aux courriers", Function() Ouverte("frmdefdesti") Is Nothing)
+        AttendreQue("le retour aux courriers", Function() Ouverte("frmdefdesti") Is Nothing AndAlso Not enCours.Contains(f.b_correspondant))
         Dim r(3) As String
         r(0) = CStr(SurLeFil("saisie dans la liste", Function()
                                                         f.lrubrique.SelectedIndex = f.lrubrique.FindStringExact("Autres")
