@@ -200,6 +200,12 @@ static class Program
                     case "Desarchiver": case "DesarchiverPatient": document.SetAttributeValue("status", Approuve); break;
                     case "Deprecate": document.SetAttributeValue("status", Obsolete); break;
                     case "Supprimer": case "SupprimerPatient": document.Remove(); break;
+                    // A change of metadata: the visibility and type the practitioner gave.
+                    case "InconnuTypeChangeAttribut":
+                        document.SetAttributeValue("visibilite", Champ(requete, "visibiliteDocument"));
+                        document.SetAttributeValue("codeTypeDeDocument", Champ(requete, "codeTypeDocument"));
+                        document.SetAttributeValue("classeDeDocument", Champ(requete, "classeDocument"));
+                        break;
                     default: return Reponse("DMPChangementInconnu", "Changement inconnu : " + Parametre(requete, "choix"));
                 }
                 d.Save(Fichier(patient));

@@ -163,6 +163,26 @@ Public Class TravauxDmpTests
         Assert.AreEqual("http://127.0.0.1:18032/ps/acces-web/AccesDirect/Documents/" & ins & "/1.2.250.1.213.1.4.8", File.ReadAllText(ouvertures).Trim(), u.Journal())
     End Sub
 
+    ' Rechercher Documents DMP, la synthèse, Maj : non visible du patient, « Compte rendu de
+    ' consultation », Envoyer : la recherche suivante la montre ainsi.
+    <Test, Order(8)>
+    Public Sub DocumentModifie()
+        Dim r As String = ""
+        u.Faire("RechercheDocumentsDMP", Nothing, "btRecherche")
+        u.Faire("RechercheDocumentsDMP", Sub(f) CType(f.Controls.Find("ListView1", True)(0), ListView).Items(0).Selected = True, "btMaj")
+        u.Faire("frmNouveauDocumentDmp", Sub(f)
+                                             CType(f.Controls.Find("CheckBox1", True)(0), CheckBox).Checked = False
+                                             Dim cb As ComboBox = f.Controls.Find("cbTypeDoc", True)(0)
+                                             cb.SelectedIndex = cb.FindStringExact("Compte rendu de consultation (11488-4)")
+                                         End Sub, "btEnvoyer")
+        u.Faire("frmNouveauDocumentDmp", Nothing, "bt_fermer")
+        u.Faire("RechercheDocumentsDMP", Sub(f) r = Lignes(f.Controls.Find("ListView1", True)(0)), "btSortir")
+        Dim recherche As New RechercheDocumentsDMP
+        recherche.Initialize()
+        recherche.ShowDialog()
+        StringAssert.Contains("|Synthèse Médicale|11488-4|Validé|Non visible par le patient|", r, u.Journal())
+    End Sub
+
     Private Shared Function Texte(ByVal f As Form, ByVal nom As String) As String
         Return f.Controls.Find(nom, True)(0).Text
     End Function
