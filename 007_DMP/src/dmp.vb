@@ -1060,7 +1060,7 @@ Public Module dmp
             service.codeMaladieCIM10 = cim10.code
             service.libelleMaladieCIM10 = cim10.displayName
         End If
-        If Vitale_declaration.pasdelecteur <> 0 Or structures_publiques_cps.situec < 0 Then
+        If Vitale_declaration.pasdelecteur <> 0 OrElse cps_values Is Nothing OrElse cps_values.situcps.Count = 0 Then
             service.useCPS = False
         Else
             service.useCPS = True
@@ -1154,7 +1154,7 @@ Public Module dmp
 
         InitializeXDSService(service, dateActuelle, False)
         Try
-            If Vitale_declaration.pasdelecteur <> 0 Or structures_publiques_cps.situec < 0 Then
+            If Vitale_declaration.pasdelecteur <> 0 OrElse cps_values Is Nothing OrElse cps_values.situcps.Count = 0 Then
                 service.useCPS = False
             Else
                 service.useCPS = True
@@ -1225,7 +1225,7 @@ Public Module dmp
         End Try
 
         InitializeXDSService(service, dateActuelle, False)
-        If (Vitale_declaration.pasdelecteur <> 0 Or structures_publiques_cps.situec < 0) Then
+        If (Vitale_declaration.pasdelecteur <> 0 OrElse cps_values Is Nothing OrElse cps_values.situcps.Count = 0) Then
             service.useCPS = False
         Else
             service.useCPS = True

@@ -694,14 +694,11 @@ Public Module dmpInterface
     ''' <summary>
     ''' The practitioner's situation for the DMP calls (structures_publiques_cps.situec, numbered
     ''' from 1 as the card's situations in structures_publiques_cps.situcps): kept when valid, else
-    ''' picked among his card's situations; -1 without a card (the calls then go without the CPS).
-    ''' False when none is picked.
+    ''' picked among his card's situations; left as the program set it without a card (the calls
+    ''' then go without the CPS). False when none is picked.
     ''' </summary>
     Public Function initialiserSituCPS() As Boolean
-        If cps_values Is Nothing OrElse cps_values.situcps.Count = 0 Then
-            structures_publiques_cps.situec = -1
-            Return True
-        End If
+        If cps_values Is Nothing OrElse cps_values.situcps.Count = 0 Then Return True
         For i As Integer = 0 To Math.Min(cps_values.situcps.Count, structures_publiques_cps.situcps.Length - 1) - 1
             structures_publiques_cps.situcps(i + 1) = cps_values.situcps(i)
         Next

@@ -183,6 +183,17 @@ Public Class TravauxDmpTests
         StringAssert.Contains("|Synthèse Médicale|11488-4|Validé|Non visible par le patient|", r, u.Journal())
     End Sub
 
+    ' Sans carte CPS lue (aucune situation donnée au DMP), la patiente choisie : le numéro de
+    ' situation reste celui du programme, le dépôt part sans la CPS.
+    <Test, Order(9)>
+    Public Sub PatienteChoisieSansCarte()
+        structures_publiques_cps.situec = 0
+        dmpInterface.setCps(New SSVBloc(10) {}, 0)
+        Assert.IsTrue(dmpInterface.selectionnerPatientDMP("21", False))
+        Assert.AreEqual(0, structures_publiques_cps.situec)
+        Assert.IsFalse(dmp.initialiserEnvoiDocument(Date.Now.ToString("ddMMyyHHmmss"), "SYNTH", Nothing, False, True, True).useCPS)
+    End Sub
+
     Private Shared Function Texte(ByVal f As Form, ByVal nom As String) As String
         Return f.Controls.Find(nom, True)(0).Text
     End Function
