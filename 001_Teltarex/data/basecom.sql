@@ -98,7 +98,7 @@ CREATE UNIQUE INDEX "aide_base.num" ON "aide_base" ("num");
 CREATE TABLE "recherche_critere" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "texte" MEMO COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "recherche_critere.num" ON "recherche_critere" ("num");
 INSERT INTO "recherche_critere" ("num") VALUES (0), (1);
-CREATE TABLE "ssv_prestation_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "libelle" TEXT(255) COLLATE NOCASE DEFAULT '', "num_prestation" LONG DEFAULT 0, "num_specialite" SHORT DEFAULT 0, "coeff" DOUBLE DEFAULT 0, "min" LONG DEFAULT 0, "montant_ss_ap" LONG DEFAULT 0, "datefin_ssv" DATETIME);
+CREATE TABLE "ssv_prestation_base" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "nom" TEXT(255) COLLATE NOCASE DEFAULT '', "libelle" TEXT(255) COLLATE NOCASE DEFAULT '', "num_prestation" LONG DEFAULT 0, "num_specialite" SHORT DEFAULT 0, "coeff" DOUBLE DEFAULT 0, "min" LONG DEFAULT 0, "montant_ss_av" LONG DEFAULT 0, "montant_ss_ap" LONG DEFAULT 0, "date_ssv" DATETIME DEFAULT '1900-01-01 00:00:00', "datefin_ssv" DATETIME);
 CREATE UNIQUE INDEX "ssv_prestation_base.num" ON "ssv_prestation_base" ("num");
 CREATE INDEX "ssv_prestation_base.nom" ON "ssv_prestation_base" ("nom");
 INSERT INTO "ssv_prestation_base" ("num", "datefin_ssv") VALUES (0, '1900-01-01 00:00:00'), (1, '1900-01-01 00:00:00');

@@ -98,6 +98,16 @@ Public Class PrescriptionTests
         Assert.That(r(1), Does.Contain("PARACETAMOL").And.Contain("IBUPROFENE").And.Not.Contain("AMOXICILLINE"), ecrans.Journal())
     End Sub
 
+    ' La liste de biologie du cabinet donne la lettre clé B à la glycémie (coefficient 20) et à la
+    ' NFS (35) ; toutes deux double-cliquées sur l'écran de biologie : le total de l'écran, au prix
+    ' de l'acte B (0,27 €), après chacune.
+    <Test>
+    Public Sub BiologieALettreCleChiffree()
+        Dim r As String() = ecrans.BiologieChiffree("GLYCEMIE A JEUN", "NUMERATION FORMULE SANGUINE")
+        Assert.That(r(0), Does.StartWith("Total : 5,40 €"), ecrans.Journal())
+        Assert.That(r(1), Does.StartWith("Total : 14,85 €"), ecrans.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -228,6 +238,43 @@ Public Class EcransPrescription
                                  f.TNom.Text = ""
                                  Return r
                              End Function)
+    End Function
+
+    ' La biologie (écran 301), la lettre clé B donnée aux actes 3 (glycémie, coefficient 20) et 2
+    ' (NFS, 35) de la liste du cabinet ; chaque acte cherché par son nom puis double-cliqué dans la
+    ' liste : rend le total que l'écran affiche après chacun. L'ordonnance est rouverte.
+    Public Function BiologieChiffree(ByVal ParamArray actes As String()) As String()
+        Dim f As frmdocument = SurOrdonnance(Function(o)
+                                                 For Each a As Integer() In {New Integer() {3, 20}, New Integer() {2, 35}}
+                                                     basSQL.SqlInit()
+                                                     basSQL.SqlAjout("lettre_clef", "B")
+                                                     basSQL.SqlAjout("coeff", a(1))
+                                                     basSQL.SqlUpdate(BasCommun.db_com, "bio_base", "where num = " & a(0))
+                                                 Next
+                                                 appel_frm_outil(301)
+                                                 Return Application.OpenForms("frmdocument")
+                                             End Function)
+        Dim r As New List(Of String)
+        For Each acte As String In actes
+            SurOrdonnance(Function(o)
+                              f.tnom.Text = acte
+                              f.tnom.SelectionStart = acte.Length
+                              GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.tnom, New Object() {New KeyEventArgs(Keys.Y)})
+                              Return Nothing
+                          End Function)
+            Dim limite As Date = Now.AddSeconds(60)
+            Do Until CBool(SurOrdonnance(Function(o) f.lnom.Items.Count > 0))
+                If Now > limite Then Throw New TimeoutException("la liste des actes" & vbLf & Journal())
+                Thread.Sleep(500)
+            Loop
+            r.Add(SurOrdonnance(Function(o)
+                                    f.lnom.SelectedIndex = 0
+                                    GetType(Control).GetMethod("OnDoubleClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.lnom, New Object() {EventArgs.Empty})
+                                    Return f.memo.Text
+                                End Function))
+        Next
+        Ecran()
+        Return r.ToArray()
     End Function
 
     ' Le premier médicament de la classe choisi dans la liste, Informations : le nom et le texte de
