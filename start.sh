@@ -37,7 +37,7 @@ case "$prog" in
       for b in basecom basepat baseconsult basedocu basevar baseloc; do cp -p "$d/etalon/$b.mdb" "$d/altybase/"; done
       cp "$data"/*.ini "$d/"
     fi
-    cp -ru "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
+    cp -rpu "$(dirname "$(find 001_Teltarex/src/bin -name "$prog.exe" -print -quit)")"/. "$d/"
     # The CPS card manager that the DMP part starts (stubs/CCM), where the card-reader software puts it.
     mkdir -p "$WIN_DRIVE_ROOT/c/Program Files/santesocial/CPS" && cp -u stubs/CCM/bin/Debug/CCM.exe "$_/"
     # The backup destination that Teltarex.ini names ([sauvegarde]): a folder on drive D:.
