@@ -1,7 +1,7 @@
 ' Stand-in for the tele-services platform (LPS) of the health insurance, a server that cannot be
 ' had here: the SOAP 1.1 services over HTTP that 022_Teleservices calls, answered from the data file
 ' assures.xml beside the program (insured persons: identity traits, NIR and INS, rights; electronic
-' prescriptions by number). It checks no signature. start.sh and test.sh start it on loopback:
+' prescriptions by number, to which those created are added). It checks no signature. start.sh and test.sh start it on loopback:
 '     mono ServeurLPS.exe [prefix]        (default http://127.0.0.1:18031/)
 ' and the programs' .config point the platform's address there. The element of the SOAP body names
 ' the operation; as the suite's client (WCF under Mono) writes and reads them, it has no namespace
@@ -14,6 +14,11 @@
 '   Requete (BeneficiaireDeSoins) rights acquisition (ADR): Reponse with the insured's rights
 '   Numero                       consultation of an electronic prescription: INFOPRESCRIPTION,
 '                                INFOMODIFICATION, INFOEXECUTION
+'   SE_CREEREPRESCR              creation of an electronic prescription: kept in memory with its
+'                                data's, under its number, for the patient of the BAM context
+'                                (header); Numero
+'   Type                         search of the BAM patient's prescriptions of that type (all when
+'                                empty): one INFOPRESCRIPTION each
 ' What it cannot answer (unknown person for ADR, unknown prescription, unknown operation, unreadable
 ' request) gets a SOAP fault: faultcode the error code, faultstring its text.
 Public Module ServeurLPS
@@ -63,10 +68,11 @@ Public Module ServeurLPS
     Private Sub Traiter(ByVal contexte As HttpListenerContext)
         Dim corps As Object
         Try
-            Dim requete As XElement = XDocument.Load(contexte.Request.InputStream).Root.Element(SOAP + "Body").Elements().First()
+            Dim recue As XElement = XDocument.Load(contexte.Request.InputStream).Root
+            Dim requete As XElement = recue.Element(SOAP + "Body").Elements().First()
             ' An XML element part comes inside an element of the part's name.
             If requete.Elements().Count() = 1 AndAlso requete.Elements().First().Name.LocalName = requete.Name.LocalName Then requete = requete.Elements().First()
-            corps = Repondre(requete)
+            corps = Repondre(requete, PatientBAM(recue.Element(SOAP + "Header")))
             contexte.Response.StatusCode = 200
         Catch ex As Exception
             Dim f As Faute = If(TryCast(ex, Faute), New Faute("REQ_ILLISIBLE", "Requête illisible : " & ex.Message))
@@ -83,7 +89,7 @@ Public Module ServeurLPS
         contexte.Response.Close()
     End Sub
 
-    Private Function Repondre(ByVal requete As XElement) As Object
+    Private Function Repondre(ByVal requete As XElement, ByVal patient As String) As Object
         Select Case requete.Name.LocalName
             Case "RECSANSVITALE"
                 Return ResultatINS(Assures().Where(Function(a) MemesTraits(a, Texte(requete, "NomNaissance"), Texte(requete, "Prenom"), Texte(requete, "Sexe"), Texte(requete, "DateNaissance"), Texte(requete, "LieuNaissance"))))
@@ -99,8 +105,21 @@ Public Module ServeurLPS
                 If requete.Elements().Any(Function(e) e.Name.LocalName = "BeneficiaireDeSoins") Then Return Droits(requete)
             Case "Numero"
                 Return EPrescriptionConsultee(requete.Value.Trim())
+            Case "SE_CREEREPRESCR"
+                donnees.Add(New XElement("eprescription", New XAttribute("patient", patient), requete.Element("PATIENT"), requete.Element("PRESCRIPTION")))
+                Return New XElement("Numero", Texte(requete.Element("PRESCRIPTION"), "Numero"))
+            Case "Type"
+                Return donnees.Elements("eprescription").Where(Function(x) x.@patient = patient AndAlso (requete.Value.Trim() = "" OrElse Texte(x.Element("PRESCRIPTION"), "Type") = requete.Value.Trim())).
+                    Select(Function(x) New XElement("INFOPRESCRIPTION", x.Element("PRESCRIPTION"))).ToArray()
         End Select
         Throw New Faute("OPERATION_INCONNUE", "Opération inconnue : " & requete.Name.ToString())
+    End Function
+
+    ' The patient of the BAM context: the insured's NIR, the beneficiary's birth date, rank and NIR.
+    Private Function PatientBAM(ByVal entete As XElement) As String
+        If entete Is Nothing Then Return ""
+        Dim b As XElement = entete.Descendants().FirstOrDefault(Function(x) x.Name.LocalName = "BENEFICIAIRE")
+        Return Texte(entete.Descendants().FirstOrDefault(Function(x) x.Name.LocalName = "ASSURE"), "Num") & "|" & Texte(b, "DateNai") & "|" & Texte(b, "Rang") & "|" & Texte(b, "Num")
     End Function
 
     Private Function Assures() As IEnumerable(Of XElement)

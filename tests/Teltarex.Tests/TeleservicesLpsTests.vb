@@ -84,6 +84,15 @@ Public Class TeleservicesLpsTests
         Assert.That(p.OuvrirEPrescription("202612010930150009"), [Is].EqualTo("1|3400900000011|1 comprimé 3 fois par jour"), p.Journal())
     End Sub
 
+    ' Une ordonnance de deux médicaments imprimée avec consentement : la plateforme l'enregistre, le
+    ' PDF porte son numéro ; « Recherche de ePrescriptions » la trouve et l'ouvre avec ses lignes.
+    <Test, Order(7)>
+    Public Sub EPrescriptionCreeePuisRetrouvee()
+        Dim r() As String = p.EPrescriptionImprimeePuisRetrouvee("ROUSSEAU", "Claire", "14/03/1968", {"PARA", "IBU"})
+        Assert.That(r(0), Does.Match("e-prescription N\D*\d{18}"), p.Journal())
+        Assert.That(r(1), [Is].EqualTo("2|3400900000011|3400900000035"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -221,6 +230,58 @@ Partial Public Class Pilote
                                                      Return .NbMedicament & "|" & .Medicament(0).CIP & "|" & .Medicament(0).Posologie.LibellePosologie
                                                  End With
                                              End Function))
+    End Function
+
+    ' Un dossier fait à l'écran, une ordonnance des premiers médicaments cherchés, Imprimer avec
+    ' consentement ; puis Recherche de ePrescriptions, le numéro imprimé et Ouvrir. Rend le texte du
+    ' PDF et « nombre de lignes|CIP|CIP » de l'ordonnance ouverte.
+    Public Function EPrescriptionImprimeePuisRetrouvee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal medicaments As String()) As String()
+        SurLeFil("l'accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        CreerPuisRetrouverPatient(nom, prenom, naissance)
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim f As FrmOrdonnance = Ecran(300, "FrmOrdonnance")
+        For Each m As String In medicaments
+            SurLeFil("recherche", Function() Fixer(f.TNom, m))
+            AttendreQue("la liste des médicaments", Function() f.lnom.Items.Count > 0 AndAlso Not BBasFrmOrdonnance.FlgRechercheEnCours AndAlso f.lnom.GetItemText(f.lnom.Items(0)).StartsWith(m))
+            SurLeFil("le médicament", Function() Touche(f.TNom, Keys.Enter))
+            AttendreQue("la posologie du médicament", Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0)
+            SurLeFil("posologie", Function()
+                                      f.CQuantitePoso.SelectedIndex = 0
+                                      f.NbUnitePoso.Text = "1"
+                                      f.NbFrequencePoso.Text = "2"
+                                      f.CFrequencePoso.SelectedIndex = 0
+                                      f.NbDureePoso.Text = "3"
+                                      f.CDureePoso.SelectedIndex = 0
+                                      Return Touche(f.NbDureePoso, Keys.Enter)
+                                  End Function)
+        Next
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        ClicJusquAuBout(f.BImprimer)
+        Dim r(1) As String
+        Dim limite As Date = Now.AddSeconds(60)
+        Do Until r(0) IsNot Nothing
+            If Now > limite Then Throw New TimeoutException("pas de PDF de l'ordonnance dans " & dossier & vbLf & Journal())
+            Thread.Sleep(500)
+            r(0) = Directory.GetFiles(dossier).Where(Function(x) Not avant.Contains(x)).Select(Function(x) TextePdf(x)).FirstOrDefault(Function(t) t.Contains(prenom))
+        Loop
+        Dim numero As String = Text.RegularExpressions.Regex.Match(r(0), "e-prescription N\D*(\d{18})").Groups(1).Value
+        If numero = "" Then Return r
+        MenuINS("RechercheDeEPrescriptionsToolStripMenuItem")
+        Dim d As Teleservices.frmRechercheEPrescription = Dialogue("Recherche d'ePrescriptions")
+        AttendreQue("le numéro " & numero & " dans la liste", Function()
+                                                                   d.lbPrescriptions.SelectedIndex = Array.FindIndex(d.lbPrescriptions.Items.Cast(Of Object)().ToArray(), Function(o) o.ToString().EndsWith(numero))
+                                                                   Return d.lbPrescriptions.SelectedIndex >= 0
+                                                               End Function)
+        Bouton(d, "Ouvrir")
+        AttendreQue("l'ePrescription", Function() Not d.Visible)
+        r(1) = CStr(SurLeFil("l'ordonnance", Function()
+                                                 With BBasFrmOrdonnance.OrdonnanceEnCours
+                                                     Return .NbMedicament & "|" & .Medicament(0).CIP & "|" & .Medicament(1).CIP
+                                                 End With
+                                             End Function))
+        Return r
     End Function
 
     ' Un article de menu de la fenêtre principale, cliqué sur le fil des fenêtres.
