@@ -37,6 +37,7 @@ Partial Friend Class frmconsult
 		Dim tmumerr(0) As Integer
 		Dim Flg_depasse As Boolean
 		Dim Flg_refresh_ecran As Boolean
+		Dim Flg_fin_fse As Boolean
 		Dim majCotation As Boolean
 		Dim compSqlDiapASIP As String() = New String(5) {}
 		Dim compValDiapASIP As String() = New String(5) {}
@@ -588,6 +589,7 @@ Fin_Controle_Vitale:
                                 End If
                                 ' Fin de maj valeureuse 
                                 decompTraitantFait = Nothing
+                                Flg_fin_fse = True
 
                             Else
                                 ' When the FSE could not be recorded, prestations are flattened,
@@ -644,6 +646,9 @@ Fin_Controle_Vitale:
             If flgPasFse = False Then Flg_fse_enregistree = True
 
             If Flg_refresh_ecran Then Call maj_ecran(True)
+            ' The recorded sheet ends here: the next one starts from a new sheet (its settled
+            ' amount among others), the card's complementary contract kept.
+            If Flg_fin_fse Then fin_enregistrement_fse(False)
 
         End If
 

@@ -86,12 +86,12 @@ Public Class FseSecuriseeTests
         Assert.That(p.AccueilDepuisSesamVitale(), [Is].EqualTo("frmmenu"), p.Journal())
     End Sub
 
-    ' Une troisième feuille, de Pierre : sur « Détails fse/dre », le « Prix » de la ligne Total est le
-    ' montant réglé en euros (la part du patient, 7,50 des 25,00 remboursés à 70 %).
+    ' Une troisième feuille, de Pierre : sur « Détails fse/dre » avant son enregistrement, le « Prix »
+    ' de la ligne Total est ce qu'elle a réglé, en euros : rien encore, pas les 7,50 de la feuille d'avant.
     <Test, Order(9)>
     Public Sub PrixTotalEnEuros()
         p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C")
-        Assert.That(p.PrixTotal, [Is].EqualTo("7,50 €"), p.Journal())
+        Assert.That(p.PrixTotal, [Is].EqualTo("0,00 €"), p.Journal())
     End Sub
 
     ' « Etat des FSE/DRE », la troisième feuille, dans aucun lot, sélectionnée : « Visualiser l'accusé de
