@@ -34,8 +34,9 @@ Partial Friend Class frmconsult
             maj_TP_ecran(Me, False, False)
             bascommun_frm.flg_maj_ecran = flg_prec
             ' The amount is kept in hundredths so that payments can be subtracted as whole
-            ' numbers, e.g. 35.50 gives 3550. It is divided by 100 again for display.
-            reste_pec = facfse.ident.mttotal * 100
+            ' numbers, e.g. 35.50 gives 3550. It is divided by 100 again for display. A stored
+            ' sheet's total is its consultation's, already in hundredths.
+            If code_fse > 0 Then reste_pec = consult.Fields("montant").Value Else reste_pec = facfse.ident.mttotal * 100
             Dim lib_fse As String = ""
             If lib_fse = vbNullString Then
                 lib_fse = "FSE"
@@ -132,7 +133,7 @@ Partial Friend Class frmconsult
                 Case 0
                     lfse.Text = lfse.Text & " non signée(s)"
                 Case 1, 2
-                    If facfse.ident.mttotal > 0 Then
+                    If reste_pec > 0 Then
                         If reste_pec = 0 Then
                             lfse.Text = lfse.Text & " Tiers Payant Intégral"
                             If n_rec > 1 Then

@@ -445,9 +445,14 @@ Partial Friend Class frmconsult
                 _choix_4.ForeColor = System.Drawing.ColorTranslator.FromOle(0)
                 _choix_5.ForeColor = System.Drawing.ColorTranslator.FromOle(0)
             End If
-            ' In FSE mode the FSE total replaces whatever amount was shown above.
+            ' In FSE mode the FSE total replaces whatever amount was shown above; a stored sheet's
+            ' total is its consultation's, in cents.
             If getModeFseEnCours > 0 Then
-                montant.Text = PrixCadre(strFse.facfse.ident.mttotal, Nothing, Nothing, strFse.facfse.ident.datfse, Nothing, "")
+                If code_fse > 0 Then
+                    montant.Text = PrixCadre(consult.Fields("montant").Value / 100, Nothing, Nothing, consult.Fields("date").Value, Nothing, "")
+                Else
+                    montant.Text = PrixCadre(strFse.facfse.ident.mttotal, Nothing, Nothing, strFse.facfse.ident.datfse, Nothing, "")
+                End If
                 edition_feuille.Text = "Duplicata Imprimé"
                 imprime.Text = "Duplicata FSE"
                 _choix_1.Checked = strFse.facfse.ident.en_CMU

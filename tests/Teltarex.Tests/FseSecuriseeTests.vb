@@ -86,17 +86,24 @@ Public Class FseSecuriseeTests
         Assert.That(p.AccueilDepuisSesamVitale(), [Is].EqualTo("frmmenu"), p.Journal())
     End Sub
 
-    ' Une troisième feuille, de Pierre : sur « Détails fse/dre » avant son enregistrement, le « Prix »
+    ' Une troisième feuille, de Pierre (G) : sur « Détails fse/dre » avant son enregistrement, le « Prix »
     ' de la ligne Total est ce qu'elle a réglé, en euros : rien encore, pas les 7,50 de la feuille d'avant.
     <Test, Order(9)>
     Public Sub PrixTotalEnEuros()
-        p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C")
+        p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "G")
         Assert.That(p.PrixTotal, [Is].EqualTo("0,00 €"), p.Journal())
+    End Sub
+
+    ' La consultation précédente de Pierre rouverte (sa feuille C), après la feuille G : son montant et
+    ' son reste à payer sont les siens, ceux de sa consultation, pas ceux de la dernière feuille faite.
+    <Test, Order(10)>
+    Public Sub ConsultationRouverteASonMontant()
+        Assert.That(p.ConsultationPrecedente(), Does.StartWith("25,00 €|").And.Contain("Reste à payer: 25,00 €"), p.Journal())
     End Sub
 
     ' « Etat des FSE/DRE », la troisième feuille, dans aucun lot, sélectionnée : « Visualiser l'accusé de
     ' réception » dit dans une boîte qu'elle n'a pas d'ARL, au lieu d'un compte-rendu « Accepté ».
-    <Test, Order(10)>
+    <Test, Order(11)>
     Public Sub FeuilleSansArlDite()
         p.EtatDesFse()
         Assert.That(p.VisualiserLAccuse(), Does.Contain("n'a pas d'accusé de réception (ARL)"), p.Journal())
@@ -226,6 +233,13 @@ Partial Public Class Pilote
 
     ' Le « Prix » de la ligne Total de la dernière feuille ouverte par FeuilleSecurisee.
     Public Property PrixTotal As String
+
+    ' « Précédente » sur la consultation : rend « montant|état de la feuille » de l'écran.
+    Public Function ConsultationPrecedente() As String
+        Dim f As frmconsult = Fenetre("frmconsult")
+        ClicJusquAuBout(f.bouton_doc_precedent)
+        Return SurLeFil("montant", Function() Trim(f.montant.Text) & "|" & f.lfse.Text)
+    End Function
 
     ' « Visualiser l'accusé de réception » de la feuille sélectionnée : rend le journal depuis le clic.
     Public Function VisualiserLAccuse() As String
