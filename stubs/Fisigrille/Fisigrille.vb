@@ -40,11 +40,14 @@ Public Class Fisigrille
     Private policeImpression As Font
     Private lignesParPageImpression As Integer
     Private prochaineLigne As Integer
+    Private largeursImpression() As Single
+    Private largeurImpression As Single
+    Private hauteurImpression As Single
 
     ''' <summary>
     ''' Prints the title lines then the column headers and the rows (all of them, or the selected
     ''' ones, or those flagged in tabsel), lignesParPage rows a page (lignesParPagePaysage when the
-    ''' grid is wider than a portrait page). Returns the number of rows printed.
+    ''' columns are wider than a portrait page). Returns the number of rows printed.
     ''' </summary>
     Public Function imprimergrille(ByVal titre() As String, ByVal lignesParPage As Integer, ByVal lignesParPagePaysage As Integer,
                                    ByVal police As String, ByVal taille As Single, ByVal selection As typeselectionexport,
@@ -62,12 +65,26 @@ Public Class Fisigrille
         Next
         titreImpression = If(titre, New String() {})
         policeImpression = New Font(police, taille)
-        Dim largeur As Integer = 0
-        For Each c As DataGridViewColumn In Columns
-            If c.Visible Then largeur += c.Width
-        Next
+        ' Each column as wide as its header or its widest cell, measured at 96 dpi: under the scale
+        ' that imprimerPage sets, such a pixel is a hundredth of an inch on the page.
+        ReDim largeursImpression(Columns.Count - 1)
+        largeurImpression = 0
+        Using b As New Bitmap(1, 1), g As Graphics = Graphics.FromImage(b)
+            hauteurImpression = policeImpression.GetHeight(g)
+            For Each c As DataGridViewColumn In Columns
+                If Not c.Visible Then Continue For
+                largeursImpression(c.Index) = g.MeasureString(c.HeaderText.Trim(), policeImpression).Width
+                For Each r As DataGridViewRow In lignesAImprimer
+                    largeursImpression(c.Index) = Math.Max(largeursImpression(c.Index), g.MeasureString(texteCellule(r, c), policeImpression).Width)
+                Next
+                largeursImpression(c.Index) += hauteurImpression / 2
+                largeurImpression += largeursImpression(c.Index)
+            Next
+        End Using
         Dim doc As New PrintDocument
-        doc.DefaultPageSettings.Landscape = largeur > 750
+        With doc.DefaultPageSettings
+            .Landscape = largeurImpression > .PaperSize.Width - .Margins.Left - .Margins.Right
+        End With
         lignesParPageImpression = If(doc.DefaultPageSettings.Landscape, lignesParPagePaysage, lignesParPage)
         If lignesParPageImpression <= 0 Then lignesParPageImpression = 60
         prochaineLigne = 0
@@ -76,9 +93,29 @@ Public Class Fisigrille
         Return lignesAImprimer.Count
     End Function
 
+    Private Function texteCellule(ByVal r As DataGridViewRow, ByVal c As DataGridViewColumn) As String
+        Dim v As Object = r.Cells(c.Index).FormattedValue
+        Return If(v Is Nothing, "", v.ToString())
+    End Function
+
+    ' A text at its point, clipped to its column narrowed by echelle (under Mono, a text drawn into
+    ' a layout rectangle one line high can print nothing).
+    Private Sub imprimerCellule(ByVal e As PrintPageEventArgs, ByVal texte As String, ByVal c As DataGridViewColumn, ByVal echelle As Single, ByRef x As Single, ByVal y As Single)
+        e.Graphics.SetClip(New RectangleF(x, y, largeursImpression(c.Index) * echelle, hauteurImpression))
+        e.Graphics.DrawString(texte, policeImpression, Brushes.Black, x, y)
+        e.Graphics.ResetClip()
+        x += largeursImpression(c.Index) * echelle
+    End Sub
+
     Private Sub imprimerPage(ByVal sender As Object, ByVal e As PrintPageEventArgs)
+        ' Mono's printer Graphics places text in points whatever the page unit and draws fonts 4/3 too
+        ' big: in points scaled by 0.72, text goes in hundredths of an inch, the unit of the page's bounds.
+        e.Graphics.PageUnit = GraphicsUnit.Point
+        e.Graphics.Transform = New Drawing2D.Matrix(0.72F, 0, 0, 0.72F, 0, 0)
+        ' The columns narrowed together when they are wider than the page.
+        Dim echelle As Single = Math.Min(1.0F, e.MarginBounds.Width / largeurImpression)
         Dim y As Single = e.MarginBounds.Top
-        Dim h As Single = policeImpression.GetHeight(e.Graphics)
+        Dim h As Single = hauteurImpression
         For Each t As String In titreImpression
             e.Graphics.DrawString(t, policeImpression, Brushes.Black, e.MarginBounds.Left, y)
             y += h
@@ -87,18 +124,16 @@ Public Class Fisigrille
         Dim x As Single = e.MarginBounds.Left
         For Each c As DataGridViewColumn In Columns
             If Not c.Visible Then Continue For
-            e.Graphics.DrawString(c.HeaderText, policeImpression, Brushes.Black, x, y)
-            x += c.Width
+            imprimerCellule(e, c.HeaderText, c, echelle, x, y)
         Next
         y += h
         Dim n As Integer = 0
-        Do While prochaineLigne < lignesAImprimer.Count AndAlso n < lignesParPageImpression
+        ' A page ends at its bottom margin too: the rows asked per page can be more than it holds.
+        Do While prochaineLigne < lignesAImprimer.Count AndAlso n < lignesParPageImpression AndAlso y + h <= e.MarginBounds.Bottom
             x = e.MarginBounds.Left
             For Each c As DataGridViewColumn In Columns
                 If Not c.Visible Then Continue For
-                Dim v As Object = lignesAImprimer(prochaineLigne).Cells(c.Index).Value
-                e.Graphics.DrawString(If(v Is Nothing, "", v.ToString()), policeImpression, Brushes.Black, New RectangleF(x, y, c.Width, h))
-                x += c.Width
+                imprimerCellule(e, texteCellule(lignesAImprimer(prochaineLigne), c), c, echelle, x, y)
             Next
             y += h
             n += 1

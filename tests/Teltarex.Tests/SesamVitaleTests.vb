@@ -79,7 +79,59 @@ Public Class TarifSecuSansCarteTests
 
 End Class
 
+''' <summary>
+''' La suite des feuilles sécurisées (FseSecuriseeTests.vb), une fois ses feuilles faites.
+''' </summary>
+Partial Public Class FseSecuriseeTests
+
+    ' Sesam Vitale > « Gestion des FSE », « Imprimer » : le PDF de la liste a, pour chaque feuille
+    ' listée, une ligne avec son numéro de facture, son patient et son montant, et l'en-tête de la
+    ' dernière colonne.
+    <Test, Order(20)>
+    Public Sub ListeDesFseImprimee()
+        Assert.That(p.ListeDesFseImprimee(), Does.Match("^(\d+)\|\1\|True$"), p.Journal())
+    End Sub
+
+End Class
+
 Partial Public Class Pilote
+
+    ' Sesam Vitale > « Gestion des FSE », « Imprimer » : rend « lignes listées|lignes du PDF qui portent
+    ' la facture, le patient et le montant de l'une d'elles|l'en-tête de la dernière colonne imprimé ».
+    Public Function ListeDesFseImprimee() As String
+        RepondreAuxMessages()
+        Dim s As Form = Ouverte("SignFSE")
+        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        If Ouverte("frmcompta_fse") Is Nothing Then SurLeFil("Sesam Vitale", Function() AppelMenu(600))
+        AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
+        Dim bouton As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_6", True)(0)
+        SurLeFil("clic sur _bouton_6", Function() Cliquer({bouton}))
+        AttendreQue("Gestion des FSE", Function() Ouverte("gestionFSE") IsNot Nothing)
+        Dim f As Form = Fenetre("gestionFSE")
+        Dim g As DataGridView = Champ(f, "ListeFS")
+        ' Les feuilles transmises aussi.
+        SurLeFil("Transmises / Traitées", Function()
+                                              ControlesDe(f).OfType(Of CheckBox).First(Function(k) k.Text = "Transmises / Traitées").Checked = True
+                                              Return Nothing
+                                          End Function)
+        ClicJusquAuBout(Champ(f, "bRecherche"))
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        ClicJusquAuBout(Champ(f, "bImprimer"))
+        Dim texte As String = ""
+        AttendreQue("le PDF de la liste", Function()
+                                              For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {})
+                                                  If Not avant.Contains(pdf) AndAlso TextePdf(pdf).Contains("Gestion des feuilles de soins") Then texte = TextePdf(pdf)
+                                              Next
+                                              Return texte <> ""
+                                          End Function)
+        Dim lignes() As String = texte.Split(CChar(vbLf))
+        Dim lu As String = SurLeFil("lignes", Function() g.Rows.Count & "|" & g.Rows.Cast(Of DataGridViewRow).Count(Function(r) lignes.Any(Function(l) {1, 4, 8}.All(Function(k) l.Contains(CStr(r.Cells(k).Value).Trim())))) & "|" &
+                                                         lignes.Any(Function(l) l.Contains("Facture") AndAlso l.TrimEnd().EndsWith(g.Columns(g.Columns.Count - 1).HeaderText.Trim())))
+        ClicJusquAuBout(Champ(f, "btok"))
+        AttendreQue("la fin de Gestion des FSE", Function() Not enCours.Contains(bouton))
+        Return lu
+    End Function
 
     ' Rend « code|libellé|prix » de l'acte pris, puis « nomenclature|ccam|montant|acte
     ' dans le détail » de la consultation enregistrée.
