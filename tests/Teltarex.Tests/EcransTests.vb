@@ -151,14 +151,10 @@ Partial Public Class Pilote
         Loop
     End Function
 
-    ' L'ordonnance de HandlersA enregistrée ; rend la liste des anciennes déroulée (True/False),
-    ' son texte, et la date que l'administration (menu Outils) a écrite dans docu_data.
-    Public Function OrdonnanceAdministree(ByVal recherche As String, ByVal nouvelleDate As String) As String()
-        RepondreAuxMessages()
-        Dim f As FrmOrdonnance = Ecran(300, "FrmOrdonnance")
-        SurLeFil("recherche", Function() Fixer(f.TNom, recherche))
-        AttendreQue("la liste des médicaments", Function() f.lnom.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours)
-        SurLeFil("le médicament", Function() Touche(f.TNom, Keys.Enter))
+    ' La posologie du médicament choisi à l'ordonnance : la première quantité, 1 unité 2 fois de
+    ' la première fréquence, pendant 3 de la première durée.
+    Private Sub Posologie()
+        Dim f As FrmOrdonnance = Fenetre("FrmOrdonnance")
         AttendreQue("la posologie du médicament", Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0)
         SurLeFil("posologie", Function()
                                   f.CQuantitePoso.SelectedIndex = 0
@@ -169,6 +165,17 @@ Partial Public Class Pilote
                                   f.CDureePoso.SelectedIndex = 0
                                   Return Touche(f.NbDureePoso, Keys.Enter)
                               End Function)
+    End Sub
+
+    ' L'ordonnance de HandlersA enregistrée ; rend la liste des anciennes déroulée (True/False),
+    ' son texte, et la date que l'administration (menu Outils) a écrite dans docu_data.
+    Public Function OrdonnanceAdministree(ByVal recherche As String, ByVal nouvelleDate As String) As String()
+        RepondreAuxMessages()
+        Dim f As FrmOrdonnance = Ecran(300, "FrmOrdonnance")
+        SurLeFil("recherche", Function() Fixer(f.TNom, recherche))
+        AttendreQue("la liste des médicaments", Function() f.lnom.Items.Count > 0 And Not BBasFrmOrdonnance.FlgRechercheEnCours)
+        SurLeFil("le médicament", Function() Touche(f.TNom, Keys.Enter))
+        Posologie()
         ClicJusquAuBout(f.BEnregistrer)
         Dim r(2) As String
         r(0) = CStr(SurLeFil("la liste des anciennes", Function()

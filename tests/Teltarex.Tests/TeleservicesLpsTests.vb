@@ -245,16 +245,7 @@ Partial Public Class Pilote
             SurLeFil("recherche", Function() Fixer(f.TNom, m))
             AttendreQue("la liste des médicaments", Function() f.lnom.Items.Count > 0 AndAlso Not BBasFrmOrdonnance.FlgRechercheEnCours AndAlso f.lnom.GetItemText(f.lnom.Items(0)).StartsWith(m))
             SurLeFil("le médicament", Function() Touche(f.TNom, Keys.Enter))
-            AttendreQue("la posologie du médicament", Function() f.CQuantitePoso.Items.Count > 0 And f.CFrequencePoso.Items.Count > 0 And f.CDureePoso.Items.Count > 0)
-            SurLeFil("posologie", Function()
-                                      f.CQuantitePoso.SelectedIndex = 0
-                                      f.NbUnitePoso.Text = "1"
-                                      f.NbFrequencePoso.Text = "2"
-                                      f.CFrequencePoso.SelectedIndex = 0
-                                      f.NbDureePoso.Text = "3"
-                                      f.CDureePoso.SelectedIndex = 0
-                                      Return Touche(f.NbDureePoso, Keys.Enter)
-                                  End Function)
+            Posologie()
         Next
         Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
         Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
