@@ -132,5 +132,11 @@ EXPORT int cupsPrintFile(const char *nom, const char *fichier, const char *titre
 {
     REEL(int, f, "cupsPrintFile", (const char *, const char *, const char *, int, cups_option_t *));
     if (nom && !strcmp(nom, NOM) && strcmp(fichier, spool)) return en_pdf(fichier);
-    return f(queue(nom), fichier, titre, n, options);
+    /* Mono's pages are already laid out in the page's orientation: CUPS, told landscape on top,
+       turns them once more and cuts the pages after the first to a portrait page's width. */
+    cups_option_t gardees[n > 0 ? n : 1];
+    int m = 0;
+    for (int i = 0; i < n; i++)
+        if (strcmp(options[i].name, "landscape")) gardees[m++] = options[i];
+    return f(queue(nom), fichier, titre, m, gardees);
 }
