@@ -106,28 +106,18 @@ Partial Public Class Pilote
         SurLeFil("texte", Function() Fixer(e.texte, texte))
         ClicJusquAuBout(e.enregistre)
         r(2) = CStr(SurLeFil("docu_data", Function() BasChaine.DeCompresseChaine(SelEnrNum(db_docu, "docu_data", n).Fields("texte").Value)))
-        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        Dim avant As HashSet(Of String) = PdfsImprimes()
         ClicJusquAuBout(e.imprime)
         ClicJusquAuBout(e.retour)
-        Dim limite As Date = Now.AddSeconds(60)
-        Do
-            For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {})
-                If avant.Contains(pdf) Then Continue For
-                r(3) = TextePdf(pdf)
-                If r(3).Contains(Left(texte, 10)) Then Return r
-            Next
-            If Now > limite Then Throw New TimeoutException("pas de PDF de la lettre dans " & dossier & vbLf & Journal())
-            Thread.Sleep(500)
-        Loop
+        r(3) = PdfNouveau(avant, Left(texte, 10), "de la lettre")
+        Return r
     End Function
 
     ' Le bon ouvert par AffichageFrm comme le font le bouton Editions des règlements et celui de la
     ' consultation ; rend le texte (pdftotext) du PDF nouveau qui porte le nom du patient.
     Public Function BonDeTransport(ByVal trajet As String, ByVal motif As String, ByVal ville As String) As String
         RepondreAuxMessages()
-        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        Dim avant As HashSet(Of String) = PdfsImprimes()
         Fenetre("FrmMdi").BeginInvoke(New MethodInvoker(Sub() bascommun_frm.AffichageFrm(Global.Teltarex.My.MyProject.Forms.frmedition)))
         AttendreQue("le bon de transport", Function() Ouverte("frmedition") IsNot Nothing)
         Dim f As frmedition = Fenetre("frmedition")
@@ -139,16 +129,7 @@ Partial Public Class Pilote
                            End Function)
         ClicJusquAuBout(f.imprime)
         ClicJusquAuBout(f.retour)
-        Dim limite As Date = Now.AddSeconds(60)
-        Do
-            For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {})
-                If avant.Contains(pdf) Then Continue For
-                Dim texte As String = TextePdf(pdf)
-                If texte.Contains(patientNom) Then Return texte
-            Next
-            If Now > limite Then Throw New TimeoutException("pas de PDF du bon dans " & dossier & vbLf & Journal())
-            Thread.Sleep(500)
-        Loop
+        Return PdfNouveau(avant, patientNom, "du bon")
     End Function
 
     ' La posologie du médicament choisi à l'ordonnance : la première quantité, 1 unité 2 fois de
@@ -215,6 +196,26 @@ Partial Public Class Pilote
     Private Shared Function Touche(ByVal c As Control, ByVal k As Keys) As Object
         GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(c, New Object() {New KeyEventArgs(k)})
         Return Nothing
+    End Function
+
+    ' Les PDF imprimés jusqu'ici (~/PDF, la file PDF).
+    Private Shared Function PdfsImprimes() As HashSet(Of String)
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
+        Return New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+    End Function
+
+    ' Le texte du premier PDF imprimé après ceux d'avant qui porte ce texte, attendu une minute.
+    Private Function PdfNouveau(ByVal avant As HashSet(Of String), ByVal portant As String, ByVal quoi As String) As String
+        Dim limite As Date = Now.AddSeconds(60)
+        Do
+            For Each pdf As String In PdfsImprimes()
+                If avant.Contains(pdf) Then Continue For
+                Dim texte As String = TextePdf(pdf)
+                If texte.Contains(portant) Then Return texte
+            Next
+            If Now > limite Then Throw New TimeoutException("pas de PDF " & quoi & vbLf & Journal())
+            Thread.Sleep(500)
+        Loop
     End Function
 
     Private Shared Function TextePdf(ByVal pdf As String) As String

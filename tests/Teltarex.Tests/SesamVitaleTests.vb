@@ -115,17 +115,9 @@ Partial Public Class Pilote
                                               Return Nothing
                                           End Function)
         ClicJusquAuBout(Champ(f, "bRecherche"))
-        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        Dim avant As HashSet(Of String) = PdfsImprimes()
         ClicJusquAuBout(Champ(f, "bImprimer"))
-        Dim texte As String = ""
-        AttendreQue("le PDF de la liste", Function()
-                                              For Each pdf As String In If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {})
-                                                  If Not avant.Contains(pdf) AndAlso TextePdf(pdf).Contains("Gestion des feuilles de soins") Then texte = TextePdf(pdf)
-                                              Next
-                                              Return texte <> ""
-                                          End Function)
-        Dim lignes() As String = texte.Split(CChar(vbLf))
+        Dim lignes() As String = PdfNouveau(avant, "Gestion des feuilles de soins", "de la liste").Split(CChar(vbLf))
         Dim lu As String = SurLeFil("lignes", Function() g.Rows.Count & "|" & g.Rows.Cast(Of DataGridViewRow).Count(Function(r) lignes.Any(Function(l) {1, 4, 8}.All(Function(k) l.Contains(CStr(r.Cells(k).Value).Trim())))) & "|" &
                                                          lignes.Any(Function(l) l.Contains("Facture") AndAlso l.TrimEnd().EndsWith(g.Columns(g.Columns.Count - 1).HeaderText.Trim())))
         ClicJusquAuBout(Champ(f, "btok"))

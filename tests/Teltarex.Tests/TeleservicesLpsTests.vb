@@ -247,16 +247,10 @@ Partial Public Class Pilote
             SurLeFil("le médicament", Function() Touche(f.TNom, Keys.Enter))
             Posologie()
         Next
-        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("HOME"), "PDF")
-        Dim avant As New HashSet(Of String)(If(Directory.Exists(dossier), Directory.GetFiles(dossier), New String() {}))
+        Dim avant As HashSet(Of String) = PdfsImprimes()
         ClicJusquAuBout(f.BImprimer)
         Dim r(1) As String
-        Dim limite As Date = Now.AddSeconds(60)
-        Do Until r(0) IsNot Nothing
-            If Now > limite Then Throw New TimeoutException("pas de PDF de l'ordonnance dans " & dossier & vbLf & Journal())
-            Thread.Sleep(500)
-            r(0) = Directory.GetFiles(dossier).Where(Function(x) Not avant.Contains(x)).Select(Function(x) TextePdf(x)).FirstOrDefault(Function(t) t.Contains(prenom))
-        Loop
+        r(0) = PdfNouveau(avant, prenom, "de l'ordonnance")
         Dim numero As String = Text.RegularExpressions.Regex.Match(r(0), "e-prescription N\D*(\d{18})").Groups(1).Value
         If numero = "" Then Return r
         MenuINS("RechercheDeEPrescriptionsToolStripMenuItem")
