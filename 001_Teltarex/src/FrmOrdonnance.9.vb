@@ -58,7 +58,8 @@ Partial Friend Class FrmOrdonnance
         tsstri = New Object() {_SSTri_0, _SSTri_1, Nothing}
 
         EtatFeuille = IdEtatFeuilleRepos
-        OrdonnanceEnCours = RazOrdonnanceEnCours()
+        ' Une ePrescription ouverte de l'accueil (tampon « ePresc ») est déjà dans OrdonnanceEnCours.
+        If tampon(0) <> "ePresc" Then OrdonnanceEnCours = RazOrdonnanceEnCours()
         MedicamentEnCours = RazMedicament()
         mem_session = 0
         ModeForm = 1

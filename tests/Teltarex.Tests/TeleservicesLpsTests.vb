@@ -85,12 +85,13 @@ Public Class TeleservicesLpsTests
     End Sub
 
     ' Une ordonnance de deux médicaments imprimée avec consentement : la plateforme l'enregistre, le
-    ' PDF porte son numéro ; « Recherche de ePrescriptions » la trouve et l'ouvre avec ses lignes.
+    ' PDF porte son numéro ; de l'accueil, « Recherche de ePrescriptions » la trouve et l'ouvre avec
+    ' ses lignes sur l'écran des prescriptions, prête à imprimer.
     <Test, Order(7)>
     Public Sub EPrescriptionCreeePuisRetrouvee()
         Dim r() As String = p.EPrescriptionImprimeePuisRetrouvee("ROUSSEAU", "Claire", "14/03/1968", {"PARA", "IBU"})
         Assert.That(r(0), Does.Match("e-prescription N\D*\d{18}"), p.Journal())
-        Assert.That(r(1), [Is].EqualTo("2|3400900000011|3400900000035"), p.Journal())
+        Assert.That(r(1), [Is].EqualTo("2|True|3400900000011|3400900000035"), p.Journal())
     End Sub
 
 End Class
@@ -233,8 +234,8 @@ Partial Public Class Pilote
     End Function
 
     ' Un dossier fait à l'écran, une ordonnance des premiers médicaments cherchés, Imprimer avec
-    ' consentement ; puis Recherche de ePrescriptions, le numéro imprimé et Ouvrir. Rend le texte du
-    ' PDF et « nombre de lignes|CIP|CIP » de l'ordonnance ouverte.
+    ' consentement ; puis de l'accueil Recherche de ePrescriptions, le numéro imprimé et Ouvrir. Rend
+    ' le texte du PDF et « nombre de lignes|Imprimer permis|CIP|CIP » de l'écran ouvert.
     Public Function EPrescriptionImprimeePuisRetrouvee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal medicaments As String()) As String()
         SurLeFil("l'accueil", Function() AppelMenu(112))
         AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
@@ -253,6 +254,8 @@ Partial Public Class Pilote
         r(0) = PdfNouveau(avant, prenom, "de l'ordonnance")
         Dim numero As String = Text.RegularExpressions.Regex.Match(r(0), "e-prescription N\D*(\d{18})").Groups(1).Value
         If numero = "" Then Return r
+        SurLeFil("l'accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
         MenuINS("RechercheDeEPrescriptionsToolStripMenuItem")
         Dim d As Teleservices.frmRechercheEPrescription = Dialogue("Recherche d'ePrescriptions")
         AttendreQue("le numéro " & numero & " dans la liste", Function()
@@ -260,10 +263,11 @@ Partial Public Class Pilote
                                                                    Return d.lbPrescriptions.SelectedIndex >= 0
                                                                End Function)
         Bouton(d, "Ouvrir")
-        AttendreQue("l'ePrescription", Function() Not d.Visible)
+        AttendreQue("l'écran des prescriptions", Function() Not d.Visible AndAlso FenetreActive() = "FrmOrdonnance" AndAlso Fenetre("FrmOrdonnance").Controls.Find("tout", False).All(Function(t) t.Visible))
+        f = Fenetre("FrmOrdonnance")
         r(1) = CStr(SurLeFil("l'ordonnance", Function()
                                                  With BBasFrmOrdonnance.OrdonnanceEnCours
-                                                     Return .NbMedicament & "|" & .Medicament(0).CIP & "|" & .Medicament(1).CIP
+                                                     Return .NbMedicament & "|" & f.BImprimer.Enabled & If(.NbMedicament > 1, "|" & .Medicament(0).CIP & "|" & .Medicament(1).CIP, "")
                                                  End With
                                              End Function))
         Return r
