@@ -285,6 +285,8 @@ Partial Friend Class frmiris
             x_ald.Enabled = True
             lamo.Enabled = True
         Else
+            ' Offered again when the screen, kept hidden, was shown before without a card.
+            fse_secu.Enabled = True
             If (ssv_ecrans.mode_fse_patient = structures_publiques_fse.eMode_fse.FSE_Degradee) Then
                 ' In degraded mode, a card of type "02" cannot teletransmit.
                 If Medecin.type_carte = "02" Then fse_secu.Enabled = False
