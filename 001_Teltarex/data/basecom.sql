@@ -388,8 +388,9 @@ INSERT INTO ssv_civilite_base (num, nom) VALUES (1, 'Monsieur'), (2, 'Madame');
 INSERT INTO ssv_zone_tarif_base (num, nom, code_convention, code_zone) VALUES (1, 'Métropole', 1, 0), (2, 'Métropole', 2, 0);
 INSERT INTO ssv_convention_base (num, nom) VALUES (0, 'Non conventionné'), (1, 'Conventionné'), (2, 'Conventionné avec dépassement');
 INSERT INTO ssv_zone_ik_base (num, nom) VALUES (0, 'Plaine'), (1, 'Montagne');
--- Row 0 of the tables the CPS card's screen reads (TexteCps): the row shown for a code the table lacks.
+-- Row 0 of the tables the CPS card's screen reads (TexteCps) and the patient's (TextePatient, its ALD codes): the row shown for a code the table lacks.
 INSERT INTO ssv_identification_base (num) VALUES (0); INSERT INTO ssv_civilite_base (num) VALUES (0); INSERT INTO ssv_specialite_base (num) VALUES (0); INSERT INTO ssv_agrement_base (num) VALUES (0);
+INSERT INTO ssv_ald_base (num) VALUES (0);
 INSERT INTO ssv_jour_ferie (num, date_f, fixe) VALUES (1, '01/01', -1), (2, '01/05', -1), (3, '08/05', -1), (4, '14/07', -1), (5, '15/08', -1), (6, '01/11', -1), (7, '11/11', -1), (8, '25/12', -1);
 INSERT INTO ssv_prestation_base (num, nom, libelle, num_prestation, num_specialite, coeff, montant_ss_ap, datefin_ssv) VALUES
   (2, 'G', 'Consultation de médecine générale', 1, 1, 1, 3000, '1900-01-01 00:00:00'), (3, 'V', 'Visite', 2, 1, 1, 3000, '1900-01-01 00:00:00'),

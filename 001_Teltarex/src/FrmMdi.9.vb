@@ -118,7 +118,8 @@ Partial Friend Class FrmMdi
 					If ntour > 0 Then
 						TextePatient = TextePatient & vbCrLf & "                           "
 					End If
-					TextePatient = TextePatient & "du " & Vitale_function.cvdatejjmmaaaa(Cartevitale.VITALE.cbenef(Cartevitale.benec).perdmut(ntour).Fields(Cartevitale.VITALE_MUT_DEBUTDROITS)) & "   au   " & Vitale_function.cvdatejjmmaaaa(Cartevitale.VITALE.cbenef(Cartevitale.benec).perdmut(ntour).Fields(Cartevitale.VITALE_MUT_FINDROITS))
+					' Like the AMO periods, the mutual's are read from index 1, hence ntour + 1.
+					TextePatient = TextePatient & "du " & Vitale_function.cvdatejjmmaaaa(Cartevitale.VITALE.cbenef(Cartevitale.benec).perdmut(ntour + 1).Fields(Cartevitale.VITALE_MUT_DEBUTDROITS)) & "   au   " & Vitale_function.cvdatejjmmaaaa(Cartevitale.VITALE.cbenef(Cartevitale.benec).perdmut(ntour + 1).Fields(Cartevitale.VITALE_MUT_FINDROITS))
 				Next
 				TextePatient = TextePatient & vbCrLf
 			End If
