@@ -26,6 +26,13 @@ Public Class FseSecuriseeTests
         TeleservicesLpsTests.RetirerLaCarte()
     End Sub
 
+    ' « Sécu / Mutuelle » d'un dossier montré avant la carte Vitale lue : le mode Sécurisé n'y est pas
+    ' permis ; l'écran, caché par Retour, montré de nouveau une fois la carte lue : il l'est.
+    <Test, Order(0)>
+    Public Sub SecuriseOffertApresLaCarte()
+        Assert.That(p.SecuriseApresLaCarte("VITALE", "Pierre"), [Is].EqualTo("False|True|"), p.Journal())
+    End Sub
+
     ' Le mode Sécurisé choisi sur l'onglet Sesam Vitale du patient de la carte, sa consultation
     ' cotée C : la feuille de soins a le tarif, le taux du régime général et le remboursement ;
     ' enregistrée, elle est signée (stockage_DES, ses groupes signés, ses groupes STS) et la
@@ -109,6 +116,16 @@ Public Class FseSecuriseeTests
         Assert.That(p.VisualiserLAccuse(), Does.Contain("n'a pas d'accusé de réception (ARL)"), p.Journal())
     End Sub
 
+    ' Outils > Sésam Vitale > « Fiche Patient » sur le dossier de Pierre, puis sur celui de Lucie (sa
+    ' mutuelle a une période de droits) : le texte de la carte pour chacun, son code ALD compris, et le
+    ' programme toujours ouvert.
+    <Test, Order(12)>
+    Public Sub FichePatientMontree()
+        For Each b As String() In {({"Pierre", "15/03/1980"}), ({"Lucie", "02/06/2012"})}
+            Assert.That(p.FichePatient("VITALE", b(0), b(1)), Does.Contain(" Prenom.................. " & b(0).ToUpper()).And.Contain(" Code ald................ "), p.Journal())
+        Next
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -165,18 +182,8 @@ Partial Public Class Pilote
     ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
     ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
     Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String) As String
-        ' L'accueil, puis la carte Vitale lue (Outils > Sésam Vitale > Carte Vitale) et le dossier de son bénéficiaire.
-        RepondreAuxMessages()
-        SurLeFil("accueil", Function() AppelMenu(112))
-        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
-        Dim mdi As FrmMdi = Fenetre("FrmMdi")
-        SurLeFil("carte Vitale", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_sesam_vitale.PerformClick())))
-        AttendreQue("les bénéficiaires", Function() Ouverte("frmtexte") IsNot Nothing)
-        SurLeFil("fermer", Function()
-                               Noter("Carte Vitale : " & Teleservices.structures_publiques_cartevitale.vitale_presente)
-                               Fenetre("frmtexte").Close()
-                               Return Nothing
-                           End Function)
+        ' La carte Vitale lue, puis le dossier de son bénéficiaire.
+        LireLaCarteVitale()
         CreerPuisRetrouverPatient(nom, prenom, naissance)
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
         Dim fiche As Form = Fenetre("frmfpatient")
@@ -229,6 +236,54 @@ Partial Public Class Pilote
                                                                rs = BasCommun.db_consult.OpenRecordset("select num_fse from consult_data where num_patient = " & BasCommun.patient.NumPatient)
                                                                Return r & "|" & (rs.Fields(0).Value = code)
                                                            End Function)
+    End Function
+
+    ' L'accueil, puis la carte Vitale lue (Outils > Sésam Vitale > Carte Vitale), la liste de ses bénéficiaires fermée.
+    Private Sub LireLaCarteVitale()
+        RepondreAuxMessages()
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("carte Vitale", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_sesam_vitale.PerformClick())))
+        AttendreQue("les bénéficiaires", Function() Ouverte("frmtexte") IsNot Nothing)
+        SurLeFil("fermer", Function()
+                               Noter("Carte Vitale : " & Teleservices.structures_publiques_cartevitale.vitale_presente)
+                               Fenetre("frmtexte").Close()
+                               Return Nothing
+                           End Function)
+    End Sub
+
+    ' « Sécu / Mutuelle » d'un dossier avant la carte Vitale lue, Retour, puis d'un autre dossier, la
+    ' carte lue : rend « mode Sécurisé permis la première fois|la seconde| ».
+    Public Function SecuriseApresLaCarte(ByVal nom As String, ByVal prenom As String) As String
+        Dim r As String = ""
+        For k As Integer = 1 To 2
+            If k = 2 Then LireLaCarteVitale()
+            Dim d As Object = EcranDesDroits(nom, prenom)
+            r &= SurLeFil("mode Sécurisé", Function() d.fse_secu.Enabled) & "|"
+            ClicJusquAuBout(d.BRetour)
+            RetourALaFiche()
+        Next
+        Return r
+    End Function
+
+    ' Outils > Sésam Vitale > « Fiche Patient » sur le dossier fait à l'accueil : rend le texte montré, la fenêtre fermée ensuite.
+    Public Function FichePatient(ByVal nom As String, ByVal prenom As String, ByVal naissance As String) As String
+        RepondreAuxMessages()
+        Dim s As Form = Ouverte("SignFSE")
+        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        CreerPuisRetrouverPatient(nom, prenom, naissance)
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        SurLeFil("Fiche Patient", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_outil_sesam_patient.PerformClick())))
+        AttendreQue("la fiche", Function() Ouverte("frmtexte") IsNot Nothing)
+        Return SurLeFil("texte", Function()
+                                     Dim t As frmtexte = Fenetre("frmtexte")
+                                     t.Close()
+                                     Return t.Texte.Text
+                                 End Function)
     End Function
 
     ' Le « Prix » de la ligne Total de la dernière feuille ouverte par FeuilleSecurisee.
