@@ -8,13 +8,13 @@ Namespace ZenveLio
 ''' <summary>
 ''' Third-party payments still expected (paiements with a payer type, read by getReglement): by
 ''' default those of the current practitioner since [tableausuivitierspayants] moisChargement
-''' months. "Paiement reçu" settles the selected lines (validerRetourPaiement). The caller sets
-''' enchargement before showing the window; the selection boxes reload the list once it is shown.
+''' months. "Paiement reçu" settles the selected lines (validerRetourPaiement). enchargement holds
+''' from the start until the window is loaded; the selection boxes reload the list once it is shown.
 ''' </summary>
 Partial Public Class ftableausuivitierspayants
 	Inherits System.Windows.Forms.Form
 
-	Public enchargement As Boolean
+	Public enchargement As Boolean = True
 	Private identsPaiement As New List(Of Integer)
 
 	Private Sub ftableausuivitierspayants_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
