@@ -163,8 +163,9 @@ Partial Public Class Pilote
     End Function
 
     ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
-    ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
-    Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String) As String
+    ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée,
+    ' « Tiers Payant S.S. » coché sur la feuille si tiersPayant.
+    Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String, Optional ByVal tiersPayant As Boolean = False) As String
         ' L'accueil, puis la carte Vitale lue (Outils > Sésam Vitale > Carte Vitale) et le dossier de son bénéficiaire.
         RepondreAuxMessages()
         SurLeFil("accueil", Function() AppelMenu(112))
@@ -212,6 +213,7 @@ Partial Public Class Pilote
                                  For k As Integer = 1 To 2
                                      GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.accident_droit, New Object() {EventArgs.Empty})
                                  Next
+                                 f._choix_4.Checked = tiersPayant
                                  Return Nothing
                              End Function)
         ClicJusquAuBout(f.retour)

@@ -92,6 +92,15 @@ Partial Public Class FseSecuriseeTests
         Assert.That(p.ListeDesFseImprimee(), Does.Match("^(\d+)\|\1\|True$"), p.Journal())
     End Sub
 
+    ' Une feuille de Pierre en tiers payant S.S. enregistrée, Sesam Vitale > « Suivi des Tiers
+    ' Payant » : la fenêtre s'ouvre et liste son paiement attendu, la part S.S. de la feuille.
+    <Test, Order(21)>
+    Public Sub TiersPayantAttenduListe()
+        p.AccueilDepuisSesamVitale()
+        p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C", True)
+        Assert.That(p.TiersPayantsAttendus(), [Is].EqualTo("1 paiement(s) attendu(s), reste dû : 17,50"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -123,6 +132,16 @@ Partial Public Class Pilote
         ClicJusquAuBout(Champ(f, "btok"))
         AttendreQue("la fin de Gestion des FSE", Function() Not enCours.Contains(bouton))
         Return lu
+    End Function
+
+    ' Sesam Vitale > « Suivi des Tiers Payant » depuis l'accueil : rend la ligne qui compte les paiements attendus.
+    Public Function TiersPayantsAttendus() As String
+        RepondreAuxMessages()
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        SurLeFil("Sesam Vitale", Function() AppelMenu(600))
+        AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
+        Return ListesSesamVitale().Split("|"c)(1)
     End Function
 
     ' Rend « code|libellé|prix » de l'acte pris, puis « nomenclature|ccam|montant|acte
