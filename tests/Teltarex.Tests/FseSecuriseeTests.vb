@@ -180,8 +180,9 @@ Partial Public Class Pilote
     End Function
 
     ' Rend « tarif S.S.|taux|remboursement S.S. » de l'acte de la feuille de soins, puis « type|signée
-    ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée.
-    Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String) As String
+    ' (stockage_DES)|groupes signés|groupes STS|numéro porté par la consultation » de la feuille enregistrée,
+    ' « Tiers Payant S.S. » coché sur la feuille si tiersPayant.
+    Public Function FeuilleSecurisee(ByVal nom As String, ByVal prenom As String, ByVal naissance As String, ByVal cotation As String, Optional ByVal tiersPayant As Boolean = False) As String
         ' La carte Vitale lue, puis le dossier de son bénéficiaire.
         LireLaCarteVitale()
         CreerPuisRetrouverPatient(nom, prenom, naissance)
@@ -219,6 +220,7 @@ Partial Public Class Pilote
                                  For k As Integer = 1 To 2
                                      GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.accident_droit, New Object() {EventArgs.Empty})
                                  Next
+                                 f._choix_4.Checked = tiersPayant
                                  Return Nothing
                              End Function)
         ClicJusquAuBout(f.retour)
