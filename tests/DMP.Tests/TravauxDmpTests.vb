@@ -123,6 +123,22 @@ Public Class TravauxDmpTests
         StringAssert.Contains("|Synthèse Médicale|SYNTH|Validé|", r, u.Journal())
     End Sub
 
+    ' Rechercher Documents DMP, la synthèse, CDA : sa page, temp\result.html près du programme, a son
+    ' titre, sa patiente et ses sections, sans message de la feuille de style.
+    <Test, Order(3)>
+    Public Sub DocumentVuEnCDA()
+        Dim page As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "temp", "result.html")
+        File.Delete(page)
+        u.Faire("RechercheDocumentsDMP", Nothing, "btRecherche")
+        u.Faire("RechercheDocumentsDMP", Sub(f) CType(f.Controls.Find("ListView1", True)(0), ListView).Items(0).Selected = True, "btCDA")
+        u.Faire("RechercheDocumentsDMP", Nothing, "btSortir")
+        Dim recherche As New RechercheDocumentsDMP
+        recherche.Initialize()
+        recherche.ShowDialog()
+        StringAssert.DoesNotContain("cda_asip.xsl", u.Journal())
+        StringAssert.IsMatch("(?s)<h1>Synthèse Médicale</h1>.*Patient : Jeanne MARTIN .*<h2>pointsDeVigilance</h2>\s*<ul>\s*<li>Hypertension artérielle</li>", File.ReadAllText(page), u.Journal())
+    End Sub
+
     ' Liste des DMP accédés : la patiente dont la synthèse a été déposée.
     <Test, Order(4)>
     Public Sub DmpAccedesListes()
