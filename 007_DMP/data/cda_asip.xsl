@@ -26,7 +26,7 @@
         <hr/>
         <xsl:for-each select="n1:component/n1:structuredBody//n1:section">
           <h2><xsl:value-of select="n1:title"/></h2>
-          <xsl:apply-templates select="n1:text/node()"/>
+          <div><xsl:apply-templates select="n1:text/node()"/></div>
         </xsl:for-each>
         <xsl:for-each select="n1:component/n1:nonXMLBody/n1:text">
           <p>Document joint : <xsl:value-of select="@mediaType"/></p>

@@ -136,7 +136,7 @@ Public Class TravauxDmpTests
         recherche.Initialize()
         recherche.ShowDialog()
         StringAssert.DoesNotContain("cda_asip.xsl", u.Journal())
-        StringAssert.IsMatch("(?s)<h1>Synthèse Médicale</h1>.*Patient : Jeanne MARTIN .*<h2>pointsDeVigilance</h2>\s*<ul>\s*<li>Hypertension artérielle</li>", File.ReadAllText(page), u.Journal())
+        StringAssert.IsMatch("(?s)<h1>Synthèse Médicale</h1>.*Patient : Jeanne MARTIN .*<h2>pointsDeVigilance</h2>\s*<div>\s*<ul>\s*<li>Hypertension artérielle</li>", File.ReadAllText(page), u.Journal())
     End Sub
 
     ' Liste des DMP accédés : la patiente dont la synthèse a été déposée.
