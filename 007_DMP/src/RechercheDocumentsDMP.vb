@@ -440,11 +440,7 @@ Public Class RechercheDocumentsDMP
                     If Not System.IO.File.Exists(nomFic) Then
                         MessageBox.Show("Impossible d'ouvrir le fichier " & nomFic)
                     Else
-                        Dim editProcess As New Process()
-                        editProcess.StartInfo.FileName = nomFic
-                        editProcess.StartInfo.Arguments = ""
-                        editProcess.EnableRaisingEvents = False
-                        editProcess.Start()
+                        frmWebPS.ShellExecute(0, "Open", nomFic, 0, 0, 1)
                     End If
                 Catch ex As System.Exception
                 End Try
@@ -468,11 +464,7 @@ Public Class RechercheDocumentsDMP
                     xslt.Transform(pathFic, My.Application.Info.DirectoryPath & "/temp/result.html")
                     xslt = Nothing
 
-                    Dim editProcess As New Process()
-                    editProcess.StartInfo.FileName = My.Application.Info.DirectoryPath & "/temp/result.html"
-                    editProcess.StartInfo.Arguments = ""
-                    editProcess.EnableRaisingEvents = False
-                    editProcess.Start()
+                    frmWebPS.ShellExecute(0, "Open", My.Application.Info.DirectoryPath & "/temp/result.html", 0, 0, 1)
                 Catch ex As System.Exception
                     MessageBox.Show(ex.Message)
                 End Try
@@ -548,11 +540,7 @@ Public Class RechercheDocumentsDMP
             Dim nomFic As String = creerCDATemp(True, ListView1.SelectedItems(0).Index)
             If nomFic.Length = 0 Then Exit Sub
 
-            Dim editProcess As New Process()
-            editProcess.StartInfo.FileName = nomFic
-            editProcess.StartInfo.Arguments = ""
-            editProcess.EnableRaisingEvents = False
-            editProcess.Start()
+            frmWebPS.ShellExecute(0, "Open", nomFic, 0, 0, 1)
         Catch ex As System.Exception
             MessageBox.Show(ex.Message)
         End Try

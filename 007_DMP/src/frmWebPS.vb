@@ -10,8 +10,9 @@ Public Class frmWebPS
 
     Public url As String = ""
 
-    ' No parameters nor folder: null pointers (0).
-    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As Integer, ByVal lpDirectory As Integer, ByVal nShowCmd As Integer) As Integer
+    ' No parameters nor folder: null pointers (0). Also opens the documents of RechercheDocumentsDMP:
+    ' Mono's Process.Start does not hand a document to the desktop.
+    Friend Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As Integer, ByVal lpDirectory As Integer, ByVal nShowCmd As Integer) As Integer
 
     Public Sub New()
         Text = "DMP - Accès web professionnel de santé"

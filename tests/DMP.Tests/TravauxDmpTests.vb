@@ -124,18 +124,26 @@ Public Class TravauxDmpTests
     End Sub
 
     ' Rechercher Documents DMP, la synthèse, CDA : sa page, temp\result.html près du programme, a son
-    ' titre, sa patiente et ses sections, sans message de la feuille de style.
+    ' titre, sa patiente et ses sections, et s'ouvre dans le navigateur (xdg-open), sans message.
     <Test, Order(3)>
     Public Sub DocumentVuEnCDA()
         Dim page As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "temp", "result.html")
         File.Delete(page)
         u.Faire("RechercheDocumentsDMP", Nothing, "btRecherche")
         u.Faire("RechercheDocumentsDMP", Sub(f) CType(f.Controls.Find("ListView1", True)(0), ListView).Items(0).Selected = True, "btCDA")
-        u.Faire("RechercheDocumentsDMP", Nothing, "btSortir")
+        u.Faire("RechercheDocumentsDMP", Sub(f)
+                                             Dim limite As Date = Date.Now.AddSeconds(10)
+                                             Do Until File.Exists(ouvertures) Or Date.Now > limite
+                                                 Thread.Sleep(100)
+                                             Loop
+                                         End Sub, "btSortir")
         Dim recherche As New RechercheDocumentsDMP
         recherche.Initialize()
         recherche.ShowDialog()
-        StringAssert.DoesNotContain("cda_asip.xsl", u.Journal())
+        Dim ouverte As String = If(File.Exists(ouvertures), File.ReadAllText(ouvertures).Trim(), "")
+        File.Delete(ouvertures)
+        StringAssert.DoesNotContain("Message :", u.Journal())
+        StringAssert.EndsWith("/temp/result.html", ouverte, u.Journal())
         StringAssert.IsMatch("(?s)<h1>Synthèse Médicale</h1>.*Patient : Jeanne MARTIN .*<h2>pointsDeVigilance</h2>\s*<div>\s*<ul>\s*<li>Hypertension artérielle</li>", File.ReadAllText(page), u.Journal())
     End Sub
 
