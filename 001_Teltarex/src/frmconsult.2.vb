@@ -36,7 +36,7 @@ Partial Friend Class frmconsult
             ' The amount is kept in hundredths so that payments can be subtracted as whole
             ' numbers, e.g. 35.50 gives 3550. It is divided by 100 again for display. A stored
             ' sheet's total is its consultation's, already in hundredths.
-            If code_fse > 0 Then reste_pec = consult.Fields("montant").Value Else reste_pec = facfse.ident.mttotal * 100
+            If consult.Fields("num_fse").Value > 0 Then reste_pec = consult.Fields("montant").Value Else reste_pec = facfse.ident.mttotal * 100
             Dim lib_fse As String = ""
             If lib_fse = vbNullString Then
                 lib_fse = "FSE"

@@ -448,7 +448,7 @@ Partial Friend Class frmconsult
             ' In FSE mode the FSE total replaces whatever amount was shown above; a stored sheet's
             ' total is its consultation's, in cents.
             If getModeFseEnCours > 0 Then
-                If code_fse > 0 Then
+                If consult.Fields("num_fse").Value > 0 Then
                     montant.Text = PrixCadre(consult.Fields("montant").Value / 100, Nothing, Nothing, consult.Fields("date").Value, Nothing, "")
                 Else
                     montant.Text = PrixCadre(strFse.facfse.ident.mttotal, Nothing, Nothing, strFse.facfse.ident.datfse, Nothing, "")

@@ -126,6 +126,16 @@ Public Class FseSecuriseeTests
         Next
     End Sub
 
+    ' Une feuille de Pierre en tiers payant S.S. (la consultation reste à 0, non réglée) : rouverte par
+    ' « Précédente » puis « Suivante », son montant est celui de sa consultation, pas celui de la
+    ' feuille en mémoire, remise à zéro après l'enregistrement.
+    <Test, Order(13)>
+    Public Sub FeuilleEnTiersPayantRouverteASonMontant()
+        p.FeuilleSecurisee("VITALE", "Pierre", "15/03/1980", "C", True)
+        p.ConsultationPrecedente()
+        Assert.That(p.ConsultationPrecedente("bouton_doc_suivant"), Does.StartWith("25,00 €|"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -291,10 +301,10 @@ Partial Public Class Pilote
     ' Le « Prix » de la ligne Total de la dernière feuille ouverte par FeuilleSecurisee.
     Public Property PrixTotal As String
 
-    ' « Précédente » sur la consultation : rend « montant|état de la feuille » de l'écran.
-    Public Function ConsultationPrecedente() As String
+    ' « Précédente » (ou le bouton nommé) sur la consultation : rend « montant|état de la feuille » de l'écran.
+    Public Function ConsultationPrecedente(Optional ByVal bouton As String = "bouton_doc_precedent") As String
         Dim f As frmconsult = Fenetre("frmconsult")
-        ClicJusquAuBout(f.bouton_doc_precedent)
+        ClicJusquAuBout(Champ(f, bouton))
         Return SurLeFil("montant", Function() Trim(f.montant.Text) & "|" & f.lfse.Text)
     End Function
 
