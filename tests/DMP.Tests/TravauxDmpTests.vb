@@ -68,6 +68,14 @@ Public Class TravauxDmpTests
         u = New Utilisateur
     End Sub
 
+    ' Le geste qui attend (10 s au plus) que xdg-open ait noté une page ouverte.
+    Private Shared Sub AttendreLOuverture(ByVal f As Form)
+        Dim limite As Date = Date.Now.AddSeconds(10)
+        Do Until File.Exists(ouvertures) Or Date.Now > limite
+            Thread.Sleep(100)
+        Loop
+    End Sub
+
     <OneTimeTearDown>
     Public Sub Nettoyer()
         u.Arreter()
@@ -131,12 +139,7 @@ Public Class TravauxDmpTests
         File.Delete(page)
         u.Faire("RechercheDocumentsDMP", Nothing, "btRecherche")
         u.Faire("RechercheDocumentsDMP", Sub(f) CType(f.Controls.Find("ListView1", True)(0), ListView).Items(0).Selected = True, "btCDA")
-        u.Faire("RechercheDocumentsDMP", Sub(f)
-                                             Dim limite As Date = Date.Now.AddSeconds(10)
-                                             Do Until File.Exists(ouvertures) Or Date.Now > limite
-                                                 Thread.Sleep(100)
-                                             Loop
-                                         End Sub, "btSortir")
+        u.Faire("RechercheDocumentsDMP", AddressOf AttendreLOuverture, "btSortir")
         Dim recherche As New RechercheDocumentsDMP
         recherche.Initialize()
         recherche.ShowDialog()
@@ -177,12 +180,7 @@ Public Class TravauxDmpTests
     <Test, Order(7)>
     Public Sub AccesWebOuvert()
         u.Faire("AccesDirect", Nothing, "btDocuments")
-        u.Faire("AccesDirect", Sub(f)
-                                   Dim limite As Date = Date.Now.AddSeconds(10)
-                                   Do Until File.Exists(ouvertures) Or Date.Now > limite
-                                       Thread.Sleep(100)
-                                   Loop
-                               End Sub, "bt_fermer")
+        u.Faire("AccesDirect", AddressOf AttendreLOuverture, "bt_fermer")
         dmpInterface.accesDirectWebPs()
         Assert.AreEqual("http://127.0.0.1:18032/ps/acces-web/AccesDirect/Documents/" & ins & "/1.2.250.1.213.1.4.8", File.ReadAllText(ouvertures).Trim(), u.Journal())
     End Sub
