@@ -141,11 +141,11 @@ End Class
 Partial Public Class Pilote
 
     Public Function TransmissionVersLeCentre() As String
-        RepondreAuxMessages()
-        Dim s As Form = Ouverte("SignFSE")
-        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        FermerEtatDesFse()
         AttendreQue("l'écran Sesam Vitale", Function() FenetreActive() = "frmcompta_fse")
         Dim b As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_4", True)(0)
+        ' Le journal depuis le clic : les messages du démarrage n'en sont pas.
+        Dim debut As Integer = Journal().Length
         SurLeFil("clic sur _bouton_4", Function() Cliquer({b}))
         ' Le code de la carte CPS, s'il est demandé pour signer un lot.
         AttendreQue("la fin de la transmission", Function()
@@ -156,8 +156,19 @@ Partial Public Class Pilote
                                                      End If
                                                      Return Not enCours.Contains(b)
                                                  End Function, 180)
-        Return Journal()
+        Return Journal().Substring(debut)
     End Function
+
+    ' Les messages répondus puis, s'il est ouvert, « Etat des FSE/DRE » fermé par OK, jusqu'à la fin du
+    ' clic qui l'a ouvert : rien d'autre n'est fait sur le fil tant que sa fenêtre modale n'a pas rendu la main.
+    Private Sub FermerEtatDesFse()
+        RepondreAuxMessages()
+        Dim s As Form = Ouverte("SignFSE")
+        If s Is Nothing Then Exit Sub
+        Dim e As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_2", True)(0)
+        ClicJusquAuBout(Champ(s, "btok"))
+        AttendreQue("la fin du clic sur _bouton_2", Function() Not enCours.Contains(e))
+    End Sub
 
     ' L'écran « Etat des FSE/DRE » ouvert depuis l'écran Sesam Vitale de l'accueil.
     Private Function EcranEtatDesFse() As Form
@@ -281,9 +292,7 @@ Partial Public Class Pilote
 
     ' Outils > Sésam Vitale > « Fiche Patient » sur le dossier fait à l'accueil : rend le texte montré, la fenêtre fermée ensuite.
     Public Function FichePatient(ByVal nom As String, ByVal prenom As String, ByVal naissance As String) As String
-        RepondreAuxMessages()
-        Dim s As Form = Ouverte("SignFSE")
-        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        FermerEtatDesFse()
         SurLeFil("accueil", Function() AppelMenu(112))
         AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
         CreerPuisRetrouverPatient(nom, prenom, naissance)
@@ -391,9 +400,7 @@ Partial Public Class Pilote
 
     ' « Etat des FSE/DRE » fermé, l'écran Sesam Vitale quitté par Fichier > Quitter (AccueilParQuitter).
     Public Function AccueilDepuisSesamVitale() As String
-        RepondreAuxMessages()
-        Dim s As Form = Ouverte("SignFSE")
-        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        FermerEtatDesFse()
         AttendreQue("l'écran Sesam Vitale", Function() FenetreActive() = "frmcompta_fse")
         Return AccueilParQuitter("frmcompta_fse")
     End Function

@@ -254,6 +254,7 @@ Partial Public Class Pilote
     ' avec le journal.
     Private Function SurLeFil(ByVal quoi As String, ByVal fonction As Func(Of Object), Optional ByVal secondes As Integer = 60) As Object
         Dim mdi As Form = Fenetre("FrmMdi")
+        If mdi Is Nothing Then Throw New InvalidOperationException(quoi & " : Teltarex fermé" & vbLf & Journal())
         Dim r As IAsyncResult = mdi.BeginInvoke(fonction)
         If Not r.AsyncWaitHandle.WaitOne(secondes * 1000) Then Throw New TimeoutException(quoi & " : plus de " & secondes & " s" & vbLf & Journal())
         Return mdi.EndInvoke(r)

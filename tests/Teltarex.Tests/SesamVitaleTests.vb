@@ -108,9 +108,7 @@ Partial Public Class Pilote
     ' Sesam Vitale > « Gestion des FSE », « Imprimer » : rend « lignes listées|lignes du PDF qui portent
     ' la facture, le patient et le montant de l'une d'elles|l'en-tête de la dernière colonne imprimé ».
     Public Function ListeDesFseImprimee() As String
-        RepondreAuxMessages()
-        Dim s As Form = Ouverte("SignFSE")
-        If s IsNot Nothing Then ClicJusquAuBout(Champ(s, "btok"))
+        FermerEtatDesFse()
         If Ouverte("frmcompta_fse") Is Nothing Then SurLeFil("Sesam Vitale", Function() AppelMenu(600))
         AttendreQue("l'écran Sesam Vitale", Function() Ouverte("frmcompta_fse") IsNot Nothing, 120)
         Dim bouton As Control = Fenetre("frmcompta_fse").Controls.Find("_bouton_6", True)(0)
