@@ -399,20 +399,10 @@ Partial Module BBasFrmOrdonnance
     End Sub
 
     ''' <summary>
-    ''' .NET Framework starts with shell execute by default, so a web address opens in the default
-    ''' browser. Close releases this Process object only; the launched program keeps running.
+    ''' The web address opens in the desktop's default browser.
     ''' </summary>
     Public Sub lancerProcess(ByVal page As String)
-        Dim lancementProcess As Process
-        Try
-            lancementProcess = New Process
-            lancementProcess.StartInfo.FileName = page
-            lancementProcess.StartInfo.WindowStyle = ProcessWindowStyle.Normal
-            lancementProcess.Start()
-            lancementProcess.Close()
-        Catch
-            MessageBox.Show("Impossible de lancer " & page, "Erreur")
-        End Try
+        If ShellExecute(0, "open", page, 0, 0, SW_SHOWNORMAL) <= 32 Then MessageBox.Show("Impossible de lancer " & page, "Erreur")
     End Sub
 
     Public Sub AffichageMessagesSAM(ByRef Medicament As TypeMedicament, ByRef patient As TypePatient, ByRef FlgToutesLesAlertes As Boolean)

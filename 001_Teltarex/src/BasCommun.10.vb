@@ -385,6 +385,7 @@ Partial Module BasCommun
     ' Lance un programme ou ouvre un document ; Url s'ouvre à sa place quand le fichier manque.
     Public Sub ExecFichier(ByVal NomCompletFichier As String, Optional ByVal FlgAttente As Boolean = False, Optional ByVal Url As String = "")
         If Not IO.File.Exists(NomCompletFichier) AndAlso Url <> "" Then NomCompletFichier = Url
+        If Not FlgAttente Then ShellExecute(0, "open", NomCompletFichier, 0, 0, SW_SHOWNORMAL) : Exit Sub
         Dim p As Process = Process.Start(NomCompletFichier)
         If FlgAttente AndAlso p IsNot Nothing Then p.WaitForExit()
     End Sub

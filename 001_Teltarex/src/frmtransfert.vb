@@ -186,11 +186,7 @@ Friend Class frmtransfert
         If docu_nom.Text = "" Or nomFichier.Length = 0 Then Exit Sub
 
         Try
-            Dim monProcess As New System.Diagnostics.Process
-            monProcess.StartInfo.FileName = nomFichier
-            monProcess.StartInfo.Arguments = ""
-            monProcess.EnableRaisingEvents = False
-            If (monProcess.Start() = False) Then
+            If ShellExecute(Me.Handle.ToInt32, "open", nomFichier, 0, 0, SW_SHOWNORMAL) <= 32 Then
                 MessageBox.Show("Impossible d'ouvrir le fichier " & nomFichier)
             End If
         Catch ex As Exception
@@ -602,11 +598,7 @@ Friend Class frmtransfert
         If docu_nom.Text = "" OrElse nomFichier.Length = 0 Then Exit Sub
 
         Try
-            Dim monProcess As New System.Diagnostics.Process
-            monProcess.StartInfo.FileName = nomFichier
-            monProcess.StartInfo.Arguments = ""
-            monProcess.EnableRaisingEvents = False
-            If (monProcess.Start() = False) Then
+            If ShellExecute(Me.Handle.ToInt32, "open", nomFichier, 0, 0, SW_SHOWNORMAL) <= 32 Then
                 MessageBox.Show("Impossible d'ouvrir le fichier " & nomFichier)
             End If
         Catch ex As Exception
