@@ -10,6 +10,8 @@ Imports Teleservices.Structures_publiques_services
 
 Public Module OutilsCDA
 
+    ' Hands a document to the desktop's application; no parameters nor folder: null pointers (0).
+    Private Declare Function ShellExecute Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As Integer, ByVal lpDirectory As Integer, ByVal nShowCmd As Integer) As Integer
 
     Public patientCDA As CDAReader.clUnePersonne = Nothing
     ''' <summary>
@@ -46,11 +48,7 @@ Public Module OutilsCDA
             For Each fichier As String In Directory.GetFiles(nomFichier)
                 If Path.GetExtension(fichier) = ".pdf" Then
 
-                    Dim monProcess As New Process()
-                    monProcess.StartInfo.FileName = fichier
-                    monProcess.StartInfo.Arguments = ""
-                    monProcess.EnableRaisingEvents = False
-                    If Not monProcess.Start() Then
+                    If ShellExecute(0, "Open", fichier, 0, 0, 1) <= 32 Then
                         MessageBox.Show("Impossible d'ouvrir le fichier " + fichier)
                     Else
                         fichierVisualise = True
@@ -93,11 +91,7 @@ Public Module OutilsCDA
                                 File.Copy(fichier, fichierCDA)
                                 fichier = fichierCDA
                             End If
-                            Dim monProcess As New Process()
-                            monProcess.StartInfo.FileName = fichier
-                            monProcess.StartInfo.Arguments = ""
-                            monProcess.EnableRaisingEvents = False
-                            If Not monProcess.Start() Then
+                            If ShellExecute(0, "Open", fichier, 0, 0, 1) <= 32 Then
                                 MessageBox.Show("Impossible d'ouvrir le fichier " + fichier)
                             Else
                                 fichierVisualise = True
