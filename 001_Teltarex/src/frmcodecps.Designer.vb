@@ -132,7 +132,6 @@ Partial Class frmcodecps
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.BackColor = System.Drawing.SystemColors.Control
         Me.BackgroundImageLayout = System.Windows.Forms.ImageLayout.None
-        Me.ClientSize = New System.Drawing.Size(383, 109)
         Me.ControlBox = False
         Me.Controls.Add(Me.btPSC)
         Me.Controls.Add(Me.btCGU_PSC)
@@ -151,6 +150,7 @@ Partial Class frmcodecps
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Saisie du code de la carte CPS"
+        Me.ClientSize = New System.Drawing.Size(383, 109)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
