@@ -32,7 +32,7 @@ Public Module accesPSC
             Using ecoute As New HttpListener()
                 ecoute.Prefixes.Add(retour)
                 ecoute.Start()
-                Process.Start(adressePSC("auth") & "?response_type=code&scope=openid%20scope_all&acr_values=eidas1&client_id=" & Uri.EscapeDataString(clientId) & "&redirect_uri=" & Uri.EscapeDataString(retour) & "&state=" & etat)
+                ShellExecute(0, "Open", adressePSC("auth") & "?response_type=code&scope=openid%20scope_all&acr_values=eidas1&client_id=" & Uri.EscapeDataString(clientId) & "&redirect_uri=" & Uri.EscapeDataString(retour) & "&state=" & etat, "", "", 1)
                 Dim attente As IAsyncResult = ecoute.BeginGetContext(Nothing, Nothing)
                 If Not attente.AsyncWaitHandle.WaitOne(120000) Then Exit Sub
                 Dim contexte As HttpListenerContext = ecoute.EndGetContext(attente)
