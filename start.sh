@@ -50,6 +50,8 @@ esac
 [ -f "$exe" ] || bash build.sh || exit 1
 # The insurer's tele-services platform (stand-in stubs/ServeurLPS), on loopback as the programs' .config say.
 (echo >/dev/tcp/127.0.0.1/18031) 2>/dev/null || { setsid mono stubs/ServeurLPS/bin/Debug/ServeurLPS.exe >/dev/null 2>&1 & }
+# Pro Santé Connect, the practitioners' sign-in service (stand-in stubs/ServeurPSC), on loopback as the programs' .config say.
+(echo >/dev/tcp/127.0.0.1/18034) 2>/dev/null || { setsid mono stubs/ServeurPSC/bin/Debug/ServeurPSC.exe >/dev/null 2>&1 & }
 # The stand-in DMP server (stubs/ServeurDMP) on loopback, its records under the drive root.
 (: </dev/tcp/127.0.0.1/18032) 2>/dev/null || { setsid mono stubs/ServeurDMP/bin/Debug/ServeurDMP.exe http://127.0.0.1:18032/ "$WIN_DRIVE_ROOT/ServeurDMP" >/dev/null 2>&1 & }
 exec "${XRUN[@]}" "${RUNENV[@]}" mono "$exe" "$@"

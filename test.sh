@@ -8,6 +8,8 @@ bash stubs/printing/setup-cups.sh
 pgrep -x pcscd >/dev/null || { mkdir -p /run/pcscd; /usr/sbin/pcscd; }
 # The insurer's tele-services platform (stand-in stubs/ServeurLPS), on loopback as the programs' .config say.
 (echo >/dev/tcp/127.0.0.1/18031) 2>/dev/null || { setsid mono stubs/ServeurLPS/bin/Debug/ServeurLPS.exe >/dev/null 2>&1 & }
+# Pro Santé Connect, the practitioners' sign-in service (stand-in stubs/ServeurPSC), on loopback as the programs' .config say.
+(echo >/dev/tcp/127.0.0.1/18034) 2>/dev/null || { setsid mono stubs/ServeurPSC/bin/Debug/ServeurPSC.exe >/dev/null 2>&1 & }
 export WIN_DRIVE_ROOT="$TOP/.run/test-root"
 rm -rf "$WIN_DRIVE_ROOT"; mkdir -p "$WIN_DRIVE_ROOT/c"
 bash stubs/mail/setup-mail.sh
