@@ -102,22 +102,15 @@ Partial Module communTeltarex
         ' The logout page is opened only when a PSC session state exists.
         If accesPSC.statePSC.Length > 0 Then
             Try
-                ' The URL is started as a process, so the shell opens it in the default browser.
+                ' The URL is handed to the shell, which opens it in the default browser.
                 ' Errors are ignored.
-                Dim cmd As Process = New Process()
-                cmd.StartInfo.FileName = "https://auth.bas.psc.esante.gouv.fr/auth/realms/esante-wallet/protocol/openid-connect/logout"
-                cmd.StartInfo.Arguments = ""
-                cmd.EnableRaisingEvents = False
-                If cmd.Start Then
-                    'Le processus s'est lancé correctement
-                Else
-                    'Le processus ne s'est pas lancé correctement
-                End If
+                ShellExecute(0, "open", ServiceCommon.adresseService("https://auth.bas.psc.esante.gouv.fr/auth/realms/esante-wallet/protocol/openid-connect/logout"), 0, 0, 1)
             Catch ex As Exception
             End Try
         End If
     End Sub
     Public Sub FinPgm()
+        FermePSC()
         fonctionsCommunes.StopDev()
         Fisisv32.fermeForms = True
 
