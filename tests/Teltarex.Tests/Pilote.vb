@@ -315,8 +315,9 @@ Public Class Pilote
 
     ' Teltarex démarré sur un C:\teltarex neuf, la connexion de démonstration faite sans erreur ;
     ' medecin : le médecin de la session précédente (Teltarex.ini), que la connexion ouvre ;
-    ' auLecteurSimule : la case du lecteur simulé cochée au choix de la démonstration.
-    Public Shared Function JusquALAccueil(Optional ByVal medecin As Integer = 0, Optional ByVal auLecteurSimule As Boolean = False) As Pilote
+    ' auLecteurSimule : la case du lecteur simulé cochée au choix de la démonstration ; parPSC :
+    ' l'identification par Pro Santé Connect à l'écran du code de la carte (LancerParPSC).
+    Public Shared Function JusquALAccueil(Optional ByVal medecin As Integer = 0, Optional ByVal auLecteurSimule As Boolean = False, Optional ByVal parPSC As Boolean = False) As Pilote
         Dim install As String = Dossier()
         Installer(install)
         Dim ini As String = Path.Combine(install, "Teltarex.ini")
@@ -324,7 +325,7 @@ Public Class Pilote
         ' Le .config du programme : les adresses des services y mènent aux remplaçants de cette machine.
         Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install, .ConfigurationFile = Path.Combine(install, "Teltarex.exe.config")})
         Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
-        If auLecteurSimule Then p.LancerAuLecteurSimule() Else p.Lancer()
+        If auLecteurSimule Then p.LancerAuLecteurSimule() Else If parPSC Then p.LancerParPSC() Else p.Lancer()
         Lances.Add(p)
         Dim limite As Date = Now.AddMinutes(4)
         Do Until p.Termine() Or p.Arrete() Or Now > limite

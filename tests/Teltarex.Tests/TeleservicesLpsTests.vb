@@ -307,3 +307,108 @@ Partial Public Class Pilote
     End Sub
 
 End Class
+
+''' <summary>
+''' Pro Santé Connect au démarrage de Teltarex, Pro Santé Connect et Sesam Vitale activés, la session
+''' précédente celle du médecin 200 : à l'écran du code de la carte CPS, le logo des conditions puis
+''' le bouton Pro Santé Connect donnent leur adresse au bureau (un xdg-open qui la note), et
+''' l'adresse d'identification est suivie comme le navigateur la suivrait, sur le service remplaçant
+''' stubs/ServeurPSC (que test.sh lance).
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class ProSanteConnectTests
+
+    ' Les deux boutons sont entiers dans l'écran ; Teltarex s'ouvre sur le médecin que nomme le
+    ' jeton (100, connu par son RPPS), dont la fiche garde le sub ; à la fin du programme,
+    ' l'adresse de déconnexion va au bureau.
+    <Test>
+    Public Sub IdentificationAuDemarrage()
+        Dim notes As String = Path.Combine(Path.GetTempPath(), "psc-xdg-open.txt")
+        Dim outils As String = Path.Combine(Path.GetTempPath(), "psc-outils")
+        Directory.CreateDirectory(outils)
+        File.WriteAllText(Path.Combine(outils, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & notes & "'" & vbLf)
+        Process.Start("chmod", "+x " & Path.Combine(outils, "xdg-open")).WaitForExit()
+        Environment.SetEnvironmentVariable("PATH", outils & ":" & Environment.GetEnvironmentVariable("PATH"))
+        File.Delete(notes)
+        ' Le navigateur : l'adresse d'identification notée, suivie jusqu'au retour chez Teltarex.
+        Dim navigateur As New Thread(Sub()
+                                         Dim limite As Date = Now.AddMinutes(4)
+                                         Do Until Now > limite
+                                             Dim adresse As String = If(File.Exists(notes), Array.Find(File.ReadAllLines(notes), Function(l) l.Contains("/auth?")), Nothing)
+                                             If adresse IsNot Nothing Then
+                                                 Call New Net.WebClient().DownloadString(adresse)
+                                                 Exit Do
+                                             End If
+                                             Thread.Sleep(200)
+                                         Loop
+                                     End Sub) With {.IsBackground = True}
+        navigateur.Start()
+        Dim p As Pilote = Pilote.JusquALAccueil(200, parPSC:=True)
+        Assert.That(p.Journal(), Does.Contain("btCGU_PSC entier").And.Contain("btPSC entier"))
+        Assert.That(p.MedecinEtSubPSC(), [Is].EqualTo("100|3f9c07a2e1"), p.Journal())
+        Dim attente As Date = Now.AddSeconds(10)
+        Do Until File.ReadAllLines(notes).Length >= 3 Or Now > attente
+            Thread.Sleep(100)
+        Loop
+        Dim ouvertes() As String = File.ReadAllLines(notes)
+        Assert.That(ouvertes(0), [Is].EqualTo("https://editeur.example/PSC/CGU_teltarex.pdf"))
+        Assert.That(ouvertes(1), Does.StartWith("http://127.0.0.1:18034/auth?response_type=code&"))
+        Assert.That(ouvertes, Has.Length.EqualTo(3).And.Contains("http://127.0.0.1:18034/logout"), p.Journal())
+    End Sub
+
+End Class
+
+Partial Public Class Pilote
+
+    ' Executer, Pro Santé Connect et Sesam Vitale activés (Teltarex.ini), le médecin 100 connu par
+    ' son RPPS (numidentification, que la lecture de sa carte écrit) ; la minuterie clique, à
+    ' l'écran du code de la carte, le logo des conditions puis le bouton Pro Santé Connect.
+    Public Sub LancerParPSC()
+        Dim ini As String = Path.Combine(Dossier(), "Teltarex.ini")
+        File.WriteAllText(ini, File.ReadAllText(ini).Replace("validation_ssv=0", "validation_ssv=1") & "[logiciel]" & vbCrLf & "PSC=1" & vbCrLf)
+        Dim db As DAO.Database = Teleservices.UpgradeSupport.DAODBEngine_definst.OpenDatabase(Path.Combine(Dossier(), "altybase", "basecom.mdb"))
+        Dim q As DAO.QueryDef = db.CreateQueryDef("", "PARAMETERS pNum Long, pRpps Text; UPDATE medecin_base SET numidentification = pRpps WHERE num = pNum")
+        q.Parameters("pNum").Value = 100
+        q.Parameters("pRpps").Value = "997000000011"
+        q.Execute()
+        db.Close()
+        Dim boutons() As String = {"btCGU_PSC", "btPSC"}
+        Dim n As Integer = 0
+        Dim fil As New Thread(Sub()
+                                  Dim minuterie As New Windows.Forms.Timer With {.Interval = 200}
+                                  AddHandler minuterie.Tick, Sub(s, e)
+                                                                 Dim f As Form = Ouverte("frmcodecps")
+                                                                 If f Is Nothing Then
+                                                                     Regarder(s, e)
+                                                                 ElseIf n < 2 And enCours.Count = 0 Then
+                                                                     Dim b As Control = f.Controls.Find(boutons(n), True)(0)
+                                                                     Noter("Code de la carte : " & boutons(n) & If(f.ClientRectangle.Contains(b.Bounds), " entier", " coupé"))
+                                                                     Cliquer({b})
+                                                                     n += 1
+                                                                 End If
+                                                             End Sub
+                                  minuterie.Start()
+                                  Try
+                                      Programme().GetType("Teltarex.Demarrage", True).GetMethod("Main").Invoke(Nothing, Nothing)
+                                  Catch ex As Exception
+                                      Noter("Sub Main : " & ex.ToString())
+                                  End Try
+                                  finMain = True
+                              End Sub) With {.IsBackground = True}
+        fil.SetApartmentState(ApartmentState.STA)
+        fil.Start()
+    End Sub
+
+    ' « médecin ouvert|sub de sa fiche » ; puis FermePSC, que la fin du programme appelle (Quitter :
+    ' FinPgm, qui finirait ici le processus des tests).
+    Public Function MedecinEtSubPSC() As String
+        Return CStr(SurLeFil("le médecin", Function()
+                                               Dim rs As DAO.Recordset = basSQL.SelEnrNum(BasCommun.db_com, "medecin_base", NumMedecinSaisie)
+                                               Dim r As String = NumMedecinSaisie & "|" & CStr(rs.Fields("subPSC").Value)
+                                               rs.Close()
+                                               communTeltarex.FermePSC()
+                                               Return r
+                                           End Function))
+    End Function
+
+End Class
