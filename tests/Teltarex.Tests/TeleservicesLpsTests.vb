@@ -323,18 +323,12 @@ Public Class ProSanteConnectTests
     ' l'adresse de déconnexion va au bureau.
     <Test>
     Public Sub IdentificationAuDemarrage()
-        Dim notes As String = Path.Combine(Path.GetTempPath(), "psc-xdg-open.txt")
-        Dim outils As String = Path.Combine(Path.GetTempPath(), "psc-outils")
-        Directory.CreateDirectory(outils)
-        File.WriteAllText(Path.Combine(outils, "xdg-open"), "#!/bin/sh" & vbLf & "echo ""$1"" >> '" & notes & "'" & vbLf)
-        Process.Start("chmod", "+x " & Path.Combine(outils, "xdg-open")).WaitForExit()
-        Environment.SetEnvironmentVariable("PATH", outils & ":" & Environment.GetEnvironmentVariable("PATH"))
-        File.Delete(notes)
+        Bureau.Ecouter()
         ' Le navigateur : l'adresse d'identification notée, suivie jusqu'au retour chez Teltarex.
         Dim navigateur As New Thread(Sub()
                                          Dim limite As Date = Now.AddMinutes(4)
                                          Do Until Now > limite
-                                             Dim adresse As String = If(File.Exists(notes), Array.Find(File.ReadAllLines(notes), Function(l) l.Contains("/auth?")), Nothing)
+                                             Dim adresse As String = Array.Find(Bureau.Ouvertures(0), Function(l) l.Contains("/auth?"))
                                              If adresse IsNot Nothing Then
                                                  Call New Net.WebClient().DownloadString(adresse)
                                                  Exit Do
@@ -346,11 +340,7 @@ Public Class ProSanteConnectTests
         Dim p As Pilote = Pilote.JusquALAccueil(200, parPSC:=True)
         Assert.That(p.Journal(), Does.Contain("btCGU_PSC entier").And.Contain("btPSC entier"))
         Assert.That(p.MedecinEtSubPSC(), [Is].EqualTo("100|3f9c07a2e1"), p.Journal())
-        Dim attente As Date = Now.AddSeconds(10)
-        Do Until File.ReadAllLines(notes).Length >= 3 Or Now > attente
-            Thread.Sleep(100)
-        Loop
-        Dim ouvertes() As String = File.ReadAllLines(notes)
+        Dim ouvertes() As String = Bureau.Ouvertures(3)
         Assert.That(ouvertes(0), [Is].EqualTo("https://editeur.example/PSC/CGU_teltarex.pdf"))
         Assert.That(ouvertes(1), Does.StartWith("http://127.0.0.1:18034/auth?response_type=code&"))
         Assert.That(ouvertes, Has.Length.EqualTo(3).And.Contains("http://127.0.0.1:18034/logout"), p.Journal())
