@@ -416,7 +416,7 @@ erreur_rez:
             ' remarquer bien que mettre le nom imprimnatechoisie entre guillemets pose pb 
             ' avec tcecini! mais pose pb si non entre guillemets avec nom d'imprimante avec espace
             connecteur.Verb = "PrintTo"
-            Dim proc As System.Diagnostics.Process = System.Diagnostics.Process.Start(connecteur) 'l'ouvre
+            ShellExecute(0, connecteur.Verb, nomfichier, connecteur.Arguments, vbNullString, 0) 'l'imprime
         End If
 erreur_rez:
     End Sub

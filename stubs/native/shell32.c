@@ -1,5 +1,6 @@
 /* Stand-in for Windows' shell32.dll: ShellExecute opens a file or a web
-   address with the desktop's opener (xdg-open), prints with lp, starts a
+   address with the desktop's opener (xdg-open), prints with lp (an RTF's
+   text, by unrtf; PrintTo on the printer named), starts a
    program (a .NET one under Mono); FindExecutable names that opener;
    SHGetSpecialFolderPath gives Windows' folders under drive C:. The tray
    icon (Shell_NotifyIcon) is a small X window at the top right of the
@@ -92,8 +93,14 @@ static int shell_execute(const char *op, const char *file, const char *params, c
         if (!params || !*params) argv[2] = NULL;
         return run_detached(argv, wdir) == 0 ? 42 : SE_ERR_FNF;
     }
-    if (op && strcasecmp(op, "print") == 0) {
-        char *argv[] = {"lp", path, NULL};
+    if (op && (strcasecmp(op, "print") == 0 || strcasecmp(op, "printto") == 0)) {
+        /* lp of the machine's CUPS, not the printing stand-in's libcups that the programs' library
+           path puts first; on the printer that PrintTo names (its parameters, maybe in quotes);
+           an RTF's text, which unrtf writes in Windows-1252 after its header. */
+        char printer[WP_MAX] = "", *argv[] = {"sh", "-c", "unset LD_LIBRARY_PATH; case $1 in *.[rR][tT][fF]) unrtf --text \"$1\" | "
+            "sed '1,/^-----------------$/d' | iconv -f CP1252 -t UTF-8 | lp ${2:+-d \"$2\"} ;; *) lp ${2:+-d \"$2\"} \"$1\" ;; esac",
+            "lp", path, printer, NULL};
+        if (strcasecmp(op, "printto") == 0 && params && !sscanf(params, " \"%[^\"]", printer)) sscanf(params, "%s", printer);
         return run_detached(argv, wdir) == 0 ? 42 : SE_ERR_NOASSOC;
     }
     if (!on_path("xdg-open", tool, sizeof tool)) return SE_ERR_NOASSOC;
