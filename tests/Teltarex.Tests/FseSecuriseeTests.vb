@@ -139,7 +139,7 @@ Public Class FseSecuriseeTests
     ' Le reçu d'honoraires d'une feuille de Lucie (G) enregistrée, à l'option par défaut (fait sans être
     ' édité) : recu.rtf, rempli du modèle modlrecu.rtf près des programmes (ici près de la bibliothèque,
     ' dans le dossier des tests), porte son nom, son acte et son montant.
-    <Test, Order(14)>
+    <Test, Order(22)>
     Public Sub RecuDeLaFeuille()
         Dim recu As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "recu.rtf")
         File.Delete(recu)
