@@ -95,11 +95,12 @@ static int shell_execute(const char *op, const char *file, const char *params, c
     }
     if (op && (strcasecmp(op, "print") == 0 || strcasecmp(op, "printto") == 0)) {
         /* lp of the machine's CUPS, not the printing stand-in's libcups that the programs' library
-           path puts first; on the printer that PrintTo names (its parameters, maybe in quotes);
-           an RTF's text, which unrtf writes in Windows-1252 after its header. */
+           path puts first; on the printer that PrintTo names (its parameters, maybe in quotes).
+           An RTF's text, which unrtf writes in Latin-1 after its header, is laid out in PostScript
+           by ghostscript's gslp (CUPS's own text filter leaves no readable text in a PDF). */
         char printer[WP_MAX] = "", *argv[] = {"sh", "-c", "unset LD_LIBRARY_PATH; case $1 in *.[rR][tT][fF]) unrtf --text \"$1\" | "
-            "sed '1,/^-----------------$/d' | iconv -f CP1252 -t UTF-8 | lp ${2:+-d \"$2\"} ;; *) lp ${2:+-d \"$2\"} \"$1\" ;; esac",
-            "lp", path, printer, NULL};
+            "sed '1,/^-----------------$/d' | gs -q -dNOSAFER -dBATCH -dNOPAUSE -sstdout=%stderr -sDEVICE=ps2write -sOutputFile=- "
+            "-- gslp.ps -B %stdin | lp ${2:+-d \"$2\"} ;; *) lp ${2:+-d \"$2\"} \"$1\" ;; esac", "lp", path, printer, NULL};
         if (strcasecmp(op, "printto") == 0 && params && !sscanf(params, " \"%[^\"]", printer)) sscanf(params, "%s", printer);
         return run_detached(argv, wdir) == 0 ? 42 : SE_ERR_NOASSOC;
     }
