@@ -16,6 +16,9 @@ Friend Module WindowsFileNames
         Dim dossier As String = If(chemin = "", "", System.IO.Path.GetDirectoryName(chemin))
         Dim modele As String = System.IO.Path.GetFileName(chemin)
         If dossier = "" Then dossier = "."
+        ' As on Windows, a folder named with its final "\" lists first its "." and ".." to a caller that asks for folders
+        ' (an empty folder is found so too); a drive's root has neither.
+        If modele = "" AndAlso (Attributes And FileAttribute.Directory) <> 0 AndAlso System.IO.Directory.Exists(dossier) AndAlso Not chemin Like "[A-Za-z]:/" Then dirTrouves.Enqueue(".") : dirTrouves.Enqueue("..")
         If modele = "" Then modele = "*"
         If Not System.IO.Directory.Exists(dossier) Then Return ""
         Dim avecDossiers As Boolean = (Attributes And FileAttribute.Directory) <> 0
