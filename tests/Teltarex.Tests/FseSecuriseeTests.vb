@@ -136,13 +136,14 @@ Public Class FseSecuriseeTests
         Assert.That(p.ConsultationPrecedente("bouton_doc_suivant"), Does.StartWith("25,00 €|"), p.Journal())
     End Sub
 
-    ' Le reçu d'honoraires d'une feuille de Lucie (G) enregistrée, à l'option par défaut (fait sans être
-    ' édité) : recu.rtf, rempli du modèle modlrecu.rtf près des programmes (ici près de la bibliothèque,
-    ' dans le dossier des tests), porte son nom, son acte et son montant.
+    ' L'écran Sesam Vitale quitté, le reçu d'honoraires d'une feuille de Lucie (G) enregistrée, à l'option
+    ' par défaut (fait sans être édité) : recu.rtf, rempli du modèle modlrecu.rtf près des programmes (ici
+    ' près de la bibliothèque, dans le dossier des tests), porte son nom, son acte et son montant.
     <Test, Order(22)>
     Public Sub RecuDeLaFeuille()
         Dim recu As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "recu.rtf")
         File.Delete(recu)
+        p.AccueilDepuisSesamVitale()
         p.FeuilleSecurisee("VITALE", "Lucie", "02/06/2012", "G")
         Dim texte As String = File.ReadAllText(recu)
         Assert.That(texte, Does.Contain("Patient : LUCIE VITALE").And.Contain("Actes : G").And.Contain("Montant total : 30,00"), texte & p.Journal())
