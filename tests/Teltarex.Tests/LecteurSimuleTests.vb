@@ -23,25 +23,13 @@ End Class
 
 Partial Public Class Pilote
 
-    ' Executer, dont la minuterie coche d'abord la case du choix de la démonstration.
+    ' Lancer, dont la minuterie coche d'abord la case du choix de la démonstration.
     Public Sub LancerAuLecteurSimule()
-        Dim fil As New Thread(Sub()
-                                  Dim minuterie As New Windows.Forms.Timer With {.Interval = 200}
-                                  AddHandler minuterie.Tick, Sub(s, e)
-                                                                 Dim d As Form = Ouverte("frmdialog")
-                                                                 If d IsNot Nothing Then CType(Champ(d, "check"), CheckBox).Checked = True
-                                                                 Regarder(s, e)
-                                                             End Sub
-                                  minuterie.Start()
-                                  Try
-                                      Programme().GetType("Teltarex.Demarrage", True).GetMethod("Main").Invoke(Nothing, Nothing)
-                                  Catch ex As Exception
-                                      Noter("Sub Main : " & ex.ToString())
-                                  End Try
-                                  finMain = True
-                              End Sub) With {.IsBackground = True}
-        fil.SetApartmentState(ApartmentState.STA)
-        fil.Start()
+        Lancer(Function()
+                   Dim d As Form = Ouverte("frmdialog")
+                   If d IsNot Nothing Then CType(Champ(d, "check"), CheckBox).Checked = True
+                   Return False
+               End Function)
     End Sub
 
 End Class

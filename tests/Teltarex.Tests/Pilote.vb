@@ -23,8 +23,10 @@ Public Class Pilote
         Return Nothing
     End Function
 
-    Public Sub Lancer()
-        Dim fil As New Thread(AddressOf Executer) With {.IsBackground = True}
+    ' geste : ce que la minuterie fait d'abord à chaque tour ; il rend True quand il a agi, et le
+    ' tour s'arrête là.
+    Public Sub Lancer(Optional ByVal geste As Func(Of Boolean) = Nothing)
+        Dim fil As New Thread(Sub() Executer(geste)) With {.IsBackground = True}
         fil.SetApartmentState(ApartmentState.STA)
         fil.Start()
     End Sub
@@ -196,9 +198,11 @@ Public Class Pilote
         End Select
     End Sub
 
-    Private Sub Executer()
+    Private Sub Executer(ByVal geste As Func(Of Boolean))
         Dim minuterie As New Windows.Forms.Timer With {.Interval = 200}
-        AddHandler minuterie.Tick, AddressOf Regarder
+        AddHandler minuterie.Tick, Sub(s, e)
+                                       If geste Is Nothing OrElse Not geste() Then Regarder(s, e)
+                                   End Sub
         minuterie.Start()
         Try
             Programme().GetType("Teltarex.Demarrage", True).GetMethod("Main").Invoke(Nothing, Nothing)

@@ -350,7 +350,7 @@ End Class
 
 Partial Public Class Pilote
 
-    ' Executer, Pro Santé Connect et Sesam Vitale activés (Teltarex.ini), le médecin 100 connu par
+    ' Lancer, Pro Santé Connect et Sesam Vitale activés (Teltarex.ini), le médecin 100 connu par
     ' son RPPS (numidentification, que la lecture de sa carte écrit) ; la minuterie clique, à
     ' l'écran du code de la carte, le logo des conditions puis le bouton Pro Santé Connect.
     Public Sub LancerParPSC()
@@ -364,29 +364,17 @@ Partial Public Class Pilote
         db.Close()
         Dim boutons() As String = {"btCGU_PSC", "btPSC"}
         Dim n As Integer = 0
-        Dim fil As New Thread(Sub()
-                                  Dim minuterie As New Windows.Forms.Timer With {.Interval = 200}
-                                  AddHandler minuterie.Tick, Sub(s, e)
-                                                                 Dim f As Form = Ouverte("frmcodecps")
-                                                                 If f Is Nothing Then
-                                                                     Regarder(s, e)
-                                                                 ElseIf n < 2 And enCours.Count = 0 Then
-                                                                     Dim b As Control = f.Controls.Find(boutons(n), True)(0)
-                                                                     Noter("Code de la carte : " & boutons(n) & If(f.ClientRectangle.Contains(b.Bounds), " entier", " coupé"))
-                                                                     Cliquer({b})
-                                                                     n += 1
-                                                                 End If
-                                                             End Sub
-                                  minuterie.Start()
-                                  Try
-                                      Programme().GetType("Teltarex.Demarrage", True).GetMethod("Main").Invoke(Nothing, Nothing)
-                                  Catch ex As Exception
-                                      Noter("Sub Main : " & ex.ToString())
-                                  End Try
-                                  finMain = True
-                              End Sub) With {.IsBackground = True}
-        fil.SetApartmentState(ApartmentState.STA)
-        fil.Start()
+        Lancer(Function()
+                   Dim f As Form = Ouverte("frmcodecps")
+                   If f Is Nothing Then Return False
+                   If n < 2 And enCours.Count = 0 Then
+                       Dim b As Control = f.Controls.Find(boutons(n), True)(0)
+                       Noter("Code de la carte : " & boutons(n) & If(f.ClientRectangle.Contains(b.Bounds), " entier", " coupé"))
+                       Cliquer({b})
+                       n += 1
+                   End If
+                   Return True
+               End Function)
     End Sub
 
     ' « médecin ouvert|sub de sa fiche » ; puis FermePSC, que la fin du programme appelle (Quitter :
