@@ -305,8 +305,9 @@ Partial Public Class Pilote
 
     ' Outils > Sésam Vitale > « Fiche Patient » sur le dossier fait à l'accueil : rend le texte montré, la fenêtre fermée ensuite.
     Public Function FichePatient(ByVal nom As String, ByVal prenom As String, ByVal naissance As String) As String
-        FermerEtatDesFse()
-        SurLeFil("accueil", Function() AppelMenu(112))
+        ' L'écran Sesam Vitale quitté par Fichier > Quitter s'il est ouvert : laissé derrière l'accueil, sa
+        ' désactivation à l'ouverture de la recherche relit les tables, et Mono, sous charge, y a fini Teltarex.
+        If Ouverte("frmcompta_fse") IsNot Nothing Then AccueilDepuisSesamVitale() Else SurLeFil("accueil", Function() AppelMenu(112))
         AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
         CreerPuisRetrouverPatient(nom, prenom, naissance)
         AttendreQue("le dossier du patient", Function() PatientFait(), 120)
