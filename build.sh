@@ -7,7 +7,6 @@ make -s -C stubs/dorroro
 make -s -C stubs/FISIMAIL
 make -s -C stubs/dllapi
 make -s -C stubs/printing
-make -s -C stubs/fisipad
 dotnet build Teltarex.sln -nologo -v q -clp:ErrorsOnly
 bash 001_Teltarex/data/make-data.sh
 bash 017_DradaVio/data/make-data.sh

@@ -45,7 +45,7 @@ case "$prog" in
     # The remote-assistance programs that "?" starts beside the programs: the stand-in under both names.
     for n in Tele_Assistance_Teltarex AnyDesk; do cp -u stubs/TeleAssistance/bin/Debug/TeleAssistance.exe "$d/$n.exe"; done
     # FISIpad, the SESAM-Vitale engine's editor that shows a care sheet's receipt (stubs/fisipad), beside them.
-    cp -u stubs/fisipad/bin/fisipad.exe "$d/"
+    cp -u stubs/fisipad/fisipad.exe "$d/"
     exe="$d/$prog.exe" ;;
   *) echo "unknown program: $prog"; exit 2 ;;
 esac

@@ -135,8 +135,7 @@ Friend Class frmcodecps
     End Sub
     Private Sub btCGU_PSC_Click(sender As Object, e As EventArgs) Handles btCGU_PSC.Click
         Try
-            If ShellExecute(Me.Handle.ToInt32, "open", "https://editeur.example/PSC/CGU_teltarex.pdf", 0, 0, 1) <= 32 Then
-            End If
+            ShellExecute(Me.Handle.ToInt32, "open", "https://editeur.example/PSC/CGU_teltarex.pdf", 0, 0, 1)
         Catch ex As Exception
         End Try
     End Sub
