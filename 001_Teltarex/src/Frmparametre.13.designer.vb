@@ -261,7 +261,7 @@ Partial Class Frmparametre
         '
         '_Option1_0
         '
-        Me._Option1_0.AutoSize = True
+        Me._Option1_0.AutoSize = False
         Me._Option1_0.BackColor = System.Drawing.Color.Transparent
         Me._Option1_0.Cursor = System.Windows.Forms.Cursors.Default
         Me._Option1_0.ForeColor = System.Drawing.SystemColors.ControlText
@@ -277,7 +277,7 @@ Partial Class Frmparametre
         '
         '_Option1_1
         '
-        Me._Option1_1.AutoSize = True
+        Me._Option1_1.AutoSize = False
         Me._Option1_1.BackColor = System.Drawing.Color.Transparent
         Me._Option1_1.Cursor = System.Windows.Forms.Cursors.Default
         Me._Option1_1.ForeColor = System.Drawing.SystemColors.ControlText
@@ -293,7 +293,7 @@ Partial Class Frmparametre
         '
         '_Option1_2
         '
-        Me._Option1_2.AutoSize = True
+        Me._Option1_2.AutoSize = False
         Me._Option1_2.BackColor = System.Drawing.Color.Transparent
         Me._Option1_2.Cursor = System.Windows.Forms.Cursors.Default
         Me._Option1_2.ForeColor = System.Drawing.SystemColors.ControlText
@@ -309,7 +309,7 @@ Partial Class Frmparametre
         '
         '_Option1_3
         '
-        Me._Option1_3.AutoSize = True
+        Me._Option1_3.AutoSize = False
         Me._Option1_3.BackColor = System.Drawing.Color.Transparent
         Me._Option1_3.Cursor = System.Windows.Forms.Cursors.Default
         Me._Option1_3.ForeColor = System.Drawing.SystemColors.ControlText

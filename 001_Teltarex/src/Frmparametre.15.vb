@@ -72,7 +72,7 @@ Partial Friend Class Frmparametre
         Next j
 
         EcritureFichierIni(tbSAM.Text, "BCB", "SAMIgnores")
-        EcritureFichierIni(f_ssv.Checked, "ssv", "validation_ssv")
+        EcritureFichierIni(CheckBox1.Checked, "ssv", "validation_ssv")
         EcritureFichierIni(num_com.Text, "ssv", "num_com")
         EcritureFichierIni(Val(ssv_delai_lot.Text), "ssv", "delai_lot")
         EcritureFichierIni(Val(ssv_nb_essai.Text), "ssv", "nb_essai")
@@ -105,6 +105,7 @@ Partial Friend Class Frmparametre
             If j < 2 AndAlso optttx(j).Checked Then Teleservices.declare32.WritePrivateProfileString("options", "utittx", CStr(j), tcecini)
             If j < 3 AndAlso OptionsLancement(j).Checked Then Teleservices.declare32.WritePrivateProfileString("general", "appelAuto_Adr", CStr(j), tcecini)
         Next j
+        Teleservices.declare32.WritePrivateProfileString("options", "printerrecu", List4.Text, tcecini)
         Teleservices.declare32.WritePrivateProfileString("options", "parcoursParDefaut", CStr(cbParcoursDefaut.SelectedIndex + 1), tcecini)
         Teleservices.declare32.WritePrivateProfileString("tableausuivitierspayants", "moisChargement", tb_moisTP.Text, tcecini)
         Teleservices.declare32.WritePrivateProfileString(cleidentfac, "telephone", TelTxt.Text, fisisv32ini)

@@ -405,6 +405,14 @@ Partial Friend Class Frmparametre
             formdef.Text = ""
         End If
 
+        ' Les imprimantes installées, pour le reçu ; celle de printerrecu choisie.
+        List4.Items.Clear()
+        For Each imprimante As String In Drawing.Printing.PrinterSettings.InstalledPrinters
+            List4.Items.Add(imprimante)
+        Next
+        nvar = declare32.GetPrivateProfileString("options", "printerrecu", "", infini.Value, 255, tcecini)
+        List4.SelectedIndex = List4.Items.IndexOf(Strings.Left(infini.Value, nvar))
+
         ' Stored value starts at 1; the default of 3 selects index 2.
         cbParcoursDefaut.SelectedIndex = GetPrivateProfileInt("options", "parcoursParDefaut", 3, tcecini) - 1
         tb_moisTP.Text = GetPrivateProfileInt("tableausuivitierspayants", "moisChargement", 1, tcecini)

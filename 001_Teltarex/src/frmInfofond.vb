@@ -599,6 +599,7 @@ finCharge:
                 appel = "okay_Click Me.Close"
                 AjouteJournal(appel, True)
                 Close()
+                Exit Sub
             Else
                 SelItem(NumMedecinSaisie, cmedecin_fond, -1)
             End If

@@ -52,6 +52,44 @@ Public Class ParametresTests
         Assert.That(p.TiersPayantAcs(), [Is].EqualTo("1|True|False"), p.Journal())
     End Sub
 
+    ' Onglet Options Sesam-Vitale : « SESAM Vitale autorisé » coché, Enregistrer, puis décoché,
+    ' Enregistrer ; Teltarex.ini garde chaque fois validation_ssv, que le démarrage lit.
+    <Test>
+    Public Sub SesamVitaleAutoriseEnregistre()
+        Assert.That(p.SesamVitaleAutorise(), [Is].EqualTo("True|False"), p.Journal())
+    End Sub
+
+    ' Cadre Reçu : chacun des quatre choix est dans le cadre, et le point de sa case est le sien, non
+    ' celui d'un autre choix posé dessus.
+    <Test>
+    Public Sub ChoixDuRecuAtteignables()
+        Assert.That(p.ChoixDuRecuAtteignables(), [Is].EqualTo("0|1|2|3"), p.Journal())
+    End Sub
+
+    ' Cadre Reçu : la liste montre les imprimantes installées ; « PDF » choisi, Enregistrer ;
+    ' tcsoin.ini le garde en printerrecu, que l'impression du reçu lit, et l'écran rouvert le montre.
+    <Test>
+    Public Sub ImprimanteDuRecuRelue()
+        Assert.That(p.ImprimanteDuRecu("PDF"), [Is].EqualTo("PDF|PDF"), p.Journal())
+    End Sub
+
+End Class
+
+''' <summary>
+''' Le programme Paramétrage, que le Pilote mène jusqu'à l'écran des paramètres : le lecteur de
+''' carte y est présent (paslect=0 du tcsoin.ini que la bibliothèque lit ici) et Sesam Vitale non
+''' autorisé, sa connexion se fait donc sans code de carte.
+''' </summary>
+<TestFixture, Category("LanceLeProgramme")>
+Public Class ProgrammeParametrageTests
+
+    ' OK à la connexion la ferme, sans erreur, et l'écran des paramètres s'ouvre.
+    <Test>
+    Public Sub ConnexionSansCodeJusquAuxParametres()
+        Dim p As Pilote = Pilote.JusquALAccueil(parametrage:=True)
+        Assert.That(p.FenetreActive(), [Is].EqualTo("Frmparametre"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -139,6 +177,69 @@ Partial Public Class Pilote
         Return SurLeFil("relecture", Function()
                                          Teleservices.structures_publiques_cps.situec = situation
                                          Return Teleservices.declare32.GetPrivateProfileint("options", "optionTPACS", -1, Teleservices.structures_publiques_generales.tcecini) & "|" & f.rbtpContrat.Checked & "|" & f.rbtpCoord.Checked
+                                     End Function)
+    End Function
+
+    Public Sub LancerLeParametrage()
+        nomProgramme = "Paramétrage"
+        ecranFinal = "Frmparametre"
+        Lancer()
+    End Sub
+
+    ' Rend validation_ssv de Teltarex.ini après chacun des deux enregistrements.
+    Public Function SesamVitaleAutorise() As String
+        RepondreAuxMessages()
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        Dim l As New List(Of String)
+        For Each coche As Boolean In {True, False}
+            SurLeFil("case", Function()
+                                 f.CheckBox1.Checked = coche
+                                 Return Nothing
+                             End Function)
+            ClicJusquAuBout(f.enregistre)
+            l.Add(SurLeFil("relecture", Function() CStr(BasSysteme.LecIniBool("ssv", "validation_ssv"))))
+        Next
+        Return String.Join("|", l)
+    End Function
+
+    ' Rend les indices des choix du reçu atteignables au point de leur case.
+    Public Function ChoixDuRecuAtteignables() As String
+        RepondreAuxMessages()
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        Return SurLeFil("choix", Function()
+                                     Dim l As New List(Of String)
+                                     For j As Integer = 0 To 3
+                                         Dim o As RadioButton = f.Option1(j)
+                                         Dim pt As New Drawing.Point(o.Left + 4, o.Top + o.Height \ 2)
+                                         If f.frame2.ClientRectangle.Contains(pt) AndAlso f.frame2.GetChildAtPoint(pt) Is o Then l.Add(CStr(j))
+                                     Next
+                                     Return String.Join("|", l)
+                                 End Function)
+    End Function
+
+    ' L'imprimante choisie, Enregistrer, une autre prise, l'écran rouvert : rend printerrecu de
+    ' tcsoin.ini, puis l'imprimante que la liste montre.
+    Public Function ImprimanteDuRecu(ByVal imprimante As String) As String
+        RepondreAuxMessages()
+        SurLeFil("tcsoin.ini", Function()
+                                   Teleservices.structures_publiques_generales.tcecini = Path.Combine(Dossier(), "tcsoin.ini")
+                                   Return Nothing
+                               End Function)
+        Dim f As Frmparametre = Ecran(101, "Frmparametre")
+        SurLeFil("imprimante", Function()
+                                   f.List4.SelectedItem = imprimante
+                                   Return Nothing
+                               End Function)
+        ClicJusquAuBout(f.enregistre)
+        SurLeFil("autre imprimante", Function()
+                                         f.List4.SelectedIndex = -1
+                                         Return Nothing
+                                     End Function)
+        Ecran(101, "Frmparametre")
+        Return SurLeFil("relecture", Function()
+                                         Dim lu As String = Space(255)
+                                         Dim n As Integer = Teleservices.declare32.GetPrivateProfileString("options", "printerrecu", "", lu, 255, Teleservices.structures_publiques_generales.tcecini)
+                                         Return Left(lu, n) & "|" & f.List4.Text
                                      End Function)
     End Function
 

@@ -84,8 +84,13 @@ Public Class Pilote
         Return String.Join(" ", l)
     End Function
 
-    Private Shared Function Programme() As Assembly
-        Return Assembly.Load("Teltarex")
+    ' Le programme lancé (Teltarex, ou un autre nom des mêmes sources) et l'écran où son démarrage
+    ' s'arrête.
+    Private nomProgramme As String = "Teltarex"
+    Private ecranFinal As String = "frmmenu"
+
+    Private Function Programme() As Assembly
+        Return Assembly.Load(nomProgramme)
     End Function
 
     ' Le fil du programme peut ouvrir une fenêtre pendant qu'on parcourt la liste : on la relit alors.
@@ -268,7 +273,7 @@ Public Class Pilote
                     Exit Sub
                 End If
             Next
-            If FenetreActive() = "frmmenu" Then fini = True
+            If FenetreActive() = ecranFinal Then fini = True
         Catch ex As Exception
             Noter("Pilote : " & ex.ToString())
         Finally
@@ -320,8 +325,9 @@ Public Class Pilote
     ' Teltarex démarré sur un C:\teltarex neuf, la connexion de démonstration faite sans erreur ;
     ' medecin : le médecin de la session précédente (Teltarex.ini), que la connexion ouvre ;
     ' auLecteurSimule : la case du lecteur simulé cochée au choix de la démonstration ; parPSC :
-    ' l'identification par Pro Santé Connect à l'écran du code de la carte (LancerParPSC).
-    Public Shared Function JusquALAccueil(Optional ByVal medecin As Integer = 0, Optional ByVal auLecteurSimule As Boolean = False, Optional ByVal parPSC As Boolean = False) As Pilote
+    ' l'identification par Pro Santé Connect à l'écran du code de la carte (LancerParPSC) ;
+    ' parametrage : le programme Paramétrage, jusqu'à son écran des paramètres.
+    Public Shared Function JusquALAccueil(Optional ByVal medecin As Integer = 0, Optional ByVal auLecteurSimule As Boolean = False, Optional ByVal parPSC As Boolean = False, Optional ByVal parametrage As Boolean = False) As Pilote
         Dim install As String = Dossier()
         Installer(install)
         Dim ini As String = Path.Combine(install, "Teltarex.ini")
@@ -329,7 +335,7 @@ Public Class Pilote
         ' Le .config du programme : les adresses des services y mènent aux remplaçants de cette machine.
         Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install, .ConfigurationFile = Path.Combine(install, "Teltarex.exe.config")})
         Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
-        If auLecteurSimule Then p.LancerAuLecteurSimule() Else If parPSC Then p.LancerParPSC() Else p.Lancer()
+        If auLecteurSimule Then p.LancerAuLecteurSimule() Else If parPSC Then p.LancerParPSC() Else If parametrage Then p.LancerLeParametrage() Else p.Lancer()
         Lances.Add(p)
         Dim limite As Date = Now.AddMinutes(4)
         Do Until p.Termine() Or p.Arrete() Or Now > limite
