@@ -147,10 +147,11 @@ namespace Lanceur_Tele_Assistance
             catch (Exception)
             {
                 
-                // The TELTAREX variant fails silently on any exception. Only DALNERIA offers to
+                // The TELTAREX variant shows a plain message on any exception. Only DALNERIA offers to
                 // open the website, matching the explicit failure branch above.
                 if (NomApplication == "TELTAREX")
                 {
+                    MessageBox.Show("Impossible de Lancer la Teleassistance");
                 }
                 else
                     if (MessageBox.Show("Impossible de Lancer la Teleassistance, veuillez la télécharger sur le site Web de DALNERIA\nVoulez vous ouvrir le Site Web ?", "Lancement Impossible", MessageBoxButtons.YesNo) == DialogResult.Yes) 
