@@ -311,6 +311,12 @@ Partial Module BBasFrmOrdonnance
             End Try
         Catch ex As Exception
             System.Console.Write(ex.Message)
+            If Not TypeOf ex Is ThreadAbortException Then
+                Try
+                    ChargeOrdoSync.Invoke(mOrdoTraitment_Retour_callback)
+                Catch
+                End Try
+            End If
         End Try
     End Sub
 
@@ -326,10 +332,10 @@ Partial Module BBasFrmOrdonnance
 
         FrmMdi.comm.Text = "Recherche Traitement du Patient..." : FrmMdi.comm.Refresh()
 
-        ' A previous background load whose state is exactly Running is aborted, with a short wait,
+        ' A previous background load that is still alive is aborted, with a short wait,
         ' before the treatment is reset.
         If Not thrChargeOrdo Is Nothing Then
-            If thrChargeOrdo.ThreadState = Threading.ThreadState.Running Then
+            If thrChargeOrdo.IsAlive Then
                 thrChargeOrdo.Abort()
                 Thread.Sleep(200)
             End If
@@ -379,7 +385,10 @@ Partial Module BBasFrmOrdonnance
                     Rs.MoveNext()
                 Next i
             Catch ex As Exception
+                MsgBox(ex.Message, MsgBoxStyle.Exclamation, "InitOrdonnanceTraitement")
             End Try
+            Rs.Close()
+            Rs = Nothing
         End If
         CType(f, FrmOrdonnance).TOrdoEnV8.Visible = False : f.Refresh()
         FrmMdi.comm.Text = "" : FrmMdi.comm.Refresh()
@@ -431,6 +440,7 @@ Partial Module BBasFrmOrdonnance
                 ' NumMed, and the same drugs in another order count as a change.
                 If iMedicament >= Ordonnance.NbMedicament Then
                     '--- C'est la même liste de médicaments
+                    ControleMedicamentsOrdo = True
                     Exit Function
                 End If
             End If
