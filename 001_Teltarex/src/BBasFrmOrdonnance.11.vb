@@ -255,6 +255,7 @@ Partial Module BBasFrmOrdonnance
         Dim retourSQL As String
         Dim NbVers As Short
         Dim i As Short
+        Dim nbSupprime As Short
 
         retourSQL = SelChampAvecNum(db_pat, "patient_data", "Allergie", patient.NumPatient, False, False)
         ' Outside dev mode an error jumps to L1, skipping CalculClasseAllergiePatient. In dev mode
@@ -282,8 +283,9 @@ Partial Module BBasFrmOrdonnance
                 version = Extr(Allergie, 0)
                 patient.NbUvAllergieEcran = ExtrNum(version, 0)
                 If patient.NbUvAllergieEcran > 0 Then ReDim patient.UvAllergieEcran(patient.NbUvAllergieEcran - 1)
+                nbSupprime = 0
                 For i = 0 To patient.NbUvAllergieEcran - 1
-                    With patient.UvAllergieEcran(i)
+                    With patient.UvAllergieEcran(i - nbSupprime)
                         .NumClasse = ExtrNum(version, 0)
                         .CodeClasse = interface_vidal.getCodeClasseUVAllergie(.NumClasse, True)
                         If .CodeClasse = "" Then
@@ -292,6 +294,7 @@ Partial Module BBasFrmOrdonnance
                                 patient.UvAllergieEcran(j - 1) = patient.UvAllergieEcran(j)
                             Next j
                             patient.NbUvAllergieEcran -= 1
+                            nbSupprime += 1
                         Else
                             .LibelleClasse = interface_vidal.getLibelleClasseUVAllergie(.NumClasse)
                             If FlgDev Then
@@ -304,8 +307,9 @@ Partial Module BBasFrmOrdonnance
                 version = Extr(Allergie, 0)
                 patient.NbMedicamentAllergieEcran = ExtrNum(version, 0)
                 If patient.NbMedicamentAllergieEcran > 0 Then ReDim patient.MedicamentAllergieEcran(patient.NbMedicamentAllergieEcran - 1)
+                nbSupprime = 0
                 For i = 0 To patient.NbMedicamentAllergieEcran - 1
-                    With patient.MedicamentAllergieEcran(i)
+                    With patient.MedicamentAllergieEcran(i - nbSupprime)
                         .NumClasse = ExtrNum(version, 0)
                         .CodeClasse = interface_vidal.getNumProduitParCIP(.NumClasse)
                         ' The empty test must stay first: OrElse keeps the numeric comparison from
@@ -339,6 +343,7 @@ Partial Module BBasFrmOrdonnance
                                 patient.MedicamentAllergieEcran(j - 1) = patient.MedicamentAllergieEcran(j)
                             Next j
                             patient.NbMedicamentAllergieEcran -= 1
+                            nbSupprime += 1
                         Else
                             .LibelleClasse = interface_vidal.getLibelleClasseMedicamentDeNum(.CodeClasse)
                             If FlgDev Then
@@ -351,8 +356,9 @@ Partial Module BBasFrmOrdonnance
                 version = Extr(Allergie, 0)
                 patient.NbSubstanceAllergieEcran = ExtrNum(version, 0)
                 If patient.NbSubstanceAllergieEcran > 0 Then ReDim patient.SubstanceAllergieEcran(patient.NbSubstanceAllergieEcran - 1)
+                nbSupprime = 0
                 For i = 0 To patient.NbSubstanceAllergieEcran - 1
-                    With patient.SubstanceAllergieEcran(i)
+                    With patient.SubstanceAllergieEcran(i - nbSupprime)
                         .NumClasse = ExtrNum(version, 0)
                         .CodeClasse = interface_vidal.getCodeClasseSubstance(.NumClasse, True)
                         If .CodeClasse = "" Then
@@ -361,6 +367,7 @@ Partial Module BBasFrmOrdonnance
                                 patient.SubstanceAllergieEcran(j - 1) = patient.SubstanceAllergieEcran(j)
                             Next j
                             patient.NbSubstanceAllergieEcran -= 1
+                            nbSupprime += 1
                         Else
                             .LibelleClasse = interface_vidal.getLibelleAllergieSubstance(.NumClasse)
                             If FlgDev Then
@@ -373,8 +380,9 @@ Partial Module BBasFrmOrdonnance
                 version = Extr(Allergie, 0)
                 patient.NbClasseAllergieEcran = ExtrNum(version, 0)
                 If patient.NbClasseAllergieEcran > 0 Then ReDim patient.ClasseAllergieEcran(patient.NbClasseAllergieEcran - 1)
+                nbSupprime = 0
                 For i = 0 To patient.NbClasseAllergieEcran - 1
-                    With patient.ClasseAllergieEcran(i)
+                    With patient.ClasseAllergieEcran(i - nbSupprime)
                         .NumClasse = ExtrNum(version, 0)
                         .LibelleClasse = interface_vidal.getLibelleClasse(.NumClasse, True)
                         If .LibelleClasse = "" Then
@@ -383,6 +391,7 @@ Partial Module BBasFrmOrdonnance
                                 patient.ClasseAllergieEcran(j - 1) = patient.ClasseAllergieEcran(j)
                             Next j
                             patient.NbClasseAllergieEcran -= 1
+                            nbSupprime += 1
                         End If
                     End With
                 Next i
