@@ -140,6 +140,7 @@ Partial Module BBasFrmOrdonnance
 		' modif du 04 12 2007
 		Select Case StringUtil.ExtrNum(s)
 			Case 0 ' On efface
+				patient.NbClassePatho = 0
 			Case 1
 				patient.NbClassePatho = StringUtil.ExtrNum(s)
 
