@@ -48,6 +48,12 @@ Partial Module BBasFrmOrdonnance
             ChaineCompresse = rs.Fields("nom").Value
             Dim SavPostrouve As Integer
             SavPostrouve = 1
+            If Ordonnance.FlgChronique And Left(ChaineCompresse, 12) = "Chronique : " Then
+                SavPostrouve = 13
+            ElseIf Ordonnance.FlgAutreMedecin And Left(ChaineCompresse, 15) = "( Autre Medecin" Then
+                SavPostrouve = InStr(ChaineCompresse, ")") + 1
+                If Mid(ChaineCompresse, SavPostrouve, 1) = " " Then SavPostrouve = SavPostrouve + 1
+            End If
             Dim PosTirets As Integer
             For i As Integer = 0 To Ordonnance.NbMedicament - 1
                 With Ordonnance.Medicament(i)
@@ -68,6 +74,8 @@ Partial Module BBasFrmOrdonnance
                     SavPostrouve = PosTirets + 3
                 End With
             Next i
+            rs.Close()
+            rs = Nothing
 
         End If
         System.Windows.Forms.Cursor.Current = Sav_Cursor
@@ -292,7 +300,7 @@ Partial Module BBasFrmOrdonnance
         ' and printing skips the question.
         If bpref(17) And Ordonnance.Numconsult = 1 And num_derniere_consult > 1 And Not FlgImprime Then
             Dim Rep As MsgBoxResult
-            Rep = MsgBox("Confirmez vous l'enregistrement de cette prescription dans la dernière consultation ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "Enregistrement d'un document")
+            Rep = MsgBox("Confirmez vous l'enregistrement de cette prescription dans la dernière consultation ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo, "Enregistrement d'un document")
             If Rep = MsgBoxResult.Yes Then
                 Ordonnance.Numconsult = num_derniere_consult
             End If
