@@ -92,8 +92,8 @@ Partial Module BBasFrmOrdonnance
             ' sChronique is reused as a buffer here; its chronic text has already been appended
             ' above, so it must be cleared.
             sChronique = ""
-            For i = 0 To OrdonnanceEnCours.NbMedicament - 1
-                For j As Short = 0 To OrdonnanceTraitement.NbMedicament - 1
+            For j As Short = 0 To OrdonnanceTraitement.NbMedicament - 1
+                For i = 0 To OrdonnanceEnCours.NbMedicament - 1
                     With OrdonnanceTraitement.Medicament(j)
                         ' Classes match on the first five characters, e.g. "C09AA05" and "C09AA02"
                         ' both give "C09AA". Empty treatment codes are excluded because Left("",
@@ -118,6 +118,7 @@ Partial Module BBasFrmOrdonnance
                             If lign <> "" Then
                                 sChronique = sChronique & lign & CrLf
                             End If
+                            Exit For
                         End If
                     End With
                 Next
@@ -132,7 +133,7 @@ Partial Module BBasFrmOrdonnance
             sChronique = ""
             For j As Short = 0 To OrdonnanceTraitement.NbMedicament - 1
                 With OrdonnanceTraitement.Medicament(j)
-                    If Left(.CodeClasseATC, 5) = Left(Medicament.CodeClasseATC, 5) And Not .Posologie.FlgValide Then
+                    If Left(.CodeClasseATC, 5) = Left(Medicament.CodeClasseATC, 5) And Not .Posologie.FlgValide And .CodeClasseATC <> "" Then
                         Dim lign As String = ""
                         lign = lign & "      " & .LibelleTraitement
                         If .Posologie.DateFin < CDate("31/12/2099") Then
@@ -206,6 +207,7 @@ Partial Module BBasFrmOrdonnance
 		Do Until rs.EOF Or rs.NoMatch
 			If rs.Fields("num_patient").Value <> patient.NumPatient Or rs.Fields("classe").Value <> 12 Then
 				
+				rs.Close()
 				Exit Sub
 				
 			End If
@@ -213,6 +215,7 @@ Partial Module BBasFrmOrdonnance
 			
 			rs.MoveNext()
 		Loop 
+		rs.Close()
 	End Sub
 	
 	''' <summary>
@@ -328,7 +331,7 @@ Partial Module BBasFrmOrdonnance
 		Dim sunite As String = ""
 		Dim sQuart As String = ""
 		
-		AnalyseUnitePoso((c.Text), sunite, sQuart, NbUnitePosoChange, True)
+		AnalyseUnitePoso((c.Text), sunite, sQuart, NbUnitePosoChange, IsNothing(FlgAUtoriseVirgule) OrElse CBool(FlgAUtoriseVirgule))
 		
 		c.Text = sunite & sQuart
 		' Moves the caret to the end of the rewritten text.
@@ -430,13 +433,12 @@ Partial Module BBasFrmOrdonnance
             Case VB6.MouseButtonConstants.RightButton
                 c.Text = Val(sunite) + 1 & sQuart
             Case VB6.MouseButtonConstants.MiddleButton
-                c.Text = Val(sunite) - 1 & sQuart
+                c.Text = Math.Max(Val(sunite) - 1, 0) & sQuart
         End Select
 
         Dim t As String = c.Text
 
-        ' Re-parsing strips a minus sign as a non-digit: "0 1/2" stepped down becomes "-1 1/2",
-        ' which is rewritten as "1 1/2".
+        ' Re-parsing strips a minus sign as a non-digit, so the step down above stops at zero.
         AnalyseUnitePoso(t, sunite, sQuart, , True)
 
         c.Text = sunite & sQuart
@@ -469,11 +471,13 @@ Partial Module BBasFrmOrdonnance
             KeyAscii = 0
         ElseIf KeyAscii = Asc("-") Then
             Select Case Trim(sQuart)
-                ' "-" on a whole number borrows one unit: "2" becomes "1 3/4". From "0", the
-                ' re-parse turns "-1 3/4" into "1 3/4".
+                ' "-" on a whole number borrows one unit: "2" becomes "1 3/4". From "0" or an
+                ' empty box, nothing changes.
                 Case ""
-                    sQuart = " 3/4"
-                    sunite = Val(sunite) - 1
+                    If Val(sunite) >= 1 Then
+                        sQuart = " 3/4"
+                        sunite = Val(sunite) - 1
+                    End If
                 Case "1/4"
                     sQuart = " "
                 Case "1/2"
