@@ -179,6 +179,7 @@ Partial Module BBasFrmOrdonnance
 				i = InStr(ind1, s3, "TITRE", CompareMethod.Text)
 				If i = 0 Then
 					System.Diagnostics.Debugger.Break()
+					Exit Do
 				Else
 					s3 = Left(s3, ind1 - 1) & Mid(s3, i)
 					i = 0
@@ -310,6 +311,8 @@ Partial Module BBasFrmOrdonnance
       End If
       If med.CIPACL13.Length = 13 Then
         result.CIP = med.CIPACL13
+      Else
+        result.CIP = med.CIP
       End If
     End If
 
