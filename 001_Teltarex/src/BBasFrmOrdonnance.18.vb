@@ -91,7 +91,7 @@ Partial Module BBasFrmOrdonnance
             Dim estDM As Boolean = False
             ' This test must stay identical to the one in the counting loop. The arrays above are
             ' sized from those counts, so a line classed differently here would index past them.
-            If (Left(Ordonnance.Medicament(lign).CodeSempUv, 1) = "5" Or Ordonnance.Medicament(lign).NumMed Mod 10 = 5) Then
+            If Ordonnance.Medicament(lign).TypeBase = TypeBaseMedicament.SEMP AndAlso (Left(Ordonnance.Medicament(lign).CodeSempUv, 1) = "5" Or Ordonnance.Medicament(lign).NumMed Mod 10 = 5) Then
                 estDM = True
             End If
             If (estDM) Then
