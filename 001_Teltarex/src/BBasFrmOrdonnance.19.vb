@@ -93,7 +93,7 @@ Partial Module BBasFrmOrdonnance
                             With INFOMODIFICATION(j).MODIFICATION(k).LIGMODIFICATION(l).LIGMEDICAMENTEUX
                                 If .Id > (lignesModifications.Count - 1) Then
                                     Dim m As Integer
-                                    For m = 0 To .Id - lignesModifications.Count + 1
+                                    For m = 1 To .Id - lignesModifications.Count
                                         lignesModifications.Add(Nothing)
                                         lignesExecution.Add(Nothing)
                                     Next
@@ -115,7 +115,7 @@ Partial Module BBasFrmOrdonnance
                         If Not INFOMODIFICATION(j).MODIFICATION(k).LIGMODIFICATION(l).LIGDISPOSITIFMEDICAL Is Nothing Then
                             If INFOMODIFICATION(j).MODIFICATION(k).LIGMODIFICATION(l).LIGDISPOSITIFMEDICAL.Id > (lignesModifications.Count - 1) Then
                                 Dim m As Integer
-                                For m = 0 To INFOMODIFICATION(j).MODIFICATION(k).LIGMODIFICATION(l).LIGDISPOSITIFMEDICAL.Id - lignesModifications.Count + 1
+                                For m = 1 To INFOMODIFICATION(j).MODIFICATION(k).LIGMODIFICATION(l).LIGDISPOSITIFMEDICAL.Id - lignesModifications.Count
                                     lignesModifications.Add(Nothing)
                                     lignesExecution.Add(Nothing)
                                 Next
