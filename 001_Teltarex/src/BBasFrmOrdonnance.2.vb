@@ -110,7 +110,7 @@ Partial Module BBasFrmOrdonnance
                         End If
                         ' Same rule towards i2: k(i,i2) = k * k(i,i1).
                         If .k(i, i2) = 0 And .k(i, i1) <> 0 Then
-                            k1 = .k(i, i1) / k
+                            k1 = k * .k(i, i1)
                             If .k(i, i2) <> k1 And .k(i, i2) <> 0 Then
                                 StopDev("")
                             End If
@@ -278,6 +278,7 @@ Partial Module BBasFrmOrdonnance
                 enreg.MoveNext()
             End If
         Next
+        enreg.Close()
         '------------------------------------------------------------------------------------------------------
         ' La variable n'est pas trouvée dans la table des variables patient
         ' Création d'une ligne dans cette table
@@ -317,6 +318,7 @@ Partial Module BBasFrmOrdonnance
                         enreg.MovePrevious()
                     End If
                 Loop
+                enreg.Close()
                 basSQL.SqlAjout("num", nouveauNum, False)
                 ' The value returned by SqlInsert replaces the computed number as the function
                 ' result.
@@ -374,6 +376,7 @@ Partial Module BBasFrmOrdonnance
             Next
             If Trouve Then Exit For
         Next
+        Trouve = False
         For NiveauClasse = 1 To 2
             For j = 1 To 2
                 For i = 0 To patient.NbSubstanceAllergiePatient - 1
@@ -441,6 +444,7 @@ Partial Module BBasFrmOrdonnance
                 .NiveauClasse = NiveauClasse
             End With
             NbSubstanceAllergie = NbSubstanceAllergie + 1
+            AjouteSubstanceAllergie = True
         End If
     End Function
 
