@@ -440,6 +440,7 @@ sub_retour:
 			For i = 0 To code_motif.RecordCount - 1
 				'UPGRADE_WARNING: Impossible de résoudre la propriété par défaut de l'objet liste.AddItem(). Cliquez ici pour en savoir plus: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
 				liste.Items.Add(New Compatibility.VB6.ListBoxItem(Trim(code_motif.Fields("nom").Value), code_motif.Fields("num").Value))
+				NbMotif = NbMotif + 1
 				code_motif.MoveNext()
 			Next i
 			code_motif.Close()
