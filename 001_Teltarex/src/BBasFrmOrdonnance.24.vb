@@ -65,6 +65,8 @@ Partial Module BBasFrmOrdonnance
         'Déclaration des variables
         Dim SgmlTemp As String
         Dim Sgml2 As String
+        Dim SgmlAvant As String
+        Dim PosAcc As Integer
 
         'Initialisation des variables
         ConvSgmlTxt = ""
@@ -72,8 +74,16 @@ Partial Module BBasFrmOrdonnance
 
         'Traitement
         Do While Sgml2 <> ""
+            SgmlAvant = Sgml2
             'SI c'est une expression SGML
             SgmlTemp = ExtraitSgml(Sgml2)
+            'Sinon le texte hors balise est repris tel quel jusqu'à la balise suivante
+            If Sgml2 = SgmlAvant Then
+                PosAcc = InStr(2, Sgml2, "{")
+                If PosAcc <= 0 Then PosAcc = Len(Sgml2) + 1
+                SgmlTemp = Left(Sgml2, PosAcc - 1).Trim()
+                Sgml2 = Mid(Sgml2, PosAcc)
+            End If
             ' CrLf goes only between non-empty paragraphs, so dropped blocks leave no blank lines.
             If SgmlTemp <> "" And ConvSgmlTxt <> "" Then ConvSgmlTxt = ConvSgmlTxt & CrLf
             'Met le paragraphe SGML en forme
@@ -135,8 +145,8 @@ Partial Module BBasFrmOrdonnance
 
         ' A TITRE= found at or after the closing brace of the opening tag belongs to later text
         ' and is not used as the title.
-        If NoMatiere < Pos2 Then
-            Attribut = Mid(Sgml, NoMatiere + 1, Pos2 - NoMatiere - 1)
+        If NoMatiere > 0 And NoMatiere < Pos2 Then
+            Attribut = Mid(Sgml, NoMatiere, Pos2 - NoMatiere)
             'Suppression des '"' autour du tire (si necessaire)
             If Mid(Attribut, 1, 1) = """" Then Attribut = Mid(Attribut, 2)
             If Mid(Attribut, Len(Attribut), 1) = """" Then Attribut = Mid(Attribut, 1, Len(Attribut) - 1)
@@ -395,6 +405,8 @@ Partial Module BBasFrmOrdonnance
 
             ' Called after the three transfers, so whatever they fill is in place.
             patient.CriterePatient = CriterePatient(patient)
+        Else
+            rst.Close()
         End If
     End Sub
 
@@ -566,7 +578,7 @@ Partial Module BBasFrmOrdonnance
                         ' A patient already listed for this substance ends the call here, so the
                         ' reference page opens only once per patient and substance while this
                         ' tracking is active.
-                        If rst.Fields("patients").Value.Contains(patient.NumPatient) Then
+                        If Array.IndexOf(listPatients, CStr(patient.NumPatient)) >= 0 Then
                             rst.Close()
                             Exit Sub
                         Else
