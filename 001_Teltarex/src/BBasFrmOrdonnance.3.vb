@@ -71,7 +71,7 @@ Partial Module BBasFrmOrdonnance
         CompareUniteQuantite = (CompareUniteQuantite Or (StrComp(SUniteOld, "application nasale", 1) = 0 And StrComp(SUniteNew, "application", 1) = 0))
         CompareUniteQuantite = (CompareUniteQuantite Or (StrComp(SUniteOld, "aspiration buccale", 1) = 0 And StrComp(SUniteNew, "bouffée", 1) = 0))
         CompareUniteQuantite = (CompareUniteQuantite Or (StrComp(SUniteOld, "aspiration buccale", 1) = 0 And StrComp(SUniteNew, "dose", 1) = 0))
-        CompareUniteQuantite = (CompareUniteQuantite Or (StrComp(SUniteOld, "aspiration buccale", 1) = 0 And StrComp(SUniteNew, " inhalation", 1) = 0))
+        CompareUniteQuantite = (CompareUniteQuantite Or (StrComp(SUniteOld, "aspiration buccale", 1) = 0 And StrComp(SUniteNew, "inhalation", 1) = 0))
 
         CompareUniteQuantite = (CompareUniteQuantite Or (StrComp(SUniteOld, "cp. sub lingual", 1) = 0 And StrComp(SUniteNew, "comprimé", 1) = 0))
 
@@ -156,7 +156,7 @@ Partial Module BBasFrmOrdonnance
             CompTableauString = CompTableauString & tableau(i) & sep
         Next i
     End Function
-    Public Sub DecompTableauString(ByVal NbTableau As Object, ByRef tableau() As String, ByRef sTableau As String)
+    Public Sub DecompTableauString(ByRef NbTableau As Object, ByRef tableau() As String, ByRef sTableau As String)
         Dim i As Short
         Dim s As String
 
@@ -396,7 +396,7 @@ erreur:
 erreur:
     End Sub
 
-    Public Sub DecompAncPrise(ByVal sextr As String, ByRef poso As TypePoso)
+    Public Sub DecompAncPrise(ByRef sextr As String, ByRef poso As TypePoso)
         Dim sUniteQuantite, sUniteFrequence As String
 
         sUniteQuantite = ""
