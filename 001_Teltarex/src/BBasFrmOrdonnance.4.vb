@@ -181,6 +181,7 @@ Partial Module BBasFrmOrdonnance
         OuvertureTable(db, rs, "Cache_base")
         OuvertureBase(dbMed, NomCompletBaseMed)
         OuvertureTable(dbMed, rsMed, "cor")
+        IndexEnr(rsMed, "num")
         Do Until rs.EOF
             ' Only class 12 rows are kept; every other cache row is deleted.
             If rs.Fields("num_classe").Value = 12 Then
