@@ -34,7 +34,7 @@ Partial Module BBasFrmOrdonnance
             ' The word form replaces the label MajPoso just built, so controlled-drug quantities
             ' appear in words.
             If Posologie.FlgsStupefiant Then
-                Posologie.poso(i).LibellePoso = ModificationLibelle(Posologie.poso(i).LibellePoso, Posologie.UniteQuantitePrescription.feminin)
+                Posologie.poso(i).LibellePoso = ModificationLibelle(Posologie.poso(i).LibellePoso, Posologie.poso(0).Prise(0).UniteQuantite.feminin)
             End If
             Posologie.FlgValide = Posologie.FlgValide And Posologie.poso(i).FlgValide
             Posologie.QuantiteTotalPosologie = Posologie.QuantiteTotalPosologie + Posologie.poso(i).QuantiteTotalPoso
@@ -48,8 +48,8 @@ Partial Module BBasFrmOrdonnance
         If Posologie.Duree.LibelleDuree <> "" Then Posologie.LibellePosologie = Posologie.LibellePosologie & vbCrLf & "Répéter " & Posologie.Duree.LibelleDuree
         ' Reads poso(0).Prise(0), so the first poso must have at least one prise.
         Posologie.ComPatient = Posologie.poso(0).ComPatient
-        ' The unit is refreshed only after the loop, so the gender used above for the word forms
-        ' comes from the unit stored by the previous call.
+        ' The unit is stored only after the loop; the word forms above read their gender from the
+        ' same first prise directly.
         Posologie.UniteQuantitePrescription = Posologie.poso(0).Prise(0).UniteQuantite
     End Sub
 
@@ -183,6 +183,9 @@ Partial Module BBasFrmOrdonnance
                 libelleUnite = "dix six"
                 Modif = "seize"
                 libelleNombre = BasChaine.RemplaceChaine(libelleNombre, libelleUnite, Modif)
+                Modif = "une cent"
+                libelleUnite = "cent"
+                libelleNombre = BasChaine.RemplaceChaine(libelleNombre, Modif, libelleUnite)
                 Modif = "un cent"
                 libelleUnite = "cent"
                 libelleNombre = BasChaine.RemplaceChaine(libelleNombre, Modif, libelleUnite)
@@ -240,7 +243,7 @@ Partial Module BBasFrmOrdonnance
                         Next i
                         ' A poso with no prise ends the list, so the count is cut at its index k.
                         If .NbPrise = 0 Then
-                            Medicament.Posologie.NbPoso = k
+                            NouvMedicament.Posologie.NbPoso = k
                             Exit For
                         End If
                     End With
