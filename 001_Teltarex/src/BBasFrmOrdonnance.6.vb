@@ -253,9 +253,9 @@ err_dec:
                         If vidal.VidalLibrary Then UniteTmp = vidal.interface_vidal.LectureUniteParLibelle(UniteTmp.libelle)
                         AjouteUniteQuantiteParUnite(UniteTmp, Medicament)
                     End If
-                    RsUnite.Close()
-                    RsUnite = Nothing
                 End If
+                RsUnite.Close()
+                RsUnite = Nothing
             Next
         End If
 
@@ -481,6 +481,7 @@ err_dec:
             UpdateEnr(rsCor)
             rsCor.MoveNext()
         End While
+        rsCor.Close()
     End Sub
 
 
