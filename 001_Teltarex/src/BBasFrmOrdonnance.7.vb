@@ -210,7 +210,7 @@ Partial Module BBasFrmOrdonnance
                             ' 4.6265, which becomes 4.62.
                             .QuantitePatient = Int(.QuantitePosoSemp * patient.SurfaceCorporelle * 100) / 100
                             .FlgControlable = patient.SurfaceCorporelle > 0
-                            If patient.Poids = 0 Then
+                            If patient.SurfaceCorporelle <= 0 Then
                                 .LibelleNonControlable = "Poids ou Taille NON SAISI"
                             End If
                         Case Else
@@ -255,7 +255,7 @@ Partial Module BBasFrmOrdonnance
                     'préparer le libellé de la quantite patient avec l'unite patient
                     .LibelleQuantitePatient = .UniteQuantitePatient.libelle
                     .LibelleQuantitePatientPluriel = .UniteQuantitePatient.libellePluriel
-                    If UniteCalculPatient.Symbole <> "" Then
+                    If .UniteQuantitePatient.Symbole <> "" Then
                         .LibelleQuantitePatient = .LibelleQuantitePatient & " (" & .UniteQuantitePatient.Symbole & ")"
                         .LibelleQuantitePatientPluriel = .LibelleQuantitePatientPluriel & " (" & .UniteQuantitePatient.Symbole & ")"
                     End If
@@ -264,7 +264,7 @@ Partial Module BBasFrmOrdonnance
                     If .FrequenceSempEnJours >= 1 Then
                         .QuantitePatientEnJours = .QuantitePatient / .FrequenceSempEnJours
                     ElseIf .FrequenceSempEnJours <> 0 Then                   'frequence < 1 jours : on convertit en heures
-                        .QuantitePatientParHeure = .QuantitePatient * .FrequenceSempEnJours
+                        .QuantitePatientParHeure = .QuantitePatient / (.FrequenceSempEnJours * 24)
                         .QuantitePatientEnJours = .QuantitePatient / .FrequenceSempEnJours
                     Else
                         .QuantitePatientAbsolu = .QuantitePatient
