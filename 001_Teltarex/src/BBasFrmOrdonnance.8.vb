@@ -407,9 +407,7 @@ Partial Module BBasFrmOrdonnance
             ElseIf (PosoSemp.LibelleFrequenceSemp = "toutes les 72 heures") Then
                 PosoSemp.FrequenceSempEnJours = 3
             ElseIf (PosoSemp.LibelleFrequenceSemp = "toutes les n heures") Then
-                posSeparateur = InStr(PosoSemp.LibelleFrequenceSemp, "(", CompareMethod.Text)
-                Dim posEspace As Short = InStr(Mid(PosoSemp.LibelleFrequenceSemp, posSeparateur + 1), " ", CompareMethod.Text)
-                PosoSemp.FrequenceSempEnJours = Val(Mid(PosoSemp.LibelleFrequenceSemp, posSeparateur + 1, posEspace - 1)) / 12
+                PosoSemp.FrequenceSempEnJours = PosoSemp.FrequencePosoSemp / 24
             ElseIf (InStr(PosoSemp.LibelleFrequenceSemp, "Par 24 heures", CompareMethod.Text) = 1) Then
                 PosoSemp.FrequenceSempEnJours = 1
             ElseIf (PosoSemp.LibelleFrequenceSemp = "Par 48 heures") Then
