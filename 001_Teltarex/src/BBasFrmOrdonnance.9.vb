@@ -313,6 +313,7 @@ Partial Module BBasFrmOrdonnance
                     Next j
                 Next i
             ElseIf traitementInteGlobal = 0 Then
+                .NiveauAlerte = 0
                 For j = 0 To UBound(.Interaction_Renamed)
                     If (.Interaction_Renamed(j) <> 0) Then .NiveauAlerte = 1
                 Next j
