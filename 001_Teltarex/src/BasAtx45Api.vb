@@ -571,7 +571,7 @@ Friend Module BasAtx45Api
     Public Const ATX_NOCR_MASK As Short = 64
 
     Public Const ATXS_MASK As Short = &H4
-    Public Const ATXF_MASK As Boolean = &H8
+    Public Const ATXF_MASK As Short = &H8
     ''' <summary>
     ''' &amp;H3F = 1 + 2 + 4 + 8 + 16 + 32, which is the six masks from ATX_FNTTBL_MASK through
     ''' ATX_HDRFTR_MASK. It leaves out ATX_NOCR_MASK (64).
