@@ -490,7 +490,9 @@ Partial Module BasBase
 
         fldDest = Nothing
 
+        dbBaseOrigine.Close()
         dbBaseOrigine = Nothing
+        dbBaseDestination.Close()
         dbBaseDestination = Nothing
 
     End Sub
@@ -545,6 +547,8 @@ Partial Module BasBase
                 EffaceFichier(NomCompletBaseTemporaire)
 
                 Call zzzCompacteBase(NomCompletBaseOrigine, NomCompletBaseTemporaire)
+
+                If Not TestPresenceFichier(NomCompletBaseTemporaire) Then GoTo finRoutine
 
                 ' The current destination is moved aside before the compacted file takes its name.
                 ' finRoutine deletes it, so no copy of the previous file remains.
@@ -706,6 +710,9 @@ traite_err:
 
             tdef = Nothing
         Next i
+
+        db.Close()
+        db = Nothing
 
     End Function
 
@@ -1003,6 +1010,9 @@ traite_err:
                 rsOrig.MoveNext()
             Loop
 
+            rsOrig.Close()
+            rsDest.Close()
+
         End If
 
         Exit Sub
@@ -1023,6 +1033,11 @@ traite_err:
         Call OuvertureBase(dbBaseOrigine, NomBaseOrigine, , True)
         Call OuvertureBase(dbBaseDestination, NomBaseDestination, True)
         Call DupliqueTable(dbBaseOrigine, NomTableOrigine, dbBaseDestination, NomTableDestination, IdCopy)
+
+        If Not IsNothing(dbBaseOrigine) Then dbBaseOrigine.Close()
+        dbBaseOrigine = Nothing
+        If Not IsNothing(dbBaseDestination) Then dbBaseDestination.Close()
+        dbBaseDestination = Nothing
 
     End Sub
 
@@ -1150,9 +1165,11 @@ traite_err:
             Call UpdateEnr(tbDestination)
         Else
             MssgErreur(msg)
-            Exit Function
+            GoTo fermeture
         End If
 
+fermeture:
+        On Error Resume Next
         tbOrigine.Close()
         dbOrigine.Close()
         tbDestination.Close()
@@ -1166,6 +1183,7 @@ traite_err:
 
 
         MssgErreur(msg)
+        Resume fermeture
 
     End Function
 
@@ -1383,8 +1401,12 @@ traite_err:
 traite_err:
         msg = msg & LibelleErr()
         MssgErreur(msg)
+        Resume finRoutine
 
 finRoutine:
+        On Error Resume Next
+        dbOrigine.Close()
+        dbDestination.Close()
         EffaceFichier(NomCompletBaseEtalonCompacte)
         EffaceFichier(NomCompletBaseCopieProvisoire)
 
@@ -1985,7 +2007,7 @@ affiche_err:
 
                                 If Not fld.Required Then Anomalies = Anomalies & tdef.Name & " - " & fld.Name & " :   Null autorisé" & CrLf
 
-                                If fld.DefaultValue <> 0 Then Anomalies = Anomalies & tdef.Name & " - " & fld.Name & " :   valeur par defaut = " + fld.DefaultValue + CrLf
+                                If fld.DefaultValue = "" OrElse Val(fld.DefaultValue) <> 0 Then Anomalies = Anomalies & tdef.Name & " - " & fld.Name & " :   valeur par defaut = " + fld.DefaultValue + CrLf
 
                             End If
                         Case DB_BOOLEAN
@@ -2073,6 +2095,7 @@ traite_err:
 
                 TablePropriete(reparation) = TablePropriete(reparation) & CrLf
 traite_err:
+                On Error GoTo -1
             End If
         Next i
 
@@ -2296,7 +2319,7 @@ traite_err:
 
 
             ' Each step has its own Try, so a failure is shown in a message box and the following
-            ' steps still run.
+            ' steps still run, except here: without the field there is nothing to add.
             Try
                 If presenceTable Then Call SupprimeChamp(db, NomTable, NomChamp)
 
@@ -2311,6 +2334,7 @@ traite_err:
 
             Catch Err As Exception
                 MsgBox(Err.Message)
+                Exit Sub
             End Try
 
             If Not IsNothing(TailleChamp) Then
@@ -2332,9 +2356,9 @@ traite_err:
                     Case DB_TEXT, DB_MEMO
                         p.DefaultValue = """"""
                     Case DB_DATE
-                        p.DefaultValue = "#01/01/1900#"
+                        p.DefaultValue = "#1/1/1900#"
                     Case DB_BOOLEAN
-                        p.DefaultValue = False
+                        p.DefaultValue = "No"
                     Case Else
                         p.DefaultValue = "0"
                 End Select
@@ -2471,7 +2495,7 @@ traite_err:
         msg = msg & "   - Table: = " & NomTable & CrLf
         msg = msg & "   - Propriete: = " & NomPropriete & CrLf
         If Not IsNothing(TypePropriete) Then
-            msg = msg & "   - TypePropriete: = " + TypePropriete + CrLf
+            msg = msg & "   - TypePropriete: = " & CStr(TypePropriete) & CrLf
         End If
 
         msg = msg & CrLf
@@ -2760,6 +2784,9 @@ traite_err:
             If tb.Fields.Item("num").Value > 1 Then Call zzzDeleteEnr(tb)
             tb.MoveNext()
         Loop
+
+        tb.Close()
+        tb = Nothing
 
     End Sub
 
