@@ -287,11 +287,11 @@ Module BasChaine
                         lenm = Len(s(j))
                         For kk = lenm To 1 Step -1
                             ' Takes the longest prefix that fits, then moves the break back to the
-                            ' last space, which is dropped. With no space the word is cut at kk.
+                            ' last space that follows some text, which is dropped. With no such space the word is cut at kk.
                             If ImprimanteUtil._PixelsToTwipsX(basImprimante.measurementGraphics.MeasureString(Left(s(j), kk), ft).Width) < WidthMaxInt Then
                                 'chercher s'il y a un blanc en arriere
                                 For i = kk To 1 Step -1
-                                    If Mid(s(j), i, 1) = " " Then Exit For
+                                    If Mid(s(j), i, 1) = " " And Trim(Left(s(j), i)) <> "" Then Exit For
                                 Next i
                                 If i = 0 Then
                                     i = kk
@@ -393,7 +393,7 @@ Module BasChaine
                             If ImprimanteUtil._PixelsToTwipsX(basImprimante.measurementGraphics.MeasureString(Left(s(j), kk), ft).Width) < WidthMaxInt Then
                                 'chercher s'il y a un blanc en arriere
                                 For i = kk To 1 Step -1
-                                    If Mid(s(j), i, 1) = " " Then Exit For
+                                    If Mid(s(j), i, 1) = " " And Trim(Left(s(j), i)) <> "" Then Exit For
                                 Next i
                                 If i = 0 Then
                                     i = kk
@@ -759,7 +759,7 @@ L1:
             n = InStr(n + 1, s, sCherchee, CompareMethod.Text)
             If n = 0 Then Exit Do
             s = Mid(s, 1, n - 1) & sRemplace & Mid(s, n + Len(sCherchee))
-            n = n + Len(sRemplace)
+            n = n + Len(sRemplace) - 1
         Loop
         RemplaceChaine = s
         '
@@ -1057,7 +1057,7 @@ L0:
             Exit Function
         End If
         Select Case VarType(t)
-            Case VariantType.Short, VariantType.Integer, VariantType.Single, VariantType.Double, VariantType.Boolean, VariantType.Decimal, VariantType.Byte
+            Case VariantType.Short, VariantType.Integer, VariantType.Long, VariantType.Single, VariantType.Double, VariantType.Boolean, VariantType.Decimal, VariantType.Byte
                 Reduc = CStr(t)
             Case VariantType.Date
                 Reduc = CStr(t)
@@ -1205,9 +1205,9 @@ L0:
         ElseIf LenTotalChaine = (Len(SChaineDebut) + (Len(SChaineFin) + 1)) Then
             AjoutePoints = SChaineDebut & " " & SChaineFin
         ElseIf LenTotalChaine > Len(SChaineFin) Then
-            AjoutePoints = Left(SChaineDebut, LenTotalChaine - Len(SChaineFin) - 1) & "  " & SChaineFin
+            AjoutePoints = Left(SChaineDebut, LenTotalChaine - Len(SChaineFin) - 1) & " " & SChaineFin
         Else
-            AjoutePoints = Left(SChaineFin, LenTotalChaine) & SChaineFin
+            AjoutePoints = Left(SChaineFin, LenTotalChaine)
         End If
         ' StopDev flags any result whose length differs from LenTotalChaine.
         If Len(AjoutePoints) <> LenTotalChaine Then StopDev("")
