@@ -347,6 +347,7 @@ Partial Module BasCommun
                             NumImprimanteParDefaut = NumLecteur
                             Exit For
                         End If
+                        NumLecteur = NumLecteur + 1
                     Next
 
                 Catch ex As Exception
