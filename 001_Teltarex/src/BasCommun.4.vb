@@ -20,6 +20,7 @@ Partial Module BasCommun
         Dim conv As Boolean, convD As Boolean, ter As Boolean, ter2 As Boolean
 
         serr = "" : CtrlRecetteImpayePaiement = False
+        Try
         OuvertureTable(dbPatient, rsRecette, "rec_data")
 
         ' Receipts numbered 1 or less, or equal to the table property sep_demo, are left
@@ -322,6 +323,7 @@ Partial Module BasCommun
                 rsImpaye.Fields("type_origine").Value = 2
                 rsImpaye.Fields("num_origine").Value = rsRecette.Fields("num").Value
                 UpdateEnr(rsImpaye)
+                NumTrpPercu = rsImpaye.Fields("num").Value
                 If rsImpaye.Fields("montant").Value <> NumReliquat Then
                     serr &= "Le reliquat n° " & rsImpaye.Fields("num").Value & " de la recette n° " &
                             NumRecette & " est modifié" & CrLf
@@ -336,7 +338,7 @@ Partial Module BasCommun
             IndexEnr(rsImpaye, "type_origine-num_origine")
             SeekEnr(rsImpaye, "=", 2, rsRecette.Fields("num").Value)
             Do While Not (rsImpaye.EOF Or rsImpaye.NoMatch)
-                If rsImpaye.Fields("num").Value <> rsRecette.Fields("num").Value Or
+                If rsImpaye.Fields("num_origine").Value <> rsRecette.Fields("num").Value Or
                     rsImpaye.Fields("type_origine").Value <> 2 Then Exit Do
                 If rsImpaye.Fields("num").Value <> NumTrpPercu Then
                     serr &= "Le reliquat n° " & rsImpaye.Fields("num").Value & " de la recette n° " &
@@ -380,6 +382,7 @@ Partial Module BasCommun
                 rsImpaye.Fields("type_origine").Value = 3
                 rsImpaye.Fields("num_origine").Value = rsRecette.Fields("num").Value
                 UpdateEnr(rsImpaye)
+                NumTrpPercu = rsImpaye.Fields("num").Value
                 If rsImpaye.Fields("montant").Value <> TrpPercu Then
                     serr &= "Le trop perçu n° " & rsImpaye.Fields("num").Value & " de la recette n° " &
                             NumRecette & " est modifié" & CrLf
@@ -393,7 +396,7 @@ Partial Module BasCommun
             IndexEnr(rsImpaye, "type_origine-num_origine")
             SeekEnr(rsImpaye, "=", 3, rsRecette.Fields("num").Value)
             Do While Not (rsImpaye.EOF Or rsImpaye.NoMatch)
-                If rsImpaye.Fields("num").Value <> rsRecette.Fields("num").Value Or
+                If rsImpaye.Fields("num_origine").Value <> rsRecette.Fields("num").Value Or
                     rsImpaye.Fields("type_origine").Value <> 3 Then Exit Do
                 If rsImpaye.Fields("num").Value <> NumTrpPercu Then
                     serr &= "Le trop perçu n° " & rsImpaye.Fields("num").Value & " de la recette n° " &
@@ -406,6 +409,11 @@ Partial Module BasCommun
             rsImpaye.Close() : rsImpaye = Nothing
             _rsPaiement.Close() : _rsPaiement = Nothing
         End If
+        Finally
+            If rsRecette IsNot Nothing Then rsRecette.Close() : rsRecette = Nothing
+            If rsImpaye IsNot Nothing Then rsImpaye.Close() : rsImpaye = Nothing
+            If _rsPaiement IsNot Nothing Then _rsPaiement.Close() : _rsPaiement = Nothing
+        End Try
 
         ' True only when nothing was logged, so any correction made on the way, or a missing
         ' receipt, makes the check report False.
