@@ -139,14 +139,14 @@ Partial Module BasCommun
                 SqlAjout("num_var", num, False)
                 SqlAjout("num_origine", num_origine, False)
             Else
-                ' And binds tighter than Or, so this is (unique and stored date earlier) or (not
+                ' And binds tighter than Or, so this is (unique and stored date not later) or (not
                 ' unique and same date); either one rewrites the found row.
-                If (FlgUnique = True) And (rst.Fields("date").Value < CType(dte_var, Date)) Or _
+                If (FlgUnique = True) And (rst.Fields("date").Value <= CType(dte_var, Date)) Or _
                    (FlgUnique = False) And (rst.Fields("date").Value = CType(dte_var, Date)) Then
                     FlgInsert = False
                     Num_Maj = rst.Fields("num").Value
                 Else
-                    ' A unique variable whose stored date is not earlier than the new one is left
+                    ' A unique variable whose stored date is later than the new one is left
                     ' unwritten.
                     FlgModifie = False
                 End If
