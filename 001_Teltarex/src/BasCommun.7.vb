@@ -543,8 +543,9 @@ L100:
             lLongueur = 0
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             ' FileLen raises an error when the file is absent. Resume Next leaves lLongueur at 0,
-            ' so no overwrite question is asked.
+            ' so no overwrite question is asked. A file left open by a failed attempt is closed first.
             On Error Resume Next
+            If Fichier <> 0 Then FileClose(Fichier)
             lLongueur = FileLen(nom_fichier)
             ' From here on, any file error goes to L200, where Retry resumes at L100 and starts
             ' the whole attempt again.
@@ -568,8 +569,11 @@ L200:
         If MsgBox("Erreur n°: " & Err.Number & " - " & Err.Description & CrLf & "Voulez vous réessayer ?", MsgBoxStyle.Critical Or MsgBoxStyle.RetryCancel Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Erreur sur la disquette") = MsgBoxResult.Retry Then
             Resume L100
         End If
+        Resume L300
 
 L300:
+        On Error Resume Next
+        If Fichier <> 0 Then FileClose(Fichier)
         System.Windows.Forms.Cursor.Current = a
     End Function
 
