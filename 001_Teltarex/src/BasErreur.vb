@@ -238,7 +238,7 @@ err_Renamed:
 			Case id_arreTMessage
 				MsgDefaut(libelle, , "sp_arret", False)
 			Case id_arret_continue
-				MsgDefaut(libelle, , "sp_arret", False, True, False)
+				MsgDefaut(libelle, , "sp_arret", False, True, False, False)
 		End Select
 		
 	End Sub
