@@ -118,9 +118,9 @@ Partial Module basnomen_frm
         bRet = False
         ' Any other override type returns False without asking.
         If iTypeforcage = 2 Then
-            If MsgBox("Confirmez-vous le forçage du " & stype & " pour cette consultation ?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question) = MsgBoxResult.Yes Then bRet = True
+            If MsgBox("Confirmez-vous le forçage du " & stype & " pour cette consultation ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Question) = MsgBoxResult.Yes Then bRet = True
         ElseIf iTypeforcage = 1 Then
-            If MsgBox("Attention, le forçage du " & stype & " que vous avez demandé est permanent ! Confirmez-vous ?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question) = MsgBoxResult.Yes Then bRet = True
+            If MsgBox("Attention, le forçage du " & stype & " que vous avez demandé est permanent ! Confirmez-vous ?", MsgBoxStyle.YesNo Or MsgBoxStyle.Critical) = MsgBoxResult.Yes Then bRet = True
         End If
         confirm_forcage = bRet
 
