@@ -19,10 +19,14 @@ Public Class ColoredCombobox
         End If
 
         ' draw box
-        e.Graphics.FillRectangle(New SolidBrush(Couleur), e.Bounds)
+        Using fond As New SolidBrush(Couleur)
+            e.Graphics.FillRectangle(fond, e.Bounds)
+        End Using
 
         ' draw text 
-        e.Graphics.DrawString(Me.Items.Item(e.Index).ToString(), Me.Font, New SolidBrush(Me.ForeColor), e.Bounds.Left + 1, e.Bounds.Top + 1)
+        Using texte As New SolidBrush(Me.ForeColor)
+            e.Graphics.DrawString(Me.Items.Item(e.Index).ToString(), Me.Font, texte, e.Bounds.Left + 1, e.Bounds.Top + 1)
+        End Using
     End Sub
 
 End Class
