@@ -259,8 +259,8 @@ Partial Friend Class frmdefvar
 					If liste.GetSelected(i) = False Then Exit Do
 					i = i + 1
 				Loop
-				' When no unselected position remains, the removed item is not inserted again.
-				If i < liste.Items.Count Then
+				' When no unselected position remains, the removed item is put back at the end.
+				If i <= liste.Items.Count Then
 					liste.Items.Insert(i, txt)
 					VB6.SetItemData(liste, i, num)
 					liste.SetSelected(i, True)
@@ -296,6 +296,9 @@ Partial Friend Class frmdefvar
 			If Not NoMatch(var_ext_clone) Then
 				If n_data <> var_ext_clone.Fields("num").Value Then
 					MsgBox("Enregistrement impossible" & CrLf & "Le nom:" & nom.Text & " existe déja", MsgBoxStyle.Critical)
+					var_ext_clone.Close()
+					var_ext_clone = Nothing
+					Windows.Forms.Cursor.Current = Cursors.Default
 					Exit Sub
 				End If
 			End If
