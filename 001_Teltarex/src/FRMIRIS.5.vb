@@ -37,7 +37,7 @@ Partial Friend Class frmiris
 				cbNirFictif.Visible = False
 			Case 2, 3, 5
 				cbNirFictif.Visible = True
-				Dim t As New ToolTip()
+				Static t As New ToolTip()
 				t.ShowAlways = True
 				t.Active = True
 				''define the tooltip text for the the object
