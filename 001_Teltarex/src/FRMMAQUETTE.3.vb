@@ -90,13 +90,22 @@ Partial Friend Class frmmaquette
 
             Case "cfeuillet"
 
+                ' Rang du feuillet : entrée existante => son rang, sinon le suivant.
+                Dim rang_feuillet As Integer = cfeuillet.Items.Count + 1
+                For idx_feuillet As Integer = 0 To cfeuillet.Items.Count - 1
+                    If VB6.GetItemData(cfeuillet, idx_feuillet) = Feuillet.Fields("num").Value Then
+                        rang_feuillet = cfeuillet.Items.Count - idx_feuillet
+                        Exit For
+                    End If
+                Next idx_feuillet
+
                 'Ajout du 18/03/1999 - Mettre la date au format européen
                 item_combo = VB6.Format(Feuillet.Fields("date").Value, "dd/mm/yy",
                                     Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1) &
                              " " +
                              Dossier.Fields("nom").Value +
                              " feuillet: " +
-                             VB6.Format(cfeuillet.Items.Count + 1, "#",
+                             VB6.Format(rang_feuillet, "#",
                                     Microsoft.VisualBasic.FirstDayOfWeek.Sunday, Microsoft.VisualBasic.FirstWeekOfYear.Jan1)
 
                 If flg_debug Then item_combo = item_combo & Feuillet.Fields("num").Value
