@@ -155,7 +155,7 @@ Friend Class FrmAllergie
 		' partial load.
 		BRetour.Enabled = False
 		BAnnule.Enabled = False
-		For i = 0 To UBound(cnom) - 1
+		For i = 0 To UBound(cnom)
 			cnom(i).Items.Clear()
 		Next 
 		
