@@ -19,7 +19,6 @@ Friend Class FrmEnrFSEAux
 	Private Sub BOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BOK.Click
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         flg_protection = True
-        MsgBox("bok_click a voir")
 		' CheckState is converted to Boolean here, so Indeterminate gives True just like Checked.
 		' flg_protection stays True while frmconsult's boxes change.
 		frmconsult._choix_4.Checked = Me.choix(4).CheckState
