@@ -167,13 +167,13 @@ Partial Friend Class frmfse
             choix(0).Checked = (facfse.ident.aldfse = "O")
 
             If facfse.ident.avance_de_frais Then
-                avance.CheckState = CType(True, CheckState)
+                avance.CheckState = CheckState.Checked
             Else
                 avance.CheckState = CheckState.Unchecked
             End If
-            premiers_jours.CheckState = CType(facfse.ident.actenouveaune, CheckState)
+            premiers_jours.Checked = facfse.ident.actenouveaune
 
-            dreSsFse.CheckState = CType(facfse.ident.en_dreSsFse, CheckState)
+            dreSsFse.Checked = facfse.ident.en_dreSsFse
 
 
             accident_droit.Checked = (facfse.ident.accfse = "O")
@@ -188,9 +188,9 @@ Partial Friend Class frmfse
 
             Select Case facfse.ident.carnetm
                 Case "O"
-                    carnet(0).CheckState = CType(True, CheckState)
+                    carnet(0).CheckState = CheckState.Checked
                 Case "N"
-                    carnet(1).CheckState = CType(True, CheckState)
+                    carnet(1).CheckState = CheckState.Checked
             End Select
 
             If facfse.prest(0).ep <> "" Then
