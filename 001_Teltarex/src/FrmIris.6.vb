@@ -561,7 +561,7 @@ Partial Friend Class frmiris
                 t_num_ss.Text = AffichageFormatNumSecu(chaine)
                 t_num_ss.SelectionStart = pos_curs
 
-            Case System.Windows.Forms.Keys.D1 To System.Windows.Forms.Keys.D9, System.Windows.Forms.Keys.NumPad0 To System.Windows.Forms.Keys.NumPad9
+            Case System.Windows.Forms.Keys.D0 To System.Windows.Forms.Keys.D9, System.Windows.Forms.Keys.NumPad0 To System.Windows.Forms.Keys.NumPad9
                 chaine = comp_num_ss((t_num_ss.Text))
                 t_num_ss.Text = AffichageFormatNumSecu(chaine)
                 'Fin de chaine
