@@ -62,7 +62,7 @@ Partial Friend Class FrmMdi
 L0:
         ' This is reached on both the normal and the error path, so frmresume always gets
         ' select-all and deselect-all.
-        If ActiveMdiChild.Name = "frmresume" Then
+        If ActiveMdiChild IsNot Nothing AndAlso ActiveMdiChild.Name = "frmresume" Then
             Me.menu_edition_select_tout.Enabled = True
             Me.menu_edition_deselect_tout.Enabled = True
         End If
@@ -321,10 +321,10 @@ L0:
             Else
                 AffichageFrmChild(92)
             End If
-            FrmMdiOutilEnabled(True)
         Catch ex As System.Exception
         End Try
         FlgOutilMouseUp = False
+        FrmMdiOutilEnabled(True)
     End Sub
 
     Public Sub Timer1_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer1.Tick
