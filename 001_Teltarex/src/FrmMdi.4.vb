@@ -338,7 +338,7 @@ Partial Friend Class FrmMdi
 
     Public Sub menu_edition_deselect_tout_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_edition_deselect_tout.Click
         ' Nothing happens unless the active child is the summary form. The name test ignores case.
-        If ActiveMdiChild.Name = "frmresume" Then frmresume.DESelectTout()
+        If ActiveMdiChild IsNot Nothing AndAlso ActiveMdiChild.Name = "frmresume" Then frmresume.DESelectTout()
 
     End Sub
 
