@@ -22,15 +22,15 @@ Partial Friend Class FrmMdi
             ' found.
             Dim Texte As String = Space(255), retour As Integer, Section As String = "general"
             ' The key is looked up first as "Form.Control", then as the form name alone.
-            retour = GetPrivateProfileString(Section, ActiveMdiChild.Name & "." & mem_control_aide.Name, "", Texte, 255, RepertoireDocumentation & "LienDocumentation.ini")
+            If mem_control_aide IsNot Nothing Then retour = GetPrivateProfileString(Section, ActiveMdiChild.Name & "." & mem_control_aide.Name, "", Texte, 255, RepertoireDocumentation & "LienDocumentation.ini")
             If retour = 0 Then
                 retour = GetPrivateProfileString(Section, ActiveMdiChild.Name, "", Texte, 255, RepertoireDocumentation & "LienDocumentation.ini")
                 If retour = 0 Then Exit Sub
             End If
             Texte = Microsoft.VisualBasic.Left(Texte, retour)
-            ' A value containing a dot is read as "file:page", e.g. "guide.pdf:12" opens that file
+            ' A value containing a dot and a colon is read as "file:page", e.g. "guide.pdf:12" opens that file
             ' at page 12. Any other value is shown as text in the help window.
-            If Texte.Contains(".") Then
+            If Texte.Contains(".") AndAlso Texte.Contains(":") Then
                 Dim t() As String = Texte.Split(":")
                 Dim aPDF As New System.Diagnostics.Process
                 aPDF.StartInfo.FileName = "AcroRd32.exe"
@@ -46,11 +46,12 @@ Partial Friend Class FrmMdi
             ' A second request while the help window is shown hides it and gives focus back to the
             ' field.
             If aideFrm.Visible Then
-                mem_control_aide.Focus()
+                If mem_control_aide IsNot Nothing Then mem_control_aide.Focus()
                 aideFrm.Visible = False
                 Exit Sub
             End If
 
+            aideFrm.Dispose()
             aideFrm = New frmaide
 
             mem_control_aide = ActiveMdiChild.ActiveControl
@@ -83,7 +84,9 @@ Partial Friend Class FrmMdi
                     objsize = New System.Drawing.SizeF()
                     ' The window is sized to the measured text plus a margin of 550 twips on each
                     ' axis.
-                    objsize = Graphics.FromHwnd(aideFrm.Handle).MeasureString(texte_aide, afficherFont)
+                    Using g As Graphics = Graphics.FromHwnd(aideFrm.Handle)
+                        objsize = g.MeasureString(texte_aide, afficherFont)
+                    End Using
                     aideFrm.Width = CInt(objsize.Width + _TwipsToPixelsX(550))
                     aideFrm.Height = CInt(objsize.Height + _TwipsToPixelsY(550))
                     ' Control coordinates are relative to its parent. Only one parent level is
@@ -118,7 +121,7 @@ Partial Friend Class FrmMdi
 
                     If aideFrm.Left + aideFrm.Width < Frm.tout.Width Then
                     Else
-                        aideFrm.Left = CInt(aideFrm.Left + _PixelsToTwipsX(mem_control_aide.Width) - aideFrm.Width)
+                        aideFrm.Left = CInt(aideFrm.Left + mem_control_aide.Width - aideFrm.Width)
 
                     End If
 
@@ -225,6 +228,7 @@ Partial Friend Class FrmMdi
                             nummen = 2
                             j1 = 7
                             ik = CInt((3 * nummen * 17) + Val(Mid(defoutil(nummen, j1, 2), 2)))
+                            ToolStripButton5.Image = Imageoutils.Images.Item(ik)
                             ToolStripButton5.Tag = defoutil(nummen, j1, 2)
                             ToolStripButton3.Enabled = False
                             ToolStripButton6.Enabled = False
