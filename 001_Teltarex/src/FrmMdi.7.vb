@@ -227,7 +227,7 @@ Partial Friend Class FrmMdi
             ' The MDI height is the space between the toolbar and the status bar, corrected for
             ' whichever of the two is hidden.
             .MdiHeight = statut.Top - outils.Top - outils.Height
-            If Not outils.Visible Then .MdiHeight = Me.Height + outils.Height
+            If Not outils.Visible Then .MdiHeight = .MdiHeight + outils.Height
             If Not statut.Visible Then .MdiHeight = .MdiHeight + statut.Height
             .MdiWidth = Me.Width
         End With
@@ -323,6 +323,7 @@ Partial Friend Class FrmMdi
         SqlAjout("tel_pers", rstempo.Fields("tel_pers").Value, False)
 
         SqlAjout("tel_buro", rstempo.Fields("tel_buro").Value, False)
+        rstempo.Close()
         SqlUpdate(Teltarex.db_pat, "patient_data", "where num = " & Teltarex.tbPatient!num, 0, False)
 
         frmfpatient.maj_ecran()
