@@ -134,7 +134,8 @@ Partial Friend Class FrmMdi
     Public Sub menu_option_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_option.Click
         Dim Form As Object
         Form = ActiveMdiChild
-        menu_option_listecomplete.Enabled = True
+        menu_option_listecomplete.Enabled = Form IsNot Nothing
+        If Form Is Nothing Then Exit Sub
         ' The prescription form's own flag is read directly. Any other child is read
         ' late-bound, so it must expose FlgListeComplete or the call fails at run time.
         If ActiveMdiChild.Name = "frmordonnance" Then
