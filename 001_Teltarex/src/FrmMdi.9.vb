@@ -173,7 +173,7 @@ Partial Friend Class FrmMdi
 		' Line breaks in the stored street are turned into spaces so the address stays on one
 		' summary line. The suffix is always added, so this caller never reaches the branch that
 		' prints the card's address.
-		tampon(1) = TextePatient(Medecin.flg_cps, Replace(CStr(tbPatient.Fields("adr_rue").Value), vbCrLf, " ") & " (Mémorisé dans le dossier du Patient)")
+		tampon(1) = TextePatient(Medecin.flg_cps, Replace(Convert.ToString(tbPatient.Fields("adr_rue").Value), vbCrLf, " ") & " (Mémorisé dans le dossier du Patient)")
 		tampon(2) = "Informations Carte Sesam Vitale"
 		bascommun_frm.AffichageFrm(frmtexte)
 
@@ -181,7 +181,7 @@ Partial Friend Class FrmMdi
 	Public Sub menu_prescription_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_prescription.Click
 
 		' Personal lists are offered only while a document or prescription child window is active.
-		Menu_prescription_listeperso.Enabled = ActiveMdiChild.Name = "frmdocument" Or ActiveMdiChild.Name = "frmordonnance"
+		Menu_prescription_listeperso.Enabled = ActiveMdiChild IsNot Nothing AndAlso (ActiveMdiChild.Name = "frmdocument" Or ActiveMdiChild.Name = "frmordonnance")
 
 	End Sub
 	Public Sub menu_fichier_quitter_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles menu_fichier_quitter.Click
