@@ -81,16 +81,29 @@ Friend Class FrmNomDocu
     End Sub
 
     Public Sub forcerTypeDocument(ByVal codeType As String, Optional bloquer As Boolean = True)
+        Dim pos As Integer = 0
         For i = 0 To typesDoc.Length - 1
             If typesDoc(i) IsNot Nothing Then
                 If typesDoc(i).code = codeType Then
-                    cbTypeDoc.SelectedIndex = i
+                    cbTypeDoc.SelectedIndex = pos
                     cbTypeDoc.Enabled = Not bloquer
                     Exit For
                 End If
+                pos += 1
             End If
         Next
     End Sub
+
+    Private Function indexTable(ByVal indexCombo As Integer) As Integer
+        Dim pos As Integer = 0
+        For i = 0 To typesDoc.Length - 1
+            If typesDoc(i) IsNot Nothing Then
+                If pos = indexCombo Then Return i
+                pos += 1
+            End If
+        Next
+        Return -1
+    End Function
 
     Public Sub FrmNomDocu_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         Cursor.Current = memMouse
@@ -106,10 +119,10 @@ Friend Class FrmNomDocu
         ' Index 0 counts as no type chosen. Text typed freely into the combo is returned as it
         ' stands, not as a code.
         If cbTypeDoc.SelectedIndex > 0 Then
-            tampon(1) = typesDoc(cbTypeDoc.SelectedIndex).code
+            tampon(1) = typesDoc(indexTable(cbTypeDoc.SelectedIndex)).code
             tampon(2) = cbDMP.Checked
             tampon(3) = cbMssante.Checked
-        ElseIf cbTypeDoc.Text.Length > 0 Then
+        ElseIf cbTypeDoc.SelectedIndex < 0 AndAlso cbTypeDoc.Text.Length > 0 Then
             tampon(1) = cbTypeDoc.Text
             tampon(2) = cbDMP.Checked
             tampon(3) = cbMssante.Checked
