@@ -55,6 +55,8 @@ Partial Friend Class FrmOrdonnance
 					.Items.Add(New VB6.ListBoxItem(BasChaine.Reduc(R21.Fields("nom").Value), R21.Fields("num").Value))
 					R21.MoveNext()
 				End While
+				R21.Close()
+				R21 = Nothing
 			End If
 			.Text = "Prescriptions standards"
 			'UPGRADE_WARNING: Impossible de résoudre la propriété par défaut de l'objet FrmMdi.Menu_prescription_listeperso. Cliquez pour plus d'informations.
@@ -421,7 +423,7 @@ Partial Friend Class FrmOrdonnance
 
 		' While the loading thread is running, saving and printing stay disabled.
 		If Not thrChargeOrdo Is Nothing Then
-			If thrChargeOrdo.ThreadState = System.Threading.ThreadState.Running Then
+			If thrChargeOrdo.IsAlive Then
 				actif = False
 				BImprimer.Enabled = False
 				BImprimerSansConsentement.Enabled = False
