@@ -142,7 +142,7 @@ Partial Friend Class FrmOrdonnance
         End If
         ImprimanteUtil.printerY = ImprimanteUtil.printerY + ImprimanteUtil._PixelsToTwipsY(graphic.MeasureString(texteJustifie, ImprimanteUtil.printerFont).Height)
         DoseUnitaire = Printer.Font.SizeInPoints
-        ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, CType(DoseUnitaire, FontStyle))
+        ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, FontStyle.Regular)
         ' Leaving here skips the dosage and connector lines and leaves estFlgLie, estFlgSuivant
         ' and Medicament.hauteur unchanged for this medicine.
         If HauteurMax > 0 And ImprimanteUtil.printerY > HauteurMax Then Exit Sub
@@ -159,12 +159,12 @@ Partial Friend Class FrmOrdonnance
             ' medicine's name.
             Dim policeSauvee As Font = ImprimanteUtil.printerFont
             ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont.FontFamily, 12 * Imprimante.zoom, FontStyle.Bold)
-            ImprimeChaineNewPrinter(ev, graphic, "Puis" & pharmacieHabilitee, Imprimante, pourMesure, 0, 0, 0, False)
+            ImprimeChaineNewPrinter(ev, graphic, "Puis", Imprimante, pourMesure, 0, 0, 0, False)
             ImprimanteUtil.printerFont = policeSauvee
         ElseIf Medicament.FlgLie And dernierMedicament = False Then
             Dim policeSauvee As Font = ImprimanteUtil.printerFont
             ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont.FontFamily, 12 * Imprimante.zoom, FontStyle.Bold)
-            ImprimeChaineNewPrinter(ev, graphic, "Et" & pharmacieHabilitee, Imprimante, pourMesure, 0, 0, 0, False)
+            ImprimeChaineNewPrinter(ev, graphic, "Et", Imprimante, pourMesure, 0, 0, 0, False)
             ImprimanteUtil.printerFont = policeSauvee
         ElseIf estFlgLie Then
             Dim policeSauvee As Font = ImprimanteUtil.printerFont
@@ -183,7 +183,7 @@ Partial Friend Class FrmOrdonnance
         ' A fixed 100-twip gap separates medicines.
         ImprimanteUtil.printerY = ImprimanteUtil.printerY + 100
         DoseUnitaire = ImprimanteUtil.printerFont.SizeInPoints
-        ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, CType(DoseUnitaire, FontStyle))
+        ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, FontStyle.Regular)
         If HauteurMax > 0 And ImprimanteUtil.printerY > HauteurMax Then Exit Sub
         ' Top was taken from printerY at the start of this call, so this is the full height of the
         ' block.
@@ -328,14 +328,14 @@ Partial Friend Class FrmOrdonnance
         If e.KeyCode = Keys.Enter Then
             ' Enter on this checkbox is handled as Enter in the name field. Suppressing it stops
             ' the checkbox from processing the key further.
-            tnom_KeyDown(TNom, New System.Windows.Forms.KeyEventArgs(e.KeyCode Or e.Shift * &H10000))
+            tnom_KeyDown(TNom, New System.Windows.Forms.KeyEventArgs(e.KeyCode Or (e.Modifiers And Keys.Shift)))
             e.SuppressKeyPress = True
         End If
     End Sub
 
     Private Sub FlgNs_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles FlgNs.KeyDown
         If e.KeyCode = Keys.Enter Then
-            tnom_KeyDown(TNom, New System.Windows.Forms.KeyEventArgs(e.KeyCode Or e.Shift * &H10000))
+            tnom_KeyDown(TNom, New System.Windows.Forms.KeyEventArgs(e.KeyCode Or (e.Modifiers And Keys.Shift)))
             e.SuppressKeyPress = True
         End If
     End Sub
