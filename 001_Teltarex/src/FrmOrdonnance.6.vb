@@ -30,8 +30,9 @@ Partial Friend Class FrmOrdonnance
         Else
             BBasFrmOrdonnance.consentementConsultationEPrescription = True
         End If
-		' Cleared before any check, so closing the form after this click no longer asks for
-		' validation, even if printing is aborted below.
+		' Cleared before any check, and put back if printing stops before the prescription is
+		' saved.
+		Dim flgAValiderAvant As Boolean = OrdonnanceEnCours.FlgOrdoAValiderALaSortie
 		OrdonnanceEnCours.FlgOrdoAValiderALaSortie = False
 
 		' When a printer is chosen at each print, cancelling the dialog leaves before anything is
@@ -42,6 +43,7 @@ Partial Friend Class FrmOrdonnance
             Dim result As DialogResult = ocb_printer.ShowDialog()
 			Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 			If result = DialogResult.Cancel Then
+				OrdonnanceEnCours.FlgOrdoAValiderALaSortie = flgAValiderAvant
 				Exit Sub
             Else
                 If GetPrivateProfileInt("options", "activerImprimantes", 1, tcecini) = 1 Then
@@ -102,6 +104,8 @@ Partial Friend Class FrmOrdonnance
                     If ControleMedicamentsOrdo(OrdonnanceEnCours) = False Then
                         MsgBox("ERREUR lors de l'enregistrement de l'ordonnance (médicaments incohérents)" & CrLf & CrLf & _
                                " Veuillez réessayer en cliquant sur Enregistrer puis Imprimer !", MsgBoxStyle.Critical)
+                        FlgImprime = False
+                        Cursor.Current = CurPtr
                         Exit Sub
                     End If
                     testAvantImpression = MsgBox("Confirmez-vous l'impression de l'ordonnance : " & OrdonnanceEnCours.NomOrdo & " ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes
@@ -193,7 +197,8 @@ Partial Friend Class FrmOrdonnance
 
                         End Try
                     End If
-                    If sender.Text = "Dupliquer" Then
+                    If PrintDocumentGeneral Is Nothing Then
+                    ElseIf sender.Text = "Dupliquer" Then
                         AddHandler PrintDocumentGeneral.PrintPage, _
            AddressOf Me.ImprimOrdonnance_new_duplicata
                     Else
@@ -227,9 +232,13 @@ Partial Friend Class FrmOrdonnance
                             debutImpression = True
                             impressionPourDMP = False
                             AjouteJournal("Avant Impression ordonnance2", True)
-                            ' Unlike the first Print call, an exception here is not caught in this
-                            ' handler.
-                            PrintDocumentGeneral.Print()
+                            ' As for the first Print call, an exception here is reported and the
+                            ' handler goes on.
+                            Try
+                                PrintDocumentGeneral.Print()
+                            Catch ex As Exception
+                                MessageBox.Show("Erreur dans l'impression :" & ex.Message & vbCrLf & ex.StackTrace)
+                            End Try
                         End If
 
                         ' The MSSanté sending runs after each print when the ini option equals 1.
@@ -268,6 +277,8 @@ Partial Friend Class FrmOrdonnance
                 OrdonnanceEnCours.FlgOrdoAValiderALaSortie = False
                 EnregistreEtMajOrdonnance(OrdonnanceEnCours, True)
             End If
+        Else
+            OrdonnanceEnCours.FlgOrdoAValiderALaSortie = flgAValiderAvant
         End If
 		
 		' Always cleared on reaching the end, but the early exits above skip this line.
@@ -443,10 +454,10 @@ Partial Friend Class FrmOrdonnance
             EditionPosologieSurOrdonnance_new(g, f, p, x, y, Medicament.Posologie, Idterminal, _
                  CouleurLigne2, CouleurLigne3, HauteurMax, "la prescription pour ce médicament est à renouveler ", False)
 
-            If Medicament.FlgLie And Not (dernierMedicament) Then
-                feuilleprint(g, f, p, "Puis" & pharmacieHabilitee, x, y)
+            If Medicament.FlgSuivant And Not (dernierMedicament) Then
+                feuilleprint(g, f, p, "Puis", x, y)
             ElseIf Medicament.FlgLie And Not (dernierMedicament) Then
-                feuilleprint(g, f, p, "Et" & pharmacieHabilitee, x, y)
+                feuilleprint(g, f, p, "Et", x, y)
             ElseIf estFlgLie Then
                 chDem = "Dans la même seringue"
                 If Medicament.Posologie.LibelleVoie <> "" And Medicament.Posologie.LibelleVoie <> "non applicable" _
