@@ -41,7 +41,6 @@ Partial Friend Class FrmOrdonnance
             For i = 0 To poso.NbPoso - 1
                 With poso.poso(i)
                     SLibelle = .LibellePoso
-                    p = New Pen(ColorTranslator.FromOle(CouleurLigne2))
                     FlgLibellePosoPrinted = False
 
                     If Len(SLibelle) > 0 And Not FlgInformationSeulement Then
@@ -50,15 +49,15 @@ Partial Friend Class FrmOrdonnance
                             PSize = ImprimanteUtil.printerFont.SizeInPoints
                             ' Rebuilds the font at the same size with the default style, so the
                             ' first dosage line never inherits the underline.
-                            ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont.FontFamily, CType(PSize, Single))
+                            RemplacePoliceImprimante(New Font(ImprimanteUtil.printerFont.FontFamily, CType(PSize, Single)))
                             ImprimeChaineNewPrinter(ev, graphic, SLibelle, Imprimante, pourMesure, DefaultIndentFirstLine, DefaultIndentOtherLine, HauteurMax, False)
                         Else
                             ' Each dosage line after the first starts with an underlined " Puis ".
                             ' It has no indent and no height limit. The font goes back to regular
                             ' before the line itself is printed.
-                            ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, FontStyle.Underline)
+                            RemplacePoliceImprimante(New Font(ImprimanteUtil.printerFont, FontStyle.Underline))
                             ImprimeChaineNewPrinter(ev, graphic, " Puis ", Imprimante, pourMesure, 0, 0, 0, False)
-                            ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, FontStyle.Regular)
+                            RemplacePoliceImprimante(New Font(ImprimanteUtil.printerFont, FontStyle.Regular))
                             ImprimeChaineNewPrinter(ev, graphic, SLibelle, Imprimante, pourMesure, DefaultIndentFirstLine, DefaultIndentOtherLine, HauteurMax, False)
                         End If
 
@@ -72,7 +71,7 @@ Partial Friend Class FrmOrdonnance
 
                     SLibelle = .ComPatient
                     If Len(SLibelle) > 0 Then
-                        ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont.FontFamily, 10 * Imprimante.zoom, FontStyle.Italic)
+                        RemplacePoliceImprimante(New Font(ImprimanteUtil.printerFont.FontFamily, 10 * Imprimante.zoom, FontStyle.Italic))
                         ' Patient comments are wrapped to the printer width minus 2200, in the
                         ' same units as Printer.Width.
                         SLibelleJustifie = JustifieChaine_new(SLibelle & CrLf, ImprimanteUtil.printerFont, ev, 0, 0, Printer.Width - 2200, 0)
@@ -82,7 +81,7 @@ Partial Friend Class FrmOrdonnance
                         ' and printing advance the same distance.
                         ImprimanteUtil.printerY = CInt(ImprimanteUtil.printerY + ImprimanteUtil._PixelsToTwipsY(graphic.MeasureString(SLibelleJustifie, ImprimanteUtil.printerFont).Height))
                         If HauteurMax > 0 And ImprimanteUtil.printerY > HauteurMax Then Exit Sub
-                        ImprimanteUtil.printerFont = New Font(ImprimanteUtil.printerFont, FontStyle.Regular)
+                        RemplacePoliceImprimante(New Font(ImprimanteUtil.printerFont, FontStyle.Regular))
                     End If
 
                 End With 'poso.poso()
@@ -122,6 +121,12 @@ Partial Friend Class FrmOrdonnance
 
     End Sub
 
+    Private Sub RemplacePoliceImprimante(ByVal nouvellePolice As Font)
+        Dim anciennePolice As Font = ImprimanteUtil.printerFont
+        ImprimanteUtil.printerFont = nouvellePolice
+        If anciennePolice IsNot Nothing AndAlso anciennePolice IsNot nouvellePolice Then anciennePolice.Dispose()
+    End Sub
+
     ''' <summary>
     ''' Screen version of the same layout. Idterminal 1 draws on Feuille through the paint graphics.
     ''' 3 lays text out on pmesure. 2 draws nothing. Other values reach StopDev in the dosage and
@@ -133,6 +138,7 @@ Partial Friend Class FrmOrdonnance
         Dim SLibelle As String
         Dim FlgLibellePosoPrinted As Boolean
         Dim kFormEcran As Double = bascommun_frm.getScreenScale(Screen.PrimaryScreen, Me.Handle)
+        Dim penOrigine As Pen = p
 
         Try
             Select Case Idterminal
@@ -150,6 +156,7 @@ Partial Friend Class FrmOrdonnance
             For i = 0 To poso.NbPoso - 1
                 With poso.poso(i)
                     SLibelle = .LibellePoso
+                    If p IsNot Nothing AndAlso p IsNot penOrigine Then p.Dispose()
                     p = New Pen(ColorTranslator.FromOle(CouleurLigne2))
                     FlgLibellePosoPrinted = False
 
@@ -175,6 +182,7 @@ Partial Friend Class FrmOrdonnance
                     If Len(SLibelle) > 0 Then
                         Select Case Idterminal
                             Case 1
+                                If p IsNot Nothing AndAlso p IsNot penOrigine Then p.Dispose()
                                 p = New Pen(ColorTranslator.FromOle(CouleurLigne3))
                                 FeuillePrint(g, f, p, SLibelle & CrLf, x, y)
                             Case 3
@@ -256,6 +264,8 @@ Partial Friend Class FrmOrdonnance
                 MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Critical, "ErreurEditionposo")
             End If
             Exit Sub
+        Finally
+            If p IsNot Nothing AndAlso p IsNot penOrigine Then p.Dispose()
         End Try
 
     End Sub
