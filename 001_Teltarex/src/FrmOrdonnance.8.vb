@@ -178,7 +178,7 @@ Partial Class FrmOrdonnance
 
         dreService.numeroVersion = 0
         If version > 0 Then
-            dreService.numeroVersion = version + 1  ' On met à jour la version actuelle
+            dreService.numeroVersion = version  ' On met à jour la version actuelle
             dreService.ancienneInstanceDocumentId = OrdonnanceEnCours.NumOrdo ' Dans ce cas on met à jour le lien vers le document précédent
 
         End If
