@@ -165,9 +165,9 @@ Friend Class FrmPathologie
             If IndexPatho.Length > 0 Then
                 If IndexPatho <> "r" Then
                     Unnode = Patho.Nodes.Find(IndexPatho, True)(0)
-                    ' FindString matches a case-insensitive prefix. A node is skipped when a list
-                    ' item already starts with its text.
-                    If LPatho.FindString(Unnode.Text) < 0 Then
+                    ' FindStringExact matches the whole text, ignoring case. A node is skipped when
+                    ' a list item already has its text.
+                    If LPatho.FindStringExact(Unnode.Text) < 0 Then
                         IndexItm = .Items.Add(Unnode.Text)
                         ' The item data is the node name without its first character, for example
                         ' "x42" gives 42.
