@@ -25,15 +25,15 @@ Partial Friend Class frmrecherche
         ' Late-bound members such as Index, SelCount, Value and Clear exist only on some controls;
         ' the errors raised on the other controls are skipped.
         On Error Resume Next
-        For k = 0 To Me.Controls.Count - 1
-            If (CObj(Me.Controls(k)).Parent.Name = "y") And (CObj(Me.Controls(k)).Parent.Index = Index) Then
-                CObj(Me.Controls(k)).Visible = etat
+        For k = 0 To y(Index).Controls.Count - 1
+            If y(Index).Controls(k).Parent Is y(Index) Then
+                CObj(y(Index).Controls(k)).Visible = etat
                 ' Hiding a group also clears its selections and values so hidden criteria stop
                 ' counting; labels named "x" keep theirs.
-                If (etat = 0) And (CObj(Me.Controls(k)).Name <> "x") Then
-                    If CObj(Me.Controls(k)).SelCount > 0 Then bascombo.deselected_item(Me.Controls(k))
-                    CObj(Me.Controls(k)).Value = 0
-                    If CObj(Me.Controls(k)).Name = "liste" Then CObj(Me.Controls(k)).Clear()
+                If (etat = 0) And (CObj(y(Index).Controls(k)).Name <> "x") Then
+                    If CObj(y(Index).Controls(k)).SelCount > 0 Then bascombo.deselected_item(y(Index).Controls(k))
+                    CObj(y(Index).Controls(k)).Value = 0
+                    If CObj(y(Index).Controls(k)).Name = "liste" Then CObj(y(Index).Controls(k)).Clear()
                 End If
             End If
         Next k
