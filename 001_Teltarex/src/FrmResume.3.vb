@@ -96,6 +96,7 @@ L0:
             AjouteJournal("Erreur fActivate " & ex.Message & vbCrLf & ex.StackTrace, True)
             ' If the summary fails to load, the error is logged and the rest of activation is
             ' skipped (zoom, FinFormActivate).
+            lDossierRTF.ResumePainting()
             Return
         End Try
         pointe_facture_courante()
@@ -138,7 +139,7 @@ L0:
         cj.imprRTF(ev, Me.lDossierRTF.Font, False)
     End Sub
     Private Sub lDossierRTF_MouseWheel(sender As Object, e As MouseEventArgs) Handles lDossierRTF.MouseWheel
-        If ModifierKeys And Keys.Control = Keys.Control Then
+        If (ModifierKeys And Keys.Control) = Keys.Control Then
             ' Stores the zoom under the same key read in factivate.
             EcritureFichierIni(lDossierRTF.ZoomFactor, "ZoomFactor", NomFrmControleIndex(lDossierRTF), NomCompletControleIni)
         End If
