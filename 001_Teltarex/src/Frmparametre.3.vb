@@ -81,6 +81,11 @@ Partial Friend Class Frmparametre
 
 erreur:
 		MsgBox(Err.Number & " : " & Err.Description)
+		System.Windows.Forms.Cursor.Current = Cursors.Arrow
+		If open_bd And Not db_com Is Nothing Then
+			db_com.Close()
+			db_com = Nothing
+		End If
 	End Sub
 
 	Private Sub BRazPolice_Click()
@@ -177,6 +182,7 @@ erreur:
 		Cursor.Current = Cursors.WaitCursor
 		Dim exist As Boolean = True
 		If Teleservices.BaseUtil.TestPresenceFichier(RepertoireLoocal & "client.exe", "", Nothing) = False Then
+			exist = False
 			sstab1.SelectedIndex = 5
 			Refresh()
 			sstab1.SelectedIndex = 7
@@ -267,6 +273,7 @@ bug1:
 		Exit Sub
 
 gestion_erreur:
+        If zip_file IsNot Nothing Then zip_file.Dispose()
         lmessage.Visible = False
         Cursor.Current = Cursors.Default
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "BtnEnvoiPerso_Click")
@@ -316,7 +323,7 @@ gestion_erreur:
 	Private Sub c_Click(ByRef Index As Short, ByRef Value As Short)
 
 		If Index = 13 Then
-			If c(13).CheckState = -1 And flg_maj_ecran = False Then MsgBox("Attention désactivation des contrôles de synchronisation", MsgBoxStyle.Exclamation)
+			If c(13).CheckState = CheckState.Checked And flg_maj_ecran = False Then MsgBox("Attention désactivation des contrôles de synchronisation", MsgBoxStyle.Exclamation)
 		End If
 
 		If Index = 61 Then
