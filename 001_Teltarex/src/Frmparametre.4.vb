@@ -434,9 +434,9 @@ Partial Friend Class Frmparametre
             ' emails list flagged "1" is used, e.g. "adr1:0, adr2:1" gives adr2; entries without a
             ' flag are skipped.
             Dim sValeur As String = Space(5000)
-            ' Only 255 characters are passed as the size, so at most 254 of the 5000-character
-            ' buffer are filled.
-            nvar = GetPrivateProfileString("MsSante", "emails", "", sValeur, 255, RepertoireKermyse & "\kermyse.ini")
+            ' The whole length of the 5000-character buffer is passed as the size, so at most
+            ' 4999 characters are filled.
+            nvar = GetPrivateProfileString("MsSante", "emails", "", sValeur, Len(sValeur), RepertoireKermyse & "\kermyse.ini")
             sValeur = Strings.Left(sValeur, nvar)
             Dim aMails() As String = sValeur.Split(",")
             For i = 0 To aMails.Length - 1
