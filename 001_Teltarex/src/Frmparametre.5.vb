@@ -421,7 +421,9 @@ Err_creation_personnalisation:
             Version = rs_com_peri.Fields("version").Value
             rs_com_peri.MoveLast(0)
             sous_version = rs_com_peri.Fields("version").Value
-            On Error GoTo 0
+            rs_com_peri.Close()
+            db_com_peri.Close()
+            On Error GoTo err_personnalisation_teltarex
 
             ' Sub-versions only have to match in their hundreds, so 512 and 587 are accepted while
             ' 512 and 601 are refused. When flg_sherpa is set, a mismatch only shows the message
@@ -528,9 +530,10 @@ Err_creation_personnalisation:
                     maj_num_serie()
 
                     'copie de fichier.ini
+                    k = 0
                     On Error Resume Next
                     k = FileLen(f_ini & "\fichier.ini")
-                    On Error GoTo 0
+                    On Error GoTo err_personnalisation_teltarex
                     If k > 0 Then
                         ' The package ini is copied to chemin.ini before the current ini is
                         ' deleted. The rename then puts it under the application ini name.
@@ -587,8 +590,8 @@ Err_creation_personnalisation:
                             SeekEnr(tbPatient, "=", num, Nothing, Nothing, Nothing, Nothing)
                             ' Deletion stops at the first patient numbered sep_demo or higher, so
                             ' only the leading demonstration range is removed.
-                            Do Until tbPatient.EOF Or tbPatient.NoMatch _
-                                Or tbPatient.Fields("num").Value >= tbPatient.Properties("sep_demo").Value
+                            Do Until tbPatient.EOF OrElse tbPatient.NoMatch _
+                                OrElse tbPatient.Fields("num").Value >= tbPatient.Properties("sep_demo").Value
                                 num = tbPatient.Fields("num").Value
                                 RazNumPatient(num)
                                 DeleteEnr(tbPatient, num, Nothing)
@@ -608,8 +611,12 @@ Err_creation_personnalisation:
                 rs_com = Nothing
                 db_com.Close()
                 db_com = Nothing
+                db_doc.Close()
+                db_doc = Nothing
 
             Else
+                db_com.Close()
+                db_com = Nothing
                 Exit Function
             End If
         Else
