@@ -492,6 +492,7 @@ L0:
 
         SQL_Selection = "SELECT num_patient FROM patient_data"
         Dim rss = db_pat.OpenRecordset(SQL_Selection)
+        Try
         ' A summary record is sent for each row of patient_data unless voirald returns "0".
         Do While Not rss.EOF
             Dim afficherVSM = True
@@ -503,13 +504,16 @@ L0:
 
             rss.MoveNext()
         Loop
+        Finally
+            rss.Close()
+        End Try
     End Sub
 
     Public Sub chargerMailsMedecins(exclureMedecin As Integer)
         Dim tString As String = Space(5000)
         ' The ini value is a comma-separated list of "email:flag:practitioner" entries. Only
         ' nbChar characters of the buffer are meaningful.
-        Dim nbChar As Integer = GetPrivateProfileString("MsSante", "emails", "", tString, 255, Teleservices.accesMSSante.RepertoireKermyse & "\Kermyse.ini")
+        Dim nbChar As Integer = GetPrivateProfileString("MsSante", "emails", "", tString, tString.Length, Teleservices.accesMSSante.RepertoireKermyse & "\Kermyse.ini")
         tString = Strings.Left(tString, nbChar)
         Dim tempMails() As String = tString.Split(New Char() {","c})
 
