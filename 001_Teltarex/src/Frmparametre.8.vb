@@ -12,9 +12,9 @@ Partial Friend Class Frmparametre
         Call initialiserService(RepertoireTalmera & "\Talmera.ini", Nothing, Nothing, Nothing)
         Dim sLigne As String = Space(5000)
 
-        ' Reads at most 255 characters of the enabled addresses. sLigne is not trimmed, so the
-        ' test below searches for each address as a substring of the raw buffer.
-        Dim iPos As Integer = GetPrivateProfileString("MsSante", "emails", "", sLigne, 255, RepertoireTalmera & "\Talmera.ini")
+        ' Reads the enabled addresses into the whole buffer. sLigne is not trimmed, so the
+        ' test below searches for each whole address in the raw buffer.
+        Dim iPos As Integer = GetPrivateProfileString("MsSante", "emails", "", sLigne, sLigne.Length, RepertoireTalmera & "\Talmera.ini")
 
         ' Clear also removes the columns, so they are added again on every click.
         ListView1.Clear()
@@ -38,7 +38,7 @@ Partial Friend Class Frmparametre
             ' SubItems(0) is the item's own text, which stays empty, so the address lands in the
             ' Email column.
             item.SubItems.Add(m.mailMsSante)
-            If sLigne.Contains(m.mailMsSante) Then
+            If AdresseActivee(sLigne, m.mailMsSante) Then
                 item.Checked = True
             End If
 
@@ -50,10 +50,27 @@ Partial Friend Class Frmparametre
         ' Columns are resized to percentages of the list's width, replacing the fixed widths given
         ' when they were added.
         ListView1.Columns(0).Width = CInt(ListView1.Width * 15 / 100)
-        ListView1.Columns(1).Width = CInt(ListView1.Width * 70 / 100)
+        ListView1.Columns(1).Width = CInt(ListView1.Width * 60 / 100)
         ListView1.Columns(2).Width = CInt(ListView1.Width * 25 / 100)
 
 
     End Sub
+
+    Private Function AdresseActivee(liste As String, adresse As String) As Boolean
+        If String.IsNullOrEmpty(adresse) Then Return False
+        Dim p As Integer = liste.IndexOf(adresse, StringComparison.Ordinal)
+        While p >= 0
+            Dim fin As Integer = p + adresse.Length
+            Dim avantOk As Boolean = (p = 0) OrElse Not EstCaractereAdresse(liste(p - 1))
+            Dim apresOk As Boolean = (fin >= liste.Length) OrElse Not EstCaractereAdresse(liste(fin))
+            If avantOk AndAlso apresOk Then Return True
+            p = liste.IndexOf(adresse, p + 1, StringComparison.Ordinal)
+        End While
+        Return False
+    End Function
+
+    Private Function EstCaractereAdresse(c As Char) As Boolean
+        Return Char.IsLetterOrDigit(c) OrElse ".-_+@".IndexOf(c) >= 0
+    End Function
 
 End Class
