@@ -51,6 +51,8 @@ Partial Friend Class frmresume
 				flg_payee = False
 				flg_sans_acte = False
 				nb_actes = 0
+				sPrescripteur = ""
+				sDatePrescription = ""
 				If rConsult.Fields("code_consult").Value = -1 Then
 					rSeance = SqlSelect(db_pat, "seance_data", "where num_consult = " & rConsult.Fields("num").Value)
 					If rSeance.RecordCount > 0 Then
@@ -258,6 +260,16 @@ suiv:
 		
 L1: 
 		MsgBox((CStr(Err.Number) & " : " & Err.Description), MsgBoxStyle.Exclamation, "maj_facture")
+		ferme_recordset(rRecette)
+		ferme_recordset(rMontantActe)
+		ferme_recordset(rSeance)
+		ferme_recordset(rSerie)
+	End Sub
+	
+	Private Sub ferme_recordset(ByRef r As DAO.Recordset)
+		On Error Resume Next
+		If Not r Is Nothing Then r.Close()
+		r = Nothing
 	End Sub
 	
 	''' <summary>
@@ -423,15 +435,16 @@ L0:
 		On Error GoTo L0
 		
 		If mot_clef.Text <> "" Then
-			nDebut = 1
+			nDebut = 0
 			longueur = Len(mot_clef.Text)
-			Do While nDebut > 0
+			Do While nDebut >= 0
 				' Find returns -1 when there is no further match, which ends the loop.
-				nDebut = lDossierRTF.Find(mot_clef.Text, nDebut + 1, RichTextBoxFinds.None)
-				If nDebut > 0 Then
+				nDebut = lDossierRTF.Find(mot_clef.Text, nDebut, RichTextBoxFinds.None)
+				If nDebut >= 0 Then
 					lDossierRTF.SelectionStart = nDebut
 					lDossierRTF.SelectionLength = longueur
 					lDossierRTF.SelectionBackColor = System.Drawing.Color.Yellow
+					nDebut = nDebut + longueur
 				End If
 			Loop
 		End If
