@@ -299,6 +299,7 @@ Public Class HASUserControl
                 r.MoveNext()
                 FlgPrescriptioNonTrouve = False
             Next
+            r.Close()
         End If
 
     End Sub
@@ -320,8 +321,14 @@ Public Class HASUserControl
         Dim sCondSQL As String = ""
 
         TexteHas.Text = ""
+        Dim OldCursor As Cursor = Me.Cursor
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
 
+        If (_tdate_10.Text <> "" And Not IsDate(_tdate_10.Text)) Or (_tdate_11.Text <> "" And Not IsDate(_tdate_11.Text)) Then
+            MsgBox("Veuillez saisir une date valide")
+            Me.Cursor = OldCursor
+            Exit Sub
+        End If
         If _tdate_10.Text <> "" Then
             dateDebut = CDate(_tdate_10.Text)
         Else
@@ -335,7 +342,7 @@ Public Class HASUserControl
             dateFin = Date.MaxValue
         End If
 
-        sTitre = "TELTAREX" & Space(25) & VB6.Format(Now, "dd/mm/yyyy hh:mm:titres") & vbNewLine
+        sTitre = "TELTAREX" & Space(25) & VB6.Format(Now, "dd/mm/yyyy hh:mm:ss") & vbNewLine
         sTitre = sTitre & "Recherche Multicritère" & vbNewLine
         sTitre = sTitre & "   Date de début : " & VB6.Format(dateDebut, "dd/mm/yyyy") & "   Date de fin: " & VB6.Format(dateFin, "dd/mm/yyyy") & vbNewLine
         If _TAge_0.Text <> "" Then
@@ -374,9 +381,11 @@ Public Class HASUserControl
             Dim ecart As Object = dateFin - dateDebut
             If ecart.totaldays < 0 Then
                 MsgBox("Veuillez saisir une date de fin ultérieure à la date de début")
+                Me.Cursor = OldCursor
                 Exit Sub
             ElseIf ecart.TotalDays > 365 And dateFin < DateTime.MaxValue Then
                 MsgBox("L'écart entre la date de début et la date de fin ne doit pas dépasser 1 an")
+                Me.Cursor = OldCursor
                 Exit Sub
             ElseIf dateDebut = DateTime.MinValue And dateFin = DateTime.MaxValue And sCondSQL = "" Then
 
@@ -409,6 +418,7 @@ Public Class HASUserControl
                 Application.DoEvents()
                 If FlgAnnule Then
                     TexteHas.Text = ""
+                    Me.Cursor = OldCursor
                     Exit Sub
                 End If
             Next
@@ -421,6 +431,7 @@ Public Class HASUserControl
         Catch ex As Exception
             MsgBox("La recherche multicritère a été annulée")
         End Try
+        Me.Cursor = OldCursor
 
     End Sub
 
@@ -430,10 +441,11 @@ Public Class HASUserControl
         Dim age(1) As Short
         Dim s, st, sTitre As String
 
-        sTitre = "TELTAREX" & Space(25) & VB6.Format(Now, "dd/mm/yyyy hh:mm:titres") & vbNewLine
+        sTitre = "TELTAREX" & Space(25) & VB6.Format(Now, "dd/mm/yyyy hh:mm:ss") & vbNewLine
         sTitre = sTitre & "Recherche Multicritère" & vbNewLine
 
         TexteHas.Text = ""
+        Dim OldCursor As Cursor = Me.Cursor
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         s = ""
         Try
@@ -459,6 +471,7 @@ Public Class HASUserControl
                 Application.DoEvents()
                 If FlgAnnule Then
                     TexteHas.Text = ""
+                    Me.Cursor = OldCursor
                     Exit Sub
                 End If
                 With TexteHas
@@ -471,6 +484,7 @@ Public Class HASUserControl
         Catch ex As Exception
             MsgBox("La recherche multicritère a été annulée")
         End Try
+        Me.Cursor = OldCursor
 
     End Sub
 
@@ -490,7 +504,7 @@ Public Class HASUserControl
 
         ' A date clause is added only when at least one bound was entered.
         If Not (dateDebut = Date.MinValue And dateFin = Date.MaxValue) Then
-            clause = "AND date >= #" & dateDebut.ToString("dd/MM/yyyy") + "# AND date <= #" & dateFin.ToString("dd/MM/yyyy") + "# "
+            clause = "AND date >= #" & dateDebut.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) + "# AND date <= #" & dateFin.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture) + "# "
         End If
         ' Starts at 1 so t always has at least one value slot per row.
         j = 1
@@ -662,6 +676,8 @@ Public Class HASUserControl
                 r.MoveNext()
 
             Next j
+            r.Close()
+            s = ""
 
             ' The adverse-effect check reads every document of the patient titled 'Ordonnance',
             ' without the date or age filters.
@@ -697,6 +713,7 @@ Public Class HASUserControl
                     r.MoveNext()
 
                 Loop
+                r.Close()
 
             End If
             'sans consultation au dela d'un certain age
@@ -729,9 +746,9 @@ Public Class HASUserControl
                 texteResultats = texteResultats & ChaineCadreGauche(CStr(rPatient.Fields("nom").Value), 20, " ", 0, 0) & ChaineCadreGauche(CStr(rPatient.Fields("prenom").Value), 20, " ", 0, 0) & ChaineCadreGauche(CStr(rPatient.Fields("date_nais").Value), 20, " ", 0, 0)
                 ' Same male codes as the SQL sex filter. Any other code prints as F.
                 If rPatient.Fields("sexe").Value = 1 Or rPatient.Fields("sexe").Value = 4 Then
-                    s2 = s2 & "sexe: M"
+                    texteResultats = texteResultats & "sexe: M"
                 Else
-                    s2 = s2 & "sexe: F"
+                    texteResultats = texteResultats & "sexe: F"
                 End If
 
                 'pathologie
