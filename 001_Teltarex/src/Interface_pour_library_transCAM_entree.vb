@@ -736,6 +736,7 @@ L0:
             ' Without a mapping, rsCons stays the empty result, so the test below skips all
             ' reconciliation.
             If noFactFinal > 0 Then
+                rsCons.Close()
                 rsCons = db_consult.OpenRecordset("Select * from consult_data where num_fse=" & noFactFinal & " order by num DESC")
             End If
             tbRemplace.Close()
@@ -762,10 +763,13 @@ L0:
                     tbRemplace = db_pat.OpenRecordset("Select max (num) As [maxid] from rec_data", DAO.RecordsetTypeEnum.dbOpenSnapshot)
                     Dim identNvRec As Integer = 0
                     If Not IsDBNull(tbRemplace.Fields("maxid").Value) Then identNvRec = tbRemplace.Fields("maxid").Value + 1
+                    tbRemplace.Close()
 
                     tbRemplace = db_pat.OpenRecordset("Select max (num) As [maxid] from paiement_data", DAO.RecordsetTypeEnum.dbOpenSnapshot)
                     Dim identNvPaiement As Integer = 0
                     If Not IsDBNull(tbRemplace.Fields("maxid").Value) Then identNvPaiement = tbRemplace.Fields("maxid").Value + 1
+                    tbRemplace.Close()
+                    tbRemplace = Nothing
 
                     rec = db_pat.OpenRecordset("Select * from rec_data")
 
@@ -828,8 +832,10 @@ L0:
                             paie.Fields("paye").Value = False
                             paie.Update()
                         End If
+                        paie.Close()
 
                     End If
+                    rec.Close()
                 End If
 
                 ' This reads the receipt now linked to the unpaid entry, whether it was just
@@ -863,6 +869,7 @@ L0:
                             End If
                             paie.MoveNext()
                         End While
+                        paie.Close()
                     Else
 
                         ' On ne peut pas savoir quelle mode de paiement a ete utilisee donc on verifie par rapport au montant , o.015 & pres par rapport a ce qui vient de nous etre envoyer
@@ -887,11 +894,15 @@ L0:
                             End If
                             paie.MoveNext()
                         End While
+                        paie.Close()
                     End If
                 End If
+                rec.Close()
             End If
+            tbStocDES.Close()
 
         End If 'si on a trouve la facture dans consult_data
+        rsCons.Close()
         ' Marks the notice as handled even when no invoice or receipt matched.
         setRetourTraite(infosRspRecu.identRsp)
 
@@ -912,6 +923,7 @@ L0:
         ' unset.
         If tbPat.EOF Or tbPat.BOF Then
             tpatient.patientOk = False
+            tbPat.Close()
             Return tpatient
         Else
             tpatient.patientOk = True
@@ -921,6 +933,7 @@ L0:
         VITALEpat = New structures_publiques_cartevitale.cartevitale
         PFpatLoc = New preferencesFacturation
         decomp_patient(tbPat.Fields("ssv").Value, VITALEpat, PFpatLoc)
+        tbPat.Close()
 
         tpatient.prenom_assure = InfosAssure.prenom_assure
         tpatient.nom_assure = InfosAssure.nom_assure
