@@ -199,6 +199,7 @@ L0:
 							Next
 							' The dash-form rows are optional. If none exist, only the plain list
 							' has changed.
+							Call rs.Close()
 							rs = basSQL.SqlSelect(BasCommun.db_com, table, "where code_situation = " & iCodeSituation & " and specialites = '" & SqlStr(old_string) & "'")
 							If rs.RecordCount > 0 Then
 								If inc_num_forcage(BasCommun.db_com, table, "where code_situation = " & iCodeSituation & " and specialites = '" & SqlStr(old_string) & "'") = True Then
