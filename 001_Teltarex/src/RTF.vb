@@ -201,10 +201,12 @@ routine_error:
             ' the new text. For example, with the caret at 5, inserting "abc" leaves it at 8; it
             ' is reset to 5 with a length of 3.
             c.SelectedText = s
+            ' The box may store a CR-LF pair as one character, so the length is taken from the caret.
+            Dim longueur As Integer = c.SelectionStart - start_
             If Not c.SelectionStart = start_ Then
                 c.SelectionStart = start_
             End If
-            c.SelectionLength = Len(s)
+            c.SelectionLength = longueur
             '5/04/2012
             System.Windows.Forms.Application.DoEvents()
             ' Starting from the box font means attributes not set below, such as underline, come
@@ -216,7 +218,7 @@ routine_error:
             c.SelectionFont = VB6.FontChangeItalic(c.SelectionFont, fontitalic)
             ' This collapses the caret to the end of the inserted text (5 + 3 = 8 in the example),
             ' so the next call appends after it.
-            c.SelectionStart = c.SelectionStart + Len(s)
+            c.SelectionStart = c.SelectionStart + longueur
             c.SelectionLength = 0
             System.Windows.Forms.Application.DoEvents()
             ' s is ByRef, so the caller's string is emptied once it has been inserted.
