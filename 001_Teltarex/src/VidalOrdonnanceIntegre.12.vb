@@ -137,7 +137,7 @@ Partial Class VidalOrdonnanceIntegre
             'Requete contre-indication , Physiologique , allergie
             _select = "t50.f0 , t50.f1"
             _from = "t2G inner join t50 on t2g.f4 = t50.f0"
-            _age = "( ( t2g.f0 = 4 ) AND ( t2g.f1 <= " & patient.ClairanceCreatinine & " ) AND ( t2g.f2 >= " & patient.ClairanceCreatinine & " ) )"
+            _age = "( ( t2g.f0 = 5 ) AND ( t2g.f1 <= " & patient.ClairanceCreatinine & " ) AND ( t2g.f2 >= " & patient.ClairanceCreatinine & " ) )"
             RecordSet.Close()
             RecordSet = Nothing
             RecordSet = SqlSelect(db_med, _from, _age, , _select)
