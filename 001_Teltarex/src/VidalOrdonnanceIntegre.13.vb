@@ -318,9 +318,9 @@ Partial Friend Class VidalOrdonnanceIntegre
                                 End If
                             Case 3 '* Amenorrhee
                                 If (patient.Amenorrhee > 0) Then
-                                    ' A t2g.f2 of 0 makes this rule match any positive amenorrhee,
-                                    ' whatever t2g.f1 is.
-                                    If ((patient.Amenorrhee < rs.Fields("t2g.f1").Value And patient.Amenorrhee > rs.Fields("t2g.f2").Value) Or rs.Fields("t2g.f2").Value = 0) Then
+                                    ' A t2g.f2 of 0 means no lower bound, so any positive amenorrhee
+                                    ' below t2g.f1 matches.
+                                    If (patient.Amenorrhee < rs.Fields("t2g.f1").Value And (patient.Amenorrhee > rs.Fields("t2g.f2").Value Or rs.Fields("t2g.f2").Value = 0)) Then
                                         Interac = True
                                     End If
                                 ElseIf PatienteRisque Then
