@@ -194,7 +194,7 @@ Partial Class VidalOrdonnanceIntegre
         FrmOrdonnance.FlgListeComplete = True
 
         ' modif des champs Retire et Hopital
-        RS = SqlSelect(db_med, "t4b", "fretire", "", "", "", "", 0, False)
+        RS = SqlSelect(db_med, "t4b", "fretire or fhopital", "", "", "", "", 0, False)
         ' This pass clears both flags on every t4b row that has either one set, so t4b rows with
         ' no t00 match end with both False.
         For cpt = 0 To RS.RecordCount - 1
@@ -234,7 +234,10 @@ Partial Class VidalOrdonnanceIntegre
             RS.MoveNext()
             ' Cancelling leaves this sub at once, so the remaining specialities and the two flag
             ' passes below are not run.
-            If f.FlgArret.checked Then Exit Sub
+            If f.FlgArret.checked Then
+                RS.Close()
+                Exit Sub
+            End If
         Next
         RS.Close()
 
@@ -391,6 +394,7 @@ Partial Class VidalOrdonnanceIntegre
         f.TMessage.Refresh()
         CopieFichier(NomCompletBaseMedAbstractDonnees, NomCompletBaseMedAbstract, False)
         OuvertureBase(db_abstract, NomCompletBaseMedAbstract, False, False, False, "")
+        If db_abstract IsNot Nothing Then db_abstract.Close()
         db_abstract = Nothing
 
         f.TMessage.Text = "Copie Fichier " & NomCompletBaseSempServices & " => " & NomCompletBasePoso
@@ -400,8 +404,9 @@ Partial Class VidalOrdonnanceIntegre
         f.TMessage.Refresh()
         CodeBase(NomCompletBasePosoDonnees, NomCompletBaseMed, RepertoireAltybaseLoocal & "basevide.mdb", f.ProgressBar1, f.ProgressBar2)
         OuvertureBase(db_med, NomCompletBaseMed, False, False, False, "")
-        ' Each step runs only while FlgArret is unchecked, so a cancel skips the rest. The close,
-        ' rename and archive steps from FermerBasesTeltarex on run either way.
+        ' Each step runs only while FlgArret is unchecked, so a cancel skips the rest. The close
+        ' and archive steps from FermerBasesTeltarex on run either way; the renames and the
+        ' deletion of the source files run only when the build was not cancelled.
         If Not f.FlgArret.checked Then MajBaseSempVersion8Debut(f)
         If Not f.FlgArret.checked Then MajBaseSempVersion8Uv(f, "t00", 4)
         If Not f.FlgArret.checked Then MajBaseSempVersion8Uv(f, "t0g", 4)
@@ -416,12 +421,14 @@ Partial Class VidalOrdonnanceIntegre
         ' the steps below do.
         FermerBasesTeltarex()
 
-        ' Retrait de l'extension ._tmp pour la base Med
-        EffaceFichier(NomCompletBaseMedDonnees)
-        RenommeFichier(NomCompletBaseMed, NomCompletBaseMedDonnees)
-        ' Retrait de l'extension ._tmp pour la base Poso
-        EffaceFichier(NomCompletBasePosoOrigine)
-        RenommeFichier(NomCompletBasePoso, NomCompletBasePosoOrigine)
+        If Not f.FlgArret.checked Then
+            ' Retrait de l'extension ._tmp pour la base Med
+            EffaceFichier(NomCompletBaseMedDonnees)
+            RenommeFichier(NomCompletBaseMed, NomCompletBaseMedDonnees)
+            ' Retrait de l'extension ._tmp pour la base Poso
+            EffaceFichier(NomCompletBasePosoOrigine)
+            RenommeFichier(NomCompletBasePoso, NomCompletBasePosoOrigine)
+        End If
 
 
         ' copie du journal
@@ -454,18 +461,20 @@ Partial Class VidalOrdonnanceIntegre
         f.TMessage.Refresh()
         CopieFichier(NomCompletBasePosoOrigine, nomcomplet, False)
 
-        ' effacement des bases incomplètes
-        f.TMessage.Text = "Efface Fichier " & NomCompletBaseSempServices
-        ' The three source files are deleted only after their copies were made in the archive
-        ' folder, which then holds the only copies.
-        f.TMessage.Refresh()
-        EffaceFichier(NomCompletBaseSempServices)
-        f.TMessage.Text = "Efface Fichier " & NomCompletBasePosoDonnees
-        f.TMessage.Refresh()
-        EffaceFichier(NomCompletBasePosoDonnees)
-        f.TMessage.Text = "Efface Fichier " & NomCompletBaseMedAbstractDonnees
-        f.TMessage.Refresh()
-        EffaceFichier(NomCompletBaseMedAbstractDonnees)
+        If Not f.FlgArret.checked Then
+            ' effacement des bases incomplètes
+            f.TMessage.Text = "Efface Fichier " & NomCompletBaseSempServices
+            ' The three source files are deleted only after their copies were made in the archive
+            ' folder, which then holds the only copies.
+            f.TMessage.Refresh()
+            EffaceFichier(NomCompletBaseSempServices)
+            f.TMessage.Text = "Efface Fichier " & NomCompletBasePosoDonnees
+            f.TMessage.Refresh()
+            EffaceFichier(NomCompletBasePosoDonnees)
+            f.TMessage.Text = "Efface Fichier " & NomCompletBaseMedAbstractDonnees
+            f.TMessage.Refresh()
+            EffaceFichier(NomCompletBaseMedAbstractDonnees)
+        End If
 
 
         f.TMessage.Text = "Efface Repertoire " & RepertoireTemporaire
