@@ -59,6 +59,8 @@ Partial Friend Class VidalOrdonnanceIntegre
         f0.lmessage.Refresh()
         ModificationBaseSemp(BasCommun.db_med, False)
 
+        db.Close() : db = Nothing
+
     End Sub
     ''' <summary>
     ''' Copies Cor back from the med base into the Poso base, sets the med base version, then closes
@@ -91,6 +93,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
         ' Both bases are closed before compaction, because DAO cannot compact a database that is
         ' still open.
+        db.Close() : db = Nothing
         Call FermerBasesTeltarex()
 
 
@@ -192,6 +195,14 @@ Partial Friend Class VidalOrdonnanceIntegre
         End While
         ' si on trouve un libelle on l'ajoute en debut de la ligne des composants
         If libelle <> "" Or molecule_produit <> "" Then molecule_produit = libelle & " -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -  -" & BasChaine.CrLf & molecule_produit
+
+        rcUV.Close() : rcUV = Nothing
+        presMolec.Close() : presMolec = Nothing
+        rsUnite.Close() : rsUnite = Nothing
+        rsLibelle.Close() : rsLibelle = Nothing
+        rsSubs.Close() : rsSubs = Nothing
+        rsCompo.Close() : rsCompo = Nothing
+        Abstract.Close() : Abstract = Nothing
 
     End Function
 
