@@ -90,7 +90,7 @@ Partial Friend Class VidalOrdonnanceIntegre : Implements Vidal_interface
         ' Returns False, with medicament unchanged, when there is no recordset or no row for
         ' NumMed.
         If rs Is Nothing Then Return False
-        If rs.EOF Then Return False
+        If rs.EOF Then rs.Close() : Return False
         medicament.CodeSempUv = rs("fK").Value
         ' The label comes from t14, keyed by the code just read from fK.
         medicament.LibelleClasseSempUv = basSQL.SelChampAvecF0(BasCommun.db_med, "t14", "f1", medicament.CodeSempUv, True, False)
@@ -204,8 +204,8 @@ fin:
             getCim10ParCode = ""
         Else
             getCim10ParCode = rs("f2").Value
-            rs.Close()
         End If
+        rs.Close()
     End Function
     Public Function getAllCim10ParCode(ByVal code As String) As ArrayList Implements Vidal_interface.getAllCim10ParCode
         Dim rs As Recordset
@@ -226,6 +226,7 @@ fin:
             End If
             rs.MoveNext()
         End While
+        rs.Close()
 
         Return retourTableau
 
@@ -246,8 +247,8 @@ fin:
             getCim10Id = 0
         Else
             getCim10Id = rs("f0").Value
-            rs.Close()
         End If
+        rs.Close()
     End Function
 
     Public Sub rechercheCimParNom(ByRef SRecherche As String, ByRef patho As ComboBox) Implements Vidal_interface.rechercheCimParNom
@@ -302,13 +303,14 @@ fin:
 
         For Each biosimilaire In listeBiosimilaires
             Dim rs2 As Recordset = SqlSelect(db_med, "( ( t3f  inner join t4b on t3f.f1 = t4b.f0 ) left join t1c on t3f.f3 = t1c.f0 )",
-                       "( t3f.f0 = '" & Replace(medicament.CodeSpecialiteGlobal, "'", "''") & "' ) AND ( t3f.f2 =11 )", , "t4b.fs , t3f.* , t1c.* ")
+                       "( t3f.f0 = '" & Right("000000" & biosimilaire.Key, 6) & "' ) AND ( t3f.f2 =11 )", , "t4b.fs , t3f.* , t1c.* ")
             If rs2.RecordCount > 1 Then
                 StopDev("MajSpecialiteMedicament: +" & medicament.LibelleMed & " - CodeSpecialiteGlobal: " & medicament.CodeSpecialiteGlobal & " plusieurs fois dans t3f")
             End If
             If rs2.RecordCount > 0 Then
                 medicament.NumGroupBiosimilaire = rs2("t3f.f1").Value
                 medicament.LibelleGroupeBiosimilaire = rs2("fs").Value
+                rs2.Close()
                 Exit For
             End If
             rs2.Close()
@@ -327,15 +329,16 @@ fin:
             ' Contrairement à l'implémentation de VidalOrdonnanceMSO un groupe de biosimilaires peut avoir plus d'un autre médicament
             Dim recordSetAutresMedicaments As RecordSet = SqlSelect(db_med, "t3F INNER JOIN t00 ON t3F.f0 = t00.f0", "t3F.f1 = '" & recordSetMedicaments("f1").Value & "'")
             Do While Not recordSetAutresMedicaments.EOF()
-                ' Rows whose code equals MedicamentEnCours.CodeSpecialiteGlobal are left out,
-                ' which is not necessarily the code of the medicament argument.
-                If recordSetAutresMedicaments("t00.f0").Value <> MedicamentEnCours.CodeSpecialiteGlobal Then
+                ' Rows whose code equals medicament.CodeSpecialiteGlobal are left out.
+                If recordSetAutresMedicaments("t00.f0").Value <> medicament.CodeSpecialiteGlobal Then
                     Dim element As KeyValuePair(Of Integer, String) = New KeyValuePair(Of Integer, String)(recordSetAutresMedicaments("t00.f0").Value, recordSetAutresMedicaments("t00.f3").Value)
                     getListeMedicamentsBiosimilaires.Add(element)
                 End If
                 recordSetAutresMedicaments.MoveNext()
             Loop
+            recordSetAutresMedicaments.Close()
         End If
+        recordSetMedicaments.Close()
 
     End Function
 
@@ -444,7 +447,7 @@ fin:
                     Exit Sub
             End Select
 
-            If rs.RecordCount = 0 Then Exit Sub
+            If rs.RecordCount = 0 Then rs.Close() : Exit Sub
             ' RemplaceNull turns a null into 0, so "0" means the column was empty. The code then
             ' tries fd, then fR, then f4. If all three are null, CIPACL13 ends up as "0".
             medicament.CIPACL13 = RemplaceNull(rs("fd").Value, 0)
@@ -454,6 +457,7 @@ fin:
             If medicament.CIPACL13 = "0" Then
                 medicament.CIPACL13 = RemplaceNull(rs("f4").Value, 0)
             End If
+            rs.Close()
         Else
             'Cas non implémentés
         End If
