@@ -195,6 +195,8 @@ Partial Class VidalOrdonnanceIntegre
                     t = Nothing
                     t = Teltarex.basSQL.SqlSelect(db_med, sT0, sWhere, sOrder, f_Choix, "", "", tempsExecuteSql, True)
                     If (t.EOF) Then
+                        t.Close()
+                        t = Nothing
                         existeHorsPAm = True
                     End If
                 End If
@@ -209,6 +211,10 @@ Partial Class VidalOrdonnanceIntegre
             ' started leaves liste untouched.
             If (FlgNewRecherche = True) Then
                 'nvlle recherche en cours, on quitte
+                If (lpp = True) And (t IsNot Nothing) Then
+                    t.Close()
+                    t = Nothing
+                End If
                 GoTo FINRECHERCHE
             End If
 
@@ -461,6 +467,7 @@ PREMEDSUIVANT:
 
             Call RechercheHomeopatieParLibelle(SRecherche, "t0G",
                                    liste, nbRecord, FlgTriPrix, FlgRechercheSpecialiteHumaineSeulement, listCountMax)
+            If (monType.Name = "List`1") Then count = CInt(liste.count) Else count = CInt(liste.items.count)
             'quitte la boucle si nb records affiches > liste count max
             If (listCountMax > 0) And (count >= listCountMax) Then
                 GoTo FINRECHERCHE
@@ -469,6 +476,7 @@ PREMEDSUIVANT:
 
             Call RechercheHomeopatieParLibelle(SRecherche, "t0H",
                                 liste, nbRecord, FlgTriPrix, FlgRechercheSpecialiteHumaineSeulement, listCountMax)
+            If (monType.Name = "List`1") Then count = CInt(liste.count) Else count = CInt(liste.items.count)
             'quitte la boucle si nb records affiches > liste count max
             If (listCountMax > 0) And (count >= listCountMax) Then
                 GoTo FINRECHERCHE
@@ -500,6 +508,8 @@ FINRECHERCHE:
         rI = rRechercheUVParLibelle(SRecherche, FlgTriPrix, v_count)
         'UPGRADE_WARNING: L'objet FlgRechercheSpecialiteHumaineSeulement ne peut pas être converti en Integer. Cliquez ici pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="93DEEE46-09AC-4406-AAB9-4F3B8549EAA1"'
         RechercheUVLPPParLibelle(False, liste, FlgTriPrix, nbRecord, FlgRechercheSpecialiteHumaineSeulement, FlgAvecHomeo, rI)
+        rI.Close()
+        rI = Nothing
 
     End Sub
 
@@ -588,6 +598,7 @@ FINRECHERCHE:
         ' Returns "" when the id is not found. getIdParCim10 returns 0 instead.
         If i.EOF Then
             getCim10ParId = ""
+            i.Close()
         Else
             getCim10ParId = i.Fields("f3").Value
             i.Close()
@@ -600,6 +611,7 @@ FINRECHERCHE:
         i = Teltarex.basSQL.SqlSelect(db_med, "t4n", CalculWhereLibelle(cim10, "f3", False), "", "f0 , f2, f3 ", "", "", 0, False)
         If i.EOF Then
             getIdParCim10 = 0
+            i.Close()
         Else
             getIdParCim10 = CInt(i.Fields("f0").Value)
             i.Close()
