@@ -64,7 +64,7 @@ Partial Class VidalOrdonnanceIntegre
         'on libere le select
         rRechercheClasseAtc.Close()
         rRechercheClasseAtc = Nothing
-        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
+        System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
     End Sub
     Public Sub RechercheSubstanceParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheSubstanceParLibelle
         Dim rRechercheClasseAtc As Recordset
@@ -259,7 +259,7 @@ Partial Class VidalOrdonnanceIntegre
         rHomeopatie = rRechercheHomeopatieParLibelle(SRecherche, NomTable, FlgTriPrix, TempsExecuteSql)
 
         While Not rHomeopatie.EOF
-            If FlgNewRecherche Then GoTo ContinueFonction
+            If FlgNewRecherche Then Exit While
             SLibelle = rHomeopatie.Fields("f3").Value
             ' Rows flagged in f_cache are indented by five spaces, so they stay in the list but
             ' stand apart from the others.
