@@ -83,7 +83,8 @@ Partial Friend Class VidalOrdonnanceIntegre
                     Medicament.CodeSpecialiteGlobal = "000000"
                     ' Type 5 not found in t00: a generic scanned by bar code, filled from t4e with
                     ' labels only.
-                    Enr = SelEnrF0(db_med, "t4e", CInt(Medicament.NumMed / 10))
+                    Enr.Close()
+                    Enr = SelEnrF0(db_med, "t4e", CInt(Medicament.NumMed \ 10))
                     Medicament.LibelleUv = Enr!f1
                     Medicament.LibellePublicUv = Medicament.LibelleUv
                     Medicament.LibelleMed = Medicament.LibelleUv
@@ -96,6 +97,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 
                 ' Correspondence lookup. No row stops in development; one row fills the labels and
                 ' succeeds; several rows return False with nothing filled.
+                Enr.Close()
                 Enr = SelEnrNum(db_med, "cor", Medicament.NumMed \ 10)
 
                 If Enr.RecordCount = 0 Then StopDev()
@@ -113,6 +115,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                     MajUvDansMedicament = True
                 End If
 
+                Enr.Close()
                 Exit Function
             Else
 
@@ -289,7 +292,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                             Medicament.LibelleModeCalcul = "Remboursement de " & VB6.Format(Medicament.Pourcentage + "00") & " % sur le Prix Public  = " & VB6.Format(Medicament.PrixRmbt, "0.00") & " €"
 
                         Case 4
-                            Medicament.PrixRmbt = ArrondiPrix(Medicament.prix * Medicament.Pourcentage + Medicament.PrixBase)
+                            Medicament.PrixRmbt = ArrondiPrix(Medicament.prix * Medicament.Pourcentage / 100 + Medicament.PrixBase)
                             Medicament.LibelleModeCalcul = "Remboursement Forfaitaire de " & VB6.Format(Medicament.PrixBase, "0.00") & " € + " & VB6.Format(Medicament.Pourcentage + "00") & " % sur le Prix Public = " & VB6.Format(Medicament.PrixRmbt, "0.00") & " €"
 
                         Case 5
@@ -298,7 +301,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                                 ' 8, PrixBase 10 and TauxA 65 give 5.20.
                                 Medicament.PrixRmbt = ArrondiPrix(Medicament.prix * Medicament.TauxA / 100)
                             Else
-                                Medicament.PrixRmbt = ArrondiPrix((Medicament.PrixBase * Medicament.TauxA) + ((Medicament.prix - Medicament.PrixBase) * Medicament.TauxB / 100))
+                                Medicament.PrixRmbt = ArrondiPrix((Medicament.PrixBase * Medicament.TauxA / 100) + ((Medicament.prix - Medicament.PrixBase) * Medicament.TauxB / 100))
                             End If
                             Medicament.LibelleModeCalcul = "Remboursement de " & VB6.Format(Medicament.TauxA + "00") & " % jusqu' à  + " & VB6.Format(Medicament.PrixBase, "0.00") & " € au-delà " & VB6.Format(Medicament.TauxB + "00") & " % =" & VB6.Format(Medicament.PrixRmbt, "0.00") & " €"
                         ' For an unknown mode, PrixRmbt stays at the zero set above.
