@@ -536,6 +536,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                                 If rs.RecordCount > 0 Then
                                     .LibelleType = rs.Fields("f1").Value
                                 End If
+                                rs.Close()
 
                                 .BorneInf = RsEpp.Fields("f1").Value
                                 .BorneSup = RsEpp.Fields("f2").Value
@@ -549,6 +550,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                                 If rs.RecordCount > 0 Then
                                     .LibelleUniteBorne = rs.Fields("f1").Value
                                 End If
+                                rs.Close()
 
                                 .TypeDescripteur = RemplaceNull(RsEpp.Fields("f6").Value, "")   'Champ libre avec code descripteurs
                                 Select Case .TypeDescripteur
@@ -679,7 +681,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                                 .CodeClasse = rsVoie.Fields("t27.f0").Value
                                 .LibelleClasse = rsVoie.Fields("t27.f2").Value
                                 .QuantiteClasse = RemplaceNull(rsVoie.Fields("t07.f4").Value, 0)
-                                If .QuantiteClasse > 1 Then
+                                If .QuantiteClasse <= 1 Then
                                     .LibelleUnite = LectureUniteParNum(rsVoie.Fields("t07.f5").Value).libelle
                                 Else
                                     .LibelleUnite = LectureUniteParNum(rsVoie.Fields("t07.f5").Value).libellePluriel
@@ -694,7 +696,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                                 .CodeClasse = rsVoie.Fields("t27.f0").Value
                                 .LibelleClasse = rsVoie.Fields("t27.f2").Value
                                 .QuantiteClasse = RemplaceNull(rsVoie.Fields("t07.f4").Value, 0)
-                                If .QuantiteClasse > 1 Then
+                                If .QuantiteClasse <= 1 Then
                                     .LibelleUnite = LectureUniteParNum(RemplaceNull(rsVoie.Fields("t07.f5").Value, 0)).libelle
                                 Else
                                     .LibelleUnite = LectureUniteParNum(RemplaceNull(rsVoie.Fields("t07.f5").Value, 0)).libellePluriel
@@ -908,6 +910,8 @@ Partial Friend Class VidalOrdonnanceIntegre
 
                     If RsClasseProduit.RecordCount > 0 Then
                         ReDim Medicament.Smr(RsClasseProduit.RecordCount - 1)
+                    Else
+                        ReDim Medicament.Smr(0)
                     End If
 
                     For iSmr = 0 To RsClasseProduit.RecordCount - 1
@@ -1051,6 +1055,9 @@ Partial Friend Class VidalOrdonnanceIntegre
             Else
                 If Not RsSpec Is Nothing Then
                     RsSpec.Close()
+                End If
+                If Not RsSpecDCI Is Nothing Then
+                    RsSpecDCI.Close()
                 End If
             End If
 
