@@ -334,13 +334,14 @@ Partial Friend Class VidalOrdonnanceIntegre
 					If RSMedicament.Fields("fRetire").Value Then nomMedoc = "   *** NC *** " & nomMedoc
 					If RSMedicament.Fields("fHopital").Value Then nomMedoc = "   *** HOS ***" & nomMedoc
 
-					If RSMedicament.Fields("fprixucd").Value = 0 Then
+					If RSMedicament.Fields("fprixucd").Value = 0 And Not BBasFrmOrdonnance.MedicamentEtranger(nomMedoc) Then
 						liste.Items.Add(New VB6.ListBoxItem(nomMedoc, RSMedicament.Fields("num").Value))
 					End If
 					RSMedicament.MoveNext()
 				Next
 			End If
 		End If
+		If Not RSMedicament Is Nothing Then RSMedicament.Close()
 
 
 	End Function
@@ -436,6 +437,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 			End If
 
 		End If
+		If Not RSMedicament Is Nothing Then RSMedicament.Close()
 		' Returns the number of entries actually added, after merging and filtering, unlike the
 		' substance search, which returns the raw row count.
 		RechercheMedicamentParIntentionTherapeutique = nbMedoc
