@@ -112,6 +112,7 @@ Partial Friend Class VidalOrdonnanceIntegre
 				End If
 			End If
 		End If
+		If rs IsNot Nothing Then rs.Close()
 		' This returns the number of rows fetched, not the number of items added to the list.
 		RechercheMedicamentParClasse = iRc
 	End Function
