@@ -177,17 +177,19 @@ Partial Class VidalOrdonnanceIntegre
     Public Function getInfosLppNum(NumMed As Integer, ByRef prix As Single, ByRef prixBase As Single, ByRef codeLPP As String) As String Implements Vidal_interface.getInfosLppNum
         Dim Quantite As Integer
 
-        ' NumMed / 10 is a Double, and Convert.ToInt32 rounds to the nearest integer, with ties
-        ' going to the even one. For example, 1234 gives 123, 1235 gives 124 and 1245 gives 124.
-        Dim rs As DAO.Recordset = SqlSelect(db_med, "t4e", "t4e.f0 = " & Convert.ToInt32(NumMed / 10))
+        ' NumMed \ 10 drops the last digit. For example, 1234 gives 123, 1235 gives 123 and 1245 gives 124.
+        Dim rs As DAO.Recordset = SqlSelect(db_med, "t4e", "t4e.f0 = " & (NumMed \ 10))
         If Not rs.EOF Then
             ' The quantity is fixed at 1 here, so the prices are the per-unit values of t4e.
             Quantite = 1
             prix = VB6.Format(RemplaceNull(rs.Fields("f9").Value, 0) * Quantite, "0.00 €")
             prixBase = VB6.Format(RemplaceNull(rs.Fields("f5").Value, 0) * Quantite, "0.00 €")
             codeLPP = rs.Fields("f4").Value
-            Return rs.Fields("f1").Value
+            Dim libelle As String = rs.Fields("f1").Value
+            rs.Close()
+            Return libelle
         End If
+        rs.Close()
 
         Return ""
     End Function
@@ -204,8 +206,11 @@ Partial Class VidalOrdonnanceIntegre
             prix = VB6.Format(RemplaceNull(rs.Fields("f9").Value, 0) * Quantite, "0.00")
             prixBase = VB6.Format(RemplaceNull(rs.Fields("f5").Value, 0) * Quantite, "0.00")
             codeLPP = videsinull(rs.Fields("f4"))
-            Return videsinull(rs.Fields("t4e.f1"))
+            Dim libelle As String = videsinull(rs.Fields("t4e.f1"))
+            rs.Close()
+            Return libelle
         End If
+        rs.Close()
 
         Return ""
     End Function
@@ -286,7 +291,8 @@ Partial Class VidalOrdonnanceIntegre
         ' column orders.
         If CodeSubstance1 <> CodeSubstance2 Then
             rs = SqlSelect(db_med, "t59", "( f0 = '" & Replace(CodeSubstance1, "'", "''") & "' AND f1 = '" & Replace(CodeSubstance2, "'", "''") & "' ) OR ( f0 = '" & Replace(CodeSubstance2, "'", "''") & "' AND f1 = '" & Replace(CodeSubstance1, "'", "''") & "' )")
-            CompareSubstance = (rs.RecordCount = 1)
+            CompareSubstance = (rs.RecordCount > 0)
+            rs.Close()
         End If
     End Function
     ''' <summary>
@@ -307,6 +313,7 @@ Partial Class VidalOrdonnanceIntegre
             ' Any t57 row linking the two classes, in either column order, counts as a match.
             rs = SqlSelect(db_med, "t57", "( f0 = " & NumClasse1 & " and f1 = " & NumClasse2 & " ) or ( f0 = " & NumClasse2 & " and f1 = " & NumClasse1 & " )")
             CompareClasseAllergie = (rs.RecordCount > 0)
+            rs.Close()
         End If
     End Function
 
