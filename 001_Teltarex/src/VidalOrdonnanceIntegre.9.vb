@@ -25,6 +25,7 @@ Partial Friend Class VidalOrdonnanceIntegre
                         ' returns the same rows on every pass of the substance loop. rProduit is
                         ' reused here because the t00 rows are no longer needed once the first one
                         ' gave the product code.
+                        rProduit.Close()
                         rProduit = BasSQL.SqlSelect(BasCommun.db_med, "t5i", "f1 = '" & Replace(patient.UvAllergieEcran(NumUvAllergie).CodeClasse, "'", "''") & "'", "", "", "", "", 0, False)
                         For NumClasseAllergie = 0 To rProduit.RecordCount - 1
                             If AjouteClasseAllergieDeSubstance(rProduit.Fields("f0").Value, "Substance: " & patient.UvAllergieEcran(NumUvAllergie).LibelleClasse, 2, patient.NbClasseAllergiePatient, patient.ClasseAllergiePatient) = False Then
@@ -35,7 +36,9 @@ Partial Friend Class VidalOrdonnanceIntegre
                     End If
                     rsubstance.MoveNext()
                 Next
+                rsubstance.Close()
             End If
+            rProduit.Close()
         Next
         For NumUvAllergie = 0 To patient.NbMedicamentAllergieEcran - 1
             ' For a drug allergy the code is already a product code, so its substances are read
@@ -50,9 +53,11 @@ Partial Friend Class VidalOrdonnanceIntegre
                         End If
                         rProduit.MoveNext()
                     Next
+                    rProduit.Close()
                 End If
                 rsubstance.MoveNext()
             Next
+            rsubstance.Close()
         Next
 
         For NumUvAllergie = 0 To patient.NbSubstanceAllergieEcran - 1
@@ -69,13 +74,14 @@ Partial Friend Class VidalOrdonnanceIntegre
                     End If
                     rProduit.MoveNext()
                 Next
+                rProduit.Close()
 
             End If
         Next
 
         For NumUvAllergie = 0 To patient.NbClasseAllergieEcran - 1
             ' Class allergies are added as they are, with no substance lookup.
-            BBasFrmOrdonnance.AjouteClasseAllergie(patient.ClasseAllergieEcran(NumUvAllergie).NumClasse, patient.ClasseAllergieEcran(NumUvAllergie).LibelleClasse & "Classe: " & patient.ClasseAllergieEcran(NumUvAllergie).LibelleClasse, 0, patient.NbClasseAllergiePatient, patient.ClasseAllergiePatient)
+            BBasFrmOrdonnance.AjouteClasseAllergie(patient.ClasseAllergieEcran(NumUvAllergie).NumClasse, "Classe: " & patient.ClasseAllergieEcran(NumUvAllergie).LibelleClasse, 0, patient.NbClasseAllergiePatient, patient.ClasseAllergiePatient)
         Next
     End Sub
 
@@ -94,6 +100,7 @@ Partial Friend Class VidalOrdonnanceIntegre
             CodeSubstanceReference = rsubstance.Fields("f0").Value
 
         End If
+        rsubstance.Close()
         Return CodeSubstanceReference
     End Function
     ''' <summary>
