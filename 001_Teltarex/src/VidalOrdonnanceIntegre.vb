@@ -205,6 +205,7 @@ next_:
 			Call RechercheHomeopatieParLibelle(SRecherche, "t0I", liste, nbRecord, FlgTriPrix, FlgRechercheSpecialiteHumaineSeulement, listCountMax)
 		End If
 fin:
+		rMoleculeAssociee.Close()
 		System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 	End Sub
 	
@@ -222,6 +223,7 @@ fin:
 			rMoleculeAssociee.MoveNext()
 		Next 
 		
+		rMoleculeAssociee.Close()
 		nbRecord = nbRecord + liste.items.Count
 		'DO NOT CONTINUE TO LOOK IF LISTE IS FULL
 		If FlgAvecHomeo And Not idproduit = 1 Then
@@ -270,6 +272,10 @@ fin:
 		SChamps = "f0,f1,f3,f5"
 		SWhere = "t4E.f4 = '" & lpp & "'"
 		rLpp = SqlSelect(Teltarex.BasCommun.db_med, STable, SWhere, SOrderBy, SChamps)
+		If rLpp.EOF Then
+			rLpp.Close()
+			Exit Function
+		End If
 		
 		STable = "t4k"
 		SChamps = "f0"
@@ -278,7 +284,9 @@ fin:
 		rLl = SqlSelect(Teltarex.BasCommun.db_med, STable, SWhere, SOrderBy, SChamps, bFirstSolo:=True)
 		
 		If rLl.EOF Then
-			rLpp.MoveNext()
+			rLpp.Close()
+			rLl.Close()
+			Exit Function
 		End If
 		
 		STable = "t00"
@@ -294,7 +302,9 @@ fin:
 		rLl = SqlSelect(Teltarex.BasCommun.db_med, STable, SWhere, SOrderBy, SChamps, bFirstSolo:=True)
 		
 		If rLl.EOF Then
-			rLpp.MoveNext()
+			rLpp.Close()
+			rLl.Close()
+			Exit Function
 		End If
 		
 		' The digit 4 is prepended as text and the result converted back to Integer. For example,
@@ -348,10 +358,13 @@ fin:
         reponse = SqlSelect(Teltarex.BasCommun.db_med, "t00", "fd = '" & Replace(cip, "'", "''") & "' OR fr = '" & Replace(cip, "'", "''") & "' OR f4 = '" & Replace(cip, "'", "''") & "'", "", "", "", "", 0, True)
         If reponse.RecordCount = 0 Then
             AjouteJournal("getNumProduitnon trouvé", True)
+            reponse.Close()
             Return 0
         Else
             AjouteJournal("trouvé : " & reponse.Fields("num").Value, True)
-            Return reponse.Fields("num").Value
+            getNumProduitParCIP13 = reponse.Fields("num").Value
+            reponse.Close()
+            Return getNumProduitParCIP13
         End If
     End Function
 
