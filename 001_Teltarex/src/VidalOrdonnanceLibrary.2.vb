@@ -64,7 +64,7 @@ Partial Friend Class VidalOrdonnanceLibrary
 				' above 0.
 				If FlgTriPrix And oPack.UcdPrice > 0 Then sSavInvers = sSavInvers & " ( " & VB6.Format(oPack.UcdPrice, "0.0000") & " € "
 				If oPack.RefundingRateValue.Length > 0 Then sSavInvers = sSavInvers & "- " & oPack.RefundingRateValue
-				sSavInvers = sSavInvers & " )"
+				If FlgTriPrix And oPack.UcdPrice > 0 Then sSavInvers = sSavInvers & " )"
 				' In dev mode the pack id and CIP13 are added to help trace entries.
 				If Teleservices.fonctionsCommunes.FlgDev Then
 					sSavInvers = sSavInvers & " ( " & oPack.Id & " ) (CIP=" & oPack.Cip13 & ")"
