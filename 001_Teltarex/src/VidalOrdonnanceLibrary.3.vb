@@ -84,6 +84,7 @@ Partial Class VidalOrdonnanceLibrary
 					Medicament.FlgValide = True
 					bResult = True
 				End If
+				rs.Close()
 				Return bResult
 			End If
 
@@ -247,6 +248,7 @@ Partial Class VidalOrdonnanceLibrary
 			Medicament.NumRelationBiosimilaire = getInfosBiosimilaires(Medicament)
 			bResult = True
 		Catch ex As Exception
+			ZenveLio.interface_entree_generale_librairie.Log(ex.Message)
 			Teleservices.fonctionsCommunes.StopDev("")
 		End Try
 		Return bResult
