@@ -26,10 +26,10 @@ Partial Class VidalOrdonnanceLibrary
             ' the code "51234" gives pack 1234. CInt raises an exception if the remainder is not
             ' numeric.
             Dim package = vidal.vapi.GetService(Of DorroRo.Services.PackService).SearchById(CInt(Mid(patient.UvAllergieEcran(i).CodeClasse, 2)))
-            ' A missing pack or molecule list ends the whole sub. The remaining entries and the
-            ' later lists are then left unprocessed.
+            ' A missing pack skips only its own entry. A missing molecule list ends the whole sub,
+            ' and the remaining entries and the later lists are then left unprocessed.
             If package Is Nothing Then
-                Exit Sub
+                Continue For
             End If
             Dim molecules = vidal.vapi.GetService(Of DorroRo.Services.MoleculeService).SearchByProductId(package.ProductId)
             If molecules Is Nothing Then
@@ -98,6 +98,9 @@ Partial Class VidalOrdonnanceLibrary
         Dim list As New List(Of Integer)
         list.Add(NumClasse)
         Dim allergy = vidal.vapi.GetService(Of DorroRo.Services.AdministrationRouteService).SearchByIds(list)
+        If allergy Is Nothing OrElse allergy.Count = 0 Then
+            Return ""
+        End If
         Return allergy(0).Name
     End Function
     Public Function getLibelleClasse(ByVal numClasse As Integer, ByVal flgPasEnr As Boolean) As String Implements Vidal_interface.getLibelleClasse
@@ -265,6 +268,10 @@ Partial Class VidalOrdonnanceLibrary
         prix = package.UcdPrice
         prixBase = package.RefundingBase
         Dim lppr = vidal.vapi.GetService(Of DorroRo.Services.LpprService).SearchByPackId(NumMed)
+        If lppr Is Nothing OrElse lppr.Count = 0 Then
+            codeLPP = ""
+            Return ""
+        End If
         codeLPP = lppr(0).Code
         Return lppr(0).Name
     End Function
@@ -337,9 +344,9 @@ Partial Class VidalOrdonnanceLibrary
         Dim precautionEPPCoupleList = vidal.vapi.GetService(Of DorroRo.Services.PrecautionService).SearchByProductIdsAndEpp(nummedocs, patient.DateNaissance, CInt(patient.Poids), typeAllaitement, CInt(patient.Amenorrhee), patient.ClairanceCreatinine, IIf(patient.sexe = 1, DorroRo.Domain.Gender.Male, DorroRo.Domain.Gender.Female))
         If Not precautionEPPCoupleList Is Nothing Then
             For Each couple In precautionEPPCoupleList.PrecautionEppCouples
-                ' The relational tests bind tighter than Xor, so this is (Epp is not IrcClearance)
-                ' Xor (ClairanceCreatinine > 0).
-                If couple.Epp <> DorroRo.Domain.Epp.IrcClearance Xor patient.ClairanceCreatinine > 0 Then
+                ' Precautions other than IrcClearance are always kept; IrcClearance ones only when
+                ' the creatinine clearance is known.
+                If couple.Epp <> DorroRo.Domain.Epp.IrcClearance OrElse patient.ClairanceCreatinine > 0 Then
                     Nb = Nb + 1
                     libelle = libelle & Medicament.LibelleTraitement & " <=> " & couple.Precaution.Name
                     libelle = libelle & vbCrLf
