@@ -319,10 +319,12 @@ Partial Class VidalOrdonnanceLibrary
 
             produit = vidal.vapi.GetService(Of ProductService)().SearchById(NumMed)
             _ucdList = vidal.vapi.GetService(Of UcdService)().SearchByProductId(NumMed)
+            If _ucdList Is Nothing OrElse _ucdList.Count = 0 Then Return ""
             _ucd = _ucdList(0)
             _cnSynonymList = vidal.vapi.GetService(Of CommonNameGroupService)().SearchByProductId(produit.Id)
 
             Dim _packList As DorroRo.Domain.PackList = vidal.vapi.GetService(Of PackService)().SearchByUcdId(_ucd.Id)
+            If _packList Is Nothing OrElse _packList.Count = 0 Then Return ""
             pp = _packList(0)
 
             Return pp.id
@@ -436,11 +438,12 @@ Partial Class VidalOrdonnanceLibrary
         Dim _ucdList As UcdList
 
         _ucdList = vidal.vapi.GetService(Of UcdService)().SearchByProductId(numMed)
-        If _ucdList Is Nothing Then
+        If _ucdList Is Nothing OrElse _ucdList.Count = 0 Then
             Return ""
         Else
             Dim _ucd As Ucd = _ucdList(0)
             Dim _packList As PackList = vidal.vapi.GetService(Of PackService)().SearchByUcdId(_ucd.Id)
+            If _packList Is Nothing OrElse _packList.Count = 0 Then Return ""
             Dim pp As Pack = _packList(0)
             Return pp.Cip
         End If
@@ -467,6 +470,7 @@ Partial Class VidalOrdonnanceLibrary
         For Each pass In _result.Result
             idList.Add(pass.Pack.Id)
         Next
+        If idList.Count = 0 Then Return 0
         ppList = vidal.vapi.GetService(Of PackService)().SearchByIds(idList)
 
         ' The product returned is the one of the first pack found.
