@@ -249,10 +249,10 @@ Partial Friend Class VidalOrdonnanceLibrary
     Function getEffetsIndesirablesPourProduits(ByVal numEffetIndesirable As Integer, ByVal NumMed As List(Of Integer)) As List(Of String) Implements Vidal_interface.getEffetsIndesirablesPourProduits
         Dim liste As List(Of String) = New List(Of String)()
 
-        ' New Integer(0) {} has length one, so each array holds a single 0.
-        Dim patientsIds = New Integer(0) {}.ToArray()
-        Dim productsIds = New Integer(0) {}.ToArray()
-        Dim discardedProductsIds = New Integer(0) {}.ToArray()
+        ' New Integer(-1) {} has length zero, so each array is empty.
+        Dim patientsIds = New Integer(-1) {}.ToArray()
+        Dim productsIds = New Integer(-1) {}.ToArray()
+        Dim discardedProductsIds = New Integer(-1) {}.ToArray()
 
         Dim interactionResult As OrderedDrugsSideEffect = vidal.vapi.GetService(Of SideEffectService).SortDrugsBySideEffectFrequency(NumMed.ToArray(), patientsIds, productsIds, discardedProductsIds, numEffetIndesirable)
         If interactionResult Is Nothing Then
