@@ -100,7 +100,7 @@ Partial Friend Class VidalOrdonnanceLibrary
                                 Next
                                 msg += vbCrLf
                                 If Not done Then
-                                    OrdonnanceTraitement.Medicament(numMed).Interaction_Renamed(2) = compteurInteractions
+                                    OrdonnanceTraitement.Medicament(numMed).Interaction_Renamed(2) += 1
                                     OrdonnanceTraitement.Medicament(numMed).LibelleInteraction(2) += msg
                                 End If
                             End If
