@@ -134,9 +134,8 @@ Partial Friend Class VidalOrdonnanceLibrary
             SetItemData(liste, no, CStr(4) & CStr(lp.Id))
         Next
 
-        ' Adds the whole list count, including items already in the list before this call, to
-        ' whatever nbRecord held.
-        nbRecord = nbRecord + liste.items.Count
+        ' Adds the number of products added by this call to whatever nbRecord held.
+        nbRecord = nbRecord + pList.Count
 
     End Sub
 
@@ -275,7 +274,7 @@ Partial Friend Class VidalOrdonnanceLibrary
             SetItemData(liste, no, CStr(3) & CStr(dc.Id))
         Next
 
-        nbRecord = nbRecord + liste.items.Count
+        nbRecord = nbRecord + prpdc.Count
 
     End Sub
 
