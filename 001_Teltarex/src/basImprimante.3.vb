@@ -145,6 +145,7 @@ Partial Module basImprimante
 
             End If
         End If
+        Rstemp.Close()
         Exit Sub
 ' Reached only through a failed EndDoc; Resume Next continues after that line and the routine then
 ' ends normally.
