@@ -123,6 +123,7 @@ Partial Module basImprimante
 				End Try
 			End If
 		End If
+		rs.Close()
 	End Sub
 	Function RechercheNumImprimanteParNom(ByVal nom As String) As Integer
 		
