@@ -34,7 +34,6 @@ Partial Module basImprimante
         Dim o_present As String
         Dim sql As String
 
-        Dim Printer As New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer
         '
         Printer.Font = VB6.FontChangeSize(Printer.Font, 9)
         Printer.Font = VB6.FontChangeBold(Printer.Font, False)
