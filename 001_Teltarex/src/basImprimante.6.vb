@@ -408,6 +408,7 @@ Partial Module basImprimante
                             If imagearenvoyer IsNot Nothing Then
 
                                 graphic.DrawImage(imagearenvoyer, datam, taillequrcode, 80, 80)
+                                imagearenvoyer.Dispose()
 
                             End If
 
@@ -415,8 +416,12 @@ Partial Module basImprimante
                             FormatVertical.FormatFlags = StringFormatFlags.DirectionVertical
 
                             graphic.DrawString("INS à Scanner", drawFont, drawBrush, datam + 82, taillequrcode, FormatVertical)
+                            FormatVertical.Dispose()
 
                         End If
+
+                        drawFont.Dispose()
+                        drawBrush.Dispose()
 
                     End If
                 End If
