@@ -618,6 +618,7 @@ Module basMajVersion
             If NV < Version_soft Then
                 OuvertureBase(db_med, NomCompletBaseDocu, False, False, False, "")
                 AjouteChamp(db_med, "docu_data", "détails", 12, Nothing, Nothing)
+                db_med.Close() : db_med = Nothing
                 ChangementVersion(NomCompletBaseDocu)
                 LectureVersion(NomCompletBaseDocu, NV, NSV, "", Nothing)
             End If
@@ -739,8 +740,9 @@ Module basMajVersion
                 Teleservices.fonctionsCommunes.StopDev("Erreur Uv " & rMed.Fields("num").Value)
             End If
             rMed.MoveNext()
-            If (f.FlgArret.checked) Then Exit Sub
+            If (f.FlgArret.checked) Then Exit For
         Next
+        rMed.Close() : rMed = Nothing
     End Sub
 
     ''' <summary>
@@ -780,9 +782,11 @@ Module basMajVersion
                 BBasFrmOrdonnance.MajOrdoVersion8(rOrdo, (Date.FromOADate(CDate(sDateJour).ToOADate - CDate(rOrdo.Fields("date").Value).ToOADate) < Date.FromOADate(365) Or rOrdo.Fields("num_consult").Value = 0))
                 rOrdo.MoveNext()
             Next
+            rOrdo.Close() : rOrdo = Nothing
             rPres.MoveNext()
             If f.FlgArret Then Exit For
         Next
+        rPres.Close() : rPres = Nothing
         f.FlgArret = False
         f.lmessage.Visible = lmessageVisible
         f.TMessage.Visible = TmessageVisible
@@ -986,11 +990,13 @@ Module basMajVersion
                 If Not basSQL.SqlTestPresenceEnr(db_nom, "med_bis_base", i) Then
                     basSQL.SqlDelete(db_med, "cor", "num = " & i, 0)
                     Dim iNumT00 As Integer = i * 10
-                    ' If agrement cannot be read, the t00 key stays num times ten.
+                    ' cor's agrement is never written above and may be missing, so when it does not
+                    ' give 1 the t00 key is num times ten plus five if that row exists.
                     Try
                         If rMedBis.Fields("agrement").Value = 1 Then iNumT00 = iNumT00 + 5
                     Catch exc As Exception
                     End Try
+                    If iNumT00 = i * 10 AndAlso basSQL.SqlTestPresenceEnr(db_med, "t00", iNumT00 + 5) Then iNumT00 = iNumT00 + 5
                     If basSQL.SqlTestPresenceEnr(db_med, "t00", iNumT00) Then
                         basSQL.SqlDelete(db_med, "t00", "num = " & iNumT00, 0)
                     End If
@@ -1072,6 +1078,7 @@ Module basMajVersion
         ' into the temporary patient base.
         OuvertureBase(db_loc, NomCompletBasePat, False, False, False, "")
         OuvertureTable(db_consult, consult, "consult_data", 0, False, "")
+        IndexEnr(consult, "num")
         OuvertureTable(db_loc, impaye, "impaye_data", 0, False, "")
         OuvertureTable(db_pat, rFse, "fse_data", 0, False, "")
         OuvertureTable(db_pat, rDre, "dre_data", 0, False, "")
@@ -1135,6 +1142,9 @@ erreur:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "transfert_impaye_fse")
         i = Err.Number & " : " & Err.Description & CrLf
         AjouteJournal(i, False)
+        If Not db_pat Is Nothing Then db_pat.Close() : db_pat = Nothing
+        If Not db_loc Is Nothing Then db_loc.Close() : db_loc = Nothing
+        If Not db_consult Is Nothing Then db_consult.Close() : db_consult = Nothing
     End Function
 
     ''' <summary>
@@ -1178,6 +1188,8 @@ erreur:
         MajDateEtHeureJour()
         r.Fields("date").Value = CDate(sDateJourHeure)
         UpdateEnr(r, False)
+        r.Close() : db.Close()
+        r = Nothing : db = Nothing
     End Sub
 
     ''' <summary>
@@ -1306,10 +1318,18 @@ erreur:
             Application.DoEvents()
         End While
         frmvide.TextAvance.Visible = False
+        rConsult.Close() : rConsult = Nothing
+        rtmp.Close() : rtmp = Nothing
+        db_tmp.Close() : db_tmp = Nothing
+        db_loc.Close() : db_loc = Nothing
         Exit Function
 erreur:
         frmvide.TextAvance.Visible = False
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "MajTablesFse")
+        If Not rConsult Is Nothing Then rConsult.Close() : rConsult = Nothing
+        If Not rtmp Is Nothing Then rtmp.Close() : rtmp = Nothing
+        If Not db_tmp Is Nothing Then db_tmp.Close() : db_tmp = Nothing
+        If Not db_loc Is Nothing Then db_loc.Close() : db_loc = Nothing
         Return -1
     End Function
 
@@ -1532,7 +1552,7 @@ erreur:
                     ' A number already written as a replacement in this document is not replaced
                     ' again. With pairs 5 to 9 and 9 to 14, a 5 therefore ends as 9, not 14.
                     If InStr(1, sDocuMajTraite, "¤" & TabNumMediOld(i) & "¤", CompareMethod.Text) = 0 Then
-                        texte_old = DeCompresseChaine(rDocu.Fields("texte").Value)
+                        If Not bChangeCetteDocu Then texte_old = DeCompresseChaine(rDocu.Fields("texte").Value)
                         texte_old = Replace(texte_old, "¤" & TabNumMediOld(i) & "¤", "¤" & TabNumMedi(i) & "¤", 1, -1, CompareMethod.Text)
                         sDocuMajTraite = sDocuMajTraite & "¤" & TabNumMedi(i) & "¤"
                         basSQL.SqlExecute(db_pat, "UPDATE docu_data set texte = '" & basSQL.SqlStr(texte_old) & "' where num = " & rDocu.Fields("num").Value, 0, 0, False)
