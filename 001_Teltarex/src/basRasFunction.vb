@@ -82,12 +82,15 @@ Module basRasFunction
 
         ' RAS reads dwSize from the first element only. The buffer size given is room for 256
         ' entries of that size.
+        For Counter = 0 To RAS_MaxEntryName - 1
+            EntriesPtr(Counter).Initialize()
+        Next
         EntriesPtr(0).dwSize = Len(EntriesPtr(0))
         EntriesSize = (RAS_MaxEntryName * EntriesPtr(0).dwSize)
         RasEnumEntries(vbNullString, vbNullString, EntriesPtr(0), EntriesSize, EntriesNumber)
         ' If the call writes no count, EntriesNumber stays 0 and no names are read.
         For Counter = 0 To (EntriesNumber - 1) Step 1
-            Name = StrConv(Encoding.Unicode.GetString(EntriesPtr(Counter).szEntryName), VbStrConv.None)
+            Name = StrConv(Encoding.Default.GetString(EntriesPtr(Counter).szEntryName), VbStrConv.None)
             ' Names sit in a fixed-size buffer, so the text is cut at the first null character.
             If (InStr(1, Name, vbNullChar, vbTextCompare) > 0) Then
                 Name = Left(Name, InStr(1, Name, vbNullChar, vbTextCompare) - 1)
@@ -150,6 +153,7 @@ Module basRasFunction
         Dim rtn As Integer
         Dim hRasConn As Integer
         Dim DialParams As RASDIALPARAMS
+        DialParams.Initialize()
         With DialParams
             .dwSize = Len(DialParams)
 
@@ -165,6 +169,7 @@ Module basRasFunction
         ' phonebook selects the default one.
         rtn = RasDial(0, vbNullString, DialParams, 0&, 0, hRasConn)
 
+        If rtn <> 0 AndAlso hRasConn <> 0 Then RasHangUp(hRasConn)
         If rtn = 0 Then Dial = hRasConn Else Dial = 0
 
     End Function
@@ -177,6 +182,7 @@ Module basRasFunction
         Dim rtn As Integer
         Dim hRasConn As Integer
         Dim DialParams As RASDIALPARAMS
+        DialParams.Initialize()
         DialParams.dwSize = Len(DialParams)
         lstrcpy(DialParams.szEntryName(0), ConName)
         RasGetEntryDialParams(vbNullString, DialParams, 0)
@@ -184,6 +190,7 @@ Module basRasFunction
         If rtn = 0 Then
             AutoDial = hRasConn
         Else
+            If hRasConn <> 0 Then RasHangUp(hRasConn)
             MsgBox("Erreur n°" & rtn & " : " & GetAPIErrorMessage(rtn) & BasChaine.CrLf & BasChaine.CrLf & "Veuillez vérifier votre connexion Internet " & ConName, MsgBoxStyle.Critical)
             AutoDial = 0
         End If
