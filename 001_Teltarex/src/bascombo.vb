@@ -98,7 +98,7 @@ Module bascombo
 
             ' A For loop that ends without Exit For leaves index at Count, which is how "not
             ' found" shows: with 3 items and no match, index is 3.
-            If index >= cLb.Items.Count Then
+            If isErr Or index >= cLb.Items.Count Then
 
                 If cLb.Items.Count > ListIndexSiPasTrouve Then
                     index = ListIndexSiPasTrouve
@@ -113,7 +113,7 @@ Module bascombo
             cLb.SelectedIndex = index
 
         ElseIf TypeOf c Is ComboBox Then
-            If index >= cCbo.Items.Count Then
+            If isErr Or index >= cCbo.Items.Count Then
 
                 If cCbo.Items.Count > ListIndexSiPasTrouve Then
                     index = ListIndexSiPasTrouve
@@ -659,6 +659,8 @@ Module bascombo
                 SelEnrTb(tbcconsult.Fields("num_medecin").Value, tbMed, 0)
                 ' In VB6.Format, "mm" between day and year means the month.
                 ItemSelect = VB6.Format(tbcconsult.Fields("date").Value, "dd/mm/yy") & " - " + tbMed.Fields("initiale").Value + " - " + Reduc(tbMed.Fields("nom").Value, 0)
+                tbMed.Close()
+                tbMed = Nothing
                 If flg_debug Then ItemSelect = ItemSelect & tbcconsult.Fields("num").Value
                 ' insert dans la liste box a l'endroit de la derniere saisie
                 c.Items.Insert(0, New VB6.ListBoxItem(ItemSelect, CInt(tbcconsult.Fields("num").Value)))
