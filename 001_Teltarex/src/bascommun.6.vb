@@ -127,7 +127,7 @@ Partial Module BasCommun
         NomCompletBaseMedAbstract = RepertoireAltybaseLoocal & "BaseSempAbstract.mdb"
 
         '=== recup nom du repertoire BaseSempDocs ===
-        NomCompletRepertoireBaseSempDocs = RepertoireAltybaseLoocal & "BaseSempDocs\ "
+        NomCompletRepertoireBaseSempDocs = RepertoireAltybaseLoocal & "BaseSempDocs\"
 
         '=== recup nom de la basePoso ===
         NomCompletBasePoso = RepertoireAltybaseLoocal & "BasePoso.mdb"
@@ -254,6 +254,7 @@ Partial Module BasCommun
         If RepertoireAgenda = "" Then
             RepertoireAgenda = RepertoireLoocal & "agenda\"
         End If
+        RepertoireAgenda = AjouteSlashRepertoire(RepertoireAgenda)
 
         Dim Ch_ini = RepertoireAgenda
         ' When agenda.ini exists, the database folder comes from its Serveur/CheminServeur key,
@@ -351,8 +352,8 @@ Partial Module BasCommun
         lg = EcritureFichierIni(sDateJourHeure, "init", "date_der")
 
         ' This runs once, until FlgInitNamePolice is saved. A screen wider than 4/3 (16/9 ≈ 1.78)
-        ' gets bpref(9) False; 4/3 or narrower gets True and a message. Ecran.NamePolice was set
-        ' above from the earlier value and is not recomputed here.
+        ' gets bpref(9) False; 4/3 or narrower gets True and a message. Ecran.NamePolice is then
+        ' set again to match the new value.
         If LecIniBool("init", "FlgInitNamePolice", 0) = 0 Then ' instance de Teltarex rapport de l'ecran
             If Parametres.Ecran.Rapport > 4 / 3 Then
                 bascommun_frm.bpref(9) = False 'Police de charactère vectorielle
@@ -360,6 +361,7 @@ Partial Module BasCommun
                 bascommun_frm.bpref(9) = True 'Police de charactère vectorielle
             End If
             EcritureFichierIni(bascommun_frm.bpref(9), "preference", "pref " & 9)
+            Parametres.Ecran.NamePolice = If(bascommun_frm.bpref(9), "Ms Sans Serif", "Arial")
             EcritureFichierIni(True, "init", "FlgInitNamePolice")
             If bascommun_frm.bpref(9) = True Then
                 vMess = "Par défaut, TELTAREX a sélectionné une Police de Caractères NON Vectorielle" & CrLf & CrLf
