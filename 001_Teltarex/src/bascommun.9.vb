@@ -349,7 +349,8 @@ Module commun_UI
                 If KeyAscii = System.Windows.Forms.Keys.Back Then
                     If tdate.Text <> "" AndAlso tdate.SelectionStart + tdate.SelectionLength > 0 Then
                         ' Mid is 1-based, so this reads the character just left of the selection
-                        ' end, the one Backspace removes. Slashes cannot be erased this way.
+                        ' end, the one Backspace removes. An erased slash sets Bloc_KeyPress, so
+                        ' date_keyup does not add it back.
                         If Mid(tdate.Text, tdate.SelectionStart + tdate.SelectionLength, 1) = "/" Then Bloc_KeyPress = True
                     End If
                 ElseIf KeyAscii = System.Windows.Forms.Keys.Delete Then
@@ -362,6 +363,9 @@ Module commun_UI
                         i = tdate.SelectionStart + 1
                     End If
                     If Mid(tdate.Text, i, 1) = "/" Then Bloc_KeyPress = True
+                    ' The Delete key raises no KeyPress, so code 46 here is a typed period, which
+                    ' is not a digit.
+                    KeyAscii = 0
                 Else
                     ' Only digits are accepted, up to 10 characters: two, slash, two, slash, four.
                     ' The slashes are added by date_keyup, not typed.
