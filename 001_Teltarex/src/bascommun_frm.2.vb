@@ -258,6 +258,7 @@ Partial Module bascommun_frm
                                                 .Font,
                                                 lStringWidth,
                                                 s * Sqrt(nbr), 2, True)
+                        gs.Dispose()
                         On Error GoTo 0
                     Case "TextBox"
                         ' - est-ce un pb avec %16 qui doit rester poli ss serif ?
