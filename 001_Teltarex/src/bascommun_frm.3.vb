@@ -25,9 +25,9 @@ Partial Module bascommun_frm
 			flgcomplet = CBool(t)
 		End If
 
-		' Resizes only when t converts to True and the form is maximized; the form becomes the
+		' Resizes only when t converts to True and the form is in normal state; the form becomes the
 		' control size plus fixed margins.
-		If flgcomplet And f.WindowState = System.Windows.Forms.FormWindowState.Maximized Then
+		If flgcomplet And f.WindowState = System.Windows.Forms.FormWindowState.Normal Then
 			f.Height = c.Height + 27
 			f.Width = c.Width + 10
 		End If
@@ -88,7 +88,7 @@ Partial Module bascommun_frm
 			If u_w = 1400 And u_h = 1050 Then NomEcran = "SXGA+"
 			If u_w = 1600 And u_h = 1200 Then NomEcran = "UXGA"
 			If u_w = 2048 And u_h = 1536 Then NomEcran = "QXGA"
-		ElseIf (_PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / _PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height)) = (16 / 9) Then
+		ElseIf (_PixelsToTwipsX(Screen.PrimaryScreen.Bounds.Width) / _PixelsToTwipsY(Screen.PrimaryScreen.Bounds.Height)) = (16 / 9) Or (u_w = 1366 And u_h = 768) Then
 			DetailsEcran = DetailsEcran & "   Ecran 16:9"
 			If u_w = 1280 And u_h = 720 Then NomEcran = "HD 720"
 			If u_w = 1366 And u_h = 768 Then NomEcran = "HD 768"
@@ -128,11 +128,13 @@ Partial Module bascommun_frm
                 DetailsEcran = DetailsEcran & "   .name = " & .Name & CrLf
                 DetailsEcran = DetailsEcran & CrLf
             End With
-            With VBelse.GetActiveControl()
-                DetailsEcran = DetailsEcran & "Screen.ActiveControl" & CrLf
-                DetailsEcran = DetailsEcran & "   .name = " & .Name & CrLf
-                DetailsEcran = DetailsEcran & CrLf
-            End With
+            If Not (VBelse.GetActiveControl() Is Nothing) Then
+                With VBelse.GetActiveControl()
+                    DetailsEcran = DetailsEcran & "Screen.ActiveControl" & CrLf
+                    DetailsEcran = DetailsEcran & "   .name = " & .Name & CrLf
+                    DetailsEcran = DetailsEcran & CrLf
+                End With
+            End If
         End If
 		If flgcomplet Then
             Return DetailsEcran
