@@ -11,7 +11,7 @@ Partial Module bascommun_frm
         '16/02/2011 Ajout d'un garde fou sur la suppression des enregistrements
         If .efface.Enabled = False Then Exit Sub
         If .ctrl_eff_enr(.n_data) Then
-          If MsgBox("Confirmez-vous la suppression de cet enregistrement ?", vbCritical + vbQuestion + vbYesNo + vbDefaultButton2, "Suppression de résultats") = MsgBoxResult.Yes Then
+          If MsgBox("Confirmez-vous la suppression de cet enregistrement ?", vbCritical + vbYesNo + vbDefaultButton2, "Suppression de résultats") = MsgBoxResult.Yes Then
             If .eff_enr(.n_data) Then
               .cnom.Items.RemoveAt(.cnom.selectedindex)
               .n_data = -1
