@@ -163,6 +163,7 @@ Partial Module bascommun_frm
         ' never runs, and smallestOnFail then returns Nothing.
         For adjustedSize As Single = maxFontSize To minFontSize Step -0.5F
 
+            If testFont IsNot Nothing Then testFont.Dispose()
             testFont = New Font(originalFont.Name, adjustedSize, originalFont.Style)
 
             ' Test the string with the new size 
@@ -182,6 +183,7 @@ Partial Module bascommun_frm
             ' This is the last size tried, which is the smallest one that was too wide.
             Return testFont
         Else
+            If testFont IsNot Nothing Then testFont.Dispose()
             Return originalFont
         End If
 
