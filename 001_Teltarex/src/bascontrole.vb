@@ -257,6 +257,10 @@ Module bascontrole
 
 						'on charge la combo
 						i = ta.Fields("num").Value
+						ta.Close()
+						ta = Nothing
+						ba.Close()
+						ba = Nothing
 						boite_load(Controle, .Tag)
 					End If
 				End If
@@ -288,6 +292,10 @@ Module bascontrole
 					Teleservices.BaseUtil.OuvertureTable(ba, ta, .Tag)
 
 					If BasBase.SelEnrTb(i, ta) Then BasBase.DeleteEnr(ta, i)
+					ta.Close()
+					ta = Nothing
+					ba.Close()
+					ba = Nothing
 					boite_load(Controle, .Tag)
 				End If
 			End If
@@ -446,9 +454,9 @@ Module bascontrole
 							' d/m/a  ou m/d/a  => p = 2  t1 -> "/"  t2 ->"/"
 							' et  testees si la date est mmaaaa ds = aaaa (proposé par default si mmaaaa absent)
 							If t(1) = 2 Or t(1) = 3 Then
-								ds = VB6.Format(Val(Left(ct.Text, t(1) - 1)), "00") & "/"
+								ds = VB6.Format(Val(Left(s, t(1) - 1)), "00") & "/"
 								If t(2) - t(1) = 2 Or t(2) - t(1) = 3 Then
-									ds = ds & VB6.Format(Val(Mid(ct.Text, t(1) + 1, t(2) - t(1) - 1)), "00") & Mid(s, t(2))
+									ds = ds & VB6.Format(Val(Mid(s, t(1) + 1, t(2) - t(1) - 1)), "00") & Mid(s, t(2))
 									If ctrl_sct = False Then ct.Text = ds
 									i = -1
 								End If
