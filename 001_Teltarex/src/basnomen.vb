@@ -497,8 +497,8 @@ Module basnomen
 
         Recherche_qualif = False
 
-        ' The scan starts at slot 1, so the qualifier of slot 0 is never compared.
-        i = 1
+        ' The scan starts at slot 0, so every slot's qualifier is compared.
+        i = 0
         Do
             If Strfse.facfse.prest(i).num_prestation > 0 Then
                 If Strfse.facfse.prest(i).qualifdep = sQualif Then
