@@ -61,10 +61,10 @@ Partial Module basnomen_frm
         ' j pour montant de référence hors dépassement
 
 
-        f.montant(i) = ""
-        f.montant_amo(i) = ""
-        f.montant_rmbt_amo(i) = ""
-        f.montant_rmbt_amc(i) = ""
+        f.montant(i).Text = ""
+        f.montant_amo(i).Text = ""
+        f.montant_rmbt_amo(i).Text = ""
+        f.montant_rmbt_amc(i).Text = ""
 
         Select Case i
             Case 0
