@@ -120,9 +120,9 @@ Partial Module basnomen_frm
                 f.montant(11).text = BasChaine.PrixCadreDroite((facfse.ident.mttotal * 100))
                 f.montant_amo(11).text = BasChaine.PrixCadreDroite((montant_amo * 100))
                 f.montant_rmbt_amo(11).text = BasChaine.PrixCadreDroite((montant_amo * 100))
-                f.montant_rmbt_amc(11).text = BasChaine.PrixCadreDroite((totalcompfac))
+                f.montant_rmbt_amc(11).text = BasChaine.PrixCadreDroite((totalcompfac * 100))
                 If FlgEcranFSE Then
-                    f.montant_depassement(11).text = BasChaine.PrixCadreDroite(((facfse.ident.mttotal * 100) - (montant_amo * 100) - totalcompfac))
+                    f.montant_depassement(11).text = BasChaine.PrixCadreDroite(((facfse.ident.mttotal * 100) - (montant_amo * 100) - (totalcompfac * 100)))
                 Else
                     f.montant_depassement(11).text = BasChaine.PrixCadreDroite(((facfse.ident.mttotal * 100) - (montant_amo * 100)))
                 End If
