@@ -63,10 +63,14 @@ Friend Class clsTSE
         ''   ===========
         Exit Sub
 
-' Any failure, including a failed copy, skips the assignment of NomCompletAppIni, which keeps its
-' previous value.
+' On any failure, including a failed copy, NomCompletAppIni is repointed to the Windows folder only
+' when teltarex.ini is present there; otherwise it keeps its previous value.
 err_Renamed:
         MsgBox(CStr(Err.Number) & " : " & Err.Description, MsgBoxStyle.Critical, "Initialisation TSE")
+        If System.IO.File.Exists(RepertoireWindows & "\teltarex.ini") Then
+            NomCompletAppIni = RepertoireWindows & "\teltarex.ini"
+            BasCommun.NomCompletAppIniOld = RepertoireWindows & "\Copy de teltarex.ini"
+        End If
         Exit Sub
 
     End Sub
