@@ -172,6 +172,8 @@ Partial Module communTeltarex
         SqlUpdate(dbConsult, "consult_data", "where num = " & Numconsult)
 
 Fin:
+        If tbc IsNot Nothing Then tbc.Close()
+        tbc = Nothing
         ' True only when no fault was recorded. The function name is prefixed afterwards, so it
         ' appears once per message.
         CtrlConsultImpaye = serr = ""
@@ -250,10 +252,16 @@ Fin:
 
         ' An empty string means the FSE and DRE linked to the last consultation both exist.
         ctrl_impaye_fse_dre = vfac
-        Exit Function
+        GoTo FinCtrl
 
 ErrParam:
         ctrl_impaye_fse_dre = "Erreur dans les paramètres d'entrées"
+FinCtrl:
+        rImpaye.Close()
+        rFse2.Close()
+        rDRE2.Close()
+        rDreLocal.Close()
+        rConsult.Close()
     End Function
 
 
