@@ -260,8 +260,8 @@ Partial Module communTeltarex
                 Dim num_fse_suppr As Integer = rConsult.Fields("num_fse").Value
                 If num_fse_suppr > 0 Then
                     If MsgBox("Attention, une FSE a été créée ! Voulez-vous la supprimer maintenant ?", vbExclamation Or vbQuestion Or vbYesNo) = vbYes Then
-                        ' Any failure while removing the FSE is ignored, and the consultation is
-                        ' still deleted.
+                        ' If removing the FSE fails, the user is told and the consultation is
+                        ' not deleted.
                         Try
                             Dim optionsSelectionFse = New ZenveLio.structures_publiques_fse.optionsSelectionFseStr
                             optionsSelectionFse.numFse = num_fse_suppr
@@ -269,6 +269,10 @@ Partial Module communTeltarex
                             ZenveLio.structures_publiques_fse.rsfse = ZenveLio.Interface_entree_cps.getFeuillesDeSoins(optionsSelectionFse)
                             ZenveLio.interface_entree_Transmission.supprimerFSE(num_fse_suppr)
                         Catch ex As Exception
+                            MsgBox(ex.Message, vbOKOnly + vbExclamation, "efface_consult")
+                            rConsult.Close()
+                            rConsult = Nothing
+                            Exit Function
                         End Try
 
                     End If
