@@ -280,7 +280,7 @@ Partial Module communTeltarex
         Try
             If Not FieldExist(db_docu, "docu_data", "ePrescription") Then
                 ' The table is closed so the column can be added, then reopened on the num_consult
-                ' index. Any failure is ignored and leaves the column missing.
+                ' index. A failure leaves the column missing; a closed table is then reopened.
                 docu.Close() : docu = Nothing
                 CreerChampBase(db_docu, "docu_data", "ePrescription", DataTypeEnum.dbText, 18)
                 OuvertureTable(db_docu, docu, "docu_data", 0)
@@ -288,7 +288,13 @@ Partial Module communTeltarex
                 docu.MoveFirst()
             End If
         Catch ex As Exception
-
+            Try
+                If docu Is Nothing Then
+                    OuvertureTable(db_docu, docu, "docu_data", 0)
+                    IndexEnr(docu, "num_consult")
+                End If
+            Catch
+            End Try
         End Try
 
         MajTMessage(TMessage, message & " - Mise à jour des bases d'Teltarex (BaseDocu)")
