@@ -243,6 +243,7 @@ Partial Module communTeltarex
                 ' is skipped for this start.
                 Dim okBase As Boolean = OuvertureBase(db, NomcompletBaseKermyse, db_exclusif)
                 If okBase Then
+                    Try
                     ' The other hprim columns are added, and every row is reset, only when
                     ' CheckChamp on "lu" returns non-zero. Each row is marked read and has id,
                     ' criticite, typeCode and commentaires cleared.
@@ -267,7 +268,9 @@ Partial Module communTeltarex
                         End While
                         rsk = Nothing
                     End If
-                    db.Close()
+                    Finally
+                        db.Close()
+                    End Try
                 End If
             End If
 
