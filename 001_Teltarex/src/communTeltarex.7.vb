@@ -31,7 +31,7 @@ Partial Module communTeltarex
 
         End Try
         ' Seek moved the current record, so the table is put back on its first record.
-        docu.MoveFirst()
+        If Not (docu.BOF And docu.EOF) Then docu.MoveFirst()
         BaseUtil.OuvertureTable(db_pat, dessin, "dessin_data")
         BaseUtil.OuvertureTable(db_pat, b_image, "image_data")
         BaseUtil.OuvertureTable(db_pat, impaye, "impaye_data")
@@ -304,6 +304,8 @@ Partial Module communTeltarex
                         Strfse.facfse.ident.mode_desynchro = False
                     End If
                 End If
+                If rsMedecin IsNot Nothing Then rsMedecin.Close()
+                qdMedecin.Close()
             End If
             ' A card read still loads the practitioner, even when a PSC token exists.
             If flgAvecCarteCps Then
