@@ -55,7 +55,7 @@ Partial Module communTeltarex
 
         ' A record can match on the names as read from the card or on the same names passed
         ' through modif_champ_ssv.
-        rec = SqlSelect(db_com, "medecin_base", "where ( nom= '" & SqlStr(Medecin.nom_titulaire) & "' and prenom = '" & SqlStr(Medecin.prenom_titulaire) & "') OR (nom = '" & SqlStr(modif_champ_ssv(Medecin.nom_titulaire)) & "' and prenom = '" & SqlStr(modif_champ_ssv(Medecin.prenom_titulaire)) & "') and (annule = false)")
+        rec = SqlSelect(db_com, "medecin_base", "where (( nom= '" & SqlStr(Medecin.nom_titulaire) & "' and prenom = '" & SqlStr(Medecin.prenom_titulaire) & "') OR (nom = '" & SqlStr(modif_champ_ssv(Medecin.nom_titulaire)) & "' and prenom = '" & SqlStr(modif_champ_ssv(Medecin.prenom_titulaire)) & "')) and (annule = false)")
         If rec.RecordCount > 0 Then
             rec.MoveFirst()
             iNumMed = rec.Fields("num").Value
@@ -82,6 +82,7 @@ Partial Module communTeltarex
                             rec = SqlSelect(db_com, "medecin_base", "where num = " & iNumMed)
                         Else
                             MsgBox("Erreur d'identification du médecin remplacé", MsgBoxStyle.Critical)
+                            rec.Close()
                             Return -1
                         End If
                     End If
@@ -172,6 +173,7 @@ Partial Module communTeltarex
                 Else
                     MsgBox("Le numéro de facturation de votre carte CPS (" & Medecin.Situations(Medecin.NumSituation).num_identification_ps & Medecin.Situations(Medecin.NumSituation).cle_num_identification_ps & ") ne correspond pas à celui paramétré dans teltarex (" & tbMedecin.Fields("NumIdFacture").Value & ")", MsgBoxStyle.Critical)
                 End If
+                rec.Close()
                 Return -1
             End If
             AjouteJournal("Pas de transfert_situation_medecin")
@@ -179,6 +181,7 @@ Partial Module communTeltarex
                 Call SelEnrTb(iNumMed, tbMedecin)
             End If
             Medecin.NumMedecin = iNumMed
+            rec.Close()
             Return iNumMed
         Else
             'le medecin n'est pas titulaire ou remplacant on met quand même la situation à 1 pour Teltarex
@@ -190,9 +193,11 @@ Partial Module communTeltarex
 
         ' Reached only when no practitioner matched; the result is still the 0 set at the start,
         ' as it is after the error handler.
+        rec.Close()
         Exit Function
 gestion_erreur:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "Connexion_PS")
+        Call fermerRecordset(rec)
 
     End Function
     ''' <summary>
@@ -225,6 +230,13 @@ gestion_erreur:
             Medecin.habilitation_signer_lot = .habilitation_signer_lot
         End With
     End Sub
+    Private Sub fermerRecordset(ByVal r As DAO.Recordset)
+        If r Is Nothing Then Exit Sub
+        Try
+            r.Close()
+        Catch
+        End Try
+    End Sub
     Private Function sel_medecin(ByRef r1 As DAO.Recordset) As Boolean
 
         sel_medecin = False
@@ -255,6 +267,7 @@ gestion_erreur:
         Dim dateParcours As String
         Dim indexPraticien As Integer
         Dim promPraticien As optionsPraticien
+        Dim param As Boolean
 
         '02032022 : Renseignements ajoutés pour la récup du praticien dans la BD Medecin si besoin
         infopat = New infoPraticien()
@@ -295,7 +308,6 @@ gestion_erreur:
                 ZenveLio.Interface_entree_cps.maj_praticien_complete(indexPraticien, promPraticien)
                 Dim pRecCompteur As DAO.Recordset
                 Dim i As Integer
-                Dim param As Boolean
                 ' param records that the base was opened here, so only that case closes it again.
                 If db_pat Is Nothing Then
                     param = True
@@ -322,6 +334,7 @@ gestion_erreur:
                         Call SqlUpdate(db_pat, "compteur_ssv", "where num = 101")
                     End If
                 End If
+                pRecCompteur.Close()
                 ' The flag is written last, so an exception before this point leaves it at 0 and
                 ' the update runs again next time.
                 repenreg = Teleservices.declare32.WritePrivateProfileString(texte, "majTeltarexFaite", "1", fisisv32ini)
@@ -334,6 +347,10 @@ gestion_erreur:
             End If
         Catch Ex As Exception
             MsgBox(Ex.Message & vbCrLf & Ex.StackTrace)
+            If param And Not db_pat Is Nothing Then
+                db_pat.Close()
+                db_pat = Nothing
+            End If
         End Try
 
     End Sub
