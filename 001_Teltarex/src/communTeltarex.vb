@@ -160,13 +160,13 @@ Partial Module communTeltarex
     End Function
 
     Public Function ctrl_efface_consult(ByRef n As Integer, Optional ByRef f As Object = Nothing) As Boolean
-        Dim forcer As Boolean, medecinReconnu As Boolean
+        Dim forcer As Boolean, medecinReconnu As Boolean, autorise As Boolean
         Dim num_impaye As Integer
         Dim libelle As String = ""
         Dim rsMedecin As DAO.Recordset = Nothing
         Dim rsConsult As DAO.Recordset = Nothing
 
-        ' On error the message is shown and the function returns whatever value it was last given.
+        ' On error the message is shown and the function returns False.
         On Error GoTo gestion_erreur
 
         If FlgVersionAuxiliaire Then
@@ -198,6 +198,7 @@ Partial Module communTeltarex
         ' current prescriber's national number followed by its key. In network test or DRE
         ' rectification mode it is refused without a message.
         If Medecin.NumMedecin <> rsConsult.Fields("num_medecin").Value Then
+            autorise = ctrl_efface_consult
             ctrl_efface_consult = False
             If Not FlgTestReseau And Not mode_rectifie_dre Then
                 medecinReconnu = False
@@ -206,7 +207,7 @@ Partial Module communTeltarex
                 rsMedecin = SqlSelect(db_com, "medecin_base", "where num = " & Val("" & rsConsult.Fields("num_medecin").Value), "", "", "", "", 0, False)
                 If rsMedecin.RecordCount > 0 AndAlso rsMedecin.Fields("NumIdentification").Value = Medecin.num_identification_national & Medecin.cle_num_identification_national Then
                     medecinReconnu = True
-                    ctrl_efface_consult = True
+                    ctrl_efface_consult = autorise
                 End If
                 rsMedecin.Close()
                 rsMedecin = Nothing
@@ -240,7 +241,10 @@ Partial Module communTeltarex
         Exit Function
 
 gestion_erreur:
+        ctrl_efface_consult = False
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "ctrl_efface_consult")
+        If rsMedecin IsNot Nothing Then rsMedecin.Close()
+        If rsConsult IsNot Nothing Then rsConsult.Close()
     End Function
 
     ''' <summary>
@@ -264,9 +268,9 @@ gestion_erreur:
 
         If Not IsDate(amo_date) Then
             If (Len(s) <= 4) And tbPatient.Fields("num_ss").Value = "" Then
-                maj_amo = 0
+                amo_etat = 0
             Else
-                maj_amo = 1
+                amo_etat = 1
             End If
         Else
             ' Same thresholds as the ALD tool date: 60 days or less ahead gives -2, later gives
@@ -342,7 +346,7 @@ gestion_erreur:
         If amc_etat = 0 And
            (parametresComplementaire.possedeDesDroitsComplementairesADateRefAMCb = True Or
             parametresComplementaire.typeComplementaire <> structures_publiques_cartevitale.typeComplementaireEnum.Aucune Or
-            Trim(parametresComplementaire.parametres.contrat) <> "") Then
+            (parametresComplementaire.parametres IsNot Nothing AndAlso Trim(parametresComplementaire.parametres.contrat) <> "")) Then
             amc_etat = -1
         End If
 
