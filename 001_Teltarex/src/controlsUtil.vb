@@ -123,9 +123,9 @@ Module controlsUtil
             End If
             ' Controls named "x" keep their contents when a section is reset.
             If tag = 0 And ctrls.Item(i).Name <> "x" Then
-                If ctrls.Item(i).GetType.Name = "TextBox" Then
+                If ctrls.Item(i).GetType.Name = "TextBox" Or ctrls.Item(i).GetType.Name = "NumericUpDown" Then
                     ' The selection is dropped before the text is emptied.
-                    If CObj(ctrls.Item(i)).SelectionLength > 0 Then
+                    If ctrls.Item(i).GetType.Name = "TextBox" AndAlso CObj(ctrls.Item(i)).SelectionLength > 0 Then
                         Call deselected_item(ctrls.Item(i), Nothing)
                     End If
                     If ctrls.Item(i).GetType.Name = "TextBox" Then
@@ -171,8 +171,8 @@ Module controlsUtil
                 ctrls.Item(i).Parent.Visible = True
                 ctrls.Item(i).Visible = True
                 If tag = 0 And ctrls.Item(i).Name <> "x" Then
-                    If ctrls.Item(i).GetType.Name = "TextBox" Then
-                        If CObj(ctrls.Item(i)).SelectionLength > 0 Then
+                    If ctrls.Item(i).GetType.Name = "TextBox" Or ctrls.Item(i).GetType.Name = "NumericUpDown" Then
+                        If ctrls.Item(i).GetType.Name = "TextBox" AndAlso CObj(ctrls.Item(i)).SelectionLength > 0 Then
                             Call deselected_item(ctrls.Item(i), Nothing)
                         End If
                         If ctrls.Item(i).GetType.Name = "TextBox" Then
