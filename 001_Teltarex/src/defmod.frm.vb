@@ -167,6 +167,9 @@ Friend Class frmdefmod
         Exit Sub
 
 erreur:
+        flg_selitem_click = False
+        flg_maj_ecran = False
+        ldesti.Visible = True
         MsgBox(Err.Number & " : " & Err.Description, 48, "maj_ecran")
 
     End Sub
