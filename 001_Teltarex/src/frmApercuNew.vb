@@ -85,6 +85,7 @@ Friend Class frmApercuNew
                 .Width = PictureBox.ClientRectangle.Width
                 ' Bitmap.FromFile throws if the template file is missing. Unlike TexteMT, nothing
                 ' checks for the file first.
+                If .Image IsNot Nothing Then .Image.Dispose()
                 .Image = System.Drawing.Bitmap.FromFile(RepertoireServeur & "Modeles\EntentePrealable-1.jpg")
                 .Visible = True
             End With
@@ -132,6 +133,7 @@ Friend Class frmApercuNew
         BaseUtil.OuvertureTable(db_com, rs_regime, "ssv_regime_base", 0, False, "")
 
         libelle_regime = ssv_ecrans.getLibelleCaisse(rs_regime)
+        rs_regime.Close()
 
         texte = UCase(libelle_regime)
         Posl(ev, texte, 150, 66, Flgprinter)
@@ -186,6 +188,7 @@ Friend Class frmApercuNew
 
                 Posl(ev, texte & "   " & nom_med & "   " & ville_med, 10, 96, Flgprinter) ' 60 
             End If
+            rs.Close()
         End If
         Posl(ev, texte, 20, 115, Flgprinter)
 
@@ -208,7 +211,7 @@ Friend Class frmApercuNew
             If rs.RecordCount > 0 Then texte = rs.Fields("nom_med").Value & "  " & rs.Fields("id_med").Value
             rs.Close()
         End If
-        Posl(ev, texte, 10, 96, Flgprinter) ' 130
+        Posl(ev, texte, 10, 130, Flgprinter) ' 130
 
         If Medecin.NumMedecin > 0 Then
             rs = SqlSelect(db_com, "medecin_base", "where num = " & Medecin.NumMedecin, "", "", "", "", 0, False)
@@ -225,6 +228,7 @@ Friend Class frmApercuNew
                     pos += 5
                 Next
             End If
+            rs.Close()
         End If
 
         ' sDateJour without its slashes fills 8 boxes, so 15/03/2024 prints as 15032024.
@@ -240,8 +244,8 @@ Friend Class frmApercuNew
 
     Private Sub BImprime_Click(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles BImprime.Click
         Dim oPrinterSettings As New PrinterSettings
+        PrintDocumentGeneral = New PrintDocument
         If InitPrinter_new(oPrinterSettings, Imprimante) Then
-            PrintDocumentGeneral = New PrintDocument
             PrintDocumentGeneral.PrinterSettings = oPrinterSettings
         End If
         ' True makes the page handler draw on the printer page without loading the template again.
@@ -265,10 +269,11 @@ Friend Class frmApercuNew
         DebutFormActivate(Me)
 
         Dim oPrinterSettings As New PrinterSettings
+        PrintDocumentGeneral = New PrintDocument
         If InitPrinter_new(oPrinterSettings, Imprimante) Then
-            PrintDocumentGeneral = New PrintDocument
             PrintDocumentGeneral.PrinterSettings = oPrinterSettings
         End If
+        PrintDocumentGeneral.PrintController = New PreviewPrintController
         ' Each activation builds a new PrintDocument and runs the page handler in preview mode.
         ' This loads the template into Image1 and sizes the panel.
         flgPrinterClasse = False
@@ -342,6 +347,7 @@ Friend Class frmApercuNew
                     .Left = 0
                     .Height = PictureBox.ClientRectangle.Height
                     .Width = PictureBox.ClientRectangle.Width
+                    If .Image IsNot Nothing Then .Image.Dispose()
                     .Image = System.Drawing.Bitmap.FromFile(RepertoireServeur & "Modeles\MedecinTraitant.jpg")
                     .Visible = True
                 End With
@@ -399,10 +405,10 @@ Friend Class frmApercuNew
                 ville_med = ""
                 m = InStr(texte, CrLf)
                 If m > 0 Then
-                    texte = Strings.Left(rs.Fields("adr_rue").Value, m)
+                    texte = Strings.Left(rs.Fields("adr_rue").Value, m - 1)
                     nom_med = Mid(rs.Fields("adr_rue").Value, m + 2)
                     m = InStr(nom_med, CrLf)
-                    If m > 0 Then ville_med = Mid(nom_med, m + 2) : nom_med = Strings.Left(nom_med, m)
+                    If m > 0 Then ville_med = Mid(nom_med, m + 2) : nom_med = Strings.Left(nom_med, m - 1)
                 End If
                 If rs.Fields("cp").Value <> "" Or rs.Fields("ville").Value <> "" Then
                     ville_med = rs.Fields("cp").Value & " " & rs.Fields("ville").Value
@@ -412,6 +418,7 @@ Friend Class frmApercuNew
                 Posl(ev, ville_med, 56, 114, Flgprinter)
 
             End If
+            rs.Close()
         End If
 
         If Medecin.NumMedecin > 0 Then
@@ -432,6 +439,7 @@ Friend Class frmApercuNew
                     pos += 5
                 Next
             End If
+            rs.Close()
         End If
 
 
@@ -473,7 +481,7 @@ Friend Class frmApercuNew
     ''' </summary>
     Private Function AjoutSaut(ByVal yoff As Short, ByVal nb_saut As Short) As String
         If yoff >= -nb_saut Then
-            AjoutSaut = New String(CrLf, yoff + nb_saut)
+            AjoutSaut = New System.Text.StringBuilder().Insert(0, CrLf, yoff + nb_saut).ToString()
         Else
             AjoutSaut = ""
         End If
