@@ -163,6 +163,7 @@ Partial Friend Class frmEnCours
         ' The page at the scale Mono's printer needs, as clImpressionStandard sets it for the other prints.
         Dim echelle As New clImpressionStandard With {.ev = ev}
         ev.Graphics.DrawString(textToPrint, printFont, printerPen.Brush, 0, 0)
+        printFont.Dispose()
     End Sub
 	
     Private Sub BImprime_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BImprime.Click
@@ -312,8 +313,8 @@ Partial Friend Class frmEnCours
 
         texteEcran = ""
 
-        ' Runs on every activation, so the text is rebuilt and the edit panel is hidden each time
-        ' the form regains focus.
+        ' Runs on every activation, so the text is rebuilt each time the form regains focus. The
+        ' edit panel is hidden unless editing is in progress.
         texteEcran = texteEcran & LibelleTraitement(OrdonnanceTraitement, OrdonnanceEnCours, MedicamentEnCours)
 
         Texte.Font = VB6.FontChangeName(Texte.Font, Parametres.Ecran.NamePoliceChasseFixe)
@@ -323,7 +324,7 @@ Partial Friend Class frmEnCours
         ' Ecris le texte de traitement à l'ecran
         Texte.Text = texteEcran
         ' On rend le cadre du nouveau Nom invisible
-        SModifTraitement.Visible = False
+        If BModifier.Enabled Then SModifTraitement.Visible = False
 
         bascommun_frm.FinFormActivate(Me, False)
 
@@ -382,14 +383,14 @@ Partial Friend Class frmEnCours
             ctl = SModifTraitement
             ' Drags the panel, then clamps its left and top so it stays within the parent's width
             ' and height.
-            x = _PixelsToTwipsX(ctl.Left) - CDbl(MemX) + CDbl(eventArgs.X)
+            x = _PixelsToTwipsX(ctl.Left - CInt(MemX) + eventArgs.X)
             MinParent = 0
             MaxParent = _PixelsToTwipsX(SModifTraitement.Parent.Width) - _PixelsToTwipsX(SModifTraitement.Width)
             If x < MinParent Then x = MinParent
             If x > MaxParent Then x = MaxParent
             ctl.Left = _TwipsToPixelsX(x)
 
-            x = _PixelsToTwipsY(ctl.Top) - CDbl(MemY) + CDbl(eventArgs.Y)
+            x = _PixelsToTwipsY(ctl.Top - CInt(MemY) + eventArgs.Y)
             MinParent = 0
             MaxParent = _PixelsToTwipsY(SModifTraitement.Parent.Height) - _PixelsToTwipsY(SModifTraitement.Height)
             If x < MinParent Then x = MinParent
