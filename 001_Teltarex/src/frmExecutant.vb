@@ -51,6 +51,8 @@ Friend Class frmExecutant
 		Me.Cursor = System.Windows.Forms.Cursors.Arrow
 		Exit Sub
 L0: 
+		labLecture.Visible = False
+		Me.Cursor = System.Windows.Forms.Cursors.Arrow
 		MsgBox(Err.Number & " : " & Err.Description)
 	End Sub
 	
@@ -78,7 +80,7 @@ L0:
 				rs.MoveNext()
 			Loop 
 			
-			ctarif.SelectedIndex = 0
+			If ctarif.Items.Count > 0 Then ctarif.SelectedIndex = 0
 			rs.Close()
 			rs = Nothing
 		End If
