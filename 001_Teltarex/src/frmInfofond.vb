@@ -76,10 +76,10 @@ Friend Class frmInfofond
         lmessage.Refresh()
 
         Dim proc_name As String = System.Diagnostics.Process.GetCurrentProcess.ProcessName
-        If UBound(System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)) > 1 And Not bpref(21) Then ' ATTENTION on vérifie les doublons POUR tous les exe
+        If UBound(System.Diagnostics.Process.GetProcessesByName(System.Diagnostics.Process.GetCurrentProcess.ProcessName)) > 0 And Not bpref(21) Then ' ATTENTION on vérifie les doublons POUR tous les exe
             If MessageBox.Show("D'autres instances de Teltarex sont en cours d'execution, voulez-vous les fermer ?", "", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                 For Each p As System.Diagnostics.Process In System.Diagnostics.Process.GetProcessesByName("Teltarex")
-                    p.Kill()
+                    If p.Id <> System.Diagnostics.Process.GetCurrentProcess.Id Then p.Kill()
                 Next
             Else
                 End
@@ -158,6 +158,7 @@ Friend Class frmInfofond
             Else
                 NumMedecinSaisie = tbMedecin.Fields("num").Value
             End If
+            rs.Close()
         End If
 
         NbMedecinMax = NbMedecinBase()
@@ -262,7 +263,9 @@ Friend Class frmInfofond
         lmessage.Refresh()
 
         Dim appel As String = ""
+        UnRs.Close()
         BaseUtil.OuvertureTable(db_com, UnRs, "version", 0, False, "")
+        UnRs.Close()
         AjouteJournal("APR OuvertureTable(db_com", True)
         If NomExe = "Teltarex" Then
             'charge la carte CPS
@@ -332,7 +335,7 @@ Friend Class frmInfofond
             rsListe = basSQL.SqlSelect(db_com, "medecin_base", "(num mod 100 = 0) and (num >= 100) and (annule = false)", "nom", "", "", "", 0, False)
 
             For i = 0 To rsListe.RecordCount - 1
-                sVerifAnnule = tbMedecin.Fields("num_radiation").Value
+                sVerifAnnule = rsListe.Fields("num_radiation").Value
                 Dim num As Integer = StringUtil.ExtrNum(sVerifAnnule, 0)
 
                 If NomExe <> "Compta" And NomExe <> "Comptabilite" Or num <> 0 Then
@@ -359,6 +362,7 @@ Friend Class frmInfofond
                         cmedecin_fond.Items.Add(New VB6.ListBoxItem("      " & strFamille, rsMed.Fields("num").Value))
                         rsMed.MoveNext()
                     Next
+                    rsMed.Close()
                 End If
                 rsListe.MoveNext()
             Next i
@@ -712,9 +716,9 @@ finCharge:
                         rs.Fields("subPSC").Value = accesPSC.dicAccessTokenPSC.Item("sub")
                         rs.Fields("numidentification").Value = rpps
                         rs.Update(1, False)
-                        rs.Close()
-                        rs = Nothing
                     End If
+                    rs.Close()
+                    rs = Nothing
             End Select
 
         End If
