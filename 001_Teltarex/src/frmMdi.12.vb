@@ -51,6 +51,7 @@ Partial Class FrmMdi
     Private Sub GestionDesMessagesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GestionDesMessagesToolStripMenuItem.Click
         Dim fListe As New frmListeDeTravail
         fListe.ShowDialog()
+        fListe.Dispose()
 
     End Sub
 
