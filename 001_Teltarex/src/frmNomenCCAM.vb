@@ -114,6 +114,7 @@ Partial Class frmNomenCCAM
         Teleservices.BaseUtil.EditEnr(Rs, CShort(1))
         Rs.Fields("nom").Value = Microsoft.VisualBasic.Compatibility.VB6.Format(Nomen.Fields("num").Value)
         Teleservices.BaseUtil.UpdateEnr(Rs, False)
+        Rs.Close()
         ' The selected set's number is read before the screen is reset, so it can be reselected by
         ' item data. If it is not found, n_data becomes 0.
         Cnum = Microsoft.VisualBasic.Compatibility.VB6.GetItemData(Cnom, Cnom.SelectedIndex) 'num de la deuxieme nomen
@@ -331,6 +332,7 @@ Public Sub frmNomenCCAM_FormClosed(ByVal eventSender As System.Object, ByVal eve
             Me.Refresh()
             Sauve_details_Presta(Me.GridCCAM.Row, True, 1)
             maj_ecran_nomen(Me)
+            .Dispose()
         End With
 
 acte_non_choisi:
@@ -414,6 +416,7 @@ acte_non_choisi:
                 SelItem(n_data, frmconsult.cnomenCCAM, -1)
             End If
             flg_modif = False
+            FlgmodifTnom = False
             flg_ajout = False
             maj_enr = True
         End If
