@@ -296,7 +296,7 @@ Friend Class frmPhysiologie
         SavCurseur = Me.Cursor
         Me.Cursor = System.Windows.Forms.Cursors.WaitCursor
         With _cmed_0
-            If KeyCode = System.Windows.Forms.Keys.F5 Then Exit Sub
+            If KeyCode = System.Windows.Forms.Keys.F5 Then Me.Cursor = SavCurseur : Exit Sub
             temp = .Text
             Sav_Pos = .SelectionStart
             Select Case KeyCode
@@ -386,6 +386,8 @@ Friend Class frmPhysiologie
 
 
         End If
+        tb.Close()
+        tb = Nothing
         ' The stored surface area is shown as is; it is recomputed only when a value is edited.
         vSurface.Text = CtrlVar(patient.SurfaceCorporelle, "0.###")
 
@@ -417,13 +419,14 @@ Friend Class frmPhysiologie
                 ' variable numbers 2 to 7, only if var_base marks that variable as followed, and
                 ' dated with the consultation date.
                 If ExtrNum(X, 0) = 0 And Y <> "" Then
-                    SelEnrTb(i + 2, tb, 0, "")
-                    If tb.Fields("suivie").Value Then
+                    If SelEnrTb(i + 2, tb, 0, "") AndAlso tb.Fields("suivie").Value Then
                         enr_variable(calcul_num_var_ext(9, i + 2), calcul_num_doc_ext(21, n_data), tb.Fields("unique").Value, consult.Fields("date").Value, Y)
                     End If
                 End If
             Next i
         End If
+        tb.Close()
+        tb = Nothing
     End Sub
 
     Private Sub frmPhysiologie_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
