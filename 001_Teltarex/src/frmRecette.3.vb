@@ -191,6 +191,7 @@ Partial Friend Class frmrecette
                 ' An unpaid item whose type_origine is not 1 is traced back to the type-1 row
                 ' linked by its num_origine. Only then is a line exported.
                 s = "select * from impaye_data where type_origine=" & 1 & " AND num_recette=" & rsImpaye.Fields("num_origine").Value
+                rsImpaye.Close()
                 rsImpaye = db_pat.OpenRecordset(s, DAO.RecordsetTypeEnum.dbOpenDynaset)
                 If Not rsImpaye.EOF Then
                     rsImpaye.MoveFirst()
@@ -269,11 +270,14 @@ Partial Friend Class frmrecette
                 paramsSauvegardereglementAg2035.AG_LIB = montants.s(1)  'libellé
             End If
             If sauvegarderVersAg2035(paramsSauvegardereglementAg2035, False) = False Then
-
+                MsgBox("Le règlement n'a pas pu être enregistré dans le fichier AG2035.", MsgBoxStyle.Exclamation)
             End If
             rstCOnsult.Close()
             rstCOnsult = Nothing
+        Else
+            rsImpaye.Close()
         End If
+        rsPaie.Close()
 
 
     End Sub
