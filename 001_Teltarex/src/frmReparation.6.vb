@@ -41,7 +41,11 @@ Partial Friend Class frmreparation
         End If
 
         ' In developer mode, nothing is copied once the new table holds more than 10 records.
-        If fonctionsCommunes.FlgDev And tbNew.RecordCount > 10 Then Exit Sub
+        If fonctionsCommunes.FlgDev And tbNew.RecordCount > 10 Then
+            tbOld.Close()
+            tbNew.Close()
+            Exit Sub
+        End If
 
         fonctionsCommunes.InitProgressBar(tbOld.RecordCount, ProgressBar, 0)
         t_table.Text = NomTable
@@ -112,11 +116,11 @@ Partial Friend Class frmreparation
                                 fonctionsCommunes.StopDev(sLog)
                                 tbNew.Fields("num_consult").Value = 0
                             End If
-                            flgext = tbNew.Fields("num_consult").Value = NumSepdemopatient Or NoMatch(tbconsult)
+                            flgext = tbNew.Fields("num_consult").Value = NumSepdemoconsult Or NoMatch(tbconsult)
 
                         Case Else
                             ' Here num_consult 0 counts as a missing consultation.
-                            flgext = tbNew.Fields("num_consult").Value = 0 Or tbNew.Fields("num_consult").Value = NumSepdemopatient Or NoMatch(tbconsult)
+                            flgext = tbNew.Fields("num_consult").Value = 0 Or tbNew.Fields("num_consult").Value = NumSepdemoconsult Or NoMatch(tbconsult)
                     End Select
 
                     If flgext Then
@@ -321,6 +325,9 @@ Partial Friend Class frmreparation
 
         End While
 
+        tbfsedre.Close()
+        tblotfsedre.Close()
+
     End Sub
 #End Region
 
@@ -362,7 +369,7 @@ Partial Friend Class frmreparation
                 End If
 
                 'Sécurité pour virer les dates de dépot corrompu
-                If tbPaiement.Fields("mode").Value = 3 Or tbPaiement.Fields("mode").Value = 1 Or tbPaiement.Fields("mode").Value = 4 Then
+                If sLog = "" AndAlso (tbPaiement.Fields("mode").Value = 3 Or tbPaiement.Fields("mode").Value = 1 Or tbPaiement.Fields("mode").Value = 4) Then
                     sMode = BasChaine.Reduc(tbPaiement.Fields("s"), 0)
 
                     ' sDate keeps only the value from the third call.
