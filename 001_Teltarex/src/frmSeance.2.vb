@@ -138,6 +138,7 @@ Partial Friend Class frmSeance
         Exit Sub
 erreur_:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "lSeances_DblClick")
+        If Not rs Is Nothing Then rs.Close()
     End Sub
 
     Private Sub lSeances_KeyDownEvent(ByVal eventSender As System.Object, ByVal eventArgs As AxMSFlexGridLib.DMSFlexGridEvents_KeyDownEvent) Handles lSeances.KeyDownEvent
@@ -527,7 +528,7 @@ erreur_:
             If VB6.GetItemData(cserie, cserie.SelectedIndex) = 0 Then
                 Call ini_combo_serie(cserie, patient.NumPatient, (CheckAfficheCloture.Checked))
             Else
-                If MsgBox("Voulez-vous vraiment effacer cette série ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical) = MsgBoxResult.Yes Then
+                If MsgBox("Voulez-vous vraiment effacer cette série ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Call Teleservices.BaseUtil.OuvertureTable(db_pat, rs, "serie_data", 0, False, "")
                     Call SelEnrTb(VB6.GetItemData(cserie, cserie.SelectedIndex), rs, 0, "")
                     ' num_consult is read before the series record is deleted, so the linked
