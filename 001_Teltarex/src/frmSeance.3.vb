@@ -83,6 +83,7 @@ Partial Friend Class frmSeance
                     lPreview.Visible = False
                     init_lseances(lSeances, False, False, True, lPreview)
 
+                    rs.Close()
                     ' With the mask ticked, sessions with pointage 'P' are left out of the list.
                     If CheckMaskSeance.Checked Then
                         rs = SqlSelect(db_pat, "seance_data", "where num_serie = " & lNumSerie & " and pointage <> 'P'", "order by date_seance, heure_seance", "", "", "", 0, False)
@@ -138,6 +139,17 @@ Partial Friend Class frmSeance
 
 erreur:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "maj_ecran")
+        FermeRecordset(rs)
+        lSeances.Redraw = True
+        lPreview.Visible = True
+        Cursor.Current = Windows.Forms.Cursors.Default
+        Me.Cursor = Windows.Forms.Cursors.Default
+        flg_maj_ecran = False
+    End Sub
+
+    Private Sub FermeRecordset(ByVal rs As DAO.Recordset)
+        On Error Resume Next
+        If rs IsNot Nothing Then rs.Close()
     End Sub
 
     Public Sub maj_compteurs(ByRef lNumSerie As Integer)
@@ -148,14 +160,17 @@ erreur:
         ' Planned count covers every session of the series, whatever its pointage.
         rs = SqlSelect(db_pat, "seance_data", "where num_serie = " & lNumSerie, "", "COUNT(num)", "", "", 0, False)
         tNbPlanif.Text = rs.Fields(0).Value
+        rs.Close()
 
         ' Counts every non-empty pointage except 'T'; 'T' sessions are counted apart at 148, so
         ' the two totals never overlap.
         rs = SqlSelect(db_pat, "seance_data", "where num_serie = " & lNumSerie & " and pointage <> '' And pointage <> 'T'", "", "COUNT(num)", "", "", 0, False)
         tNbPointe.Text = rs.Fields(0).Value
+        rs.Close()
 
         rs = SqlSelect(db_pat, "seance_data", "where num_serie = " & lNumSerie & " and pointage = 'T'", "", "COUNT(num)", "", "", 0, False)
         tNbTLA.Text = rs.Fields(0).Value
+        rs.Close()
 
     End Sub
 
@@ -222,9 +237,8 @@ erreur:
                                     .date_prescription = tDateP.Text
                                     ' The last character of tNumIdMed is the key and the rest is
                                     ' the number, e.g. "123456789" gives "12345678" and key "9";
-                                    ' the field must hold at least one character, since Left with
-                                    ' length -1 raises an error.
-                                    .num_identification_prescripteur = Microsoft.VisualBasic.Left(tNumIdMed.Text, Len(tNumIdMed.Text) - 1)
+                                    ' an empty field gives an empty number and key.
+                                    .num_identification_prescripteur = Microsoft.VisualBasic.Left(tNumIdMed.Text, Math.Max(Len(tNumIdMed.Text) - 1, 0))
                                     .cle_identification_prescripteur = Microsoft.VisualBasic.Right(tNumIdMed.Text, 1)
                                 End With
 
@@ -294,6 +308,7 @@ erreur:
                                         If rs("cloture").Value = True Then
                                             first_time = False
                                         End If
+                                        rs.Close()
                                         rs = SqlSelect(db_consult, "consult_data", "where num = " & CStr(j), "", "", "", "", 0, False)
                                         If rs.RecordCount > 0 And j > 100 Then
                                             first_time = False
