@@ -275,6 +275,7 @@ L0:
                 ra_seance.MoveFirst()
                 iLInter = 1
                 Do While Not ra_seance.EOF
+                    lNumrdv = 0
                     SqlInit()
                     SqlAjout("PreneurRDV", Medecin.nom & " " & Medecin.prenom)
                     ra_tempo = SqlSelect(db_agenda, "TableUsers", "where Utilisateur = '" & SqlStr(cExecutant) & "'", , , "Utilisateur")
@@ -351,12 +352,16 @@ L0:
 
                     End If
 
-' lNumrdv is recorded for every session, including those that were skipped.
+' lNumrdv is recorded only for sessions that were booked; skipped sessions are left out.
 seq_suivante:
+                    ra_tempo.Close()
                     ra_seance.MoveNext()
-                    lInter(iLInter) = lNumrdv
-                    iLInter = iLInter + 1
+                    If lNumrdv <> 0 Then
+                        lInter(iLInter) = lNumrdv
+                        iLInter = iLInter + 1
+                    End If
                 Loop
+                ReDim Preserve lInter(iLInter - 1)
                 ' Links the booked appointments into a chain in recordset order. For appointments
                 ' 11, 12 and 13, number 12 gets Précédent 11 and Suivant 13. The first keeps
                 ' Précédent 0 and the last keeps Suivant 0 from the write above. A single session
@@ -381,6 +386,7 @@ seq_suivante:
 
 L1:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "Creation_RDV_Agenda")
+        If Not ra_seance Is Nothing Then ra_seance.Close()
 
     End Sub
 
