@@ -138,11 +138,11 @@ Partial Friend Class FrmOrdonnance
                 Next
             End With
 
-            ' A loader thread still running from an earlier activation is aborted before the
+            ' A loader thread still alive from an earlier activation is aborted before the
             ' prescriptions are reset below. The 200 ms pause gives it time to unwind before
             ' OrdonnanceTraitement is replaced.
             If thrChargeOrdo IsNot Nothing Then
-                If thrChargeOrdo.ThreadState = System.Threading.ThreadState.Running Then
+                If thrChargeOrdo.IsAlive Then
                     thrChargeOrdo.Abort()
                     Thread.Sleep(200)
                 End If
