@@ -287,8 +287,7 @@ Partial Friend Class frmconsult
 			For i = 0 To 5
 				tc = StringUtil.Extr(d, 0)
 				If StringUtil.ExtrNum(d, 0) = 0 And tc <> "" Then
-					SelEnrTb(i + 2, tb, 0, "")
-					If tb.Fields("suivie").Value Then
+					If SelEnrTb(i + 2, tb, 0, "") AndAlso tb.Fields("suivie").Value Then
 						enr_variable(calcul_num_var_ext(9, i + 2), calcul_num_doc_ext(21, n_data), CBool(tb.Fields("unique").Value), CDate(consult.Fields("date").Value), tc)
 					End If
 				End If
