@@ -75,12 +75,36 @@ Public Class HandlersBTests
         Assert.That(p.BasesCochees(), [Is].EqualTo("5"), p.Journal())
     End Sub
 
+    ' La consultation séparatrice (1), faite sous une fiche de médecin qui porte le numéro national
+    ' du médecin connecté : son effacement reste refusé.
+    <Test, Order(0)>
+    Public Sub ConsultationSeparatriceNonEffacable()
+        Assert.That(p.EffacementPermis(1), [Is].EqualTo("False"), p.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
 ''' Ce que le Pilote fait sur ces écrans, dans le domaine du programme, sur son fil des fenêtres.
 ''' </summary>
 Partial Public Class Pilote
+
+    ' Un dossier ouvert, rend la réponse de ctrl_efface_consult pour la consultation n, la fiche du
+    ' médecin qui l'a faite portant le numéro national du médecin connecté.
+    Public Function EffacementPermis(ByVal n As Integer) As String
+        CreerPuisRetrouverPatient("EFFACEMENT", "Paul", "01/02/1970", True)
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        RepondreAuxMessages()
+        Return CStr(SurLeFil("contrôle de l'effacement", Function()
+                                                          Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_consult, "consult_data", "where num = " & n)
+                                                          Dim numMed As Integer = CInt(rs.Fields("num_medecin").Value)
+                                                          rs.Close()
+                                                          basSQL.SqlInit()
+                                                          basSQL.SqlAjout("NumIdentification", BasCommun.Medecin.num_identification_national & BasCommun.Medecin.cle_num_identification_national)
+                                                          basSQL.SqlUpdate(BasCommun.db_com, "medecin_base", "where num = " & numMed)
+                                                          Return communTeltarex.ctrl_efface_consult(n)
+                                                      End Function))
+    End Function
 
     ' Rend « nom|prénom|caisse » lus dans la base puis à l'écran rouvert.
     Public Function MedecinEnregistre(ByVal nom As String, ByVal prenom As String, ByVal caisse As String) As String()

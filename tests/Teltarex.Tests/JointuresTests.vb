@@ -176,6 +176,36 @@ Public Class JointuresTests
         Assert.That(File.ReadAllText(Teltarex.BasSysteme.NomCompletJournal), Does.Contain("Erreur d'initialisation du VIDAL"))
     End Sub
 
+    ' Un paragraphe SGML suivi d'un retour à la ligne hors balise : ConvSgmlTxt rend le titre et la
+    ' valeur, et rend la main.
+    <Test>
+    Public Sub TexteSgmlSuiviDUnRetourALaLigneEstConverti()
+        Dim sgml As String = "{P TITRE=""Dose""}2 mg{/P}" & vbCrLf
+        Dim resultat As String = Nothing
+        Dim fil As New Thread(Sub() resultat = Teltarex.BBasFrmOrdonnance.ConvSgmlTxt(sgml))
+        fil.IsBackground = True
+        fil.Start()
+        Dim fini As Boolean = fil.Join(10000)
+        If Not fini Then fil.Abort()
+        Assert.That(fini, [Is].True, "ConvSgmlTxt ne rend pas la main")
+        Assert.That(resultat, [Is].EqualTo("Dose: 2 mg"))
+    End Sub
+
+    ' Le remboursement d'un médicament dont le mode de calcul est 4 (forfait plus pourcentage du prix
+    ' public) : 65 % de 2,18 € plus un forfait nul font 1,42 €, non cent fois plus.
+    <Test>
+    Public Sub RemboursementEnMode4EnPourcentageDuPrixPublic()
+        OuvrirBaseMedicaments()
+        Teltarex.basSQL.SqlInit()
+        Teltarex.basSQL.SqlAjout("f2", "4")
+        Teltarex.basSQL.SqlUpdate(Teltarex.BasCommun.db_med, "t1d", "where f0 = '1'")
+        Dim med As Teltarex.BBasFrmOrdonnance.TypeMedicament = Teltarex.BBasFrmOrdonnance.RazMedicament()
+        med.NumMed = 10010
+        Teltarex.vidal.interface_vidal.MajUvDansMedicament(med, 2)
+        Assert.That(med.ModeCalcul, [Is].EqualTo(4))
+        Assert.That(med.PrixRmbt, [Is].EqualTo(1.42F).Within(0.001F))
+    End Sub
+
     ' La base médicaments du modèle ouverte par VidalOrdonnanceIntegre, l'interface que vidal.testVidal
     ' met en place.
     Private Sub OuvrirBaseMedicaments()

@@ -29,6 +29,20 @@ Public Class OrdonnanceTests
         Assert.That(ecrans.OrdonnanceImprimee("Isidore"), Does.Contain("PARACETAMOL"), ecrans.Journal())
     End Sub
 
+    ' La préférence 65 (contrôle des médicaments et confirmation avant l'impression) : l'ordonnance
+    ' enregistrée, relue avec les mêmes médicaments, s'imprime.
+    <Test>
+    Public Sub OrdonnanceControleeAvantImpressionSImprime()
+        ecrans.Preference(65, True)
+        Try
+            ecrans.Ordonnance("PARA", "2", "3", "5")
+            Assert.That(ecrans.OrdonnanceImprimee("Isidore"), Does.Contain("PARACETAMOL"), ecrans.Journal())
+        Finally
+            ecrans.Preference(65, False)
+            ecrans.Nouvelle()
+        End Try
+    End Sub
+
     ' Deux ordonnances enregistrées, toutes deux dans la liste des anciennes ; la première, choisie
     ' dans la liste, revient à l'écran : c'est elle qu'Imprimer imprime.
     <Test>
@@ -198,6 +212,14 @@ Public Class EcransOrdonnance
     Public Sub BaseDeMedicaments()
         SurOrdonnance(Function(f)
                           CType(Application.OpenForms("frmmenu"), frmmenu).bouton_Click(IdBoutondirect_medi)
+                          Return Nothing
+                      End Function)
+    End Sub
+
+    ' Une préférence de Teltarex (bpref) mise ou ôtée.
+    Public Sub Preference(ByVal numero As Integer, ByVal valeur As Boolean)
+        SurOrdonnance(Function(f)
+                          bpref(numero) = valeur
                           Return Nothing
                       End Function)
     End Sub

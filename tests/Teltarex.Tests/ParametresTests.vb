@@ -73,6 +73,13 @@ Public Class ParametresTests
         Assert.That(p.ImprimanteDuRecu("PDF"), [Is].EqualTo("PDF|PDF"), p.Journal())
     End Sub
 
+    ' Une base illisible (un fichier qui n'est pas une base) donnée à CompacteBase : le compactage
+    ' échoue (message), et le fichier reste en place, intact.
+    <Test>
+    Public Sub CompactageRateGardeLaBase()
+        Assert.That(p.BaseIllisibleApresCompactage(), [Is].EqualTo("pas une base"), p.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -93,6 +100,18 @@ Public Class ProgrammeParametrageTests
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend le contenu d'une base illisible après CompacteBase, "" si elle n'existe plus.
+    Public Function BaseIllisibleApresCompactage() As String
+        RepondreAuxMessages()
+        Dim base As String = Path.Combine(Dossier(), "altybase", "illisible.mdb")
+        File.WriteAllText(base, "pas une base")
+        SurLeFil("compactage", Function()
+                                   BasBase.CompacteBase(base)
+                                   Return Nothing
+                               End Function)
+        Return If(File.Exists(base), File.ReadAllText(base), "")
+    End Function
 
     ' Enregistrer : rend police et taille de [Ordonnance], [Recette], [Courrier] et [etiquette].
     Public Function PolicesEtTaillesDesEtats() As String

@@ -24,9 +24,36 @@ Public Class VariablesTests
         Assert.That(p.Journal(), Does.Not.Contain("introuvable"))
     End Sub
 
+    ' Une variable unique enregistrée deux fois le même jour pour un patient : la seconde valeur
+    ' remplace la première, sans nouvelle ligne.
+    <Test>
+    Public Sub VariableUniqueModifieeLeMemeJour()
+        Assert.That(p.VariableUniqueDeuxFois("71", "74"), [Is].EqualTo("74"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend les valeurs de var_data pour ce patient et cette variable, séparées par « | ».
+    Public Function VariableUniqueDeuxFois(ByVal premier As String, ByVal second As String) As String
+        CreerPuisRetrouverPatient("VARUNIQUE", "Marc", "05/06/1975")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Return SurLeFil("var_data", Function()
+                                        Dim num As Integer = BasCommun.calcul_num_var_ext(9, 2)
+                                        Dim jour As Object = CDate(BasSysteme.sDateJour)
+                                        BasCommun.enr_variable(num, 0, True, jour, premier)
+                                        BasCommun.enr_variable(num, 0, True, jour, second)
+                                        Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_var, "var_data", "num_patient = " & BasCommun.patient.NumPatient & " and num_var = " & num)
+                                        Dim l As New List(Of String)
+                                        Do While Not rs.EOF
+                                            l.Add(CStr(rs.Fields("valeur").Value))
+                                            rs.MoveNext()
+                                        Loop
+                                        rs.Close()
+                                        Return String.Join("|", l)
+                                    End Function)
+    End Function
 
     ' Rend « biologie offerte|générales offertes|générales choisies|Poids et Taille s'ils sont
     ' listés », puis ferme l'écran par Retour.
