@@ -83,7 +83,7 @@ Partial Friend Class frmSeance
                                 ' amount, it is stored as empty, so acte is only filled when it
                                 ' differs from that selection.
                                 renvoi_nom_montant_acte(Val(tampon(6)), ancien_nom_acte, ancien_montant_acte) 'ancien acte
-                                renvoi_nom_montant_acte(Val(CStr(VB6.GetItemData(cnomenclature, cnomenclature.SelectedIndex))), nouveau_nom_acte, nouveau_montant_acte) 'nouvel acte
+                                If cnomenclature.SelectedIndex > -1 Then renvoi_nom_montant_acte(Val(CStr(VB6.GetItemData(cnomenclature, cnomenclature.SelectedIndex))), nouveau_nom_acte, nouveau_montant_acte) 'nouvel acte
                                 If ancien_nom_acte = nouveau_nom_acte And ancien_montant_acte = nouveau_montant_acte Then
                                     ancien_nom_acte = ""
                                     ancien_montant_acte = ""
@@ -226,6 +226,7 @@ Partial Friend Class frmSeance
                         End If
                         If enr_repa = True Then Exit Do
                         enr_repa = True
+                        rst_serie.Close()
                         maj_enr()
                     Else
                         Exit Do
@@ -245,7 +246,10 @@ Partial Friend Class frmSeance
             maj_TP_ecran(frmconsult, False, False)
             ' For codes 6 and 7, erreur is set, so frmfse is never shown and the second
             ' pointe_depointe_consult call at the end is skipped.
-            If rst_consult.Fields("code_consult").Value <> 7 And rst_consult.Fields("code_consult").Value <> 6 Then 'différent des non participants Option 6 et dispensé de PEC 7
+            If rst_consult.RecordCount = 0 Then
+                erreur = -1
+                MsgBox("Veuillez enregistrer à nouveau votre série !", MsgBoxStyle.Exclamation)
+            ElseIf rst_consult.Fields("code_consult").Value <> 7 And rst_consult.Fields("code_consult").Value <> 6 Then 'différent des non participants Option 6 et dispensé de PEC 7
                 pointe_depointe_consult(num_cserie, False)
                 flg_protection = False
                 tampon(0) = flg_protection = False
