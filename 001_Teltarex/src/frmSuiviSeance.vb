@@ -32,9 +32,7 @@ Friend Class frmSuiviSeance
     Public Sub frmSuiviSeance_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 
         bascommun_frm.DebutFormActivate(Me)
-        ' Runs on every activation, so the note box is reloaded from tampon(2) whenever the form
-        ' regains focus.
-        maj_ecran()
+        ' The note box is loaded once in Load, so text typed by the user survives a change of focus.
         bascommun_frm.FinFormActivate(Me, False)
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Arrow
@@ -47,6 +45,7 @@ Friend Class frmSuiviSeance
 		bascommun_frm.DebutFormLoad(Me, False)
 
 		Me.Text = tampon(1)
+		maj_ecran()
 
 		' Option Compare Text makes these matches case-insensitive.
 		Select Case tampon(0)
@@ -82,7 +81,11 @@ Friend Class frmSuiviSeance
 	Private Sub maj_enr()
 
 		If FrCompActe.Visible Then
-			tampon(5) = VB6.GetItemData(Ccomplement, Ccomplement.SelectedIndex)
+			If Ccomplement.SelectedIndex > -1 Then
+				tampon(5) = VB6.GetItemData(Ccomplement, Ccomplement.SelectedIndex)
+			Else
+				tampon(5) = tampon(2)
+			End If
 			If cnomenclature.SelectedIndex > -1 Then
 				tampon(6) = VB6.GetItemData(cnomenclature, cnomenclature.SelectedIndex)
 			Else
