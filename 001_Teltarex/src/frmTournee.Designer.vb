@@ -592,6 +592,7 @@
 		CType(Me.lSeance1, System.ComponentModel.ISupportInitialize).EndInit()
 		CType(Me.DateDeb, System.ComponentModel.ISupportInitialize).EndInit()
 		CType(Me.DateFin, System.ComponentModel.ISupportInitialize).EndInit()
+		Me._x_0.ResumeLayout(False)
 		Me.ResumeLayout(False)
 
 	End Sub
