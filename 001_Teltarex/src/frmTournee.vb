@@ -965,7 +965,7 @@ Affiche_Seances_Error:
 
                             ' This InStr test keeps a patient from being listed twice when several
                             ' of its sessions are flagged.
-                            If InStr(1, sLPatTLA, "¤" & rSeance.Fields("num_patient").Value) = 0 Then
+                            If InStr(1, sLPatTLA & "¤", "¤" & rSeance.Fields("num_patient").Value & "¤") = 0 Then
                                 sLPatTLA = sLPatTLA & "¤"
                                 sLPatTLA = sLPatTLA & rSeance.Fields("num_patient").Value
                             End If
@@ -1187,6 +1187,7 @@ EnrLPatient_Error:
                                     ajoute_seance_fse_pdt(sime, lNumSeancePdt, iPtNumRempl, rSeance)
 
                                 End If
+                                rSeance.Close()
 
                                 rSerieIMp.MoveNext()
 
@@ -1201,10 +1202,14 @@ EnrLPatient_Error:
                 DecompLseance(lNumTournee, NumSeanceTournee)
 
                 ' Second pass: unpointed sessions of the round that belong to a TLA patient. A new
-                ' column opens when the series differs from the previous matching session of that
-                ' patient.
+                ' column opens after the first-pass columns when the series is not yet in that
+                ' patient's row.
                 For i = 1 To UBound(lNumPatTournee)
                     iPtNumPat = 0
+                    Do While iPtNumPat < UBound(lNumPat, 2)
+                        If lNumPat(i, iPtNumPat + 1) = 0 Then Exit Do
+                        iPtNumPat = iPtNumPat + 1
+                    Loop
                     lNumSerie = 0
                     For j = 1 To UBound(NumSeanceTournee)
                         If NumSeanceTournee(j) > 0 Then
@@ -1212,10 +1217,16 @@ EnrLPatient_Error:
                             If rSeance.RecordCount > 0 Then
                                 If lNumPatTournee(i) = rSeance.Fields("num_patient").Value Then
                                     If lNumSerie <> rSeance.Fields("num_serie").Value Then
-                                        iPtNumPat = iPtNumPat + 1
-                                        If iPtNumPat > iPtNumSerie Then iPtNumSerie = iPtNumPat
-                                        ReDim Preserve lNumPat(UBound(lNumPat), iPtNumSerie)
-                                        lNumPat(i, iPtNumPat) = rSeance.Fields("num_serie").Value
+                                        FlgTrouve = False
+                                        For k = 1 To iPtNumPat
+                                            If lNumPat(i, k) = rSeance.Fields("num_serie").Value Then FlgTrouve = True
+                                        Next k
+                                        If Not FlgTrouve Then
+                                            iPtNumPat = iPtNumPat + 1
+                                            If iPtNumPat > iPtNumSerie Then iPtNumSerie = iPtNumPat
+                                            ReDim Preserve lNumPat(UBound(lNumPat), iPtNumSerie)
+                                            lNumPat(i, iPtNumPat) = rSeance.Fields("num_serie").Value
+                                        End If
                                     End If
                                     lNumSerie = rSeance.Fields("num_serie").Value
                                     ajoute_seance_fse_pdt(sime, lNumSeancePdt, iPtNumRempl, rSeance)
@@ -1237,7 +1248,7 @@ EnrLPatient_Error:
                         ' Every collected session is marked temporarily so the query below can
                         ' find, per series, the sessions waiting for an invoice.
                         SqlInit()
-                        SqlAjout("pointage", "'T'", False)
+                        SqlAjout("pointage", "T", False)
                         SqlUpdate(db_pat, "seance_data", "where num = " & lNumSeancePdt(i), 0, False)
                     Next i
 
@@ -1281,7 +1292,7 @@ EnrLPatient_Error:
                             If sime Then
                                 SqlAjout("pointage", "", False)
                             Else
-                                SqlAjout("pointage", "'X'", False)
+                                SqlAjout("pointage", "X", False)
                             End If
                             SqlUpdate(db_pat, "seance_data", "where num = " & lNumSeancePdt(i), 0, False)
                         Next i
@@ -1472,6 +1483,7 @@ frm_prepare_fse_pdt_error:
                         Loop
                     End With
                 End If
+                rConsult.Close()
 
                 If FlgTrouve Then Exit For
 
