@@ -11,6 +11,7 @@ Friend Class frmalerte
     Dim CodeProduitGlobal1 As String
     Dim CodeProduitGlobal2 As String
     Dim IdAbstract As Short
+    Dim AffichageInitialise As Boolean
 	Private Sub BAbstractComplet_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BAbstractComplet.Click
 		' Both products are reloaded with -1 instead of the single IdAbstract shown by the click.
 		vidal.interface_vidal.InitWebBrowser(CodeProduitGlobal1, _WebBrowser_0, -1)
@@ -38,6 +39,7 @@ Friend Class frmalerte
 	Public Sub frmalerte_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
 		Dim NbAbstract As Short
 		Call DebutFormActivate(Me)
+		If Not AffichageInitialise Then
 		
 		Texte.Font = VB6.FontChangeName(Texte.Font, Parametres.Ecran.NamePolice)
 		Texte.Font = VB6.FontChangeBold(Texte.Font, False)
@@ -61,6 +63,7 @@ Friend Class frmalerte
 			' Tag keeps the height in twips so that later clicks can double it with 2 * Tag.
 			.Tag = _PixelsToTwipsY(.Height)
 		End With
+		NbAbstract = 1
 		With _WebBrowser_1
 			.Top = _TwipsToPixelsY(200 + (NbAbstract * (_PixelsToTwipsY(_WebBrowser_0.Height) + 100)))
 			.Left = _TwipsToPixelsX(100)
@@ -68,6 +71,8 @@ Friend Class frmalerte
 			.Height = _TwipsToPixelsY((_PixelsToTwipsY(SSAbstract.Height) - 1200) / 2)
 			.Tag = _PixelsToTwipsY(.Height)
 		End With
+		AffichageInitialise = True
+		End If
 		Call FinFormActivate(Me, False)
 	End Sub
 	
@@ -87,6 +92,7 @@ Friend Class frmalerte
 	End Sub
 	
 	Public Sub frmalerte_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+		AffichageInitialise = False
 		Call FinFormUnload(Me)
 	End Sub
 	
@@ -147,6 +153,7 @@ Friend Class frmalerte
                     vidal.interface_vidal.InitWebBrowser(CodeProduitGlobal2, _WebBrowser_1, IdAbstract)
                     SSAbstract.Visible = True
                     Texte.Visible = False
+                    _WebBrowser_0.Height = _TwipsToPixelsY(CDbl(_WebBrowser_0.Tag))
                     ' A second code that is not six characters long is taken as no second product,
                     ' so the first browser takes the height of both.
                     If Len(CodeProduitGlobal2) <> 6 Then
