@@ -96,9 +96,19 @@ Partial Friend Class frmantecedent
             Dim ligneAffichees As String() = RTrim(txtCtrl.Text).Split(vbCrLf)
             Dim ct As Integer = 0
             Dim idx As Short = 0
+            Dim selDebut As Integer = txtCtrl.SelectionStart
+            Dim selLongueur As Integer = txtCtrl.SelectionLength
+            If (KeyCode = 8 And selLongueur = 0) Then
+                ' Backspace at the start of a line removes the CR and LF just before the cursor.
+                selDebut = selDebut - 2
+                selLongueur = 1
+            ElseIf (KeyCode = 46 And selLongueur = 0) Then
+                ' Delete at the end of a line removes the CR and LF just after the cursor.
+                selLongueur = 1
+            End If
             For k As Integer = 0 To ligneAffichees.Length - 1
-                If (txtCtrl.SelectionStart <= ligneAffichees(k).Length + ct And _
-                    txtCtrl.SelectionStart + txtCtrl.SelectionLength > ligneAffichees(k).Length + ct) Then
+                If (selDebut <= ligneAffichees(k).Length + ct And _
+                    selDebut + selLongueur > ligneAffichees(k).Length + ct) Then
                     If (idx = 0) Then
                         idx = k + 1
                     End If
@@ -106,7 +116,7 @@ Partial Friend Class frmantecedent
                         listeCodesAntecedents(ID).RemoveAt(idx)
                     End If
                 End If
-                ct = ct + ligneAffichees(k).Length
+                ct = ct + ligneAffichees(k).Length + 1
             Next
         End If
 
