@@ -66,8 +66,10 @@ Friend Class frmappareil
 					SqlAjout("mode_traitement", Val(tmode.Text), False)
 					SqlAjout("num_ordre", Val(tnumordre.Text), False)
 					SqlAjout("num_max", Val(tnummax.Text), False)
-					' The date text must parse. CDate raises on empty or unparsable text.
-					SqlAjout("date_install", CDate(tdate.Text), False)
+					' The date is only stored when the text parses. CDate raises on empty or unparsable text.
+					If IsDate(tdate.Text) Then
+						SqlAjout("date_install", CDate(tdate.Text), False)
+					End If
 					i = SqlInsert(db_loc, sTableAppareil, 0)
 					' Item data holds the record number returned by the insert. The detail lookup
 					' and the delete both find the row through it.
@@ -174,21 +176,25 @@ Friend Class frmappareil
 		End If
 	End Sub
 	Private Sub affiche_details(ByRef iNumAppareil As Short) 
-		' A failed seek or field read is skipped, so fields may keep the previous device's values.
+		' A failed seek is skipped, so fields may keep the previous device's values.
 		On Error Resume Next
 		If iNumAppareil >= 0 Then
 			IndexEnr(rAppareil, "num")
 			SeekEnr(rAppareil, "=", iNumAppareil) 
 			If Not NoMatch(rAppareil) Then
-				tpuissance.Text = rAppareil.Fields("puissance").Value 
-				tzone.Text = rAppareil.Fields("zone").Value 
-				tdate.Text = rAppareil.Fields("date_install").Value 
-				tmode.Text = CStr(rAppareil.Fields("mode_traitement").Value) 
-				tnumordre.Text = CStr(rAppareil.Fields("num_ordre").Value) 
-				tnummax.Text = CStr(rAppareil.Fields("num_max").Value) 
+				tpuissance.Text = "" & rAppareil.Fields("puissance").Value 
+				tzone.Text = "" & rAppareil.Fields("zone").Value 
+				tdate.Text = "" & rAppareil.Fields("date_install").Value 
+				tmode.Text = "" & rAppareil.Fields("mode_traitement").Value 
+				tnumordre.Text = "" & rAppareil.Fields("num_ordre").Value 
+				tnummax.Text = "" & rAppareil.Fields("num_max").Value 
 				' The discipline is stored as text. Val turns "007" into 7 for the lookup.
-				SelEnrTb(Val(rAppareil.Fields("discipline").Value), rdiscipline) 
-				cdiscipline.Text = rdiscipline.Fields("nom").Value 
+				cdiscipline.SelectedIndex = -1
+				Err.Clear()
+				SelEnrTb(Val("" & rAppareil.Fields("discipline").Value), rdiscipline) 
+				If Err.Number = 0 Then
+					cdiscipline.Text = "" & rdiscipline.Fields("nom").Value 
+				End If
 			End If
 		End If
 	End Sub
