@@ -120,7 +120,7 @@ Partial Friend Class frmapropos
             lab_version.Text = "Logiciel Teltarex ( " & nom_Version_Teltarex & " )"
         End If
 
-        lab_num_version.Text = "Version logiciel : " & My.Application.Info.Version.Major & "." & Format(My.Application.Info.Version.Minor, "00") & "." & My.Application.Info.Version.Build & "." & My.Application.Info.Version.Revision & ".""  du  " & sDateSoft
+        lab_num_version.Text = "Version logiciel : " & My.Application.Info.Version.Major & "." & Format(My.Application.Info.Version.Minor, "00") & "." & My.Application.Info.Version.Build & "." & My.Application.Info.Version.Revision & "  du  " & sDateSoft
         lab_nom.Text = "Nom : " & nom_serie
         lab_num_serie.Text = "Numéro de série : " & num_serie
 
