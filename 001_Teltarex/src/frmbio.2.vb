@@ -316,6 +316,7 @@ Partial Class frmbio
                 ' Idem - mise en documentaire des biologies saisies en manuel -> sauvegarde de la composition
                 Teleservices.CommunBiologie.sauvegardeBiologie(db_pat, BioTab, nb_var_total, n_data)
             End If
+            Myrs.Close()
         End If
     End Sub
     ''' <summary>
@@ -358,7 +359,7 @@ Partial Class frmbio
                         comp_bio = comp_bio & sep0
 
                         '' Gestion des biologies multiligne.
-                        bMultiLignes.Set(maxBio, (BioTab(p).variable.uniteVariable.Count > 1))
+                        bMultiLignes.Set(p, (BioTab(p).variable.uniteVariable.Count > 1))
                     End If
                 Next
 
