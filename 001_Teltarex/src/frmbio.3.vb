@@ -337,6 +337,7 @@ Partial Friend Class frmbio
                     ' variable (IdExType > 1), it beeps and stops, keeping the entries placed so
                     ' far.
                     For ind3 = idx3 To calcul_index(i)
+                        If ind3 > BioTab.Count - 1 Then Exit For
                         If BioTab(ind3).IdExType > 1 Then
                             sp_beep()
                             Exit Sub
