@@ -25,7 +25,7 @@ Partial Friend Class frmbio
         ' blank field.
         If Me.date_preleve.Text = "01/01/1900" Then Me.date_preleve.Text = ""
         Me.bio_com.Text = Reduc(bio.Fields("bio_com").value, 0)
-        If bio.Fields("composition").value.length = 0 Then
+        If videsinull(bio.Fields("composition")) = "" Then
         End If
         ' An empty composition means the types are loaded from the database and display starts at
         ' the first page. Otherwise the stored composition is decoded.
@@ -184,7 +184,7 @@ Partial Friend Class frmbio
             For i = 0 To BioTab.Count - 1
                 If BioTab(i).num_var_ext > 0 And BioTab(i).IdExType > 0 And BioTab(i).variable.uniteVariable(BioTab(i).indexParcoursLie).numForme > 1 And BioTab(i).Etat <> "R" Then
                     Call SelEnrTb(BioTab(i).IdExType, bio_var, 0)
-                    If bio_var.Fields("suivie").value Then
+                    If bio_var.Fields("suivie").value And Me.date_preleve.Text <> "" Then
                         Call enr_variable(BioTab(i).num_var_ext, calcul_num_doc_ext(13, n_data), bio_var.Fields("unique").value, CDate(Me.date_preleve.Text), BioTab(i).variable.uniteVariable(BioTab(i).indexParcoursLie).valeurVariable)
                     End If
                 End If
@@ -290,12 +290,12 @@ Partial Friend Class frmbio
         Dim i As Short
         Dim j As Integer
         j = 0
-        ' j counts only entries with a type, so entries without a type take no input field.
+        ' Each entry with a type fills the input field at its own position on the page.
         For i = 0 To 32
             Dim iBio As Short = calcul_index(i)
             If iBio < BioTab.Count Then
                 If BioTab(iBio).IdExType > 0 Then
-                    Call setSaisie(j, BioTab(iBio))
+                    Call setSaisie(i, BioTab(iBio))
                     j += 1
                 End If
             End If
