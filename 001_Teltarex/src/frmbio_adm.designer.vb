@@ -567,6 +567,7 @@
         Me.SSFrame1.Controls.Add(_z_10)
         Me.SSFrame1.Controls.Add(_z_9)
         Me.SSFrame1.Controls.Add(_z_8)
+        Me.SSFrame1.ResumeLayout(False)
         Me.ResumeLayout(False)
         Me.PerformLayout()
 
