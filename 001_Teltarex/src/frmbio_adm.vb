@@ -40,7 +40,7 @@ Partial Friend Class frmbio_adm
             SqlAjout("date_preleve", CDate(date_preleve.Text), False)
         Else
             ' An empty sampling date is stored as 1/1/1900. Load shows it again through the
-            ' "dd/mm/yy" format, so the field then reads 01/01/00, not empty.
+            ' "dd/mm/yyyy" format, so the field then reads 01/01/1900, not empty.
             SqlAjout("date_preleve", CDate("1/1/1900"), False)
         End If
         SqlAjout("bio_com", bio_com.Text, False)
@@ -184,8 +184,8 @@ skip:   'un pb dans une version de VB3 on a rustine
         via.Text = Extr(libel, 0)
         date_prescrit.Text = Extr(libel, 0)
 
-        ' The year has two digits here, and CDate interprets it again on save.
-        date_preleve.Text = VB6.Format(bio.Fields("date_preleve").Value, "dd/mm/yy")
+        ' The year has four digits here, so CDate reads back the same date on save.
+        date_preleve.Text = VB6.Format(bio.Fields("date_preleve").Value, "dd/mm/yyyy")
         bio_com.Text = Reduc(bio.Fields("bio_com").Value, 0)
         archive.Text = Reduc(bio.Fields("num").Value, 0)
 
