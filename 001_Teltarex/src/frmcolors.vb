@@ -22,12 +22,12 @@ Friend Class frmcolors
 		
 		bascommun_frm.DebutFormLoad(Me, False)
 		BasSysteme.GetCursorPos(Pos)
-		' Cursor position is in screen pixels; at 96 DPI one pixel is 15 twips, so 100 px gives
-		' 1500.
-		x = Pos.x * VB6.TwipsPerPixelX()
-		y = Pos.y * VB6.TwipsPerPixelY()
-		Me.Top = x
-		Me.Left = y
+		' Cursor position is in screen pixels, the same unit as the form's Top and Left, so it is
+		' used as is.
+		x = Pos.x
+		y = Pos.y
+		Me.Top = y
+		Me.Left = x
 		For I = 0 To 15
 			Picture1.Item(I).BackColor = System.Drawing.ColorTranslator.FromOle(QBColor(I))
 		Next I
