@@ -157,7 +157,7 @@ Partial Friend Class frmcompta
             Montant = 0
             TexteRTF.SelectionLength = 0
             Dim Caisse As String = Med1(0, m)
-            If Caisse <> "" Then
+            If Caisse <> "" And Med1(3, m) = False Then
                 ' The loaded header text already serves a group that starts at m=1. Any group
                 ' starting later gets a fresh copy inserted before it.
                 If m > 1 Then
