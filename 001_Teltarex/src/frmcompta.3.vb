@@ -136,6 +136,7 @@ Partial Friend Class frmcompta
 
                 ' Anomalie #1723
                 Teleservices.BaseUtil.OuvertureTable(db_pat, tb, "serie_data")
+                Try
 
                 ' This branch reads only SelectedIndex, so it reports on one practitioner and
                 ' prints nothing when none is selected.
@@ -149,6 +150,7 @@ Partial Friend Class frmcompta
                     ' Sorting by date keeps each day's sessions together, so the date check below
                     ' prints one heading per day; unsorted rows would repeat headings.
                     tb1 = SqlSelect(db_pat, "seance_data", req, "order by date_seance")
+                    Try
                     If tb1.RecordCount > 0 Then
 
                         SelEnrTb(0, tbMedecin)
@@ -200,8 +202,13 @@ Partial Friend Class frmcompta
 
 
                     End If
-                    tb1.Close()
+                    Finally
+                        tb1.Close()
+                    End Try
                 End If
+                Finally
+                    If tb IsNot Nothing Then tb.Close()
+                End Try
             End If
 
 
