@@ -228,7 +228,7 @@ Partial Friend Class frmcompta
     Public Sub retour_Click(eventSender As Object, eventArgs As EventArgs) Handles retour.Click
         ' When Flg_tiers is set, leaving needs an explicit Yes; the default button is No.
         If Flg_tiers = True Then
-            If MsgBox("Vous n'avez pas validé le pointage des tiers payants" & CrLf & "Confirmez vous la sortie sans pointage ?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo Or MsgBoxStyle.Critical Or MsgBoxStyle.Question, "Pointage des tiers payants") <> MsgBoxResult.Yes Then Exit Sub
+            If MsgBox("Vous n'avez pas validé le pointage des tiers payants" & CrLf & "Confirmez vous la sortie sans pointage ?", MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo Or MsgBoxStyle.Question, "Pointage des tiers payants") <> MsgBoxResult.Yes Then Exit Sub
         End If
         If NumFrmRetour = 1003 Then NumFrmRetour = 299
         appel_frm_menu(NumFrmRetour, False)
