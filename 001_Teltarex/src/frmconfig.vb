@@ -214,14 +214,14 @@ Friend Class frmconfig
 			.X1 = lhauteur0.X2
 			.Y1 = lhauteur0.Y2
 			.X2 = .X1 - maxwidth / 2
-			.Y2 = .Y1 - maxwidth / 2
+			.Y2 = .Y1 - maxwidth
 		End With
 		
 		With lhauteur4
 			.X1 = lhauteur0.X2
 			.Y1 = lhauteur0.Y2
 			.X2 = .X1 + maxwidth / 2
-			.Y2 = .Y1 - maxwidth / 2
+			.Y2 = .Y1 - maxwidth
 		End With
 
 		' The same test decides how the printer combo is filled here and how the chosen printer
