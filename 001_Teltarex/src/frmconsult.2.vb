@@ -179,6 +179,7 @@ Partial Friend Class frmconsult
                                                 payee = True
                                             End If
                                         End If
+                                        SelEnrTb(consult.Fields("num_impaye").Value, impaye, 2, "")
                                 End Select
                             End If
                             If payee Then
@@ -222,21 +223,22 @@ Partial Friend Class frmconsult
                     End If
                 End If
                 'fin 2013
-                rsrecettepatient.Close()
-                rsrecettepatient = Nothing
             End If
             '5.0
             If flg_debug Then
                 lfse.Text = getModeFseEnCours() & " " & lfse.Text
             End If
 
-            impaye.Close()
-            impaye = Nothing
-            recette.Close()
-            recette = Nothing
         Catch ex As Exception
             ' Errors are only logged, so the label may stay partly built.
             AjouteJournal(ex.Message & vbNewLine & ex.StackTrace, True)
+        Finally
+            If rsrecettepatient IsNot Nothing Then rsrecettepatient.Close()
+            rsrecettepatient = Nothing
+            If impaye IsNot Nothing Then impaye.Close()
+            impaye = Nothing
+            If recette IsNot Nothing Then recette.Close()
+            recette = Nothing
         End Try
     End Sub
 
