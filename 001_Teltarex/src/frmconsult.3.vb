@@ -80,6 +80,9 @@ Partial Friend Class frmconsult
 
                 nom_medecin = num_med.Fields("nom").Value + " " + _
                                 num_med.Fields("prenom").Value
+
+                num_med.Close()
+                num_med = Nothing
             End If
 
             post_it.Text = Reduc(tbPatient.Fields("post_it").Value, 0)
