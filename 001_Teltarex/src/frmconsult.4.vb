@@ -108,7 +108,7 @@ Partial Friend Class frmconsult
                 If numer > 0 And flg_protection = 0 Then
 
 
-                    If MsgBox("Attention, une FSE a été créée ! Voulez-vous la remplacer maintenant ?", vbCritical + vbYesNo + vbQuestion) = vbYes Then
+                    If MsgBox("Attention, une FSE a été créée ! Voulez-vous la remplacer maintenant ?", vbCritical + vbYesNo) = vbYes Then
                         ' Any failure while fetching or deleting the old FSE is ignored, and
                         ' saving goes on.
                         Try
