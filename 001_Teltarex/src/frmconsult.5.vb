@@ -87,14 +87,15 @@ Partial Friend Class frmconsult
 				BaseUtil.IndexEnr(consult, "num_patient-date-num")
 				BaseUtil.SeekEnr(consult, ">=", patient.NumPatient, "01/01/1900", 0)
 				
-				' Starts from the patient's oldest consultation and walks forward to the first one
-				' by the current doctor.
-				While consult.Fields("num_medecin").Value <> Medecin.NumMedecin
+				' Starts from the patient's oldest consultation and walks forward, within this
+				' patient, to the test consultation by the current doctor.
+				While Not consult.EOF AndAlso consult.Fields("num_patient").Value = patient.NumPatient AndAlso (consult.Fields("num_medecin").Value <> Medecin.NumMedecin OrElse consult.Fields("num").Value <> num_consult_test)
 					consult.MoveNext()
 				End While
-				AjouteJournalDebug("   --- Supp consult - consult('num')= " & consult.Fields("num").Value & "   - consult('num')= " & consult.Fields("num").Value)
-				' Deletion happens only when the number found differs from num_consult_test.
-				If num_consult_test <> consult.Fields("num").Value Then
+				Dim consult_trouvee As Boolean = Not consult.EOF AndAlso consult.Fields("num_patient").Value = patient.NumPatient
+				If consult_trouvee Then AjouteJournalDebug("   --- Supp consult - consult('num')= " & consult.Fields("num").Value & "   - consult('num')= " & consult.Fields("num").Value)
+				' Deletion happens only when the test consultation was found.
+				If consult_trouvee Then
 					num_consult_test = consult.Fields("num").Value
 					TMessage.Text = "Efface consult n°" & num_consult_test & "  Patient n°" & patient.NumPatient & "  Medecin n°" & Medecin.NumMedecin & "  " & NomCompletBasePat & "..." & duree_ms & " ms"
 					TMessage.Refresh()
@@ -133,13 +134,13 @@ Partial Friend Class frmconsult
 		BaseUtil.EditEnr(tb, 0)
 		
 		AjouteJournalDebug("   --- Commun UpdateEnr - tb(texte)")
-		tb.Fields("nom").Value = tb.Fields("nom").Value + " +"
-		Dim supp_texte As Double = Val(tb.Fields("nom").Value)
-		' The scratch text grows by " +" on every tick. It is emptied only when its leading
-		' numeric value, as read by Val, exceeds 100.
-		If (supp_texte > 100) Then
+		Dim supp_texte As Double = Len(tb.Fields("nom").Value & " +")
+		' The scratch text grows by " +" on every tick. It is emptied first when appending
+		' would make it longer than the field size.
+		If (supp_texte > tb.Fields("nom").Size) Then
 			tb.Fields("nom").Value = ""
 		End If
+		tb.Fields("nom").Value = tb.Fields("nom").Value + " +"
 		
 		AjouteJournalDebug("   --- Commun UpdateEnr - UpdateEnr")
 		BaseUtil.UpdateEnr(tb)
