@@ -52,6 +52,7 @@ Partial Friend Class frmconsult
 				' Each entry reads as date, doctor initials and name. Debug mode appends the visit
 				' number.
 				item_combo = VB6.Format(consult.Fields("date").Value, "dd/mm/yy") & (" - " + tb.Fields("initiale").Value + " - " + Reduc(consult.Fields("nom").Value, 0))
+				tb.Close()
 				If flg_debug Then
 					item_combo = CStr(item_combo & consult.Fields("num").Value)
 				End If
@@ -293,6 +294,7 @@ Partial Friend Class frmconsult
 				End If
 			Next
 		End If
+		tb.Close()
 	End Sub
 
 	''' <summary>
