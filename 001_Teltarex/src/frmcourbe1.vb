@@ -185,6 +185,8 @@ Friend Class frmcourbe1
 
         ' The saved step is read back here so the Axes cycle carries on from it.
         currentAxisStyle = CType(LecIniVal("graphe", "GridStyle", Nothing, Nothing), axisStyle)
+        graph.ChartAreas(0).AxisX.MajorGrid.Enabled = (currentAxisStyle = axisStyle.yAxis OrElse currentAxisStyle = axisStyle.Both)
+        graph.ChartAreas(0).AxisY.MajorGrid.Enabled = (currentAxisStyle = axisStyle.xAxis OrElse currentAxisStyle = axisStyle.Both)
 
         grille.Refresh()
 
