@@ -527,6 +527,7 @@ Friend Class frmcourrier
     End Sub
     Private Sub bouton_doc_precedent_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bouton_doc_precedent.Click
         ' "<" moves one step older, which is a higher index. From -1 it selects index 0.
+        If cnom.SelectedIndex >= cnom.Items.Count - 1 Then Exit Sub
         cnom.SelectedIndex = cnom.SelectedIndex + 1
     End Sub
     Private Sub bouton_doc_suivant_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bouton_doc_suivant.Click
@@ -805,7 +806,8 @@ Friend Class frmcourrier
         Dim eventArgs1 As New System.EventArgs()
         ' dernier_click holds the last template whose number was above 1, which is reselected
         ' before a sent letter is created from it.
-        lmodele.SelectedIndex = dernier_click
+        If dernier_click < lmodele.Items.Count Then lmodele.SelectedIndex = dernier_click
+        If lmodele.SelectedIndex = -1 Then Exit Sub
 
         b_courrier_envoye_Click(b_courrier_envoye, eventArgs1)
 
@@ -980,7 +982,6 @@ Friend Class frmcourrier
         If lcourrier.SelectedIndex > -1 Then
             b_courrier_envoye.Enabled = False
             b_courrier_recu.Enabled = False
-            b_courrier_recu.Enabled = True
         Else
             ' A sent letter needs a rubrique, a recipient and a template. A received one needs a
             ' rubrique and a recipient with no template.
@@ -1381,9 +1382,9 @@ Friend Class frmcourrier
             Else
                 destMssante = rep.mailMsSante
             End If
-            ' The new address is compared with the whole list built so far, so it is skipped only
-            ' when the list holds exactly that single address.
-            If destMssante.Length > 0 And destMssante <> destinataire Then
+            ' The new address is compared with each address in the list built so far, and is
+            ' skipped when it is already there.
+            If destMssante.Length > 0 And Array.IndexOf(destinataire.Split(","c), destMssante) < 0 Then
                 If destinataire.Length > 0 Then destinataire = destinataire & ","
                 destinataire = destinataire & destMssante
             End If
