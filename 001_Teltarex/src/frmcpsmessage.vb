@@ -36,7 +36,7 @@ Partial Friend Class frmcpsmessage
 	End Sub
 
 	Private Sub cregime_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cregime.SelectedIndexChanged
-		If num_regime > 0 Then
+		If num_orga > 0 Then
 			enregistre_Click()
 		End If
 		num_regime = VB6.GetItemData(cregime, cregime.SelectedIndex)
@@ -71,7 +71,8 @@ Partial Friend Class frmcpsmessage
 	Private Sub enregistre_Click1(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles enregistre.Click
 		' Compares against the stored value so an unchanged message issues no UPDATE. This relies
 		' on organisme still sitting on num_orga's record, so it must run before SelEnrTb moves
-		' it.
+		' it. With no fund loaded there is nothing to save.
+		If num_orga <= 0 Then Exit Sub
 		If organisme.Fields("message").Value <> message.Text Then
 			SqlInit()
 			SqlAjout("message", message.Text, False)
@@ -96,6 +97,7 @@ Partial Friend Class frmcpsmessage
 			End If
 			base_r.MoveNext()
 		Loop 
+		base_r.Close()
 		OuvertureTable(db_com, organisme, "ssv_regime_caisse_centre", 0, False, "")
 	End Sub
 
