@@ -84,8 +84,8 @@ Partial Friend Class frmdefFormule
                 If UCase(ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 1)) = "PLAFOND" Then
                     ' The preference default is written into the record, not only into the grid,
                     ' so it stays after Cancel.
-                    ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 3) = CStr(vpref(4))
-                    GridParam.TextMatrix(I, 1) = ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 3)
+                    ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 3) = CStr(LireValeur(CStr(vpref(4))) * 100)
+                    GridParam.TextMatrix(I, 1) = CStr(vpref(4))
                 Else
                     GridParam.TextMatrix(I, 1) = ""
                 End If
@@ -98,12 +98,17 @@ Partial Friend Class frmdefFormule
             If GridParam.TextMatrix(I, 1) <> "" Then
                 ' This reverses the display scaling: 2.5 is saved as 250. Text that Val cannot
                 ' read is saved as 0.
-                ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 3) = CStr(Val(GridParam.TextMatrix(I, 1)) * 100)
+                ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 3) = CStr(LireValeur(GridParam.TextMatrix(I, 1)) * 100)
             Else
                 ssv_ecrans.STS_Resultats_Formules(numFormule).Fields(5 + 4 * I + 3) = ""
             End If
         Next I
     End Sub
+    Private Function LireValeur(ByVal s As String) As Double
+        Dim d As Double
+        If Double.TryParse(s, Globalization.NumberStyles.Float, Globalization.CultureInfo.CurrentCulture, d) Then Return d
+        Return Val(s)
+    End Function
     Public Sub frmdefFormule_Deactivate(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Deactivate
         bascommun_frm.FinFormDeactivate(Me, "")
     End Sub
