@@ -62,7 +62,7 @@ Friend Class frmdefcour
 		' afterwards to reselect the record.
 		n_session = num_liste
 		'UPGRADE_WARNING: Couldn't resolve default property of object c.ItemData(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-		If (Shift And &H4) And c.ItemData(c.ListIndex) < rub.Properties("sep_demo").Value Then
+		If (Shift And &H4) And c.ItemData(c.ListIndex) < t.Properties("sep_demo").Value Then
 			'***************************
 			'* ELEMENT HORS DEMONSTRATION
 			'***************************
@@ -187,10 +187,10 @@ Friend Class frmdefcour
 
 	Private Sub ldesti_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ldesti.SelectedIndexChanged
 		If ldesti.SelectedIndex > -1 Then
-			nom_liste = "ldesti"
 			' Clicking the item that is already selected deselects it. Setting SelectedIndex to -1
 			' raises this event again, and that pass skips the block above.
-			If num_liste <> VB6.GetItemData(ldesti, ldesti.SelectedIndex) Then
+			If nom_liste <> "ldesti" Or num_liste <> VB6.GetItemData(ldesti, ldesti.SelectedIndex) Then
+				nom_liste = "ldesti"
 				num_liste = VB6.GetItemData(ldesti, ldesti.SelectedIndex)
                 BasBase.SelEnrTb(VB6.GetItemData(ldesti, ldesti.SelectedIndex), desti, 0, "")
                 ' Drives the caption of the masque button in maj_boutons_frm.
@@ -226,8 +226,8 @@ Friend Class frmdefcour
 
     Private Sub lmodele_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lmodele.SelectedIndexChanged
 		If lmodele.SelectedIndex > -1 Then
-			nom_liste = "lmodele"
-			If num_liste <> VB6.GetItemData(lmodele, lmodele.SelectedIndex) Then
+			If nom_liste <> "lmodele" Or num_liste <> VB6.GetItemData(lmodele, lmodele.SelectedIndex) Then
+				nom_liste = "lmodele"
 				num_liste = VB6.GetItemData(lmodele, lmodele.SelectedIndex)
                 BasBase.SelEnrTb(VB6.GetItemData(lmodele, lmodele.SelectedIndex), modele, 0, "")
                 flg_masque = modele.Fields("annule").Value
@@ -260,8 +260,8 @@ Friend Class frmdefcour
 
     Public Sub lrubrique_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles lrubrique.SelectedIndexChanged
         If lrubrique.SelectedIndex > -1 Then
-            nom_liste = "lrubrique"
-            If num_liste <> VB6.GetItemData(lrubrique, lrubrique.SelectedIndex) Then
+            If nom_liste <> "lrubrique" Or num_liste <> VB6.GetItemData(lrubrique, lrubrique.SelectedIndex) Then
+                nom_liste = "lrubrique"
                 num_liste = VB6.GetItemData(lrubrique, lrubrique.SelectedIndex)
                 BasBase.SelEnrTb(VB6.GetItemData(lrubrique, lrubrique.SelectedIndex), rub, 0, "")
                 flg_masque = rub.Fields("annule").Value
@@ -292,7 +292,7 @@ Friend Class frmdefcour
     End Sub
 
     Private Sub masque_MouseUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.MouseEventArgs) Handles masque.MouseUp
-        If Not (eventArgs.Button = 1) Then
+        If Not (eventArgs.Button = System.Windows.Forms.MouseButtons.Left) Then
             Exit Sub
         End If
         ' nom_liste names the last list that got a selection.
