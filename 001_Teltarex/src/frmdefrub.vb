@@ -291,9 +291,9 @@ Partial Friend Class frmdefrub
         curseur = System.Windows.Forms.Cursor.Current
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
-        If My.Computer.Keyboard.ShiftKeyDown And VB6.ShiftConstants.CtrlMask Then
+        If My.Computer.Keyboard.CtrlKeyDown Then
 
-        ElseIf (My.Computer.Keyboard.ShiftKeyDown And VB6.ShiftConstants.AltMask) And n_data < rub.Properties("sep_demo").Value Then
+        ElseIf My.Computer.Keyboard.AltKeyDown And n_data < rub.Properties("sep_demo").Value Then
             If MsgBox("Vous allez " & LCase(masque.Text) & " toutes les spécialités livrées avec la démonstration" & CrLf & "Confirmez vous cette modification ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Modification des spécialités") = MsgBoxResult.Yes Then
                 Dim b As Boolean
                 ' Under Option Compare Text this test ignores case, so it matches even after
