@@ -103,10 +103,10 @@ Partial Friend Class frmdefssv
         OuvertureTable(db_com, rs, "ssv_specialite_base")
 		IndexEnr(rs, "nom")
 		Do While Not (rs.EOF)
-			' Records come in name order, so the loop ends at the first record whose num exceeds
-			' 99. Number 0 is never listed.
+			' Records come in name order, so a record whose num exceeds 99 is skipped and the
+			' loop goes on. Number 0 is never listed.
 			If (rs.Fields("num").Value > 99) Then
-				Exit Do
+				' Numbers above 99 are not listed.
 				
 			ElseIf (rs.Fields("num").Value > 0) Then 
 				this.Items.Add(New VB6.ListBoxItem(VB6.Format(rs.Fields("num").Value, "00") & " - " + rs.Fields("nom").Value, rs.Fields("num").Value))
@@ -200,10 +200,12 @@ Partial Friend Class frmdefssv
 
                 Select Case Val(TCodeRegime.Text)
 
-                    ' codedest and codeinfo are never assigned in this routine, so for these
-                    ' regimes both fields are locked and emptied.
+                    ' codedest and codeinfo hold the current values, so for these regimes both
+                    ' fields are locked and keep their content.
                     Case 1, 2, 4, 5, 6, 7, 8, 9, 10, 12, 14, 15, 16, 90, 91, 92, 93, 94, 95, 96
 
+                        codedest = TCodeDestinataire.Text
+                        codeinfo = TCodeinformatique.Text
                         TCodeDestinataire.Enabled = False
                         TCodeinformatique.Enabled = False
                         TCodeDestinataire.Text = codedest
@@ -367,6 +369,7 @@ Partial Friend Class frmdefssv
 		f.fichier = ""
 		f.Timer1.Enabled = True
 		f.ShowDialog()
+		f.Dispose()
 		f = Nothing
 		
 		
