@@ -103,6 +103,10 @@ Partial Friend Class frmdefssv
         End With
 
         rs = accesbd32.bdd.OpenRecordset("select * from TLA where supprime = false order by enteteNumeroFse desc")
+        If Not rs.EOF Then
+            rs.MoveLast()
+            rs.MoveFirst()
+        End If
 
         iRow = 1
         ' One grid row per reader plus the hidden header row.
@@ -119,6 +123,8 @@ Partial Friend Class frmdefssv
             rs.MoveNext()
             iRow += 1
         Loop
+        rs.Close()
+        rs = Nothing
 
     End Sub
 
@@ -341,13 +347,14 @@ Partial Friend Class frmdefssv
                                 If BaseUtil.OuvertureBase(db, RepertoireEtalon & "basecom.mdb", False, False, False, "") Then
                                     sWhere = ""
                                     For iCol = 0 To Me.GridTable.Cols - 1
-                                        If sWhere <> "" Then sWhere = sWhere & " and "
                                         ' Only Text (10), Memo (12) and Boolean (1) columns go
                                         ' into the filter. Text is quoted through SqlStr. Columns
                                         ' of any other type are left out.
                                         If db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 10 Or db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 12 Then
+                                            If sWhere <> "" Then sWhere = sWhere & " and "
                                             sWhere = sWhere & Me.GridTable.get_TextMatrix(0, iCol) & " = '" & SqlStr(Me.GridTable.get_TextMatrix(iRowSel, iCol)) & "'"
                                         ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 1 Then
+                                            If sWhere <> "" Then sWhere = sWhere & " and "
                                             sWhere = sWhere & Me.GridTable.get_TextMatrix(0, iCol) & " = " & CType(Me.GridTable.get_TextMatrix(iRowSel, iCol), Boolean)
                                         Else
                                         End If
@@ -393,7 +400,7 @@ Partial Friend Class frmdefssv
                     Else
                         MsgBox("Table inexistante !", MsgBoxStyle.Exclamation)
                     End If
-                    rsTable.Close()
+                    If Not rsTable Is Nothing Then rsTable.Close()
                     rsTable = Nothing
                 Else
                     MsgBox("Impossible de déterminer le nom de la table à ouvrir !", MsgBoxStyle.Exclamation)
@@ -409,6 +416,12 @@ Partial Friend Class frmdefssv
 GridTable_DblClick_Error:
         Cursor.Current = Cursors.Arrow
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "GridTable_DblClick")
+        If Not rs Is Nothing Then rs.Close()
+        rs = Nothing
+        If Not rsTable Is Nothing Then rsTable.Close()
+        rsTable = Nothing
+        If Not db Is Nothing Then db.Close()
+        db = Nothing
     End Sub
 
     ''' <summary>
@@ -452,7 +465,7 @@ GridTable_DblClick_Error:
                         If rs.Fields(i).Name = "num" And Not bIsPart Then
                         End If
                         If sTableName = "ssv_taux_hors_parcours" And rs.Fields(i).Name = "acte" Then
-                            If TestPasNull(rs.Fields(i)) And rs.Fields(i).Value <> "" Then
+                            If TestPasNull(rs.Fields(i)) AndAlso rs.Fields(i).Value <> "" Then
                                 Grid1.set_TextMatrix(iRow, i, "Table 14.1")
                             Else
                                 Grid1.set_TextMatrix(iRow, i, "")
