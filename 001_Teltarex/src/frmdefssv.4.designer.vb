@@ -565,7 +565,7 @@ Partial Class frmdefssv
     Me._logiciel_1.Size = New System.Drawing.Size(211, 118)
     Me._logiciel_1.TabIndex = 169
     Me._logiciel_1.TabStop = False
-    Me._logiciel_1.Text = "Logiciel n°1"
+    Me._logiciel_1.Text = "Logiciel n°2"
     Me._logiciel_1.Visible = False
     '
     '_nom_1
