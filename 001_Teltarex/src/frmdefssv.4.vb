@@ -108,6 +108,21 @@ Partial Friend Class frmdefssv
 					'UPGRADE_NOTE: L'objet dbs a été supprimé. Cliquez pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6E35BFF6-CD74-4B09-9689-3E1A43DF8969"'
 					dbs = Nothing
 					
+					' The record is deleted from db_com, the working base, as AjouteEnregistrementTable
+					' adds there.
+					If OuvertureTable(db_com, rs, sNomTable, 0, FlgCreation, sNumPassword) Then
+						
+						If SelEnrTb(nuDossier, rs, IdErreurSelEnrTb, "") Then DeleteEnr(rs, nuDossier)
+						
+						rs.Close()
+						rs = Nothing
+						
+						MsgBox("Enregistrement effacé !")
+						
+						AfficheTable(sNomTable, GridTable, FrTable)
+						
+					End If
+					
 				End If
 				
 			End If
@@ -195,6 +210,8 @@ GestError:
 					If rs2.RecordCount > 0 Then
 						
 						rs2.MoveLast()
+						
+						NumDossierModif = rs2.Fields.Item("num").Value
 						
 					End If
 					
