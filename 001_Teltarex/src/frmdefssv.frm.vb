@@ -56,6 +56,7 @@ Partial Friend Class frmdefssv
             BaseUtil.UpdateEnr(regime, False)
 
             BaseUtil.IndexEnr(CaisseCentre, "num_regime-num_caisse-num_centre")
+            BaseUtil.SeekEnr(CaisseCentre, "=", Val(TCodeRegime.Text), Val(TCodeCaisse.Text), Val(TCodeCentre.Text), Nothing, Nothing)
             If Not NoMatch(CaisseCentre) And CCaisse.SelectedIndex = 0 Then
                 MsgBox("Ces codes caisse et centre existent deja dans la base" + CrLf + "Impossible d'ajouter cec nouveaux caisse et centre")
                 CCaisse.SelectedIndex = -1
@@ -68,6 +69,7 @@ Partial Friend Class frmdefssv
                 End If
                 CaisseCentre.Fields.Item("num_regime").Value = Val(TCodeRegime.Text)
                 CaisseCentre.Fields.Item("num_caisse").Value = Val(TCodeCaisse.Text)
+                CaisseCentre.Fields.Item("num_centre").Value = Val(TCodeCentre.Text)
                 CaisseCentre.Fields.Item("num_organisme").Value = Val(TCodeDestinataire.Text)
                 CaisseCentre.Fields.Item("num_informatique").Value = Val(TCodeinformatique.Text)
                 CaisseCentre.Fields.Item("libelle").Value = TNomCaisseCentre.Text
@@ -462,7 +464,7 @@ Partial Friend Class frmdefssv
     Private Sub nuit_av_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles nuit_av.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        prix_keyup(nuit_av, KeyCode, Nothing, "")
+        prix_keydown(nuit_av, KeyCode)
 
     End Sub
 
