@@ -145,7 +145,7 @@ Partial Friend Class frmdefvar
                         For pptint = 0 To liste.Items.Count - 1
                             If Compatibility.VB6.GetItemData(liste, pptint) = ptint Then
                                 liste.SelectedIndex = pptint
-                                mot = liste.Text
+                                mot = liste.GetItemText(liste.Items(pptint))
                                 liste.Items.RemoveAt(pptint)
                                 nint = 0
                                 Do Until nint = liste.Items.Count
@@ -153,7 +153,7 @@ Partial Friend Class frmdefvar
                                     nint = nint + 1
                                 Loop
 
-                                If nint < liste.Items.Count Then
+                                If nint <= liste.Items.Count Then
                                     liste.Items.Insert(nint, mot)
                                     Compatibility.VB6.SetItemData(liste, nint, ptint)
 
@@ -202,11 +202,15 @@ Partial Friend Class frmdefvar
                                         Call BaseUtil.OuvertureTable(db_com, rs, "bio_base", 0, False, "")
                                         Call SelEnrTb(calcul_num_var(ptint), rs, 0, "")
                                         choix(pint).Text = "[" + rs.Fields("nom").Value + "]"
+                                        rs.Close()
+                                        rs = Nothing
                                         choix(pint).Tag = ptint
                                     ElseIf calcul_classe_var(ptint) = 9 Then
                                         Call BaseUtil.OuvertureTable(db_com, rs, "var_base", 0, False, "")
                                         Call SelEnrTb(calcul_num_var(ptint), rs, 0, "")
                                         choix(pint).Text = "[" + rs.Fields("nom").Value + "]"
+                                        rs.Close()
+                                        rs = Nothing
                                         choix(pint).Tag = ptint
                                     Else
                                         Call sp_arret(1, "maj_ecran")
