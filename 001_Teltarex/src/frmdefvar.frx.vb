@@ -118,7 +118,9 @@ Partial Class frmdefvar
             SeekEnr(var_med, "=", False, nom.Text, Nothing, Nothing, Nothing)
             If Not NoMatch(var_med) Then
                 If n_data <> var_med.Fields("num").Value Then
-                    MsgBox("Enregistrement impossible" + CrLf + "Le nom:" + nom.Text + " existe déja", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.Question)
+                    MsgBox("Enregistrement impossible" + CrLf + "Le nom:" + nom.Text + " existe déja", MsgBoxStyle.Critical)
+                    var_med.Close()
+                    var_med = Nothing
                     Exit Sub
                 End If
             End If
@@ -186,7 +188,7 @@ Partial Class frmdefvar
                 End Try
             End If
             If lettre_clef.Visible = True Then var_ext.Fields("lettre_clef").Value = lettre_clef.Text
-            If coef.Visible = True Then var_ext.Fields("coeff").Value = CDec(coef.Text)
+            If coef.Visible = True And coef.Text <> "" Then var_ext.Fields("coeff").Value = CDec(coef.Text)
         End If
 
         Select Case num_type_var
@@ -205,7 +207,7 @@ Partial Class frmdefvar
                 var_ext.Fields("param1").Value = sep0 & VB6.Format(nb_choix, "#") & Lstr
             Case 2, 3
                 var_ext.Fields("param1").Value = sep0 & min.Tag & min.Text & sep0 & max.Tag & max.Text & sep0
-                If calcul.CheckState = -1 Then
+                If calcul.Checked Then
                     For ctr = 10 To 1 Step -1
                         If Not (choix(ctr - 1).Text = "") Then Exit For
                     Next ctr
