@@ -169,7 +169,9 @@ Partial Friend Class frmdefvar1
 			BaseUtil.SeekEnr(ext, "=", False, nom.Text, Nothing, Nothing, Nothing)
 			If Not NoMatch(ext) Then
 				If n_data <> ext.Fields("num").Value Then
-					MsgBox("Enregistrement impossible" & CrLf & "Le nom:" & nom.Text & " existe déja", MsgBoxStyle.Critical + MsgBoxStyle.OkCancel + MsgBoxStyle.ApplicationModal)
+					MsgBox("Enregistrement impossible" & CrLf & "Le nom:" & nom.Text & " existe déja", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly + MsgBoxStyle.ApplicationModal)
+					ext.Close()
+					ext = Nothing
 					Exit Sub
 				End If
 			End If
@@ -509,7 +511,7 @@ Partial Friend Class frmdefvar1
 		Dim Index As Short = choix.GetIndex(eventSender)
 		' A box filled from a reference (Tag not "0") is cleared on the first key, so typed text
 		' never keeps an old reference number.
-		If choix(Index).Tag <> "0" Then
+		If num_type_var <> 4 And choix(Index).Tag <> "0" Then
 			choix(Index).Tag = "0"
 			choix(Index).Text = ""
 		End If
@@ -696,6 +698,11 @@ Partial Friend Class frmdefvar1
 				gestion_arret(Form.ActiveForm.Name, "classe_click", num_classe_var)
 		End Select
 
+		If ext IsNot Nothing Then
+			ext.Close()
+			ext = Nothing
+		End If
+
 		lb_descriptif.Visible = descriptif.Visible
 		lb_nom.Visible = nom.Visible
 		lb_libelle.Visible = libelle.Visible
@@ -864,7 +871,7 @@ Partial Friend Class frmdefvar1
 					k = k + 1
 				Loop
 
-				If k < liste.Items.Count Then
+				If k <= liste.Items.Count Then
 					liste.Items.Insert(k, t)
 					VB6.SetItemData(liste, k, i)
 					liste.SetSelected(k, True)
@@ -899,6 +906,8 @@ Partial Friend Class frmdefvar1
 			If Not NoMatch(ext) Then
 				If n_data <> ext.Fields("num").Value Then
 					MsgBox("Enregistrement impossible" & CrLf & "Le nom:" & nom.Text & " existe déja", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly + MsgBoxStyle.ApplicationModal)
+					ext.Close()
+					ext = Nothing
 					Exit Sub
 				End If
 			End If
@@ -1223,7 +1232,7 @@ Partial Friend Class frmdefvar1
 						For i = 0 To liste.Items.Count - 1
 							If VB6.GetItemData(liste, i) = n Then
 								liste.SelectedIndex = i
-								cmt = liste.Text
+								cmt = liste.GetItemText(liste.Items(i))
 								liste.Items.RemoveAt(i)
 								
 								Dim k0 As Short
@@ -1236,7 +1245,7 @@ Partial Friend Class frmdefvar1
 									k0 = k0 + 1
 								Loop
 								
-								If k0 < liste.Items.Count Then
+								If k0 <= liste.Items.Count Then
 									liste.Items.Insert(k0, cmt)
 									VB6.SetItemData(liste, k0, n)
 									liste.SetSelected(k0, True)
@@ -1275,11 +1284,15 @@ Partial Friend Class frmdefvar1
 										SelEnrTb(calcul_num_var(n), ext, 0, "")
 										choix(k).Text = "[" + ext.Fields("nom").Value + "]"
 										choix(k).Tag = n
+										ext.Close()
+										ext = Nothing
 									ElseIf calcul_classe_var(n) = 9 Then
 										BaseUtil.OuvertureTable(db_com, ext, "var_base", 0, False, "")
 										SelEnrTb(calcul_num_var(n), ext, 0, "")
 										choix(k).Text = "[" + ext.Fields("nom").Value + "]"
 										choix(k).Tag = n
+										ext.Close()
+										ext = Nothing
 									Else
 										sp_arret(1, "maj_ecran")
 									End If
