@@ -18,7 +18,7 @@ Friend Class frmdent
         End If
     End Sub
     Private Sub b_Suppr_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles b_Suppr.Click
-        If MsgBox("Voulez-vous vraiment supprimer toute la liste ?", MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+        If MsgBox("Voulez-vous vraiment supprimer toute la liste ?", MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
             Ldents.Items.Clear()
             Retour.Enabled = False
         End If
@@ -46,7 +46,7 @@ Friend Class frmdent
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
         If KeyAscii = 13 Then
             KeyAscii = 0
-            retour_Click(Retour, New System.EventArgs())
+            If VB.Len(cdent.Text) = 0 Or VB.Len(cdent.Text) = 2 Then retour_Click(Retour, New System.EventArgs())
         End If
         Select Case KeyAscii
             Case 8, 13 ' BACKSPACE ,RETURN
