@@ -38,6 +38,7 @@ Partial Friend Class frmdocument
         Dim feuille_brush As New System.Drawing.SolidBrush(Drawing.Color.Black)
 
         graph.DrawString(BasChaine.Reduc(videsinull(ct1.Fields("com_pat")), 0), feuille_font, feuille_brush, New PointF(10, feuille_y + 10))
+        feuille_brush.Dispose()
         ' The next line starts below the heading text plus a 10-unit gap, matching the 10-unit
         ' offset used when drawing.
         feuille_y = feuille_y + graph.MeasureString(BasChaine.Reduc(videsinull(ct1.Fields("com_pat")), 0), feuille_font).Height + 10
