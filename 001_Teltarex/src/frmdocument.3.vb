@@ -103,6 +103,7 @@ Partial Friend Class frmdocument
             If Len(sl) > 0 And NumClasseDoc <> 16 Then
                 feuille_font = VB6.FontChangeSize(feuille_font, 8.25!)
                 feuille_font = VB6.FontChangeBold(feuille_font, False)
+                Pen.Dispose()
                 Pen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(c3))
                 feuille_font = VB6.FontChangeItalic(feuille_font, True)
 
@@ -121,6 +122,7 @@ Partial Friend Class frmdocument
             feuille_font = VB6.FontChangeBold(feuille_font, False)
 
 
+            Pen.Dispose()
             If c3 = &HC0C0C0 Then 'pour OOL
                 Pen = New System.Drawing.Pen(System.Drawing.ColorTranslator.FromOle(c3))
             Else
@@ -148,6 +150,7 @@ Partial Friend Class frmdocument
                 Call ImprimeChainenew(graph, feuille_font, Pen, 10, feuille_y, "( à ne pas renouveler )", feuille, 5, 0, 0)
 
         End Select
+        Pen.Dispose()
 
     End Sub
 	
@@ -334,6 +337,7 @@ Partial Friend Class frmdocument
                 feuille_y = feuille_y + 30
         End Select
 
+        Brush.Dispose()
         feuille_font = VB6.FontChangeUnderline(feuille_font, False)
 
         top_ald = feuille_y 'Repère la division entre médic ordinaires et ALD sur la zone d'écriture
@@ -408,7 +412,7 @@ Partial Friend Class frmdocument
         If tdocu(0).prix > 0 Then
             memo.Text = "Total : " & BasChaine.PrixCadre(tdocu(0).prix / 100) & BasChaine.CrLf & "Rmb Sécu : " & BasChaine.PrixCadre(tdocu(0).PrixSS / 100) & BasChaine.CrLf & "Reste : " & BasChaine.PrixCadre((tdocu(0).prix - tdocu(0).PrixSS) / 100)
         Else
-            label_liste.Text = ""
+            memo.Text = ""
         End If
         ' The bar's highest reachable Value is Maximum - LargeChange + 1, so this lets the top row
         ' reach the last entry. With 12 rows and LargeChange 5, Maximum is 16 and Value can reach
