@@ -348,7 +348,7 @@ Partial Friend Class frmdocument
 						' entries start with "  #  ".
 						Do
 							Break = rmednom(tnom_en_cours, lnom, l, changed, flg_une_page, rech)
-							If Not Break Then Exit Sub
+							If Not Break Or i_pls <> cpt_recherche Then Exit Sub
 							If lnom.Items.Count = 0 Then
 								tclasse.Text = ""
 								' OLE colour 255 is red for no match, 0 is black for a direct
