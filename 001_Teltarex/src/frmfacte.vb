@@ -636,9 +636,9 @@ Friend Class frmfacte
     ''' Excess = fee minus base, floored at 0. For example 30 - 23 = 7, while 20 - 23 shows 0.
     ''' </summary>
     Private Sub maj_depass()
-        ' A fee of 0 or an empty fee leaves the previous excess in place. CDbl on TBR throws if
-        ' the base is empty or not a number.
-        If Val(Tmontant.Text) > 0 Then
+        ' A fee of 0, an empty fee or an empty base leaves the previous excess in place. CDbl on
+        ' TBR throws if the base is not a number.
+        If Val(Tmontant.Text) > 0 AndAlso TBR.Text <> "" Then
             Tdepass.Text = CStr(CDbl(Tmontant.Text) - CDbl(TBR.Text))
         End If
 
