@@ -11,6 +11,7 @@ Friend Class frmfconvention
     ' --- Variables Ecran ---
     Public KEcran As Double
     Public KEcranHorizontal As Double
+    Private bEcranInitialise As Boolean
 
     Private Sub cSTS_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles cSTS.KeyDown
         Dim KeyCode As Short = eventArgs.KeyCode
@@ -27,12 +28,15 @@ Friend Class frmfconvention
     ' --- Evenements ---
     Public Sub frmfconvention_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
 
-        ' maj_ecran runs on every activation, so a form still in creation mode has its fields
-        ' cleared each time it regains focus.
+        ' maj_ecran runs on the first activation of each opening only, so fields entered in
+        ' creation mode are kept when the form regains focus.
         DebutFormActivate(Me)
 
         '--- Traitement de l'activation de fenetre ---
-        maj_ecran((Me.Tag))
+        If Not bEcranInitialise Then
+            bEcranInitialise = True
+            maj_ecran((Me.Tag))
+        End If
 
         FinFormActivate(Me, False)
 
@@ -176,7 +180,7 @@ Friend Class frmfconvention
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 
         '--- Recherche chiffre ---
-        If KeyAscii <> 48 And KeyAscii <> 49 Then 'Si pas un chiffre 0 ou 1
+        If KeyAscii <> 48 And KeyAscii <> 49 And KeyAscii <> 8 Then 'Si pas un chiffre 0 ou 1
             KeyAscii = 0
         End If
         eventArgs.KeyChar = Chr(KeyAscii)
@@ -199,6 +203,7 @@ Friend Class frmfconvention
 
         '--- formatage de la saisie du type d'accord ---
         TTypeAccord.Text = UCase(TTypeAccord.Text)
+        TTypeAccord.SelectionStart = Len(TTypeAccord.Text)
 
     End Sub
     Private Sub init_comboDRE()
@@ -252,6 +257,7 @@ Friend Class frmfconvention
         FinFormDeactivate(Me, "") 'Traitement de desactivation de fenetre
     End Sub
     Public Sub frmfconvention_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        bEcranInitialise = False
         FinFormUnload(Me) 'Traitement de déchargement de fenetre
     End Sub
 End Class
