@@ -62,10 +62,9 @@ Partial Friend Class frmfse
                 retour.Enabled = False
             End If
         End If
-        ' An approval needs a non-empty date, but this checks only that the text is present, not
-        ' that it is a valid date.
+        ' An approval needs a valid date.
         If centente.SelectedIndex > 0 Then
-            If tdate.Text = "" Then
+            If Not IsDate(tdate.Text) Then
                 retour.Enabled = False
             End If
         End If
@@ -177,9 +176,9 @@ Partial Friend Class frmfse
             If Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields IsNot Nothing Then
                 ZenveLio.Interface_entree_complementaire.recalculerComplementaire(False)
             End If
-            ' This result replaces the NGAP text and the line break added above, so visibility
-            ' depends only on the pricing errors.
-            remarque.Text = ChargerErreursTarification()
+            ' This result follows the NGAP text and the line break added above, so visibility
+            ' depends on both.
+            remarque.Text = remarque.Text & ChargerErreursTarification()
             If remarque.Text = "" Then
                 remarque.Visible = False
             Else
