@@ -291,7 +291,7 @@ Friend Class frmimage
                     If tampon(0) = "ok" Then
                         Call rimagenom(CStr(tampon(1)), cvariable)
                         cvariable.ForeColor = System.Drawing.ColorTranslator.FromOle(RGB(0, 0, 0))
-                        If cvariable.SelectedIndex > -1 Then cvariable.SelectedIndex = 0
+                        If cvariable.Items.Count > 0 Then cvariable.SelectedIndex = 0
                     End If
                 End If
                 KeyCode = 0
@@ -451,6 +451,7 @@ Friend Class frmimage
         Dim y As Single = _PixelsToTwipsY(eventArgs.Y)
 
         If Button = 2 Then If motif.SelectionLength = 0 Then motif.Tag = titre_pense_bete & CrLf & motif.Text Else motif.Tag = titre_pense_bete
+        FrmGlossaire.GestionGlossaire(motif, KeyCode, Button, 4, Nothing, Nothing, frmglossaire.ebaseOrigine.User)
 
     End Sub
 
@@ -508,6 +509,7 @@ Friend Class frmimage
         End If
 
         If n_variable <= 1 Then enregistre.Enabled = False
+        imprime.Enabled = enregistre.Enabled
 
 	End Sub
 	
@@ -866,6 +868,8 @@ suivant:
 		' The stored name is the exam name in upper case followed by its class name in
 		' parentheses, the same shape rimagenom shows.
 		Call SqlAjout("nom", VB.UCase(image_var.Fields("nom").Value) & " (" + b_sql_tempo.Fields("nom").Value + ")")
+		b_sql_tempo.Close()
+		b_sql_tempo = Nothing
 
 		If date_preleve.Text <> "" Then
 			Call SqlAjout("date_preleve", CDate(date_preleve.Text))
