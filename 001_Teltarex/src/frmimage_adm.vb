@@ -95,7 +95,7 @@ Partial Friend Class frmimage_adm
 	
 	Private Sub date_prescrit_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles date_prescrit.Enter
 		
-		date_prescrit.Tag = date_preleve.Text
+		date_prescrit.Tag = date_prescrit.Text
 		
 	End Sub
 	
