@@ -418,7 +418,7 @@ Friend Class frminterdit
         BRetour.Enabled = False
         BAnnule.Enabled = False
 
-        For j = 0 To UBound(cnom) - 1
+        For j = 0 To UBound(cnom)
             cnom(j).Items.Clear()
         Next
 
