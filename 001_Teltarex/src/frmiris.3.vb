@@ -141,6 +141,7 @@ Partial Friend Class frmiris
 		Dim frm As New fmajcomp
 		frm.Text1.Text = t_ident_mutuelle.Text
 		frm.ShowDialog()
+		frm.Dispose()
 		
 		frm = Nothing
 		
@@ -165,6 +166,7 @@ Partial Friend Class frmiris
 	Private Sub BtnSiecle_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BtnSiecle.Click
 		Dim newdatenais, Siecle, Siecleoriginal As String
 		
+		If Not IsDate(date_naiss.Text) Then Exit Sub
 		Siecle = VB.Left(CStr(Year(CDate(date_naiss.Text))), 2)
 		Siecle = InputBox("Veuillez saisir le siècle de naissance du Patient :", "Modification du siècle", Siecle)
 		If Siecle <> "" Then
