@@ -288,7 +288,9 @@ Partial Friend Class frmiris
 
         Catch ex As Exception
             ' Any error ends the update quietly. Controls after the failing step keep their
-            ' previous state, but the flag is still reset so later calls run.
+            ' previous state, except that sending is disabled, and the flag is still reset so
+            ' later calls run.
+            fse_iris.Enabled = False
             flg_maj_ecran = False
         End Try
 
