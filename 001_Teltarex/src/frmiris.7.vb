@@ -36,9 +36,9 @@ Partial Friend Class frmiris
         If KeyAscii = 8 Then
             'back space
         Else
-            ' This caps on the length of t_rang, not of T_origine: once t_rang holds 3 characters,
+            ' This caps the length of T_origine: once it holds 3 characters,
             ' every key except backspace is refused here.
-            If Len(t_rang.Text) >= 3 Then
+            If Len(T_origine.Text) >= 3 Then
                 KeyAscii = 0
                 Call sp_beep()
             End If
