@@ -136,9 +136,9 @@ Partial Friend Class frmmaquette
 					
 					n_champ = Val(Mid(chaine, 1, 2))
 					
-					texamen(n_champ, 0) = Mid(chaine, 2, 2)
+					texamen(n_champ, 0) = Mid(chaine, 3, 2)
 					
-					texamen(n_champ, 1) = Mid(chaine, 4)
+					texamen(n_champ, 1) = Mid(chaine, 5)
 					
 				Next 
 			Case Else
@@ -340,6 +340,7 @@ Partial Friend Class frmmaquette
 					ts(id).iIndex = -1
 					chaine = maq.Fields("param2").Value
 					ts(id).nbitem = ExtrNum(chaine, 0)
+					If ts(id).nbitem > 2 Then ReDim Preserve ts(id).Item(ts(id).nbitem)
 					For n = 1 To ts(id).nbitem
 						ts(id).Item(n) = Extr(chaine, 0)
 					Next 
@@ -597,7 +598,7 @@ Partial Friend Class frmmaquette
 				
 				Call IndexEnr(maquette, "num")
 				
-				Do While Not maquette.EOF And Not Dossier.NoMatch
+				Do While Not maquette.EOF
 					
 					If maquette.Fields("annule").Value = False Then
 						cnom.Items.Add(New Microsoft.VisualBasic.Compatibility.VB6.ListBoxItem(item_combo(cnom), maquette.Fields("num").Value))
