@@ -423,6 +423,9 @@ Partial Friend Class frmmaquette
                         ' The group's own slot and the k after it must all be empty, or nothing is
                         ' placed.
                         For m = calcul_index(index) To calcul_index(index) + k
+                            If m > 89 Then
+                                Exit For
+                            End If
                             If ts(m).num > 0 Then
                                 sp_beep()
                                 Exit Sub
@@ -457,6 +460,9 @@ Partial Friend Class frmmaquette
                                 l_item = champ.Fields("param1").Value
                                 n1 = StringUtil.ExtrNum(l_item, 0)
                                 For n = calcul_index(index + m + 1) To calcul_index(index + m + n1)
+                                    If n > 89 Then
+                                        Exit For
+                                    End If
                                     If ts(n).num > 1 Then
                                         sp_beep()
                                         Exit Sub
