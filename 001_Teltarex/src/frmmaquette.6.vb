@@ -235,7 +235,7 @@ erreur_date:
 
     Private Function val_item(ByRef t As String) As Object
         Dim num As Short
-        Dim v As Long
+        Dim v As Double
         v = 0
         ' init à 0 des var ms-access qui reçoive des strings de résultat
         num = num_item(t)
