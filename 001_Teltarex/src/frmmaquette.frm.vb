@@ -355,9 +355,9 @@ Partial Friend Class frmmaquette
                 s_champs = Teleservices.StringUtil.sep0
                 nb = 0
                 For ii = 0 To 7
-                    ' Here only exam rows whose first column is above 1 are kept. The count uses
+                    ' Here only exam rows whose first column is above 0 are kept. The count uses
                     ' three digits.
-                    If Val(texamen(ii, 0)) > 1 Then
+                    If Val(texamen(ii, 0)) > 0 Then
                         nb = nb + 1
                         s_champs = s_champs & Format(ii, "00") & Teleservices.StringUtil.sep0 'N° champs
                         s_champs = s_champs & texamen(ii, 0) & Teleservices.StringUtil.sep0 'N° variable externe
