@@ -84,11 +84,11 @@ Partial Friend Class frmnomenclature
 				' trigger maj_coeff_Change.
 				majEcran = True
 				If facfse.prest(i + 1).num_prestation > 0 Then
-					coeff(i).Visible = True
-					coeff(i).Text = facfse.prest(i + 1).coefficient
+					coeff(k).Visible = True
+					coeff(k).Text = facfse.prest(i + 1).coefficient
 				Else
-					coeff(i).Visible = False
-					coeff(i).Text = ""
+					coeff(k).Visible = False
+					coeff(k).Text = ""
 				End If
 				majEcran = False
 				
