@@ -47,7 +47,7 @@ Friend Class frmoptim
             Exit Sub
         End If
         tampon(0) = ""
-        tampon(1) = tb_med.Fields("num").Value
+        tampon(1) = numAppel
         Me.Hide()
     End Sub
 
