@@ -705,14 +705,14 @@ Friend Class frmpensebete
         Dim i As Short
         texte_consult_jour = ""
 
-        If numConsult <= 1 Then
+        If num_consult <= 1 Then
             texte_consult_jour = ""
         Else
 
             'récupération de l'enregistrement de la consultation en cours
 
             numConsult = consult.Fields("num").Value
-            SelEnrTb(numConsult, consult, 0, "")
+            SelEnrTb(num_consult, consult, 0, "")
 
             s = consult.Fields("texte").Value
             i = 0
