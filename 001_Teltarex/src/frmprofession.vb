@@ -63,10 +63,12 @@ Friend Class frmprofession
 	Public Sub frmprofession_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Activated
 		Call DebutFormActivate(Me)
 
-        ' Must run before the click below so the fields show the unpacked data.
-        Call DecompProfession(SProfession, Profession)
-		
-		Call BProfession_Click(bprofession(0), New System.EventArgs())
+        If NumProfession < 0 Then
+            ' Must run before the click below so the fields show the unpacked data.
+            Call DecompProfession(SProfession, Profession)
+
+            Call BProfession_Click(bprofession(0), New System.EventArgs())
+        End If
 		
 		Call FinFormActivate(Me, False)
 	End Sub
