@@ -70,11 +70,11 @@ Friend Class frmrconvention
 
         ' Both select and all empty ssv_conventions; only regroupe empties ssv_regroupements.
         If action <> "regroupe" Then
-            If MsgBox("Attention, vous êtes sur le point de vider toute la table des conventions ! Confirmez-vous cette action irréversible ?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+            If MsgBox("Attention, vous êtes sur le point de vider toute la table des conventions ! Confirmez-vous cette action irréversible ?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 SqlDelete(db_com, "ssv_conventions", "", 0)
             End If
         Else
-            If MsgBox("Attention, vous êtes sur le point de vider toute la table des regroupements ! Confirmez-vous cette action irréversible ?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo + MsgBoxStyle.Question) = MsgBoxResult.Yes Then
+            If MsgBox("Attention, vous êtes sur le point de vider toute la table des regroupements ! Confirmez-vous cette action irréversible ?", MsgBoxStyle.Critical + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                 SqlDelete(db_com, "ssv_regroupements", "", 0)
             End If
         End If
@@ -315,6 +315,7 @@ Friend Class frmrconvention
             ' loop.
             frmimptab.Timer1.Enabled = True
             frmimptab.ShowDialog()
+            frmimptab.Dispose()
             frmimptab = Nothing
         Else
             Dim frmimptab As New ZenveLio.frmimptab
@@ -322,6 +323,7 @@ Friend Class frmrconvention
             frmimptab.fichier = ""
             frmimptab.Timer1.Enabled = True
             frmimptab.ShowDialog()
+            frmimptab.Dispose()
             frmimptab = Nothing
         End If
 
