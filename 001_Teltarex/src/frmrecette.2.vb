@@ -127,6 +127,8 @@ Partial Friend Class frmrecette
                 Else
                     n_parties = n_parties & " archivée ou non présente"
                 End If
+                rs_des.Close()
+                rs_des = Nothing
             Else
                 n_parties = n_parties & " en papier"
             End If
@@ -256,9 +258,12 @@ Partial Friend Class frmrecette
                     rs = recette.Clone()
                     SelEnrTb(CInt(impaye.Fields("num_recette").Value), rs)
                     item_combo = item_combo & " payé le: " & rs.Fields("date").Value
+                    rs.Close()
                     rs = tbPatient.Clone()
                     SelEnrTb(CInt(recette.Fields("num_patient").Value), rs)
                     item_combo = item_combo & " par " & rs.Fields("nom").Value & " " & rs.Fields("prenom").Value
+                    rs.Close()
+                    rs = Nothing
                 End If
 
             End If
