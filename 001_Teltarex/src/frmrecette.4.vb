@@ -47,7 +47,7 @@ Partial Friend Class frmrecette
 			Case Else
 				s = Tmontant(pt).s(3)
 		End Select
-		If IsDBNull(s) Then
+		If Trim(s) = "" Then
 			s = recette.Fields("date").Value
 		End If
 		basSQL.SqlAjout("date_depot", CDate(s), False)
@@ -187,8 +187,8 @@ Partial Friend Class frmrecette
 
 					rs2.MoveNext()
 				Loop
-				rs2.Close()
 			End If
+			rs2.Close()
 
 		ElseIf (paiement_annee.CheckState <> 0) Then
 			ss = SqlCtrlDate(sDateJour)
@@ -240,6 +240,7 @@ Partial Friend Class frmrecette
 				If n = 0 Then iLigne = c.Items.Add(q)
 				n = iLigne + 1
 			End If
+			rs2.Close()
 
 		Else
 			Call maj_limpaye_perso(c, False)
