@@ -54,6 +54,7 @@ Private Function Renvoi_Num_Consult() As Integer
 					
 					rs.Close()
 					
+					rsImp.Close()
 					Exit For
 				End If
 			End If
@@ -120,6 +121,8 @@ Private Function Creation_Fse_Dre(ByRef listImpaye As System.Windows.Forms.ListB
 Exit_Creation_Fse_Dre: 
 	
 	
+	
+	rsConsult.Close()
 	
 	If sMsg <> "" Then
 		Call MsgDefaut(sMsg, "", "Erreur à la création de la FSE", True, True, True, True)
