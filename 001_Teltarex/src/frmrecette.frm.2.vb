@@ -149,6 +149,7 @@ Partial Friend Class frmrecette
         ' Leaves impaye positioned on the patient's first entry under the num_patient index. The
         ' selection handler switches the index to num.
         Teleservices.BaseUtil.SeekEnr(BasCommun.impaye, "=", BasCommun.patient.NumPatient, Nothing, Nothing, Nothing, Nothing)
+        consult1.Close()
     End Sub
 
     Sub annule_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles annule.Click
@@ -443,7 +444,7 @@ Partial Friend Class frmrecette
         enregistre.Enabled = False
         If lpaiement.SelectedIndex > -1 Then
             ' A payment line in mode 6 never enables saving on its own.
-            If Tmontant(lpaiement.SelectedIndex).mode <> 6 Then
+            If Tmontant(Math.Abs(Compatibility.VB6.GetItemData(lpaiement, lpaiement.SelectedIndex))).mode <> 6 Then
                 enregistre.Enabled = True
             End If
         End If
