@@ -99,9 +99,9 @@ Private Sub maj_tmontant()
 		BaseUtil.SeekEnr(impaye, "=", CShort(2), n_data)
 		If Not NoMatch(impaye) Then
 			If impaye.Fields("num_recette").Value = 0 Then
-				If VB.Year(CDate(impaye.Fields("date").Value)) <> 0 = nouvelle_norme Then
+				If VB.Year(CDate(impaye.Fields("date").Value)) >= 2002 = nouvelle_norme Then
 					Tmontant(0).montant = CInt(impaye.Fields("montant").Value)
-				ElseIf VB.Year(CDate(impaye.Fields("date").Value)) <> 0 Then 
+				ElseIf VB.Year(CDate(impaye.Fields("date").Value)) >= 2002 Then 
 					Tmontant(0).montant = ConvEuroFranc(CInt(impaye.Fields("montant").Value))
 				Else
 					Tmontant(0).montant = ConvFrancEuro(CInt(impaye.Fields("montant").Value))
