@@ -213,6 +213,8 @@ Partial Friend Class frmrecette
             If r_ssv.Fields("num").Value > 0 Then
                 frm.Print(r_ssv.Fields("nom").Value)
             End If
+            r_ssv.Close()
+            r_ssv = Nothing
             On Error Resume Next
             ' The number is split as characters 1-2, 3, then the rest, followed by its key, so
             ' "123456789" prints as "12 3 456789" and the key. Any error in this line is ignored
