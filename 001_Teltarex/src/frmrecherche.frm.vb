@@ -97,7 +97,7 @@ suivant_ctrl:
         For i = 1 To nb
             index = Teleservices.StringUtil.ExtrNum(s, 0)
             val = Teleservices.StringUtil.Extr(s, 0)
-            If val = "0" Then
+            If val <> "0" Then
                 y(index).ForeColor = System.Drawing.ColorTranslator.FromOle(&H808080)
             Else
                 y(index).ForeColor = System.Drawing.ColorTranslator.FromOle(&HC0) 'rouge
