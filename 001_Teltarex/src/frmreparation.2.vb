@@ -544,7 +544,9 @@ Reprise:
         Dim BaseTest = Nothing
         OuvertureBase(BaseTest, nom_base)
         ' True only when the opened base's Version is exactly "4.0".
-        Return BaseTest.Version = "4.0"
+        Dim EstV4 As Boolean = BaseTest.Version = "4.0"
+        BaseTest.Close()
+        Return EstV4
     End Function
 
 
