@@ -500,6 +500,10 @@ BasDessin:
         ' In development mode the step is skipped when the rebuilt receipt table already has more
         ' than ten rows. And evaluates both sides, so tbRecNew is read even when FlgDev is off.
         If FlgDev And tbRecNew.RecordCount > 10 Then
+            tbRecOld.Close()
+            tbRecNew.Close()
+            tbImpayeOld.Close()
+            tbImpayeNew.Close()
             Exit Sub
         End If
 
@@ -531,11 +535,13 @@ BasDessin:
                 ' The row whose num equals the table's sep_demo property is left alone.
                 If tbimpaye.Fields("num").Value <> tbimpaye.Properties("sep_demo").Value Then
                     num_recette = tbimpaye.Fields("num_recette").Value
-                    ' Or does not short-circuit, so the Seek always runs. When it matches, it
+                    ' A zero receipt number is an unpaid invoice and is left as it is. Or does not
+                    ' short-circuit, so the Seek runs for every other receipt number. When it matches, it
                     ' leaves tbRecOld on the receipt that the ElseIf branch copies. Receipt num 1
                     ' and the live table's sep_demo row are treated as missing, like a receipt
                     ' that cannot be found.
-                    If num_recette = 1 Or num_recette = tbRecOld.Properties("sep_demo").Value Or Not SeekEnr(tbRecOld, "=", num_recette, Nothing, Nothing, Nothing, Nothing) Then
+                    If num_recette = 0 Then
+                    ElseIf num_recette = 1 Or num_recette = tbRecOld.Properties("sep_demo").Value Or Not SeekEnr(tbRecOld, "=", num_recette, Nothing, Nothing, Nothing, Nothing) Then
                         Call ajout_warning("La recette n° " & num_recette & " de la facture n° " & tbimpaye.Fields("num").Value & " n'existe pas" & CrLf, Nothing)
                         ' Zero keeps the invoice lookup below from running for this invoice. It is
                         ' also written back so the rebuilt invoice no longer points at a missing
