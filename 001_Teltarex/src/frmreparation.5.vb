@@ -41,6 +41,8 @@ Partial Friend Class frmreparation
         ' In dev mode, if the new table already holds more than 10 records, the whole check is
         ' skipped, so no link is cleared and nothing is copied.
         If fonctionsCommunes.FlgDev And b_new.RecordCount > 10 Then
+            b_old.Close()
+            b_new.Close()
             Exit Sub
         End If
 
@@ -107,6 +109,8 @@ Partial Friend Class frmreparation
             tbconsult.MoveNext()
         Loop
 
+        b_old.Close()
+        b_new.Close()
     End Sub
 
     ''' <summary>
@@ -131,6 +135,8 @@ Partial Friend Class frmreparation
 
 
         If fonctionsCommunes.FlgDev And b_new.RecordCount > 10 Then
+            b_old.Close()
+            b_new.Close()
             Exit Sub
         End If
 
@@ -174,6 +180,10 @@ Partial Friend Class frmreparation
 
                 End If
 
+            ElseIf valid_fse = False Then
+                BaseUtil.EditEnr(tbFse, Nothing)
+                tbFse.Fields("num_lot").Value = 0
+                BaseUtil.UpdateEnr(tbFse, False)
             End If
 
             BaseUtil.IncProgressBar(ProgressBar)
@@ -181,6 +191,8 @@ Partial Friend Class frmreparation
             tbFse.MoveNext()
         Loop
 
+        b_old.Close()
+        b_new.Close()
     End Sub
 
     ''' <summary>
@@ -204,6 +216,8 @@ Partial Friend Class frmreparation
 
 
         If fonctionsCommunes.FlgDev And b_new.RecordCount > 10 Then
+            b_old.Close()
+            b_new.Close()
             Exit Sub
         End If
 
@@ -242,6 +256,10 @@ Partial Friend Class frmreparation
                     BaseUtil.UpdateEnr(tbLotFse, False)
                 End If
 
+            ElseIf valid_fse = False Then
+                BaseUtil.EditEnr(tbLotFse, Nothing)
+                tbLotFse.Fields("num_Fichier").Value = 0
+                BaseUtil.UpdateEnr(tbLotFse, False)
             End If
 
             BaseUtil.IncProgressBar(ProgressBar)
@@ -249,6 +267,8 @@ Partial Friend Class frmreparation
             tbLotFse.MoveNext()
         Loop
 
+        b_old.Close()
+        b_new.Close()
     End Sub
 
 
@@ -273,6 +293,8 @@ Partial Friend Class frmreparation
 
 
         If fonctionsCommunes.FlgDev And b_new.RecordCount > 10 Then
+            b_old.Close()
+            b_new.Close()
             Exit Sub
         End If
 
@@ -352,6 +374,8 @@ Partial Friend Class frmreparation
             b_old.MoveNext()
         Loop
 
+        b_old.Close()
+        b_new.Close()
     End Sub
 
 
