@@ -84,6 +84,8 @@ Partial Friend Class frmreparation
         ' In development mode, a target fse_data table with more than 10 rows skips the whole
         ' copy, dre_data included.
         If FlgDev And tbfse_new.RecordCount > 10 Then
+            tbfse_old.Close()
+            tbfse_new.Close()
             Exit Sub
         End If
 
@@ -106,8 +108,10 @@ Partial Friend Class frmreparation
 
         Loop
 
-        ' The same recordset variables are reused for dre_data, so the Close calls at the end act
-        ' on the dre_data recordsets.
+        ' The fse_data recordsets are closed and the same variables are reused for dre_data, so
+        ' the Close calls at the end act on the dre_data recordsets.
+        tbfse_old.Close()
+        tbfse_new.Close()
         OuvertureTable(dbpatold, tbfse_old, "dre_data", 4)
         OuvertureTable(dbpatnew, tbfse_new, "dre_data", Nothing)
 
