@@ -114,7 +114,7 @@ Partial Friend Class frmreparation
 		' Ouverture de l'étalon
 		BaseUtil.OuvertureBase(dder, nomBaseEtalon, False, False, False, "")
 		
-		For i = 0 To dwork.TableDefs.Count - 1
+		For i = dwork.TableDefs.Count - 1 To 0 Step -1
 			If (dwork.TableDefs(i).Attributes And DAO.TableDefAttributeEnum.dbSystemObject) = 0 Then
 				td_base = dwork.TableDefs(i)
 				
@@ -134,7 +134,7 @@ Partial Friend Class frmreparation
 					
 					ta_base = dder.TableDefs(td_base.Name)
 					
-					For l = 0 To td_base.Fields.Count - 1
+					For l = td_base.Fields.Count - 1 To 0 Step -1
 						fd = td_base.Fields(l)
 						For j = 0 To ta_base.Fields.Count - 1
 							If fd.Name = ta_base.Fields(j).Name Then
@@ -268,7 +268,11 @@ Partial Friend Class frmreparation
 							' Si le champs n'existe pas dans la base, on l'ajoute
 							' avec la valeur du premier enregistrement de l'etalon
 							BaseUtil.OuvertureTable(dder, rs, ta_base.Name, 0, False, "")
-							valeur_par_defaut = rs.Fields(fe.Name).Value
+							If rs.EOF Then
+								valeur_par_defaut = Nothing
+							Else
+								valeur_par_defaut = rs.Fields(fe.Name).Value
+							End If
 							rs.Close()
 							
 							AjouteChamp(dwork, ta_base.Name, fe.Name, fe.Type, fe.Size, valeur_par_defaut)
@@ -316,7 +320,14 @@ bye:
 		Call ajout_warning("Erreur pendant la mise à jour de la base: " & NomBase & CrLf & "Erreur: " & Err.Number & "  " & Err.Description & CrLf, Nothing)
 		Call ajout_warning(s_tab1 & "ATTENTION : La base n'est pas mise à jour ! ! ! !" & CrLf & CrLf, Nothing)
 		
-		Resume L3
+		Resume ferme
+ferme: 
+		On Error Resume Next
+		rse.Close()
+		rs.Close()
+		da.Close()
+		dWork.Close()
+		dder.Close()
 L3: 
 		Call ajouTMessage(" " & CrLf, Nothing)
 		flg_demo = SvgFlg_Demo
@@ -363,6 +374,8 @@ L3:
 		End If
 
 bye: 
+		If tb IsNot Nothing Then tb.Close()
+		If dBase IsNot Nothing Then dBase.Close()
 
 	End Function
 	
@@ -423,7 +436,7 @@ bye:
 
 				BaseUtil.CopieChamps(tb_w, tb_b)
 
-				val = tb_b.Fields(champ).Value
+				If IsDBNull(tb_b.Fields(champ).Value) Then val = "" Else val = tb_b.Fields(champ).Value
 				' Chaine vide
 				If Len(val) > 0 Then
 					' Ne pas compresser une chaine déjà compressée
