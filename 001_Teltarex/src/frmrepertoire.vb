@@ -267,7 +267,7 @@ L0:
         If ok.Enabled = True Then
             ' Declining the overwrite closes with tampon(0) empty, the same as cancelling.
             If f_repertoire = "enregistrer" And flg_existe = True Then
-                If MsgBox("Le fichier " & nom_dir.Text & nom_fichier.Text & " existe déjà" & CrLf & "Voulez vous le remplacer ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical + MsgBoxStyle.DefaultButton2, "Enregistrer sous ....") <> MsgBoxResult.Yes Then
+                If MsgBox("Le fichier " & nom_dir.Text & nom_fichier.Text & " existe déjà" & CrLf & "Voulez vous le remplacer ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, "Enregistrer sous ....") <> MsgBoxResult.Yes Then
                     Me.Close()
                     Exit Sub
                 End If
