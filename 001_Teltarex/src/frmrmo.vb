@@ -9,6 +9,7 @@ Imports Teleservices.StringUtil
 Friend Class frmrmo
 	Inherits System.Windows.Forms.Form
 	Dim tb As DAO.Recordset
+	Dim resume_rmo As String
 	Public KEcran As Double
 	Public KEcranHorizontal As Double
 
@@ -25,8 +26,10 @@ Friend Class frmrmo
         EditEnr(tb, Nothing)
 
         ' The texte field never receives an empty string.
-        If text_Renamed.Text = "" Then text_Renamed.Text = " "
-        tb.Fields("texte").Value = text_Renamed.Text
+        Dim texte As String = text_Renamed.Text
+        If resume_rmo <> "" AndAlso texte.EndsWith(resume_rmo, StringComparison.Ordinal) Then texte = Microsoft.VisualBasic.Left(texte, Len(texte) - Len(resume_rmo))
+        If texte = "" Then texte = " "
+        tb.Fields("texte").Value = texte
         tb.Fields("sexe").Value = t_sexe.Text
         tb.Fields("test").Value = t_test.Text
         tb.Fields("age1").Value = t_age1.Text
@@ -134,11 +137,13 @@ Friend Class frmrmo
             Next
         End If
 
-        text_Renamed.Text = text_Renamed.Text & CrLf & CrLf & s
+        resume_rmo = CrLf & CrLf & s
+        text_Renamed.Text = text_Renamed.Text & resume_rmo
         Exit Sub
 
 e_inter:
-        text_Renamed.Text = text_Renamed.Text & CrLf & s & CrLf & " ERREUR DANS LES INTERACTIONS "
+        resume_rmo = CrLf & s & CrLf & " ERREUR DANS LES INTERACTIONS "
+        text_Renamed.Text = text_Renamed.Text & resume_rmo
 
 
     End Sub
@@ -273,6 +278,7 @@ e_inter:
         If SelEnrTb(i1, tb_inter, 0, "") Then
             titre_inter = tb_inter.Fields("nom").Value
         Else
+            tb_inter.Close()
             Return "ERREUR DANS LE NUMERO DE LA VARIABLE"
         End If
 
@@ -281,6 +287,7 @@ e_inter:
 
         Exit Function
 e_inter:
+        If tb_inter IsNot Nothing Then tb_inter.Close()
         Return "ERREUR DANS l'INTERACTION DES RMO"
     End Function
 	
