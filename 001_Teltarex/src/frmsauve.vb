@@ -146,7 +146,7 @@ Friend Class frmsauve
             Catch e As Exception
                 MsgBox("Erreur dans la creation du repertoire de sauvegarde : " & e.Message)
                 SauveSansCompression = False
-                Exit Function
+                GoTo SuiteSauve
             End Try
         End If
 
@@ -711,8 +711,8 @@ SuiteSauve:
 
 
         Dim Chemin As String
-        Dim i As Short
-        Dim j As Short
+        Dim i As Integer
+        Dim j As Integer
         Dim Libelle As String = ""
         Dim TabSource() As String
         Dim TabSourceDate() As DateTime
@@ -924,7 +924,7 @@ SuiteSauve:
 
                     Flg = True ' sauvegarder
 
-                    ' The loop counters are Short, so a list longer than 32,767 entries raises an
+                    ' The loop counters are Integer, so a list longer than 32,767 entries does not
                     ' overflow.
                     For j = 0 To UBound(TabCible)
                         If TabCible(j) = TabSource(i) Then
@@ -981,6 +981,10 @@ SuiteSauve:
 
                 GoTo SuiteSauve
 
+            Else
+                If zipTrFile IsNot Nothing Then zipTrFile.Dispose()
+                Libelle = e.Message
+                GoTo ErreurSauve2
             End If
         End Try
 
@@ -1244,8 +1248,8 @@ SuiteSauve:
         TMessage.Refresh()
 
         Dim zListeFichierZip() As String
-        Dim lFichDest As Short
-        Dim lFichSource As Short
+        Dim lFichDest As Integer
+        Dim lFichSource As Integer
         Dim Copie As Boolean
         Dim RestaureBaseDocu As Boolean
         zzzListeFichiersDansZipZip(zzipFile, zListeFichierZip, RepertoireLoocal)
@@ -1357,6 +1361,7 @@ SuiteRestaure:
 ' Every path ends here; the buttons disabled at the start are re-enabled and the wait message is
 ' hidden.
 FinRestaure:
+        If zzipFile IsNot Nothing Then zzipFile.Dispose()
 
         sauve.Enabled = True
         annule.Enabled = True
@@ -1408,8 +1413,8 @@ FinRestaure:
     Private Function RestaureSansCompression(Optional ByRef TailleRestauration As Object = Nothing, Optional ByRef TailleLibre As Object = Nothing, Optional ByRef TailleTotal As Object = Nothing, Optional ByRef LibelleErreur As String = "", Optional ByRef FlgMessageErreur As Boolean = True) As Boolean
 
         Dim Chemin As String
-        Dim i As Short
-        Dim j As Short
+        Dim i As Integer
+        Dim j As Integer
         Dim Fichier As String
         Dim NomFicCopie As String
         Dim TabSource() As String
