@@ -80,6 +80,7 @@ Friend Class frmseldossier
                     ldossier.Items.Add(New VB6.ListBoxItem(BasChaine.Reduc(rs.Fields("nom")), rs.Fields("num").Value))
                     rs.MoveNext()
                 Loop
+                rs.Close()
             End If
             sldossier.Text = "Dossier existant"
         End If
@@ -97,7 +98,7 @@ Friend Class frmseldossier
 		If flg_creation_maquette Then
             ' In creation mode the name must not match an existing protocol name in maquette_base.
             Call BaseUtil.IndexEnr(maquette, "nom")
-			Call BaseUtil.SeekEnr(maquette, "=", nom_dossier)
+			Call BaseUtil.SeekEnr(maquette, "=", nom_dossier.Text)
             If BasBase.NoMatch(maquette) Then
                 nom_dossier.ForeColor = System.Drawing.ColorTranslator.FromOle(&H0)
             Else
