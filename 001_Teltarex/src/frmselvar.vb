@@ -46,8 +46,8 @@ Friend Class frmselvar
             Dim i As Short
             For i = 0 To 35
                 ' Labels showing "- - - - " are unused slots and are left out of the list.
-                If CObj(frmmaquette.Controls.Item("libelle"))(i).Text <> "- - - - " Then
-                    lnom.Items.Add(New VB6.ListBoxItem(CObj(frmmaquette.Controls.Item("libelle"))(i).Text, i + 1))
+                If frmmaquette.libelle(i).Text <> "- - - - " Then
+                    lnom.Items.Add(New VB6.ListBoxItem(frmmaquette.libelle(i).Text, i + 1))
                 End If
             Next i
         Else
@@ -78,12 +78,15 @@ Friend Class frmselvar
             Select Case num_classe_var
                 Case 0
                     _classe_0.Checked = True
+                    classe_Click(_classe_0, New System.EventArgs())
                 Case 1
                     _classe_1.Checked = True
                 Case 4
                     _classe_4.Checked = True
+                    classe_Click(_classe_4, New System.EventArgs())
                 Case 9
                     _classe_9.Checked = True
+                    classe_Click(_classe_9, New System.EventArgs())
                 Case 2
                 Case 3
             End Select
@@ -105,6 +108,7 @@ Friend Class frmselvar
     End Sub
 
     Private Sub selectionne_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles selectionne.Click
+        If lnom.SelectedIndex < 0 Then Exit Sub
         tampon(0) = "ok"
         ' The item data is the label position plus one (1 to 36) for the current layout, or the
         ' table's "num" for the other classes, and is turned into an external number together with
