@@ -26,7 +26,7 @@ Friend Class frmsituation
 				Me.csituation.Focus()
 				' A single situation is confirmed at once, so the dialog closes during activation
 				' without user input.
-				If Me.csituation.Items.Count = 1 Then
+				If Me.csituation.Items.Count = 1 AndAlso Microsoft.VisualBasic.Compatibility.VB6.Support.GetItemData(Me.csituation,0) <= UBound(Medecin.Situations) Then
 					Me.csituation.SelectedIndex = 0
 					Call ok_Click(Me.ok,New System.EventArgs())
 				End If
@@ -116,12 +116,14 @@ Friend Class frmsituation
 						End If
 						med.MoveNext()
 					Loop 
-					med.Close()
 				End If
+				med.Close()
 				If cMedecin.Items.Count > 0 Then
 					cMedecin.SelectedIndex = 0
 					cMedecin.Focus()
 				End If
+			Else
+				med.Close()
 			End If
 		Else
 			med = SqlSelect(db_com,"medecin_base","where annule = false and auxiliaire = " & FlgVersionAuxiliaire,"","","","",0,False)
@@ -132,6 +134,7 @@ Friend Class frmsituation
 					med.MoveNext()
 				Loop 
 			End If
+			med.Close()
 		End If
 	End Sub
 	
