@@ -297,7 +297,7 @@ Friend Class frmstat
 
 gestion_erreur:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "edit_courbe")
-        Resume
+        Exit Sub
 
     End Sub
     Private Sub enabled_graph(ByRef f As Boolean)
@@ -542,6 +542,7 @@ gestion_erreur:
         If rstSqlExec.RecordCount > 0 Then
             m = 1
             Do
+                rstSqlExec.Close()
                 rstSqlExec = SqlSelect(db_consult, "consult_data", "where num > 100 and num_medecin = " & Medecin.NumMedecin & " and Num_Patient > 100 and year([date]) = " & Trim(param.Text) & " and month([date]) = " & VB6.Format(m, "00"), "", "", "", "", 0, False)
 
                 d2 = 0
@@ -894,9 +895,10 @@ gestion_erreur:
                     If coefficient >= 0 And coefficient <= UBound(tb) Then
                         tb(coefficient) = tb(coefficient) + 1
                     End If
-                    ' maj_ecran passes only 2, 3 or 6, so the loop stops at the first matching
-                    ' consultation and each patient adds exactly one to its age bucket.
-                    If id = 5 Then
+                    ' For id 6 every consultation of the year adds one to the age bucket; for 2
+                    ' and 3 the loop stops at the first matching consultation, so each patient
+                    ' adds exactly one.
+                    If id = 6 Then
                         consult.MoveNext()
                     Else
                         Exit Do
@@ -1045,7 +1047,7 @@ gestion_erreur:
                                     montant = facfse.prest(i).coefficient / 100
                                 End If
 
-                                Select Case facfse.prest(0).presta_Renamed
+                                Select Case facfse.prest(i).presta_Renamed
                                     Case "C", "CS"
                                         coeff_consult = coeff_consult + montant
                                     Case "V", "VS"
@@ -1111,7 +1113,7 @@ gestion_erreur:
                         docu.MoveNext()
                     Loop
                     montant5 = montant5 + facfse.prest(0).rembamo + facfse.prest(1).rembamo
-                    montant6 = montant6 + facfse.prest(0).baseremb + facfse.prest(0).baseremb
+                    montant6 = montant6 + facfse.prest(0).baseremb + facfse.prest(1).baseremb
                     montant7 = montant7 + facfse.prest(2).baseremb
                     montant8 = montant8 + facfse.prest(3).montantpaye
                 End If
@@ -1121,6 +1123,10 @@ gestion_erreur:
             Loop
 
         End If
+
+        rstSqlExec.Close()
+        rs_para.Close()
+        rs_exclu.Close()
 
         IndexEnr(PrestationNgap, "nom")
         SeekEnr(PrestationNgap, "=", "B", Nothing, Nothing, Nothing, Nothing)
@@ -1637,7 +1643,7 @@ gestion_erreur:
         On Error GoTo gestion_erreur
 
 
-        DialExportSave.ShowDialog()
+        If DialExportSave.ShowDialog() <> System.Windows.Forms.DialogResult.OK Then Exit Sub
         If DialExportSave.FileName <> "" Then
 
 
@@ -2084,7 +2090,7 @@ gestion_erreur:
         Dim i As Short
         Dim indice As Integer
 
-        Dim ClasseExcel As New Excel.Application
+        Dim ClasseExcel As Excel.Application = Nothing
 
         Try
 
@@ -2170,6 +2176,15 @@ gestion_erreur:
 
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
 
+            If ClasseExcel IsNot Nothing Then
+                Try
+                    If ClasseExcel.ActiveWorkbook IsNot Nothing Then ClasseExcel.ActiveWorkbook.Close(False)
+                    ClasseExcel.Quit()
+                Catch ex As Exception
+                End Try
+                ClasseExcel = Nothing
+            End If
+
             ' Any failure here is reported as Excel possibly missing, with the exception text
             ' appended.
             MsgBox("Cett fonction permet d'exporter vos résultats au format Excel, veuillez vérifier que cette application est bien installée sur votre poste !" + vbNewLine + exc.Message, MsgBoxStyle.Exclamation)
@@ -2210,7 +2225,7 @@ gestion_erreur:
             DebutFormActivate(Me)
 
             courbe.Series.Item(0).ChartType = CInt(LecIniVal("stat", "GraphType", Nothing, Nothing))
-            currentAxisStyle = CInt(LecIniVal("graphe", "GridStyle", Nothing, Nothing))
+            currentAxisStyle = CInt(LecIniVal("stat", "GridStyle", Nothing, Nothing))
 
             mem_stat = -1
             cnom.SelectedIndex = -1
