@@ -86,7 +86,7 @@ Friend Class frmtrf_cpt
     Public Function montant_ag2035(ByRef n As Integer) As String
         ' n is in cents: 12345 gives "123.45", padded to "   123.45" in 9 characters, and 5 gives
         ' "0.05"; amounts of 1000000.00 or more lose their leading digits.
-        montant_ag2035 = VB.Right(Space(12) & VB6.Format(Int(n / 100), "0") & "." & VB6.Format(n - Int(n / 100) * 100, "00"), 9)
+        montant_ag2035 = VB.Right(Space(12) & IIf(n < 0, "-", "") & VB6.Format(Int(System.Math.Abs(n) / 100), "0") & "." & VB6.Format(System.Math.Abs(n) - Int(System.Math.Abs(n) / 100) * 100, "00"), 9)
     End Function
 
     ''' <summary>
@@ -547,7 +547,7 @@ Friend Class frmtrf_cpt
                                                 ' coefficient de l'acte
                                                 s6.Value = facfse.prest(i_acte).coefficient
                                                 ' insertion d'un coef 1 si le coef de l'acte n'a pas été renseigné
-                                                If s6.Value = "" Then s6.Value = "100"
+                                                If Val(s6.Value) = 0 Then s6.Value = "100"
                                                 ' The coefficient text is read as hundredths and cut
                                                 ' to tenths: "100" gives 10 and "   1.0", "125"
                                                 ' gives 12 and "   1.2".
@@ -606,7 +606,7 @@ Friend Class frmtrf_cpt
 
                     Select Case tampon(0)
                         Case "ciel"
-                            If mode = 6 Then Exit Sub
+                            If mode = 6 Then Exit Select
                             ' One tab-separated record per payment; Print adds no line end, so the
                             ' record is closed by the Chr(13) below.
                             Print(can_write, CStr(recette.Fields("num").Value) & vbTab) ' 1 = numero d'ecriture
@@ -770,7 +770,7 @@ Friend Class frmtrf_cpt
 
                     Select Case tampon(0)
                         Case "ciel"
-                            If mode = 6 Then Exit Sub
+                            If mode = 6 Then Exit Select
                             Print(can_write, CStr(recette.Fields("num").Value) & vbTab) ' 1 = numero d'ecriture
                             Print(can_write, "R" & vbTab) ' 2 = type piece ,G=OD,R=règlement,F=facture
                             Print(can_write, code_date_ciel(recette.Fields("date").Value) & vbTab) ' 3  jour/mois/annee
