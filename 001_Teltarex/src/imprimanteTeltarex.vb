@@ -57,9 +57,9 @@ Module imprimanteTeltarex
                 ' This is the difference between the paper size and the printer's scale area. It
                 ' is floored at 0 so that an area reported larger than the paper never turns into
                 ' a negative minimum margin.
-                lLargeurPage = pPageSettings.PaperSize.Width - .ScaleWidth
+                lLargeurPage = pPageSettings.PaperSize.Width * 14.4 - .ScaleWidth
                 If lLargeurPage < 0 Then lLargeurPage = 0
-                lHauteurPage = pPageSettings.PaperSize.Height - .ScaleHeight
+                lHauteurPage = pPageSettings.PaperSize.Height * 14.4 - .ScaleHeight
                 If lHauteurPage < 0 Then lHauteurPage = 0
             End With
 
@@ -287,6 +287,10 @@ Fin:
 ErrImprimeTournee:
         MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "Erreur lors de l'impression de la tournée!")
         basImprimante.Printer.KillDoc()
+        On Error GoTo -1
+        On Error Resume Next
+        If Not rstSeance Is Nothing Then rstSeance.Close()
+        If Not rstTournee Is Nothing Then rstTournee.Close()
     End Sub
 
     ''' <summary>
@@ -394,6 +398,7 @@ ErrImprimeTournee:
 
             SelEnrTb(Val(Medecin.code_specialite), ce, 0, "")
             If ce.Fields("num").Value > 0 Then p.Print(ce.Fields("nom").Value)
+            ce.Close()
 
             On Error Resume Next
             ' The identifier is split into groups of 2, 1 and the rest, then the key is added. For
@@ -778,7 +783,7 @@ ErrImpressionFeuille:
                     End If
 
                 End If
-                If Mid(code_nomenc, 3, 1) = "1" Or Mid(code_nomenc, 4, 1) = "1" Then
+                If Mid(Reduc(consult.Fields("code_feuille"), 0), 3, 1) = "1" Or Mid(Reduc(consult.Fields("code_feuille"), 0), 4, 1) = "1" Then
                     basImprimante.Printer.Font = Support.FontChangeSize(basImprimante.Printer.Font, 10)
                     basImprimante.Printer.Font = Support.FontChangeBold(basImprimante.Printer.Font, True)
                     basImprimante.Printer.CurrentX = ((xoff + 47) * 56.7)
