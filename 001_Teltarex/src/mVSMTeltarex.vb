@@ -8,6 +8,7 @@ Module mVSMTeltarex
         Dim retour, Separ As String
         Dim NumProduit As Short
         Dim p As Short
+        Dim nbSuppr As Short = 0
 
         ' This reads the packed allergy field of the patient row.
         retour = basSQL.SelChampAvecNum(db_pat, "patient_data", "Allergie", patient.NumPatient, False, False)
@@ -38,7 +39,7 @@ Module mVSMTeltarex
         ' not run.
         If patient.NbUvAllergieEcran > 0 Then ReDim patient.UvAllergieEcran(patient.NbUvAllergieEcran - 1)
         For p = 0 To patient.NbUvAllergieEcran - 1
-            With patient.UvAllergieEcran(p)
+            With patient.UvAllergieEcran(p - nbSuppr)
                 .NumClasse = CInt((StringUtil.ExtrNum(retour, 0)))
                 .CodeClasse = vidal.interface_vidal.getCodeClasseUVAllergie(.NumClasse, True)
                 If .CodeClasse = "" Then
@@ -49,6 +50,7 @@ Module mVSMTeltarex
                         patient.UvAllergieEcran(i - 1) = patient.UvAllergieEcran(i)
                     Next
                     patient.NbUvAllergieEcran -= 1
+                    nbSuppr += 1
 
                 Else
                     .LibelleClasse = vidal.interface_vidal.getLibelleClasseUVAllergie(.NumClasse)
@@ -63,8 +65,9 @@ Module mVSMTeltarex
         patient.NbMedicamentAllergieEcran = CInt((StringUtil.ExtrNum(retour, 0)))
 
         If patient.NbMedicamentAllergieEcran > 0 Then ReDim patient.MedicamentAllergieEcran(patient.NbMedicamentAllergieEcran - 1)
+        nbSuppr = 0
         For p = 0 To patient.NbMedicamentAllergieEcran - 1
-            With patient.MedicamentAllergieEcran(p)
+            With patient.MedicamentAllergieEcran(p - nbSuppr)
                 .NumClasse = CInt((StringUtil.ExtrNum(retour, 0)))
                 .CodeClasse = vidal.interface_vidal.getCodeClasseMedicament(.NumClasse, True)
                 If .CodeClasse = "" Then
@@ -73,6 +76,7 @@ Module mVSMTeltarex
                         patient.MedicamentAllergieEcran(i - 1) = patient.MedicamentAllergieEcran(i)
                     Next
                     patient.NbMedicamentAllergieEcran -= 1
+                    nbSuppr += 1
                 Else
                     ' Medicament labels are looked up by code. UV labels are looked up by number.
                     .LibelleClasse = vidal.interface_vidal.getLibelleClasseMedicament(.CodeClasse)
@@ -85,8 +89,9 @@ Module mVSMTeltarex
         patient.NbSubstanceAllergieEcran = CInt((StringUtil.ExtrNum(retour, 0)))
 
         If patient.NbSubstanceAllergieEcran > 0 Then ReDim patient.SubstanceAllergieEcran(patient.NbSubstanceAllergieEcran - 1)
+        nbSuppr = 0
         For p = 0 To patient.NbSubstanceAllergieEcran - 1
-            With patient.SubstanceAllergieEcran(p)
+            With patient.SubstanceAllergieEcran(p - nbSuppr)
                 .NumClasse = CInt((StringUtil.ExtrNum(retour, 0)))
                 .CodeClasse = vidal.interface_vidal.getCodeClasseSubstance(.NumClasse, True)
                 If .CodeClasse = "" Then
@@ -95,6 +100,7 @@ Module mVSMTeltarex
                         patient.SubstanceAllergieEcran(i - 1) = patient.SubstanceAllergieEcran(i)
                     Next
                     patient.NbSubstanceAllergieEcran -= 1
+                    nbSuppr += 1
                 Else
                     .LibelleClasse = vidal.interface_vidal.getLibelleAllergieSubstance(CStr(.NumClasse))
                     ' In dev mode, substances show their code in the suffix, while the other lists
@@ -108,8 +114,9 @@ Module mVSMTeltarex
         patient.NbClasseAllergieEcran = CInt((StringUtil.ExtrNum(retour, 0)))
 
         If patient.NbClasseAllergieEcran > 0 Then ReDim patient.ClasseAllergieEcran(patient.NbClasseAllergieEcran - 1)
+        nbSuppr = 0
         For p = 0 To patient.NbClasseAllergieEcran - 1
-            With patient.ClasseAllergieEcran(p)
+            With patient.ClasseAllergieEcran(p - nbSuppr)
                 .NumClasse = CInt((StringUtil.ExtrNum(retour, 0)))
                 ' Classes have no code, so an empty label is the only sign of an unknown class.
                 .LibelleClasse = vidal.interface_vidal.getLibelleClasse(.NumClasse, True)
@@ -119,6 +126,7 @@ Module mVSMTeltarex
                         patient.ClasseAllergieEcran(i - 1) = patient.ClasseAllergieEcran(i)
                     Next
                     patient.NbClasseAllergieEcran -= 1
+                    nbSuppr += 1
                 End If
             End With
         Next
@@ -258,7 +266,7 @@ err1:
                 End If
             Next
 
-            For i = 0 To .NbSubstanceAllergiePatient - 1
+            For i = 0 To .NbSubstanceAllergieEcran - 1
                 allergie = New clUneAllergie
                 allergie.agent = Trim(.SubstanceAllergieEcran(i).LibelleClasse)
                 allergie.agent = allergie.agent.Replace(vbLf, "")
@@ -570,6 +578,7 @@ err1:
         Else
             num = rs2.Fields("num").Value
         End If
+        rs2.Close()
         Dim rs1 As DAO.Recordset
         rs1 = db_docu.OpenRecordset("docu_data")
 
@@ -641,6 +650,7 @@ err1:
             rs1.Fields("texte").Value = CompresseChaine(CompOrdo(ordonnance, Chr(2)), FlgCompresseTexteDeDocuData)
             rs1.Update(Type:=DAO.UpdateTypeEnum.dbUpdateRegular, Force:=False)
         Next
+        rs1.Close()
 
         rs.Update(Type:=DAO.UpdateTypeEnum.dbUpdateRegular, Force:=False)
         rs.Close()
