@@ -437,7 +437,7 @@ Partial Module ssv_ecrans
             facfse.prest(indexPrestation).supplementchargeCCAM = ""
         End If
 
-        flg_depassement = ExtrBool(s_extr1, 0)
+        flg_depassement = ExtrBool(s_extr1, 0) Or Forcage(indexPrestation).force_montant <> ""
         ' A CCAM act is always one unit, so CompNomenFse writes exactly one line for it.
         facfse.prest(indexPrestation).coefficient = "1"
         facfse.prest(indexPrestation).quantite = "1"
@@ -449,6 +449,7 @@ Partial Module ssv_ecrans
         DecSP1(indexPrestation - 1).pos = indexPrestation
         DecSP1(indexPrestation - 1).qte = CInt(facfse.prest(indexPrestation).quantite)
         DecSP1(indexPrestation - 1).acte_equiv = facfse.prest(indexPrestation).presta_Renamed
+        DecSP1(indexPrestation - 1).acte = facfse.prest(indexPrestation).presta_Renamed
         DecSP1(indexPrestation - 1).prix_acte = facfse.prest(indexPrestation).montantpaye
         DecSP1(indexPrestation - 1).complement_prest = ""
         If facfse.ident.en_AME Then
