@@ -228,7 +228,7 @@ Partial Module ssv_ecrans
                             facfse.prest(va).presta_Renamed = compldes
                         End If
 
-                        facfse.prest(va).montantpaye = fonctionsCommunes.zerosivide(StringUtil.Extr(s_extr1, 0))
+                        facfse.prest(va).montantpaye = CDbl(fonctionsCommunes.zerosivide(StringUtil.Extr(s_extr1, 0))) / 100.0#
 
                         ' An override identifier replaces both the code and the amount.
                         If Val(Forcage(va).force_num_presta_id) > 0 Then
@@ -333,12 +333,13 @@ Partial Module ssv_ecrans
                     'Déclaration des variables:
                     Dim typeAMO As String = facfse.ident.tpamo
                     ' Both flags are forced to "O" only for the complementary pricing below and
-                    ' are restored at the end of this branch; the Catch does not restore them.
+                    ' are restored when this branch ends, even after an error.
                     Dim typeAMC As String = facfse.ident.tpcomp
 
                     'au préalable forcer Ame et AMC à oui ?
                     facfse.ident.tpamo = "O"
                     facfse.ident.tpcomp = "O"
+                    Try
 
                     recalculerTarificationAuto()
 
@@ -376,8 +377,10 @@ Partial Module ssv_ecrans
                     nom = ""
                     DET_ChargementTravail(nom, -1, -1)
 
+                    Finally
                     facfse.ident.tpamo = typeAMO
                     facfse.ident.tpcomp = typeAMC
+                    End Try
                 Else
                     If utilisationSTS = False Then
 
