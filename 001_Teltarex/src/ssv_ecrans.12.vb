@@ -167,6 +167,7 @@ Partial Module ssv_ecrans
 
             rst.MoveNext()
         End While
+        rst.Close()
 
 
         Try
@@ -212,8 +213,9 @@ Partial Module ssv_ecrans
                                            "where nom = 'DEMO' and prenom = 'Alain'", "", "", "", "", 0, False)
                 If tbPatient.RecordCount > 0 Then
                     num_pat = tbPatient.Fields("num").Value
+                Else
+                    tbPatient.Close()
                 End If
-                tbPatient.Close()
             End If
 
 
@@ -339,8 +341,9 @@ Partial Module ssv_ecrans
             Exit Sub
         End If
 
-        ' This takes the second list entry, whatever item is selected.
-        Dim typevis As String = sender.Items(1).ItemString
+        ' This takes the selected allowance, or the list's first allowance (entry 1) when none is
+        ' selected, so that its slot is found and cleared.
+        Dim typevis As String = sender.Items(If(sender.SelectedIndex > 0, sender.SelectedIndex, Math.Min(1, sender.Items.Count - 1))).ItemString
 
 
         Dim nb_prestation As Integer = Interface_entree_librairie.getNbPrestationsLigne(0)
