@@ -217,6 +217,7 @@ err_maj_ecran_fse:
             saisiefse(j).Initialize()
             saisiefse(j).prestasaisie = ""
         Next j
+        saisiefse(0).Initialize()
         Dim nombre_prestations As Short = 0
         For j = 1 To 99
             If facfse.prest(j).num_prestation > 0 Then
@@ -261,9 +262,10 @@ err_maj_ecran_fse:
                             ' date keeps row 0 and only sets its date.
                             If date_precedente <> Nothing Then
                                 indice += 1
-                                ' Each new row starts as a copy of row 0 before its own
-                                ' entries are written.
+                                ' Each new row starts as a copy of row 0, with its own empty
+                                ' service list, before its own entries are written.
                                 saisiefse(indice) = saisiefse(0)
+                                ReDim saisiefse(indice).prestfac(UBound(saisiefse(0).prestfac))
                             End If
                             With saisiefse(indice)
                                 ' In a custom format, "/" is replaced by the current culture's
@@ -276,7 +278,7 @@ err_maj_ecran_fse:
                             sousIndice += 1
                         End If
                         If indice > 0 Then
-                            saisiefse(indice).prestfac(sousIndice) = compteurPrestations
+                            saisiefse(indice).prestfac(sousIndice) = index_saisiefse
                             ' A service moved to another row is removed from row 0 at its slot
                             ' position.
                             saisiefse(0).prestfac(index_saisiefse - 1) = 0
