@@ -119,6 +119,9 @@ Partial Module ssv_ecrans
 		End If
 		
 		f.coeff(Index).text = sTmp
+		If sTmp <> chaine Then
+			f.coeff(Index).SelectionStart = 999
+		End If
 		
 		' gestion des erreurs de saisie
 		If Not IsNumeric(f.coeff(Index).text) Then
