@@ -39,7 +39,7 @@ Partial Module ssv_ecrans
 
             'Suppression du COEX associé
 
-            If f.Name < "frmnomenclature" Then
+            If f.Name <> "frmnomenclature" Then
                 f.cexo_tm(Index).Enabled = False
                 f.cexo_tm(Index).selectedIndex = -1
             End If
@@ -232,7 +232,7 @@ Partial Module ssv_ecrans
             tampon(0) = "medecin_base"
             frmsituation.ShowDialog()
         Else
-            iresponse = MsgBox("Confirmez-vous la création d'une FSE désynchronisée pour le PS " & bascombo.affiche_nom_medecin(Medecin.nom, Medecin.prenom, Medecin.situation), MsgBoxStyle.YesNo + MsgBoxStyle.Question + MsgBoxStyle.Critical)
+            iresponse = MsgBox("Confirmez-vous la création d'une FSE désynchronisée pour le PS " & bascombo.affiche_nom_medecin(Medecin.nom, Medecin.prenom, Medecin.situation), MsgBoxStyle.YesNo + MsgBoxStyle.Question)
             ' tampon(1) is set only on Yes. With No, the function returns False.
             If iresponse = MsgBoxResult.Yes Then
                 tampon(1) = Medecin.NumMedecin
