@@ -212,7 +212,9 @@ Partial Module ssv_ecrans
         If NoMatch(rs) Then
             rs.MoveFirst()
         End If
-        Return rs.Fields("nom").Value + "    (" + s1 + ")" + "    (" + s2 + ")"
+        Dim nom As String = rs.Fields("nom").Value + "    (" + s1 + ")" + "    (" + s2 + ")"
+        rs.Close()
+        Return nom
     End Function
 
 
@@ -238,7 +240,9 @@ Partial Module ssv_ecrans
 
         SelEnrTb(code, code_table, 2)
         ' Unlike code_table, the raw string s is shown here.
-        Return code_table.Fields("nom").Value + "    (" + s + ")"
+        Dim nom As String = code_table.Fields("nom").Value + "    (" + s + ")"
+        code_table.Close()
+        Return nom
     End Function
 
 
@@ -278,14 +282,18 @@ Partial Module ssv_ecrans
                         texte = texte & " Raison sociale.......... " & .raison_sociale_structure & CrLf
                         texte = texte & " Num Ident. factur....... " & .num_identification_ps & "/" & .cle_num_identification_ps & CrLf
                         texte = texte & " Num Ident. factur. rempl " & .num_identification_ps_remplacant & "/" & .cle_num_identification_remplacant & CrLf
+                        rs.Close()
                         OuvertureTable(db_com, rs, "ssv_convention_base")
                         texte = texte & " Code convention......... " & code_table(.code_convention, rs) & CrLf
+                        rs.Close()
                         OuvertureTable(db_com, rs, "ssv_specialite_base")
                         texte = texte & " Code specialite......... " & code_table(.code_specialite, rs) & CrLf
                         texte = texte & " Code zone tarif......... " & code_zone_tarif(.code_convention, .code_zone_tarif) & CrLf
+                        rs.Close()
                         OuvertureTable(db_com, rs, "ssv_zone_ik_base")
                         texte = texte & " Code zone ik............ " & code_table(.code_zone_ik, rs) & CrLf
                         ' The three approval codes are all looked up in the same table.
+                        rs.Close()
                         OuvertureTable(db_com, rs, "ssv_agrement_base")
 
                         texte = texte & " Code agrement 1......... " & code_table(.code_agrement_1, rs) & CrLf
@@ -301,6 +309,7 @@ Partial Module ssv_ecrans
         Else
             texte = texte & "Pas de situation détectée"
         End If
+        rs.Close()
         TexteCps = texte
     End Function
 
