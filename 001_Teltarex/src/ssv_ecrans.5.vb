@@ -58,6 +58,7 @@ Partial Module ssv_ecrans
             ' result stays 0 and a new number is assigned on insert.
             creerNouveauPatient = tb.Fields("num").Value
         End If
+        tb.Close()
 
         ' DEMO
         If BasSysteme.flg_demo Then
@@ -164,7 +165,7 @@ Partial Module ssv_ecrans
             basSQL.SqlAjout("num_ss", structures_publiques_cartevitale.VITALE.assure.fields(VITALE_NUMERO_IMMAT))
             basSQL.SqlAjout("ssv", interface_generale_TransCAM.comp_patient)
 
-            Dim sAdresse As String = structures_publiques_cartevitale.VITALE.benef(BenEC).fields(VITALE_ADRESSE)
+            Dim sAdresse As String = ""
             If sAdresse = "" Then
                 If structures_publiques_cartevitale.VITALE.benef(BenEC).fields(VITALE_ADRESSE) <> "" Then sAdresse = structures_publiques_cartevitale.VITALE.benef(BenEC).fields(VITALE_ADRESSE)
                 If structures_publiques_cartevitale.VITALE.benef(BenEC).fields(VITALE_ADRESSE2) <> "" Then
