@@ -158,6 +158,8 @@ Partial Module ssv_ecrans
                 NumPatient = 1
                 Call SelEnrTb(NumPatient, tbPatient, 0, "")
             End If
+            RsRecord.Close()
+            RsRecord = Nothing
         End If
 
         If NumPatient > 1 Then
@@ -192,17 +194,15 @@ Partial Module ssv_ecrans
                 facfse.ident.code_piece_justificative = 4
                 Dim Cartvital2 As New cartevitale
                 decomp_patient(tbPatient.Fields("ssv").Value, Cartvital2, preferencesPatient)
-                facfse.ident.dateaccmat = preferencesPatient.date_accident_droit_commun
-                If Not IsDate(cvdatejjmmaaaa(preferencesPatient.date_accident_droit_commun)) Then
-                    facfse.ident.dateaccmat = ""
+                facfse.ident.dateaccmat = ""
+                If IsDate(cvdatejjmmaaaa(preferencesPatient.date_accident_droit_commun)) Then
+                    facfse.ident.dateaccmat = preferencesPatient.date_accident_droit_commun
                 End If
-                facfse.ident.dateaccmat = preferencesPatient.date_maternite
-                If Not IsDate(cvdatejjmmaaaa(preferencesPatient.date_maternite)) Then
-                    facfse.ident.dateaccmat = ""
+                If IsDate(cvdatejjmmaaaa(preferencesPatient.date_maternite)) Then
+                    facfse.ident.dateaccmat = preferencesPatient.date_maternite
                 End If
-                facfse.ident.dateaccmat = preferencesPatient.date_accident_travail
-                If Not IsDate(cvdatejjmmaaaa(preferencesPatient.date_accident_travail)) Then
-                    facfse.ident.dateaccmat = ""
+                If IsDate(cvdatejjmmaaaa(preferencesPatient.date_accident_travail)) Then
+                    facfse.ident.dateaccmat = preferencesPatient.date_accident_travail
                 End If
 
                 ' Card data read earlier take precedence. The stored complementary data only fill
@@ -363,9 +363,11 @@ Partial Module ssv_ecrans
             nirOriginalPatient = VITALE.assure.Fields(VITALE_NUMERO_IMMAT)
             cleNirOriginalPatient = VITALE.assure.Fields(VITALE_CLE_MATRICULE)
             caisseOriginalPatient = VITALE.assure.Fields(VITALE_CAISSE_GESTIONNAIRE)
-        End If
-        If vitale_presente Then
-            Call SqlAjout("ssv", comp_patient(), False)
+            If vitale_presente Then
+                Call SqlInit()
+                Call SqlAjout("ssv", comp_patient(), False)
+                Call SqlUpdate(db_pat, "patient_data", "where num = " & NumPatient, 0, False)
+            End If
         End If
 
         '--------------------------------------------------------------
