@@ -167,6 +167,8 @@ Partial Module ssv_ecrans
                         .code_agrement_3 = CStr(dbMed_tit.Fields("agrement3").Value)
                         .caisse_PS = CStr(dbMed_tit.Fields("caisse_PS").Value)
                         .condition_exercice = CStr(dbMed_tit.Fields("exercice").Value)
+                        dbMed_tit.Close()
+                        dbMed_tit = Nothing
                     End With
 
                 End If
