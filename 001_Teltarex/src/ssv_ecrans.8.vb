@@ -62,7 +62,7 @@ Partial Module ssv_ecrans
                     SelEnrTb(fse_prestation(presta_en_cours).num_prestation, PrestationNgap, 0, "")
                     nom_prestation = PrestationNgap.Fields("nom").Value
                 End If
-                nombre_presta = "0"
+                nombre_presta = fse_prestation(presta_en_cours).quantite
                 If afficheKM = True Then
                     sNomNomen = sNomNomen & " + " & Val(nombre_presta) & nom_prestation
                 Else
@@ -131,7 +131,7 @@ Partial Module ssv_ecrans
             ' and IKS carry a quantity and an amount.
             If fse_prestation(presta_en_cours).num_prestation > 0 And TypeActe(presta_en_cours, "", Type_Acte) = 1 And Not fse_prestation(presta_en_cours).prestaCCAM Then
                 If Type_Acte = "ID" Then
-                    CompNomenNGAP = CompNomenNGAP & sep0 & fse_prestation(presta_en_cours).num_prestation & sep0 & fse_prestation(presta_en_cours).montantpaye * 100 & sep0 & Sep1
+                    CompNomenNGAP = CompNomenNGAP & sep0 & fse_prestation(presta_en_cours).num_prestation & sep0 & fse_prestation(presta_en_cours).montantpaye * 100 & sep0
                 Else
                     If Type_Acte = "IK" Or Type_Acte = "IKM" Or Type_Acte = "IKS" Then
                         CompNomenNGAP = CompNomenNGAP & sep0 & fse_prestation(presta_en_cours).num_prestation & sep0 & fse_prestation(presta_en_cours).quantite & sep0 & fse_prestation(presta_en_cours).montantpaye * 100 & sep0
@@ -219,13 +219,16 @@ Partial Module ssv_ecrans
         End If
 
         ' Supplements are placed in the slots after the decoded acts.
-        iNumCompl = sNumCompl + 1
+        iNumCompl = i
         sTT = Extr(s0, 0)
         ' At most four supplement entries are read. An empty or "0" name loads nothing.
         For iNumPrest = 0 To 3
             sNomCompl = Extr(sTT, 0)
             If sNomCompl.Length > 0 Then
                 If sNomCompl <> "0" Then
+                    While facfse.prest(iNumCompl).prestaCCAM And facfse.prest(iNumCompl).num_prestation > 0
+                        iNumCompl = iNumCompl + 1
+                    End While
                     If IsNumeric(sNomCompl) Then
                         facfse.prest(iNumCompl).num_prestation = sNomCompl
                     Else
@@ -283,8 +286,9 @@ Partial Module ssv_ecrans
         Next iNumPrest
 
         SP_TdecSais = DecSP1
-        ' This gives the number of supplements loaded. For example, 3 acts and 2 supplements leave
-        ' iNumCompl at 6, and 6 - 3 - 1 = 2.
+        ' This gives the number of supplements loaded, with the CCAM slots passed over, so the
+        ' caller's act count plus this count is the last slot filled. For example, 3 acts and 2
+        ' supplements leave iNumCompl at 6, and 6 - 3 - 1 = 2.
         nombre_complements = iNumCompl - sNumCompl - 1
 
         DecompNomenNGAP = iNCompl
