@@ -463,6 +463,8 @@ Erreur:
         Dim ContentDescription As String
         Dim Expediteur As String
 
+        Dim ServPOP As OpenPop.Pop3.Pop3Client = Nothing
+
         Try
             ' An empty server name returns before connecting. The window then closes because
             ' btAnnuler is still hidden.
@@ -470,7 +472,6 @@ Erreur:
                 Return False
             End If
 
-            Dim ServPOP As OpenPop.Pop3.Pop3Client
             Dim Msg As OpenPop.Mime.Message
             ServPOP = New Pop3Client()
 
@@ -484,6 +485,7 @@ Erreur:
 
             'Compte le nombre de messages sur le serveur
             nb_message = ServPOP.GetMessageCount()
+            pr.Invoke(initProgressMethode, CInt(nb_message))
 
             MsgBox("nb_message = " & nb_message)
             If nb_message = 0 Then
@@ -492,6 +494,7 @@ Erreur:
 
             'Lit un par un les messages sur le serveur
             For NumMessage = 1 To nb_message
+                pr.Invoke(incrementeMethode)
                 ' An error on one message dumps its raw bytes to testMessage.txt, shows the error
                 ' and moves on to the next message. If the dump itself throws, control goes to the
                 ' outer Catch.
@@ -599,8 +602,8 @@ Erreur:
                 End Try
             Next NumMessage
 
-            ' Dispose is reached only when the loop completes; an exception thrown outside the
-            ' per-message Try goes straight to the outer Catch and skips it.
+            ' Dispose runs here when the loop completes; an exception thrown outside the
+            ' per-message Try is disposed in the Finally block.
             If ServPOP IsNot Nothing Then
                 CType(ServPOP, OpenPop.Pop3.Disposable).Dispose()
                 ServPOP = Nothing
@@ -618,6 +621,11 @@ Erreur:
             ' errors that end the whole session are shown in the window; per-message errors use
             ' MsgBox.
             pr.Invoke(erreurMethode, messageErreur)
+        Finally
+            If ServPOP IsNot Nothing Then
+                CType(ServPOP, OpenPop.Pop3.Disposable).Dispose()
+                ServPOP = Nothing
+            End If
         End Try
     End Function
 
