@@ -339,6 +339,9 @@ l0:     On Error Resume Next
         Return True
 
 l0:     MsgBox("Erreur " & CStr(Err.Number) & " (" & ErrorToString() & ")" & vbNewLine & "pendant le traitement du fichier : " & f, MsgBoxStyle.Critical, "Module de communication IxraNix")
+        On Error Resume Next
+        FileClose(28)
+        FileClose(29)
         Return False
 
     End Function
