@@ -44,7 +44,7 @@ Friend Class BioserveurForm
         delaiattenteapresrecup = declare32.GetPrivateProfileint("BioServeur", "DelaiAttenteApresRecup", 30, Vitale_declaration.Filenameini)
 
         attentepage = 1
-        WebBrowser1.Navigate(New Uri("https://secure.bioserveur.com/bioserveur-access/login.pl?logincode=" & bsuser & "&password=" & bspass))
+        WebBrowser1.Navigate(New Uri("https://secure.bioserveur.com/bioserveur-access/login.pl?logincode=" & Uri.EscapeDataString(bsuser) & "&password=" & Uri.EscapeDataString(bspass)))
     End Sub
 
     ''' <summary>
