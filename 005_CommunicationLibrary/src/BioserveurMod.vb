@@ -27,14 +27,14 @@ Public Module BioserveurMod
                 f.Show()
             End If
 
-            f.Close()
-            f = Nothing
-
             'attente de la fin de la lecture des pages
             Do
                 ' Pumping messages lets the browser events run while the loop waits.
                 System.Windows.Forms.Application.DoEvents()
             Loop While modJalnozo.ReceptionBioserveurEC
+
+            f.Close()
+            f = Nothing
 
             Outils.Log("Fin de la réception automatique BIOSERVEUR")
         End If
