@@ -224,6 +224,7 @@ Friend Class CABFile
                 Cabinet.SetCabFile(Me)
 
                 fDelegate = AddressOf CabCallBack
+                mlngCount = 0
 
                 ' The Context is Nothing, which arrives as 0 and so runs the sicCount branch of
                 ' CabCallBack.
@@ -334,8 +335,8 @@ CABFile_CABExtractErr:
     End Sub
     ''' <summary>
     ''' This builds an expand.exe command line and waits for it to finish. For example,
-    ''' FileToExtract "a.cab", OutputFile "x.txt" and OutputPath "C:\out" give "-R a.cab -F:x.txt
-    ''' C:\out". Without FileToExtract, expand.exe is not run.
+    ''' FileToExtract "a.cab", OutputFile "x.txt" and OutputPath "C:\out" give -R "a.cab" -F:"x.txt"
+    ''' "C:\out". Without FileToExtract, expand.exe is not run.
     ''' </summary>
     Public Function Extractparexe(Optional ByVal FileToExtract As String = Nothing, _
                             Optional ByVal OutputPath As String = Nothing, _
@@ -355,24 +356,25 @@ CABFile_CABExtractErr:
             'you dolt dont forget the file to extract(s) we could use *.*
             Exit Function
         Else
-            strargs = "-R " & FileToExtract
+            strargs = "-R " & fQuoteArg(FileToExtract)
         End If
 
         ' name the expanded file ?     OutputFile
         If OutputFile Is Nothing Then
         Else
-            strargs = strargs & " -F:" & OutputFile
+            strargs = strargs & " -F:" & fQuoteArg(OutputFile)
         End If
 
         'where is it going to It does have to be a path create on the host in advance 
         If OutputPath Is Nothing Then
             'don't know where to put it...but... lets assume that we have soimething
         Else
-            strargs = strargs & " " & OutputPath
+            strargs = strargs & " " & fQuoteArg(OutputPath)
         End If
 
         ' This blocks until expand.exe exits.
         Call ShellandWait("expand.exe", strargs)
+        Extractparexe = True
 
 CABFile_CABExtractparexeExit:
         Exit Function
@@ -403,8 +405,7 @@ CABFile_CABExtractparexeErr:
 
             ' set this object so callback can use
             Cabinet.SetCabFile(Me)
-            ' An empty name reports every entry. A full entry name reports that entry only and
-            ' then stops.
+            ' An empty name reports every entry. A full entry name reports that entry only.
             mstrFileToExtract = FileToInvestigate
             fDelegate = AddressOf CabCallBack
 
@@ -603,9 +604,9 @@ CABCallBackErr:
             fCurrentFile = True
         Else
             If StrComp(strFullName, mstrFileToExtract, vbTextCompare) = 0 Then
-                ' A match is reported and then iteration stops with FILEOP_ABORT. When no name is
+                ' A match is reported and skipped like any other entry. When no name is
                 ' set, every entry is reported and skipped.
-                fileOperation = FILEOP.FILEOP_ABORT
+                fileOperation = FILEOP.FILEOP_SKIP
                 fCurrentFile = True
             End If
         End If
@@ -661,9 +662,9 @@ CABCallBackErr:
             ' Only the file name part is compared here, so "a.txt" matches "sub\a.txt".
             ' fHandleReport compares the full entry name instead.
             If StrComp(strFileFound, mstrFileToExtract, vbTextCompare) = 0 Then
-                ' Returning FILEOP_ABORT ends the iteration once the requested file has been
-                ' recorded, so later entries are not visited.
-                fileOperation = FILEOP.FILEOP_ABORT
+                ' The matching entry is recorded and skipped, and iteration goes on to the
+                ' remaining entries.
+                fileOperation = FILEOP.FILEOP_SKIP
                 fCurrentFile = True
             End If
         End If
@@ -673,11 +674,11 @@ CABCallBackErr:
             dtmDateTime = fFileTimeToVBATime(udtFileTime, False)
             ' add 5 values for each found file
             mstrXML = mstrXML & fBuildXMLElement( _
-                              fBuildXMLElement(strFullName, conXMLFullName) & _
-                                fBuildXMLElement(strFileFound, conXMLName) & _
+                              fBuildXMLElement(System.Security.SecurityElement.Escape(strFullName), conXMLFullName) & _
+                                fBuildXMLElement(System.Security.SecurityElement.Escape(strFileFound), conXMLName) & _
                                 fBuildXMLElement(CStr(dtmDateTime), conXMLDate) & _
                                 fBuildXMLElement(CStr(fici.FileSize), conXMLSize) & _
-                                fBuildXMLElement(strPath, conXMLPath), _
+                                fBuildXMLElement(System.Security.SecurityElement.Escape(strPath), conXMLPath), _
                                   conXMLFile) & vbCrLf
         End If
 
@@ -861,9 +862,9 @@ hexterr:
     End Function
 
     ''' <summary>
-    ''' Writes the UTF-16 bytes of strValue starting at index 1, then one zero byte. For example,
-    ''' "ab" gives 4 bytes at indexes 1 to 4 and a 0 at index 5. The array must hold at least 2 *
-    ''' Len(strValue) + 2 elements. An empty string writes only the 0 at index 1.
+    ''' Writes the ANSI bytes of strValue starting at index 0, then one zero byte. For example,
+    ''' "ab" gives 2 bytes at indexes 0 and 1 and a 0 at index 2. The array must hold at least the
+    ''' byte count + 1 elements. An empty string writes only the 0 at index 0.
     ''' </summary>
     Private Sub pCopyStringToArray(ByRef bytArray() As Byte, _
                                     ByRef strValue As String)
@@ -881,17 +882,17 @@ hexterr:
 
         Dim bytString() As Byte
         ' convert string to array of encoded bytes
-        bytString = System.Text.Encoding.Unicode.GetBytes(StrConv(strValue, VbStrConv.None))
+        bytString = System.Text.Encoding.Default.GetBytes(strValue)
 
         ' After the loop, lngIndex equals the byte count, so the terminator lands just past the
         ' last copied byte.
         For lngIndex = LBound(bytString) To UBound(bytString)
             ' step through new array copying each byte
-            bytArray(lngIndex + 1) = bytString(lngIndex)
+            bytArray(lngIndex) = bytString(lngIndex)
         Next
 
         ' NULL terminate the string
-        bytArray(lngIndex + 1) = 0
+        bytArray(lngIndex) = 0
 
     End Sub
 
@@ -970,6 +971,13 @@ hexterr:
             fGetPath = ""
         End If
 
+    End Function
+
+    Private Function fQuoteArg(ByVal strArg As String) As String
+        ' Wraps one command-line argument in quotes; trailing backslashes are
+        ' doubled so the closing quote keeps its meaning.
+        Dim strTrim As String = strArg.TrimEnd("\"c)
+        Return """" & strArg & New String("\"c, strArg.Length - strTrim.Length) & """"
     End Function
 
 #End Region
@@ -1098,7 +1106,8 @@ hexterr:
 #Region "XML Utility Functions"
 
     ''' <summary>
-    ''' Values are inserted as given. An attribute is written as name = 'value'; for example,
+    ''' The element value is inserted as given; the attribute value is escaped. An attribute is
+    ''' written as name = 'value'; for example,
     ''' ("x","CABFILE","CABFILENAME","a.cab") gives "&lt;CABFILE CABFILENAME =
     ''' 'a.cab'&gt;x&lt;/CABFILE&gt;".
     ''' </summary>
@@ -1121,7 +1130,7 @@ hexterr:
         If Len(strAttributeName) > 0 Then
             fBuildXMLElement = fBuildXMLElement & " " & _
                                strAttributeName & " = '" & _
-                               strAttributeValue & "'"
+                               System.Security.SecurityElement.Escape(strAttributeValue) & "'"
         End If
 
         fBuildXMLElement = fBuildXMLElement & ">" & _
