@@ -182,18 +182,21 @@ CabExtraire_Error:
             MsgBox("ERREUR SYSTEME : nom du CAB non défini dans CabCreer", MsgBoxStyle.Critical, "Module de communication IxraNix")
 
             CabCreer = False
+            Exit Function
         End If
 
         If Len(InputPath) = 0 Then
             MsgBox("ERREUR SYSTEME : chemin non défini dans CabCreer", MsgBoxStyle.Critical, "Module de communication IxraNix")
 
             CabCreer = False
+            Exit Function
         End If
 
         If CabFileNameCount = 0 Then
             MsgBox("ERREUR SYSTEME : liste des fichiers incorrecte dans CabCreer", MsgBoxStyle.Critical, "Module de communication IxraNix")
 
             CabCreer = False
+            Exit Function
         End If
         If Right(InputPath, 1) <> "\" Then InputPath = InputPath & "\"
 
@@ -230,8 +233,7 @@ CabExtraire_Error:
             WriteLine(52, InputPath & CabFileName(pointfn))
         Next pointfn
         FileClose(52)
-        ShellSynchrone(WinRarName, "-r -p -P " & strDossier & " N " & CabName & " @" & strFileTemp, 1)
-        If Dir(CabName) = "" Then
+        If ShellSynchrone(WinRarName, "-r -p -P """ & strDossier & "\"" N """ & CabName & """ @""" & strFileTemp & """", 1) <> 0 OrElse Dir(CabName) = "" Then
             CabCreer = False
             Exit Function
         End If
@@ -240,6 +242,7 @@ CabExtraire_Error:
         Exit Function
 
 CabCreer_Error:
+        FileClose(52)
         otlb.AfficherErreur()
         CabCreer = False
 
@@ -283,6 +286,7 @@ CabCreer_Error:
         If procObj.HasExited Then
             rescode = procObj.ExitCode
         End If
+        procObj.Dispose()
         ShellSynchrone = rescode
     End Function
 
