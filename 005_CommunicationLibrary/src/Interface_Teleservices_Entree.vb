@@ -22,6 +22,7 @@ Public Class Interface_Teleservices_Entree
             requete = "SELECT * FROM historique WHERE numero = " & numMess
             Dim rs As DAO.Recordset = JalnozoDb.OpenRecordset(requete)
             If rs.EOF Then
+                rs.Close()
                 Return Nothing
             Else
                 Dim retour As Teleservices.structures_publiques_generales.messageRecuCommun = Teleservices.accesMSSante.remplirMessageRecuCommun(rs)
