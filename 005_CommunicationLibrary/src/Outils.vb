@@ -166,6 +166,8 @@ L0:
                     "Vous ne devez pas utiliser le module de communication avant d'avoir résolu ce problème...", MsgBoxStyle.Exclamation, titre)
             End If
         End If
+        crs_labofichehtml.Close()
+        crs_labofichehtml = Nothing
 
 
         Try
@@ -356,7 +358,7 @@ L0:
         result = FISIMAIL_Configure()
     End Sub
     Public Sub CreerObjetIxraNixDansConsult(ByRef ModObjCons As Short, ByRef mydbf As Database, ByVal nopat As Integer, ByRef nocorres As Integer)
-        Dim crs As DAO.Recordset
+        Dim crs As DAO.Recordset = Nothing
         Dim tlbfsm As New TLB_IxraNix
         Dim tlb As New TLB_Outils
         Dim Icone As String
@@ -371,7 +373,7 @@ L0:
         If Dir(Icone) <> "" Then
             iconeObjet = Icone
         End If
-        crs = mydbf.OpenRecordset("select * from consultation where identifiant = " & nopat, RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
+        crs = mydbf.OpenRecordset("select * from consultation where identifiant = " & nopat & " order by identconsultation", RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         ' maxident is the identconsultation of the last record of this snapshot; 0 means the
         ' patient has no consultation.
         If crs.EOF Then
@@ -425,6 +427,10 @@ L0:
         ' Errors here are only logged, never shown to the user.
         Dim msg As Object = "ERREUR " & Err.Number & " (" & ErrorToString() & ") pendant la création d'un objet dans IxraNix"
         Log(msg)
+        If crs IsNot Nothing Then
+            crs.Close()
+            crs = Nothing
+        End If
     End Sub
     Public Function openDatabaseMdbOuSql(ByVal wname As String, Optional ByVal woptions As Boolean = False, Optional ByVal wreadonly As Boolean = False) As DAO.Database
         ' dbOptions is shared state reset on every call, and later OpenRecordset calls such as the
