@@ -79,6 +79,7 @@ Public Module biologie
         Dim l As DAO.Recordset
 
         l = bdfm.OpenRecordset("select * from BioLabo where nom_labo = '" & Replace(labo, "'", "''") & "'")
+        Try
         If l.EOF Then
             l.AddNew()
             l.Fields("nom_labo").Value = labo
@@ -90,7 +91,9 @@ Public Module biologie
         Else
             BioRecupererIdentLabo = l.Fields("id_labo").Value
         End If
+        Finally
         l.Close()
+        End Try
         l = Nothing
     End Function
 
@@ -130,7 +133,8 @@ Public Module biologie
 
         bexamen.AddNew()
         bexamen.Fields("id_patient").Value = histo.Fields("patient").Value
-        Dim l As String = Trim(histo.Fields("emetteur").Value)
+        Dim l As String = ""
+        If Not IsDBNull(histo.Fields("emetteur").Value) Then l = Trim(histo.Fields("emetteur").Value)
         ' An empty sender still gets a lab, named "[Non défini]".
         If Len(l) = 0 Then l = "[Non défini]"
         bexamen.Fields("id_labo").Value = BioRecupererIdentLabo(bfm, l)
@@ -167,7 +171,7 @@ Public Module biologie
                 bligneexamen.Update()
             End If
 
-            If Segm.nbChamps >= 13 Then
+            If Segm.nbChamps >= 11 Then
                 bligneexamen.AddNew()
                 bligneexamen.Fields("id_exam").Value = bexamen.Fields("id_ex").Value
                 bligneexamen.Fields("presc_lign_ex").Value = Today
@@ -207,5 +211,9 @@ Public Module biologie
         Exit Function
 Erreur:
         Outils.Log("ERREUR " & Err.Number & " (" & ErrorToString() & ") pendant l'intégration dans l'écran Biologie")
+        If histo IsNot Nothing Then histo.Close()
+        If bio IsNot Nothing Then bio.Close()
+        If bexamen IsNot Nothing Then bexamen.Close()
+        If bligneexamen IsNot Nothing Then bligneexamen.Close()
     End Function
 End Module
