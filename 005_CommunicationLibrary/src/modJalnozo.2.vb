@@ -35,9 +35,9 @@ Partial Public Module modJalnozo
         Dim nb As Integer
         If SerialPort1.IsOpen = True Then SerialPort1.Close()
 
-        ' Only the last character of port is used, so the setting must end in the port digit; e.g.
+        ' The trailing digits of port are used, so the setting must end in the port number; e.g.
         ' "COM3" gives "COM3".
-        SerialPort1.PortName = "COM" & Trim(Str(CShort(Right(port, 1))))
+        SerialPort1.PortName = "COM" & Trim(Str(CShort(System.Text.RegularExpressions.Regex.Match(CStr(port), "\d+$").Value)))
         Dim tpara As Object = vitesse & "," & parite & "," & bits & "," & nstop
 
         If hands <> "aucune" And hands <> "" Then
@@ -68,7 +68,7 @@ Partial Public Module modJalnozo
         End Select
 
         SerialPort1.Open()
-        nb = SerialPort1.Read(ret, 0, 999)
+        SerialPort1.DiscardInBuffer()
         SerialPort1.RtsEnable = True
 
         SerialPort1.Write("AT" & Chr(13))
