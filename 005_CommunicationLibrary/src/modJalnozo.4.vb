@@ -33,7 +33,7 @@ debutrt:
                                 ' The first 256 characters of a file are its header. They are
                                 ' buffered in entete and written only after the lab, practice,
                                 ' doctor, count and version have been checked.
-                                If indexent <= 256 Then
+                                If indexent < 256 Then
                                     For ie = 1 To Len(databuf)
                                         indexent = indexent + 1
                                         entete = entete & Mid(databuf, ie, 1)
@@ -54,8 +54,8 @@ debutrt:
                                             clause = "where "
                                             ' Doubling each double quote keeps the value inside
                                             ' its quoted literal.
-                                            clause = clause & "laboratoire=" & Chr(34) & Replace(emetin, Chr(34), Chr(34) & Chr(34)) & Chr(34)
-                                            crsdata2 = Outils.JalnozoDb.OpenRecordset("select * from parametres" & clause, DAO.RecordsetTypeEnum.dbOpenDynaset)
+                                            clause = clause & "laboratoire=" & Chr(34) & Replace(Trim(emetin), Chr(34), Chr(34) & Chr(34)) & Chr(34)
+                                            crsdata2 = Outils.JalnozoDb.OpenRecordset("select * from parametres " & clause, DAO.RecordsetTypeEnum.dbOpenDynaset)
                                             If crsdata2.RecordCount = 0 Then
                                                 erreur(2)
                                                 ' longin is still 0, so jumping back dispatches to
@@ -65,8 +65,8 @@ debutrt:
                                                 GoTo debutrt
                                             End If
                                             clause = "where "
-                                            clause = clause & "cabinet=" & Chr(34) & Replace(cabin, Chr(34), Chr(34) & Chr(34)) & Chr(34)
-                                            crsdata2 = Outils.JalnozoDb.OpenRecordset("select * from parametres" & clause, DAO.RecordsetTypeEnum.dbOpenDynaset)
+                                            clause = clause & "cabinet=" & Chr(34) & Replace(Trim(cabin), Chr(34), Chr(34) & Chr(34)) & Chr(34)
+                                            crsdata2 = Outils.JalnozoDb.OpenRecordset("select * from parametres " & clause, DAO.RecordsetTypeEnum.dbOpenDynaset)
                                             If crsdata2.RecordCount = 0 Then
                                                 erreur(3)
                                                 FileClose(1)
@@ -77,7 +77,7 @@ debutrt:
                                             clause = clause & "laboratoire=" & Chr(34) & Replace(Trim(emetin), Chr(34), Chr(34) & Chr(34)) & Chr(34)
                                             clause = clause & " and cabinet=" & Chr(34) & Replace(Trim(cabin), Chr(34), Chr(34) & Chr(34)) & Chr(34)
                                             clause = clause & " and medecin=" & Chr(34) & Replace(Trim(medin), Chr(34), Chr(34) & Chr(34)) & Chr(34)
-                                            crsdata2 = Outils.JalnozoDb.OpenRecordset("select * from parametres" & clause, DAO.RecordsetTypeEnum.dbOpenDynaset)
+                                            crsdata2 = Outils.JalnozoDb.OpenRecordset("select * from parametres " & clause, DAO.RecordsetTypeEnum.dbOpenDynaset)
                                             If crsdata2.RecordCount = 0 Then
                                                 FileClose(1)
                                                 erreur(4)
