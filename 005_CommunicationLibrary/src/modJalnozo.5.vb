@@ -16,7 +16,7 @@ Partial Public Module modJalnozo
 
     Public Sub trtficin()
 
-        On Error Resume Next
+        On Error GoTo ErreurFichier
 
         'Fermeture du fichier ASCII ordinaire principal
         FileClose(2)
@@ -43,6 +43,11 @@ Partial Public Module modJalnozo
 
         End If
         TraitementFichierHPRIMDecrypte("")
+        Exit Sub
+ErreurFichier:
+        Log("          ERREUR : Traitement du fichier impossible : " & Err.Description)
+        FileClose(2)
+        FileClose(1)
     End Sub
 
     Public Function TraitementFichierHPRIMDecrypte(ByRef fichier As Object) As Boolean
@@ -52,6 +57,8 @@ Partial Public Module modJalnozo
         Dim i As Integer
         Dim result As Integer
         Dim rep As String
+        Dim baseouverte As Boolean = False
+        Dim echectraitement As Boolean = False
 
 
         FileOpen(1, (repertoiretemp & filnam), OpenMode.Binary, , , 256)
@@ -91,6 +98,7 @@ Partial Public Module modJalnozo
 
 
             mydbf = openDatabaseMdbOuSql(medbase, False, False)
+            baseouverte = True
             premfois = True
             modJalnozo.depla = 1
             modJalnozo.entete = ""
@@ -132,7 +140,7 @@ Partial Public Module modJalnozo
                     nompat = getligne()
                     If EOF(1) Or cestlafin(nompat) Then GoTo Erreur2
                     'on recup le prenom patient
-                    prepat = getligne() : If EOF(1) Or cestlafin(nompat) Then GoTo Erreur2
+                    prepat = getligne() : If EOF(1) Or cestlafin(prepat) Then GoTo Erreur2
                     'on recup l'adresse 1 patient
                     adr1pat = getligne() : If EOF(1) Then GoTo Erreur
                     'on recup l'adresse 2 patient
@@ -360,6 +368,8 @@ Partial Public Module modJalnozo
                         End If
 
                     Catch ex As Exception
+                        Log("          ERREUR : " & ex.Message)
+                        echectraitement = True
                     End Try
 
                 End If
@@ -368,12 +378,13 @@ Partial Public Module modJalnozo
 
             FileClose(1)
             mydbf.Close()
-            TraitementFichierHPRIMDecrypte = True
+            TraitementFichierHPRIMDecrypte = Not echectraitement
 
             GoTo Sortie
 Erreur2:
             Log("          ATTENTION : Structure de fichier non valide (pas de ****FINFICHIER****)")
             FileClose(1)
+            mydbf.Close()
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
             TraitementFichierHPRIMDecrypte = True
             Exit Function
@@ -383,6 +394,7 @@ Erreur:
         Log("          ERREUR : Structure de fichier non valide")
         Log("*********************************************************************************************************")
         FileClose(1)
+        If baseouverte Then mydbf.Close()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         TraitementFichierHPRIMDecrypte = False
         Exit Function
