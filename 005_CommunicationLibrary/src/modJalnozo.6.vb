@@ -76,7 +76,7 @@ Partial Public Module modJalnozo
                     '----------------------------------
                 Case 2
                     etahdec = 0
-                    If chretou <> ControlChars.Lf Or datafinal.Value = vbCr Then
+                    If dcgarde <> ControlChars.Lf Or datafinal.Value = vbCr Then
                         datafinal.Value = convtab(dcgarde)
                         For ii = 1 To Asc(lecaractere.Value)
                             FilePut(2, datafinal.Value)
@@ -216,6 +216,10 @@ Erreur:
         Outils.Log("          ERREUR : " & ErrorToString() & " (" & Err.Number & ")")
         Outils.Log("*********************************************************************************************************")
 
+        If Not jointures_set Is Nothing Then
+            jointures_set.Close()
+            jointures_set = Nothing
+        End If
 
     End Sub
 
@@ -278,7 +282,7 @@ Erreur:
         'traiter le cabinet
         cabin = Mid(entete256.Value, 41, 40)
 
-        medin = Mid(entete256.Value, 80, 40)
+        medin = Mid(entete256.Value, 81, 40)
 
         notabin = CShort(Val(Mid(entete256.Value, 121, 2)))
         versin = CShort(Val(Mid(entete256.Value, 123, 2)))
@@ -367,10 +371,11 @@ Erreur:
 Erreur:
         Outils.Log("*********************************************************************************************************")
         Outils.Log("          ERREUR : Erreur de traitement de l'entête du fichier")
+        Outils.Log("          ERREUR : " & ErrorToString() & " (" & Err.Number & ")")
         Outils.Log("*********************************************************************************************************")
 
 
-        crsdata2 = Outils.JalnozoDb.OpenRecordset(circ, DAO.RecordsetTypeEnum.dbOpenDynaset)
+        crsdata2 = Nothing
 
     End Function
 
