@@ -110,7 +110,8 @@ Partial Public Module modJalnozo
                         AjouterEnteteHPRIMparDefaut(fichier, repertoiretemp & "resutext.dat")
                         filnam = "resutext.dat"
                         Log("Essai hprim")
-                        If TraitementFichierHPRIMDecrypte(fichier) = False Then
+                        TraitementFichierParExtension = TraitementFichierHPRIMDecrypte(fichier)
+                        If TraitementFichierParExtension = False Then
                             Log("Type de Ficher inconnu, enregistrement hors HPRIM")
                             TraitementPieceJointeHorsHPRIM(fichier)
                         End If
@@ -311,6 +312,7 @@ erreurDepartCOM:
 
         ' ajouter dans la BD
         db = UpgradeSupport.DAODBEngine_definst.OpenDatabase(cheminbase)
+        Try
         rs = db.OpenRecordset("select * from historique")
         rs.AddNew()
         rs.Fields("date").Value = VB.Today
@@ -366,6 +368,10 @@ erreurDepartCOM:
         Log("          Type de fichier : Dossiers IxraNix")
         Log("          Fichier : " & fichier)
         Log("          Résultat : " & resultatstr)
+        Finally
+            If Not rs Is Nothing Then rs.Close()
+            db.Close()
+        End Try
 
         ' Always False, so the caller never deletes the .id file. This function removes the
         ' archive and its .id itself.
@@ -417,9 +423,9 @@ erreurDepartCOM:
         ' connexion BDSQL Serveur ou Access
         Dim db_DONNEE As DAO.Database
         If GetPrivateProfileint("path", "UseSQL", CInt(0), Filenameini) <> 0 Then
-            BufStr.Value = Space(2038)
-            LenRet = GetPrivateProfileString("path", "connectmdb", "", BufStr.Value, 2048, Filenameini)
-            db_DONNEE = openDatabaseMdbOuSql(VB.Left(BufStr.Value, LenRet), False, False)
+            Dim BufSql As New VB6.FixedLengthString(2048)
+            LenRet = GetPrivateProfileString("path", "connectmdb", "", BufSql.Value, 2048, Filenameini)
+            db_DONNEE = openDatabaseMdbOuSql(VB.Left(BufSql.Value, LenRet), False, False)
         Else
             ' BufStr and LenRet still hold the mdb path read above. Nothing between that read and
             ' this line may reuse them.
@@ -437,6 +443,7 @@ erreurDepartCOM:
         End If
 
         ' le fichier de log
+        Try
         FileOpen(17, chemin & nomfic & "_IMPORT.log", OpenMode.Append)
 
         Dim NumFou As Short
@@ -450,7 +457,10 @@ erreurDepartCOM:
             res_Renamed = cheminDMP & nomfic
             Call ModSynPat.ImporterPatient(db_DONNEE, db_DONNEE, res_Renamed, iniimp, inicat, nomric, ixranixini, NumFou, False)
         End If
-        FileClose(17)
+        Finally
+            FileClose(17)
+            If Not db_DONNEE Is Nothing Then db_DONNEE.Close()
+        End Try
 
         ' nettoie le dossier de travail
         Call otlb.SuppressionDossier(cheminDMP)
