@@ -181,18 +181,21 @@ Partial Public Module modJalnozo
     Public Sub AjouterEnteteHPRIMparDefaut(ByVal fic_origine As Object, ByVal fic_destination As Object)
 
         ' Fixed file numbers 69 and 70 must not be open elsewhere while this runs.
-        FileOpen(69, fic_origine, OpenMode.Binary)
-        FileOpen(70, fic_destination, OpenMode.Output)
-        Print(70, "LABOFISI                                CABFISI                                 DALNERIA                                    0000                                                                                                                                    ")
-        Dim ligne As String
-        Do Until EOF(69)
-            ' Print adds no line break, so the 10-character chunks are copied back to back. The
-            ' last chunk may be shorter.
-            ligne = InputString(69, 10)
-            Print(70, ligne)
-        Loop
-        FileClose(70)
-        FileClose(69)
+        Try
+            FileOpen(69, fic_origine, OpenMode.Binary)
+            FileOpen(70, fic_destination, OpenMode.Output)
+            Print(70, "LABOFISI                                CABFISI                                 DALNERIA                                    0000                                                                                                                                    ")
+            Dim ligne As String
+            Do Until EOF(69)
+                ' Print adds no line break, so the 10-character chunks are copied back to back. The
+                ' last chunk may be shorter.
+                ligne = InputString(69, CInt(Math.Min(10L, LOF(69) - Seek(69) + 1)))
+                Print(70, ligne)
+            Loop
+        Finally
+            FileClose(70)
+            FileClose(69)
+        End Try
     End Sub
 
     Public Sub TraitementPieceJointeHorsHPRIM(ByVal fic) ' @fic : pièce jointe, sans métadonnées
@@ -278,6 +281,10 @@ Partial Public Module modJalnozo
         End If
         rs.Fields("fichier").Value = ficmodif
         rs.Update()
+        rs.Close()
+        rs = Nothing
+        db.Close()
+        db = Nothing
 
         Log("          Type de fichier : Fichier IxraNix")
         Log("          Fichier : " & ficmodif)
@@ -286,6 +293,8 @@ Partial Public Module modJalnozo
         Exit Sub
 ' Errors are logged here and not raised to the caller.
 err:    Log("          Résultat : ERREUR " & Err.Number & "(" & ErrorToString() & ")")
+        If Not rs Is Nothing Then rs.Close()
+        If Not db Is Nothing Then db.Close()
 
     End Sub
 
