@@ -196,6 +196,7 @@ Partial Public Module modJalnozo
                             rstA.Edit()
                             rstA.Fields("patient").Value = identpatient
                             rstA.Update(1, False)
+                            rstA.Close()
 
                             Dim nest_pas_une_analyse = BioIntegerDansIxraNix(dbkermed, dbixranix, NoHistoAmodifier, numerocorrespondance, medPrescripteurBio)
 
@@ -263,6 +264,7 @@ Partial Public Module modJalnozo
                 rstA.Fields("associeaunumero").Value = aj_numero_historique
 
                 rstA.Update(1, False)
+                rstA.Close()
 
                 Log("genererlignehistorique OK")
             Else
@@ -286,6 +288,7 @@ Partial Public Module modJalnozo
                     rstA.Fields("dansfm").Value = True
                     rstA.Fields("etat").Value = 0
                     rstA.Update(1, False)
+                    rstA.Close()
                 End If
             End If
 
