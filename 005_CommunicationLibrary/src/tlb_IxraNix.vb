@@ -108,7 +108,7 @@ Public Class TLB_IxraNix
             Fpatient.Fields("datemaj").Value = dateMAJ
         End If
         If Not IsNothing(dateCREATION) Then
-            If Len(dateCREATION) > 0 And IsDate(dateCREATION) Then
+            If dateCREATION <> Nothing Then
                 Fpatient.Fields("datecre").Value = dateCREATION
             Else
                 Fpatient.Fields("datecre").Value = Today
