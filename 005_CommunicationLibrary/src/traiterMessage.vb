@@ -130,6 +130,7 @@ Public Module traiterMessage
             ligneSujet = splEntete(2)
         End If
 
+        CDAEnCours = Nothing
         Dim flagOK As Boolean = True
         Dim contientPDF As Boolean = False
 
@@ -141,7 +142,9 @@ Public Module traiterMessage
             If path.getextension(fichier).ToUpper = ".ZIP" Then
                 stream = New FileStream(fichier, FileMode.Open)
 
-                Dim zpFile As New ZipArchive(stream, ZipArchiveMode.Read)
+                Dim zpFile As ZipArchive = Nothing
+                Try
+                zpFile = New ZipArchive(stream, ZipArchiveMode.Read)
                 Dim memPJ As IO.MemoryStream
                 Dim memPJStream As Stream
 
@@ -228,6 +231,10 @@ Public Module traiterMessage
                 zpFile = Nothing
                 stream.Close()
                 stream = Nothing
+                Finally
+                    If zpFile IsNot Nothing Then zpFile.Dispose()
+                    If stream IsNot Nothing Then stream.Close()
+                End Try
             Else
 
                 'gestion messages DGS
@@ -245,6 +252,7 @@ Public Module traiterMessage
                             ' The folder is deleted only after the alert has been shown without
                             ' error.
                             Directory.Delete(folderPath, True)
+                            Return flagOK
                         Catch ex As Exception
                             MsgBox(ex.Message & vbCrLf & ex.StackTrace)
                         End Try
@@ -265,7 +273,7 @@ Public Module traiterMessage
 
             ' And binds tighter than Or, so PDFs are always attached, while other files are
             ' attached only when no CDA is held and the header is not XDM. CDAEnCours is
-            ' module-level and not cleared here, so it may still hold a CDA from an earlier call.
+            ' module-level and is cleared at the start of each call.
             If CDAEnCours.contenuFichier Is Nothing And namespaceFirstLine = False Or Path.GetExtension(fichier).ToUpper = ".PDF" Then
 
                 Dim dosMed As INDIVIDU_INS = OutilsCDA.getInformationsPatient(splEntete)
