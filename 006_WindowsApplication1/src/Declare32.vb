@@ -45,9 +45,10 @@ Module declare32
      ByVal lpFileName As String) As Boolean
 
     Public Declare Function SetupDiGetClassDevs Lib "setupapi" _
-        Alias "SetupDiGetClassDevs" _
+        Alias "SetupDiGetClassDevsA" _
     (ByRef classGuid As Guid, _
         ByVal lpString As IntPtr, _
-        ByVal lpFileName As String) As IntPtr
+        ByVal hwndParent As IntPtr, _
+        ByVal flags As Integer) As IntPtr
 
 End Module
