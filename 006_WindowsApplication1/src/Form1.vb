@@ -244,6 +244,7 @@ Public Class Form1
                 ReDim Buffer(BufferLen)
                 WinSCard.SCardGetReaderDeviceInstanceId(hContext, caption, Buffer, BufferLen)
                 readerId = ASCIIEncoding.ASCII.GetString(Buffer)
+                WinSCard.SCardReleaseContext(hContext)
                 If isCOM Or isPCSC Then
                     typeLect = "LECTEUR"
                     image_index = 0
@@ -927,7 +928,7 @@ Public Class Form1
             For Each prog As ManagementObject In obj.Get()
                 If prog("name") IsNot Nothing AndAlso prog("name").ToString.ToUpper.Contains(ProgramName) Then
                     Try
-                        Return prog.InvokeMethod("Reinstall", New String() {"1", Nothing})
+                        Return Convert.ToUInt32(prog.InvokeMethod("Reinstall", New String() {"1", Nothing})) = 0
                     Catch ex As Exception
                         ' Le reinstall génère une erreur alors que le programme est bien réinstallé. 
                     End Try

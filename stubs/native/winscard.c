@@ -11,6 +11,7 @@
 
 typedef long (*establish_t)(unsigned long, const void *, const void *, long *);
 typedef long (*list_t)(long, const char *, char *, unsigned long *);
+typedef long (*release_t)(long);
 
 static void *pcsc(const char *name)
 {
@@ -23,6 +24,12 @@ EXPORT int SCardEstablishContext(unsigned scope, const void *r1, const void *r2,
 {
     establish_t f = (establish_t)pcsc("SCardEstablishContext");
     return f ? (int)f(scope, r1, r2, context) : (int)SCARD_E_NO_SERVICE;
+}
+
+EXPORT int SCardReleaseContext(long context)
+{
+    release_t f = (release_t)pcsc("SCardReleaseContext");
+    return f ? (int)f(context) : (int)SCARD_E_NO_SERVICE;
 }
 
 EXPORT int SCardListReadersA(long context, const char *groups, char *readers, unsigned *len)
