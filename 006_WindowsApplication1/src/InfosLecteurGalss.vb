@@ -22,7 +22,7 @@ Module InfosLecteurGalss
         ' Left.
         szReturn = StrDup(256, " ")
         Dim nbCanaux As Integer
-        Dim isFindVitale, isFindCPS As Boolean
+        Dim isFindVitale, isFindCPS, isCPSPCSC As Boolean
         ' GetPrivateProfileInt returns the default 0 when the key is missing, so 0 means an
         ' unusable file. Without a path, Windows looks for galss.ini in the Windows directory.
         nbCanaux = GetPrivateProfileint("CONFIG", "NbCanaux", 0, "galss.ini")
@@ -61,6 +61,7 @@ Module InfosLecteurGalss
                     isFindCPS = True
                     canal_cps_id = index
                     identifiantActuelCPS = resultatLecteur
+                    isCPSPCSC = True
                 ElseIf resultatLecteur = getNomLecteurPCSC(resVitale) Then  ' on a trouvé le lecteur VITALE 
                     isFindVitale = True
                     canal_vitale_id = index
@@ -105,6 +106,7 @@ Module InfosLecteurGalss
                             canal_cps_id = index
                             nReturn = GetPrivateProfileString(section, "index", "", szReturn, 255, "galss.ini")
                             identifiantActuelCPS = Left(szReturn, nReturn)
+                            isCPSPCSC = False
                         ElseIf nomLad = resVitale Then  ' on a trouvé le lecteur VITALE 
                             isFindVitale = True
                             canal_vitale_id = index
@@ -118,7 +120,7 @@ Module InfosLecteurGalss
             Next padIndex
 
             'si on a trouvé Vitale et pas CPS OU CPS et pas Vitale hors PCSC
-            If (isFindVitale And Not isFindCPS) Or (isFindCPS And Not isFindVitale And Not isPCSC) Then
+            If (isFindVitale And Not isFindCPS) Or (isFindCPS And Not isFindVitale And Not isCPSPCSC) Then
                 If showError Then
                     MessageBox.Show("cAs non géré dans le fichier Galls.ini")
                 End If
