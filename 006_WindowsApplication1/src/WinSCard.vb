@@ -57,7 +57,7 @@ Module WinSCard
 
 
     Public Declare Function SCardGetAttrib Lib "WinScard" _
-         (ByVal hContextCard As Integer, _
+         (ByVal hContextCard As IntPtr, _
           ByVal dwAttrId As SDCard_Attr, _
           ByVal bytRecvAttr() As Byte, _
           ByRef nRecLen As Integer) As Integer
@@ -76,7 +76,7 @@ Module WinSCard
     Public Enum SDCard_Protocol
         SCARD_PROTOCOL_T0 = &H1
         SCARD_PROTOCOL_T1 = &H2
-        SCARD_PROTOCOL_RAW = &H4
+        SCARD_PROTOCOL_RAW = &H10000
     End Enum
 
     Public Enum SDCard_ShareMode
