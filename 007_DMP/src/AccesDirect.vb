@@ -130,9 +130,9 @@ Public Class AccesDirect
         If t.Length > 0 Then
             ' Drops the "|" after the last field, giving "KEY=value|KEY=value".
             t = t.Substring(0, t.Length - 1)
-            ' Encoding.ASCII turns each non-ASCII character, such as an accented letter in the
-            ' town or address, into "?" before encoding.
-            Dim b As Byte() = System.Text.Encoding.ASCII.GetBytes(t)
+            ' Encoding.UTF8 keeps each non-ASCII character, such as an accented letter in the
+            ' town or address, as its UTF-8 bytes before encoding.
+            Dim b As Byte() = System.Text.Encoding.UTF8.GetBytes(t)
             params = Convert.ToBase64String(b)
             ' Base64url form: "+" and "/" become "-" and "_" and trailing "=" padding is dropped,
             ' so the value can sit in a URL path segment. Example: "PAYS=FR" is 7 bytes, which
