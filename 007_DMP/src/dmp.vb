@@ -92,7 +92,8 @@ Public Module dmp
         Dim rsqlnew As String
         rsqlnew = "select * from parametres where nom='" & Replace(champ, "'", "''") & "'"
         Dim dynanew As DAO.Recordset = structures_publiques_dmp.dbaseDMP.OpenRecordset(rsqlnew)
-        Dim valeur As String = Teleservices.fonctionsCommunes.videsinull(dynanew.Fields("valeur"))
+        Dim valeur As String = ""
+        If Not dynanew.EOF Then valeur = Teleservices.fonctionsCommunes.videsinull(dynanew.Fields("valeur"))
         dynanew.Close()
         Return valeur
     End Function
@@ -139,7 +140,13 @@ Public Module dmp
         response = request.GetResponse()
         Dim stream As System.IO.Stream = response.GetResponseStream()
         Dim streamReader As New System.IO.StreamReader(stream)
-        Dim xml As String = streamReader.ReadToEnd()
+        Dim xml As String
+        Try
+            xml = streamReader.ReadToEnd()
+        Finally
+            streamReader.Close()
+            response.Close()
+        End Try
         With stream
         End With
         Dim Doc As Xml.XmlDocument = New Xml.XmlDocument()
@@ -165,8 +172,6 @@ Public Module dmp
                 End If
             End If
         Next
-        streamReader.Close()
-        response.Close()
     End Sub
 
     Public Function recupererInstanceLogicielDALNERIA() As String
@@ -292,11 +297,12 @@ Public Module dmp
         Else
             Dim instanceDocument As String = mydyna1.Fields("identifiant_dmp").Value
             Dim format As String = "yyyyMMddHHmmss"
-            Dim dateInstanceDoc As Date = DateTime.ParseExact(instanceDocument, format, Nothing)
+            Dim dateInstanceDoc As Date
+            DateTime.TryParseExact(instanceDocument, format, Nothing, System.Globalization.DateTimeStyles.None, dateInstanceDoc)
             If dateInstanceDoc = DateTime.MinValue Then
                 ' format obsolete
                 format = "ddMMyyHHmmss"
-                dateInstanceDoc = DateTime.ParseExact(instanceDocument, format, Nothing)
+                DateTime.TryParseExact(instanceDocument, format, Nothing, System.Globalization.DateTimeStyles.None, dateInstanceDoc)
             End If
             If dateInstanceDoc = DateTime.MinValue Then
                 ancienneInstanceDocument = ""
@@ -384,7 +390,7 @@ Public Module dmp
             insc = "12091075818395984578"
             cle_insc = "15"
         ElseIf patient = 123 Then
-            calc = True
+            resultat = True
             insc = "15490960996517834394"
             cle_insc = "05"
 
@@ -722,6 +728,7 @@ Public Module dmp
             Return False
         Else
             If (inscrit.Length = 0) Then
+                mydyna1.Close()
                 Return True
             Else
                 If Not mydyna1.EOF Then
@@ -785,7 +792,7 @@ Public Module dmp
 
         If (Teleservices.fonctionsCommunes.videsinothing(nir).Length > 2) Then
             Dim datenaiss As String = ""
-            If Not date_naissance Is Nothing Then
+            If Not date_naissance Is Nothing AndAlso date_naissance.Length = 10 Then
                 datenaiss = date_naissance.Substring(8, 2) & date_naissance.Substring(3, 2) & date_naissance.Substring(0, 2)
             End If
             insc_old = ""
@@ -1271,6 +1278,7 @@ Public Module dmp
             Else
                 erreur_dmp_base.LibelleErreur = ex.Message & "\n" & ex.StackTrace
             End If
+            If (afficherMessagesDMP) Then MsgBox(erreur_dmp_base.LibelleErreur)
         End Try
 
         Return liste
@@ -1370,6 +1378,7 @@ Public Module dmp
     Public Function rechercherPatientCourant() As Boolean
         afficherMessagesDMP = False
         If (Not recupererINSC()) Then
+            afficherMessagesDMP = True
             Return False
         End If
         afficherMessagesDMP = True
@@ -1401,17 +1410,17 @@ Public Module dmp
         Try
             mydyna1 = structures_publiques_dmp.dbaseDMP.OpenRecordset(rsql)
             If (Not mydyna1.EOF And Not mydyna1.BOF) Then
-                Dim nomNaissance As String = mydyna1.Fields.Item("Nom").Value
+                Dim nomNaissance As Object = mydyna1.Fields.Item("Nom").Value
                 If (Not IsDBNull(nomNaissance)) Then
 
                     INSservice.ins_verif.TraitsIdentiteIndividu.NomNaissance = nomNaissance
                 End If
-                Dim prenomNaissance As String = mydyna1.Fields.Item("Prenoms").Value
+                Dim prenomNaissance As Object = mydyna1.Fields.Item("Prenoms").Value
                 If (Not IsDBNull(prenomNaissance)) Then
                     INSservice.ins_verif.TraitsIdentiteIndividu.ListePrenom = prenomNaissance
                 End If
                 INSservice.ins_verif.TraitsIdentiteIndividu.LieuNaissance = Teleservices.fonctionsCommunes.videsinull(mydyna1.Fields("LieuNaissance"))
-                Dim sexeIndividu As String = mydyna1.Fields.Item("Sexe").Value
+                Dim sexeIndividu As Object = mydyna1.Fields.Item("Sexe").Value
                 If (Not IsDBNull(sexeIndividu)) Then
 
                     INSservice.ins_verif.TraitsIdentiteIndividu.Sexe = sexeIndividu
@@ -1493,7 +1502,7 @@ Public Module dmp
                 mydyna1.Fields("StatutINS").Value = Structures_publiques_services.statutIdentite.ProvisoireAssure
                 mydyna1.Update(1)
             End If
-
+            mydyna1.Close()
         Catch ex As Exception
             Return False
         End Try
