@@ -166,7 +166,7 @@ Public Module dmpInterface
         ' DMP parameter.
         If dmp.instanceLogiciel.Length = 0 Then
             x = GetPrivateProfileString("dmp", "instanceLogiciel", "", tempstr, 255, Filenameini)
-            vartemp = Trim(tempstr)
+            vartemp = Trim(Left(tempstr, x))
             If vartemp.Length > 0 Then
                 dmp.instanceLogiciel = vartemp
                 dmp.setValeurParametreDMP("INSTANCE_LOGICIEL", vartemp)
@@ -637,7 +637,7 @@ Public Module dmpInterface
                             Try
                                 mailDate = Convert.ToDateTime(subStr, culture)
                             Catch ex As Exception
-
+                                Exit Sub
                             End Try
 
                             Dim cstrDest = "destinataire "
