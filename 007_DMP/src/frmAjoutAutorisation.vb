@@ -16,6 +16,11 @@ Public Class frmAjoutAutorisation
             Exit Sub
         End If
 
+        If (infosdmp Is Nothing) Then
+            MsgBox("Les informations du DMP patient n'ont pas pu être chargées")
+            Exit Sub
+        End If
+
         Dim readSet As New SetAuthorization
 
         FillStandardFields(readSet)
@@ -37,7 +42,7 @@ Public Class frmAjoutAutorisation
             End If
 
         Catch ex As IOException
-
+            MsgBox("Erreur lors de l'enregistrement de l'autorisation : " & ex.Message)
         End Try
 
 
@@ -66,7 +71,7 @@ Public Class frmAjoutAutorisation
             End If
             GroupBox1.Text = "Confirmez-vous que " & titre & " " & structures_publiques_dmp.nom & " (ou son représentant légal) vous autorise à accéder à son DMP ?"
         Catch ex As Exception
-
+            MsgBox("Erreur lors de la récupération des informations du DMP patient : " & ex.Message)
         End Try
 
     End Sub
