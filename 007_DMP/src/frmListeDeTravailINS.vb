@@ -69,6 +69,7 @@ Public Class frmListeDeTravailINS
 
             rec.MoveNext()
         Loop
+        rec.Close()
 
         ListView1.Update()
         Me.Refresh()
