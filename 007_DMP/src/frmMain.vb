@@ -42,8 +42,9 @@ Friend Class frmMain
     End Sub
 
     Private Sub btChoixDocument_Click(sender As Object, e As EventArgs) Handles btChoixDocument.Click
-        Dim frame As New frmDocument
-        frame.ShowDialog()
+        Using frame As New frmDocument
+            frame.ShowDialog()
+        End Using
     End Sub
 
     Private Sub ToolStripMenuItem1_Click(sender As Object, e As EventArgs) Handles ToolStripMenuItem1.Click
