@@ -12,7 +12,7 @@ Public Class frmMajAutorisation
 
         Dim oWebMethodCallas As New ServicesDMP.SetAuthorization
         dmp.fillStandardFields(oWebMethodCallas)
-        ' Only IOException is caught, and it ends the handler with no message.
+        ' Only IOException is caught; it is reported to the user.
         Try
             Dim oresultat As Integer
             ' A cleared box still sends a request, with 1 instead of 0.
@@ -31,6 +31,7 @@ Public Class frmMajAutorisation
             End If
 
         Catch ioex As System.IO.IOException
+            MsgBox("Erreur lors de la modification de l'autorisation : " & ioex.Message)
         End Try
 
     End Sub
@@ -72,6 +73,7 @@ Public Class frmMajAutorisation
             End If
 
         Catch ioex As System.IO.IOException
+            MsgBox("Erreur lors de l'attribution du statut de médecin traitant : " & ioex.Message)
         End Try
 
 
