@@ -95,19 +95,22 @@ Public Class frmMajStatutDocument
             ' below.
             If reponseDmp.CodeErreur = "DMPAuthorizationNotFound" Then
                 If MsgBox(reponseDmp.LibelleErreur + vbCrLf + "Voulez vous passer en Mode Bris de Glace pour y accéder en urgence ?" + vbCrLf + "(Seulement en cas d'impossibilité de demander l'autorisation au patient)", MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
-                    serv.purposeOfUseDMP = tPurposeOfUse.EMERGENCY
-                    serv.modeAccesRaison = InputBox("Raison d'Invocation du Mode Bris de Glace")
-                    ' This flag stays set on the shared dmp object, so later forms also open in
-                    ' emergency mode.
-                    dmp.mode_bris_de_glace = True
-                    dmp.raison_bris_de_glace = serv.modeAccesRaison
-                    serv.instanceDocumentId = Date.Now.ToString("ddMMyyHHmmss")
-                    ' On the emergency retry the new id drops a leading zero, so on days 01 to 09
-                    ' it has 11 digits instead of 12.
-                    If Strings.Left(serv.instanceDocumentId, 1) = "0" Then
-                        serv.instanceDocumentId = serv.instanceDocumentId.Substring(1)
+                    Dim raisonSaisie As String = InputBox("Raison d'Invocation du Mode Bris de Glace")
+                    If Trim(raisonSaisie).Length > 0 Then
+                        serv.purposeOfUseDMP = tPurposeOfUse.EMERGENCY
+                        serv.modeAccesRaison = raisonSaisie
+                        ' This flag stays set on the shared dmp object, so later forms also open in
+                        ' emergency mode.
+                        dmp.mode_bris_de_glace = True
+                        dmp.raison_bris_de_glace = serv.modeAccesRaison
+                        serv.instanceDocumentId = Date.Now.ToString("ddMMyyHHmmss")
+                        ' On the emergency retry the new id drops a leading zero, so on days 01 to 09
+                        ' it has 11 digits instead of 12.
+                        If Strings.Left(serv.instanceDocumentId, 1) = "0" Then
+                            serv.instanceDocumentId = serv.instanceDocumentId.Substring(1)
+                        End If
+                        reponseDmp = serv.lancerUpdateMetadonneesService(choix, infosDocument)
                     End If
-                    reponseDmp = serv.lancerUpdateMetadonneesService(choix, infosDocument)
                 End If
             End If
             If reponseDmp.CodeErreur = "DMPOk" Then
@@ -120,12 +123,15 @@ Public Class frmMajStatutDocument
                 If idDocumentDansTable.Length > 0 And idTable.Length > 0 Then
                     rsql = "select * from Elements_Dmp where id_table=" + Trim(Str(idTable)) + " AND index_dans_table=" + Trim(Str(idDocumentDansTable))
                     mydyna1 = dbaseDMP.OpenRecordset(rsql, DAO.RecordsetTypeEnum.dbOpenDynaset)
-                    If Not mydyna1.EOF Then
-                        mydyna1.Edit()
-                        mydyna1.Fields("etat_document_dmp").Value = etatd
-                        mydyna1.Update()
-                    End If
-                    mydyna1.Close()
+                    Try
+                        If Not mydyna1.EOF Then
+                            mydyna1.Edit()
+                            mydyna1.Fields("etat_document_dmp").Value = etatd
+                            mydyna1.Update()
+                        End If
+                    Finally
+                        mydyna1.Close()
+                    End Try
                 End If
                 dmp.etatDmp = CType(etatd, structures_publiques_dmp.etat_dmp)
                 If parentFrm IsNot Nothing Then
