@@ -19,7 +19,7 @@ Public Class frmNouveauDocumentDmp
 
     Private Sub btEnvoyer_Click(sender As Object, e As EventArgs) Handles btEnvoyer.Click
         Dim vtype As String = ""
-        If cbTypeDoc.SelectedIndex >= 0 Then vtype = structures_publiques_generales.typesDoc(cbTypeDoc.SelectedIndex).code
+        If cbTypeDoc.SelectedIndex >= 0 Then vtype = structures_publiques_generales.typesDoc.Where(Function(t) t IsNot Nothing).ElementAt(cbTypeDoc.SelectedIndex).code
         dmp.setDMPParameter("titreDocument", tbTitreDocument.Text)
         dmp.setDMPParameter("commentaireDocument", rtfCommentaire.Text)
 
@@ -113,9 +113,17 @@ Public Class frmNouveauDocumentDmp
                 Else
                     docCDA = dos1.loadCDADocument(dos1.documentPath, vdateDeb.ToUniversalTime, Nothing, False)
                 End If
-                ' This copy is overwritten on every send.
-                docCDA.Save(My.Application.Info.DirectoryPath & "/testdoc.xml")
+                ' This copy is removed once the send is done.
+                Dim cheminCopie As String = My.Application.Info.DirectoryPath & "/testdoc.xml"
+                Try
+                    docCDA.Save(cheminCopie)
+                Catch ex As Exception
+                End Try
                 erreur = dmp.envoyerDocumentCDADansDMP(dos1, docCDA, vdateDeb)
+                Try
+                    If IO.File.Exists(cheminCopie) Then IO.File.Delete(cheminCopie)
+                Catch ex As Exception
+                End Try
             End If
         End If
 
@@ -192,7 +200,7 @@ Public Class frmNouveauDocumentDmp
                 For mobjet.i = 0 To typesDoc.Length - 1
                     If typesDoc(mobjet.i) Is Nothing Then Continue For
                     If typesDoc(mobjet.i).code = infosDocument.codeTypeDeDocument Then
-                        Me.cbTypeDoc.SelectedIndex = mobjet.i
+                        Me.cbTypeDoc.SelectedIndex = cbTypeDoc.Items.IndexOf(typesDoc(mobjet.i).displayName & " (" & typesDoc(mobjet.i).code & ")")
                         Exit For
                     End If
                 Next
@@ -225,9 +233,10 @@ Public Class frmNouveauDocumentDmp
     Private Sub frmNouveauDocumentDmp_Shown(sender As Object, e As EventArgs) Handles Me.Shown
         If IsDate(structures_publiques_dmp.date_naissance) Then
 
-            ' Age in whole years is whole calendar months divided by 12 and rounded down. For
+            ' Age in whole years is completed months divided by 12 and rounded down. For
             ' example, 215 months gives 17.
             Dim d100 As Long = DateDiff(DateInterval.Month, CDate(structures_publiques_dmp.date_naissance), Date.Now)
+            If Date.Now.Day < CDate(structures_publiques_dmp.date_naissance).Day Then d100 -= 1
             Dim age As Long = Math.Floor(d100 / 12)
 
             If age < dmp.age_majorite And dmp.gestion_mineurs Then
