@@ -81,6 +81,7 @@ Public Class frmStatutDMP
             Dim form As frmCloseInfos = New frmCloseInfos
             form.infosdmp = infosdmp
             form.ShowDialog()
+            form.Dispose()
         End If
 
 
