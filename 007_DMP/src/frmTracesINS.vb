@@ -26,9 +26,9 @@ Public Class frmTracesINS
             IPP = splLignHisto(6).Trim
         End If
         item.SubItems.Add(IPP)
-        item.SubItems.Add(splLignHisto(2).Trim.Split(":")(1).Trim) 'Sexe
         item.SubItems.Add(splLignHisto(3).Trim.Split(":")(1).Trim)  'Nom
         item.SubItems.Add(splLignHisto(4).Trim.Split(":")(1).Trim) 'Prénom
+        item.SubItems.Add(splLignHisto(2).Trim.Split(":")(1).Trim) 'Sexe
         item.SubItems.Add(splLignHisto(1).Replace("PRATICIEN :", "").Trim)
         Me.ListView1.Items.Add(item)
     End Sub
@@ -86,27 +86,28 @@ Public Class frmTracesINS
                         prenomP = lignes(6).Split(":")(1).Trim
                         sexeP = lignes(2).Split(":")(1).Trim
                         NomDMP = lignes(9).Split(":")(1).Trim
-                        modif = lignes(10).Split(":")(1).Trim
+                        If lignes.Length > 10 Then modif = lignes(10).Split(":")(1).Trim
                     End If
                 End If
 
                 Dim LigneHisto As String
                 Dim splLignHistoFind As String()
-                Dim dateFindHisto As Date
+                Dim dateFindHisto As Date = dateMaj
                 ' The shared cursor assumes both logs are in ascending date order; lookups
-                ' strictly before this update are listed first, and the walk stops at the first
+                ' at or before this update are listed first, and the walk stops at the first
                 ' later one.
-                Do
+                Do While idHistoLigneActuel < splLignHisto.Length
                     LigneHisto = splLignHisto(idHistoLigneActuel).Replace(vbCr, "").Trim
                     splLignHistoFind = LigneHisto.Split("-")
                     If DateTime.TryParseExact(splLignHistoFind(0).Trim, "dd/MM/yyyy HH:mm:ss", System.Globalization.CultureInfo.InvariantCulture, Globalization.DateTimeStyles.None, dateFindHisto) Then
                         Dim Duree As Long = DateDiff(DateInterval.Second, dateMaj, dateFindHisto)
-                        If Duree < 0 Then
+                        If Duree <= 0 Then
                             addItemHisto(dateFindHisto, splLignHistoFind)
                         End If
                     End If
                     idHistoLigneActuel += 1
-                Loop Until DateDiff(DateInterval.Second, dateMaj, dateFindHisto) > 0
+                    If DateDiff(DateInterval.Second, dateMaj, dateFindHisto) > 0 Then Exit Do
+                Loop
 
                 Dim histoIPP As String = splItem(i + 2).Trim
                 ' A lookup 1 to 10 seconds after the update is taken as its call and supplies the
