@@ -33,6 +33,7 @@ Friend Class Form1
 		
 		'création de l'objet bdd
 		Me.bdd = UpgradeSupport.DAODBEngine_definst.OpenDatabase(nombdd, False, False)
+		Try
 		'changer ici le nom de la table que tu veux interroger...
 		Me.rs = bdd.OpenRecordset("select * from reception_arl", DAO.RecordsetTypeEnum.dbOpenDynaset)
 		
@@ -60,6 +61,7 @@ Friend Class Form1
 		End While
 		
 		' The second table gets the same check and rewrite.
+		rs.Close() : rs = Nothing
 		rs = bdd.OpenRecordset("select * from envoi_lot", DAO.RecordsetTypeEnum.dbOpenDynaset)
 		
 		'la à chaque récup de donnée
@@ -80,6 +82,7 @@ Friend Class Form1
 			
 		End While
 		
+		rs.Close() : rs = Nothing
 		rs = bdd.OpenRecordset("select * from erreurs_rsp", DAO.RecordsetTypeEnum.dbOpenDynaset)
 		'la à chaque récup de donnée
 		While rs.EOF = False
@@ -100,6 +103,12 @@ Friend Class Form1
 		End While
 
 		MsgBox("Transfert terminé")
+		Finally
+			If Not rs Is Nothing Then rs.Close()
+			rs = Nothing
+			bdd.Close()
+			bdd = Nothing
+		End Try
 		
 	End Sub
 	Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
