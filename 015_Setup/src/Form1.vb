@@ -28,6 +28,7 @@ Friend Class Form1
 	Dim gstrSrcPath As String
 	Dim checkarray() As String
 	Dim g_chekall As Boolean
+	Dim g_argsdone As Boolean
 	Sub loadcheck()
 		
 		' The section of the entry picked on screen 1 supplies the labels, the picture, checkall
@@ -423,7 +424,8 @@ Friend Class Form1
         Dim retval As Short
         varpath = Microsoft.VisualBasic.Space(255)
 		GetPrivateProfileString(numrub, "objet", " ", varpath, 255, Filenameini)
-		g_objet = Trim(varpath)
+		varpath = Trim(varpath)
+		g_objet = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		If g_objet <> "" Then
             retval = WritePrivateProfileString("setupixranix", "objet", g_objet, "fisetup2.ini")
 		End If
@@ -612,6 +614,7 @@ Friend Class Form1
         mygraphics = Me.CreateGraphics
         xdpi = mygraphics.DpiX
         ydpi = mygraphics.DpiY
+        mygraphics.Dispose()
         scale = 1
 
         Me.Width = 475 * scale
@@ -645,7 +648,8 @@ Friend Class Form1
             loadfirstlist()
         End If
         Dim ifquickstart As Boolean = False
-        If param.Length > 0 Then
+        If param.Length > 0 And Not g_argsdone Then
+            g_argsdone = True
 
             Dim mylogiciel As String = param(0)
 
