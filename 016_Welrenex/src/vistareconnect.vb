@@ -24,6 +24,12 @@ Module vistareconnect
 
         Public wServicePackMinor As Short
 
+        Public wSuiteMask As Short
+
+        Public wProductType As Byte
+
+        Public wReserved As Byte
+
     End Structure
 
 
@@ -58,7 +64,7 @@ Module vistareconnect
             .lpRemoteName = 0
         End With
         Dim dwBufferSize, dwEntries As Integer
-        dwBufferSize = 50000
+        dwBufferSize = (UBound(resourceU) + 1) * System.Runtime.InteropServices.Marshal.SizeOf(GetType(NETRESOURCE))
         ' -1 asks WNetEnumResource for as many entries as fit in dwBufferSize bytes.
         dwEntries = -1
         dwRetValU = WNetOpenEnum(RESOURCE_REMEMBERED, _
@@ -378,7 +384,7 @@ Module vistareconnect
        Alias "WNetEnumResourceA" _
        (ByVal hEnum As Integer, _
         ByRef lpcCount As Integer, _
-        ByVal lpBuffer As NETRESOURCE, _
+        ByRef lpBuffer As NETRESOURCE, _
         ByRef lpBufferSize As Integer) _
        As Integer
 
@@ -425,7 +431,7 @@ ByVal OldString As Integer) As Integer
 
     Private Const GMEM_FIXED = &H0
     Private Const GMEM_ZEROINIT = &H40
-    Private Const GPTR As Boolean = True
+    Private Const GPTR As Integer = GMEM_FIXED Or GMEM_ZEROINIT
 
     Public Declare Function GetTempPath Lib "kernel32" Alias "GetTempPathA" (ByVal nBufferLength As Integer,
    ByVal lpBuffer As String) As Integer
