@@ -323,8 +323,8 @@ nxtexecuteinstruction:
         processus.StartInfo.Arguments = ""
         If Len(dinst.ori) > 0 Then
             processus.StartInfo.Arguments = Chemin(dinst.ori)
-            If Right(processus.StartInfo.Arguments, 1) = """" And Mid(processus.StartInfo.Arguments, processus.StartInfo.Arguments.Length - 2, 1) <> "\" Then
-                processus.StartInfo.Arguments = processus.StartInfo.Arguments.Substring(0, processus.StartInfo.Arguments.Length - 1) + "\" + Chemin(dinst.fic) + """"
+            If Right(processus.StartInfo.Arguments, 1) = """" AndAlso processus.StartInfo.Arguments.Length > 1 Then
+                processus.StartInfo.Arguments = processus.StartInfo.Arguments.Substring(0, processus.StartInfo.Arguments.Length - 1) + IIf(Mid(processus.StartInfo.Arguments, processus.StartInfo.Arguments.Length - 1, 1) <> "\", "\", "") + Chemin(dinst.fic) + """"
             Else
                 If Right(processus.StartInfo.Arguments, 1) <> "\" Then
                     processus.StartInfo.Arguments = processus.StartInfo.Arguments + "\" + Chemin(dinst.fic)
@@ -564,7 +564,7 @@ exitfunc:
                                 RegValueName = "Path"
 
                                 pathavant = GetKeyValue(Regroot, Regkey, RegValueName)
-                                If InStr(1, pathavant, dinst.ori, CompareMethod.Text) <> 0 Then
+                                If InStr(1, ";" & pathavant & ";", ";" & dinst.ori & ";", CompareMethod.Text) <> 0 Then
                                     RegValueName = dinst.ori + " déjà dans le PATH"
                                     Log(RegValueName)
                                 Else
@@ -982,7 +982,7 @@ exitfunc:
                                     If Right(pathdes, 1) <> "\" Then pathdes = pathdes & "\"
                                     pathdes = pathdes & dinst.fic
                                     pathori = dinst.ori
-                                    creerraccourcidansdossier(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\Startup\" & IIf(pathori = "", pathdes, pathori) & ".lnk", pathdes)
+                                    creerraccourcidansdossier(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\Startup\" & IIf(pathori = "", Path.GetFileNameWithoutExtension(pathdes), pathori) & ".lnk", pathdes)
                                 End If
                             Case "CREERRACCOURCIDOSSIER"
                                 dinst = DecomposerInstruction(distr)
@@ -998,12 +998,12 @@ exitfunc:
                                     If Not (Directory.Exists(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier)) Then
                                         Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier)
                                     End If
-                                    If (System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier + "\" & IIf(pathori = "", pathdes, pathori) & ".lnk")) Then
-                                        System.IO.File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier + "\" & IIf(pathori = "", pathdes, pathori) & ".lnk")
+                                    If (System.IO.File.Exists(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier + "\" & IIf(pathori = "", Path.GetFileNameWithoutExtension(pathdes), pathori) & ".lnk")) Then
+                                        System.IO.File.Delete(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier + "\" & IIf(pathori = "", Path.GetFileNameWithoutExtension(pathdes), pathori) & ".lnk")
                                     End If
 
 
-                                    creerraccourcidansdossier(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier + "\" & IIf(pathori = "", pathdes, pathori) & ".lnk", pathdes)
+                                    creerraccourcidansdossier(Environment.GetFolderPath(Environment.SpecialFolder.StartMenu) + "\Programs\" + dossier + "\" & IIf(pathori = "", Path.GetFileNameWithoutExtension(pathdes), pathori) & ".lnk", pathdes)
                                 End If
                             Case "ATTENDRE"
                                 dinst = DecomposerInstruction(distr)
@@ -1038,7 +1038,7 @@ exitfunc:
                                     If lclflg = False Then Exit Do
                                     j = j + 1
                                 Loop Until j > 100
-                                If j >= 100 Then
+                                If j > 100 Then
                                     s = "Attente fin du process : " + distr + " timeout dépassé"
                                     Log(s)
                                 End If
@@ -1526,7 +1526,13 @@ problemdelete:
             For i = 0 To processus.Length - 1
                 nomProcess = processus(i).ProcessName
                 If UCase(nomProcess) = UCase(NameProcess) Then
+                    On Error Resume Next
                     processus(i).Kill()
+                    If Err.Number <> 0 Then
+                        Log("Erreur arret du processus " & NameProcess & " : " & Err.Description)
+                        Err.Clear()
+                    End If
+                    On Error GoTo forgetit
                 End If
             Next
         End If
@@ -1567,6 +1573,7 @@ forgetit2:
         If dins.fic = "" Then donnerdroits = 0
         If dins.ori = "" Then
             donnerdroits = 0
+            Exit Function
         End If
 
         If MajBdIxranix.FileExists(dins.ori & IIf(Mid(dins.ori, Len(dins.ori), 1) = "\", "", "\")) Then
@@ -1581,6 +1588,7 @@ forgetit2:
                 di.SetAccessControl(dirAC)
                 dirAC = Nothing
             Catch ex As Exception
+                Log("Erreur attribution des droits sur " & dins.ori & " pour " & dins.fic & " : " & ex.Message)
             End Try
 
             di = Nothing
