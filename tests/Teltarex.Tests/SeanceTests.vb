@@ -32,6 +32,13 @@ Public Class SeanceTests
         Assert.That(p.MedecinAjoute(), [Is].EqualTo("1|700|True"), p.Journal())
     End Sub
 
+    ' « Suivi » d'une séance de la série : la note tapée dans sa fenêtre, la fenêtre de nouveau
+    ' active avant OK ; la note est écrite sur la séance.
+    <Test, Order(3)>
+    Public Sub NoteDeSuiviGardeeApresRetourDansLaFenetre()
+        Assert.That(p.NoteDeSuiviDeSeance("Pansement refait"), [Is].EqualTo("Pansement refait"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -46,6 +53,35 @@ Partial Public Class Pilote
                                        Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "medecin_base", "where num = 700")
                                        Return rs.RecordCount & "|" & d.n_data & "|" & File.Exists(CheminLocal(RepertoireAltybaseServeur & "baseloc7.mdb"))
                                    End Function)
+    End Function
+
+    ' Rend le suivi relu sur la première séance de la série.
+    Public Function NoteDeSuiviDeSeance(ByVal note As String) As String
+        RepondreAuxMessages()
+        ' La version auxiliaire du médecin de la série, relue comme à la connexion.
+        SurLeFil("connexion", Function()
+                                  BasCommun.init_version_aux(BasCommun.Medecin.NumMedecin)
+                                  Return Nothing
+                              End Function)
+        Dim f As frmSeance = Ecran(201, "frmSeance")
+        Dim num As Integer = SurLeFil("séance choisie", Function()
+                                                            If f.cserie.SelectedIndex < 0 Then f.cserie.SelectedIndex = 0
+                                                            f.lSeances.Row = 1
+                                                            f.lSeances.RowSel = 1
+                                                            Return CInt(Val(f.lSeances.get_TextMatrix(1, 0)))
+                                                        End Function)
+        ' La fenêtre du suivi : modale, fermée par OK.
+        SurLeFil("suivi", Function() Cliquer({f.BSuivi}))
+        AttendreQue("la fenêtre du suivi", Function() Ouverte("frmSuiviSeance") IsNot Nothing)
+        Dim d As frmSuiviSeance = Fenetre("frmSuiviSeance")
+        SurLeFil("note", Function()
+                             d.TSuivi.Text = note
+                             d.frmSuiviSeance_Activated(d, EventArgs.Empty)
+                             Return Nothing
+                         End Function)
+        ClicJusquAuBout(d.Bok)
+        AttendreQue("le retour à la série", Function() Not enCours.Contains(f.BSuivi))
+        Return SurLeFil("relecture", Function() "" & basSQL.SqlSelect(BasCommun.db_pat, "seance_data", "where num = " & num).Fields("suivi").Value)
     End Function
 
     ' Rend : la version auxiliaire lue à la connexion, le nombre de séances de la série écrites
