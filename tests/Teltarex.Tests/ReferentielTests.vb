@@ -38,6 +38,13 @@ Public Class ReferentielTests
         Assert.That(p.MessageVersOrganisme("01"), [Is].EqualTo("CPAM de Paris - Caisse: 751|751|2"), p.Journal())
     End Sub
 
+    ' Le régime 03, sans organisme, puis le régime 01 : rien à enregistrer en quittant le 03, et
+    ' les organismes du 01 listés.
+    <Test, Order(4)>
+    Public Sub MessageVersUnOrganismeApresUnRegimeSansOrganisme()
+        Assert.That(p.MessageVersOrganisme("01", "03"), [Is].EqualTo("CPAM de Paris - Caisse: 751|751|2"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -113,16 +120,21 @@ Partial Public Class Pilote
         Return String.Join("|", l)
     End Function
 
-    ' Rend « organisme choisi|caisse|organismes listés » du message vers un organisme du régime.
-    Public Function MessageVersOrganisme(ByVal regime As String) As String
+    ' Rend « organisme choisi|caisse|organismes listés » du message vers un organisme du régime,
+    ' choisi après le régime « avant » quand il est donné.
+    Public Function MessageVersOrganisme(ByVal regime As String, Optional ByVal avant As String = "") As String
         Dim mdi As FrmMdi = Fenetre("FrmMdi")
+        ' Rouverte, la fenêtre attend la fin de sa boucle modale précédente.
+        AttendreQue("la fin du message précédent", Function() Fenetre("frmcpsmessage") Is Nothing OrElse Not Fenetre("frmcpsmessage").Modal)
         ' Posté comme un clic : la fenêtre s'ouvre en modal.
         SurLeFil("menu", Function() mdi.BeginInvoke(New MethodInvoker(Sub() mdi.menu_sesam_organisme.PerformClick())))
         AttendreQue("le message vers un organisme", Function() Ouverte("frmcpsmessage") IsNot Nothing)
         Dim f As frmcpsmessage = Fenetre("frmcpsmessage")
         Dim lu As String = SurLeFil("organismes", Function()
-                                                      For i As Integer = 0 To f.cregime.Items.Count - 1
-                                                          If f.cregime.GetItemText(f.cregime.Items(i)).StartsWith(regime) Then f.cregime.SelectedIndex = i
+                                                      For Each r As String In {avant, regime}
+                                                          For i As Integer = 0 To f.cregime.Items.Count - 1
+                                                              If r <> "" AndAlso f.cregime.GetItemText(f.cregime.Items(i)).StartsWith(r) Then f.cregime.SelectedIndex = i
+                                                          Next
                                                       Next
                                                       Return f.Corganisme.Text & "|" & f.caisse.Text & "|" & f.Corganisme.Items.Count
                                                   End Function)
