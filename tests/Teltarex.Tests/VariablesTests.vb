@@ -31,6 +31,13 @@ Public Class VariablesTests
         Assert.That(p.VariableUniqueDeuxFois("71", "74"), [Is].EqualTo("74"), p.Journal())
     End Sub
 
+    ' Une variable liste dont la base garde deux choix, la Taille puis le Poids, choisie dans
+    ' l'écran : les choix montent en tête de la liste dans cet ordre, chacun sous son nom.
+    <Test>
+    Public Sub ListeRelueDansSonOrdre()
+        Assert.That(p.ChoixDeLaListe("Mensurations"), [Is].EqualTo("Taille,Poids"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -53,6 +60,35 @@ Partial Public Class Pilote
                                         rs.Close()
                                         Return String.Join("|", l)
                                     End Function)
+    End Function
+
+    ' Crée la variable liste nom (Taille puis Poids choisis), la choisit dans l'écran ouvert par le
+    ' menu et rend les noms des éléments choisis de la liste, dans son ordre, puis ferme par Retour.
+    Public Function ChoixDeLaListe(ByVal nom As String) As String
+        RepondreAuxMessages()
+        SurLeFil("variable liste", Function()
+                                      Dim sep As String = Teleservices.StringUtil.sep0
+                                      Dim num As Func(Of String, Integer) = Function(n) basSQL.SqlSelect(BasCommun.db_com, "var_base", "nom = '" & n & "'").Fields("num").Value
+                                      basSQL.SqlInit()
+                                      basSQL.SqlAjout("num", 1500)
+                                      basSQL.SqlAjout("nom", nom)
+                                      basSQL.SqlAjout("num_forme", 1)
+                                      basSQL.SqlAjout("param1", sep & "2" & sep & num("Taille") & sep & num("Poids") & sep)
+                                      Return basSQL.SqlInsert(BasCommun.db_com, "var_base")
+                                  End Function)
+        SurLeFil("menu 104", Function() AppelMenu(104))
+        AttendreQue("l'écran des variables", Function() Ouverte("frmdefvar1") IsNot Nothing AndAlso Not enCours.Any())
+        Dim f As frmdefvar1 = Fenetre("frmdefvar1")
+        Dim r As String = SurLeFil("liste", Function()
+                                                f.cnom.SelectedIndex = f.cnom.FindStringExact(nom)
+                                                Dim noms As New List(Of String)
+                                                For k As Integer = 0 To f.liste.Items.Count - 1
+                                                    If f.liste.GetSelected(k) Then noms.Add(f.liste.GetItemText(f.liste.Items(k)))
+                                                Next
+                                                Return String.Join(",", noms)
+                                            End Function)
+        ClicJusquAuBout(f.retour)
+        Return r
     End Function
 
     ' Rend « biologie offerte|générales offertes|générales choisies|Poids et Taille s'ils sont
