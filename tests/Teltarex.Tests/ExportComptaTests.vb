@@ -25,13 +25,25 @@ Public Class ExportComptaTests
         Assert.That(p.Journal(), Does.Not.Contain("introuvable"))
     End Sub
 
+    ' Une recette de 25 € payée 20 € : l'écart, que seul le format AG2035 écrit, est passé ;
+    ' l'export Ciel va au bout et la recette est marquée transférée.
+    <Test>
+    Public Sub ExportCielPasseLEcartDeLaRecette()
+        Dim fichier As String = p.ExportCiel("ECART", "Paul", 2000)
+        Assert.That(fichier, Does.Contain(vbTab & "ECART Paul" & vbTab), p.Journal())
+        Assert.That(p.RecetteTransferee(), [Is].True, p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
 
-    ' Un patient, sa recette du jour (25 €) et son paiement en espèces écrits dans la base ; l'écran
-    ' Compta, son export Ciel : les codes, Lister, Transferer. Rend le fichier écrit.
-    Public Function ExportCiel(ByVal nom As String, ByVal prenom As String) As String
+    Private derniereRecette As Integer
+
+    ' Un patient, sa recette du jour (25 €) et son paiement en espèces (paye, en centimes) écrits
+    ' dans la base ; l'écran Compta, son export Ciel : les codes, Lister, Transferer. Rend le
+    ' fichier écrit.
+    Public Function ExportCiel(ByVal nom As String, ByVal prenom As String, Optional ByVal paye As Integer = 2500) As String
         RepondreAuxMessages()
         SurLeFil("recette", Function()
                                 basSQL.SqlInit()
@@ -43,8 +55,9 @@ Partial Public Class Pilote
                                     basSQL.SqlAjout(c(0), c(1))
                                 Next
                                 Dim numRecette As Integer = basSQL.SqlInsert(BasCommun.db_pat, "rec_data")
+                                derniereRecette = numRecette
                                 basSQL.SqlInit()
-                                For Each c As Object() In {({"num_recette", numRecette}), ({"num_patient", numPatient}), ({"num_medecin", BasCommun.Medecin.NumMedecin}), ({"montant", 2500}), ({"mode", 1}), ({"date_depot", Today}), ({"paye", True})}
+                                For Each c As Object() In {({"num_recette", numRecette}), ({"num_patient", numPatient}), ({"num_medecin", BasCommun.Medecin.NumMedecin}), ({"montant", paye}), ({"mode", 1}), ({"date_depot", Today}), ({"paye", True})}
                                     basSQL.SqlAjout(c(0), c(1))
                                 Next
                                 Return basSQL.SqlInsert(BasCommun.db_pat, "paiement_data")
@@ -62,6 +75,11 @@ Partial Public Class Pilote
         ClicJusquAuBout(f.liste)
         ClicJusquAuBout(f.transfere)
         Return SurLeFil("fichier", Function() File.ReadAllText(BasCommun.RepertoireAltybaseServeur & f.nom_fichier.Text))
+    End Function
+
+    ' Vrai quand la dernière recette d'ExportCiel est marquée transférée en comptabilité.
+    Public Function RecetteTransferee() As Boolean
+        Return SurLeFil("compta", Function() CBool(basSQL.SelChampAvecNum(BasCommun.db_pat, "rec_data", "compta", derniereRecette)))
     End Function
 
 End Class
