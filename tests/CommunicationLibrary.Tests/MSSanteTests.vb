@@ -58,4 +58,46 @@ Public Class MSSanteTests
         Assert.IsNull(DansLaBoite(marque))
     End Sub
 
+    ''' <summary>
+    ''' Un message XDM dont le CDA est lu puis refusé par l'hôte, puis un message ordinaire : la pièce jointe
+    ''' du second va quand même au dossier du patient.
+    ''' </summary>
+    <Test>
+    Public Sub Une_piece_jointe_qui_suit_un_message_XDM_va_au_dossier_du_patient()
+        Dim marque As String = Guid.NewGuid().ToString("N")
+        Dim cda As String = "<ClinicalDocument><component><structuredBody><component><section><entry><organizer><component><observationMedia>" &
+                            "<value mediaType=""application/pdf"">" & Convert.ToBase64String(Text.Encoding.ASCII.GetBytes("%PDF-1.4")) & "</value>" &
+                            "</observationMedia></component></organizer></entry></section></component></structuredBody></component></ClinicalDocument>"
+        Dim xdm As New MemoryStream()
+        Using archive As New Compression.ZipArchive(xdm, Compression.ZipArchiveMode.Create, True)
+            Using ecrit As New StreamWriter(archive.CreateEntry("IHE_XDM/SUBSET01/DOC0001.XML").Open())
+                ecrit.Write(cda)
+            End Using
+        End Using
+        Using smtp As New Net.Mail.SmtpClient("127.0.0.1", 25)
+            Using message As New Net.Mail.MailMessage(Expediteur, Boite, "XDM/1.0/DDM " & marque, "Document XDM")
+                message.Attachments.Add(New Net.Mail.Attachment(New MemoryStream(xdm.ToArray()), "IHE_XDM.ZIP", "application/zip"))
+                smtp.Send(message)
+            End Using
+            Using message As New Net.Mail.MailMessage(Expediteur, Boite, "Document De DUPONT Jean 19600201", "Compte rendu")
+                message.Attachments.Add(New Net.Mail.Attachment(New MemoryStream(Text.Encoding.ASCII.GetBytes("Compte rendu")), marque & ".txt", "text/plain"))
+                smtp.Send(message)
+            End Using
+        End Using
+        For Each attendu As String In {"XDM/1.0/DDM " & marque, marque & ".txt"}
+            For i As Integer = 1 To 100
+                Try
+                    If DansLaBoite(attendu) IsNot Nothing Then Exit For
+                Catch ex As IOException
+                    ' Le serveur range le message (de tmp à new) pendant qu'on le lit.
+                End Try
+                Threading.Thread.Sleep(200)
+            Next
+        Next
+
+        ReceptionMSSante()
+
+        CollectionAssert.Contains(reception.hote.Journal, "Ajout des pieces jointes dans le dossier patient pour : DUPONT jean (01/02/1960)")
+    End Sub
+
 End Class
