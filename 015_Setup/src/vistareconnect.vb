@@ -23,7 +23,7 @@ Module vistareconnect
 
     Private Const GMEM_FIXED As Integer = &H0
     Private Const GMEM_ZEROINIT As Integer = &H40
-    Private Const GPTR As Boolean = True
+    Private Const GPTR As Integer = GMEM_FIXED Or GMEM_ZEROINIT
 
     Public Const CONNECT_UPDATE_PROFILE As Integer = &H1
     Public Const RESOURCEDISPLAYTYPE_SHARE As Integer = &H3
@@ -47,6 +47,9 @@ Module vistareconnect
         <VBFixedString(128), MarshalAs(UnmanagedType.ByValArray, SizeConst:=128)> Public szCSDVersion() As Char
         Dim wServicePackMajor As Short
         Dim wServicePackMinor As Short
+        Dim wSuiteMask As Short
+        Dim wProductType As Byte
+        Dim wReserved As Byte
     End Structure
 
     ''' <summary>
