@@ -37,6 +37,9 @@ Module VistaReconnect
         <VBFixedString(128), System.Runtime.InteropServices.MarshalAs(System.Runtime.InteropServices.UnmanagedType.ByValArray, SizeConst:=128)> Public szCSDVersion() As Char
         Dim wServicePackMajor As Short
         Dim wServicePackMinor As Short
+        Dim wSuiteMask As Short
+        Dim wProductType As Byte
+        Dim wReserved As Byte
     End Structure
 
     Private Declare Function GetVersionExA Lib "kernel32" (ByRef lpVersionInformation As OSVERSIONINFO) As Short
