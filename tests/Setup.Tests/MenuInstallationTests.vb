@@ -84,6 +84,17 @@ Public Class MenuInstallationTests
     End Sub
 
     <Test>
+    Public Sub UneEntreeSansObjetGardeLObjetPrecedent()
+        ' The objet is read from setup2.fst at each install: here IxraNix has none.
+        Choisir("Outil")
+        Controle(Of Button)("cmdOK").PerformClick()
+        File.WriteAllText(fst, File.ReadAllText(fst).Replace("objet=ixra" & vbCrLf, ""))
+        Choisir("IxraNix")
+        Controle(Of Button)("cmdOK").PerformClick()
+        Assert.That(Cle("objet"), [Is].EqualTo("outil1"))
+    End Sub
+
+    <Test>
     Public Sub LeLecteurReseauPerduPendantLInstallationRevient()
         ' Z: is mapped to \\srv\data; the entry's program drops that mapping.
         Dim racine As String = Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT")
