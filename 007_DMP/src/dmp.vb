@@ -1261,11 +1261,14 @@ Public Module dmp
                         "(Seulement en cas d'impossibilité de demander l'autorisation au patient)",
                         MsgBoxStyle.YesNo)
                     If (rep = MsgBoxResult.Yes) Then
-                        service.purposeOfUseDMP = DMPLibrary.VIHF.tPurposeOfUse.EMERGENCY
-                        service.modeAccesRaison = InputBox("Raison d'Invocation du Mode Bris de Glace")
-                        mode_bris_de_glace = True
-                        raison_bris_de_glace = service.modeAccesRaison
-                        liste = service.getDocumentsPatient(erreurDmp, typeDoc, statutDocument, visibiliteDocument, typeRecherche, returnType, oidDoc, dateDebut, dateFin)
+                        Dim raisonSaisie As String = InputBox("Raison d'Invocation du Mode Bris de Glace")
+                        If Trim(raisonSaisie).Length > 0 Then
+                            service.purposeOfUseDMP = DMPLibrary.VIHF.tPurposeOfUse.EMERGENCY
+                            service.modeAccesRaison = raisonSaisie
+                            mode_bris_de_glace = True
+                            raison_bris_de_glace = service.modeAccesRaison
+                            liste = service.getDocumentsPatient(erreurDmp, typeDoc, statutDocument, visibiliteDocument, typeRecherche, returnType, oidDoc, dateDebut, dateFin)
+                        End If
                     End If
 
                 End If
