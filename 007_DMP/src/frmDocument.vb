@@ -82,6 +82,7 @@ Public Class frmDocument
             ' InputBox returns an empty string on Cancel. Unchecking keeps the last reason, but
             ' both sends pass the checkbox state along with it.
             raisonBrisDeGlace = InputBox("Raison d'Invocation du Mode Bris de Glace")
+            If Trim(raisonBrisDeGlace).Length = 0 Then Me.cbBrisDeGlace.Checked = False
         End If
     End Sub
 
