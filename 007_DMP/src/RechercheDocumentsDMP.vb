@@ -109,7 +109,7 @@ Public Class RechercheDocumentsDMP
             ' whatever the search threw.
             dmp.afficherMessagesDMP = False
 
-            If dmp.recupererINSC() = False Then Exit Sub
+            If dmp.recupererINSC() = False Then Exit Try
 
             'recherche de la date de dernière modif lue depuis le dmp
             HrDernModifTexte = dateDerniereModif.Invoke
