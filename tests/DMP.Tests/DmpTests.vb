@@ -150,6 +150,14 @@ Public Class DmpTests
         Assert.AreEqual(12, dmp.hr_max_mois)
     End Sub
 
+    <Test>
+    Public Sub Un_parametre_absent_de_la_base_se_lit_vide()
+        ' The base as the practice has it holds no parameter rows yet: the DMP's start reads them
+        ' empty and falls back to its defaults.
+        Assert.AreEqual("", dmp.getValeurParametreDMP("DATE_MAJ_PARAMETRES"))
+        Assert.AreEqual("", dmp.getValeurParametreDMP("INSTANCE_LOGICIEL"))
+    End Sub
+
     ''' <summary>
     ''' The host program as the DMP part sees it: its current patient (row 12 of patient_data).
     ''' </summary>
