@@ -158,6 +158,24 @@ Public Class DmpTests
         Assert.AreEqual("", dmp.getValeurParametreDMP("INSTANCE_LOGICIEL"))
     End Sub
 
+    <Test>
+    Public Sub Une_identite_sans_nom_de_naissance_est_reprise_pour_la_verification()
+        ajouterIdentite(12, statutIdentite.Recuperee, "185057512345673", Date.Now)
+        Dim rs As DAO.Recordset = structures_publiques_dmp.dbaseDMP.OpenRecordset("StatutINS", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        rs.Edit()
+        rs.Fields("Nom").Value = DBNull.Value
+        rs.Update()
+        rs.Close()
+        INSservice.ins_verif = New ServiceIDIR.Individu
+
+        dmp.initPatientVerifINS("12")
+
+        ' Its first names and its INS are checked all the same.
+        Assert.AreEqual("HELENE MARIE", INSservice.ins_verif.TraitsIdentiteIndividu.ListePrenom)
+        Assert.AreEqual("1850575123456", INSservice.ins_verif.INSFourni.IdIndividu.NumIdentifiant)
+        Assert.AreEqual("73", INSservice.ins_verif.INSFourni.IdIndividu.Cle)
+    End Sub
+
     ''' <summary>
     ''' The host program as the DMP part sees it: its current patient (row 12 of patient_data).
     ''' </summary>
