@@ -15,9 +15,9 @@ Public Class Frmmaj
         Command7.Enabled = False
         If _Option1_0.Checked Then
             Text1.Text = UCase(Text1.Text)
-            ' 11 is the length of "IXRANIX.MDB". Because of UCase and Option Compare Text, the
+            ' 15 is the length of "\BD\IXRANIX.MDB". Because of UCase and Option Compare Text, the
             ' case of the typed path does not matter.
-            If Strings.Right(Text1.Text, 11) = "IXRANIX.MDB" Then
+            If Strings.Right(Text1.Text, 15) = "\BD\IXRANIX.MDB" Then
                 ' And does not short-circuit, so Dir runs even when no letter is chosen.
                 If Dir(Text1.Text) <> "" And Combo1.Text <> "" Then Command7.Enabled = True
             End If
@@ -72,7 +72,7 @@ Public Class Frmmaj
         'change la lettre saisie en majuscule, sinon retourne 0 pour ignorer la frappe.
         Dim KeyAscii As Short = Asc(eventArgs.KeyChar)
 
-        If Label3.Text = "Avancé ..." Then
+        If Label3.Text = "   Avancé ..." Then
             KeyAscii = 0
         Else
             ' Keeps backspace (8), digits, upper-case letters and underscore (95). Lower case is
@@ -229,7 +229,7 @@ Command2_Click_Error:
                 End If
             Next
             ' If no item matches, the selection falls back to index 0, which is "B".
-            If gstrposte <> GetItemString(Combo1, maj_mdb.i) Then Combo1.SelectedIndex = 0
+            If maj_mdb.i >= Combo1.Items.Count OrElse gstrposte <> GetItemString(Combo1, maj_mdb.i) Then Combo1.SelectedIndex = 0
         End If
         ' Restores the saved SQL Server settings. Checking _Option1_1 fires
         ' Option1_CheckedChanged, which enables Text3.
@@ -265,8 +265,8 @@ Command2_Click_Error:
             SQL_Base = False
             ' Drops the last 14 characters, the length of "BD\IXRANIX.MDB". For example,
             ' "P:\IXRANIX\BD\IXRANIX.MDB" (25 characters) becomes "P:\IXRANIX\" (11 characters).
-            ' Only the last 11 characters are checked before Command7 is enabled, so the three
-            ' characters before the file name are taken without a check.
+            ' The last 15 characters, "\BD\IXRANIX.MDB", are checked before Command7 is enabled,
+            ' so the cut always ends just after a backslash.
             netDestDir = Strings.Left(Text1.Text, Len(Text1.Text) - 14)
         End If
         ' This is the letter picked in Combo1. Typed input is limited to letters, digits,
@@ -485,7 +485,7 @@ Command2_Click_Error:
         Text1.Text = UCase(Text1.Text)
         ' Each assignment fires Text1_TextChanged, which checks the button state again.
         Text1.Text = Trim(Text1.Text)
-        If Strings.Right(Text1.Text, 11) = "IXRANIX.MDB" Then
+        If Strings.Right(Text1.Text, 15) = "\BD\IXRANIX.MDB" Then
             If Dir(Text1.Text) <> "" And Combo1.Text <> "" Then Command7.Enabled = True
         End If
     End Sub
