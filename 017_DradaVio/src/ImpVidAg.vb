@@ -185,7 +185,7 @@ done:
 			Else
 				s = ""
 				For index = 1 To Len(SubKeyValue) Step 2
-					s = Chr(CInt("&h" & Mid(SubKeyValue, index, 2)))
+					s = s & Chr(CInt("&h" & Mid(SubKeyValue, index, 2)))
 				Next index
 			End If
 
@@ -237,8 +237,8 @@ ErrorHandler:
 			GoTo GetKeyError
 		End If
 
-		' Type 3 data may hold nulls, so only the other types are cut at the first null.
-		If Not (v = 3) Then
+		' Type 3 and type 4 data may hold nulls, so only the other types are cut at the first null.
+		If Not (v = 3 Or v = 4) Then
 			Tmp = Left(Tmp, InStr(Tmp, Chr(0), CompareMethod.Text) - 1)
 		End If
 
@@ -246,9 +246,9 @@ ErrorHandler:
 			Case 1, 2
 				sKeyVal = Tmp
 			Case 4
-				dbword = Len(Tmp)
+				dbword = i
 				For index = dbword To 1 Step -1
-					sKeyVal = sKeyVal & Hex(Asc(Mid(Tmp, index, 1)))
+					sKeyVal = sKeyVal & Right("0" & Hex(Asc(Mid(Tmp, index, 1))), 2)
 				Next index
 				sKeyVal = "&h" & sKeyVal
 				sKeyVal = VB6.Format(sKeyVal, "")
@@ -332,7 +332,7 @@ ErrorHandler:
 				fcMain.CmDialog1Open.Title = "Recherche fichier 'fisim32.ini'"
 				fcMain.CmDialog1Open.Filter = "fisim32.ini|*.ini"
 				fcMain.CmDialog1Open.FileName = ""
-				fcMain.CmDialog1Open.ShowDialog()
+				If fcMain.CmDialog1Open.ShowDialog() <> DialogResult.OK Then Exit Sub
 				setupo.filenameini = fcMain.CmDialog1Open.FileName
 			Loop While IxraNix.isdir(setupo.filenameini) = ""
 		End If
@@ -410,9 +410,9 @@ done:
 				fcMain.CmDialog1Open.Title = "Recherche fichier 'DRIVE:\Program Files\Caere\PageKeeper30\System\PageKeep.exe'"
 				fcMain.CmDialog1Open.Filter = "PageKeep.exe|*.exe"
 				fcMain.CmDialog1Open.FileName = ""
-				fcMain.CmDialog1Open.ShowDialog()
+				If fcMain.CmDialog1Open.ShowDialog() <> DialogResult.OK Then Exit Sub
 				varfile = fcMain.CmDialog1Open.FileName
-				' An empty name, as after Cancel, repeats the prompt. Only a name that isdir
+				' Cancel leaves; an empty name repeats the prompt. Only a name that isdir
 				' accepts ends the loop.
 				If varfile = "" Then
 				ElseIf IxraNix.isdir(varfile) = "" Then
@@ -533,7 +533,7 @@ done:
 				fcMain.CmDialog1Open.Title = "Recherche fichier 'DRIVE:\PAPRPORT\DATA\MAXOPTS.INI'"
 				fcMain.CmDialog1Open.Filter = "MAXOPTS.INI|*.ini"
 				fcMain.CmDialog1Open.FileName = ""
-				fcMain.CmDialog1Open.ShowDialog()
+				If fcMain.CmDialog1Open.ShowDialog() <> DialogResult.OK Then Exit Sub
 				varfile = fcMain.CmDialog1Open.FileName
 				' As in lienpagekeeper, only a name that isdir accepts ends the loop.
 				If varfile = "" Then
