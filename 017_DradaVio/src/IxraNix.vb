@@ -354,7 +354,9 @@ Module IxraNix
                 Do While myrs.EOF = False
                     myrs.Edit()
 
-                    myrs.Fields("pathdefaut").Value = ixranixDestDir & Right(myrs.Fields("pathdefaut").Value, Len(myrs.Fields("pathdefaut").Value) - 11)
+                    If Len(myrs.Fields("pathdefaut").Value & "") >= 11 Then
+                        myrs.Fields("pathdefaut").Value = ixranixDestDir & Right(myrs.Fields("pathdefaut").Value, Len(myrs.Fields("pathdefaut").Value) - 11)
+                    End If
 
                     ' Only the alerte, dessin1, fisipad and objinfo types hold executable
                     ' paths in nomexeread and nomexecreate.
@@ -393,9 +395,9 @@ Module IxraNix
                 DAODBEngine_definst.BeginTrans()
                 Do While myrs.EOF = False
                     myrs.Edit()
-                    ' Empty paths are left untouched, so the 11-character cut is applied only
-                    ' to filled values.
-                    If myrs.Fields("pathdefaut").Value <> "" Then
+                    ' Empty, short or already rewritten paths are left untouched, so the
+                    ' 11-character cut is applied only once to filled values.
+                    If Len(myrs.Fields("pathdefaut").Value & "") >= 11 And Left(myrs.Fields("pathdefaut").Value & "", Len(ixranixDestDir)) <> ixranixDestDir Then
                         myrs.Fields("pathdefaut").Value = ixranixDestDir & Right(myrs.Fields("pathdefaut").Value, Len(myrs.Fields("pathdefaut").Value) - 11)
                     End If
                     myrs.Update()
@@ -443,6 +445,8 @@ Module IxraNix
                 DAODBEngine_definst.CommitTrans()
 
             End If
+            myrs.Close()
+            mydb.Close()
             ' planches.mdb is the file produced for ORL or Gynécologue, or the one copied as
             ' is for the other specialties.
             mydb = DAODBEngine_definst.OpenDatabase(destPathbd & "planches.mdb", False, False)
@@ -844,6 +848,8 @@ L0:
 aff_err_open:
         MsgBox("Erreur de connexion n° " & Err.Number & Chr(10) & Chr(13) & Err.Description & Chr(10) & Chr(13) & "Vérifier votre chaîne de connection et l'acces reseau.",
                MsgBoxStyle.Critical, "Attention")
+        If Not myrs Is Nothing Then myrs.Close()
+        If Not mydb Is Nothing Then mydb.Close()
         System.Windows.Forms.Cursor.Current = Cursors.Default
         Exit Function
     End Function
