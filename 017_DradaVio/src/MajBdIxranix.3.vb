@@ -165,7 +165,7 @@ Partial Module MajBdIxranix
             ' The buffer was filled with 255 spaces, so only the first nb characters hold the
             ' value.
             Buffer = Left$(Buffer, nb)
-            If nb Then
+            If nb > 0 AndAlso Buffer <> "error" Then
                 ' Only the first character, the drive letter, is compared; with Option Compare
                 ' Text the test ignores case, so "c" and "C" match.
                 If Left$(Buffer, 1) <> Left$(vardest, 1) Then
@@ -175,7 +175,7 @@ Partial Module MajBdIxranix
                     ' help "D:\aide" with vardest "C:\ixranix\" gives "D:\ixranix\"; the same
                     ' files are then copied to that second location.
                     newpath = newpath + Right(vardest, Len(vardest) - 1)
-                    MakePath(vardest & "tables")
+                    MakePath(newpath & "tables")
                     repfilescopy(vardest & "ref\tables", newpath & "tables")
                     If FileExists(vardest & "ref\app.config") Then FileCopy(vardest & "ref\app.config", newpath & "app.config")
                     If FileExists(vardest & "ref\DMPa.dll") Then FileCopy(vardest & "ref\DMPa.dll", newpath & "DMPa.dll")
@@ -183,7 +183,7 @@ Partial Module MajBdIxranix
                     If FileExists(vardest & "ref\Microsoft.Web.Services3.dll") Then FileCopy(vardest & "ref\Microsoft.Web.Services3.dll", newpath & "Microsoft.Web.Services3.dll")
                     If FileExists(vardest & "ref\Microsoft.Xades.dll") Then FileCopy(vardest & "ref\Microsoft.Xades.dll", newpath & "Microsoft.Xades.dll")
                     If FileExists(vardest & "ref\bd\Objsai.mdb") Then
-                        If Not FileExists(vardest & "bd\Objsai.mdb") Then FileCopy(vardest & "ref\bd\Objsai.mdb", newpath & "bd\Objsai.mdb")
+                        If Not FileExists(newpath & "bd\Objsai.mdb") Then FileCopy(vardest & "ref\bd\Objsai.mdb", newpath & "bd\Objsai.mdb")
                     End If
                     If FileExists(vardest & "ref\bd\dmp.mdb") Then FileCopy(vardest & "ref\bd\dmp.mdb", newpath & "bd\dmp.mdb")
                 End If
