@@ -164,7 +164,9 @@ Partial Module MajBdIxranix
 		System.Windows.Forms.Application.DoEvents()
 		fcMain.Label1.Text = "Paramétrage de la base de donnée ... "
 		System.Windows.Forms.Application.DoEvents()
-		dynaref.MoveFirst() ' premier enreg
+		If Not dynaref.EOF Then
+			dynaref.MoveFirst() ' premier enreg
+		End If
 		' Copied rows are renumbered from 1 in read order; the source ident is not kept.
 		vindex = 1
 		itempc = 25
