@@ -105,7 +105,7 @@ Partial Module MajBdIxranix
                 'UPGRADE_WARNING: Couldn't resolve default property of object mydyna2.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 If mydyna1.Fields("nomexeread").Value <> "" Then mydyna2.Fields("nomexeread").Value = mydyna1.Fields("nomexeread").Value
                 'UPGRADE_WARNING: Couldn't resolve default property of object mydyna1.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                If videsinull(mydyna1.Fields("nomicone")) <> "" Then mydyna2.Fields("nomicon").Value = mydyna1.Fields("nomicone").Value
+                If videsinull(mydyna1.Fields("nomicone")) <> "" Then mydyna2.Fields("nomicone").Value = mydyna1.Fields("nomicone").Value
                 'UPGRADE_WARNING: Couldn't resolve default property of object mydyna1.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 'UPGRADE_WARNING: Couldn't resolve default property of object mydyna2.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                 If mydyna1.Fields("tjs").Value <> 0 Then mydyna2.Fields("tjs").Value = mydyna1.Fields("tjs").Value
@@ -168,7 +168,14 @@ Partial Module MajBdIxranix
 
         mydyna3 = mydbold.OpenRecordset(sqlstr, 2, dbOptions)
         ' Without such a workstation nothing is added.
-        If mydyna3.BOF And mydyna3.EOF Then Exit Sub
+        If mydyna3.BOF And mydyna3.EOF Then
+            mydyna1.Close()
+            mydyna2.Close()
+            mydyna3.Close()
+            mydbref.Close()
+            mydbold.Close()
+            Exit Sub
+        End If
         ' The id and the storage path come from the last row; that one path is written into every
         ' new row.
         If Not (mydyna2.BOF And mydyna2.EOF) Then
@@ -234,10 +241,10 @@ Partial Module MajBdIxranix
                     If mydyna1.Fields("nomicone").Value <> "" Then mydyna2.Fields("nomicone").Value = mydyna1.Fields("nomicone").Value
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna1.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna2.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    If mydyna1.Fields("tjs").Value <> "" Then mydyna2.Fields("tjs").Value = mydyna1.Fields("tjs").Value
+                    If mydyna1.Fields("tjs").Value <> 0 Then mydyna2.Fields("tjs").Value = mydyna1.Fields("tjs").Value
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna1.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna2.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
-                    If mydyna1.Fields("soustype").Value <> "" Then mydyna2.Fields("soustype").Value = mydyna1.Fields("soustype").Value
+                    If mydyna1.Fields("soustype").Value <> 0 Then mydyna2.Fields("soustype").Value = mydyna1.Fields("soustype").Value
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna1.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna2.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     If mydyna1.Fields("modegestion").Value <> "" Then mydyna2.Fields("modegestion").Value = mydyna1.Fields("modegestion").Value
