@@ -150,6 +150,9 @@ erreur:
         ' Resume clears the error state before Errk flags the failure.
         Resume fin
 fin:
+        On Error Resume Next
+        mydbold.Close()
+        mydbref.Close()
         Errk = 1
 
 
