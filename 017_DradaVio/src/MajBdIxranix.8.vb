@@ -124,9 +124,9 @@ Partial Module MajBdIxranix
                                 ' AllowZeroLength is forced on text and memo columns only for
                                 ' Access databases.
                                 If l_SQL = False Then
-                                    If Val(mydbold.TableDefs(s).Fields(ix).Type) = DAO.DataTypeEnum.dbText Or Val(mydbold.TableDefs(s).Fields(ix).Type) = DAO.DataTypeEnum.dbMemo Then
-                                        If mydbold.TableDefs(s & x9999).Fields(ix).AllowZeroLength = 0 Then
-                                            mydbold.TableDefs(s & x9999).Fields(ix).AllowZeroLength = True
+                                    If Val(mydbold.TableDefs(s2).Fields(mydbref.TableDefs(s).Fields(ix).Name).Type) = DAO.DataTypeEnum.dbText Or Val(mydbold.TableDefs(s2).Fields(mydbref.TableDefs(s).Fields(ix).Name).Type) = DAO.DataTypeEnum.dbMemo Then
+                                        If mydbold.TableDefs(s2).Fields(mydbref.TableDefs(s).Fields(ix).Name).AllowZeroLength = 0 Then
+                                            mydbold.TableDefs(s2).Fields(mydbref.TableDefs(s).Fields(ix).Name).AllowZeroLength = True
                                         End If
                                     End If
                                 End If
@@ -280,6 +280,10 @@ GestionErr:
             Case Else
                 MsgBox("Une erreur s'est produite pendant la mise à jour de la base." & vbNewLine & "Supprimer le répertoire et relancer à nouveau l'installation." & vbNewLine & vbNewLine & "Détail de l'erreur:" & vbNewLine & Err.Description, MsgBoxStyle.Critical, "Attention, erreur " & Err.Number)
                 writelogFM(My.Forms.majmdb.Text2.Text & Err.Description & "durant mise à jour version " & vnewversion)
+                If Not mydbold Is Nothing Then mydbold.Close()
+                mydbold = Nothing
+                If Not mydbref Is Nothing Then mydbref.Close()
+                mydbref = Nothing
                 Resume FinErr
         End Select
 FinErr:
@@ -294,7 +298,7 @@ FinErr:
         Dim ixold, ix As Object
         Dim s1 As String
         Dim myfield As DAO.Field
-        Dim form As Object = Nothing
+        Dim form As Object = My.Forms.majmdb
         Dim Path_Ancien_Base, Path_Reference_Base As String
 
         Path_Reference_Base = ""
@@ -330,7 +334,9 @@ FinErr:
             End If
 VaySuivant1:
         Next i
+        DAODBEngine_definst.CommitTrans(0)
         mydbold.Close()
+        mydbref.Close()
 
         Cursor.Current = Cursors.Default
         Exit Sub
@@ -368,8 +374,15 @@ VaySuivant1:
                 End Try
             Next i
 
-            mydyna2.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
-            DAODBEngine_definst.CommitTrans(0)
+            Try
+                mydyna2.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
+                DAODBEngine_definst.CommitTrans(0)
+            Catch
+                DAODBEngine_definst.Rollback()
+                mydyna2.Close()
+                mydyna1.Close()
+                Throw
+            End Try
             mydyna1.MoveNext()
         End While
         mydyna2.Close()
