@@ -193,6 +193,7 @@ findversionId:
             ' default value. Any other error ends the program.
             Case 3078
                 findversion = 0
+                mydbold.Close()
             Case Else
                 MsgBox(Err.Description, MsgBoxStyle.Critical, "Erreur : " & Err.Number)
                 End
@@ -512,6 +513,8 @@ lancemajerr:
                 mydyna.MoveNext()
             End While
         End If
+        mydyna.Close()
+        mydbold.Close()
         Return sRes
     End Function
 
