@@ -171,6 +171,7 @@ Partial Module MajBdIxranix
                     Dyn.Update()
 
                 End If
+                Dyn.Close()
 
                 var1 = var1 + 1
             Loop Until var1 > 100
@@ -323,6 +324,11 @@ Partial Module MajBdIxranix
                 DAODBEngine_definst.CompactDatabase(varpathcdb & "planches.mdb", vardbold, , DAO.DatabaseTypeEnum.dbVersion40)
                 write_log = majmdb.Text2.Text & "CompactDatabase dbVersion40 " & varpathcdb & "planches.mdb"
                 writelogFM(write_log)
+            Else
+                DAODBEngine_definst.CompactDatabase(varpathcdb & "planches.mdb", vardbold)
+                write_log = majmdb.Text2.Text & "CompactDatabase " & varpathcdb & "planches.mdb"
+                writelogFM(write_log)
+            End If
                 'fin du compactage
                 Compact.Close()
                 System.Windows.Forms.Application.DoEvents()
@@ -335,7 +341,6 @@ Partial Module MajBdIxranix
 
 
                 If Dir(vardbold) <> "" Then FileCopy(vardbold, varpathcdb & "planches.mdb")
-            End If
 
             majmdb.Close()
             System.Windows.Forms.Application.DoEvents()
@@ -412,6 +417,7 @@ Partial Module MajBdIxranix
                 If UCase(vardest) <> UCase("c:\ixranix\") Then
                     mydb1 = DAODBEngine_definst.OpenDatabase(varpathcdb & "ixranix.mdb", False, False, "")
                     For i = 0 To 2
+                        If i > 0 Then mydyna1.Close()
                         Select Case i
                             Case 0
                                 mydyna1 = mydb1.OpenRecordset("courriertype", DAO.RecordsetTypeEnum.dbOpenDynaset, maj_mdb.dbOptions)
