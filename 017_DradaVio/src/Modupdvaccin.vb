@@ -39,16 +39,17 @@ Module Modupdvaccin
                     ' not yield.
                     System.Windows.Forms.Application.DoEvents()
                     If Not IsDBNull(rsf1.Fields("professionnel").Value) Then
-                        ' The profession is matched with like rather than =, so the comparison
-                        ' follows Jet pattern rules. Existing professions are left as they are,
+                        ' The profession is matched with = rather than like, so no character in
+                        ' the name acts as a pattern. Existing professions are left as they are,
                         ' and autre is only written for new ones.
-                        rsu1 = db.OpenRecordset("select * from personne_risque where professionnel like '" & trtsql(rsf1.Fields("professionnel").Value) & "'", DAO.RecordsetTypeEnum.dbOpenDynaset)
+                        rsu1 = db.OpenRecordset("select * from personne_risque where professionnel = '" & trtsql(rsf1.Fields("professionnel").Value) & "'", DAO.RecordsetTypeEnum.dbOpenDynaset)
                         If rsu1.EOF And rsu1.EOF Then
                             rsu1.AddNew()
                             rsu1.Fields("professionnel").Value = rsf1.Fields("professionnel").Value
                             rsu1.Fields("autre").Value = rsf1.Fields("autre").Value
                             rsu1.Update(DAO.UpdateCriteriaEnum.dbUpdateRegular, False)
                         End If
+                        rsu1.Close()
                     End If
                     rsf1.MoveNext()
                 Loop
@@ -79,6 +80,7 @@ Module Modupdvaccin
                         rsu1.Fields("obligatoire").Value = rsf1.Fields("obligatoire").Value
                         rsu1.Update(DAO.UpdateCriteriaEnum.dbUpdateRegular, False)
                     End If
+                    rsu1.Close()
                 End If
                 rsf1.MoveNext()
             Loop
@@ -97,6 +99,7 @@ Module Modupdvaccin
                         rsu1.Fields("nom_pays").Value = rsf1.Fields("nom_pays").Value
                         rsu1.Update(DAO.UpdateCriteriaEnum.dbUpdateRegular, False)
                     End If
+                    rsu1.Close()
                 End If
                 rsf1.MoveNext()
             Loop
@@ -115,8 +118,8 @@ Module Modupdvaccin
                         rsu1.Fields("nom_vaccin").Value = rsf1.Fields("nom_vaccin").Value
                         rsu1.Update(DAO.UpdateCriteriaEnum.dbUpdateRegular, False)
                     End If
+                    rsu1.Close()
                 End If
-                rsu1.Close()
                 rsf1.MoveNext()
             Loop
         End If
@@ -175,6 +178,7 @@ Module Modupdvaccin
                             rsu1.MoveNext()
                         Loop
                     End If
+                    rsu1.Close()
                 End If
                 'Fermer les recordset temporaires
                 rsf2.Close()
@@ -200,18 +204,30 @@ Module Modupdvaccin
                 ' reference, nothing for this vaccine is deleted or rewritten.
                 If rsf3.EOF Or rsf4.EOF Then
                     'rien
+                    rsf4.Close()
+                    rsf4 = Nothing
+                    rsf3.Close()
+                    rsf3 = Nothing
                 Else
                     'Trouver l'ident_vaccin voyulu dans la nouvelle base
                     rsu1 = db.OpenRecordset("select * from vaccin where nom_vaccin='" & trtsql(rsf4.Fields("nom_vaccin").Value) & "'", DAO.RecordsetTypeEnum.dbOpenSnapshot)
-                    rsf4.Close()
-                    rsf4 = Nothing
                     If rsu1.EOF And rsu1.EOF Then
                         MsgBox("Vaccin non trouvé : " & rsf4.Fields("nom_vaccin").Value)
+                        rsf4.Close()
+                        rsf4 = Nothing
+                        rsf3.Close()
+                        rsf3 = Nothing
                     Else
+                        rsf4.Close()
+                        rsf4 = Nothing
                         'Trouver l'ident_maladie voyulu dans la nouvelle base
                         rsu2 = db.OpenRecordset("select * from maladie where nom_maladie='" & trtsql(rsf3.Fields("nom_maladie").Value) & "'", DAO.RecordsetTypeEnum.dbOpenSnapshot)
                         If rsu2.EOF And rsu2.EOF Then
                             MsgBox("Maladie non trouvée : " & rsf3.Fields("nom_maladie").Value)
+                            rsu2.Close()
+                            rsu2 = Nothing
+                            rsf3.Close()
+                            rsf3 = Nothing
                         Else
                             rsu2.Close()
                             rsu2 = Nothing
@@ -293,22 +309,28 @@ Module Modupdvaccin
                 Else
                     'Trouver l'ident_pays voyulu dans la nouvelle base
                     rsu1 = db.OpenRecordset("select * from pays where nom_pays='" & trtsql(rsf4.Fields("nom_pays").Value) & "'", DAO.RecordsetTypeEnum.dbOpenSnapshot)
-                    rsf4.Close()
-                    rsf4 = Nothing
                     If rsu1.EOF And rsu1.EOF Then
                         MsgBox("Pays non trouvé : " & rsf4.Fields("nom_pays").Value)
-                    Else
-                        'Trouver l'ident_maladie voyulu dans la nouvelle base
-                        rsu2 = db.OpenRecordset("select * from maladie where nom_maladie='" & trtsql(rsf3.Fields("nom_maladie").Value) & "'", DAO.RecordsetTypeEnum.dbOpenSnapshot)
+                        rsf4.Close()
+                        rsf4 = Nothing
                         rsf3.Close()
                         rsf3 = Nothing
+                    Else
+                        rsf4.Close()
+                        rsf4 = Nothing
+                        'Trouver l'ident_maladie voyulu dans la nouvelle base
+                        rsu2 = db.OpenRecordset("select * from maladie where nom_maladie='" & trtsql(rsf3.Fields("nom_maladie").Value) & "'", DAO.RecordsetTypeEnum.dbOpenSnapshot)
                         If rsu2.EOF And rsu2.EOF Then
                             rsu2.Close()
                             rsu2 = Nothing
                             MsgBox("Maladie non trouvée : " & rsf3.Fields("nom_maladie").Value)
+                            rsf3.Close()
+                            rsf3 = Nothing
                         Else
                             rsu2.Close()
                             rsu2 = Nothing
+                            rsf3.Close()
+                            rsf3 = Nothing
                             'Préparer le recordset d'update
                             rsu3 = db.OpenRecordset("select * from reco_pays where ident_pays=" & rsu1.Fields("ident_pays").Value & "", DAO.RecordsetTypeEnum.dbOpenDynaset)
                             ' essayer de détruire toutes les enregistrement maladie/zone correspondants
