@@ -35,7 +35,7 @@ Module StartupMenu
 		Dim lpstrGroupe As String
 		
 		' Any runtime error in the calls below, including a failed DLL load, is passed over
-		' without notice.
+		' and the function then returns False.
 		On Error Resume Next
 		' With Option Compare Text this match ignores case; the startup group is resolved through
 		' finddemarrage and created with fPrivate 0 only.
@@ -43,13 +43,14 @@ Module StartupMenu
 			lpstrGroupe = finddemarrage
 			iRet = OSfCreateShellLink(lpstrGroupe, nomprogramme, cheminprogramme, argumentsprogramme, 0, gsPROGMENUKEY)
 		Else
-			' The -1 flag is tried first; the 0 flag is tried only when that call returns nonzero,
-			' and the second result is not checked.
+			' The -1 flag is tried first; the 0 flag is tried only when that call returns zero,
+			' and the second result is kept.
 			iRet = OSfCreateShellLink(nomgroupe, nomprogramme, cheminprogramme, argumentsprogramme, -1, gsPROGMENUKEY)
-			If iRet <> 0 Then
+			If iRet = 0 Then
 				iRet = OSfCreateShellLink(nomgroupe, nomprogramme, cheminprogramme, argumentsprogramme, 0, gsPROGMENUKEY)
 			End If
 		End If
+		CreerRaccourciProgramme = (iRet <> 0)
 	End Function
 	
 End Module
