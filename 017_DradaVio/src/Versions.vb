@@ -118,12 +118,13 @@ Module Versions
     ''' </summary>
     Public Function ConvertirInfoEnDate(ByRef f As FileTime) As Date
         ConvertirInfoEnDate = Date.FromOADate(0)
-        ' This converts UTC to local time in place, so the caller's FileTime is changed too.
-        FileTimeToLocalFileTime(f, f)
+        ' This converts UTC to local time into a separate FileTime, so the caller's FileTime is left as it is.
+        Dim localTime As FileTime = New FileTime
+        FileTimeToLocalFileTime(f, localTime)
         Dim sysTime As SYSTEMTIME = New SYSTEMTIME
-        Dim temp As Integer = FileTimeToSystemTime(f, sysTime)
+        Dim temp As Integer = FileTimeToSystemTime(localTime, sysTime)
         If temp <> 0 Then
-            ConvertirInfoEnDate = CDate(CStr(sysTime.wDay) & "/" & CStr(sysTime.wMonth) & "/" & CStr(sysTime.wYear) & " " & CStr(sysTime.wHour) & ":" & CStr(sysTime.wMinute) & ":" & CStr(sysTime.wSecond))
+            ConvertirInfoEnDate = New Date(sysTime.wYear, sysTime.wMonth, sysTime.wDay, sysTime.wHour, sysTime.wMinute, sysTime.wSecond)
         End If
     End Function
 
@@ -157,8 +158,11 @@ Module Versions
         StringToVersion.v4 = 0
         Dim p1 As Short, p2 As Short, p3 As Short
         p1 = InStr(1, v, ".", CompareMethod.Text)
+        If p1 = 0 Then p1 = Len(v) + 1
         p2 = InStr(p1 + 1, v, ".", CompareMethod.Text)
+        If p2 = 0 Then p2 = Len(v) + 1
         p3 = InStr(p2 + 1, v, ".", CompareMethod.Text)
+        If p3 = 0 Then p3 = Len(v) + 1
         StringToVersion.v1 = CShort(Left(v, p1 - 1))
         StringToVersion.v2 = CShort(Mid(v, p1 + 1, (p2 - p1) - 1))
         StringToVersion.v3 = CShort(Mid(v, p2 + 1, (p3 - p2) - 1))
@@ -166,8 +170,8 @@ Module Versions
     End Function
 
     Public Function ComparerVersions(ByRef v1 As tVersionInfo, ByRef v2 As tVersionInfo) As String
-        Dim s1 As String = VB6.Format(v1.v1, "0000") + VB6.Format(v1.v2, "0000") + VB6.Format(v1.v3, "0000") + VB6.Format(v1.v4, "0000")
-        Dim s2 As String = VB6.Format(v2.v1, "0000") + VB6.Format(v2.v2, "0000") + VB6.Format(v2.v3, "0000") + VB6.Format(v2.v4, "0000")
+        Dim s1 As String = VB6.Format(v1.v1, "00000") + VB6.Format(v1.v2, "00000") + VB6.Format(v1.v3, "00000") + VB6.Format(v1.v4, "00000")
+        Dim s2 As String = VB6.Format(v2.v1, "00000") + VB6.Format(v2.v2, "00000") + VB6.Format(v2.v3, "00000") + VB6.Format(v2.v4, "00000")
         If s1 < s2 Then
             ComparerVersions = "<"
         ElseIf s1 > s2 Then
