@@ -64,7 +64,7 @@ localerror:
   End Sub
 
   Function zerodoublesinull(ByRef champbdd As Object) As Double
-    If IsDBNull(champbdd) = True Then
+    If IsDBNull(champbdd.value) = True Then
       zerodoublesinull = 0
     Else
       zerodoublesinull = champbdd.value
@@ -73,7 +73,7 @@ localerror:
   End Function
 
   Function zerosinull(ByRef champbdd As Object) As Integer
-    If IsDBNull(champbdd) = True Then
+    If IsDBNull(champbdd.value) = True Then
       zerosinull = 0
     Else
       zerosinull = champbdd.value
@@ -227,13 +227,13 @@ localerror:
       Chemin = Left(valeur, retour)
       ' Mid from position 3 drops the drive letter and colon, e.g. "C:\Tables" becomes "<local app
       ' data>\VirtualStore\Tables".
-      Chemin = GetlocalappdataDir() & "\VirtualStore" & Mid(Chemin, 3, Len(Chemin) - 2) & Microsoft.VisualBasic.Right(p, Len(p) - 21)
+      Chemin = GetlocalappdataDir() & "\VirtualStore" & Mid(Chemin, 3) & Microsoft.VisualBasic.Right(p, Len(p) - 21)
     End If
     If UCase(Left(p, 21)) = "%REPERTOIREVSTABLESTS" Then
       valeur = Space(255)
       retour = GetPrivateProfileString("STS", "RepertoireTable", "", valeur, 255, "sesam.ini")
       Chemin = Left(valeur, retour)
-      Chemin = GetlocalappdataDir() & "\VirtualStore" & Mid(Chemin, 3, Len(Chemin) - 2) & Microsoft.VisualBasic.Right(p, Len(p) - 21)
+      Chemin = GetlocalappdataDir() & "\VirtualStore" & Mid(Chemin, 3) & Microsoft.VisualBasic.Right(p, Len(p) - 21)
     End If
     'fin 4.0.0
   End Function
