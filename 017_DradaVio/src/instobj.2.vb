@@ -64,6 +64,7 @@ Partial Friend Class instobj
 				Frame5(4).Visible = False
 				Frame5(5).Visible = False
 				Frame5(99).Visible = False
+				GBlGDT.Visible = False
 				Frame3.Top = VB6.TwipsToPixelsY(Top)
 				Frame3.Left = VB6.TwipsToPixelsX(Left)
 				Frame3.Visible = True
@@ -166,6 +167,8 @@ Partial Friend Class instobj
 							End Select
 							res.MoveNext()
 						End While
+						res.Close()
+						mydb.Close()
 					Case "MATHSTD", "CAPECHO"
 						tempo.Value = Space(255)
 						largeur = GetPrivateProfileString("METRIS", "nomConsultant", "", tempo.Value, 255, Text1.Text)
@@ -237,7 +240,7 @@ Partial Friend Class instobj
 						Select Case VB.Left(tempo.Value, largeur)
 							Case "AUCUN"
 								Comboapptymp.SelectedIndex = Comboapptymp.Items.IndexOf("AUCUN")
-								Combo1.Text = ""
+								Combo2.SelectedIndex = -1
 							Case "AT22"
 								Comboapptymp.SelectedIndex = Comboapptymp.Items.IndexOf(VB.Left(tempo.Value, largeur))
 							Case "AT235"
