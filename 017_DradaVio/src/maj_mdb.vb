@@ -130,6 +130,8 @@ Module maj_mdb
         For i = 0 To mydbref.TableDefs(vtablem).Fields.Count - 1
             If i > 150 Then
                 MsgBox("Trop de champs dans la table " & vtable)
+                DAODBEngine_definst.Rollback()
+                Exit Sub
 
             End If
             fdb(i) = New DAO.FieldClass
@@ -306,6 +308,7 @@ gestion_erreur:
 
         Dim vtable2 As String
         Dim tdefOld As TableDef = New TableDefClass
+        On Error GoTo gestion_erreur
         zonetexte.Text = ""
         ecran.Show()
         ecran.Text = "Traitement de " & vpathold
@@ -319,7 +322,7 @@ gestion_erreur:
             DAODBEngine_definst.DefaultPassword = Nothing
 
             ' Connexion à ODBC avec des ID utilisateur différents
-            On Error Resume Next
+            On Error GoTo gestion_erreur
             gwsMainWS = DAODBEngine_definst.CreateWorkspace("MainWS", "admin", Nothing)
 
 
@@ -586,6 +589,7 @@ gestion_erreur:
         zonegauge.Value = zonegauge.Maximum
         mydbold.Close()
         mydbref.Close()
+        If l_SQL Then gwsMainWS.Close()
         Cursor.Current = Cursors.Default
         ' The log receives the accumulated screen text, so it mirrors what the user saw.
         tmp = zonetexte.Text
@@ -604,6 +608,10 @@ gestion_erreur:
         Resume Resume_traitement
 
 Resume_traitement:
+        On Error Resume Next
+        mydbold.Close()
+        mydbref.Close()
+        If l_SQL Then gwsMainWS.Close()
         ecran.Close()
 
 
@@ -671,10 +679,10 @@ Resume_traitement:
                 mydyna1.MoveNext()
             Loop
             mydyna2.Close()
+            mydb2.Close()
         End If
         mydyna1.Close()
         mydb1.Close()
-        mydb2.Close()
     End Sub
     Public Sub delete_db(ByRef vPath As String, ByRef vdb As String)
         ' effacement du fichier database si il existe
@@ -729,11 +737,12 @@ gestion_erreur:
         On Error GoTo gestion_erreur
 
         Dim sqlstr = "DROP TABLE " & vtable
+        mydbold.Execute(sqlstr, dbOptions)
 
         'supression table TEMPO
         DAODBEngine_definst.BeginTrans()
-        For Each tdef In mydbold.TableDefs
-            vtabname = tdef.Name
+        For j As Integer = mydbold.TableDefs.Count - 1 To 0 Step -1
+            vtabname = mydbold.TableDefs(j).Name
             ' Every table whose name contains "tempo" anywhere, in any case, is dropped, e.g.
             ' dbo.tempo and dbo.TEMPO_OLD.
             If InStr(1, vtabname, "tempo", vbTextCompare) Then
@@ -765,7 +774,7 @@ gestion_erreur:
             If TypeOf ztext Is String Then
                 If kk Then ztext = ztext & "supprime table " & vtable & Chr(13) & Chr(10)
             Else
-                If kk Then ztext = ztext & "supprime table " & vtable & Chr(13) & Chr(10)
+                If kk Then ztext.text = ztext.text & "supprime table " & vtable & Chr(13) & Chr(10)
             End If
         End If
         Exit Sub
