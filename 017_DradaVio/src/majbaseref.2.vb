@@ -29,6 +29,7 @@ Partial Module majbaseref
 
         dbref = DAODBEngine_definst.OpenDatabase(baseref)
         dbenc = DAODBEngine_definst.OpenDatabase(baseencours)
+        Try
 
         ' numversion describes the reference database, not the working one. It starts at 131,
         ' becomes 140 when the reference holds a PARAMETRES table and 160 when it holds A0T2.
@@ -145,6 +146,8 @@ Partial Module majbaseref
                                     rsenc.Fields("fax").Value = rsref.Fields("fax").Value
                                 End If
                                 rsenc.Update()
+                                rsenc.Close()
+                            Else
                                 rsenc.Close()
                             End If
                         End If
@@ -1094,6 +1097,7 @@ Partial Module majbaseref
                             If videsinull(rsenc.Fields("identsignataire")) <> "" Then
                                 ' The value is quote-escaped for Jet, e.g. AB'C is sent as
                                 ' 'AB''C'. The test above guarantees it is not empty here.
+                                rsref.Close()
                                 rsref = dbenc.OpenRecordset("select * from mutuelles4 where identsignataire='" & Replace(rsenc.Fields("identsignataire").Value, "'", "''") & "'")
                                 If rsref.EOF Then
                                     rsref.AddNew()
@@ -1266,6 +1270,7 @@ Partial Module majbaseref
                         For i = 1 To 100
                             System.Windows.Forms.Application.DoEvents()
                         Next i
+                        rsenc.Close()
                     End If
                     Do Until rsref.EOF = True
                         rsenc = dbenc.OpenRecordset("select * from mutcorresp where mutnum = '" & Replace(Trim(videsinull(rsref.Fields("mutnum"))), "'", "''") & "'and regcaicen = '" & Replace(Trim(videsinull(rsref.Fields("regcaicen"))), "'", "''") & "'")
@@ -1430,6 +1435,7 @@ Partial Module majbaseref
                 captionaremplir.Text = "Vidage de la table centreservice en cours..."
                 System.Windows.Forms.Application.DoEvents()
                 System.Windows.Forms.Application.DoEvents()
+                rsref.Close()
                 rsref = dbref.OpenRecordset("centreservice")
 
                 rsenc = dbenc.OpenRecordset("select * from centreservice")
@@ -1934,10 +1940,12 @@ Partial Module majbaseref
         If Not rsref Is Nothing Then rsref.Close()
         rsref = Nothing
         rsenc = Nothing
-        ' These closes and the log line are reached only when the chosen case finishes. An
-        ' exception in any case other than 34 propagates to the caller before them.
+        ' The log line is reached only when the chosen case finishes. An exception in any
+        ' case other than 34 propagates to the caller after the closes below.
+        Finally
         dbref.Close()
         dbenc.Close()
+        End Try
 
     End Sub
 
