@@ -13,9 +13,9 @@ Partial Module majbaseref
         ' Four spaces stands for "no specific act". Such rows are found whether presta holds NULL
         ' or the spaces.
         If presta = "    " Then
-            sqltb = "select * from " & tb & " where numcontrat = '" & Replace(contratmut & "", "'", "''") & "  ' and typepresta = '" & Replace(typepresta & "", "'", "''") & "' and (presta is null or presta = '" & Replace(presta & "", "'", "''") & "')"
+            sqltb = "select * from " & tb & " where numcontrat = '" & Replace(contratmut & "", "'", "''") & "' and typepresta = '" & Replace(typepresta & "", "'", "''") & "' and (presta is null or presta = '" & Replace(presta & "", "'", "''") & "')"
         Else
-            sqltb = "select * from " & tb & " where numcontrat = '" & Replace(contratmut & "", "'", "''") & "  ' and typepresta = '" & Replace(typepresta & "", "'", "''") & "' and presta = '" & Replace(presta & "", "'", "''") & "'"
+            sqltb = "select * from " & tb & " where numcontrat = '" & Replace(contratmut & "", "'", "''") & "' and typepresta = '" & Replace(typepresta & "", "'", "''") & "' and presta = '" & Replace(presta & "", "'", "''") & "'"
         End If
         r = db.OpenRecordset(sqltb)
         ' No matching row: create one with default rates. An existing row only has its typecontrat
@@ -59,6 +59,7 @@ Partial Module majbaseref
                 r.Update()
             End If
         End If
+        r.Close()
     End Sub
 
 
@@ -194,6 +195,7 @@ Partial Module majbaseref
         rActes = bd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot)
         ' No personal acts at all means nothing to check.
         If rActes.EOF Then
+            If Not (fderoul Is Nothing) Then fderoul.unload()
             If AppelDepuisInstallation = False Then
                 MsgBox("Aucune correction n'est nécessaire dans" & vbCrLf & "vos tarifs personnels TransCAM.", MsgBoxStyle.Information)
             End If
@@ -290,7 +292,7 @@ Partial Module majbaseref
                     If Act1 = "<DELETE>" Then
                         ' All four columns must match, so only rows with this exact combination
                         ' are deleted.
-                        aUpdater = "delete from saisie_actesE where ACTE_SAISI = '" & Replace(rActes.Fields("acte_saisi").Value & "", "'", "''") & "' and ACTE = '" & Replace(rActes.Fields("acte").Value & "", "'", "''") & "' and ACTE_EQUIV = '" & Replace(rActes.Fields("acte_equiv").Value & "", "'", "''") & "' and COEF_AUTORISE = " & IIf(rActes.Fields("coef_autorise").Value, "True", "False")
+                        aUpdater = "delete from saisie_actesE where ACTE_SAISI = '" & Replace(rActes.Fields("acte_saisi").Value & "", "'", "''") & "' and " & IIf(videsinull(rActes.Fields("acte")) = "", "(ACTE = '' or ACTE is NULL)", "ACTE = '" & Replace(rActes.Fields("acte").Value & "", "'", "''") & "'") & " and " & IIf(videsinull(rActes.Fields("acte_equiv")) = "", "(ACTE_EQUIV = '' or ACTE_EQUIV is NULL)", "ACTE_EQUIV = '" & Replace(rActes.Fields("acte_equiv").Value & "", "'", "''") & "'") & " and COEF_AUTORISE = " & IIf(rActes.Fields("coef_autorise").Value, "True", "False")
                         bd.Execute(aUpdater)
                         NbModif = NbModif + 1
                         GoTo suivant
@@ -352,7 +354,7 @@ L1:
         While aCorrigerV2BIS(0, nbr1) <> ""
             If acte = aCorrigerV2BIS(0, nbr1) Or _
                     InStr(acte, "+" & aCorrigerV2BIS(0, nbr1)) > 0 Or _
-                        CDbl(InStr(acte, aCorrigerV2BIS(0, nbr1)) & "+") > 0 Then
+                        InStr(acte, aCorrigerV2BIS(0, nbr1) & "+") > 0 Then
                 ' The counter and the array grow together. Index 0 stays unused, so entries are
                 ' read from 1 to nbCorrectionsV2BIS.
                 nbCorrectionsV2BIS = nbCorrectionsV2BIS + 1
