@@ -67,6 +67,7 @@ Module setupo
             End If
         Catch ex As Exception
             MsgBox(ex.Message & vbCrLf & ex.StackTrace)
+            Exit Sub
         End Try
         If Err.Number Then MsgBox(Str(Err.Number))
 		' dyna2 spans the whole table. The add routines scan it for the highest id and append
@@ -432,9 +433,13 @@ End Function
 		
 		On Error GoTo err_init_db
         mydb = DAODBEngine_definst.OpenDatabase(dbase, False, False)
+		On Error GoTo 0
 
 		err_init_db: 
-		If Err.Number Then MsgBox(Str(Err.Number))
+		If Err.Number Then
+			MsgBox(Str(Err.Number))
+			Exit Sub
+		End If
 		sql = "select * from envoyervers"
 		dyna2 = mydb.OpenRecordset(sql, DAO.RecordsetTypeEnum.dbOpenDynaset, maj_mdb.dbOptions)
 		sql = "select * from envoyervers where typeobjet='" & Replace(typobj, "'", "''") & "'"
@@ -509,22 +514,6 @@ End Function
 									optinsenv(4) = 1 ''creation
 							End Select
 						Case "courrier"
-							Select Case optinsenv(4)
-								Case 0 ''desinstaller
-									DAODBEngine_definst.BeginTrans()
-									mydyna.Edit()
-									mydyna.Delete()
-									DAODBEngine_definst.CommitTrans()
-									optinsenv(4) = 2 ''lineaire existe plus
-								Case 1 ''recopier
-									optinsenv(4) = 3
-									DAODBEngine_definst.BeginTrans()
-									mydyna.Edit()
-									mydyna.Delete()
-									DAODBEngine_definst.CommitTrans()
-									optinsenv(4) = 1 ''creation
-							End Select
-						Case "CRO"
 							Select Case optinsenv(5)
 								Case 0 ''desinstaller
 									DAODBEngine_definst.BeginTrans()
@@ -540,7 +529,7 @@ End Function
 									DAODBEngine_definst.CommitTrans()
 									optinsenv(5) = 1 ''creation
 							End Select
-						Case "correspondance"
+						Case "CRO"
 							Select Case optinsenv(6)
 								Case 0 ''desinstaller
 									DAODBEngine_definst.BeginTrans()
@@ -555,6 +544,22 @@ End Function
 									mydyna.Delete()
 									DAODBEngine_definst.CommitTrans()
 									optinsenv(6) = 1 ''creation
+							End Select
+						Case "correspondance"
+							Select Case optinsenv(7)
+								Case 0 ''desinstaller
+									DAODBEngine_definst.BeginTrans()
+									mydyna.Edit()
+									mydyna.Delete()
+									DAODBEngine_definst.CommitTrans()
+									optinsenv(7) = 2 ''lineaire existe plus
+								Case 1 ''recopier
+									optinsenv(7) = 3
+									DAODBEngine_definst.BeginTrans()
+									mydyna.Edit()
+									mydyna.Delete()
+									DAODBEngine_definst.CommitTrans()
+									optinsenv(7) = 1 ''creation
 							End Select
 						Case Else
 							DAODBEngine_definst.BeginTrans()
