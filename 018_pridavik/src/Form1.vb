@@ -13,10 +13,11 @@ Partial Friend Class Form1
         vdir = Space(255)
         vlenght = GetPrivateProfileString("general", "backupxp501", My.Application.Info.DirectoryPath & "\transcam.bks", vdir, 255, Filenameini)
         vname = Trim(Microsoft.VisualBasic.Left(vdir, vlenght))
-        ' The selection file is only built when absent, so an existing one is reused even after
-        ' the settings change.
-        If Dir(vname) = "" Then
+        ' The selection file is built when absent or when an override path is given; otherwise an
+        ' existing one is reused even after the settings change.
+        If Dir(vname) = "" Or overrideBackupFilePath.Length > 0 Then
             'creation backup de transcam.bks vers transcam.bal ou transcam.bch
+            If Dir(vname) <> "" Then Kill(vname)
             FileOpen(1, vname, OpenMode.Binary, OpenAccess.Write)
             If GetPrivateProfileint("options", "compressionbackup", 0, Filenameini) = 1 Then
                 Dim vcursor As Integer
@@ -26,7 +27,7 @@ Partial Friend Class Form1
                     ' an empty string.
                     If overrideBackupFilePath.Length = 0 Or vcursor > 0 Then
                         vdir = Space(255)
-                        vlenght = GetPrivateProfileString("Options", "compressionbackupfile" & VB6.Format((vcursor), "##"), "c:\savtc.cab", vdir, 255, Filenameini)
+                        vlenght = GetPrivateProfileString("Options", "compressionbackupfile" & VB6.Format((vcursor), "##"), "", vdir, 255, Filenameini)
                         If vlenght = 0 Then
                             If vcursor = 0 Then
                                 vnameres = "c:\savtc.cab"
@@ -91,7 +92,7 @@ vcursor99:
         ' A failing Shell is ignored and no backup runs.
         On Error Resume Next
         'lancement logiciel backup
-        vlen = Shell("ntbackup backup @" & vname & " " & vparamres, AppWinStyle.NormalFocus)
+        vlen = Shell("ntbackup backup ""@" & vname & """ " & If(Microsoft.VisualBasic.Left(vparamres2, 3) = "/F ", vparamres, "/F """ & Mid(vparamres, 4) & """"), AppWinStyle.NormalFocus)
     End Sub
     'lancement du backup basé sur le logiciel en service
     Sub backup95()
@@ -141,14 +142,14 @@ vcursor99:
             Dim custom_path As Boolean = False
             Dim save_path As String = ProblemeSauvegardeForm.get_Current_Backup_File()
             If save_path.Length > 0 Then
-                ' A value such as "/F d:\sav.bkf" keeps only its second word, d:\sav.bkf, and
-                ' marks the compressed format.
+                ' A value such as "/F d:\sav.bkf" keeps what follows its first space, d:\sav.bkf,
+                ' and marks the compressed format.
                 If save_path(0) = "/" Then
 
                     Dim resultArray() As String = save_path.Split(" ")
                     If resultArray.Length > 1 Then
                         useCompressedFormat = True
-                        save_path = resultArray(1)
+                        save_path = save_path.Substring(save_path.IndexOf(" "c) + 1).Trim()
                     End If
                 End If
                 ' A UNC root never equals a drive name such as "C:\", so such a path always opens
