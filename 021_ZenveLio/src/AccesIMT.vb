@@ -61,7 +61,7 @@ Public Module accesIMT
             ' request always goes ahead.
             If parametresIMT.nir_beneficiaire = "" Then
 
-                If parametresIMT.cle_nir_assure = IMTservice.medecinIMT.nirBeneficiaire Then
+                If parametresIMT.nirAssure = IMTservice.medecinIMT.nirBeneficiaire And statutIMT_exec <> statutIMTType.EnErreur Then
                     Return False
                 End If
             Else
