@@ -153,7 +153,7 @@ Module AdrService
         RQ.BeneficiaireDeSoins.DatedeNaissance = getDateText_YYYY_MM_DD_FromXMLDate(date_Naissance)
         RQ.BeneficiaireDeSoins.SituationAdministrativeAMO = New ServiceADR.SituationAdministrativeAMO_SE_REQ_ADR
         RQ.BeneficiaireDeSoins.SituationAdministrativeAMO.RangdeNaissance = rang
-        If NIR_Beneficiaire.Length > 0 Then
+        If NIR_Beneficiaire <> "" Then
             RQ.BeneficiaireDeSoins.NIRcertifie = New ServiceADR.Matricule_SE_REQ_ADR
             RQ.BeneficiaireDeSoins.NIRcertifie.Num = NIR_Beneficiaire
             RQ.BeneficiaireDeSoins.NIRcertifie.Cle = cle_NIR_Beneficiaire
@@ -196,6 +196,7 @@ Module AdrService
         RaiseEvent adr_exit()
     End Sub
     Private Sub ADR_Service_Private()
+        Dim ADRServiceClient As ServiceADR.ADRServicePortTypeClient = Nothing
         Try
             Dim ch_xml As String = My.Application.Info.DirectoryPath + "\TLSI\Reponses_ADR\"
             If Not Directory.Exists(ch_xml) Then
@@ -255,7 +256,7 @@ Module AdrService
                     Log(message)
                 End Try
             End If
-            Dim ADRServiceClient As New ServiceADR.ADRServicePortTypeClient()
+            ADRServiceClient = New ServiceADR.ADRServicePortTypeClient()
             Dim securityHeader As New Teleservices.SecurityHeaderType
             messagelog = Format(Now(), "dd/MM/yyyy;HH:mm:ss:ff") + ";REQUETE;DEB;" + Format(noreq, "00000000") + vbCrLf
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiADR.log", messagelog, True)
@@ -294,7 +295,7 @@ Module AdrService
                 Dim fault As FaultException = e
                 Dim errorCode As String = ""
                 messageErreur = GetMessageFault(fault, errorCode)
-                messagelog = DateTime.Now.ToLongDateString + ": message id = " + contexteLogiciel.Id + ": cps = " + id_National + ": lpsInst = " + contexteLogiciel.LPS.Instance + " : erreur = " + messageErreur
+                messagelog = DateTime.Now.ToLongDateString + ": message id = " + contexteLogiciel.Id + ": cps = " + id_National + ": lpsInst = " + contexteLogiciel.LPS.Instance + " : erreur = " + messageErreur + vbCrLf
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiADR.log", messagelog, True)
                 ' The XML error file is written only for direct calls. Otherwise the fault goes
                 ' only to FisiADR.log. OpenMode.Output replaces any earlier ADRResponse.xml.
@@ -304,8 +305,8 @@ Module AdrService
                     PrintLine(98, "<?xml version=" & Chr(34) + "1.0" + Chr(34) + " encoding=" + Chr(34) + "ISO8859-1" + Chr(34) + " ?>")
                     PrintLine(98, "<errors>")
                     PrintLine(98, "     <error>")
-                    PrintLine(98, "         <code>" + errorCode + "</code>")
-                    PrintLine(98, "         <message>" + messageErreur + "</message>")
+                    PrintLine(98, "         <code>" + System.Security.SecurityElement.Escape(errorCode) + "</code>")
+                    PrintLine(98, "         <message>" + System.Security.SecurityElement.Escape(messageErreur) + "</message>")
                     PrintLine(98, "     </error>")
                     PrintLine(98, "</errors>")
                     FileClose(98)
@@ -331,7 +332,7 @@ Module AdrService
             Catch ex2 As Exception
                 messageCommunication = "Votre connection Internet semble ne pas fonctionner. Veuillez verifier vos branchements"
             End Try
-            messagelog = DateTime.Now.ToLongDateString + ": cps = " + id_National + " : erreur = " + messageCommunication
+            messagelog = DateTime.Now.ToLongDateString + ": cps = " + id_National + " : erreur = " + messageCommunication + vbCrLf
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiADR.log", messagelog, True)
             If directCall Then
                 Dim encoder8 As New System.Text.UTF8Encoding(True)
@@ -340,7 +341,7 @@ Module AdrService
                 PrintLine(98, "<errors>")
                 PrintLine(98, "     <error>")
                 PrintLine(98, "         <code></code>")
-                PrintLine(98, "         <message>" + messageCommunication + "</message>")
+                PrintLine(98, "         <message>" + System.Security.SecurityElement.Escape(messageCommunication) + "</message>")
                 PrintLine(98, "     </error>")
                 PrintLine(98, "</errors>")
                 FileClose(98)
@@ -357,6 +358,18 @@ Module AdrService
             messagelog = Format(Now(), "dd/MM/yyyy;HH:mm:ss:ff") + ";REQUETE;ERR;" + exc.Message + vbCrLf
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiADR.log", messagelog, True)
             Exit Sub
+        Finally
+            If ADRServiceClient IsNot Nothing Then
+                If ADRServiceClient.State = CommunicationState.Faulted Then
+                    ADRServiceClient.Abort()
+                Else
+                    Try
+                        ADRServiceClient.Close()
+                    Catch
+                        ADRServiceClient.Abort()
+                    End Try
+                End If
+            End If
         End Try
         ' This is reached only after a fresh successful call. A cache hit and every error path
         ' leave earlier through Exit Sub.
