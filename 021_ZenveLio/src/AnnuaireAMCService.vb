@@ -239,6 +239,7 @@ Public Module AnnuaireAMCService
         Else
             url = "https://ws.annuaireamc.fr "
         End If
+        annuaireAMC.Url = ServiceCommon.adresseService(url.Trim())
         Dim store As New X509Store(StoreName.My, StoreLocation.CurrentUser)
         Dim certificateSignature As X509Certificate2
         Try
@@ -278,6 +279,8 @@ Public Module AnnuaireAMCService
                 strCertDistinguished_Name = certificateSignature.SubjectName.Name
             Loop
         Catch ex As Exception
+        Finally
+            store.Close()
         End Try
         System.Net.ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12
         Dim autoriteAAMC As X509Certificate2 = certificatAAMC
@@ -288,6 +291,9 @@ Public Module AnnuaireAMCService
         System.Net.ServicePointManager.ServerCertificateValidationCallback = New System.Net.Security.RemoteCertificateValidationCallback(Function(emetteur As Object, certServeur As X509Certificate, chaineServeur As X509Chain, erreursSsl As System.Net.Security.SslPolicyErrors) validerCertificatServeur(certServeur, erreursSsl, autoriteAAMC))
         System.Net.ServicePointManager.Expect100Continue = True
         Dim collection As X509Certificate2Collection = New X509Certificate2Collection
+        If clientAAMC Is Nothing Then
+            Return False
+        End If
         collection.Add(clientAAMC)
 
         annuaireAMC.ClientCertificates.Add(clientAAMC)
@@ -367,7 +373,8 @@ Public Module AnnuaireAMCService
         Catch ex As FaultException
             Dim message = ""
             Dim libelleErreurSecu = ServiceCommon.GetMessageFault(ex, message)
-            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiAnnuaireAMC.log", messagelog, True)
+            Dim messagefault = Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") & ";REQUETE;ERR;" & libelleErreurSecu & ";" & message & vbNewLine
+            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiAnnuaireAMC.log", messagefault, True)
             Return False
 
         Catch ex As CommunicationObjectAbortedException
@@ -391,7 +398,7 @@ Public Module AnnuaireAMCService
                 messagedmt = "Votre connexion Internet semble ne pas fonctionner. Veuillez verifier vos branchements"
             End Try
 
-            Dim messagelog = Now.ToLongDateString + ": cps = " + ServiceCommon.id_National & " : erreur = " & messagedmt
+            Dim messagelog = Now.ToLongDateString + ": cps = " + ServiceCommon.id_National & " : erreur = " & messagedmt & vbNewLine
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiDMT.log", messagelog, True)
             Return False
         Catch ex As Exception
