@@ -342,6 +342,9 @@ Module AutoPurgMod
         timer_maj_purge.Stop()
         Exit Function
 err_:
+        timer_maj_purge.Stop()
+        If Not RsLot Is Nothing Then RsLot.Close()
+        RsLot = Nothing
         System.Windows.Forms.Cursor.Current = Teleservices.declare32.vbnormal
         teleservices_librairie.afficherPopUp("Erreur " & Err.Number & " pendant la purge : " & ErrorToString() & vbNewLine & vbNewLine & "Il est très fortement déconseillé de continuer à télétransmettre avant d'avoir résolu ce problème et relancé une purge sans obtenir d'erreur.", popupErreurType.MsgBoxOK)
         Log("Erreur " & Err.Number & " pendant la purge : " & ErrorToString() & ". Il est très fortement déconseillé de continuer à télétransmettre avant d'avoir résolu ce problème et relancé une purge sans obtenir d'erreur.")
@@ -604,22 +607,27 @@ err_Aff:
                 ' strictly before the limit. A missing date keeps the file.
                 Case EtatLot.ETATLOT_ARLRECU
                     If NullDonneVide(rs.Fields("ENV_DATE_RECEPT_ARL")) = "" Then
+                        rs.Close()
                         Return False
                     End If
                     If rs.Fields("ENV_ACCEPTE").Value = True And rs.Fields("ENV_DATE_RECEPT_ARL").Value < dateLimite Then
                     Else
+                        rs.Close()
                         Return False
                     End If
                 Case EtatLot.ETATLOT_TRAITEMANUELLEMENT
                     If NullDonneVide(rs.Fields("ENV_DATE_T_MANUEL")) = "" Then
+                        rs.Close()
                         Return False
                     End If
                     If rs.Fields("ENV_DATE_T_MANUEL").Value < dateLimite Then
                     Else
+                        rs.Close()
                         Return False
                     End If
                 ' A lot in any other state keeps the file.
                 Case Else
+                    rs.Close()
                     Return False
             End Select
             rs.MoveNext()
@@ -784,6 +792,7 @@ err_Aff:
 
         Exit Sub
 err_:
+        FileClose(1, 2)
     End Sub
 
 End Module
