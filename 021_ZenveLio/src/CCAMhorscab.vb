@@ -80,6 +80,8 @@ Friend Class CCAMhorscab
 						End If
 						ok = False
 					End If
+				Else
+					ok = False
 				End If
 			End If
             ' ok carries over to the following lines, so the 2100101 and 3100101 records after an
@@ -107,12 +109,13 @@ Friend Class CCAMhorscab
 					' The price is four integer digits at column 44 and two decimals at column 48,
 					' e.g. "0012" and "50" give 12.50. The comma form is tried first, then the dot
 					' form, to suit the decimal separator in use.
-					If IsNumeric(Mid(ligne, 44, 4) & "," & Mid(ligne, 48, 2)) Then
+					If System.Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator = "," AndAlso IsNumeric(Mid(ligne, 44, 4) & "," & Mid(ligne, 48, 2)) Then
 						If item.SubItems.Count > 3 Then
 							If item.SubItems(3).Text = "" Then
 								item.SubItems(3).Text = CDbl(Mid(ligne, 44, 4) & "," & Mid(ligne, 48, 2)).ToString("0.00")
 							End If
 						Else
+							If item.SubItems.Count < 3 Then item.SubItems.Add("")
 							item.SubItems.Insert(3, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, CDbl(Mid(ligne, 44, 4) & "," & Mid(ligne, 48, 2)).ToString("0.00")))
 						End If
 					Else
@@ -120,6 +123,7 @@ Friend Class CCAMhorscab
 							If item.SubItems.Count > 3 Then
 								item.SubItems(3).Text = CDbl(Mid(ligne, 44, 4) & "." & Mid(ligne, 48, 2)).ToString("0.00")
 							Else
+								If item.SubItems.Count < 3 Then item.SubItems.Add("")
 								item.SubItems.Insert(3, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, CDbl(Mid(ligne, 44, 4) & "." & Mid(ligne, 48, 2)).ToString("0.00")))
 							End If
 						End If
@@ -154,10 +158,11 @@ Friend Class CCAMhorscab
 				End If
 				rs.Fields("libelle").Value = ListView1.Items.Item(i).SubItems(1).Text
                 ' A missing price is saved as 0.
-                If ListView1.Items.Item(i).SubItems(3).Text = "" Then
+                If ListView1.Items.Item(i).SubItems.Count <= 3 OrElse ListView1.Items.Item(i).SubItems(3).Text = "" Then
                     If ListView1.Items.Item(i).SubItems.Count > 3 Then
                         ListView1.Items.Item(i).SubItems(3).Text = "0"
                     Else
+                        If ListView1.Items.Item(i).SubItems.Count < 3 Then ListView1.Items.Item(i).SubItems.Add("")
                         ListView1.Items.Item(i).SubItems.Insert(3, New System.Windows.Forms.ListViewItem.ListViewSubItem(Nothing, "0"))
                     End If
                 End If
@@ -197,6 +202,7 @@ Friend Class CCAMhorscab
         If CCAM_Init(Teleservices.structures_publiques_generales.tcecini, "general", "baseccam") = False Then
             MsgBox("Erreur d'ouverture de la base CCAM.", MsgBoxStyle.Critical, "TransCAM")
             Me.Close()
+            Exit Sub
         End If
 		
 		nomfichierccam = ""
@@ -204,7 +210,10 @@ Friend Class CCAMhorscab
 			.FileName = "cam*.*"
 			.Filter = "Fichiers CCAM|cam*.*"
 			.InitialDirectory = My.Application.Info.DirectoryPath
-			.ShowDialog()
+			If .ShowDialog() <> System.Windows.Forms.DialogResult.OK Then
+				Timer1.Enabled = True
+				Exit Sub
+			End If
 			If Err.Number = 32755 Then
 				' The form is closed on the timer tick instead of from inside Load.
 				Timer1.Enabled = True
