@@ -116,7 +116,11 @@ Public Module CCAMmod
         CCAM_acte = CCAM_db.OpenRecordset("select * from CCAM_Acte", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
         s_ref = FISISV_SRT_RechercherParFiltre("")
-        If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+        If TrapSSVError(s_ref) Then
+            Cursor.Current = vbNormal
+            If bAvecFenetre Then fRefInd.Close()
+            Return False
+        End If
 
         buffer_ref = New String(" "c, 100000)
         s_ref = FISISV_RecupStruct(0, buffer_ref, 100000)
@@ -156,16 +160,28 @@ Public Module CCAMmod
             gsvacteCCAM.Champ(0) = gsvacte.Champ(index_pile)
 
             s_ref = FISISV_SRT_CommencerZoneEntree
-            If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+            If TrapSSVError(s_ref) Then
+                Cursor.Current = vbNormal
+                If bAvecFenetre Then fRefInd.Close()
+                Return False
+            End If
 
             s_ref = FISISV_SRT_CompleterZoneEntree(gsvacteCCAM.Buffer, gsvacteCCAM.Taillebuffer)
-            If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+            If TrapSSVError(s_ref) Then
+                Cursor.Current = vbNormal
+                If bAvecFenetre Then fRefInd.Close()
+                Return False
+            End If
 
             s_ref = FISISV_SRT_ConsulterDonnee("CCAM-16a", Now.ToString("yyyyMMdd"))
             ' When CCAM-16a returns &HD003, the act is skipped: no tree node and no CCAM_Acte row
             ' are created for it.
             If s_ref <> &HD003 Then
-                If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+                If TrapSSVError(s_ref) Then
+                    Cursor.Current = vbNormal
+                    If bAvecFenetre Then fRefInd.Close()
+                    Return False
+                End If
 
                 buffer_ref = New String(" "c, CCAM_TAILLE_BUFFER_LECTURE_ACTE)
                 s_ref = FISISV_RecupStruct(0, buffer_ref, CCAM_TAILLE_BUFFER_LECTURE_ACTE)
@@ -175,7 +191,11 @@ Public Module CCAMmod
                 idparent = CCAM_CreerArborescence(gsvcourant, 1)
 
                 s_ref = FISISV_SRT_ConsulterDonnee("CCAM-7", Now.ToString("yyyyMMdd"))
-                If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+                If TrapSSVError(s_ref) Then
+                    Cursor.Current = vbNormal
+                    If bAvecFenetre Then fRefInd.Close()
+                    Return False
+                End If
 
                 buffer_ref = New String(" "c, CCAM_TAILLE_BUFFER_LECTURE_ACTE)
                 s_ref = FISISV_RecupStruct(0, buffer_ref, CCAM_TAILLE_BUFFER_LECTURE_ACTE)
@@ -186,7 +206,11 @@ Public Module CCAMmod
                 libelle_court = Left(gsvacteTB21.Champ(0), 70)
 
                 s_ref = FISISV_SRT_ConsulterDonnee("CCAM-8", Now.ToString("yyyyMMdd"))
-                If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+                If TrapSSVError(s_ref) Then
+                    Cursor.Current = vbNormal
+                    If bAvecFenetre Then fRefInd.Close()
+                    Return False
+                End If
 
                 buffer_ref = New String(" "c, CCAM_TAILLE_BUFFER_LECTURE_ACTE)
                 s_ref = FISISV_RecupStruct(0, buffer_ref, CCAM_TAILLE_BUFFER_LECTURE_ACTE)
@@ -195,7 +219,11 @@ Public Module CCAMmod
                 libelle = gsvacteTB21.Champ(0)
 
                 s_ref = FISISV_SRT_ConsulterDonnee("CCAM-11", Now.ToString("yyyyMMdd"))
-                If TrapSSVError(s_ref) Then Cursor.Current = vbNormal : Return False
+                If TrapSSVError(s_ref) Then
+                    Cursor.Current = vbNormal
+                    If bAvecFenetre Then fRefInd.Close()
+                    Return False
+                End If
 
                 buffer_ref = New String(" "c, CCAM_TAILLE_BUFFER_LECTURE_NOTES)
                 s_ref = FISISV_RecupStruct(0, buffer_ref, CCAM_TAILLE_BUFFER_LECTURE_NOTES)
@@ -378,11 +406,11 @@ L1:
     End Function
     ''' <summary>
     ''' Removes the leading CR and LF characters. p is ByRef, so the caller's string is changed as
-    ''' well. A string made only of CR/LF characters empties itself and then raises in Asc.
+    ''' well. A string made only of CR/LF characters comes back empty.
     ''' </summary>
     Private Function CCAM_EnleverPremiersCRLF(ByRef p As String) As String
         If Len(p) = 0 Then Return ""
-        Do While Asc(Left(p, 1)) = 10 Or Asc(Left(p, 1)) = 13
+        Do While Len(p) > 0 AndAlso (Asc(Left(p, 1)) = 10 Or Asc(Left(p, 1)) = 13)
             p = Right(p, Len(p) - 1)
         Loop
         Return p
@@ -431,6 +459,7 @@ L0:
         Else
             CCAM_LireParametre = rs_par.Fields("valeur").Value
         End If
+        rs_par.Close()
     End Function
     ''' <summary>
     ''' Creates the row the first time a name is written and edits it afterwards. Always returns
@@ -450,6 +479,7 @@ L0:
             rs_par.Fields("valeur").Value = valeur
             rs_par.Update()
         End If
+        rs_par.Close()
 
 
         Return True
@@ -558,30 +588,33 @@ L0:
         Dim rs As DAO.Recordset
         rs = bdd.OpenRecordset("select PrixUnitaire from ActesCCAM where CodeActeCCAM = '" & Replace(acte, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If rs.EOF Then
-            Return 0
+            CCAM_RecupMontantHR = 0
         Else
-            Return rs.Fields("PrixUnitaire").Value
+            CCAM_RecupMontantHR = rs.Fields("PrixUnitaire").Value
         End If
+        rs.Close()
     End Function
 
     Public Function CCAM_RecupLibelleHR(acte As String) As String
         Dim rs As DAO.Recordset
         rs = bdd.OpenRecordset("select Libelle from ActesCCAM where CodeActeCCAM = '" & Replace(acte, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If rs.EOF Then
-            Return ""
+            CCAM_RecupLibelleHR = ""
         Else
-            Return videsinull(rs.Fields("Libelle"))
+            CCAM_RecupLibelleHR = videsinull(rs.Fields("Libelle"))
         End If
+        rs.Close()
     End Function
 
     Public Function CCAM_RecupCodeRegroupementHR(acte As String) As String
         Dim rs As DAO.Recordset
         rs = bdd.OpenRecordset("select CodeRegroupement from ActesCCAM where CodeActeCCAM = '" & Replace(acte, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If rs.EOF Then
-            Return ""
+            CCAM_RecupCodeRegroupementHR = ""
         Else
-            Return videsinull(rs.Fields("CodeRegroupement"))
+            CCAM_RecupCodeRegroupementHR = videsinull(rs.Fields("CodeRegroupement"))
         End If
+        rs.Close()
     End Function
 
     Public Function CCAM_RecupMontant(ByVal acte As String, ByVal activite As String, ByVal phase As String, ByVal pDateRef As Date, ByVal outActeModifie As Boolean) As Decimal
@@ -1112,6 +1145,7 @@ L0:
             If s_ref = &HFFFFFFFC Then
             Else
                 g.Buffer = buffer_ref
+                ' Field 0 of CCAM-4a is the number of phases, numbered from 0 (as in RC2).
                 If (g.Champ(0) > Trim(code)) Then
                     CCAM_CodePhaseExiste = True
                 Else
@@ -1447,19 +1481,21 @@ L0:
         End If
 
         ip.IdPS = identtableprat
-        ip.NomPrenom = videsinull(rs.Fields("nomps")) + " " + videsinull(rs.Fields("prenomps"))
         ip.specialite = specialite
-        ip.codeconvention = videsinull(rs.Fields("codconventionnel"))
-        ' Only the first 8 characters of the national identifier are kept, matching the
-        ' 8-character field of the structure.
-        ip.IdentificationPS = Left(rs.Fields("noidentnat").Value, 8)
-        ip.CleIdentificationPS = videsinull(rs.Fields("cleidentnat"))
         ip.CaisseExecutant = CaisseExecutant
-        ip.OptionParDefaut = zerosinull(rs.Fields("detailOptionRechCCAM"))
-        ip.CadreRecherche = zerosinull(rs.Fields("detailCadreRechCCAM"))
-        ip.NombreMinimumLettres = zerosinull(rs.Fields("detailMinLettresRechCCAM"))
-        ip.DefautActivite = videsinull(rs.Fields("defautCodeActivite"))
-        ip.DefautPhase = videsinull(rs.Fields("defautCodePhase"))
+        If Not rs.EOF Then
+            ip.NomPrenom = videsinull(rs.Fields("nomps")) + " " + videsinull(rs.Fields("prenomps"))
+            ip.codeconvention = videsinull(rs.Fields("codconventionnel"))
+            ' Only the first 8 characters of the national identifier are kept, matching the
+            ' 8-character field of the structure.
+            ip.IdentificationPS = Left(rs.Fields("noidentnat").Value, 8)
+            ip.CleIdentificationPS = videsinull(rs.Fields("cleidentnat"))
+            ip.OptionParDefaut = zerosinull(rs.Fields("detailOptionRechCCAM"))
+            ip.CadreRecherche = zerosinull(rs.Fields("detailCadreRechCCAM"))
+            ip.NombreMinimumLettres = zerosinull(rs.Fields("detailMinLettresRechCCAM"))
+            ip.DefautActivite = videsinull(rs.Fields("defautCodeActivite"))
+            ip.DefautPhase = videsinull(rs.Fields("defautCodePhase"))
+        End If
 
         Return True
     End Function
