@@ -34,6 +34,7 @@ Partial Public Class ErreursTrans
         Dim erreurencours As New ErreurCorrection
         erreurencours.erreurstrans = Me
         erreurencours.ShowDialog()
+        erreurencours.Dispose()
         erreurencours = Nothing
     End Sub
     Private Sub bimprimer_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bimprimer.Click
@@ -407,6 +408,7 @@ L1:
             Dim erreurencours As New ErreurCorrection
             erreurencours.erreurstrans = Me
             erreurencours.ShowDialog()
+            erreurencours.Dispose()
             erreurencours = Nothing
         End If
     End Sub
