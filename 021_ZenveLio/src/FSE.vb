@@ -20,7 +20,7 @@ Public Class FSE
 
         ' Rows are read in order, so a later group of the same type overwrites what an earlier one
         ' set.
-        rs.MoveFirst()
+        If Not (rs.BOF And rs.EOF) Then rs.MoveFirst()
         While (rs.EOF = False)
             groupe.Buffer = rs.Fields("SFSE_SSVBLOC").Value
             Select Case groupe.TypeDeGroupe
