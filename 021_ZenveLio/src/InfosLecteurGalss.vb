@@ -79,11 +79,11 @@ Module InfosLecteurGalss
                 If carCanal = resCPS Then
                     canalCPSTrouve = True
                     canal_cps_id = canal
-                    identifiantActuelVitale = carCanal  ' trouve la carte vitale
+                    identifiantActuelCPS = carCanal  ' trouve la carte cps
                 ElseIf carCanal = resVitale Then
                     canalVTLTrouve = True
                     canal_vitale_id = canal
-                    identifiantActuelCPS = carCanal ' trouve la carte cps
+                    identifiantActuelVitale = carCanal ' trouve la carte vitale
                 End If
             End If
 
