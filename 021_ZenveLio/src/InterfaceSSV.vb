@@ -190,9 +190,9 @@ fin:
                 Dim x1 As Short
                 ' When n1 is zero or less, the loop body never runs and both values stay empty.
                 For x1 = 1 To n1
-                    If Left(UCase(varBloc.Fields(5)), 2) = "EI" Then
-                        sRaisonSociale = varBloc.Fields(5)
-                        sVersionLogicielLect = Left(varBloc.Fields(6), 2) & "." & Microsoft.VisualBasic.Right(varBloc.Fields(6), 2)
+                    If Left(UCase(varBloc.Fields(3 + 2 * x1)), 2) = "EI" Then
+                        sRaisonSociale = varBloc.Fields(3 + 2 * x1)
+                        sVersionLogicielLect = Left(varBloc.Fields(4 + 2 * x1), 2) & "." & Microsoft.VisualBasic.Right(varBloc.Fields(4 + 2 * x1), 2)
                         Exit For
                     End If
                 Next
@@ -287,9 +287,9 @@ Erreur:
                 Dim n1 As Short = Val(varBloc.Fields(4))
                 Dim x1 As Short
                 For x1 = 1 To n1
-                    If Left(UCase(varBloc.Fields(5)), 2) = "EI" Then
-                        RaisonSociale = varBloc.Fields(5)
-                        LectVers = Left(varBloc.Fields(6), 2) & "." & Microsoft.VisualBasic.Right(varBloc.Fields(6), 2)
+                    If Left(UCase(varBloc.Fields(3 + 2 * x1)), 2) = "EI" Then
+                        RaisonSociale = varBloc.Fields(3 + 2 * x1)
+                        LectVers = Left(varBloc.Fields(4 + 2 * x1), 2) & "." & Microsoft.VisualBasic.Right(varBloc.Fields(4 + 2 * x1), 2)
                         Exit For
                     End If
                 Next
