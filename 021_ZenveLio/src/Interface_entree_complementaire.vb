@@ -149,7 +149,7 @@ Public Module Interface_entree_complementaire
 
                 ' Rognage sur les hors nomenclature et omission
 
-                Dim montantaBaisserDe As Integer = CInt(valeur)
+                Dim montantaBaisserDe As Double = CDbl(valeur)
                 ' Each 1610 result with fields 6 and 14 filled is given at most its gap (Fields(5)
                 ' - Fields(13)) in Fields(14), until the amount runs out. Example: 50 over gaps 30
                 ' and 40 gives 30, then 20, then 0 for every later result. Each of these results
@@ -431,6 +431,8 @@ Public Module Interface_entree_complementaire
             rs = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             If rs.EOF And rs.EOF Then
                 MsgBox("MAJ et pas trouvé ???")
+                rs.Close()
+                Exit Sub
             Else
                 ' A row with no specialty, or with specialty 0, is not edited. A new row is added
                 ' instead, so the existing row stays unchanged.
@@ -499,6 +501,7 @@ Public Module Interface_entree_complementaire
         Else
             rs.Delete()
         End If
+        rs.Close()
 
     End Sub
 
