@@ -58,6 +58,8 @@ Public Module Interface_entree_cps
             rs.MoveNext()
         Loop
 
+        rs.Close()
+        rs = Nothing
         Return listePraticiens
 
     End Function
@@ -298,11 +300,11 @@ Public Module Interface_entree_cps
         Dim sql As String
 
         ' Both the 11- and 12-character prefixes of selremp are tried, so either identifier length
-        ' matches. The situation is the character before the last, for example the 11th character
+        ' matches. The situation is the last character, for example the 12th character
         ' of a 12-character string. Only the first matching row is deleted.
         sql = "select * from remplacant where identremplace='" & Replace(identRemplace, "'", "''") & "' and situationremplace=" _
                     & Trim(Str(situec)) & " and (identremplacant='" & Replace(Mid(selremp, 1, 11), "'", "''") & "' or identremplacant='" _
-                    & Replace(Mid(selremp, 1, 12), "'", "''") & "') and situationremplacant=" & Mid(selremp, Len(selremp) - 1, 1) _
+                    & Replace(Mid(selremp, 1, 12), "'", "''") & "') and situationremplacant=" & Mid(selremp, Len(selremp), 1) _
                     & " order by identremplace"
 
         rs = bdd.OpenRecordset(sql, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
@@ -338,9 +340,11 @@ Public Module Interface_entree_cps
 
         If rs.EOF And rs.BOF Then
         Else
+            rs.Close()
             Return True
         End If
 
+        rs.Close()
         Return False
 
     End Function
@@ -391,13 +395,16 @@ Public Module Interface_entree_cps
                 If ((info.nomPs.Length = 0 Or info.nomPs = rs.Fields("nomps").Value) _
                       And (info.prenomPs.Length = 0 Or info.prenomPs = rs.Fields("prenomps").Value) _
                       And (info.identifiantFacturationPs.Length = 0 Or info.identifiantFacturationPs = rs.Fields("noidentfac").Value & rs.Fields("cleidentfac").Value)) Then
+                    rs.Close()
                     Return index
                 End If
 
                 rs.MoveNext()
             Loop
+            index = -1
         End If
 
+        rs.Close()
         Return index
 
     End Function
@@ -774,6 +781,8 @@ Public Module Interface_entree_cps
             End If
         End If
 
+        rs.Close()
+        rs = Nothing
     End Sub
 
     ''' <summary>
@@ -949,6 +958,9 @@ Public Module Interface_entree_cps
         ' This replaces the shared vbcartecps.rs with a praticien row. getListeCPSRemplaces and
         ' selectionnerCPSRemplace read that same recordset as substitution rows. The row is chosen
         ' by identtableprat.
+        If Not vbcartecps.rs Is Nothing Then
+            vbcartecps.rs.Close()
+        End If
         vbcartecps.rs = bdd.OpenRecordset("select * from praticien where idps =" & identtableprat, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
         If vbcartecps.rs.EOF Then
@@ -1012,6 +1024,9 @@ Public Module Interface_entree_cps
     Public Function setOptionsPraticien(optionsPraticien As optionsPraticienStr) As Boolean
         ' Uses the same shared recordset and identtableprat selection as getOptionsPraticienStr.
         ' Returns False when there is no row.
+        If Not vbcartecps.rs Is Nothing Then
+            vbcartecps.rs.Close()
+        End If
         vbcartecps.rs = bdd.OpenRecordset("select * from praticien where idps =" & identtableprat, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
         If vbcartecps.rs.EOF Then
