@@ -315,6 +315,7 @@ erreurSuppression:
         sqlstr = "select max(SDES_CODE) as [maxid] from stockage_DES"
         rsStock = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         nextIdStock = zerosinull(rsStock.Fields("maxid"))
+        rsStock.Close()
         Return nextIdStock + 1
 
     End Function
@@ -642,6 +643,7 @@ erreurSuppression:
 
         rs = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If (rs.EOF And rs.BOF) Then
+            rs.Close()
             Return ""
         End If
         getLibelleOrganismeDestinataire = videsinull(rs.Fields("libelle"))
@@ -671,6 +673,7 @@ erreurSuppression:
         ' Without a praticien row for identtableprat, nothing is launched and no message is shown.
         If rs.EOF And rs.BOF Then
             'Erreur pas d'enregistrement associe
+            rs.Close()
             Exit Sub
         End If
         rs.MoveFirst()
@@ -920,10 +923,12 @@ sortieok:
             chaine = False
         End If
 
+        If chaine Then sqlstr = "Select * from annuaireCSV"
         sqlstr = sqlstr & " order by [code postal], nom, prenom"
         rsCor = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If rsCor.BOF And rsCor.EOF Then
             ' Nothing, not an empty list, is returned when no row matches.
+            rsCor.Close()
             Return Nothing
         End If
 
@@ -953,6 +958,7 @@ sortieok:
 
             rsCor.MoveNext()
         End While
+        rsCor.Close()
 
         Return listeCorr
     End Function
@@ -1916,7 +1922,7 @@ sortieok:
 
                             If Not donfds.recopieprestation140(premiereLigne, ligneLibre, changerTarif) Then
                                 'ici on affiche pas le message 
-                                i = 99
+                                i = x
                                 Exit While
                             End If
 
@@ -1936,7 +1942,7 @@ sortieok:
                         Else
                             'ligne non modifiable par l'utilisateur
                             If Not donfds.recopieprestation140(premiereLigne, ligneLibre, changerTarif) Then
-                                i = 99
+                                i = x
                                 Exit While
                             End If
                             donfds.recopieentente(ligneLibre, premiereLigne)
@@ -2272,9 +2278,8 @@ sortieok:
         Dim sqls1 As String
         Dim rs As DAO.Recordset
 
-        ' Resume Next is active for the whole procedure, so a failing line or database call is
-        ' skipped without notice.
-        On Error Resume Next
+        ' A failing line or database call stops the import with a message.
+        On Error GoTo erreurImport
 
         Dim nbLignes As Integer
 
@@ -2299,6 +2304,8 @@ sortieok:
                 rs.MoveFirst()
             End While
         End If
+        rs.Close()
+        rs = Nothing
 
         Do
             'Recherche du debut du code de la premiere ligne
@@ -2401,6 +2408,8 @@ sortieok:
                 End If
 
                 rs.Update(DAO.UpdateCriteriaEnum.dbUpdateRegular, False)
+                rs.Close()
+                rs = Nothing
                 nbLignes = nbLignes + 1
             End If
         Loop Until EOF(1) = True
@@ -2422,6 +2431,13 @@ sortieok:
         Else
             MsgBox("ATTENTION" & vbLf & vbCr & " La table n'a pas été rechargée " & vbLf & vbCr & "Vérifiez le fichier")
         End If
+        Exit Sub
+
+erreurImport:
+        If rs IsNot Nothing Then rs.Close()
+        FileClose(1)
+        Cursor.Current = Windows.Forms.Cursors.Default
+        MsgBox("ATTENTION" & vbNewLine & "La table n'a pas été rechargée" & vbNewLine & "Erreur " & Err().Number & " (" & ErrorToString() & ")")
 
     End Sub
 
@@ -2462,6 +2478,9 @@ sortieok:
 
             If (rsget4.EOF And rsget4.BOF) Then
                 ' Without an existing replacement row, no dialog is shown and nothing is created.
+                rsget4.Close()
+                form1.Close()
+                form1.Dispose()
                 Exit Sub
             End If
 
@@ -2529,6 +2548,7 @@ sortieok:
         " where UCASE(libelle)='VERSION DE LA TABLE'", DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         If (rsvers.EOF And rsvers.BOF) Then
             ' "inconnue" is returned when no version row exists.
+            rsvers.Close()
             getVersionOrgadest = "inconnue"
         Else
             vers = Str(CDbl(videsinull(rsvers.Fields("regime")))) & "." & Str(CDbl(videsinull(rsvers.Fields("caisse")))) & "." & videsinull(rsvers.Fields("centre"))
