@@ -158,7 +158,7 @@ Public Class Interface_teleservices_entree
     Public Function getIdentifiantPraticienCourant(ByVal identtableprat As Integer) As String Implements Teleservices_interface.getIdentifiantPraticienCourant
         Dim res As String
         Dim rs As DAO.Recordset
-        rs = bdd.OpenRecordset("select noidentfac, cleidentfac from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenSnapshot, structures_publiques_generales.dbOptions)
+        rs = bdd.OpenRecordset("select noidentfac, cleidentfac from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenSnapshot, structures_publiques_generales.dbOptions)
         If rs.EOF Then
             res = ""
         Else
@@ -240,6 +240,7 @@ Public Class Interface_teleservices_entree
         Dim rs As DAO.Recordset
         rs = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot, structures_publiques_generales.dbOptions)
         If rs.EOF And rs.BOF Then
+            rs.Close()
             Return listeEnRetour
         End If
         rs.MoveFirst()
@@ -258,6 +259,7 @@ Public Class Interface_teleservices_entree
             listeIdentifiantsPraticiens.Add(rs.Fields("IdPS").Value)
             rs.MoveNext()
         Loop
+        rs.Close()
         Return listeEnRetour
     End Function
 
@@ -290,7 +292,7 @@ Public Class Interface_teleservices_entree
         praticien.prenomPs = fonctionsCommunes.videsinull(rs.Fields("prenomps"))
         praticien.identifiantFacturationPs = rs.Fields("noidentfac").Value & rs.Fields("cleidentfac").Value
         praticien.rppsPs = fonctionsCommunes.videsinull(rs.Fields("noidentnat")) & fonctionsCommunes.videsinull(rs.Fields("cleidentnat"))
-        praticien.specialite = rs.Fields("specialite").Value
+        praticien.specialite = fonctionsCommunes.videsinull(rs.Fields("specialite"))
         praticien.finess = fonctionsCommunes.videsinull(rs.Fields("noidentstruc"))
         rs.Close()
         rs = Nothing
