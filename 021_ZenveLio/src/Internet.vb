@@ -56,9 +56,9 @@ Module Internet
         If GetPrivateProfileint("ParamEnv", "situationcourante", 1, tcecini) Then
             ' With situationcourante non-zero (the default) only the current practitioner is
             ' processed; otherwise every practitioner with a billing identity is.
-            rs1 = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            rs1 = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         Else
-            rs1 = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            rs1 = bdd.OpenRecordset("select * from praticien where noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         End If
 
         Do
@@ -76,6 +76,7 @@ Module Internet
                 Cursor.Current = Cursors.Default
                 TransEcrireResultat()
                 INTERNETTransferts = False
+                rs1.Close()
                 Exit Function
 
             End If
@@ -128,6 +129,7 @@ Module Internet
                         Cursor.Current = Cursors.Default
                         TransEcrireResultat()
                         INTERNETTransferts = False
+                        rs1.Close()
                         Exit Function
                     ElseIf iresult = False Then
                     Else
@@ -137,6 +139,7 @@ Module Internet
                         Cursor.Current = Cursors.Default
                         TransEcrireResultat()
                         INTERNETTransferts = False
+                        rs1.Close()
                         Exit Function
                     End If
 
@@ -173,6 +176,7 @@ Module Internet
                     TransEcrireResultat()
                     Log("Erreur de connexion POP, login=" & Welcome)
                     INTERNETTransferts = False
+                    rs1.Close()
                     Exit Function
                 End If
 
@@ -243,6 +247,7 @@ Module Internet
                             iresult = CDOinternetlogoutsmtp()
                         Else
                         End If
+                        rs1.Close()
                         Exit Function
                     End If
                 Else
@@ -267,6 +272,7 @@ Module Internet
                         If bLoginTraite Then iresult = FISISV_INTERNETclose()
                     End If
 
+                    rs1.Close()
                     Exit Function
                 End If
 
@@ -377,6 +383,7 @@ erreur:
         Integer_TCEnewPop = GetPrivateProfileint("general", "newPop", 1, tcecini)
 
         If (Integer_TCEnewPop = 1) Then
+            Dim clientPop As PopInterface = Nothing
 
             Try
                 Dim configGeneralSection As String = ""
@@ -385,7 +392,7 @@ erreur:
                 ' The connection ini is chosen from the current situation record, not from nocps.
                 Call SMTPUtil.retrieveConnectionIniInfos(configGeneralSection, configConnectionSection, situcps(situec).Fields(8), situcps(situec).Fields(9))
 
-                Dim clientPop As PopInterface = New PopInterface()
+                clientPop = New PopInterface()
                 clientPop.modeDiagnostic = False
 
                 Dim hostname As String = ""
@@ -435,6 +442,7 @@ erreur:
                     logText = "exception dans la reception : " & ex.Message & " " & ex.InnerException.Message & " " & ex.StackTrace
                 End If
                 Log(logText)
+                If clientPop IsNot Nothing Then clientPop.disposeClient()
                 ' The exception text is shown in a message box whatever bJeCause is.
                 MessageBox.Show(logText)
 
@@ -570,7 +578,7 @@ erreur:
 
                 ' A null invoice type is handled as FSE: the destination comes from characters
                 ' 17-18 and 21-23 of ENV_REGROUP_FIC.
-                If rs1.Fields("ENV_TYPE_FACTURE").Value = 1 Or IsDBNull(rs1.Fields("ENV_TYPE_FACTURE").Value) = True Then
+                If IsDBNull(rs1.Fields("ENV_TYPE_FACTURE").Value) OrElse rs1.Fields("ENV_TYPE_FACTURE").Value = 1 Then
 
                     Dim deptsante As String
                     Dim bureau As String
@@ -784,6 +792,7 @@ erreur:
                     Dim pieceUnique As accesMSSante.pieceJointe = New accesMSSante.pieceJointe()
                     pieceUnique.nomPiece = "FISIsv1.zip"
                     pieceUnique.contenu = StreamUtil.getBytesFromStream(streamSmtpPiece)
+                    streamSmtpPiece.Close()
                     appelSmtp.piecesJointes.Add(pieceUnique)
                     appelSmtp.nomCertificat = certificat
                     appelSmtp.certificatSesamVitale = False
@@ -858,6 +867,7 @@ erreur:
                             Dim pieceUnique As accesMSSante.pieceJointe = New accesMSSante.pieceJointe()
                             pieceUnique.nomPiece = "FISIsv1.pkcs7"
                             pieceUnique.contenu = StreamUtil.getBytesFromStream(streamSmtpPiece)
+                            streamSmtpPiece.Close()
                             appelSmtp.piecesJointes.Add(pieceUnique)
                             appelSmtp.certificatSesamVitale = True
 
@@ -875,6 +885,7 @@ erreur:
                             streamSmtpPiece.Close()
 
                         Catch ex As Exception
+                            If streamSmtpPiece IsNot Nothing Then streamSmtpPiece.Close()
                             ResultatTransec = "Erreur rencontrée pendant l'envoi internet"
                             Log("Erreur rencontrée pendant l'envoi internet" & ex.Message)
                             ResultatTransecInt = False
