@@ -31,6 +31,7 @@ Module LOI
     Sub charger_Fichier_LOI(ByVal pathLoi As String, ByRef donnees_chargees As Byte())
         Dim loiFIS As IO.FileStream
         loiFIS = IO.File.Open(pathLoi, IO.FileMode.Open)
+        Try
         Dim reader As IO.BinaryReader
         Dim extension As String = IO.Path.GetExtension(pathLoi)
 
@@ -82,9 +83,12 @@ Module LOI
         Dim certificat_controle As Byte() = reader.ReadBytes(longueur_certif_controle)
 
         If Not verifier_signature_loi(signature_controle, certificat_controle) Then
+            donnees_chargees = Nothing
         End If
 
+        Finally
         loiFIS.Close()
+        End Try
 
     End Sub
     Private Function verifier_signature_loi(ByRef controle_signature As Byte(), ByRef controle_certificat As Byte()) As Boolean
