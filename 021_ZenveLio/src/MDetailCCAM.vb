@@ -740,6 +740,7 @@ Module mdetailCCAM
         dbsnap = base_tnbio.OpenRecordset(dbW, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         ' Both EOF and BOF are set only when the snapshot has no row.
         If dbsnap.EOF And dbsnap.BOF Then controleexistetnbCCAM = False
+        dbsnap.Close()
     End Function
 
 
@@ -785,6 +786,7 @@ Module mdetailCCAM
                     Next
                 End If
             End If
+            db_W.Close()
         Next
     End Function
 
