@@ -59,6 +59,7 @@ Partial Public Module mag2035
             retmsg = "Fichier d'export non défini"
             Exit Function
         End If
+        Try
         Dim codeta As Integer
         libprescrdossier = "general"
         nomprescrdossier = "optionrspag"
@@ -88,8 +89,12 @@ Partial Public Module mag2035
             ' line.
             libprs = Replace(Trim(videsinull(qret.Fields("libellevir1")) & " " & videsinull(qret.Fields("libellevir2"))), ",", ".")
             ' This is overwritten on every record, so the settlement line gets the last record's
-            ' accounting date.
-            datecomptable = Format(CDate(videsinull(qret.Fields("Datecomptable"))), "dd/MM/yyyy")
+            ' accounting date, or its date of care when the accounting date is not a date.
+            If IsDate(videsinull(qret.Fields("Datecomptable"))) Then
+                datecomptable = Format(CDate(videsinull(qret.Fields("Datecomptable"))), "dd/MM/yyyy")
+            Else
+                datecomptable = Format(CDate(videsinull(qret.Fields("Datedessoins"))), "dd/MM/yyyy")
+            End If
             '**********************************************************
             ' Export ag2035 comptes patients
             '**********************************************************
@@ -108,7 +113,7 @@ Partial Public Module mag2035
                     If IsDate(videsinull(qret.Fields("Datecomptable"))) Then
                         ' An accounting date of 01/01/0001 counts as unset, and the date of care
                         ' is used instead.
-                        If Format(CDate(videsinull(qret.Fields("Datecomptable"))), "") <> "01/01/0001" Then
+                        If Format(CDate(videsinull(qret.Fields("Datecomptable"))), "dd/MM/yyyy") <> "01/01/0001" Then
                             datecomptable1 = Format(CDate(videsinull(qret.Fields("Datecomptable"))), "dd/MM/yyyy")
                         Else
                             datecomptable1 = Format(CDate(videsinull(qret.Fields("Datedessoins"))), "dd/MM/yyyy")
@@ -161,7 +166,7 @@ Partial Public Module mag2035
                     col2 = ""
                     pays = " "
 
-                    valeurechange = Format(CDate(videsinull(qret.Fields("Datecomptable"))), "dd/MM/yyyy")
+                    valeurechange = datecomptable
 
                     ' Column order is fixed and each value is cut to its field width. The empty
                     ' field after pays is written as ",,". The last field joins the payer code and
@@ -189,7 +194,7 @@ Partial Public Module mag2035
             End If
             ' The total includes every record, even when detail lines are not exported, so the
             ' settlement line does not depend on exporterdetail.
-            totalglobal = totalglobal + qret.Fields("montantact").Value + qret.Fields("mtcomp").Value + qret.Fields("mtalsace").Value + qret.Fields("montantsup").Value
+            totalglobal = totalglobal + zerorsinull(qret.Fields("montantact")) + zerorsinull(qret.Fields("mtcomp")) + zerorsinull(qret.Fields("mtalsace")) + zerorsinull(qret.Fields("montantsup"))
 
             qret.MoveNext()
         End While
@@ -257,6 +262,10 @@ Partial Public Module mag2035
         ev79exportrsp = True
 
         FileClose(3)
+        Catch
+            FileClose(3)
+            Throw
+        End Try
     End Function
     ''' <summary>
     ''' Writes one negated (credit) line per record that has not been marked "N". It returns the
@@ -290,6 +299,7 @@ Partial Public Module mag2035
             End If
         End If
 
+        Try
         ' Val turns a non-numeric noRSP into 0.
         majcsv.sqlstr = "select * from retourpaiements where identrsp=" & Trim(Str(Val(noRSP))) & " and retourtraite <> 'N'"
         qrettp = bdd.OpenRecordset(majcsv.sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset)
@@ -430,6 +440,10 @@ Partial Public Module mag2035
         qrettp.Close()
         qrettp = Nothing
         FileClose(3)
+        Catch
+            FileClose(3)
+            Throw
+        End Try
         Return nbline
     End Function
 End Module
