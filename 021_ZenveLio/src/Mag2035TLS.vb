@@ -272,6 +272,8 @@ Partial Public Module mag2035
                                         Else
                                             idf = videsinull(recaccam.Fields("codeag")) & ag_prf2035
                                         End If
+                                        recaccam.Close()
+                                        recaccam = Nothing
                                     Else
                                         idf = facfse.prest(saisiefse(prestfse).prestfac(prestes)).presta_Renamed & ag_prf2035
                                     End If
@@ -349,6 +351,7 @@ Partial Public Module mag2035
                         ' A nonzero typetp writes type "90" with the account and modereg label
                         ' chosen per case. A typetp of 0 writes type "01" on ag_comptee2035 with
                         ' centre "100".
+                        banque = "" : datedifpai = ""
                         If mreglement.ereglement.pai(ipaiement).typetp <> 0 Then
                             Select Case mreglement.ereglement.pai(ipaiement).typetp
                                 Case 1
@@ -442,7 +445,7 @@ Partial Public Module mag2035
                 FileClose(1)
             End If
 
-            ' devise is not recomputed here and keeps the value from the last line written.
+            ' The currency comes from devisetarif, as on the AMO line.
             If params.tpComp And montantc1910 <> 0 Then
                 montantpaye = VB6.Format(montantc1910, "######0.00")
                 Mid(montantpaye, Len(montantpaye) - 2, 1) = "."
@@ -457,6 +460,11 @@ Partial Public Module mag2035
                     modereg = codetpcomp(facfse.ident.cc.modegestion, params.regime, params.caisse, params.centre)
                 End If
                 tauxremb = "1.0"
+                If devisetarif = 0 Then
+                    devise = "1"
+                Else
+                    devise = "2"
+                End If
                 FileOpen(1, varag2035c, OpenMode.Append, , , -1)
                 ag2035affprofil = "T"
                 PrintLine(1, """" & Left(datefacture2035, 8) & """,""" & Left(typetp, 2) & """,""" & Left(i, 1) & """," & Left(montantPatient, 10) & "," & Left(codeOrganismeCentre, 3) & ",""" & Left(ag2035affdescr4, 36) & """,""" & Left(typeaffaire, 8) & """,""" & Left(n, 1) & """,""" & Left(idf, 8) & """," & Left(montant_regle, 10) & ",""" & Left(organismepai, 4) & """,""" & Left(Trim(modereg), 8) & """," & Left(tauxremb, 8) & ",""" & Left(ag2035affnompaye, 1) & """,""" & Left(banque, 8) & """," & Left(ag2035affprofil, 1) & ",""" & Left(ag2035affproftype, 1) & """,,""" & Left(devise, 1) & """")
@@ -658,6 +666,7 @@ erropen2035:
         Resume sortie2035
 
 sortie2035:
+        FileClose(1)
         savag2035 = 0
     End Function
 
