@@ -507,7 +507,8 @@ Module Mbaseremb
 
     ''' <summary>
     ''' The base is the tariff price plus the supplement, capped by the fee. Unlike traitB13, a fee
-    ''' of 0 gives a base of 0 for any non-negative price. This function always returns 1.
+    ''' of 0 gives a base of 0 for any non-negative price. This function returns 1, or the lookup's
+    ''' error code when no tariff is found.
     ''' </summary>
     Public Function traitB14(ByRef datebase14 As Object, ByRef speciaB14 As Object, ByRef conventB14 As Object, ByRef prestaB14 As Object, ByRef zontarifB14 As Object, ByRef prixuB14 As Double, ByRef honorB14 As Object, ByRef Majofin As Object, ByRef baseB14 As Object) As Short
         Dim codres As Short
@@ -525,6 +526,9 @@ Module Mbaseremb
         zonetarif = zontarifB14
         prestation = prestaB14
         codres = liretarifss(datebase, specia, convention, zonetarif, prestation, prixprest, majodjf, majonuit)
+        If codres < 0 Then
+            Return (codres)
+        End If
         prixprest = prixprest + Majofin
         If prixprest < honorB14 Then
             baseB14 = prixprest
@@ -587,7 +591,7 @@ Module Mbaseremb
             snapsca = bdd.OpenRecordset(sqlsca, DAO.RecordsetTypeEnum.dbOpenSnapshot, Teleservices.structures_publiques_generales.dbOptions)
             If Not (snapsca.EOF And snapsca.BOF) Then
                 snapsca.MoveFirst()
-                If DateDiff(DateInterval.Year, Now, datinstalB4) < 7 Then
+                If DateDiff(DateInterval.Year, datinstalB4, Now) < 7 Then
                     baseB4 = snapsca.Fields("FTN").Value
                 Else
                     baseB4 = snapsca.Fields("FTR").Value
