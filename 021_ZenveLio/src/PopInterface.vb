@@ -522,7 +522,7 @@ Friend Class PopInterface
                     If lSubject.Length > 0 Then
                         Dim isplash As Integer = -1
                         isplash = lSubject.Substring(3, lSubject.Length - 3).IndexOfAny(New Char() {CChar("/"), CChar("\")})
-                        If isplash > 0 Then
+                        If isplash > 0 AndAlso lSubject.Length - 3 - isplash - 1 >= 14 Then
                             Dim TimeString As String
                             Dim Heure = lSubject.Substring(3 + isplash + 1, lSubject.Length - 3 - isplash - 1)
                             TimeString = Heure.Substring(6, 2) + "/" + Heure.Substring(4, 2) + "/" + Heure.Substring(0, 4)
@@ -553,14 +553,14 @@ Friend Class PopInterface
                                 Exit Function
                             End Try
                             Dim html As List(Of MessagePart) = mail2.FindAllAttachments()
-                            Dim erreur As String = System.Text.Encoding.ASCII.GetString(html(0).Body)
+                            Dim erreur As String = If(html.Count > 0, System.Text.Encoding.ASCII.GetString(html(0).Body), "")
                             Dim lastpos = erreur.IndexOf("[DIAG]")
                             Dim isplash = lSubject.LastIndexOfAny(New Char() {CChar("/"), CChar("\")})
                             declare32.WritePrivateProfileString("TransCAM", "Erreur", lSubject.Substring(isplash + 1, lSubject.Length - isplash - 1), lFileName)
 
                             Dim ClientStream2 As FileStream
                             ClientStream2 = File.Open(lFileName, FileMode.Append)
-                            ClientStream2.Write(html(0).Body, lastpos, html(0).Body.Length - lastpos)
+                            If lastpos >= 0 Then ClientStream2.Write(html(0).Body, lastpos, html(0).Body.Length - lastpos)
                             ClientStream2.Close()
                         End If
                     End If
@@ -583,7 +583,7 @@ Friend Class PopInterface
                             If lSubject.Length > 0 Then
                                 Dim isplash As Integer = -1
                                 isplash = lSubject.Substring(3, lSubject.Length - 3).IndexOfAny(New Char() {CChar("/"), CChar("\")})
-                                If isplash > 0 Then
+                                If isplash > 0 AndAlso lSubject.Length - 3 - isplash - 1 >= 14 Then
                                     Dim TimeString As String
                                     Dim Heure = lSubject.Substring(3 + isplash + 1, lSubject.Length - 3 - isplash - 1)
                                     TimeString = Heure.Substring(6, 2) + "/" + Heure.Substring(4, 2) + "/" + Heure.Substring(0, 4)
@@ -625,7 +625,7 @@ Friend Class PopInterface
 
                         End Try
                         Dim html As List(Of MessagePart) = mail2.FindAllAttachments()
-                        Dim erreur As String = System.Text.Encoding.ASCII.GetString(html(0).Body)
+                        Dim erreur As String = If(html.Count > 0, System.Text.Encoding.ASCII.GetString(html(0).Body), "")
                         Dim lastpos As Integer = 0
                         If Left$(lHeader.ContentDescription, 7) = "SERVICE" Then
                             Dim isplash = lSubject.LastIndexOfAny(New Char() {CChar("/"), CChar("\")})
@@ -634,7 +634,7 @@ Friend Class PopInterface
                         End If
                         Dim ClientStream2 As FileStream
                         ClientStream2 = File.Open(lFileName, FileMode.Append)
-                        ClientStream2.Write(html(0).Body, lastpos, html(0).Body.Length - lastpos)
+                        If html.Count > 0 Then ClientStream2.Write(html(0).Body, lastpos, html(0).Body.Length - lastpos)
                         ClientStream2.Close()
 
                     End If
