@@ -170,10 +170,11 @@ Module RSP
         rs = Nothing
 
         Exit Sub
-' A failure drops the pending row, and datefic becomes the current time, so later rows of this
-' file carry the processing time as creation date.
+' A failure drops the pending row and logs the error; datefic is kept for later rows of this
+' file.
 erreur:
-        datefic = Now
+        interface_entree_generale_librairie.Log("RSP " + Trim(Str(ident_rsp)) + " ligne 198 non enregistrée : " + ErrorToString())
+        If rs IsNot Nothing Then rs.Close()
     End Sub
 
     'Mise à jour de la base Access à partir des informations contenues dans les RSP et des paimeents
@@ -181,7 +182,7 @@ erreur:
     'entree: le retour de donnees lues sur le signalement (a_e_l)
     'PPH ou PH : pas d'infos dans le RSP PH avec RSP on met nom et prénom du paiement pour identifier
     Public Sub updbdm199(ByRef sup As Object, ByVal montant As Double, ByVal nofacture As Integer, ByVal stri As String, ByVal ident_rsp As Integer)
-        ' Same gate, recordset and error handling as updbdm198.
+        ' Same gate and recordset as updbdm198; an error sets datefic to the current time.
         Dim rs As DAO.Recordset
         If GetPrivateProfileint("general", "traitementRSPARLDeLaBaseSeulement", 0, tcecini) = 1 Then
             If nofacture = 0 Or fseRspTrouvee = False Then
@@ -255,6 +256,7 @@ erreur:
         Exit Sub
 erreur:
         datefic = Now
+        If rs IsNot Nothing Then rs.Close()
     End Sub
 
     Sub updbdm262(ByRef sup As Object, ByRef montant As Double, ByRef nofacture As Integer, ByRef stri As String, ByRef ident_rsp As Integer)
@@ -299,6 +301,7 @@ erreur:
         Exit Sub
 erreur:
         datefic = Now
+        If rs IsNot Nothing Then rs.Close()
     End Sub
 
     ''' <summary>
@@ -387,7 +390,7 @@ erreur:
         Try
             Dim rs As DAO.Recordset
             rs = base_envoi.OpenRecordset("select * from retourpaiements", DAO.RecordsetTypeEnum.dbOpenDynaset, DAO.RecordsetOptionEnum.dbAppendOnly)
-            ' A failure while filling the row is ignored; only a failure to open the table updates
+            ' A failure while filling the row is logged; only a failure to open the table updates
             ' datefic.
             Try
                 rs.AddNew()
@@ -417,6 +420,7 @@ erreur:
 
             Catch ex As Exception
                 'erreur dans mise à jour liée au RSP
+                interface_entree_generale_librairie.Log("RSP " + Trim(Str(ident_rsp)) + " ligne 250 non enregistrée : " + ex.Message)
             End Try
             rs.Close()
             rs = Nothing
@@ -685,6 +689,7 @@ erreur:
                 Else
                     rsp_courant.RSPdevise = "F"
                 End If
+                rsp_courant.RSPnorme = Mid(wstr, 62, 3)
                 ' Listed norms produce no log line; any other value, blank included, is logged
                 ' with the return ident.
                 Select Case Mid(wstr, 62, 3)
@@ -1091,9 +1096,9 @@ erreur:
     Sub updbdtotal(ByVal norsp As Long, ByVal montant As String)
         Dim rs1 As DAO.Recordset
         Dim rs As DAO.Recordset = Nothing
-        ' montantsum is a Single and the total is converted with CSng, so the equality test is
-        ' made at single precision.
-        Dim montantsum As Single = Nothing
+        ' montantsum is a Double and its difference with the total is rounded to cents before the
+        ' equality test.
+        Dim montantsum As Double = Nothing
         montantsum = 0.0#
         rs1 = base_envoi.OpenRecordset("select * from retourpaiements where identrsp=" & norsp, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
 
@@ -1106,10 +1111,10 @@ erreur:
         rs1.Close()
         rs1 = Nothing
 
-        If montantsum = CSng(montant) Then
+        If Math.Round(montantsum - CDbl(montant), 2) = 0 Then
             interface_entree_generale_librairie.Log("RSP : " & norsp & " montants unitaires et total identiques ")
         Else
-            interface_entree_generale_librairie.Log("RSP : " & norsp & " montants unitaires et total différents on corrige de " & Format(montantsum - CSng(montant), "######0.00"))
+            interface_entree_generale_librairie.Log("RSP : " & norsp & " montants unitaires et total différents on corrige de " & Format(CDbl(montant) - montantsum, "######0.00"))
             rs = base_envoi.OpenRecordset("select * from retourpaiements where identrsp=" & norsp, DAO.RecordsetTypeEnum.dbOpenDynaset, DAO.RecordsetOptionEnum.dbAppendOnly)
             rs.AddNew()
             rsp_courant.RSPnompatient = ""
@@ -1123,9 +1128,9 @@ erreur:
             rs("tpcomp").Value = 0
             rs("mtcomp").Value = 0
             rs("basecomp").Value = 0
-            ' The row carries the sum minus the file total: rows summing 120.00 against a total of
-            ' 119.50 give montantact 0.50.
-            rs("montantact").Value = montantsum - CSng(montant)
+            ' The row carries the file total minus the sum: rows summing 120.00 against a total of
+            ' 119.50 give montantact -0.50.
+            rs("montantact").Value = Math.Round(CDbl(montant) - montantsum, 2)
             rs("depense").Value = 0
             rs("tcalsace").Value = "0"
             rs("mtalsace").Value = 0
@@ -1149,6 +1154,8 @@ erreur:
             rs("ERSP_REMARQUES").Value = libelle + mess
             rs.Update(1, False)
         End If
+        rs.Close()
+        rs = Nothing
     End Sub
 
     '************************************************************************************************
@@ -1237,7 +1244,10 @@ erreur:
         sqlstr = "select * from paiements where nofse=" + Trim(Str(fse)) + " order by typetierspayant desc"
         Dim rs As DAO.Recordset = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         ' With no payment rows the result is 0 and nothing changes.
-        If rs.BOF And rs.EOF Then Return bonsolde
+        If rs.BOF And rs.EOF Then
+            rs.Close()
+            Return bonsolde
+        End If
         While Not rs.EOF
             ' CPAM and COMP rows hold amounts still due; any other type, empty included, counts
             ' what was paid.
@@ -1272,6 +1282,8 @@ erreur:
             End While
         End If
 
+        rs.Close()
+        rs = Nothing
         Return bonsolde
 
 
