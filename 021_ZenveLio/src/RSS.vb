@@ -22,6 +22,7 @@ Module RSS
             ' If the RPPS section already has a login, nothing is overwritten.
             If lret <> 0 Then Exit Sub
             'sinon on écrit
+            lret = GetPrivateProfileString("0" & noidentnat, "Pop3Login", "", LOGINout, 255, "rss.ini")
             lret = WritePrivateProfileString("0" & noRPPS, "Pop3Login", LOGINout, "rss.ini")
             'MOT DE PASSE
             lret = GetPrivateProfileString("0" & noidentnat, "Pop3Password", "", LOGINout, 255, "rss.ini")
@@ -66,6 +67,7 @@ Module RSS
         Dim nbrsess As Integer
         Dim nofacprec As String = ""
         Dim notestprec As String = ""
+        Dim transouverte As Boolean = False
         Dim noemet As String
 
         System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
@@ -200,11 +202,14 @@ Module RSS
                     n = FISISV_RSSclose()
                     System.Windows.Forms.Cursor.Current = declare32.vbnormal
                     TransEcrireResultat()
+                    rs2.Close()
+                    rs1.Close()
                     Return 0
                 End If
                 ' The transaction starts only after a successful send, so a file is marked sent
                 ' only once the send has returned 0. If the send fails, the lots stay in state 5.
                 UpgradeSupport.DAODBEngine_definst.BeginTrans()
+                transouverte = True
                 ' From here on, a runtime error goes to the handler, which rolls back the open
                 ' transaction and returns False.
                 On Error GoTo erreur
@@ -227,11 +232,14 @@ Module RSS
                 ' The commit is per file. Files committed in earlier passes stay recorded as sent
                 ' even if a later file fails.
                 UpgradeSupport.DAODBEngine_definst.CommitTrans(0)
+                transouverte = False
                 rs2.Close()
+                rs2 = Nothing
 
             End If
             rs1.MoveNext()
         End While
+        rs1.Close()
 
         System.Windows.Forms.Cursor.Current = declare32.vbnormal
         ResultatTransec = "Transmission effectuée correctement"
@@ -244,7 +252,11 @@ erreur:
         TransEcrireResultat()
         Log("ERREUR programme : " & ErrorToString())
         System.Windows.Forms.Cursor.Current = declare32.vbnormal
-        UpgradeSupport.DAODBEngine_definst.Rollback()
+        If transouverte Then UpgradeSupport.DAODBEngine_definst.Rollback()
+        If Not rs2 Is Nothing Then rs2.Close()
+        rs1.Close()
+        n = FISISV_RSSlogout()
+        n = FISISV_RSSclose()
         Return False
     End Function
 
@@ -283,9 +295,9 @@ erreur:
         ' The default of 1 limits the run to the current practitioner, identtableprat. A value of
         ' 0 processes every practitioner row.
         If declare32.GetPrivateProfileint("ParamEnv", "situationcourante", 1, tcecini) Then
-            rs = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            rs = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         Else
-            rs = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            rs = bdd.OpenRecordset("select * from praticien where noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         End If
         'pout chaque CPS on cherche successivement un couple login/mot de passe RPPS , si non trouvé ADELI
         While Not rs.EOF
@@ -297,6 +309,7 @@ erreur:
             If IsDBNull(rs.Fields("noidentnat").Value) Then
                 MsgBox("Enregistrement PRATICIEN non valide (Champ noidentnat invalide)" & vbCrLf & "Télétransmission IMPOSSIBLE" & vbCrLf & "Contactez le support technique TransCAM", vbCritical, "TransCAM")
                 ResultatTransec = "Enregistrement PRATICIEN non valide (Champ noidentnat invalide), télétransmission IMPOSSIBLE : contactez le support technique TransCAM"
+                rs.Close()
                 ResultatTransecInt = False
                 System.Windows.Forms.Cursor.Current = declare32.vbnormal
                 TransEcrireResultat()
@@ -340,6 +353,7 @@ erreur:
                                 'si c'est une erreur de connexion on peut continuer car le message est déjà affiché
                             Else
                                 ResultatTransec = "Erreur rencontrée dans RSS_init : " & lret
+                                rs.Close()
                                 Log("Erreur rencontrée dans RSS_init : " & lret)
                                 ResultatTransecInt = 0
                                 System.Windows.Forms.Cursor.Current = declare32.vbnormal
@@ -353,6 +367,7 @@ erreur:
                     If lret <> 0 Then
                         lret = FISISV_RSSclose()
                         ResultatTransec = "Erreur de connexion, login=" & RecupRSSid(noidentfacarec)
+                        rs.Close()
                         ResultatTransecInt = 0
                         System.Windows.Forms.Cursor.Current = declare32.vbnormal
                         TransEcrireResultat()
@@ -374,6 +389,7 @@ erreur:
                             ' "0"+noidentnat login as the one opened above.
                             If Not RSSEnvoyerFichiers(noidentfacarec, noidentnat, rep) = True Then
                                 ResultatTransec = "Erreur d'envoi des fichiers : no de cps = " & noidentfacarec
+                                rs.Close()
                                 ResultatTransecInt = 0
                                 System.Windows.Forms.Cursor.Current = declare32.vbnormal
                                 TransEcrireResultat()
@@ -387,6 +403,7 @@ erreur:
                             End If
                         Else
                             ResultatTransec = "Erreur de réception des fichiers : no de cps = " & noidentfacarec
+                            rs.Close()
                             ResultatTransecInt = 0
                             System.Windows.Forms.Cursor.Current = declare32.vbnormal
                             TransEcrireResultat()
