@@ -217,8 +217,8 @@ Namespace ZenveLio
                     ' here.
                     messagelog = Date.Now.ToLongDateString & ": message id = " & ctxLPS.Id & ": cps = " & id_National & ": lpsInst = " & ctxLPS.LPS.Instance & " : erreur = " & message
                     My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiIMT.log", messagelog, True)
-                    ' Without directCall a fault is only logged. gereErreur is not called, so the
-                    ' callback does not run.
+                    ' The error file is written only with directCall; the message and the callback
+                    ' are applied in both cases.
                     If directCall Then
 
                         Dim utf8 As New System.Text.UTF8Encoding(True)
@@ -228,16 +228,20 @@ Namespace ZenveLio
                         PrintLine(98, "<?xml version=""1.0"" encoding=""ISO8859-1"" ?>")
                         PrintLine(98, "<errors>")
                         PrintLine(98, "     <error>")
-                        PrintLine(98, "         <code>" & code & "</code>")
-                        PrintLine(98, "         <message>" & message & "</message>")
+                        PrintLine(98, "         <code>" & System.Security.SecurityElement.Escape(code) & "</code>")
+                        PrintLine(98, "         <message>" & System.Security.SecurityElement.Escape(message) & "</message>")
                         PrintLine(98, "     </error>")
                         PrintLine(98, "</errors>")
                         FileClose(98)
-                        medecinIMT.message = message
-                        gereErreur(methode)
                     End If
+                    medecinIMT.message = message
+                    gereErreur(methode)
+                Finally
+                    appel.Abort()
                 End Try
             Catch ex2 As System.ServiceModel.CommunicationObjectAbortedException
+                My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiIMT.log", Format(Now(), "dd/MM/yyyy;HH:mm:ss:ff") & ";REQUETE" & ";ERR;" & ex2.Message & vbCrLf, True)
+                gereErreur(methode)
             Catch ex1 As System.ServiceModel.CommunicationException
                 Dim msg As String = ex1.Message
                 ' The ping only chooses the message. If it succeeds within 500 ms the exception
@@ -268,7 +272,7 @@ Namespace ZenveLio
                     PrintLine(98, "</errors>")
                     FileClose(98)
                 End If
-                ' Unlike the fault path, the message and the callback are applied here whether or
+                ' As on the fault path, the message and the callback are applied here whether or
                 ' not directCall is set.
                 medecinIMT.message = msg
                 gereErreur(methode)
