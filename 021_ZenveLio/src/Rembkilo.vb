@@ -122,6 +122,7 @@ Module Rembkilo
                     instr = "select * from prixDep" & posteuro & " where specia=0 and zonetarif=" _
                             & zontarifF1 & " and convention = " & conventF1 & " and debutvalid <= #" _
                             & datekmF1.ToString("MM/dd/yyyy") & "# and finvalid >= #" & datekmF1.ToString("MM/dd/yyyy") & "#"
+                    snapdepla.Close()
                     snapdepla = bdd.OpenRecordset(instr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                 End If
                 If Not (snapdepla.EOF And snapdepla.BOF) Then
@@ -137,6 +138,7 @@ Module Rembkilo
                     rembdeplace1 = 0
                     traitF1 = -18 ' pas resultat sur prix deplacement
                 End If
+                snapdepla.Close() : snapdepla = Nothing
 
             Case 0
                 rembdeplace1 = 0 ' AUCUN REMBOURSEMENT AFFECTÉ
@@ -171,6 +173,7 @@ Module Rembkilo
                     instr = "select * from prixDep" & posteuro & " where specia=0 and zonetarif=" _
                     & zontarifF2 & " and convention = " & conventF2 & " and debutvalid <= #" _
                     & datekmF2.ToString("MM/dd/yyyy") & "# and finvalid >= #" & datekmF2.ToString("MM/dd/yyyy") & "#"
+                    snapdepla.Close()
                     snapdepla = bdd.OpenRecordset(instr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                 End If
                 If Not (snapdepla.EOF And snapdepla.BOF) Then
@@ -184,6 +187,8 @@ Module Rembkilo
                         traitF2 = 1
                         snapdepla.Close() : snapdepla = Nothing
                     End If
+                Else
+                    snapdepla.Close() : snapdepla = Nothing
                 End If
             Case 0
                 rembdeplace2 = 0
@@ -214,18 +219,22 @@ Module Rembkilo
             instr = "select * from prixDep" & posteuro & " where specia=0 and zonetarif=" _
                     & zontarifF3 & " and convention = " & conventF3 & " and debutvalid <= #" _
                     & datekmF3.ToString("MM/dd/yyyy") & "# and finvalid >= #" & datekmF3.ToString("MM/dd/yyyy") & "#"
+            snapdepla.Close()
             snapdepla = bdd.OpenRecordset(instr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         End If
         If Not (snapdepla.EOF And snapdepla.BOF) Then
             snapdepla.MoveFirst()
             If montdeplace3 < arrondi1(snapdepla.Fields("indemifa").Value * quantite3) Then
                 rembdeplace3 = montdeplace3
+                snapdepla.Close() : snapdepla = Nothing
                 Return 1
             Else
                 rembdeplace3 = arrondi1(snapdepla.Fields("indemifa").Value * quantite3)
+                snapdepla.Close() : snapdepla = Nothing
                 Return 1
             End If
         Else
+            snapdepla.Close() : snapdepla = Nothing
             Return -18
         End If
     End Function
@@ -260,6 +269,7 @@ Module Rembkilo
             instr = "select * from prixDep" & posteuro & " where specia=0 and zonetarif=" _
                     & zontarifF4 & " and convention = " & conventF4 & " and debutvalid <= #" _
                     & datekmF4.ToString("MM/dd/yyyy") & "# and finvalid >= #" & datekmF4.ToString("MM/dd/yyyy") & "#"
+            snapikm.Close()
             snapikm = bdd.OpenRecordset(instr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         End If
         If Not (snapikm.EOF And snapikm.BOF) Then
@@ -272,11 +282,14 @@ Module Rembkilo
                 Case "IKS"
                     ikilo = snapikm.Fields("prixiks").Value
                 Case Else
+                    snapikm.Close() : snapikm = Nothing
                     Return -18 'erreur tranport km
             End Select
         Else
+            snapikm.Close() : snapikm = Nothing
             Return -18
         End If
+        snapikm.Close() : snapikm = Nothing
         Ikm = ikilo * nbrkm4
         If montindemF4 = 0 Then montindemF4 = Ikm 'cette instruction permet de controler la valeur du remboursement par rapport à la ligne de commande
         If Ikm < montindemF4 Then
