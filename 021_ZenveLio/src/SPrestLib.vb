@@ -240,6 +240,7 @@ L0:
                             iSubFinActe = 0
                             iQte = 0
                             iDebPresta = 1
+                            sVarActe = Mid$(pActes, iDebPresta, ii - iDebPresta + 1)
                             ii = ii + 1
                     End Select
                 Else
@@ -439,8 +440,8 @@ L0:
 
     'fait l'equivalence d'un acte entre NGAP et libre pour la table de tarification
     Function getTarifActeNGAPSaisi(acte As String, dateSaisie As String) As Double
+        Dim Rs1 As DAO.Recordset = Nothing
         Try
-            Dim Rs1 As DAO.Recordset
             Dim tarif As Double
 
             ' Rows of the current specialty and rows marked ALL are searched together, and the
@@ -457,7 +458,12 @@ L0:
             Rs1.Close()
             Return tarif
         Catch ex As Exception
-
+            If Rs1 IsNot Nothing Then
+                Try
+                    Rs1.Close()
+                Catch
+                End Try
+            End If
         End Try
         Return 0
     End Function
@@ -695,7 +701,12 @@ L0:
                     If Not IsDBNull(SP_Rs.Fields("ACTE").Value) Then
                         ' This call moves SP_Rs to other rows. Nothing from the current row is
                         ' read after it.
+                        Dim iPremErr As Integer = SP_NposErr
                         VerifSaisiePresta(posDeb, posFin, 1, Len(SP_Rs.Fields("ACTE").Value), SP_Rs.Fields("ACTE").Value, iQteMultiplicative, iNbreAppelsRecurs, indicesaisie)
+                        For iErr As Integer = iPremErr To SP_NposErr - 1
+                            SP_TposErr(iErr).posDeb = posDeb
+                            SP_TposErr(iErr).posFin = posFin
+                        Next
                     Else
                         VerifSaisiePresta(posDeb, posFin, 1, 0, "", iQteMultiplicative, iNbreAppelsRecurs, indicesaisie)
                     End If
