@@ -983,7 +983,7 @@ fin:
         rs4 = bdd.OpenRecordset("select * from praticien where idps =" & identtableprat, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         flag = ""
         If MsgBox("ATTENTION : l'accès à cette fonction va effacer la facture en cours de saisie..." & vbNewLine & "Etes-vous sûr de vouloir continuer ?", CType(MsgBoxStyle.Exclamation + vbYesNo + vbDefaultButton2, MsgBoxStyle), "TransCAM") <> MsgBoxResult.Yes Then
-            Exit Sub
+            GoTo abandon
         End If
 
         initnoufds()
@@ -991,7 +991,7 @@ fin:
         Do
             codedre = InputBox("Indiquez le numéro de DRE que vous souhaitez Annuler :", "TransCAM", "")
             If codedre = "" Then
-                Exit Sub
+                GoTo abandon
             End If
             ' Leaves the loop instead of asking again, so the function ends.
             If Val(codedre) = 0 Then
@@ -999,6 +999,7 @@ fin:
                 Exit Do
             End If
 
+            FermerRecordset(rs1)
             rs1 = bdd.OpenRecordset("select * from stockage_des where sdes_code = " & Val(codedre), DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             If rs1.EOF Then
                 MsgBox("ERREUR : La DRE numéro " & Val(codedre) & " n'a pas été trouvée.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), "TransCAM")
@@ -1015,7 +1016,7 @@ fin:
             ' the copy is then marked SDES_TYPE_FSE = "D".
             If rs1.Fields("sdes_ident_ps").Value <> rs4.Fields("noidentfac").Value Then
                 If MsgBox("ATTENTION : Cette DRE a été créée par le praticien " & rs1.Fields("sdes_ident_ps").Value & " (" & rs1.Fields("sdes_nom_prat").Value & ")" & vbNewLine & vbNewLine & "Voulez-vous créer la DRE d'annulation en mode désynchronisé ?", CType(MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, MsgBoxStyle), "TransCAM") = MsgBoxResult.No Then
-                    Exit Sub
+                    GoTo abandon
                 End If
                 tr_carte = True
             End If
@@ -1037,6 +1038,7 @@ fin:
                 Case "D", "S"
                     ' Only unsigned stored groups are scanned. Each 1321 must lead to an AMC
                     ' convention that allows cancellation, otherwise nothing is created.
+                    FermerRecordset(rs3)
                     rs3 = bdd.OpenRecordset("select * from stockage_fse where SFSE_SIGNEE = FALSe and SFSE_CODE_STOCK = " & Val(codedre), DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                     acceptation = False
                     Do Until rs3.EOF
@@ -1048,25 +1050,26 @@ fin:
                             If Left$(grp.Fields(1), 2) = "00" Then
                                 If Not recherche_OC_separee(Right$(grp.Fields(1), Len(grp.Fields(1)) - 2), "", "", "", "", "", "", flag, nummut, comptemut, msgrien, False) Then
                                     MsgBox("ERREUR : La convention PS-AMC n'a pas été trouvée, génération d'une DRE d'annulation impossible.", MsgBoxStyle.Exclamation, "TransCAM")
-                                    Exit Sub
+                                    GoTo abandon
                                 End If
 
                             Else
                                 If Not recherche_OC_separee(grp.Fields(1), "", "", "", "", "", "", flag, nummut, comptemut, msgrien, False) Then
                                     MsgBox("ERREUR : La convention PS-AMC n'a pas été trouvée, génération d'une DRE d'annulation impossible.", MsgBoxStyle.Exclamation, "TransCAM")
-                                    Exit Sub
+                                    GoTo abandon
                                 End If
                             End If
                             If nummut = 0 Then
                                 MsgBox("ERREUR : La convention PS-AMC n'a pas été trouvée, génération d'une DRE d'annulation impossible.", MsgBoxStyle.Exclamation, "TransCAM")
-                                Exit Sub
+                                GoTo abandon
                             End If
+                            FermerRecordset(rs2)
                             rs2 = bdd.OpenRecordset("select * from mutuelles4 where numero = " & nummut & "", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
                             ' "N" in DREannul forbids cancellation for that convention.
                             If UCase(rs2.Fields("DREannul").Value) = "N" Then
                                 MsgBox("ERREUR : La convention PS-AMC de l'organisme complémentaire '" & grp.Fields(1) & "'" & vbNewLine & " n'autorise pas la création d'une DRE d'annulation.", MsgBoxStyle.Exclamation, "TransCAM")
-                                Exit Sub
+                                GoTo abandon
                             End If
                         End If
                         rs3.MoveNext()
@@ -1083,7 +1086,7 @@ fin:
                     compte = codretour
                     ' A return of 0 from the duplication means no copy was made.
                     If compte = 0 Then GoTo abandon
-                    If MsgBox("Confirmez-vous la création d'une DRE d'annulation de la DRE numéro " & CStr(Convert.ToInt32(codedre) - 1) & " ?", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, MsgBoxStyle), "TransCAM") = MsgBoxResult.No Then
+                    If MsgBox("Confirmez-vous la création d'une DRE d'annulation de la DRE numéro " & Val(codedre) & " ?", CType(MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2, MsgBoxStyle), "TransCAM") = MsgBoxResult.No Then
                         ' Refusing here deletes the copy just made, so no stray DRE remains.
                         SupprimerStockage(bdd, "stockage", compte)
                         GoTo abandon
@@ -1091,6 +1094,7 @@ fin:
 
                     ' The copy starts as a new, unsigned, unsent invoice with no lot and no links
                     ' to other invoices.
+                    FermerRecordset(rs1)
                     rs1 = bdd.OpenRecordset("select * from stockage_des where sdes_code = " & compte, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                     rs1.Edit()
                     rs1.Fields("sdes_fse_signee").Value = False
@@ -1121,6 +1125,7 @@ fin:
                     '   puis
                     '   Modifier les lignes de FSE assurées et contrôler les montants 2120
                     '   ****************************************
+                    FermerRecordset(rs1)
                     rs1 = bdd.OpenRecordset("select * from stockage_fse where SFSE_CODE_STOCK = " & compte, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                     Do Until rs1.EOF
                         grp.Buffer = rs1.Fields("SFSE_SSVBLOC").Value
@@ -1162,6 +1167,17 @@ fin:
             End Select
         Loop Until OK
 abandon:
+        FermerRecordset(rs1)
+        FermerRecordset(rs2)
+        FermerRecordset(rs3)
+        FermerRecordset(rs4)
+    End Sub
+
+    Private Sub FermerRecordset(ByRef rs As DAO.Recordset)
+        If rs IsNot Nothing Then
+            rs.Close()
+            rs = Nothing
+        End If
     End Sub
     ''' <summary>
     ''' Returns the position of the first group of type nogroupe for the prestation, or 0 when there
@@ -1317,6 +1333,7 @@ abandon:
 
                 Next
             End If
+            rs.Close()
         End If
     End Sub
     ''' <summary>
