@@ -234,6 +234,10 @@ Partial Public Class SignFSE
 
         If InStr(1, Tabstrip1.SelectedTab.Text, "TLA", CompareMethod.Text) Then p.fse_Tla = True
 
+        If Not (rsfse Is Nothing) Then
+            rsfse.Close()
+        End If
+
         rsfse = getFeuillesDeSoins(p)
 
         ' The rows were cleared above and one row is added per record, so row is always the index
@@ -451,7 +455,7 @@ Partial Public Class SignFSE
         Loop
 
         ' The recordset is rewound so that later readers start at the first practitioner.
-        rsPraticien.MoveFirst()
+        If Not (rsPraticien.BOF And rsPraticien.EOF) Then rsPraticien.MoveFirst()
 
         bSelectChange = 0
 
