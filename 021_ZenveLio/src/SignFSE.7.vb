@@ -167,7 +167,9 @@ Partial Public Class SignFSE
                     ' The file is read in fixed 50-character blocks, not by line, so each report
                     ' line holds 50 characters of the file (the last may be shorter) and the
                     ' file's own line breaks fall inside blocks.
-                    TempString = InputString(2, 50)
+                    Do While Len(TempString) < 50 And Not EOF(2)
+                        TempString = TempString & InputString(2, 1)
+                    Loop
                     If Len(TempString) > 0 Then
                         PrintLine(1, "     " & ConvertirARLpourImpression(TempString))
                     End If
@@ -179,7 +181,9 @@ Partial Public Class SignFSE
                 FileOpen(2, NullDonneVide(TableFSE.Fields("REC_CHEMIN_FICHIER")), OpenMode.Input)
                 Do
                     TempString = ""
-                    TempString = InputString(2, 50)
+                    Do While Len(TempString) < 50 And Not EOF(2)
+                        TempString = TempString & InputString(2, 1)
+                    Loop
                     If Len(TempString) > 0 Then
                         PrintLine(1, "     " & ConvertirARLpourImpression(TempString))
                     End If
