@@ -301,6 +301,7 @@ L0:
         ' The current practitioner row must exist before the stored invoice is read.
         If rstmppra.EOF Then
             MsgBox("Fonction SecuriserFactureStockee: enregistrement praticien courant non trouvé", MsgBoxStyle.Critical, "TransCAM")
+            rstmppra.Close()
             Return False
         End If
 
@@ -310,6 +311,9 @@ L0:
         " and SFSE_SIGNEE = true", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
         If (rstocdre.EOF Or rstocssv.EOF) Then
             MsgBox("Fonction SecuriserFactureStockee: Impossible de trouver la facture à sécuriser dans le stockage", MsgBoxStyle.Critical, "TransCAM")
+            rstmppra.Close()
+            rstocdre.Close()
+            rstocssv.Close()
             Return False
         End If
 
@@ -405,6 +409,9 @@ L0:
                                      "type bloc : " & retour & vbCrLf &
                                      buferstruct)
                 MsgBox(msg, MsgBoxStyle.Critical, "Erreur RecupStruct")
+                rstmppra.Close()
+                rstocdre.Close()
+                rstocssv.Close()
                 Return False
             End If
 
@@ -438,6 +445,9 @@ L0:
                 Log("Erreur dans la fonction SecuriserFactureStockee :  " & ex.Message)
                 MsgBox("Erreur dans la fonction SecuriserFactureStockee :  " & ex.Message)
                 Teleservices.UpgradeSupport.DAODBEngine_definst.Rollback()
+                rstmppra.Close()
+                rstocdre.Close()
+                rstocssv.Close()
                 ' Same growth rule as in Err_SignerFSEStockee: 1, 3, 5, 7, then no further change.
                 If structures_publiques_librairie.tempsattentelongapreslecteur > 0 And structures_publiques_librairie.tempsattentelongapreslecteur < 6 Then
                     structures_publiques_librairie.tempsattentelongapreslecteur = structures_publiques_librairie.tempsattentelongapreslecteur + 2
@@ -497,6 +507,8 @@ L0:
             End If
             rsactes.Close()
             rsactes = Nothing
+        Else
+            rsactes.Close()
         End If
         Return acteOriginal
     End Function
@@ -808,6 +820,8 @@ L0:
                     Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
 
                     SignerFSEStockee = 1
+                    rstocssv.Close()
+                    rstocdre.Close()
                     Exit Function
                 End If
 
@@ -883,6 +897,8 @@ L0:
                         Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
 
                         SignerFSEStockee = 1
+                        rstocssv.Close()
+                        rstocdre.Close()
                         Exit Function
                     End If
                     Dim bloc216 As Teleservices.Structures_publiques_services.SSVBloc = InterfaceSSV.SSVBuffer2Bloc(buffer)
@@ -921,6 +937,8 @@ L0:
                                MsgBoxStyle.Critical, "Erreur RecupStruct")
                         Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
                         SignerFSEStockee = 1
+                        rstocssv.Close()
+                        rstocdre.Close()
                         Exit Function
                     End If
                     Dim bloc2321 As Teleservices.Structures_publiques_services.SSVBloc = InterfaceSSV.SSVBuffer2Bloc(buffer)
@@ -964,6 +982,8 @@ L0:
                              MsgBoxStyle.Critical, "Erreur APCV")
                         Log("Signature Appli Carte Vitale impossible dans SignerFSEStockee()")
                         SignerFSEStockee = 1
+                        rstocssv.Close()
+                        rstocdre.Close()
                         Exit Function
                     End If
 
@@ -1047,6 +1067,8 @@ L0:
                             MsgBoxStyle.Critical, "Erreur RecupStruct")
                             Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
                             SignerFSEStockee = 1
+                            rstocssv.Close()
+                            rstocdre.Close()
                             Exit Function
                         End If
 
@@ -1180,6 +1202,8 @@ L0:
                         MsgBoxStyle.Critical, "Erreur RecupStruct")
                         Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
                         SignerFSEStockee = 1
+                        rstocssv.Close()
+                        rstocdre.Close()
                         Exit Function
                     End If
 
@@ -1240,11 +1264,11 @@ L0:
 
         ' Removes signed blocks left by an earlier signature of this invoice, so only the one
         ' stored below remains. After Delete the current row is no longer valid, so the loop moves
-        ' back to the first remaining row.
+        ' on to the next row.
         If Not rstocssv.EOF Then
             While Not rstocssv.EOF
                 rstocssv.Delete()
-                rstocssv.MoveFirst()
+                rstocssv.MoveNext()
             End While
         End If
         rstocssv.Close()
@@ -1265,6 +1289,7 @@ L0:
             Log(msg)
 
             SignerFSEStockee = 1
+            rstocdre.Close()
             Exit Function
         Else
             ' Struct 0 is the signed invoice. It is stored trimmed because the buffer is padded
@@ -1308,6 +1333,8 @@ L0:
                         Else
                             SignerFSEStockee = 1
                             Err_SignerFSEStockee()
+                            rstocssv.Close()
+                            rstocdre.Close()
                             Exit Function
                         End If
                     End Try
@@ -1345,6 +1372,8 @@ L0:
                         MsgBox("Structure récupérée différente de 160, 161 ou 162 dans SignerFSEStockee()",
                         MsgBoxStyle.Critical, "Erreur RecupStruct")
                         SignerFSEStockee = 1
+                        rstocssv.Close()
+                        rstocdre.Close()
                         Exit Function
                     End If
 
@@ -1368,11 +1397,14 @@ L0:
                         Dim msg As String = "La DRE N° " & NDRE & " n'a pas été stockée. Cette DRE ne peut pas être signée. Il est conseillé de la supprimer."
                         MsgBox(msg, MsgBoxStyle.Exclamation, "Signature d'une DRE")
 
-                        SignerFSEStockee = 0
+                        SignerFSEStockee = 1
+                        Err_SignerFSEStockee()
                         rstocdrenew.Close()
                         rstocdrenew = Nothing
                         rstocssvnew.Close()
                         rstocssvnew = Nothing
+                        rstocssv.Close()
+                        rstocdre.Close()
                         Exit Function
                     End If
 
@@ -1411,6 +1443,8 @@ L0:
                             Log("Erreur sur Stockage_Fse SignerFseStockee CommitTrans no = " & no & " exception = " & ex1.Message)
                             SignerFSEStockee = 1
                             Err_SignerFSEStockee()
+                            rstocssv.Close()
+                            rstocdre.Close()
                             Exit Function
                         End Try
                     End If
@@ -1426,6 +1460,8 @@ L0:
                             Log("Erreur sur Stockage_Fse SignerFseStockee CommitTrans no = " & no & " exception = " & ex1.Message)
                             SignerFSEStockee = 1
                             Err_SignerFSEStockee()
+                            rstocssv.Close()
+                            rstocdre.Close()
                             Exit Function
                         End Try
                     End If
@@ -1434,6 +1470,8 @@ L0:
                 Log("Erreur sur Stockage_Fse1 SignerFseStockee exception = " & ex.Message & vbCrLf & ex.StackTrace)
                 SignerFSEStockee = 1
                 Err_SignerFSEStockee()
+                rstocssv.Close()
+                rstocdre.Close()
                 Exit Function
             End Try
         End If
