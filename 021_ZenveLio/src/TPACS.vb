@@ -58,7 +58,10 @@ Module TPACS
             Strfse.facfse.ident.ACS = True
             Strfse.facfse.ident.ACScontratTPI = "B"
             Strfse.facfse.ident.topcmu = True
+            Strfse.facfse.ident.cc.modegestion = 1
             Strfse.facfse.ident.cc.typecontrat = "92"
+            Strfse.facfse.ident.cc.contrat = Declarat.NO_CONTRAT_ACS_B
+            Strfse.facfse.ident.cc.Routage = "RO"
         ElseIf Teleservices.structures_publiques_cartevitale.VITALE.benef(indbenef).Fields(Teleservices.structures_publiques_cartevitale.VITALE_SERVICE_AMO) = "14" Then
             Strfse.facfse.ident.ACS = True
             Strfse.facfse.ident.ACScontratTPI = "C"
