@@ -154,7 +154,7 @@ Partial Module Tauremb
                 Else
                     If snapremb.Fields("accident").Value = genacc Then
                         'vérification du champ prestation
-                        If IsDBNull(snapremb.Fields("prest").Value) Or (snapremb.Fields("prest").Value = "") Then
+                        If IsDBNull(snapremb.Fields("prest").Value) OrElse (snapremb.Fields("prest").Value = "") Then
                             traittgen = gettaux(snapremb.Fields("tauxremb").Value, snapremb.Fields("justifexo").Value, tauxgen, justgen)
                             snapremb.Close() : snapremb = Nothing
                             GoTo traite
