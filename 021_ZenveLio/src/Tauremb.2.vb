@@ -81,7 +81,7 @@ Partial Module Tauremb
                     res = traitt5(preregimepat, pretypeprofs, precc, predate, prepresta, preactexo, pretraitexo, tauxprestap, justprestap)
             End Select
         End If
-        If res <= 0 Then
+        If (preactexo = "O" Or pretraitexo = "O") And res <= 0 Then
             result = res
             If tauxprestap = 100 Then
                 result = 1
