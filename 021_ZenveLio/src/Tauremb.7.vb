@@ -55,14 +55,14 @@ Partial Module Tauremb
                     Case "N"
                         'par défaut pièce 1 ou 6
                     Case Else
-                        traitt42bis = 0
+                        tauxt42bis = 0
                         justt42bis = 0
                         traitt42bis = -12
                         Exit Function
                 End Select
             Case "0", "4", "5", "6"
             Case Else
-                traitt42bis = 0
+                tauxt42bis = 0
                 justt42bis = 0
                 traitt42bis = -7
                 Exit Function
