@@ -496,8 +496,8 @@ Partial Module Tauremb
                 ' Table 8 is checked before HN and before the specialty split.
                 If prestaT21X(8, Trim(t92Bpresta)) Then
                     tauxt92bis = 100
-
-                    Return 0
+                    justt92bis = 0S
+                    Return 1
                 ElseIf t92Bpresta = "HN" Then
                     tauxt92bis = -1
                     tauxcomt92bis = 0
