@@ -113,7 +113,7 @@ Partial Module Tauremb
                         dateref = date_de_prescription
                     End If
                 Else
-                    If Not IsDate(date_de_facturation) Then
+                    If Not IsDate(date_de_facturation) Or Not IsDate(datderprest) Then
                         rech_date_AMO = -3
                         Exit Function
                     End If
@@ -208,9 +208,7 @@ Partial Module Tauremb
                 Case Else
                     rc = traitt5(codregim, txpps, txpcc, txpdater, txppresta, txpactexo, txptraitexo, tauxprestax, justprestax)
             End Select
-            ' After the exemption lookup the function always stops here. The result stays 0 or the
-            ' earlier rc, and the trentej and theoretical rates are not computed.
-            Exit Function
+            ' The exemption result is checked below, before the trentej and theoretical rates.
         End If
         If rc < 0 Then
             tauxauxphar = rc
