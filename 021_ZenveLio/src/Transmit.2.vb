@@ -41,10 +41,10 @@ Partial Public Module Transmit
         'si on arrive ici c'est qu'on n'a pas encore fait d'envoi dans la journée
         'on lit l'heure de la transmission
         longueur_chaine_lue = GetPrivateProfileString("ParamEnv", "heureenvoi", "23:00", chaine_lue, 255, tcecini)
-        Dim heuretrans As DateTime = DateTime.ParseExact(Trim$(Left$(chaine_lue, longueur_chaine_lue)), "HH:mm:ss", Nothing, DateTimeStyles.None)
+        Dim heuretrans As DateTime = DateTime.ParseExact(Trim$(Left$(chaine_lue, longueur_chaine_lue)), {"HH:mm", "HH:mm:ss"}, Nothing, DateTimeStyles.None)
 
         'si on a dépassé l'heure de la transmission programmée
-        If TimeOfDay > heuretrans Then
+        If vb.Now.TimeOfDay > heuretrans.TimeOfDay Then
             'on lit le jour de la semaine
             Dim donneesage As DateTimeFormatInfo = DateTimeFormatInfo.CurrentInfo
             Dim cal As Calendar = donneesage.Calendar
@@ -94,7 +94,7 @@ Partial Public Module Transmit
             End If
         End If
         ' This exit keeps the normal path out of the handler. The handler is empty, so any earlier
-        ' error, such as an heureenvoi value not in HH:mm:ss form, ends the routine silently
+        ' error, such as an heureenvoi value not in HH:mm form, ends the routine silently
         ' without sending.
         Exit Sub
 
@@ -143,7 +143,7 @@ erreur_TransmissionAuto:
         TransCreeBAL(chemin_bal)
 
         'on regarde si on doit créer une sous-arborescence (basée sur le numéro et la clé finess) de boîte aux lettres
-        db_rech = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null", RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        db_rech = bdd.OpenRecordset("select * from praticien where noidentfac is not null and cleidentfac is not null", RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         While Not db_rech.EOF
             ' Each practitioner's folder is named from the identification number followed by its
             ' key.
@@ -173,7 +173,8 @@ erreur_TransmissionAuto:
         Dim dateNow As DateTime
 
         Dim DelaiapresARLprov As Short
-        Dim Curr_Lot As Recordset
+        Dim Curr_Lot As Recordset = Nothing
+        Dim CurrCtrl As Recordset = Nothing
         Dim sSql As String
         Dim sMessErr As String
 
@@ -192,7 +193,7 @@ erreur_TransmissionAuto:
         Dim DateNowDlg As String
         ' Jet reads # date literals as month/day, so the cutoff is formatted M/d/yyyy whatever the
         ' display culture.
-        DateNowDlg = dateEnvoiMax.ToString("M/d/yyyy HH:mm:ss")
+        DateNowDlg = dateEnvoiMax.ToString("M/d/yyyy HH:mm:ss", CultureInfo.InvariantCulture)
 
         'chaine envoi automatique
         sSql = "SELECT DISTINCTROW ENVOI_LOT.ENV_CODE, " & _
@@ -213,7 +214,6 @@ erreur_TransmissionAuto:
         ' Quotes in noPrat are doubled so that the number stays inside the SQL string literal.
         Curr_Lot = base_envoi.OpenRecordset(sSql, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         While Curr_Lot.EOF = False
-            Dim CurrCtrl As Recordset
             Dim sTypeFSE As String
             Dim sRemarque As String
             CurrCtrl = base_envoi.OpenRecordset("select SDES_TYPE_FSE from stockage_DES where SDES_NO_LOT = " & Curr_Lot.Fields.Item("ENV_CODE").Value, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
@@ -293,16 +293,27 @@ erreur_TransmissionAuto:
 
             Curr_Lot.MoveNext()
         End While
+        Curr_Lot.Close()
         ' -1 is True in VB and signals success.
         Return (-1)
 ' Returns 0 on error, while lots already updated keep their changes, because each Update is
 ' written on its own.
 ErrorHandler:
         Call erreur("Erreur dans la fonction TransTraiterLotsPraticienSansARL")
+        FermerRecordset(CurrCtrl)
+        FermerRecordset(Curr_Lot)
 
         Return (0)
 
     End Function
+
+    Private Sub FermerRecordset(ByVal rs As Recordset)
+        If rs Is Nothing Then Exit Sub
+        Try
+            rs.Close()
+        Catch
+        End Try
+    End Sub
 
     ''' <summary>
     ''' The message is read from key msg_&lt;noPrat&gt; and holds at most 49 characters. When it is
@@ -421,8 +432,9 @@ erreur_lecture_message:
             db_err.Fields("ERSP_NO_LOT").Value = NoLot
 
             If NoLot <> 0 Then
+                If Not rslot_rech Is Nothing Then rslot_rech.Close()
                 rslot_rech = base_envoi.OpenRecordset("select * from envoi_lot where env_code = " & NoLot, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
-                If db_err.EOF = False Then
+                If rslot_rech.EOF = False Then
                     If NullDonneZero(rslot_rech.Fields("ENV_ARL_NO_LOT")) = 0 Then
                         db_err.Fields("ERSP_NO_LOT_TRANS").Value = rslot_rech.Fields("ENV_ARL_NO_LOT_DRE").Value
                     Else
@@ -454,6 +466,8 @@ erreur_lecture_message:
             trans_nberreurtrait = trans_nberreurtrait + 1
         End If
 
+        db_err.Close()
+        If Not rslot_rech Is Nothing Then rslot_rech.Close()
         Return True
     End Function
 
