@@ -103,7 +103,7 @@ Public Function TransGenererListeOpposition(ByRef pFile As String) As Boolean
         ' Each record is longueurNoSerie bytes of BCD, converted by Bcd2Long.
         ctnumerocarte = InputString(1, longueurNoSerie)
         nocarte = Bcd2Long(ctnumerocarte)
-        rso = base_envoi.OpenRecordset("select * from oppositionvitale where noserie ='" & nocarte & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, structures_publiques_generales.dbOptions)
+        rso = base_envoi.OpenRecordset("select * from oppositionvitale where noserie ='" & Format(nocarte, "00000000000000000000") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, structures_publiques_generales.dbOptions)
         ' A card is added only when no row already matches, so a duplicate in the file yields one
         ' row.
         If rso.EOF Then
@@ -116,6 +116,7 @@ Public Function TransGenererListeOpposition(ByRef pFile As String) As Boolean
         ' DoEvents keeps the window responsive during a list that can take minutes.
         System.Windows.Forms.Application.DoEvents()
         rso.Close()
+        rso = Nothing
 
     Next
 
@@ -134,6 +135,8 @@ Public Function TransGenererListeOpposition(ByRef pFile As String) As Boolean
 erreur_gestion:
     erreur("Erreur dans la fonction TransGenererListeOpposition")
     MsgBox("Impossible de traiter la liste d'opposition " & pFile, MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "TransCAM")
+    FileClose(1)
+    If Not rso Is Nothing Then rso.Close()
     TransGenererListeOpposition = False
     Exit Function
 
@@ -373,6 +376,7 @@ Public Function generationEntetes(ByVal pCurType As String,
             If rsd.EOF Then
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 MsgBox("Erreur interne : centre informatique non trouvé (regime='" & regime & "', Orgadest='" & numDestinataire & "')", MsgBoxStyle.OkOnly, "TransCAM")
+                rsd.Close()
                 Return False
             End If
             ' Padded to 3 digits to keep the routing number at a fixed width.
