@@ -75,6 +75,9 @@ Namespace ZenveLio
                         Else
                             ' Stops without handling the remaining lots. Lots already updated in
                             ' this run keep their new state.
+                            env_lot.Close()
+                            env_lot = Nothing
+                            Cursor.Current = Cursors.Default
                             TransGenerationFichiers = 0
                             Exit Function
                         End If
@@ -271,6 +274,7 @@ erreur:
             Dim MSG_Renamed As String = ""
             Dim MsgTitle As String = ""
             Dim InReplyTo As String = ""
+            Dim transEnCours As Boolean = False
             On Error GoTo TraiterANRetBAL3err
             ' Single quotes are doubled so that names containing them stay inside the SQL literal.
             TestDoc = "SELECT * From RECEPTION_ARL WHERE (((RECEPTION_ARL.REC_CODEBAL)='" & Replace(pCodeBal, "'", "''") & "') AND ((RECEPTION_ARL.REC_NOM_FICHIER)='" & Replace(pNotif, "'", "''") & "'));"
@@ -289,12 +293,15 @@ erreur:
                     Directory.CreateDirectory(destinationErreur)
                 End If
                 File.Move(pFile, destinationErreur & "/" & System.IO.Path.GetFileName(pFile))
+                rec.Close()
+                rec = Nothing
                 TransTraiterUnANRouService_BALerr = -1
                 Exit Function
             End If
             ' The lot state changes and the RECEPTION_ARL row are committed together, and the
             ' error handler rolls them back.
             DAODBEngine_definst.BeginTrans()
+            transEnCours = True
             If rec.EOF Then
                 lng = GetPrivateProfileString("TransCAM", "InReplyTo", "", Sbuffer, 100, pFile)
                 If lng = 0 Then
@@ -435,12 +442,15 @@ erreur:
             End If
             ' Also commits when no case matched.
             DAODBEngine_definst.CommitTrans()
+            transEnCours = False
             rec.Close()
             rec = Nothing
             TransTraiterUnANRouService_BALerr = -1
             Exit Function
 TraiterANRetBAL3err:
-            DAODBEngine_definst.Rollback()
+            If transEnCours Then DAODBEngine_definst.Rollback()
+            If Not lot_en_cours Is Nothing Then lot_en_cours.Close()
+            If Not rec Is Nothing Then rec.Close()
             TransTraiterUnANRouService_BALerr = 0
         End Function
     End Module
