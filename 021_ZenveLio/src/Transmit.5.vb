@@ -156,7 +156,7 @@ Partial Public Module Transmit
 
                         For cw1 = 1 To NbrFicItem
                             Fic = TabFic(cw1)
-                            pathamc = Fic.Substring(LngPath + 1)
+                            pathamc = Fic.Substring(LngPath).TrimStart("\"c, "/"c)
 
                             nbrdocs = nbrdocs + 1
                             ReDim Preserve docpaths(nbrdocs)
@@ -217,7 +217,7 @@ Partial Public Module Transmit
                 Try
                     itr = EV79TRTRSP(rsparapprocher(ii))
                 Catch ex As Exception
-
+                    Log(ex.Message + vbCrLf + ex.StackTrace)
                 End Try
 
                 Dim dir_fic_gen_rsp79 As String = ""
@@ -268,6 +268,7 @@ Partial Public Module Transmit
         ' Sorting by invoice keeps every row of one invoice together, so the check on longfse
         ' below can skip the rows after the first and each invoice is reconciled only once per
         ' RSP.
+        Try
         rs = bdd.OpenRecordset("select * from retourpaiements where identrsp = " & norsp & " order by fsecreation", RecordsetTypeEnum.dbOpenDynaset, structures_publiques_generales.dbOptions)
 
         Dim rspfseperime As Boolean = False
@@ -447,6 +448,10 @@ Partial Public Module Transmit
 
         rs.Close()
         rs = Nothing
+        Finally
+            If rs2 IsNot Nothing Then rs2.Close()
+            If rs IsNot Nothing Then rs.Close()
+        End Try
 
         Cursor.Current = System.Windows.Forms.Cursors.Default
         ' This always returns 0. Outcomes are recorded only through the status set on each return.
