@@ -25,6 +25,7 @@ Partial Public Module Transmit
         Dim fs As New System.IO.FileStream(pPathName, IO.FileMode.Open)
         Dim ziparchive As New ZipArchive(fs, ZipArchiveMode.Read)
         Dim e As ZipArchiveEntry
+        Try
 
         For Each e In ziparchive.Entries
             If e.Name.ToUpper.Contains("ENTARLSCANORDO") Then
@@ -116,10 +117,12 @@ Partial Public Module Transmit
                 aStream.Close()
             End If
         Next
+        Finally
         ziparchive.Dispose()
         ziparchive = Nothing
         fs.Close()
         fs = Nothing
+        End Try
         ' At most one receipt row is written per zip, and only if some entry held an ARL element.
         ' With no row, the duplicate check in TransTraiterUnARLouRSP_BALin will not find this
         ' file, so it is processed again on the next run.
@@ -187,7 +190,7 @@ Partial Public Module Transmit
                 Dim LastWrite1 As DateTime = New IO.FileInfo(pPathName).LastWriteTime
                 Dim Lon1 As Long = New IO.FileInfo(pPathName).Length
                 Dim LastWrite2 As DateTime = New IO.FileInfo(dir & "/" & Path.GetFileName(pPathName)).LastWriteTime
-                Dim Lon2 As Long = New IO.FileInfo(pPathName).Length
+                Dim Lon2 As Long = New IO.FileInfo(dir & "/" & Path.GetFileName(pPathName)).Length
 
                 ' An archived file with the same name, write time and size counts as the same
                 ' file, so the incoming copy is deleted rather than moved.
@@ -349,9 +352,9 @@ Partial Public Module Transmit
 
 
                         rstc.Update()
-                        rstc.Close()
                         trans_nbArlRR = trans_nbArlRR + 1
                     End If
+                    rstc.Close()
                 Else
                     ' Dispatch is on the first three letters of the file name. ART, ETA and ETR
                     ' are only recorded as received.
