@@ -36,7 +36,7 @@ Partial Public Module Transmit
         sbuffer = New String(" ", 255)
 
         'Construire le chemin complet du répertoire de dépot des fichiers normés complémentaires
-        bret = declare32.GetPrivateProfileString("general", "balpath", "C:  \TransCAM\BAL\", sbuffer, 255, structures_publiques_generales.tcecini)
+        bret = declare32.GetPrivateProfileString("general", "balpath", "C:\TransCAM\BAL\", sbuffer, 255, structures_publiques_generales.tcecini)
         ' The return value is the number of characters copied, so Left drops the space padding of
         ' the buffer.
         balroot = Trim(Microsoft.VisualBasic.Left(sbuffer, bret))
@@ -97,6 +97,7 @@ Partial Public Module Transmit
                 "Voulez-vous les traiter maintenant ?", vbQuestion + vbYesNo, "TransCAM") = vbYes Then
                 'ouvrir la fenetre de suivi AVEC barre de menu
                 For bret = 1 To idown
+                    resultat_frmimptab = 0
                     TransTraiterUnFichierConvention_BALconv(flownc(bret))
                     'si al'importation avec frmimptab.vb a reussi
                     If resultat_frmimptab > 0 Then
@@ -138,8 +139,11 @@ Partial Public Module Transmit
             ' line. Any other name takes its type from its first letter.
             If Left(UCase(tmpfilename), 3) = "CNV" Or (Left(UCase(tmpfilename), 1) <> "C" And Left(UCase(tmpfilename), 1) <> "R") Then
                 FileOpen(222, fic, OpenMode.Input)
-                ff = LineInput(222)
-                FileClose(222)
+                Try
+                    ff = LineInput(222)
+                Finally
+                    FileClose(222)
+                End Try
                 ch = Split(ff, ";")
                 ' UBound of the split is the field count minus one. A first line with 22
                 ' semicolons has 23 fields, so UBound is 22 and the file is type C. 18–19 or 22–23
