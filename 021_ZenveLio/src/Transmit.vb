@@ -175,7 +175,7 @@ erreur:
 
         Cursor.Current = Cursors.WaitCursor
 
-        rsprat = bdd.OpenRecordset("select noidentfac, cleidentfac, noidentnat from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
+        rsprat = bdd.OpenRecordset("select noidentfac, cleidentfac, noidentnat from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         If rsprat.EOF Then
             codepraticien = ""
         Else
@@ -248,7 +248,7 @@ erreur:
 
             Log("conversion Protocole transmission vers internet")
 
-            If rsprat Is Nothing Or rsprat.EOF Then rsprat = bdd.OpenRecordset("Select noidentfac, cleidentfac from praticien where idps = " & identtableprat & " And noidentfac <> null And cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
+            If rsprat Is Nothing Or rsprat.EOF Then rsprat.Close() : rsprat = bdd.OpenRecordset("Select noidentfac, cleidentfac from praticien where idps = " & identtableprat & " And noidentfac Is Not Null And cleidentfac Is Not Null", DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
             If Not rsprat.EOF Then
 
                 Dim compteCourant As String = ""
