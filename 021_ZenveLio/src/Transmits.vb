@@ -295,7 +295,9 @@ Partial Public Module Transmit
         End If
         rs_erreur.Close()
         rs_erreur = Nothing
+        Exit Sub
 errRSPAfficherRejets:
+        Call erreur("Erreur dans la procédure RSPAfficherRejets")
     End Sub
 
 End Module
