@@ -80,7 +80,7 @@ Module Wanadoo
 
 
                 'si c'est un envoi vers l'assurance maladie
-                If rdbref.Fields("ENV_TYPE_FACTURE").Value = 1 Or IsDBNull(rdbref.Fields("ENV_TYPE_FACTURE").Value) Then
+                If IsDBNull(rdbref.Fields("ENV_TYPE_FACTURE").Value) OrElse rdbref.Fields("ENV_TYPE_FACTURE").Value = 1 Then
                     Dim adressetemp As String
                     Dim codecaisse As String
                     Dim codecentre As String
@@ -214,6 +214,8 @@ Module Wanadoo
                     System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                     TransEcrireResultat()
                     WANADOOEnvoyerFichiers = 0 'retourner Faux
+                    rdbFichier.Close()
+                    rdbref.Close()
                     Exit Function
                 End If
                 ' Rows are marked only after a successful send. The transaction makes all rows of
@@ -238,11 +240,13 @@ Module Wanadoo
                     rdbFichier.MoveNext()
                 End While
                 DAODBEngine_definst.CommitTrans(0)
+                On Error GoTo 0
                 rdbFichier.Close()
             End If
 
             rdbref.MoveNext()
         End While
+        rdbref.Close()
 
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         ResultatTransec = "Transmission effectuée correctement"
@@ -258,6 +262,10 @@ mauvaisecpsenvoi:
         Log("ERREUR programme : " & VB.ErrorToString())
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
         DAODBEngine_definst.Rollback()
+        rdbFichier.Close()
+        rdbref.Close()
+        retour = Fisisv32.FISISV_WANADOOlogout()
+        retour = Fisisv32.FISISV_WANADOOclose()
         WANADOOEnvoyerFichiers = 0
     End Function
 
@@ -381,9 +389,9 @@ mauvaisecpsenvoi:
         ' The default of 1 limits the run to the current practitioner. Setting the key to 0
         ' includes every practitioner.
         If GetPrivateProfileint(i, j, 1, tcecini) Then
-            rdb = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", Type:=DAO.RecordsetTypeEnum.dbOpenDynaset, Options:=dbOptions)
+            rdb = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", Type:=DAO.RecordsetTypeEnum.dbOpenDynaset, Options:=dbOptions)
         Else
-            rdb = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null", Type:=DAO.RecordsetTypeEnum.dbOpenDynaset, Options:=dbOptions)
+            rdb = bdd.OpenRecordset("select * from praticien where noidentfac is not null and cleidentfac is not null", Type:=DAO.RecordsetTypeEnum.dbOpenDynaset, Options:=dbOptions)
         End If
         While rdb.EOF = False
             noidentfac = rdb.Fields("noidentfac").Value & rdb.Fields("cleidentfac").Value
@@ -394,6 +402,7 @@ mauvaisecpsenvoi:
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                 TransEcrireResultat()
                 WANADOOTransferts = False
+                rdb.Close()
                 Exit Function
             End If
             noidentnat = rdb.Fields("noidentnat").Value
@@ -433,6 +442,7 @@ mauvaisecpsenvoi:
                                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                                 TransEcrireResultat()
                                 WANADOOTransferts = False
+                                rdb.Close()
                                 Exit Function
                             Case Else
                                 ResultatTransec = "Erreur rencontrée dans WANADOOinit : " & retour
@@ -441,6 +451,7 @@ mauvaisecpsenvoi:
                                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                                 TransEcrireResultat()
                                 WANADOOTransferts = False
+                                rdb.Close()
                                 Exit Function
                         End Select
                     End If
@@ -455,6 +466,7 @@ mauvaisecpsenvoi:
                         TransEcrireResultat()
                         Log("Erreur de connexion, login=" & RecupRSSid(noidentfac))
                         WANADOOTransferts = False
+                        rdb.Close()
                         Exit Function
                     End If
 
@@ -475,6 +487,7 @@ mauvaisecpsenvoi:
                             WANADOOTransferts = False
                             retour = Fisisv32.FISISV_WANADOOlogout()
                             If Not deconnectioteffectuee Then retour = Fisisv32.FISISV_WANADOOclose()
+                            rdb.Close()
                             Exit Function
                         End If
                         Log("Traitement des lots sans ARL " & noidentfac)
@@ -491,6 +504,7 @@ mauvaisecpsenvoi:
                         WANADOOTransferts = False
                         retour = Fisisv32.FISISV_WANADOOlogout()
                         If Not deconnectioteffectuee Then retour = Fisisv32.FISISV_WANADOOclose()
+                        rdb.Close()
                         Exit Function
                     End If
 
@@ -509,6 +523,7 @@ mauvaisecpsenvoi:
 
             rdb.MoveNext()
         End While
+        rdb.Close()
         ' Close runs once, after all practitioners, matching the single initialisation.
         If deconnectioteffectuee Then retour = Fisisv32.FISISV_WANADOOclose()
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
