@@ -225,7 +225,10 @@ Public Module accesbd32
                 Vitale_declaration.snappass.Update()
 
             Else
-                MsgBox("affiche_options_nouveau_praticien2")
+                structures_publiques_librairie.interface_librairie.affiche_options_nouveau_praticien()
+                Vitale_declaration.snappass.Edit()
+                Interface_entree_cps.maj_praticien_base(Vitale_declaration.snappass)
+                Vitale_declaration.snappass.Update()
                 optioncoordination = videsinull(Vitale_declaration.snappass.Fields("optioncoordination"))
                 If IsDBNull(Vitale_declaration.snappass.Fields("datepreminstall").Value) Then
                     datepreminstall = ""
