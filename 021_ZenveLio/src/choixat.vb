@@ -168,7 +168,7 @@ Public Class choixat
              Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8) <> "" And
                 Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8) <> "0") Then
             Option2.Visible = True
-            Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8).PadLeft(8, "0")
+            Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8).PadLeft(9, "0")
             Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnum, 4)
             If Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(7) = "01" Or Not IsDate(strdate) Then
                 '===> Normalement  Date d'accident = JJ | 20 + MM | yymmdd
