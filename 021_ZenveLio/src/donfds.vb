@@ -190,6 +190,8 @@ Public Module donfds
                                 If result = vbYes Then
                                     'on garde les tarifs en cours
                                     gererchangementdetarif = True
+                                    rstarif.Close()
+                                    rstarif = Nothing
                                     Exit Function
                                 Else
                                 End If
@@ -232,7 +234,7 @@ Public Module donfds
         If (rscontrolepresta.EOF And rscontrolepresta.BOF) Then
             autorisenuitferie = False
         Else
-            If rscontrolepresta.Fields("majnuit").Value = "O" Then
+            If videsinull(rscontrolepresta.Fields("majnuit")) = "O" Then
                 autorisenuitferie = True
             Else
                 autorisenuitferie = False
@@ -372,6 +374,8 @@ Public Module donfds
                                     End If
                                 End If
                             End If
+                            rstarif.Close()
+                            rstarif = Nothing
                         End If
                     End If
                 End With
@@ -1101,9 +1105,9 @@ Public Module donfds
                             benec = 0
                         Else
                             Dim caisse As String = VITALE.assure.Fields(VITALE_CAISSE_GESTIONNAIRE)
-                            ' caisse must be numeric here: Convert.ToInt32 raises an exception on
-                            ' empty or non-numeric text.
-                            Dim caissenum As Integer = Convert.ToInt32(caisse)
+                            ' Val gives 0 for empty or non-numeric text, which the lookup below
+                            ' then rejects.
+                            Dim caissenum As Integer = CInt(Val(caisse))
 
                             ' Regime and caisse are compared as numbers, the centre as
                             ' four-character text, e.g. "349" is looked up as "0349".
@@ -1128,6 +1132,8 @@ Public Module donfds
                                                " / " & Str(caissenum) & " / " & VITALE.assure.Fields(VITALE_CENTRE_GESTIONNAIRE).PadLeft(4, "0"c) & ")", popupErreurType.ERREUR_BLOQUANTE)
                                 vitale_presente = False 'evites la carte vitle
                                 benec = 0
+                                rs243.Close()
+                                rs243 = Nothing
                                 Exit Select
                             End If
                             rs243.Close()
@@ -1297,7 +1303,7 @@ Public Module donfds
             End If
             'ajout d un contrôle pour chercher s'il existe une bsae de données pour hoers referentiel
             'si oui ajout montant remboursement  si acte hors referentiel bloquant CCAm (DENT;ACTE;TARIF_HONO;BC;BRSS;FR;BF;BS;SOUMIS_PF1;DEBUT_PRESC1;FIN_PRESC1;SOUMIS_PF2;DEBUT_PRESC2;FIN_PRESC2;CODE_ANNEXE)
-            If (Not CCAMmod.CCAM_ActeExiste(facfse.ident.datfse, STRUCTURES_PUBLIQUES_LIBRAIRIE.DecSP1(DECSPijc1).acte)) Then
+            If (Not CCAMmod.CCAM_ActeExiste(facfse.ident.datfse, STRUCTURES_PUBLIQUES_LIBRAIRIE.DecSP1(DECSPijc1).acte)) AndAlso CCAMmod.CCAM_ActeExisteHorsReferentiel(STRUCTURES_PUBLIQUES_LIBRAIRIE.DecSP1(DECSPijc1).acte) Then
                 ' Out-of-referential acts take montantpaye, baseremb and prixunitaire from the HR
                 ' amount, overriding the stored price above. Above 120 the justification becomes
                 ' "C" and donneeforcee(0) is marked.
@@ -1628,7 +1634,7 @@ Public Module donfds
         End If
         For i = 1 To facfse.prest(indice).nbforcageacteNGAP
             If facfse.prest(indice).forcageacteNGAP(i) = "5" Then
-                For j = i + 1 To facfse.prest(indice).nbforcageacteNGAP - 1
+                For j = i To facfse.prest(indice).nbforcageacteNGAP - 1
                     facfse.prest(indice).forcageacteNGAP(j) = facfse.prest(indice).forcageacteNGAP(j + 1)
                 Next j
                 facfse.prest(indice).nbforcageacteNGAP = facfse.prest(indice).nbforcageacteNGAP - 1
