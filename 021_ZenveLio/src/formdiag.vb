@@ -174,38 +174,38 @@ Partial Public Class FormDiag
         End If
 
         'fichiers de log
-        Fichier_Log = Fichier_Log & Dir_tmp & "Diag\*.log "
+        Fichier_Log = Fichier_Log & """" & Dir_tmp & "Diag\*.log"" "
 
         'fichier incapsulateur : fisisoin.ini
-        If Dir(fisisoinini) <> "" Then Fichier_Log = Fichier_Log & fisisoinini & " "
+        If Dir(fisisoinini) <> "" Then Fichier_Log = Fichier_Log & """" & fisisoinini & """ "
 
         'fichiers d'options de la configuration TSO : tcsoin.ini
         If UCase(tcecini) = "TCSOIN.INI" Then
-            Fichier_Log = Fichier_Log & Dir_Windows & tcecini & " "
+            Fichier_Log = Fichier_Log & """" & Dir_Windows & tcecini & """ "
         Else
-            If Dir(tcecini) <> "" Then Fichier_Log = Fichier_Log & tcecini & " "
+            If Dir(tcecini) <> "" Then Fichier_Log = Fichier_Log & """" & tcecini & """ "
         End If
 
         'fichiers d'options des connecteurs GALSS et GALS-RSS : galss.ini et rss.ini
-        If Dir(Dir_Windows & "galss.ini") <> "" Then Fichier_Log = Fichier_Log & Dir_Windows & "galss.ini "
-        If Dir(Dir_Windows & "rss.ini") <> "" Then Fichier_Log = Fichier_Log & Dir_Windows & "rss.ini "
+        If Dir(Dir_Windows & "galss.ini") <> "" Then Fichier_Log = Fichier_Log & """" & Dir_Windows & "galss.ini"" "
+        If Dir(Dir_Windows & "rss.ini") <> "" Then Fichier_Log = Fichier_Log & """" & Dir_Windows & "rss.ini"" "
 
         'fichiers de log du moniteur TransCAM
-        If Dir(Dir_tmp & "transcam.log") <> "" Then Fichier_Log = Fichier_Log & Dir_tmp & "transcam.log "
-        If Dir(Dir_tmp & "DradaVio.log") <> "" Then Fichier_Log = Fichier_Log & Dir_tmp & "DradaVio.log "
-        If Dir(Dir_tmp & "FISImaj.log") <> "" Then Fichier_Log = Fichier_Log & Dir_tmp & "FISImaj.log "
+        If Dir(Dir_tmp & "transcam.log") <> "" Then Fichier_Log = Fichier_Log & """" & Dir_tmp & "transcam.log"" "
+        If Dir(Dir_tmp & "DradaVio.log") <> "" Then Fichier_Log = Fichier_Log & """" & Dir_tmp & "DradaVio.log"" "
+        If Dir(Dir_tmp & "FISImaj.log") <> "" Then Fichier_Log = Fichier_Log & """" & Dir_tmp & "FISImaj.log"" "
 
         'fichiers de paramètres :  fisisv32.ini
         If UCase(fisisv32ini) = "FISISV32.INI" Then
-            If Dir(Dir_Windows & fisisv32ini) <> "" Then Fichier_Log = Fichier_Log & Dir_Windows & fisisv32ini & " "
+            If Dir(Dir_Windows & fisisv32ini) <> "" Then Fichier_Log = Fichier_Log & """" & Dir_Windows & fisisv32ini & """ "
         End If
         'flic32c.ini
-        If Dir(Dir_Windows & "flic32c.ini") <> "" Then Fichier_Log = Fichier_Log & Dir_Windows & "flic32c.ini "
+        If Dir(Dir_Windows & "flic32c.ini") <> "" Then Fichier_Log = Fichier_Log & """" & Dir_Windows & "flic32c.ini"" "
 
         ' DefaultButton2 makes "No" the default, so the mailbox folder is left out unless the user
         ' chooses it.
         If MsgBox("Désirez-vous inclure le répertoire des boites aux lettres TransCAM (" & RepEntrant & ") ?", MsgBoxStyle.Question Or MsgBoxStyle.YesNo Or MsgBoxStyle.DefaultButton2, "TransCAM") = MsgBoxResult.Yes Then
-            Fichier_Log = Fichier_Log & RepEntrant & "*.* "
+            Fichier_Log = Fichier_Log & """" & RepEntrant & "*.*"" "
         End If
 
         'execute CABARC
@@ -216,7 +216,7 @@ Partial Public Class FormDiag
 
         ' Shell returns without waiting for CABARC, so the message below can appear before the
         ' archive has been written.
-        Call Shell(Exe_Compress & " -p -r n " & Fichier_Cab & " " & Fichier_Log, AppWinStyle.NormalFocus)
+        Call Shell("""" & Exe_Compress & """ -p -r n """ & Fichier_Cab & """ " & Fichier_Log, AppWinStyle.NormalFocus)
         MsgBox("Le Dossier de diagnostic est stocké dans le fichier compressé suivant : " & vbCrLf & vbCrLf & _
                     Fichier_Cab & vbCrLf & vbCrLf & vbCrLf & _
                     "Vous pouvez transmettre ce fichier au Support Technique Norvane " & vbCrLf & _
@@ -290,7 +290,7 @@ Partial Public Class FormDiag
         ' Registers the callback that lets the test code show progress in Label1.
         setTexteProgressionMethode(AddressOf Me.miseAJourProgression)
 
-        Rs = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        Rs = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If Not Rs.EOF Then
             ' With protocol 1, the national number loses its last character. For example,
             ' "123456789" becomes "12345678".
