@@ -195,7 +195,7 @@ Module gmanuelle
         Dim ident As DAO.Recordset
         ' Any error jumps to erreur_rez and the sub ends without a message.
         On Error GoTo erreur_rez
-        ident = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
+        ident = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
         If Not ident.EOF Then
             noiden = ident.Fields("noidentfac").Value & ident.Fields("cleidentfac").Value
         Else
@@ -206,6 +206,8 @@ Module gmanuelle
         If Len(noiden) < 9 Then
             noiden = ""
         End If
+        ident.Close()
+        ident = Nothing
 
         chdefaut = My.Application.Info.DirectoryPath & "\"
         ' teste le nom du modèle du document.
@@ -234,7 +236,7 @@ Module gmanuelle
                 nomexe = findexename(chdefaut)
                 If Dir(nomexe) <> "" Then
 
-                    retour = Shell(nomexe & " " & chdefaut, AppWinStyle.MaximizedFocus)
+                    retour = Shell("""" & nomexe & """ """ & chdefaut & """", AppWinStyle.MaximizedFocus)
 
                 End If
 
@@ -242,9 +244,9 @@ Module gmanuelle
                 ' on utilise le fisipad.exe
 
                 If Dir(My.Application.Info.DirectoryPath & "\fisipad.exe") = "" Then
-                    retour = Shell("c:\Transcam\fisipad.exe" & " " & chdefaut, AppWinStyle.MaximizedFocus)
+                    retour = Shell("c:\Transcam\fisipad.exe" & " """ & chdefaut & """", AppWinStyle.MaximizedFocus)
                 Else
-                    retour = Shell(My.Application.Info.DirectoryPath & "\fisipad.exe" & " " & chdefaut, AppWinStyle.MaximizedFocus)
+                    retour = Shell("""" & My.Application.Info.DirectoryPath & "\fisipad.exe"" """ & chdefaut & """", AppWinStyle.MaximizedFocus)
                 End If
 
             End If
@@ -277,7 +279,7 @@ Module gmanuelle
                 nomexe = findexename(nomfichier)
                 If Dir(nomexe) <> "" Then
 
-                    retour = Shell(nomexe & " " & nomfichier, AppWinStyle.MaximizedFocus)
+                    retour = Shell("""" & nomexe & """ """ & nomfichier & """", AppWinStyle.MaximizedFocus)
 
                 End If
 
@@ -285,7 +287,7 @@ Module gmanuelle
                 If Dir(My.Application.Info.DirectoryPath & "\fisipad.exe") = "" Then
                     Dim iprog As New System.Diagnostics.Process
                     iprog.StartInfo.FileName = "c:\Transcam\fisipad.exe" 'chemin complet
-                    iprog.StartInfo.Arguments = nomfichier   'arguments
+                    iprog.StartInfo.Arguments = """" & nomfichier & """"   'arguments
                     iprog.EnableRaisingEvents = False
                     If iprog.Start = False Then
                         MessageBox.Show("Impossible de Lancer FISIpad")
@@ -293,7 +295,7 @@ Module gmanuelle
                 Else
                     Dim iprog As New System.Diagnostics.Process
                     iprog.StartInfo.FileName = My.Application.Info.DirectoryPath & "\fisipad.exe" 'chemin complet
-                    iprog.StartInfo.Arguments = nomfichier   'arguments
+                    iprog.StartInfo.Arguments = """" & nomfichier & """"   'arguments
                     iprog.EnableRaisingEvents = False
                     If iprog.Start = False Then
                         MessageBox.Show("Impossible de Lancer FISIpad")
@@ -338,7 +340,7 @@ erreur_rez:
         Dim nomexe As String
         Dim ident As DAO.Recordset
         On Error GoTo erreur_rez
-        ident = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
+        ident = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
         If Not ident.EOF Then
             noiden = ident.Fields("noidentfac").Value & ident.Fields("cleidentfac").Value
         Else
@@ -371,7 +373,7 @@ erreur_rez:
                 nomexe = findexename(chdefaut)
                 If Dir(nomexe) <> "" Then
 
-                    retour = Shell(nomexe & " " & chdefaut, AppWinStyle.MaximizedFocus)
+                    retour = Shell("""" & nomexe & """ """ & chdefaut & """", AppWinStyle.MaximizedFocus)
 
                 End If
 
@@ -380,11 +382,11 @@ erreur_rez:
 
                 If Dir(My.Application.Info.DirectoryPath & "\fisipad.exe") = "" Then
 
-                    retour = Shell("c:\Transcam\fisipad.exe" & " " & chdefaut, AppWinStyle.MaximizedFocus)
+                    retour = Shell("c:\Transcam\fisipad.exe" & " """ & chdefaut & """", AppWinStyle.MaximizedFocus)
 
                 Else
 
-                    retour = Shell(My.Application.Info.DirectoryPath & "\fisipad.exe" & " " & chdefaut, AppWinStyle.MaximizedFocus)
+                    retour = Shell("""" & My.Application.Info.DirectoryPath & "\fisipad.exe"" """ & chdefaut & """", AppWinStyle.MaximizedFocus)
 
                 End If
 
@@ -428,7 +430,7 @@ erreur_rez:
         Dim tablistfen As String = Space(2000)
         On Error GoTo erreur_rez
 
-        lIdent = bdd.OpenRecordset("Select * from praticien where idps = " & identtableprat & " And noidentfac <> null And cleidentfac <> null", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
+        lIdent = bdd.OpenRecordset("Select * from praticien where idps = " & identtableprat & " And noidentfac is not null And cleidentfac is not null", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
         If Not lIdent.EOF Then
             noiden = lIdent.Fields("noidentfac").Value & lIdent.Fields("cleidentfac").Value
         Else
@@ -437,6 +439,8 @@ erreur_rez:
         If Len(noiden) < 9 Then
             noiden = ""
         End If
+        lIdent.Close()
+        lIdent = Nothing
         chdefaut = My.Application.Info.DirectoryPath & "\"
         ' teste le nom du modèle du document.
         'au lancement, le premier cran est édité pour créer une nouvelle feuille :
@@ -469,6 +473,7 @@ erreur_rez:
 
         ' Fixed file numbers 1 and 2: callers must not hold either open, or FileOpen fails into
         ' erreur_replace.
+        On Error GoTo erreur_replace
         FileOpen(1, namefichier, OpenMode.Input, , , 255)
 
 
@@ -477,7 +482,6 @@ erreur_rez:
 
         Dim z As String
         Dim tmponame As String
-        On Error GoTo erreur_replace
         z = ""
         ' Template is read one character at a time. CR is dropped and LF flushes the pending line
         ' through PrintLine, so every line ends in CRLF in the output.
@@ -875,7 +879,7 @@ erreur_replace:
         situcps(indfsem).Fields(15) = fonctionsCommunes.videsinull(snappass.Fields("zoneik"))
         situcps(indfsem).Fields(16) = fonctionsCommunes.videsinull(snappass.Fields("agrement1"))
         situcps(indfsem).Fields(17) = fonctionsCommunes.videsinull(snappass.Fields("agrement2"))
-        situcps(indfsem).Fields(18) = fonctionsCommunes.videsinull(snappass.Fields("agrement2"))
+        situcps(indfsem).Fields(18) = fonctionsCommunes.videsinull(snappass.Fields("agrement3"))
         situcps(indfsem).Fields(19) = fonctionsCommunes.videsinull(snappass.Fields("habfse"))
         situcps(indfsem).Fields(20) = fonctionsCommunes.videsinull(snappass.Fields("hablot"))
 
@@ -986,7 +990,7 @@ erreur_replace:
                 Else
                     S = S & " " & (donfds.arrondi1(facfse.prest(saisiefse(i).prestfac(m)).montantpaye) - donfds.arrondi1(donfds.arrondi1(facfse.prest(saisiefse(i).prestfac(m)).baseremb) * facfse.prest(saisiefse(i).prestfac(m)).tauxremb / 100)).ToString("0.00")
                 End If
-                S = S & fin_row
+                S = S & sep_cell & fin_row
                 nbcell = 6
                 totzlgn = totzlgn + facfse.prest(saisiefse(i).prestfac(m)).montantpaye
                 totdzlgn = totdzlgn + donfds.arrondi1(facfse.prest(saisiefse(i).prestfac(m)).montantpaye) - donfds.arrondi1((donfds.arrondi1(facfse.prest(saisiefse(i).prestfac(m)).baseremb) * facfse.prest(saisiefse(i).prestfac(m)).tauxremb / 100))
