@@ -502,9 +502,10 @@ fin:
                 nbcol = GetPrivateProfileint(sect, "colnb", 1, TCiniliste)
             End If
             For j = 1 To nbcol
-                'on copie le numéro de la colonne de la liste affichée  dans col
-                col = colaffa.colno(j)
-                If Ch.chnom(col) <> "" Then
+                'on copie le numéro de la définition de la colonne affichée <j> dans col
+                col = champdelacolonne(colaffa, j)
+                If j > 1 Then rs.subitems.Add("")
+                If col >= 0 AndAlso Ch.chnom(col) <> "" Then
                     If j = 1 Then
                         ' This comparison ignores case. The row counter applies only in the first
                         ' column; in any other column this name is looked up as a database field.
@@ -521,21 +522,20 @@ fin:
                                 rs.Text = CStr(zerosinull(rsa.Fields(Ch.chnom(col)))).PadLeft(6, " "c)
                             ElseIf rsa.Fields(Ch.chnom(col)).Type = DAO.DataTypeEnum.dbDate Then
                                 ' C'est une date
-                                rs.Text = CStr(rsa.Fields(Ch.chnom(col)).Value).PadLeft(6, " "c)
+                                rs.Text = videsinull(rsa.Fields(Ch.chnom(col))).PadLeft(6, " "c)
                             Else
                                 rs.Text = videsinull(rsa.Fields(Ch.chnom(col))).PadLeft(6, " "c)
                             End If
                         End If
                     Else
-                        ' Each column with a field name adds one subitem, and subitems(j - 1) is
-                        ' then written. Column j lines up with subitem j - 1 only while every
-                        ' earlier column has added its subitem.
-                        rs.subitems.Add("")
+                        ' Every column after the first adds one subitem, even without a field
+                        ' name, and subitems(j - 1) is then written. Column j therefore lines up
+                        ' with subitem j - 1.
                         If rsa.Fields(Ch.chnom(col)).Type = 0 Then
                             rs.subitems(j - 1).text = CStr(zerosinull(rsa.Fields(Ch.chnom(col)))).PadLeft(6, " "c)
                         ElseIf rsa.Fields(Ch.chnom(col)).Type = DAO.DataTypeEnum.dbDate Then
                             ' C'est une date
-                            rs.subitems(j - 1).text = CStr(rsa.Fields(Ch.chnom(col)).Value).PadLeft(6, " "c)
+                            rs.subitems(j - 1).text = videsinull(rsa.Fields(Ch.chnom(col))).PadLeft(6, " "c)
                         Else
                             rs.subitems(j - 1).text = videsinull(rsa.Fields(Ch.chnom(col))).PadLeft(6, " "c)
                         End If
