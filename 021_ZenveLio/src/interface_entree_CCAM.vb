@@ -368,6 +368,8 @@ Public Module interface_entree_CCAM
             getTexteSaisie = String.Concat(getTexteSaisie, ReconstituerActe(rs))
             rs.MoveNext()
         Loop
+        rs.Close()
+        rs = Nothing
     End Function
 
     ''' <summary>Positionne les actes de la prestation en cours par rapport aux saisies CCAM</summary>
@@ -416,6 +418,8 @@ Public Module interface_entree_CCAM
             ' of saisiefse(ligne) further down are not updated.
             If indexPresta = 0 Then
                 MsgBox(String.Concat("Nombre maximum de prestations atteint (" & 201 & ") pour une feuille de soins ... La saisie est ignorée."))
+                rs.Close()
+                rs = Nothing
                 Exit Sub
             End If
 
@@ -577,6 +581,8 @@ Public Module interface_entree_CCAM
             indexLigneCCAM = indexLigneCCAM + 1
             rs.MoveNext()
         Loop
+        rs.Close()
+        rs = Nothing
 
         ' prestasaisie receives the same "acte1+acte2" text as getTexteSaisie. The remaining
         ' header fields are cleared, and ald and lieuexec are copied from the invoice identity.
@@ -1116,6 +1122,8 @@ Public Module interface_entree_CCAM
         If Not rs.EOF Then
             getNoteNodeArbre = rs.Fields("notes").Value
         End If
+        rs.Close()
+        rs = Nothing
 
 
     End Function
@@ -1143,6 +1151,8 @@ Public Module interface_entree_CCAM
 
             rs.MoveNext()
         Loop
+        rs.Close()
+        rs = Nothing
         Return liste
     End Function
     Public Function rechercheActeCCAM(strRecherche As String, rechercheParMotCle As Boolean, cadreRechercheCCAM As Short) As List(Of String)
@@ -1265,9 +1275,9 @@ Public Module interface_entree_CCAM
             getInfoActeCCAM.note = rs.Fields("notes").Value
             getInfoActeCCAM.parent = rs.Fields("parent").Value
 
-            rs.Close()
-            rs = Nothing
         End If
+        rs.Close()
+        rs = Nothing
     End Function
 
 
@@ -1306,6 +1316,8 @@ Public Module interface_entree_CCAM
 
             rs.MoveNext()
         Loop
+        rs.Close()
+        rs = Nothing
         Return listeActe
 
     End Function
