@@ -89,7 +89,8 @@ Public Module interface_entree_generale_librairie
 
         ' Reads the 32-bit registry view. A missing key or missing Release value gives False. The
         ' threshold 393295 is the first value CheckFor45PlusVersion maps to "4.6".
-        Dim ndpKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry32).OpenSubKey(subkey)
+        Using baseKey As Microsoft.Win32.RegistryKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, Microsoft.Win32.RegistryView.Registry32)
+        Using ndpKey As Microsoft.Win32.RegistryKey = baseKey.OpenSubKey(subkey)
         If ndpKey IsNot Nothing AndAlso ndpKey.GetValue("Release") IsNot Nothing Then
             Dim nrelease As Integer = CType(ndpKey.GetValue("Release"), Integer)
             If nrelease >= 393295 Then
@@ -100,6 +101,8 @@ Public Module interface_entree_generale_librairie
         Else
             Return False
         End If
+        End Using
+        End Using
 
     End Function
 
@@ -160,12 +163,19 @@ Public Module interface_entree_generale_librairie
         qu = "select * from parametres where nom = '" & Replace(nom, "'", "''") & "'"
         rs = db.OpenRecordset(qu, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         ' An unknown name returns ValeurDefaut, but any error returns "" and not ValeurDefaut.
+        Dim resultat As String
         If rs.EOF Then
-            Return ValeurDefaut
+            resultat = ValeurDefaut
         Else
-            Return rs!valeur
+            resultat = rs!valeur
         End If
+        rs.Close()
+        Return resultat
 L0:
+        Resume L1
+L1:
+        On Error Resume Next
+        If Not rs Is Nothing Then rs.Close()
         Return ""
     End Function
 
@@ -185,8 +195,13 @@ L0:
         Else
             recc.Edit() : recc!valeur = Left$(CStr(valeur), 255) : recc.Update()
         End If
+        recc.Close()
         Return True
 L0:
+        Resume L1
+L1:
+        On Error Resume Next
+        If Not recc Is Nothing Then recc.Close()
         Return False
     End Function
 
@@ -694,12 +709,14 @@ L0:
     Public Sub erreur(ByRef p As String)
 
         ' Logs and then displays Err.Number with its text. An empty p uses the prefix "ERREUR".
+        Dim numeroErreur As String = CStr(Err.Number)
+        Dim texteErreur As String = ErrorToString()
         If Len(p) > 0 Then
-            Log(p + " : " + CStr(Err.Number) + " (" + ErrorToString() + ")")
-            MsgBox(p + " : " + CStr(Err.Number) + " (" + ErrorToString() + ")", MsgBoxStyle.Critical, "TransCAM")
+            Log(p + " : " + numeroErreur + " (" + texteErreur + ")")
+            MsgBox(p + " : " + numeroErreur + " (" + texteErreur + ")", MsgBoxStyle.Critical, "TransCAM")
         Else
-            Log("ERREUR : " + CStr(Err.Number) + " (" + ErrorToString() + ")")
-            MsgBox("ERREUR : " + CStr(Err.Number) + " (" + ErrorToString() + ")", MsgBoxStyle.Critical, "TransCAM")
+            Log("ERREUR : " + numeroErreur + " (" + texteErreur + ")")
+            MsgBox("ERREUR : " + numeroErreur + " (" + texteErreur + ")", MsgBoxStyle.Critical, "TransCAM")
         End If
     End Sub
 
