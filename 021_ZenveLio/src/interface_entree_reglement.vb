@@ -595,6 +595,8 @@ Public Module interface_entree_reglement
 
         If (rs.BOF And rs.EOF) Then
             ' aucune donnee a regler donc rien a faire on quitte
+            rs.Close()
+            rs = Nothing
             Return Nothing
         Else
 
@@ -645,7 +647,7 @@ Public Module interface_entree_reglement
 
         fse = New GroupeSV
 
-        rs.MoveFirst()
+        If Not (rs.BOF And rs.EOF) Then rs.MoveFirst()
 
         Do While Not rs.EOF
 
