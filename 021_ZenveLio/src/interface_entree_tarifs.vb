@@ -51,9 +51,11 @@ Public Module interface_entree_tarifs
                     rs_select.Fields("frequence").Value = 0
                     rs_select.Update(1)
                 End If
+                rs_select.Close()
                 Return True
             End If
         End If
+        rs_select.Close()
         Return False
     End Function
 
@@ -382,10 +384,12 @@ Public Module interface_entree_tarifs
         rstTarifs = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If rstTarifs.EOF = True And rstTarifs.BOF = True Then
             'déjà supprimé
+            rstTarifs.Close()
             Return False
         Else
             ' Only the first matching row is deleted. Returns False when nothing matched.
             rstTarifs.Delete()
+            rstTarifs.Close()
             Return True
         End If
     End Function
@@ -402,6 +406,7 @@ Public Module interface_entree_tarifs
         sqlstr = "select * from specialites order by code"
         rstSpecialities = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         If rstSpecialities.EOF = True And rstSpecialities.BOF = True Then
+            rstSpecialities.Close()
             Return listeSpecialites
         Else
             rstSpecialities.MoveFirst()
@@ -412,6 +417,7 @@ Public Module interface_entree_tarifs
                 listeSpecialites.Add(uneSpecialite)
                 rstSpecialities.MoveNext()
             Loop
+            rstSpecialities.Close()
             Return listeSpecialites
         End If
     End Function
@@ -426,6 +432,7 @@ Public Module interface_entree_tarifs
         If rsActes.BOF = True And rsActes.EOF = True Then
             ' Returns Nothing rather than an empty list when the day has no acts. CDate raises if
             ' dateFse is not a date.
+            rsActes.Close()
             Return Nothing
         Else
             Dim listeActes As List(Of tInfosActe)
@@ -450,6 +457,7 @@ Public Module interface_entree_tarifs
                 listeActes.Add(unActe)
                 rsActes.MoveNext()
             Loop
+            rsActes.Close()
             Return listeActes
         End If
     End Function
@@ -511,6 +519,7 @@ Public Module interface_entree_tarifs
                 rs_select.MoveNext()
             Loop
         End If
+        rs_select.Close()
         Return listeActes
     End Function
 
@@ -631,8 +640,8 @@ Public Module interface_entree_tarifs
         lg = GetPrivateProfileString("general", "actesNGAPModifies", "", nouvActesModifies, 512, tcecini)
         actesModifies = Trim(Microsoft.VisualBasic.Left(nouvActesModifies, lg))
         If actesModifies.Length > 0 Then
-            ' An act already found in the middle or at the end of the list is not appended again.
-            If actesModifies.Contains("," & acte & ",") = True Then
+            ' An act already found at the start, in the middle or at the end of the list is not appended again.
+            If actesModifies.Contains("," & acte & ",") = True Or Microsoft.VisualBasic.Left(actesModifies, acte.Length + 1) = acte & "," Then
                 Return
             Else
                 If actesModifies.Length > acte.Length + 1 Then
