@@ -213,7 +213,7 @@ Partial Module majbaseref
                         Case "<DELETE>"
                             ' All four columns are matched, so only this distinct combination is
                             ' removed.
-                            sSQL = "delete from saisie_actesE where ACTE_SAISI = '" & Replace(rsts.Fields("acte_saisi").Value & "", "'", "''") & "' and ACTE = '" & Replace(rsts.Fields("acte").Value & "", "'", "''") & "' and ACTE_EQUIV = '" & Replace(rsts.Fields("acte_equiv").Value & "", "'", "''") & "' and COEF_AUTORISE = " & IIf(rsts.Fields("coef_autorise").Value, "True", "False")
+                            sSQL = "delete from saisie_actesE where ACTE_SAISI = '" & Replace(rsts.Fields("acte_saisi").Value & "", "'", "''") & "' and " & IIf(videsinull(rsts.Fields("acte")) = "", "(ACTE = '' or ACTE is NULL)", "ACTE = '" & Replace(rsts.Fields("acte").Value & "", "'", "''") & "'") & " and " & IIf(videsinull(rsts.Fields("acte_equiv")) = "", "(ACTE_EQUIV = '' or ACTE_EQUIV is NULL)", "ACTE_EQUIV = '" & Replace(rsts.Fields("acte_equiv").Value & "", "'", "''") & "'") & " and COEF_AUTORISE = " & IIf(rsts.Fields("coef_autorise").Value, "True", "False")
                             bd.Execute(sSQL)
                             ' This counts distinct combinations handled, not table rows affected.
                             compte = compte + 1
@@ -261,7 +261,7 @@ L1:
             ' Checks the table in order and stops at the first entry whose old code is empty or
             ' after index 100. The first match counts as one correction and triggers a rewrite
             ' using the whole table.
-            If acte = aCorrigerV2BIS(0, itemligne) Or InStr(acte, "+" & aCorrigerV2BIS(0, itemligne)) > 0 Or InStr(acte, aCorrigerV2BIS(0, itemligne)) & "+" > 0 Then
+            If acte = aCorrigerV2BIS(0, itemligne) Or InStr(acte, "+" & aCorrigerV2BIS(0, itemligne)) > 0 Or InStr(acte, aCorrigerV2BIS(0, itemligne) & "+") > 0 Then
                 nbCorrectionsV2BIS = nbCorrectionsV2BIS + 1 : ReDim Preserve CorrectionsV2BIS(nbCorrectionsV2BIS)
                 nouvActe = Trim(acte)
                 ' Every entry is applied in turn, case-insensitively. For example, "MTD+LC" loses
