@@ -56,4 +56,38 @@ Public Class ReferenceTests
         StringAssert.StartsWith(rs.Fields("idPoste").Value, serie)
         base.Close()
     End Sub
+
+    ' Un organisme de la référence sans numéro de caisse est repris comme les autres : la table de
+    ' travail, vidée au départ, reçoit toutes les lignes.
+    <Test>
+    Public Sub RepriseUnOrganismeSansCaisse()
+        Dim ref As DAO.Database = Creer("sesam32rf.mdb")
+        ref.Execute("INSERT INTO orgadest (regime, centre, libelle) VALUES (1, '0000', 'SANS CAISSE')")
+        ref.Execute("INSERT INTO orgadest (regime, caisse, centre, libelle) VALUES (1, 751, '0000', 'CPAM PARIS')")
+        ref.Close()
+        Creer("sesam32.mdb").Close()
+
+        Using New Boites()
+            majref_bd(Path.Combine(dossier, "sesam32rf.mdb"), Path.Combine(dossier, "sesam32.mdb"))
+        End Using
+
+        Dim base As DAO.Database = DAODBEngine_definst.OpenDatabase(Path.Combine(dossier, "sesam32.mdb"))
+        Assert.AreEqual(2, CInt(base.OpenRecordset("select count(*) from orgadest").Fields(0).Value))
+        base.Close()
+    End Sub
+
+    ' Une convention déjà enregistrée est retrouvée : un second passage ne l'ajoute pas de nouveau
+    ' et met à jour son type de contrat.
+    <Test>
+    Public Sub RetrouveUneConventionEnregistree()
+        Dim base As DAO.Database = Creer("sesam32.mdb")
+        base.Execute("CREATE TABLE mutuelles4 (numcontrat TEXT(10), typecontrat SHORT, typepresta TEXT(1), presta TEXT(3), stmalpres SHORT, malpres DOUBLE, stnrpres SHORT, nrres DOUBLE)")
+        majmutuelle(base, "mutuelles4", "88888888", "D", "    ", 89)
+        majmutuelle(base, "mutuelles4", "88888888", "D", "    ", 90)
+        Dim rs As DAO.Recordset = base.OpenRecordset("select typecontrat from mutuelles4")
+        Assert.AreEqual(90, rs.Fields("typecontrat").Value)
+        rs.MoveNext()
+        Assert.IsTrue(rs.EOF)
+        base.Close()
+    End Sub
 End Class
