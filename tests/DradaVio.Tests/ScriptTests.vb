@@ -87,4 +87,12 @@ Public Class ScriptTests
         Assert.IsFalse(File.Exists(Path.Combine(dest, "obsolete.txt")))
         StringAssert.Contains("Fichier C:\dest\vieux.txt non modifié", Lire("DradaVio.log"))
     End Sub
+
+    ' Une partie de version à cinq chiffres compte comme un nombre (1.10000 est plus récente que
+    ' 1.9999), et une version courte est complétée par des zéros.
+    <Test>
+    Public Sub CompareLesVersions()
+        Assert.AreEqual(">", ComparerVersions(StringToVersion("1.10000.0.0"), StringToVersion("1.9999.0.0")))
+        Assert.AreEqual("2.1.0.0", VersionToString(StringToVersion("2.1")))
+    End Sub
 End Class
