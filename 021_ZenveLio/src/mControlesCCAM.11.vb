@@ -173,6 +173,7 @@ Module MDetail
         If option_tnbio.EOF And option_tnbio.BOF Then
             controleexistetnb = False
         End If
+        option_tnbio.Close()
     End Function
 
     '________________________________________________________________________________________
@@ -223,6 +224,7 @@ Module MDetail
                 Next iter2
             End If
 suite1:
+            l_rectnb.Close()
         Next iter1
     End Function
     Public Structure tableaupresta
