@@ -90,7 +90,7 @@ Module RSS
                 nofacprec = rs1.Fields("ENV_BAL").Value
                 notestprec = rs1.Fields("ENV_FICHIER").Value
                 'si c'est une facture fse on ne doit la distribuer qu'aux backbone de la region
-                If rs1.Fields("ENV_TYPE_FACTURE").Value = 1 Or IsDBNull(rs1.Fields("ENV_TYPE_FACTURE").Value) Then
+                If IsDBNull(rs1.Fields("ENV_TYPE_FACTURE").Value) OrElse rs1.Fields("ENV_TYPE_FACTURE").Value = 1 Then
                     nodest = TransRecupAdressDest(Mid(rs1.Fields("ENV_REGROUP_FIC").Value, 17, 2), Mid(rs1.Fields("ENV_REGROUP_FIC").Value, 21, 3))
                     nomdossref = "FSE"
                     nosuj = "B2"
