@@ -133,6 +133,15 @@ Public Class CartesTests
         Assert.IsTrue(CBool(Valeur("select SDES_FSE_SIGNEE from stockage_DES where SDES_CODE = 7")))
     End Sub
 
+    ' La même feuille signée une seconde fois : le bloc signé de la première signature est
+    ' supprimé, la signature réussit et un seul bloc signé reste.
+    <Test>
+    Public Sub UneFseSigneeDeuxFois()
+        UneFseSignee(10)
+        Assert.AreEqual(0, Stockage.SignerFSEStockee(db, "stockage", 10), Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
+        Assert.AreEqual(1, CInt(Valeur("select count(*) from stockage_FSE where SFSE_CODE_STOCK = 10 and SFSE_SIGNEE = true")))
+    End Sub
+
     ' Care sheet no, signed as above.
     Private Sub UneFseSignee(no As Integer)
         codepin = "1234"
