@@ -47,4 +47,26 @@ Public Class ReglementTests
         Assert.AreEqual(26.5, CDbl(Valeur("select montantpaye from paiements where nofse=42")), 0.001)
         Assert.AreEqual("1", CStr(Valeur("select modereglement from paiements where nofse=42")))
     End Sub
+
+    ' L'export vers Ag2035 des retours de paiement d'un RSP (interface_entree_reglement.ev79exportrsp) :
+    ' une ligne payée sans date comptable est écrite à sa date de soins, puis la ligne de règlement.
+    <Test>
+    Public Sub ExportRspSansDateComptable()
+        Dim ini As String = structures_publiques_generales.tcecini
+        structures_publiques_generales.tcecini = Path.Combine(dossier, "tcsoin.ini")
+        Try
+            declare32.WritePrivateProfileString("general", "lienag2035", "1", structures_publiques_generales.tcecini)
+            mag2035.varag2035n = Path.Combine(dossier, "ag2035.txt")
+            db.Execute("CREATE TABLE retourpaiements (ident LONG, identRSP LONG, fsecreation LONG, nompatient TEXT(50), prenompatient TEXT(50), payeur TEXT(50), regimeemetteur TEXT(2), caisseemetteur TEXT(3), libellevir1 TEXT(255), libellevir2 TEXT(255), detlibelle TEXT(80), datecomptable DATETIME, datedessoins DATETIME, montantact DOUBLE, montantsup DOUBLE, mtcomp DOUBLE, mtalsace DOUBLE)")
+            db.Execute("INSERT INTO retourpaiements (ident, identRSP, fsecreation, nompatient, prenompatient, payeur, datedessoins, montantact) VALUES (1, 3, 42, 'DUPONT', 'JEANNE', 'CPAM', #03/15/2024#, 23)")
+            Dim retmsg As String = "", nb As Integer
+            Assert.IsTrue(interface_entree_reglement.ev79exportrsp(3, True, True, retmsg, nb), retmsg)
+            Assert.AreEqual(2, nb)
+            Dim lignes As String() = File.ReadAllLines(mag2035.varag2035n)
+            StringAssert.StartsWith("15/03/2024,", lignes(0))
+            StringAssert.StartsWith("15/03/2024,", lignes(1))
+        Finally
+            structures_publiques_generales.tcecini = ini
+        End Try
+    End Sub
 End Class
