@@ -263,8 +263,8 @@ Public Module IMTservice
 
                 My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/TLSI/FisiIMT.log", str_DEB, True)
 
-                ' On a fault, status and callback are only set when directCall is True; otherwise
-                ' the sub ends after logging.
+                ' On a fault, the errors file is only written when directCall is True; status and
+                ' callback are set either way.
                 If directCall Then
                     Dim f = New System.Text.UTF8Encoding(True)
                     ' Overwrites IMTResponse.xml, so a later read of that file sees this errors
@@ -275,23 +275,22 @@ Public Module IMTservice
                     PrintLine(98, "<errors>")
 
                     PrintLine(98, "     <error>")
-                    PrintLine(98, "         <code>" & code & "</code>")
-                    PrintLine(98, "         <message>" & msg & "</message>")
+                    PrintLine(98, "         <code>" & System.Security.SecurityElement.Escape(code) & "</code>")
+                    PrintLine(98, "         <message>" & System.Security.SecurityElement.Escape(msg) & "</message>")
                     PrintLine(98, "     </error>")
                     PrintLine(98, "</errors>")
                     FileClose(98)
-
-                    medecinIMT.message = msg
-                    gereErreur(methode)
-
-
-
-                Else
                 End If
+                medecinIMT.message = msg
+                gereErreur(methode)
 
                 Exit Sub
+            Finally
+                lectureIMT.Abort()
             End Try
         Catch ct As ServiceModel.CommunicationObjectAbortedException
+            My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/TLSI/FisiIMT.log", Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") + ";REQUETE;ERR;" + ct.Message & vbNewLine, True)
+            gereErreur(methode)
         Catch cs As ServiceModel.CommunicationException
             Dim messageP As String = cs.Message
             ' The ping separates a local network outage from a service-side error; only a
@@ -326,7 +325,7 @@ Public Module IMTservice
             Else
 
             End If
-            ' Unlike the fault branch, status and callback are set whether or not directCall is
+            ' As on the fault branch, status and callback are set whether or not directCall is
             ' True.
             medecinIMT.message = messageP
             gereErreur(methode)
