@@ -40,4 +40,12 @@ Public Class TarifsTests
         Assert.AreEqual(-1.0, interface_entree_tarifs.getTarifReference("XYZ", "15/03/2024"), 0.001)
         Assert.AreEqual(-1.0, interface_entree_tarifs.getTarifReference("VG", "15/03/2024"), 0.001)
     End Sub
+
+    ' Un acte A sans tarif à la date de base : l'erreur de la recherche (-14) revient, pas une base
+    ' de 0 donnée pour bonne.
+    <Test>
+    Public Sub UnActeASansTarifRendLErreurDuTarif()
+        Dim base As Object = Nothing
+        Assert.AreEqual(-14, Mbaseremb.traitB14(New Date(2024, 3, 15), 1, 1, "A", 30, 0.0, 20.0, 0.0, base))
+    End Sub
 End Class
