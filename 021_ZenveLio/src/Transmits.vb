@@ -111,7 +111,7 @@ Partial Public Module Transmit
         Dim rs As DAO.Recordset
         ' When no row matches, an error is shown and "" is returned, so callers must expect an
         ' empty ident.
-        rs = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac <> null and cleidentfac <> null", , dbOptions)
+        rs = bdd.OpenRecordset("select * from praticien where idps = " & identtableprat & " and noidentfac is not null and cleidentfac is not null", , dbOptions)
         If rs.EOF Then
             erreur("Erreur grave : Impossible de récupérer l'identification de facturation du praticien en cours")
             TransRecupererIdentFacturation = ""
