@@ -49,7 +49,7 @@ Module mCommunication
       ' The current practitioner's row among those with a billing number (a practitioner without
       ' one, such as the template's, comes before him in the full list). MoveFirst raises an
       ' error if no row comes back.
-      Dim l_rs As DAO.Recordset = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null")
+      Dim l_rs As DAO.Recordset = bdd.OpenRecordset("select * from praticien where noidentfac is not null and cleidentfac is not null")
       l_rs.MoveFirst()
       Do While l_rs.Fields("IdPS").Value <> structures_publiques_cps.identtableprat
         l_rs.MoveNext()
@@ -171,7 +171,7 @@ Module mCommunication
     Dim lg As Integer
     l_idPraticien = ""
     Dim l_listePraticiens As List(Of infoPraticien) = teleservices_librairie.getListePraticiens()
-    Dim l_rs As DAO.Recordset = bdd.OpenRecordset("select * from praticien where noidentfac <> null and cleidentfac <> null")
+    Dim l_rs As DAO.Recordset = bdd.OpenRecordset("select * from praticien where noidentfac is not null and cleidentfac is not null")
     l_rs.MoveFirst()
     Do While l_rs.Fields("IdPS").Value <> structures_publiques_cps.identtableprat
       l_rs.MoveNext()
