@@ -255,4 +255,22 @@ Public Class CartesTests
         StringAssert.Contains("absente du lecteur", Teleservices.Fisisv32.SSV_LibelleDerniereErreur)
         Assert.IsFalse(CBool(cpspresente))
     End Sub
+
+    ' Envoi automatique (Transmit.TransmissionAuto) : l'heure enregistrée par l'écran des paramètres
+    ' Internet (hh:mm) est passée et le jour est coché, la transmission est lancée.
+    <Test>
+    Public Sub LEnvoiAutomatiquePartALHeureEnregistree()
+        tcecini = Path.Combine(dossier, "tcsoin.ini")
+        Try
+            For Each cle As String In {"envoiauto", "envoidimanche", "envoilundi", "envoimardi", "envoimercredi", "envoijeudi", "envoivendredi", "envoisamedi"}
+                Teleservices.declare32.WritePrivateProfileString("ParamEnv", cle, "1", tcecini)
+            Next
+            Teleservices.declare32.WritePrivateProfileString("ParamEnv", "heureenvoi", "00:00", tcecini)
+            Transmit.TransmissionAuto()
+        Finally
+            tcecini = "tcsoin.ini"
+        End Try
+        CollectionAssert.Contains(hote.Appels, "affiche_envoi_auto")
+    End Sub
+
 End Class
