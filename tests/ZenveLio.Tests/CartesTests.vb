@@ -273,4 +273,12 @@ Public Class CartesTests
         CollectionAssert.Contains(hote.Appels, "affiche_envoi_auto")
     End Sub
 
+    ' Erreur de traitement d'un lot (Transmit.TransGenererErreurTraitement) : la ligne porte le
+    ' numéro de lot transmis (ENV_ARL_NO_LOT) du lot.
+    <Test>
+    Public Sub LErreurPorteLeNumeroDeLotTransmis()
+        executerRequete(db, "insert into ENVOI_LOT (ENV_CODE, ENV_ARL_NO_LOT) values (3, 17)")
+        Transmit.TransGenererErreurTraitement(0, 3, "Lot refusé", "Remarque", DBNull.Value, DBNull.Value, DBNull.Value)
+        Assert.AreEqual("17", Valeur("select ERSP_NO_LOT_TRANS from ERREURS_RSP where ERSP_NO_LOT = 3"))
+    End Sub
 End Class
