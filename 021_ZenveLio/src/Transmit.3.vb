@@ -182,7 +182,7 @@ Public Sub recupererStatistiquesLots(ByVal codeRegroupement As String, ByVal fic
     Dim dDateEnCours As String
 
     ' Jet date literals between # are read month first, hence MM/dd/yyyy.
-    dDateEnCours = Today.ToString("MM/dd/yyyy")
+    dDateEnCours = Today.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture)
     lYEnACombien = 0
     lCestGrosComment = 0
 
