@@ -27,7 +27,7 @@ Namespace ZenveLio
             'Erreur sur fichier OUT BAL ou sur commit en base
             Try
                 ' Date literals between # in DAO SQL are read month first, hence MM/dd/yyyy.
-                dateEnvoi = Today.ToString("MM/dd/yyyy")
+                dateEnvoi = Today.ToString("MM/dd/yyyy", System.Globalization.CultureInfo.InvariantCulture)
                 Dim info_bloc As Structures_publiques_services.SSVBloc                ' sert a récupérer dans le champ Bloc les informations nécessaires des fiches FSE
                 'sélection des enregistrements
                 Dim szSQL As String = " SELECT DISTINCTROW ENVOI_LOT.* From ENVOI_LOT " & "Where (ENVOI_LOT.ENV_ETAT = 1 AND " & "(ENVOI_LOT.ENV_DATE_LOT IS NULL OR ENVOI_LOT.ENV_DATE_LOT <= #" & dateEnvoi & "#)) " & "ORDER BY ENVOI_LOT.ENV_REGROUP_FIC, ENVOI_LOT.ENV_CODE;"
