@@ -463,7 +463,7 @@ Partial Module ssv_ecrans
         ' When the act is absent from the reference for the sheet date, the HR lookups supply the
         ' grouping and one amount used for paid amount, base and unit price, and donneeforcee
         ' marks those fields as forced.
-        If ZenveLio.CCAMmod.CCAM_ActeExiste(facfse.ident.datfse, DecSP1(indexPrestation - 1).acte) = False Then
+        If ZenveLio.CCAMmod.CCAM_ActeExiste(facfse.ident.datfse, DecSP1(indexPrestation - 1).acte) = False AndAlso ZenveLio.CCAMmod.CCAM_ActeExisteHorsReferentiel(DecSP1(indexPrestation - 1).acte) Then
             facfse.prest(indexPrestation).regroupementCCAM = ZenveLio.CCAMmod.CCAM_RecupCodeRegroupementHR(DecSP1(indexPrestation - 1).acte)
             montant = ZenveLio.CCAMmod.CCAM_RecupMontantHR(DecSP1(indexPrestation - 1).acte)
 
