@@ -31,4 +31,15 @@ Public Class FeuilleTests
         Interface_entree_librairie.recalculMontantsFse(False, False, False)
         Assert.AreEqual(30.0, Strfse.facfse.ident.mtdu, 0.001)
     End Sub
+
+    ' Le tableau des actes du reçu d'honoraires : chaque ligne a autant de cellules que l'en-tête
+    ' de sept colonnes, le montant payé en dernière compris.
+    <Test>
+    Public Sub LesLignesDuRecuOntSeptCellules()
+        NouvelleFeuille()
+        UnActe("G", "15/03/2024", 30, 25, 70)
+        Dim lignes As String = "", nbcell As Short
+        gmanuelle.editionactesfacture(lignes, nbcell)
+        Assert.AreEqual(7, (lignes.Length - lignes.Replace("\cell", "").Length) \ 5, lignes)
+    End Sub
 End Class
