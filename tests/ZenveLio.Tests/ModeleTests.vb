@@ -69,4 +69,15 @@ Public Class ModeleTests
         Assert.AreEqual(12.46, acte.tarifSecteur1, 0.001)
         Assert.AreEqual("Prélèvement cervicovaginal", acte.libelle)
     End Sub
+
+    ' La carte du praticien prise de la base, sans lecteur : sa situation porte ses trois agréments,
+    ' chacun à sa place.
+    <Test>
+    Public Sub LaSituationPorteLesTroisAgrements()
+        db.Execute("UPDATE praticien SET agrement2 = '1', agrement3 = '2' WHERE IdPS = 1")
+        Vitale_declaration.snappass = db.OpenRecordset("select * from praticien where IdPS = 1", DAO.RecordsetTypeEnum.dbOpenSnapshot)
+        gmanuelle.charger_cps_manuelle(1)
+        Assert.AreEqual("1", structures_publiques_cps.situcps(1).Fields(17))
+        Assert.AreEqual("2", structures_publiques_cps.situcps(1).Fields(18))
+    End Sub
 End Class
