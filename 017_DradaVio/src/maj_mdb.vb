@@ -642,8 +642,15 @@ Resume_traitement:
                 For i As Integer = 0 To (mydbold.TableDefs(vtable1).Fields.Count - 1)
                     mydyna2.Fields(mydbold.TableDefs(vtable1).Fields(i).Name).Value = mydyna1.Fields(mydbold.TableDefs(vtable1).Fields(i).Name).Value
                 Next i
-                mydyna2.Update(UpdateTypeEnum.dbUpdateRegular, False)
-                DAODBEngine_definst.CommitTrans() ' validation transaction locale
+                Try
+                    mydyna2.Update(UpdateTypeEnum.dbUpdateRegular, False)
+                    DAODBEngine_definst.CommitTrans() ' validation transaction locale
+                Catch
+                    DAODBEngine_definst.Rollback()
+                    mydyna2.Close()
+                    mydyna1.Close()
+                    Throw
+                End Try
                 mydyna1.MoveNext()
             Loop
             mydyna2.Close()
@@ -673,8 +680,15 @@ Resume_traitement:
                 For i = 0 To (mydb1.TableDefs(vtable1).Fields.Count - 1)
                     mydyna2.Fields(mydb1.TableDefs(vtable1).Fields(i).Name).Value = mydyna1.Fields(mydb1.TableDefs(vtable1).Fields(i).Name).Value
                 Next i
-                mydyna2.Update(UpdateTypeEnum.dbUpdateRegular, False)
-                DAODBEngine_definst.CommitTrans() ' validation transaction locale
+                Try
+                    mydyna2.Update(UpdateTypeEnum.dbUpdateRegular, False)
+                    DAODBEngine_definst.CommitTrans() ' validation transaction locale
+                Catch
+                    DAODBEngine_definst.Rollback()
+                    mydb2.Close()
+                    mydb1.Close()
+                    Throw
+                End Try
                 System.Windows.Forms.Application.DoEvents()
                 mydyna1.MoveNext()
             Loop
