@@ -31,4 +31,22 @@ Public Class FrmmajTests
         End Using
         Assert.AreEqual(-1, vtypeinstall)
     End Sub
+
+    ' Un mono-poste enregistré ("A") puis le choix confirmé d'un poste réseau : aucune lettre de la
+    ' liste ne correspond, la liste revient sur "B" (la lecture après la dernière lettre s'arrêtait
+    ' hors des limites).
+    <Test>
+    Public Sub ChoisitUnPosteReseauApresUnMonoPoste()
+        Dim f As Frmmaj = Ouvrir("A")
+        Try
+            Using New Boites("Yes")
+                f.Command3.PerformClick()
+            End Using
+            Assert.AreEqual(0, vtypeinstall)
+            Assert.AreEqual("B", f.Combo1.Text)
+        Finally
+            ' La fenêtre reste ouverte sur le panneau du poste réseau : fermée sans passer par End.
+            f.Dispose()
+        End Try
+    End Sub
 End Class
