@@ -96,6 +96,28 @@ Public Class IxraNixTests
         Assert.AreEqual(100, Lire("ixranixc.mdb", "select count(*) from actes"))
     End Sub
 
+    ' Installé ailleurs que dans C:\ixranix, le chemin par défaut d'un type d'objet reçoit une fois
+    ' le dossier d'installation (il était coupé puis préfixé une seconde fois) ; un chemin vide reste
+    ' vide (l'installation s'arrêtait sur une longueur négative).
+    <Test>
+    Public Sub InstalleLesCheminsDesObjets()
+        Dim support As String = Path.Combine(c, "support")
+        If Directory.Exists(support) Then Directory.Delete(support, True)
+        For Each f As String In Directory.GetFiles(media, "*", SearchOption.AllDirectories)
+            Directory.CreateDirectory(Path.GetDirectoryName(support & f.Substring(media.Length)))
+            File.Copy(f, support & f.Substring(media.Length))
+        Next
+        Dim db As DAO.Database = DAODBEngine_definst.OpenDatabase(Path.Combine(support, "bd", "ixranix.mdb"))
+        db.Execute("insert into typeobjet (identtypeobjet, typeobjet, pathdefaut, poste) values (1, 'courrier', 'c:\ixranix\courrier\', 'A')")
+        db.Execute("insert into typeobjet (identtypeobjet, typeobjet, pathdefaut, poste) values (2, 'vaccin', '', 'A')")
+        db.Close()
+        File.Delete(Path.Combine(c, "Windows", "fisetup2.ini"))
+        pOrigineDir = support
+        Lancer("IxraNix", "OK")
+        Assert.AreEqual("C:\" & dest & "\courrier\", Lire("ixranix.mdb", "select pathdefaut from typeobjet where identtypeobjet = 1"))
+        Assert.AreEqual("", Lire("ixranix.mdb", "select pathdefaut from typeobjet where identtypeobjet = 2"))
+    End Sub
+
     ' Sub Main first reconnects the remembered network drives: with one mapped, DradaVio read its
     ' entries from the wrong address and ended (SIGSEGV) before installing.
     <Test>
