@@ -101,6 +101,14 @@ Public Class CartesTests
         Assert.Contains("[BAL] Identification de facturation : 99100001", Interface_entree_librairie.getInfos())
     End Sub
 
+    ' Un praticien absent de la base n'a pas d'index (-1) : ses options ne vont pas au dernier praticien de la table.
+    <Test>
+    Public Sub UnPraticienAbsentNAPasDIndex()
+        Dim info As New infoPraticien()
+        info.nomPs = "ABSENT"
+        Assert.AreEqual(-1, Interface_entree_cps.getIndexPraticien(info))
+    End Sub
+
     ' The Vitale card read for the FSE (interface_entree_vitale.lectureCarteVitale, the CPS read):
     ' the insured and his two beneficiaries, the card present, the child's mutual insurer.
     <Test>
