@@ -15,6 +15,7 @@ Public Class ReglementTests
         db.Execute("CREATE TABLE actes (nofse LONG, DateFSE DATETIME, IdPS LONG, idpatient LONG, prixacte DOUBLE, monnaie TEXT(1), coefficient DOUBLE, quantite DOUBLE, diviseur DOUBLE, Prestation TEXT(10) COLLATE NOCASE, patient TEXT(50) COLLATE NOCASE)")
         db.Execute("CREATE TABLE paiements (identpaiement LONG, nofse LONG, montantpaye DOUBLE, montantdu DOUBLE, montanttotal DOUBLE, novisite LONG, patient TEXT(50) COLLATE NOCASE, payeur TEXT(50) COLLATE NOCASE, hp TEXT(1), identps LONG, identpatient LONG, devise TEXT(1), datefds TEXT(10), datepaiement TEXT(10), datevisite TEXT(10), remisenbanque TEXT(10), banquepayeur TEXT(20), modereglement TEXT(2), typetierspayant TEXT(10))")
         db.Execute("INSERT INTO paiements (identpaiement, nofse, montantpaye, patient) VALUES (7, 41, 23, 'MARTIN PAUL')")
+        db.Execute("CREATE TABLE stockage_FSE (SFSE_CODE COUNTER PRIMARY KEY, SFSE_CODE_STOCK LONG, SFSE_SIGNEE BIT, SFSE_SSVBLOC MEMO)")
     End Sub
 
     <Test>
@@ -68,5 +69,11 @@ Public Class ReglementTests
         Finally
             structures_publiques_generales.tcecini = ini
         End Try
+    End Sub
+
+    ' Une feuille sans groupe non signé stocké (la liste des lots en affiche le montant) : 0, sans erreur.
+    <Test>
+    Public Sub MontantDUneFeuilleSansGroupeStocke()
+        Assert.AreEqual(0.0, interface_entree_reglement.getMontantTotalFacture(42), 0.001)
     End Sub
 End Class
