@@ -48,4 +48,18 @@ Public Class TarifsTests
         Dim base As Object = Nothing
         Assert.AreEqual(-14, Mbaseremb.traitB14(New Date(2024, 3, 15), 1, 1, "A", 30, 0.0, 20.0, 0.0, base))
     End Sub
+
+    ' Un acte NGAP modifié déjà en tête de la liste (tcsoin.ini actesNGAPModifies) n'y est pas ajouté une seconde fois.
+    <Test>
+    Public Sub UnActeModifieEnTeteNEstPasAjouteDeNouveau()
+        structures_publiques_generales.tcecini = Path.Combine(dossier, "tcsoin.ini")
+        Try
+            interface_entree_tarifs.majActesModifies("C")
+            interface_entree_tarifs.majActesModifies("V")
+            interface_entree_tarifs.majActesModifies("C")
+            Assert.Contains("actesNGAPModifies=C,V", File.ReadAllLines(structures_publiques_generales.tcecini))
+        Finally
+            structures_publiques_generales.tcecini = "tcsoin.ini"
+        End Try
+    End Sub
 End Class
