@@ -194,9 +194,11 @@ Module TransCAM
         nom = Trim(UCase(nom))
         rs = db.OpenRecordset("select * from parametres where nom = '" & Replace(nom, "'", "''") & "'")
         If rs.EOF Then
+            rs.Close()
             Return ""
         End If
         v = CStr(rs.Fields("valeur").Value)
+        rs.Close()
         Return v
 err:
         Return ""
@@ -220,6 +222,7 @@ err:
             rs.Fields("valeur").Value = Left(valeur, 255)
             rs.Update(1, False)
         End If
+        rs.Close()
         Return True
 err:
         Return False
