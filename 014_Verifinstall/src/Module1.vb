@@ -27,7 +27,8 @@ Module Module1
         Dim maligne1 As String
         framework45 = "SOFTWARE\Microsoft\NET Framework Setup\NDP\v4\Full\"
         ' This reads the 32-bit registry view. OpenSubKey returns Nothing when the key is absent.
-        Dim regKey As RegistryKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, RegistryView.Registry32).OpenSubKey(framework45)
+        Using baseKey As RegistryKey = Microsoft.Win32.RegistryKey.OpenBaseKey(Microsoft.Win32.RegistryHive.LocalMachine, RegistryView.Registry32)
+        Using regKey As RegistryKey = baseKey.OpenSubKey(framework45)
         If Not (regKey Is Nothing) AndAlso Not (regKey.GetValue("Release") Is Nothing) Then
             Dim txtf As String = CheckFor45PlusVersion(CInt(regKey.GetValue("Release")))
             ' 393295 is the same threshold that CheckFor45PlusVersion maps to "4.6". Keep the two
@@ -44,6 +45,8 @@ Module Module1
         Else
             Return False
         End If
+        End Using
+        End Using
 
     End Function
 
