@@ -1172,13 +1172,6 @@ abandon:
         FermerRecordset(rs3)
         FermerRecordset(rs4)
     End Sub
-
-    Private Sub FermerRecordset(ByRef rs As DAO.Recordset)
-        If rs IsNot Nothing Then
-            rs.Close()
-            rs = Nothing
-        End If
-    End Sub
     ''' <summary>
     ''' Returns the position of the first group of type nogroupe for the prestation, or 0 when there
     ''' is none. nopresta 0 matches the first group of that type whatever its fields hold. Otherwise

@@ -307,7 +307,7 @@ ErrorHandler:
 
     End Function
 
-    Private Sub FermerRecordset(ByVal rs As Recordset)
+    Friend Sub FermerRecordset(ByVal rs As Recordset)
         If rs Is Nothing Then Exit Sub
         Try
             rs.Close()
