@@ -140,6 +140,7 @@ Public Module interface_entree_vitale
         ' No row for this label id: returns False and leaves the situation code and the flag
         ' untouched.
         If (rs.EOF And rs.BOF) Then
+            rs.Close()
             Return False
         End If
         facfse.ident.codeCouvertureRenseigne = False
@@ -950,9 +951,9 @@ Public Module interface_entree_vitale
         If Vitale.amofamille.FieldsCount <= 0 Then Exit Sub
         If Not vbcartevitale.verifierDonneesCodeService(codeService, dateDebut, dateFin) Then Exit Sub
 
-        ' The stored values are overwritten and the forcing recorded only when code, start and end
-        ' all differ from what is held; if any one of the three already matches, nothing changes.
-        If codeService.ToString("00") <> Vitale.amofamille.Fields(0) And dateDebut.ToString("yyyyMMdd0000") <> Vitale.amofamille.Fields(1) And dateFin.ToString("yyyyMMdd0000") <> Vitale.amofamille.Fields(2) Then
+        ' The stored values are overwritten and the forcing recorded when code, start or end
+        ' differs from what is held; if all three already match, nothing changes.
+        If codeService.ToString("00") <> Vitale.amofamille.Fields(0) Or dateDebut.ToString("yyyyMMdd0000") <> Vitale.amofamille.Fields(1) Or dateFin.ToString("yyyyMMdd0000") <> Vitale.amofamille.Fields(2) Then
 
             Vitale.amofamille.Fields(0) = codeService.ToString("00")
             Vitale.amofamille.Fields(1) = dateDebut.ToString("yyyyMMdd0000")
@@ -1009,9 +1010,11 @@ Public Module interface_entree_vitale
         Dim rs As Object = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot, structures_publiques_generales.dbOptions)
         If rs.EOF And rs.BOF Then
             MsgBox("AME : Le numéro de contrat AME n'est pas connu : " & numero_contrat)
+            rs.Close()
             Return False
         Else
             structures_publiques_librairie.widentct = rs.fields("numero").value
+            rs.Close()
             utilisationSTS = False
             facfse.ident.cc.contrat = numero_contrat
             facfse.ident.cc.aiguillage = (" ")
@@ -1473,10 +1476,17 @@ Public Module interface_entree_vitale
         Return True
 
 erreurLecture:
-        initialiserListeSaisieActes(specialite)
+        fermerRecordsetSaisieActes(SPrestLib.SP_Rs)
         SPrestLib.SP_Rs = bdd.OpenRecordset("SELECT * FROM SAISIE_ACTES" & posteuro & " WHERE SPECIALITE = '" & CStr(specialite) & "' OR SPECIALITE = 'ALL'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         Resume Next
     End Function
+
+    Private Sub fermerRecordsetSaisieActes(rs As Object)
+        Try
+            If rs IsNot Nothing Then rs.Close()
+        Catch ex As Exception
+        End Try
+    End Sub
 
     Public Sub initialiserLectureCarteVitale()
         ' Reference-date mode and the contract and CMU forcing flags are reset before each new
@@ -1554,9 +1564,9 @@ erreurLecture:
             If Vitale.accidenttravail.Fields(4) <> "" Or (Vitale.accidenttravail.Fields(3) <> "" And Vitale.accidenttravail.Fields(5) <> "") Then
                 Dim strNumeroAt = ""
 
-                ' The first body's field is padded to 9 characters, the second's to 8. Both are
-                ' then read as yyyymmdd from the left.
-                Dim strDateAt1 = Vitale.accidenttravail.Fields(5).PadLeft(9, "0"c)
+                ' Both bodies' fields are padded to 8 characters, then read as yyyymmdd from the
+                ' left.
+                Dim strDateAt1 = Vitale.accidenttravail.Fields(5).PadLeft(8, "0"c)
 
                 Dim strDateAt = Mid(strDateAt1, 7, 2) & "/" & Mid(strDateAt1, 5, 2) & "/" & Left(strDateAt1, 4)
 
