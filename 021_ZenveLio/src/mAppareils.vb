@@ -25,7 +25,7 @@ Module mAppareils
         Else
             adotest.MoveFirst()
             Do While Not adotest.EOF
-                If videsinull(adotest.Fields("llibelle")) <> "" Then
+                If videsinull(adotest.Fields("libelle")) <> "" Then
                     getListeAppareils.Add(CStr(adotest.Fields("libelle").Value))
                     listeIdentifiantsAppareils.Add(CShort(adotest.Fields("ident").Value))
                     ' The current device is the one whose ident equals the entry's appasaisi. If
@@ -73,9 +73,10 @@ Module mAppareils
         Dim appareil As Object = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
         If appareil.EOF And appareil.BOF Then
+            appareil.Close()
             Return False
         Else
-
+            appareil.Close()
             Return True
         End If
     End Function
@@ -94,6 +95,7 @@ Module mAppareils
 
             If adotest.EOF And adotest.BOF Then
                 ' If the ident is not found, nothing is written and no error is raised.
+                adotest.Close()
                 Return
             Else
                 adotest.MoveFirst()
