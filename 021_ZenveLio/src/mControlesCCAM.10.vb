@@ -106,9 +106,9 @@ Partial Module mControlesCCAM
                             If facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM <> "3" Then
                                 nombreassociantenonprevuencomplement = nombreassociantenonprevuencomplement + 1
                             End If
-                            ' A line whose association code is a single space gets forcing 6 and
-                            ' fails the check.
-                            If facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM = " " And facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM <> "" Then
+                            ' A line whose association code is a single space or empty gets
+                            ' forcing 6 and fails the check.
+                            If facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM = " " Or facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM = "" Then
                                 AjouterForcage("", CInt(Val(gsv.Etiq(0))), 6, "Association non prévue : vous devez indiquer un code association pour la prestation " & facfse.wprestCCAM(CInt(gsv.Etiq(0))).wacteCCAM)
                                 Retour = False
                             End If
@@ -116,7 +116,7 @@ Partial Module mControlesCCAM
                                 nombreacte = nombreacte + 1
                             End If
                         Case "E"
-                            If facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM = " " And facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM <> "" Then
+                            If facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM = " " Or facfse.wprestCCAM(Val(gsv.Etiq(0))).wassociationCCAM = "" Then
                                 AjouterForcage("", CInt(Val(gsv.Etiq(0))), 6, "Association non prévue de type dentaire : vous devez indiquer un code association pour la prestation " & facfse.wprestCCAM(CInt(gsv.Etiq(0))).wacteCCAM)
                                 Retour = False
                             End If
