@@ -60,6 +60,7 @@ Partial Module mControlesCCAM
                     gsvmotcle.AjouterChamp(Trim(saisiefse(indc).executantligne.cleident))
                 End If
                 res = FISISV_SRT_CompleterZoneEntree(gsvmotcle.buffer, gsvmotcle.Taillebuffer)
+                TrapSSVError(res, -1, "")
 
                 gsvmotcle.SupprimerChamps()
                 gsvmotcle.TypeDeGroupe = 3470
