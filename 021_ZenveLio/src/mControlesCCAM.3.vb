@@ -110,6 +110,7 @@ Partial Module mControlesCCAM
                                 gsvmotcle.AjouterChamp(Trim(saisiefse(i1).executantligne.cleident))
                             End If
                             IRC = Fisisv32.FISISV_SRT_CompleterZoneEntree(gsvmotcle.Buffer, gsvmotcle.Taillebuffer)
+                            Fisisv32.TrapSSVError(IRC, -1, "")
 
                             ' recuperation du contexte tarifaire de cet acte
 
@@ -216,7 +217,6 @@ Partial Module mControlesCCAM
         Else
             BC99 = True
         End If
-        BC99 = False
     End Function
     '*************************************************************************************
     '*************************************************************************************
