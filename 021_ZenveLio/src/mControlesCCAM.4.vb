@@ -216,7 +216,6 @@ Partial Module mControlesCCAM
             TC4TC5 = True
         End If
 
-        TC4TC5 = False
     End Function
 End Module
 End Namespace
