@@ -38,7 +38,6 @@ Partial Module mControlesCCAM
                         '6.4.14	Demande de remboursement exceptionnel (Actes par dérogation)
                         '3	Actes par dérogation
                         listeChoix.Add(New structures_publiques_fse.choixDetail("(Aucun)", " ", False))
-                        listeChoix.Add(New structures_publiques_fse.choixDetail("(Aucun)", " ", False))
 
                         ' Under derogation only O and N can be chosen. "(Aucun)" stays visible but
                         ' disabled.
@@ -343,11 +342,14 @@ Partial Module mControlesCCAM
                     ' Only the first group is read. Field 0 is a rate with one implied decimal, so
                     ' "500" shows as "50.0%" and "1000" as "100.0%". The field needs at least two
                     ' characters, or CInt("") throws.
+                    StrBuffer = New String(CChar(" "), 1000)
                     ssvreponse = FISISV_RecupStruct(0, StrBuffer, 1000)
-                    gsvlocal.Buffer = StrBuffer
-                    listeChoix.Add(New structures_publiques_fse.choixDetail(
-                        t_activites(y).code & " - " & t_activites(y).libelle & " (" & CInt(Left(gsvlocal.Champ(0), Len(gsvlocal.Champ(0)) - 1)).ToString("0") & "." & Right(gsvlocal.Champ(0), 1) & "%)",
-                        t_activites(y).code, True))
+                    If Not ssvreponse = -4 Then
+                        gsvlocal.Buffer = StrBuffer
+                        listeChoix.Add(New structures_publiques_fse.choixDetail(
+                            t_activites(y).code & " - " & t_activites(y).libelle & " (" & CInt(Left(gsvlocal.Champ(0), Len(gsvlocal.Champ(0)) - 1)).ToString("0") & "." & Right(gsvlocal.Champ(0), 1) & "%)",
+                            t_activites(y).code, True))
+                    End If
                 Next
 
             ' An unhandled choice type returns an empty list with erreur set.
