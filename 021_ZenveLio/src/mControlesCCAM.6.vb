@@ -73,10 +73,12 @@ Partial Module mControlesCCAM
                     If codedeplacement = "IK" Then '        Si déplacement droite
                         Return False
                     End If
+                    Return True
                 Case "C" '                       A droite
                     If codedeplacement = "ID" Then
                         Return False
                     End If
+                    Return True
                 Case "D"
             End Select
         End If
