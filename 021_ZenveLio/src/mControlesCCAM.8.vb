@@ -155,10 +155,10 @@ Partial Module mControlesCCAM
                                 End If
 
                                 If CCAM_ModificateurTarifant(date_prestation, facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w)) Then
-                                    facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = CC9(date_prestation, facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w))
+                                    controle_ok = CC9(date_prestation, facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w))
 
                                     'si modificateur inexistant
-                                    If facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False Then 'modificateur inexistant
+                                    If controle_ok = False Then 'modificateur inexistant
                                         facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False 'pas de réutilisation du message initiatlisé
                                         Call AjouterForcage(facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w), wprestligne, wcontrole)
                                         'forçage
@@ -185,10 +185,10 @@ suivant_mod_AMO:
 
                                 'Si modificateur non tarifant
                                 If Not CCAM_ModificateurTarifant(date_prestation, facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w)) Then
-                                    facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = CC9(date_prestation, facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w))
+                                    controle_ok = CC9(date_prestation, facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w))
 
                                     'si modificateur inexistant
-                                    If facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False Then 'modificateur inexistant
+                                    If controle_ok = False Then 'modificateur inexistant
                                         facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False 'pas de réutilisation du message initiatlisé
                                         Call AjouterForcage(facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w), wprestligne, wcontrole)
                                         'forçage
@@ -380,7 +380,6 @@ suivant_mod_AMO_1:
                                 End If
 
                             Next
-                            facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = True
                         Case 16
                             'Valorisation de l'Equivalent patient si celui est différent de 1 fois le patient'
                             'Si acte d'anesthésie ou AMC'
@@ -409,6 +408,7 @@ suivant_mod_AMO_1:
                             ' this check off. The default of 0 keeps it on.
                             If GetPrivateProfileint("FORCAGE_DEBUG", "agrementradio", 0, tcecini) = 0 Then
                                 If Not RC9(date_prestation, facfse.wprestCCAM(wprestligne).wacteCCAM, facfse.wprestCCAM(wprestligne).wactiviteCCAM, situcps(situec).Fields(16)) Then 'l'Acte ne peut être accompagné d'un code d'agrément ou code radio
+                                    facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False
                                     Call AjouterForcage(facfse.wprestCCAM(wprestligne).wacteCCAM, wprestligne, wcontrole)
                                 End If
                             End If
@@ -479,8 +479,8 @@ mod_suivant:
                         Case 25
                             facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = True
                             'Verification modificateur incompatible : lorsque deux actes sont facturés au meme assuré, la combinaison doit etre controlee'
-                            For w = 1 To wmaxLignCCAM
-                                For x = w To wmaxLignCCAM
+                            For w = wprestligne To wprestligne
+                                For x = 1 To wmaxLignCCAM
                                     If w <> x Then
                                         For y = 1 To 4
                                             For z = 1 To 4
@@ -494,7 +494,7 @@ mod_suivant:
                                                 'les codes ne doivent pas etre identiques'
                                                 If facfse.wprestCCAM(w).wmodCCAM.modAMO(y) = facfse.wprestCCAM(x).wmodCCAM.modAMO(z) Then
                                                     If Not RC18(date_prestation, facfse.wprestCCAM(w).wmodCCAM.modAMO(y)) Then
-                                                        facfse.wprestCCAM(x).tControles_Renamed(wcontrole).ok = False
+                                                        facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False
                                                         Call AjouterForcage(facfse.wprestCCAM(w).wmodCCAM.modAMO(y), wprestligne, wcontrole)
                                                     End If
                                                 End If
@@ -520,8 +520,8 @@ modprochain:
                                     ' tooth number in the first 2 characters. Slot i starts at (i
                                     ' - 1) * 3 + 1; for example, slot 3 starts at position 7. A
                                     ' "00" number counts as a missing tooth. When the text is too
-                                    ' short, Mid returns an empty string and CInt throws.
-                                    If CInt(Mid(facfse.wprestCCAM(wprestligne).wdetaildent, (i - 1) * 3 + 1, 2)) = 0 Then
+                                    ' short, Mid returns an empty string, which Val reads as 0.
+                                    If Val(Mid(facfse.wprestCCAM(wprestligne).wdetaildent, (i - 1) * 3 + 1, 2)) = 0 Then
                                         ' le nombre minimum de dent à indiquer n'est pas respecté
                                         Call AjouterForcage("", wprestligne, wcontrole, "Le nombre minimum de dents à indiquer pour l'acte " & facfse.wprestCCAM(wprestligne).wacteCCAM & " est " & CStr(wNbrmini))
                                         facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False
