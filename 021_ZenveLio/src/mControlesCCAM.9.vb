@@ -41,7 +41,7 @@ Module mControlesCCAM
             End If
 
             lR = Trim(facfse.wprest(j).wcodjustif)
-            If lR <> "0" And lR <> "3" And lR <> "4" And lR <> "5" And lR <> "6" And lR <> "7" And lR <> "9" And lR <> 999 Then
+            If lR <> "0" And lR <> "3" And lR <> "4" And lR <> "5" And lR <> "6" And lR <> "7" And lR <> "9" And lR <> "999" Then
                 MsgBox("Code justificatif d'exonération invalide")
                 Return (-1)
             End If
@@ -103,8 +103,8 @@ Module mControlesCCAM
 
             ' When a forcing code "5" is present, the paid amount may not be lower than the
             ' mandatory-insurance reimbursement.
-            For i As Integer = 1 To facfse.prest(j).nbforcageacteNGAP
-                If facfse.prest(j).forcageacteNGAP(i) = "5" Then
+            For i As Integer = 1 To facfse.prest(facfse.wprest(j).wnoprestfac).nbforcageacteNGAP
+                If facfse.prest(facfse.wprest(j).wnoprestfac).forcageacteNGAP(i) = "5" Then
                     If facfse.wprest(j).wmontantpaye < facfse.prest(facfse.wprest(j).wnoprestfac).rembamo Then
                         MsgBox("Montant forcé invalide")
                         Return (-1)
