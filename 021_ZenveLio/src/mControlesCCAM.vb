@@ -75,12 +75,12 @@ Partial Module mControlesCCAM
                         ocodejustif = gsvmotcle(2)
                     End If
             End Select
+            TC2TC3_LigneWork = True
             f = FISISV_RecupStruct(1, Ligne, 10000) : gsvmotcle.Buffer = Ligne
             Select Case gsvmotcle.TypeDeGroupe
                 Case 3441
                     If gsvmotcle(1) = "O" Then TC2TC3_LigneWork = True Else TC2TC3_LigneWork = False
             End Select
-            TC2TC3_LigneWork = True
         Else
             TC2TC3_LigneWork = False
         End If
@@ -129,12 +129,12 @@ Partial Module mControlesCCAM
                         ocodejustif = gsvmotcle(2)
                     End If
             End Select
+            TC1_LigneWork = True
             f = FISISV_RecupStruct(1, Ligne, 10000) : gsvmotcle.Buffer = Ligne
             Select Case gsvmotcle.TypeDeGroupe
                 Case 3441
                     If gsvmotcle(1) = "O" Then TC1_LigneWork = True Else TC1_LigneWork = False
             End Select
-            TC1_LigneWork = True
         Else
             TC1_LigneWork = False
         End If
@@ -355,7 +355,6 @@ Partial Module mControlesCCAM
         End If
 
 
-        BC1 = False
         Exit Function
 
     End Function
