@@ -327,6 +327,7 @@ errgen:
             TailleBloc = FISISV_RecupStruct(1, retbuffer, 32000)
 
             If TailleBloc = 61 Then
+                ssvbloc = InterfaceSSV.SSVBuffer2Bloc(retbuffer)
                 ' A reader with exactly one program whose name does not start with TLA is checked
                 ' against vlecteurr. Any other reader is checked through the branches below.
                 If UCase(Left(ssvbloc.Fields(5), 3)) <> "TLA" And Val(ssvbloc.Fields(4)) = 1 Then
@@ -509,6 +510,7 @@ errgen:
             Catch ex As Exception
                 Call DiagLog(False, "ERREUR : Impossible de se connecter au serveur " & smtpserv & vbCrLf & ex.Message, True)
                 DiagSMTP = False
+                ipsocket.Close()
                 Exit Function
             End Try
 
@@ -578,6 +580,8 @@ errgen:
                     End If
 
                 Catch ex As Exception
+                    ipsocket.Close()
+                    Exit Function
                 End Try
 
                 ' Gestion du SMTP Login (si besoin)
@@ -653,6 +657,12 @@ errgen:
                         Call DiagLog(False, "*** ATTENTION *** ou ce serveur ne supporte pas l'option ENVID - Modifiez vos paramètres SMTP avancés", True)
                         Call DiagLog(False, "", True)
                         DiagSMTP = False
+                    Else
+                        Call DiagLog(False, "", True)
+                        Call DiagLog(False, "*** ERREUR *** Vous n'êtes pas autorisé à envoyer des messages avec ce serveur", True)
+                        Call DiagLog(False, "*** ERREUR *** Vérifiez votre adresse de retour", True)
+                        Call DiagLog(False, "", True)
+                        DiagSMTP = False
                     End If
                     If GetPrivateProfileint("Internet", "ENVID", 0, fisisv32ini) Then
                         DiagEtat = 11
@@ -696,6 +706,11 @@ errgen:
                         Call DiagLog(False, "", True)
                         Call DiagLog(False, "*** ATTENTION *** Vous n'êtes pas autorisé à envoyer des messages vers le RSS avec ce serveur", True)
                         Call DiagLog(False, "*** ATTENTION *** ou ce serveur ne supporte pas l'option NOTIFY - Modifiez vos paramètres SMTP avancés", True)
+                        Call DiagLog(False, "", True)
+                        DiagSMTP = False
+                    Else
+                        Call DiagLog(False, "", True)
+                        Call DiagLog(False, "*** ERREUR *** Vous n'êtes pas autorisé à envoyer des messages vers le RSS avec ce serveur", True)
                         Call DiagLog(False, "", True)
                         DiagSMTP = False
                     End If
@@ -843,9 +858,11 @@ errgen:
                 popmgr.initialiserClientIMAP(Popserv, Popport, truesiun(useSSL), Popuser, Poppswd, CType(authenticationMethodValue, OpenPop.Pop3.AuthenticationMethod))
             End If
 
-            popmgr.lancerDiagnostic()
-
-            popmgr.disposeClient()
+            Try
+                popmgr.lancerDiagnostic()
+            Finally
+                popmgr.disposeClient()
+            End Try
 
             res = True
         Catch ex As Exception
@@ -1085,7 +1102,7 @@ errgen:
         Catch e As Exception
             ' After a send error the socket is closed. The caller notices through its next
             ' Connected check or a failed reply.
-            ipsocket.Shutdown(SocketShutdown.Both)
+            If ipsocket.Connected Then ipsocket.Shutdown(SocketShutdown.Both)
             ipsocket.Close()
             Return False
         End Try
@@ -1106,7 +1123,7 @@ errgen:
             ' A timeout or receive error closes the socket and leaves DiagEtat unchanged, so the
             ' caller sees a failed step.
             Call DiagLog(False, "SMTPResponse Error: " & e.ToString, True)
-            ipsocket.Shutdown(SocketShutdown.Both)
+            If ipsocket.Connected Then ipsocket.Shutdown(SocketShutdown.Both)
             ipsocket.Close()
         End Try
     End Sub
