@@ -147,10 +147,14 @@ Module mGestionFse
             ' confirmation. No leaves without any change.
             If rstsdd.Fields("sdes_ident_ps").Value <> rsident.Fields("noidentfac").Value Then
                 If MsgBox("ATTENTION : Cette DRE a été créée par le praticien " & rstsdd.Fields("sdes_ident_ps").Value & " (" & rstsdd.Fields("sdes_nom_prat").Value & ")" & vbCrLf & vbCrLf & "Voulez-vous créer la DRE d'annulation ou de rectification en mode désynchronisé ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo + MsgBoxStyle.Critical, "TransCAM") = vbNo Then
+                    rstsdd.Close()
+                    rsident.Close()
                     Exit Sub
                 End If
                 desynchro = True
             End If
+            rsident.Close()
+            rsident = Nothing
 
             ' Only stored forms with sdes_type_facture = 2 are accepted as DRE.
             If rstsdd.Fields("sdes_type_facture").Value <> 2 Then
@@ -161,10 +165,13 @@ Module mGestionFse
                 ' FORCAGE_DEBUG/DRE_RA_NE ini key is nonzero.
                 If rstsdd.Fields("sdes_transmise").Value = False And GetPrivateProfileint("FORCAGE_DEBUG", "DRE_RA_NE", 0, tcecini) = 0 Then
                     MsgBox("ERREUR : La DRE numéro " & Val(lignecmd) & " n'a pas été transmise.", MsgBoxStyle.Exclamation, "TransCAM")
+                    rstsdd.Close()
                     Exit Sub
                 End If
 
                 resultat = DupliquerStockageversdegrade(bdd, "stockage", Val(lignecmd), True, False)
+                rstsdd.Close()
+                rstsdd = Nothing
 
                 noFacture = resultat
                 ' Duplication non réussie : on arrête là.
@@ -239,6 +246,8 @@ Module mGestionFse
 
             End If
         End If
+        If rstsdd IsNot Nothing Then rstsdd.Close()
+        If rsident IsNot Nothing Then rsident.Close()
 
     End Sub
 
@@ -337,6 +346,8 @@ Module mGestionFse
                                                     resultat = SecuriserFactureStockee(bdd, "stockage", noFacture)
                                                 End If
                                             End If
+                                            rechercheFact.Close()
+                                            rechercheFact = Nothing
                                         End If
                                     End If
                                     rstsdd.MoveNext()
@@ -447,6 +458,8 @@ Module mGestionFse
                                                     resultat = CBool(SignerFSEStockee(bdd, "stockage", noFacture, True, False))
                                                 End If
                                             End If
+                                            rechercheFact.Close()
+                                            rechercheFact = Nothing
                                         End If
                                     End If
                                     rstsdd.MoveNext()
@@ -708,6 +721,8 @@ Module mGestionFse
         ' Characters outside ASCII are written as "?".
         outStream.Write(System.Text.Encoding.ASCII.GetBytes(chaineCSV), 0, chaineCSV.Length)
 
+        rsStockFSE.Close()
+        rsStockFSE = Nothing
         rsSdd.Close()
         rsSdd = Nothing
 
@@ -791,6 +806,8 @@ Module mGestionFse
                                 rsAssociee.Fields("SDES_ANNULEE").Value = False
                                 rsAssociee.Update()
                             End If
+                            rsAssociee.Close()
+                            rsAssociee = Nothing
                         ElseIf zerosinull(rsfse.Fields("SDES_NO_DRE_ASSOCIEE")) <> 0 Then
                             rsAssociee = base_envoi.OpenRecordset("select * from stockage_des where SDES_CODE = " & rsfse.Fields("SDES_NO_DRE_ASSOCIEE").Value, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                             If Not rsAssociee.EOF Then
@@ -798,6 +815,8 @@ Module mGestionFse
                                 rsAssociee.Fields("SDES_ANNULEE").Value = False
                                 rsAssociee.Update()
                             End If
+                            rsAssociee.Close()
+                            rsAssociee = Nothing
                         End If
                         Return True
                     End If
@@ -915,6 +934,8 @@ And Transmit.RecupEtatLot(bdd, CInt(rsfse.Fields("sdes_no_lot").Value)) = EtatLo
                                 End If
                             End If
                         End If
+                        rsAssociee.Close()
+                        rsAssociee = Nothing
                     ElseIf zerosinull(rsfse.Fields("SDES_NO_DRE_ASSOCIEE")) <> 0 Then
                         rsAssociee = base_envoi.OpenRecordset("select * from stockage_des where SDES_CODE = " & rsfse.Fields("SDES_NO_DRE_ASSOCIEE").Value, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                         If Not rsAssociee.EOF Then
@@ -930,6 +951,8 @@ And Transmit.RecupEtatLot(bdd, CInt(rsfse.Fields("sdes_no_lot").Value)) = EtatLo
                                 End If
                             End If
                         End If
+                        rsAssociee.Close()
+                        rsAssociee = Nothing
                     End If
                     Return True
                 Else
