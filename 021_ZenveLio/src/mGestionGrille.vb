@@ -37,12 +37,12 @@ Module mGestionGrille
         Listefs.Columns.Add("column9", "R. COMP")
         Listefs.Columns.Add("column10", "Dest")
 
-        Listefs.Columns.Item(1).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
-        Listefs.Columns.Item(8).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-        Listefs.Columns.Item(9).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-        Listefs.Columns.Item(10).DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        Listefs.Columns.Item("columnFSE").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleLeft
+        Listefs.Columns.Item("column7").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        Listefs.Columns.Item("column8").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+        Listefs.Columns.Item("column9").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
-        Listefs.Columns.Item(6).DefaultCellStyle.Format = "dd/MM/yyyy"
+        Listefs.Columns.Item("column5").DefaultCellStyle.Format = "dd/MM/yyyy"
 
         ' When no selection column is wanted first, it is appended last, so the grid always has
         ' the 12 columns the width loop expects.
@@ -299,8 +299,8 @@ Module mGestionGrille
         ' 2500 becomes 25.00.
         If montantAMO = 0 Then
             'On regarde s'il y a un groupe avec un total remboursement dans le stockage
+            Dim rsstock As DAO.Recordset = Nothing
             Try
-                Dim rsstock As DAO.Recordset
                 rsstock = bdd.OpenRecordset("select * from stockage_FSE where SFSE_CODE_STOCK = " & zerosinull(rsfse.Fields("SDES_CODE")) & " and SFSE_SIGNEE = false order by sfse_code", RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
 
                 Dim buffer As New GroupeSV
@@ -319,6 +319,8 @@ Module mGestionGrille
                 Loop
             Catch ex As Exception
                 Log("pas de stockage pour la fse " & rsfse.Fields("SDES_CODE").Value)
+            Finally
+                If rsstock IsNot Nothing Then rsstock.Close()
             End Try
 
         End If
