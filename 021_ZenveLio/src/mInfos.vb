@@ -423,6 +423,7 @@ Module mInfos
 		rstFacture = bdd.OpenRecordset("select * from parametres where nom like 'FORCAGE*' order by nom", RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
 		' An empty result adds nothing to the report.
 		If rstFacture.EOF And rstFacture.BOF Then
+			rstFacture.Close()
 		Else
 			While Not rstFacture.EOF
                 ' Str puts a leading space before positive numbers, and Trim removes it.
@@ -513,10 +514,14 @@ Module mInfos
             'Info Lecteur si version >= 3.2.26
             If VerDLL >= 32270 Then
                 Ok = FISISV_LireDateLecteur(G_resVitale, AyantDroit, 255)
-                infos.Add("Date et heure : " + SpecDate(Trim(AyantDroit)))
-                ' The caller gets the raw padded buffer, not the formatted date shown in the
-                ' report.
-                strDateHeure = AyantDroit
+                If Ok = 0 Then
+                    infos.Add("Date et heure : " + SpecDate(Trim(AyantDroit)))
+                    ' The caller gets the raw padded buffer, not the formatted date shown in the
+                    ' report.
+                    strDateHeure = AyantDroit
+                Else
+                    infos.Add("Date et heure : pas de réponse du lecteur")
+                End If
                 infos.Add("**********")
             End If
 
