@@ -92,6 +92,7 @@ Module mJoursFeries
             End If
         Next
         UpgradeSupport.DAODBEngine_definst.CommitTrans()
+        rb.Close()
     End Sub
 
     Public Function supprimerJourFerie(ByVal identifant As String) As Boolean
@@ -112,8 +113,10 @@ Module mJoursFeries
             UpgradeSupport.DAODBEngine_definst.BeginTrans()
             rb.Delete()
             UpgradeSupport.DAODBEngine_definst.CommitTrans()
+            rb.Close()
             Return True
         End If
+        rb.Close()
         Return False
     End Function
 
@@ -134,6 +137,7 @@ Module mJoursFeries
         Else
             MsgBox("La date à ajouter existe déjà")
         End If
+        rb.Close()
     End Sub
 
 End Module
