@@ -112,9 +112,9 @@ Partial Public Module mag2035
         End If
         ztnp = videsinull(r1("sdes_nompatient"))
         If ztnp = "" Then
-            Exit Function
+            GoTo L1
         End If
-        ztpp = r1("sdes_prenompatient").Value
+        ztpp = videsinull(r1("sdes_prenompatient"))
         ztnape = Trim(ztnp) & " " & Trim(ztpp)  ' libellé de l'entente 
         structures_publiques_librairie.interface_librairie.selectionnerPatientCourantBaseSiPresent(r1("SDES_NOPATIENT").Value)
         If r7.EOF And r7.BOF Then
@@ -193,7 +193,7 @@ Partial Public Module mag2035
         Next
         ' With no exchange file chosen, the function returns False.
         If varag2035b = "" Then
-            Exit Function    ' pas de fichier choisi !!
+            GoTo L1    ' pas de fichier choisi !!
         End If
         If varag2035c = "" Then ' le chemin n'est pas indiqué dans la config
             ' The last 10 characters of varag2035b are replaced by "ag2035.ag". A configured value
@@ -226,10 +226,10 @@ Partial Public Module mag2035
                     styl = MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo
                     reponse = MsgBox(msg, styl, fons)
                     If reponse = MsgBoxResult.Yes Then
-                        Kill(Left(varag2035b, Len(varag2035b) - 10) & "ag2035.ag")
+                        Kill(varag2035c)
                     Else
                         savfse2035 = False
-                        Exit Function
+                        GoTo L1
                     End If
                 End If
             Else
@@ -329,13 +329,13 @@ Partial Public Module mag2035
                                 End If
                                 If nouvelleDate Then
                                     nouvelleDate = False
-                                    For W1X2 = 1 To 12
+                                    For W1X2 = 1 To 13
                                         ' This looks at up to 12 following blocks. A 1610, 1620 or
                                         ' 1630 block with the same date adds its amount and code.
                                         ' The other listed types add nothing but do not end the
-                                        ' group. The first block that does not match writes the
-                                        ' merged line.
-                                        If (deffset(intBouble + W1X2).Type = 1610 Or deffset(intBouble + W1X2).Type = 1620 Or deffset(intBouble + W1X2).Type = 1630) And agtttp = (Mid(deffset(intBouble + W1X2).Fields(1), 7, 2) & "/" & Mid(deffset(intBouble + W1X2).Fields(1), 5, 2) & "/" & Mid(deffset(intBouble + W1X2).Fields(1), 3, 2)) Or (deffset(intBouble + W1X2).Type = 1810 Or deffset(intBouble + W1X2).Type = 1820 Or deffset(intBouble + W1X2).Type = 2000 Or deffset(intBouble + W1X2).Type = 2010 Or deffset(intBouble + W1X2).Type = 2020 Or deffset(intBouble + W1X2).Type = 2030 Or deffset(intBouble + W1X2).Type = 3710) Then
+                                        ' group. The first block that does not match, the end of
+                                        ' the blocks or the thirteenth pass writes the merged line.
+                                        If W1X2 <= 12 AndAlso intBouble + W1X2 < nbsfse AndAlso ((deffset(intBouble + W1X2).Type = 1610 Or deffset(intBouble + W1X2).Type = 1620 Or deffset(intBouble + W1X2).Type = 1630) And agtttp = (Mid(deffset(intBouble + W1X2).Fields(1), 7, 2) & "/" & Mid(deffset(intBouble + W1X2).Fields(1), 5, 2) & "/" & Mid(deffset(intBouble + W1X2).Fields(1), 3, 2)) Or (deffset(intBouble + W1X2).Type = 1810 Or deffset(intBouble + W1X2).Type = 1820 Or deffset(intBouble + W1X2).Type = 2000 Or deffset(intBouble + W1X2).Type = 2010 Or deffset(intBouble + W1X2).Type = 2020 Or deffset(intBouble + W1X2).Type = 2030 Or deffset(intBouble + W1X2).Type = 3710)) Then
                                             If deffset(intBouble + W1X2).Type = 1610 Then
                                                 agrct = VB6.Format(Val(agix) + (Val(deffset(intBouble + W1X2).Fields(5)) / 100), "########0.00")
                                                 Mid(agrct, Len(agrct) - 2, 1) = "."
@@ -367,8 +367,8 @@ Partial Public Module mag2035
                                             Exit For
                                         End If
                                     Next
-                                    ' If all 12 following blocks matched, no line is written for
-                                    ' this group and only this message appears.
+                                    ' If all 12 following blocks matched, the line is written on
+                                    ' the thirteenth pass and this message also appears.
                                     If W1X2 = 12 + 1 Then MsgBox("wl=13 dans enregistrement ag2035")
                                 Else
                                 End If
@@ -526,7 +526,7 @@ Partial Public Module mag2035
             End If
             FileClose(1)
             ' The insurer line needs both the flag and a positive amount. The complementary line
-            ' is nested inside, so it never appears without an insurer line.
+            ' follows on its own conditions.
             If biti1 > 0 And agj8 > 0 Then
                 agrct = VB6.Format(agj8, "######0.00")
                 Mid(agrct, Len(agrct) - 2, 1) = "."
@@ -556,6 +556,7 @@ Partial Public Module mag2035
                 FileOpen(1, varag2035c, OpenMode.Append)
                 PrintLine(1, """" & Left(agtttp, 8) & """,""" & Left(agzt, 2) & """,""" & Left(agzb, 1) & """," & Left(agrcr, 10) & "," & Left(agrca, 3) & ",""" & Left(lkag2035, 36) & """,""" & Left(ztnum, 8) & """,""" & Left(agtto, 1) & """,""" & Left(agzx, 8) & """," & Left(agpnom, 10) & ",""" & Left(agzr, 4) & """,""" & Left(Trim(agqa), 8) & """," & Left(agrcrcc8, 8) & ",""" & Left(agdp, 1) & """,""" & Left(agz0, 8) & """,""" & Left(agtc, 1) & """,""" & Left(agpvp, 1) & """,,""" & Left(agz1, 1) & """")
                 FileClose(1)
+            End If
                 If bitk > 0 And agj1 > 0 Then
                     agrct = VB6.Format(agj1, "######0.00")
                     Mid(agrct, Len(agrct) - 2, 1) = "."
@@ -564,7 +565,11 @@ Partial Public Module mag2035
                     agzx = "REG"
                     agzb = "9"
                     agzt = "90"
-                    ' agz1 keeps the currency digit set for the insurer line.
+                    If devisetarif = 0 Then
+                        agz1 = "1"
+                    Else
+                        agz1 = "2"
+                    End If
                     agzr = ag_mut2035 ' "TP"
                     agrca = "0"
                     agz0 = ""
@@ -580,10 +585,9 @@ Partial Public Module mag2035
                     PrintLine(1, """" & Left(agtttp, 8) & """,""" & Left(agzt, 2) & """,""" & Left(agzb, 1) & """," & Left(agrcr, 10) & "," & Left(agrca, 3) & ",""" & Left(lkag2035, 36) & """,""" & Left(ztnum, 8) & """,""" & Left(agtto, 1) & """,""" & Left(agzx, 8) & """," & Left(agpnom, 10) & ",""" & Left(agzr, 4) & """,""" & Left(Trim(agqa), 8) & """," & Left(agrcrcc8, 8) & ",""" & Left(agdp, 1) & """,""" & Left(agz0, 8) & """,""" & Left(agtc, 1) & """,""" & Left(agpvp, 1) & """,,""" & Left(agz1, 1) & """")
                     FileClose(1)
                 End If
-            End If
         Else
-            ' This is the single-line branch. Only the date, code, coefficient and amount of the
-            ' last act read survive into the one line written.
+            ' This is the single-line branch. Only the date, code and coefficient of the last act
+            ' read survive into the one line written; with a patient share the amounts are summed.
             agrcrcc8 = "1.0"
             agtc = "F"
             For intBouble = 0 To nbsfse - 1
@@ -616,10 +620,10 @@ Partial Public Module mag2035
                             Case 2
                                 agzx = Trim(deffset(intBouble).Fields(3))
                         End Select
-                        ' Amount priority: the act amount if there is a patient share, otherwise
-                        ' the insurer share, then the complementary share, otherwise 0.00.
+                        ' Amount priority: the sum of the act amounts if there is a patient share,
+                        ' otherwise the insurer share, then the complementary share, otherwise 0.00.
                         If bitq = 1 Then
-                            agrct = VB6.Format(Val(deffset(intBouble).Fields(5)) / 100, "######0.00")
+                            agrct = VB6.Format(Val(agrcr) + Val(deffset(intBouble).Fields(5)) / 100, "######0.00")
                         Else
                             If biti1 = 1 Then
                                 agrct = VB6.Format(Val(CStr(agj8)), "######0.00")
@@ -640,16 +644,16 @@ Partial Public Module mag2035
                         dateActe = CDate(Mid(deffset(intBouble).Fields(1), 7, 2) & "/" & Mid(deffset(intBouble).Fields(1), 5, 2) & "/" & Mid(deffset(intBouble).Fields(1), 3, 2))
                         Select Case ag_optccam2035
                             Case 0
-                                agzx = Trim(deffset(intBouble).Fields(3))
+                                agzx = Trim(deffset(intBouble).Fields(2))
                             Case 1
-                                agzx = Trim(deffset(intBouble).Fields(3))
+                                agzx = Trim(deffset(intBouble).Fields(2))
                             Case 2
-                                agzx = Trim(deffset(intBouble).Fields(3))
+                                agzx = Trim(deffset(intBouble).Fields(2))
                         End Select
                         agrcrcc8 = VB6.Format(donfds.arrondi1(Val(deffset(intBouble).Fields(4))), "#####0.0")
                         Mid(agrcrcc8, Len(agrcrcc8) - 1, 1) = "."
                         If bitq = 1 Then
-                            agrct = VB6.Format(Val(deffset(intBouble).Fields(3)) / 100, "######0.00")
+                            agrct = VB6.Format(Val(agrcr) + Val(deffset(intBouble).Fields(3)) / 100, "######0.00")
                         Else
                             If biti1 = 1 Then
                                 agrct = VB6.Format(Val(CStr(agj8)), "######0.00")
@@ -670,16 +674,16 @@ Partial Public Module mag2035
                         dateActe = CDate(Mid(deffset(intBouble).Fields(1), 7, 2) & "/" & Mid(deffset(intBouble).Fields(1), 5, 2) & "/" & Mid(deffset(intBouble).Fields(1), 3, 2))
                         Select Case ag_optccam2035
                             Case 0
-                                agzx = Trim(deffset(intBouble).Fields(3))
+                                agzx = Trim(deffset(intBouble).Fields(2))
                             Case 1
-                                agzx = Trim(deffset(intBouble).Fields(3))
+                                agzx = Trim(deffset(intBouble).Fields(2))
                             Case 2
-                                agzx = Trim(deffset(intBouble).Fields(3))
+                                agzx = Trim(deffset(intBouble).Fields(2))
                         End Select
                         agrcrcc8 = VB6.Format(donfds.arrondi1(Val(deffset(intBouble).Fields(3))), "#####0.0")
                         Mid(agrcrcc8, Len(agrcrcc8) - 1, 1) = "."
                         If bitq = 1 Then
-                            agrct = VB6.Format(Val(deffset(intBouble).Fields(4)) / 100, "######0.00")
+                            agrct = VB6.Format(Val(agrcr) + Val(deffset(intBouble).Fields(4)) / 100, "######0.00")
                         Else
                             If biti1 = 1 Then
                                 agrct = VB6.Format(Val(CStr(agj8)), "######0.00")
@@ -729,7 +733,7 @@ Partial Public Module mag2035
                     agz0 = ""
                     agxa = ""
                 Else
-                    ' The lookup uses the amount of the last act. A default outside 0-4 leaves
+                    ' The lookup uses the summed act amount. A default outside 0-4 leaves
                     ' agzb empty, because this branch never set it earlier.
                     sansReglement = False
                     If r7.RecordCount = 0 Then
