@@ -23,6 +23,7 @@ Partial Public Module mag2035
 		
 		sqlstr = "select * from retourpaiements inner join reception_ARL on reception_ARL.rec_code=retourpaiements.identrsp where identrsp=" & Trim(Str(norsp))
 		rsp = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset)
+		Try
 		
 		' With no rows, nothing is written and 0 is returned.
 		If (rsp.EOF And rsp.BOF) Then Exit Function
@@ -50,9 +51,8 @@ Partial Public Module mag2035
 				' Detail lines use the period followed by the start date as ddMMyy.
 				datepaiement = Trim(videsinull(rsp.Fields("detperiode")) & CDate(videsinull(rsp.Fields("detdeb"))).ToString("ddMMyy"))
 				' The label is shortened to make room for the file name in parentheses. A file
-				' name longer than 34 characters gives Left a negative length, which raises an
-				' error.
-				nompatient = Left(videsinull(rsp.Fields("detlibelle")), 34 - Len(reserve)) & " " & "(" & reserve & ")"
+				' name of 34 characters or more leaves no room for the label.
+				nompatient = Left(videsinull(rsp.Fields("detlibelle")), Math.Max(0, 34 - Len(reserve))) & " " & "(" & reserve & ")"
 			Else
 				
 				Select Case optionrsp
@@ -77,7 +77,7 @@ Partial Public Module mag2035
 						Else
 							datepaiement = "FSE" & VB6.Format(zerosinull(rsp.Fields("fsecreation")), "####0")
 						End If
-						nompatient = Left(videsinull(rsp.Fields("nompatient")) & " " & videsinull(rsp.Fields("prenompatient")), 34 - Len(reserve)) & " " & "(" & reserve & ")"
+						nompatient = Left(videsinull(rsp.Fields("nompatient")) & " " & videsinull(rsp.Fields("prenompatient")), Math.Max(0, 34 - Len(reserve))) & " " & "(" & reserve & ")"
 					Case 2
 						' Only the first 8 characters of the file name are kept as the reference.
 						datepaiement = Left(reserve, 8)
@@ -101,7 +101,7 @@ Partial Public Module mag2035
 							Else
 								datepaiement = "F" & Right(VB6.Format(zerosinull(rsp.Fields("fsecreation")), "########0"), 7)
 							End If
-							nompatient = Left(videsinull(rsp.Fields("nompatient")) & " " & videsinull(rsp.Fields("prenompatient")), 34 - Len(reserve)) & " " & "(" & reserve & ")"
+							nompatient = Left(videsinull(rsp.Fields("nompatient")) & " " & videsinull(rsp.Fields("prenompatient")), Math.Max(0, 34 - Len(reserve))) & " " & "(" & reserve & ")"
 						End If
 				End Select
 			End If
@@ -138,6 +138,9 @@ Partial Public Module mag2035
 		Loop 
 		
 		Return 0
+		Finally
+			rsp.Close()
+		End Try
 	End Function
 	
 	Function acteregroupementccam(ByRef entree As Object) As Boolean
@@ -200,6 +203,7 @@ Partial Public Module mag2035
 		End If
 		
 outofthere:
+		If cn IsNot Nothing AndAlso cn.State Then cn.Close()
 	End Function
 	
 	''' <summary>
