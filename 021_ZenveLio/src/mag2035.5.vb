@@ -187,7 +187,7 @@ Public Module mag2035
 
             numpat = 4
 
-            If IsNumeric(ligne.regleAMC) And IsNumeric(amc) Then amc = (CDbl(amc) + CDbl(ligne.regleAMC)).ToString("0.00")
+            If IsNumeric(ligne.regleAMC) And IsNumeric(amc) Then amc = (CDbl(amc) + CDbl(ligne.regleAMC)).ToString("0.00") Else amc = CDbl(amc).ToString("0.00")
             ' This forces a dot as decimal separator whatever the culture, e.g. "12,50" becomes
             ' "12.50".
             Mid(amc, Len(amc) - 2, 1) = "."
@@ -239,13 +239,15 @@ Public Module mag2035
                     nomPrenomPat = ligne.patient & " " & ligne.prenom
                     If ligne.numFse <> "0" Then
                         nomPrenomPat = nomPrenomPat & " (FSE" & ligne.numFse & ")"
-                        nomPrenomPat = videsinull(tb_.Fields("nompatient")) _
-                        + " " + videsinull(tb_.Fields("prenompatient")) + " (FSE " + Trim(Str(zerosinull(tb_.Fields("fsecreation"))))
+                        If tb_ IsNot Nothing AndAlso Not tb_.EOF Then
+                            nomPrenomPat = videsinull(tb_.Fields("nompatient")) _
+                            + " " + videsinull(tb_.Fields("prenompatient")) + " (FSE " + Trim(Str(zerosinull(tb_.Fields("fsecreation"))))
+                        End If
                     End If
             End Select
 
             If ligne.type = "E" Then type = 2 Else type = 1
-            nomPrenomPat = ligne.patient & " " & ligne.prenom
+            If nomPrenomPat = "" Then nomPrenomPat = ligne.patient & " " & ligne.prenom
             codeBanque = "0"
             u3 = "A"
             Mutuelle = "REG"
@@ -267,7 +269,7 @@ Public Module mag2035
         ' 6 is the Yes answer of MsgBox. Marking needs tb_ to have been opened above, which only
         ' happens for a numeric AMO amount and a non-zero idsel.
         If marquertraités = 6 Then
-            If tb_.EOF Then
+            If tb_ Is Nothing OrElse tb_.EOF Then
             Else
                 tb_.Edit()
                 ' "T" flags the payment return as processed.
