@@ -142,7 +142,7 @@ err_majlien:
 		If txt = "" Then jusqua = ""
 		
 		s = ""
-		For i = 1 To Len(Trim(txt))
+		For i = 1 To Len(txt)
 			If Mid(txt, i, 1) <> lt Then
 				s = s & Mid(txt, i, 1)
 			Else
@@ -206,6 +206,7 @@ err_majlien:
 		
 		' The temporary file is opened in Append mode, so any earlier copy must be deleted first
 		' or its lines would be copied back.
+		Try
 		If Dir(dir_tempag) <> "" Then
 			interface_entree_generale_librairie.Log("Suppression fse ag2035 : kill de tempag : " & dir_tempag)
 			Kill(dir_tempag)
@@ -213,6 +214,10 @@ err_majlien:
 		
 		'ouvrir le fichier tempag
 		FileOpen(2, dir_tempag, OpenMode.Append)
+		Catch
+			FileClose(3)
+			Throw
+		End Try
 		interface_entree_generale_librairie.Log("Suppression fse ag2035 : open de tempag : " & dir_tempag & " OK")
 		
 		While Not EOF(3)
@@ -241,6 +246,12 @@ err_majlien:
 			End If
 			
 		End While 
+		' The text after the last line feed is kept as it is, without a line end.
+		If texte <> "" Then
+			If InStr(1, texte, IIf(fse > 100000, "F", "FSE") & Trim(Str(fse)), CompareMethod.Text) = 0 Then
+				Print(2, texte)
+			End If
+		End If
 		
 		interface_entree_generale_librairie.Log("Suppression fse ag2035 : fin traitement de tempag : " & dir_tempag & " OK")
 		FileClose(2)
