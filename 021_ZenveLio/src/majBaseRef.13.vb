@@ -415,8 +415,8 @@ Partial Module majbaseref
 
         ' BTC and STC share the same specialty list and period. Only the price differs: 80 for BTC
         ' and 110 for STC.
-        majbase_majPrixActeListeSpecialites("BTC", False, "1-18,20-28,31-35,38,38,40-49,69-86", 0, 80, True, 9, 0, 0, "01/09/2022", "31/12/3999")
-        majbase_majPrixActeListeSpecialites("STC", False, "1-18,20-28,31-35,38,38,40-49,69-86", 0, 110, True, 9, 0, 0, "01/09/2022", "31/12/3999")
+        majbase_majPrixActeListeSpecialites("BTC", False, "1-18,20-28,31-35,37,38,40-49,69-86", 0, 80, True, 9, 0, 0, "01/09/2022", "31/12/3999")
+        majbase_majPrixActeListeSpecialites("STC", False, "1-18,20-28,31-35,37,38,40-49,69-86", 0, 110, True, 9, 0, 0, "01/09/2022", "31/12/3999")
 
         majbase_majT21X(1, "BTC", False)
         majbase_majT21X(1, "STC", False)
