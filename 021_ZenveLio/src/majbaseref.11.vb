@@ -293,7 +293,7 @@ Partial Module majbaseref
         ' Same majbase_majT153 arguments as VAC in maj214.
         majbase_majT153("RQD", False, True, False, "", "M")
 
-        majbase_majT21X(1, "RDQ", False)
+        majbase_majT21X(1, "RQD", False)
 
     End Sub
 
