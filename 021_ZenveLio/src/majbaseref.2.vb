@@ -23,6 +23,7 @@ Partial Module majbaseref
 
         Dim dba As DAO.Database
         Dim dbe As DAO.Database
+        Try
         ' Both bases are opened on every call, whatever typemaj is, including 9 and unknown
         ' values.
         dba = DAODBEngine_definst.OpenDatabase(baseref)
@@ -96,6 +97,8 @@ Partial Module majbaseref
                         ' row wins. Str puts a leading space before a non-negative number and Trim
                         ' removes it: Str(12) is " 12", sent as 12. Quotes in centre are doubled,
                         ' so O'B is sent as 'O''B'. One query runs per reference row.
+                        rse.Close()
+                        rse = Nothing
                         rse = dbe.OpenRecordset("select * from orgadest where regime=" & Trim(Str(zerosinull(rsa.Fields("regime")))) & " and caisse=" & Trim(Str(zerosinull(rsa.Fields("caisse")))) & " and centre='" & Replace(Trim(videsinull(rsa.Fields("centre"))), "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                         If rse.EOF And rse.BOF Then
                             rse.AddNew()
@@ -1541,6 +1544,10 @@ Partial Module majbaseref
                 ' the wait cursor still set.
                 System.Windows.Forms.Cursor.Current = Teleservices.declare32.vbnormal
         End Select
+        Finally
+            If Not dbe Is Nothing Then dbe.Close()
+            If Not dba Is Nothing Then dba.Close()
+        End Try
     End Sub
 
 
