@@ -32,7 +32,7 @@ Partial Module majbaseref
         ' Read-only snapshot: the maximum is only read, never edited.
         rs1 = bdd.OpenRecordset(sqlstr, RecordsetTypeEnum.dbOpenSnapshot, structures_publiques_generales.dbOptions)
         Dim num As Integer
-        num = rs1.Fields("maxnum").Value
+        num = If(IsDBNull(rs1.Fields("maxnum").Value), 0, rs1.Fields("maxnum").Value)
         ' An empty recordset means no period exists yet for this selection, so a first row is
         ' added with the given dates.
         If (Not (rsts.EOF And rsts.BOF)) Then
@@ -384,6 +384,7 @@ Partial Module majbaseref
                     rspe.Delete()
                     rspe.MoveNext()
                 End While
+                rspe.Requery()
             End If
         End If
         Call majbase_majsaisieactes_selection(rspe, acte, acte_saisi, special, acte_equiv, prix_acte, coef_autorise, debutvalid, justePrix, utiliseOptionsAvancees, presenceListe, complementPrestation, qualificatif_depense, ancien_prix, sup)
@@ -443,6 +444,7 @@ Partial Module majbaseref
             rspr.AddNew()
             rspr.Fields("code").Value = code
         End If
+        rspr.Fields("libelle").Value = libelle
         rspr.Fields("ouvRATP").Value = ouvRATP
         rspr.Fields("autoriseSsVitale").Value = autoriseSsVitale
         rspr.Fields("adsagemin").Value = adsagemin
@@ -695,6 +697,7 @@ Partial Module majbaseref
         If Not (rspq.EOF And rspq.BOF) Then
             rspq.Edit()
         Else
+            rspq.Close()
             Exit Sub
         End If
 
