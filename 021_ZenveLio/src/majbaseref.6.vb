@@ -400,6 +400,7 @@ Partial Module majbaseref
                 majprixpresta.MoveNext()
             Loop
         End If
+        majprixpresta.Close()
 
     End Sub
 
@@ -424,6 +425,7 @@ Partial Module majbaseref
                 majsaisieactes.MoveNext()
             Loop
         End If
+        majsaisieactes.Close()
 
     End Sub
 
