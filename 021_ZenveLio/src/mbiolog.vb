@@ -33,13 +33,15 @@ Module mbiolog
 
         requete = "select * from tnb order by code"
         System.Windows.Forms.Cursor.Current = Cursors.WaitCursor
-        ' tnb is read from its own database basetnb, not from bdd.
-        base_tnbio = DAODBEngine_definst.OpenDatabase(basetnb)
+        ' tnb is read from its own database basetnb, not from bdd. That base stays open for the
+        ' act entry checks, so it is opened only once.
+        If base_tnbio Is Nothing Then base_tnbio = DAODBEngine_definst.OpenDatabase(basetnb)
         r = base_tnbio.OpenRecordset(requete, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         If r.EOF And r.BOF Then
             ' The wait cursor was set just above, so it is reset before leaving.
             System.Windows.Forms.Cursor.Current = Cursors.Default
             MsgBox("La table nationale de biologie est vide ... faire d'abord une mise à jour", MsgBoxStyle.OkOnly)
+            r.Close()
             Exit Sub
         End If
 
@@ -75,9 +77,11 @@ Module mbiolog
                     rbio.Update(1, False)
                 End If
             End If
+            rbio.Close()
             r.MoveNext()
 
         End While
+        r.Close()
         System.Windows.Forms.Cursor.Current = Cursors.Default
 
     End Sub
