@@ -30,6 +30,7 @@ Module mimpgrid
 
     '--- Package d'imprimantes
     Private WithEvents PrintDocumentfisigrille As New PrintDocument
+    Private mi_imprimante As New VB6.Printer
     Public WithEvents PrintDocumentGeneral As New PrintDocument
     '--- Buffer de page d'apercu avant impression
 
@@ -74,7 +75,7 @@ Module mimpgrid
     '---------  imprimer la grille avec perso fichier ini  -----
     Public Sub impression_ligne_grille_variable(ByRef grille As Object, ByRef noligne As Object)
 
-        Dim imp As New VB6.Printer
+        Dim imp As VB6.Printer = mi_imprimante
         Dim valexpr As String, xcol As Short
         Dim depxcol As Integer
         Dim textereduit As String
@@ -159,7 +160,7 @@ Module mimpgrid
 
     End Sub
     Public Sub eject()
-        Dim imp As New VB6.Printer
+        Dim imp As VB6.Printer = mi_imprimante
         Dim li As Short
         Select Case mi_optapercu
             Case -1
@@ -236,7 +237,7 @@ Module mimpgrid
     '--- Procedure d'impression d'une grille avec menu
     Public Sub impression_grille_selection(ByRef ngrille As Object, ByRef entete As String, ByRef dateedition As Object, ByRef fichierini As Object, ByRef apercu As Object, ByRef tableauselection As Object)
         '-----------------------------------------------
-        Dim imp As New VB6.Printer
+        Dim imp As VB6.Printer = mi_imprimante
         Dim xcol As Short
         Dim rc As Short
         Dim val64 As Integer
@@ -296,6 +297,11 @@ Module mimpgrid
             ' tableauselection is indexed from 1 to Rows - 1. Row 0 is the header and is always
             ' printed.
             If tableauselection(indice) Then
+                If mi_optapercu <> 1 And mi_nlpage > mi_maxlpage Then
+                    entetedatepage(entete, dateedition)
+                    impression_ligne_grille_variable(ngrille, 0)
+                    imprimeligne("")
+                End If
                 impression_ligne_grille_variable(ngrille, indice)
             End If
         Next
@@ -315,7 +321,7 @@ Module mimpgrid
     '--- imprime une ligne sur l'imprimante ou le fichier
     Public Sub imprimeligne(ByRef Texte As Object)
         Dim car As String
-        Dim imp As New VB6.Printer
+        Dim imp As VB6.Printer = mi_imprimante
         Dim ci As Integer
         car = Space(1)
         Select Case mi_optapercu
@@ -558,8 +564,7 @@ Module mimpgrid
         '--- Impression de l'entete
         If Not fgtitre Is Nothing Then
             imprimerentete(e, fgtitre)
-            ' The page's line counter starts at UBound(fgtitre) instead of zero.
-            i = i + UBound(fgtitre)
+            ' The title lines are already deducted from linesPerPage.
         End If
         '
         '--- Impression de la grille
@@ -629,7 +634,7 @@ Module mimpgrid
             End If
             ligneencours = ligneencours + 1
             deplagauche = e.MarginBounds.Left / 15
-            i = i + 1
+            If loktot Then i = i + 1
         End While
         '-----------------------------------------------
         ''derniere page
@@ -698,9 +703,10 @@ Module mimpgrid
     End Sub
     ' Imprime la zone de texte
     Public Sub imprimer_zone_texte(ByVal sender As Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs)
-        Dim zoneFont As New Font("Arial", 10)
-        ' The position comes from the module's margin and line counter, not from the page bounds.
-        e.Graphics.DrawString(zoneTexteImpression, zoneFont, Brushes.Black, mi_margegauche + 10, mi_nlpage + 10)
+        Using zoneFont As New Font("Arial", 10)
+            ' The position comes from the module's margin and line counter, not from the page bounds.
+            e.Graphics.DrawString(zoneTexteImpression, zoneFont, Brushes.Black, mi_margegauche + 10, mi_nlpage + 10)
+        End Using
     End Sub
 
 End Module
