@@ -238,6 +238,8 @@ Public Module modimp
                         Dim Stylo_duplicata As New Pen(Color.Red)
                         Dim mafont_duplicata As New Font("ARIAL", 20, FontStyle.Bold)
                         e.Graphics.DrawString("DUPLICATA FSE ne Permet pas le Remboursement", mafont_duplicata, Stylo_duplicata.Brush, printer_X("r62", 0), printer_Y("r62", 0))
+                        mafont_duplicata.Dispose()
+                        Stylo_duplicata.Dispose()
                     End If
                 Catch ex As Exception
                 End Try
@@ -482,6 +484,7 @@ Public Module modimp
             Dim img As System.Drawing.Image
             img = System.Drawing.Image.FromFile("O:\SV\PROJETDOTNET\TransCAM_Interface\Resources\FSP_CERFA_12541_02.jpg")
             e.Graphics.DrawImage(img, 0, 0)
+            img.Dispose()
         End If
 
         ssvlocmax = 0
@@ -505,6 +508,8 @@ Public Module modimp
             varpath2 = "Copie d'une feuille de soins"
             varpath1 = vbExclamation
             varpath1 = MsgBox("La feuille de soins N° " & CStr(varauthv) & " n'a pas été stockée ou n'est pas signée.", varpath1, varpath2)
+            rs_des.Close()
+            rs_fse.Close()
             reimpression_en_cours = False
             Return False
         Else
@@ -821,13 +826,12 @@ Public Module modimp
                     j = j + 1
 
                 Loop
-                ' VB rounds the quotient to the nearest Short, with halves going to even, before
-                ' adding 1. For example, 5 entries at 2 per sheet give 2.5, which rounds to 2, so
-                ' nf_ = 3.
-                nf_ = j / nblignesfseimp + 1
+                ' The page count rounds the quotient up. For example, 5 entries at 2 per sheet
+                ' give nf_ = 3, and 2 entries at 2 per sheet give nf_ = 1.
+                nf_ = (j + nblignesfseimp - 1) \ nblignesfseimp
 
-                ' Resumes at the first entry not yet printed. numpage uses the same rounding as
-                ' nf_: impnfimp_i = 4 at 2 per sheet gives page 3.
+                ' Resumes at the first entry not yet printed. impnfimp_i = 4 at 2 per sheet
+                ' gives page 3.
                 j = impnfimp_i
 
                 numpage = impnfimp_i / nblignesfseimp + 1
@@ -992,6 +996,8 @@ Public Module modimp
             oklirevitale = 0
             System.Windows.Forms.Cursor.Current = Cursors.Default
             reimpression_d_une_fse_new = False
+            rs_des.Close()
+            rs_fse.Close()
         End If
         reimpression_en_cours = False
     End Function
@@ -1207,7 +1213,7 @@ Public Module modimp
 
                 Case "ID", "IF", "IFA", "IFN", "IFO", "IFP", "IFR", "IFS"
                     'autre que ik
-                    montantid = montantik + facfse.prest(saisiefse(lignepresta).prestfac(it)).montantpaye
+                    montantid = montantid + facfse.prest(saisiefse(lignepresta).prestfac(it)).montantpaye
                 Case Else
 
                     'taux de remboursement
@@ -1551,6 +1557,8 @@ Public Module modimp
             fopteair.MoveFirst()
             detail = videsinull(fopteair.fields("identification"))
         End If
+        fopteair.Close()
+        fopteair = Nothing
         radia_ion = radia_ion & detail
         repdetail = ""
         Dim it As Short = 0
