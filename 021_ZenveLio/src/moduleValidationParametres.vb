@@ -733,6 +733,7 @@ Module moduleValidationParametres
                         End If
                         interface_librairie.chdonfds()
                     End If
+                    wos.Close()
                 End If
             Else
                 interface_librairie.chdonfds()
@@ -922,12 +923,12 @@ Module moduleValidationParametres
         If parametresComplementaire.contrat <> "" Then
             facfse.ident.abandonpatient = True
         End If
-        ' In single management the contract dates are checked against the AMC reference date,
-        ' otherwise against the AMO date.
+        ' In single management the contract dates are checked against the AMO date, otherwise
+        ' against the AMC reference date.
         If gestionUnique Then
-            w_date_reference_AMClocal = date_de_reference_AMC
-        Else
             w_date_reference_AMClocal = wDateAMO
+        Else
+            w_date_reference_AMClocal = date_de_reference_AMC
         End If
         If parametresComplementaire.contrat <> "" Then
             If IsDate(parametresComplementaire.debutValidite) Then
@@ -1058,6 +1059,7 @@ Module moduleValidationParametres
                 majcsv.rep = MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & Chr(13) & Chr(10) & _
                                     "Pas de tiers payant sur part AMC possible", MsgBoxStyle.OkCancel)
                 If majcsv.rep = MsgBoxResult.Cancel Then
+                    wssv1_mutuelle.Close()
                     Return resultat
                 End If
             Else
@@ -1131,6 +1133,7 @@ Module moduleValidationParametres
                 facfse.ident.cc.typeservice = ""
                 facfse.ident.cc.identifiantassureAMC = UCase(parametresComplementaire.noAssureAMC)
             End If
+            wssv1_mutuelle.Close()
         Else
             chargerParametresComplementairesDeResultatsAnnuaire(w_forfait, en_AME, parametresComplementaire)
             resultat.codeSTS = parametresComplementaire.codeSTS
