@@ -66,14 +66,14 @@ Module mpaiements
 	
 	''' <summary>
 	''' CDbl parses the text with the current culture's decimal separator and throws on non-numeric
-	''' text. The parsed value is converted from euros to francs.
+	''' text. The parsed value is converted from francs to euros.
 	''' </summary>
 	Function convfranceurotext(ByRef entree As String) As Double
 		
 		Dim parametre As Double
 		
 		parametre = CDbl(entree)
-		convfranceurotext = eurofranc(parametre)
+		convfranceurotext = franceuro(parametre)
 		
 	End Function
 	
@@ -138,6 +138,7 @@ Module mpaiements
 		Else 
 			MsgBox("Pente de l'acte")
 		End If
+		dnr.Close()
 	End Sub
 	
 	
@@ -180,6 +181,7 @@ Module mpaiements
 ' one call may skip at most four taken identifiers across all three insert blocks before it gives
 ' up.
 suite:
+				dnr.Close()
 				majcsv.sqlstr = "select * from paiements where identpaiement=" & VB.Trim(Str(maxid)) : majcsv.sqlstr = majcsv.sqlstr & ""
 				dnr = bdd.OpenRecordset(majcsv.sqlstr, CType(DAO.RecordsetTypeEnum.dbOpenDynaset, Object), CType(Teleservices.structures_publiques_generales.dbOptions, Object))
 				
@@ -294,6 +296,7 @@ suite:
 				
 				    maxid = maxid + 1
 suiteamo:
+				    dnr.Close()
 				    majcsv.sqlstr = "select * from paiements where identpaiement=" & VB.Trim(Str(maxid)) : majcsv.sqlstr = majcsv.sqlstr & ""
 				    dnr = bdd.OpenRecordset(majcsv.sqlstr, CType(DAO.RecordsetTypeEnum.dbOpenDynaset, Object), CType(Teleservices.structures_publiques_generales.dbOptions, Object))
 				
@@ -305,6 +308,8 @@ suiteamo:
 						    GoTo suiteamo
 					    Else
 						    MsgBox("Enregistrement des paiements TPAMO impossible ")
+						    dnr.Close()
+						    dnr = Nothing
 						    enregpaiement = -1
 						    Exit Function
 					    End If
@@ -348,6 +353,7 @@ suiteamo:
 				
 				    maxid = maxid + 1
 suiteamc:
+				    dnr.Close()
 				    majcsv.sqlstr = "select * from paiements where identpaiement=" & VB.Trim(Str(maxid)) : majcsv.sqlstr = majcsv.sqlstr & ""
 				    dnr = bdd.OpenRecordset(majcsv.sqlstr, CType(DAO.RecordsetTypeEnum.dbOpenDynaset, Object), CType(Teleservices.structures_publiques_generales.dbOptions, Object))
 				
@@ -359,23 +365,25 @@ suiteamc:
 						    GoTo suiteamc
 					    Else
 						    MsgBox("Enregistrement des paiements TPAMO impossible ")
+						    dnr.Close()
 						    enregpaiement = -1
                             Exit Function
                     End If
 				    End If
 				
 				    dnr.AddNew()
-				    dnr.Fields("nofse").Value = Strfse.facfse.ident.nofse(1)
+				    dnr.Fields("nofse").Value = Strfse.facfse.ident.nofse(ssvfse.indicefse)
 				    dnr.Fields("montantpaye").Value = 0
 				    dnr.Fields("montantdu").Value = montantc1910
 				    dnr.Fields("montanttotal").Value = Strfse.facfse.ident.mttotal
 				
-				    dnr.Fields("novisite").Value = Strfse.facfse.ident.nofse(1)
+				    dnr.Fields("novisite").Value = Strfse.facfse.ident.nofse(ssvfse.indicefse)
 				    dnr.Fields("patient").Value = nom_prenom_patient
 
                 dnr.Fields("hp").Value = ""
 
                 dnr.Fields("identps").Value = Teleservices.structures_publiques_cps.identtableprat
+                dnr.Fields("identpatient").Value = Teleservices.Vitale_declaration.identpatient
                 dnr.Fields("datefds").Value = dateFds
                 dnr.Fields("datepaiement").Value = dateFds
                 dnr.Fields("datevisite").Value = dateFds
