@@ -520,6 +520,7 @@ Module mparcoursdesoins
                 MsgBox("Erreur lors de la recherche en table T152 " & Str(erreur))
                 Log("Erreur lors de la recherche en table T152 " & Str(erreur))
                 patientconcerne = False
+                rstp.Close()
                 rstp = Nothing
                 Exit Function
             End Try
@@ -696,6 +697,7 @@ suivant:
                 If saisiefse(i).prestasaisie = "" Then
                     Exit For
                 End If
+                j = 0
                 facfse.prest(saisiefse(i).prestfac(j)).soumisparcours = True
                 If Trim(saisiefse(i).executantligne.specia) <> "" Then
                     If Not specialiteconcerneeparcours(saisiefse(i).executantligne.specia) Then
