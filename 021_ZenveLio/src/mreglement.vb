@@ -353,6 +353,8 @@ Module mreglement
         End If
         regl.Close()
         regl = Nothing
+        des.Close()
+        des = Nothing
     End Sub
 
     ''' <summary>
@@ -383,6 +385,7 @@ Module mreglement
             ' payments.
             ereglement.nbpai = ereglement.nbpai + 1
             If ereglement.nbpai > 9 Then
+                ereglement.nbpai = ereglement.nbpai - 1
                 MsgBox("Plus de règlement partiel possible")
                 reglementpartiel = -1
                 Exit Function
