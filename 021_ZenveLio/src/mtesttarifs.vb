@@ -46,7 +46,6 @@ Module mtesttarifs
 
     Public Sub testSituations(ByVal nomfichierexporttt As String, ByVal regimeDebut As String, ByVal regimeFin As String)
         Dim I As Short, j As Short, k As Short, s As Short
-        testtarifs = True
         If Val(regimeDebut) < 1 Then
             MsgBox("Régime de début invalide")
             Exit Sub
@@ -64,6 +63,7 @@ Module mtesttarifs
             Exit Sub
         End If
 
+        testtarifs = True
         If Dir(nomfichierexporttt) <> "" Then
             Kill(nomfichierexporttt)
         End If
@@ -209,7 +209,7 @@ Module mtesttarifs
                                     enregligne(mafacture)
                                 End If
                                 If I = 1 Or I = 2 Or I = 3 Then
-                                    saisiefse(0).ald = "N"
+                                    saisiefse(0).ald = "O"
                                     calculbasetauxremb()
                                     If saisiefse(0).prestfac(s) = Nothing Then Exit For
                                     If facfse.prest(saisiefse(0).prestfac(s)).presta_Renamed <> "" Then
@@ -264,7 +264,7 @@ Module mtesttarifs
                                     enregligne(mafacture)
                                 End If
                                 If I = 1 Or I = 2 Or I = 3 Then
-                                    saisiefse(0).ald = "N"
+                                    saisiefse(0).ald = "O"
                                     calculbasetauxremb()
                                     If saisiefse(0).prestfac(s) = Nothing Then Exit For
                                     If facfse.prest(saisiefse(0).prestfac(s)).presta_Renamed <> "" Then
@@ -317,6 +317,7 @@ Module mtesttarifs
         nomfichierexport = "c:\testt.txt"
         If Dir(nomfichierexport) <> "" Then Kill((nomfichierexport))
         FileOpen(1, nomfichierexport, OpenMode.Binary)
+        Try
         deplafichier = 0
         Dim I As Short
         Dim accesTarif As Recordset, accesspec As Recordset, accesPresta As Recordset
@@ -333,6 +334,7 @@ Module mtesttarifs
                     Texte = Texte & CInt(accesspec.Fields("specialite").Value).ToString("00") & " " & CDbl(accesspec.Fields("prix_acte").Value).ToString("000000.00") & "  "
                     accesspec.MoveNext()
                 Loop
+                accesspec.Close()
             Next
             Texte = Texte & vbCrLf
             enregligne(Texte)
@@ -346,11 +348,15 @@ Module mtesttarifs
                     Texte = ""
                     accesPresta.MoveNext()
                 Loop
+                accesPresta.Close()
             Next
             Texte = Texte & vbCrLf
             accesTarif.MoveNext()
         Loop
+        accesTarif.Close()
+        Finally
         FileClose(1)
+        End Try
     End Sub
 
     Public Sub recopieTarifs(ByVal specialiteDebut As String, ByVal specialiteFin As String)
@@ -358,6 +364,7 @@ Module mtesttarifs
         accesTarifs = bdd.OpenRecordset("select * from saisie_actesE where specialite='" & Replace(specialiteDebut, "'", "''") & "' order by acte_saisi", RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
         If accesTarifs.EOF = True And accesTarifs.BOF Then
             MsgBox("Verifiez la spécialité de départ ... aucun acte trouvé")
+            accesTarifs.Close()
             Exit Sub
         End If
         Do While accesTarifs.EOF = False
@@ -371,8 +378,10 @@ Module mtesttarifs
                 accesTarifsf.Fields("specialite").Value = specialiteFin
                 accesTarifsf.Update()
             End If
+            accesTarifsf.Close()
             accesTarifs.MoveNext()
         Loop
+        accesTarifs.Close()
     End Sub
 End Module
 End Namespace
