@@ -594,7 +594,7 @@ Me.Command1.UseVisualStyleBackColor = True
 '
 'paramSelections
 '
-Me.AcceptButton = Me.Command2
+Me.AcceptButton = Me.Command1
 Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
 Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
 Me.BackColor = System.Drawing.SystemColors.Control

@@ -206,7 +206,7 @@ Public Class paramSelections
 	End Sub
 	
 	''' <summary>
-	''' Both Enter and Esc land here, because AcceptButton and CancelButton are both Command2.
+	''' Esc lands here (CancelButton); Enter is Command1 (AcceptButton).
 	''' Nothing is written.
 	''' </summary>
 	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
