@@ -167,8 +167,8 @@ Partial Public Class SignFSE
                                 ' The grid row is computed from the recordset position, so the
                                 ' grid must list invoices in recordset order. The clicked row's
                                 ' colour follows the linked row's new value.
-                                ListeFS.Rows(rsfse.AbsolutePosition + 1).Cells(7).Value = sValue
-                                If ListeFS.Rows(rsfse.AbsolutePosition + 1).Cells(7).Value <> "Oui" Then
+                                ListeFS.Rows(rsfse.AbsolutePosition).Cells(7).Value = sValue
+                                If ListeFS.Rows(rsfse.AbsolutePosition).Cells(7).Value <> "Oui" Then
 
                                     ListeFS.Rows(i).Cells(7).Style.BackColor = System.Drawing.Color.LightGray
 
