@@ -22,7 +22,7 @@ Partial Public Module ssvfse
         ' The act number is padded to four digits, so 7 becomes "0007".
         fsessv(indfsessv).Fields(0) = noprest.ToString("0000")
         'datesaisie
-        fsessv(indfsessv).Fields(1) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddmmss")
+        fsessv(indfsessv).Fields(1) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddHHmm")
         'lieuexec
         fsessv(indfsessv).Fields(2) = CStr(saisiefse(indfse1).lieuexec)
         'libelleacte
@@ -195,7 +195,7 @@ Partial Public Module ssvfse
         fsessv(indfsessv).Type = 1610
         fsessv(indfsessv).Fields(0) = noprest.ToString("0000")
         'datesaisie
-        fsessv(indfsessv).Fields(1) = CDate(datesaisie).ToString("yyyyMMddmmss")
+        fsessv(indfsessv).Fields(1) = CDate(datesaisie).ToString("yyyyMMddHHmm")
         'lieuexec
         fsessv(indfsessv).Fields(2) = CStr(lieuexec)
         fsessv(indfsessv).Fields(3) = Trim(lignefacture.presta)
