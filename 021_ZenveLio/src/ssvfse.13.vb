@@ -50,7 +50,7 @@ Partial Public Module ssvfse
         fsessv(indfsessv).FieldsCount = 16
         fsessv(indfsessv).Type = 1610
         fsessv(indfsessv).Fields(0) = noprest.ToString("0000")
-        fsessv(indfsessv).Fields(1) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddmmss") ' 202212310845
+        fsessv(indfsessv).Fields(1) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddHHmm") ' 202212310845
         fsessv(indfsessv).Fields(2) = saisiefse(indfse1).lieuexec
 
 
@@ -222,7 +222,7 @@ Partial Public Module ssvfse
             End If
         End If
         fsessv(indfsessv).Fields(10) = (Trim(facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).qualifdep))
-        fsessv(indfsessv).Fields(11) = CInt(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).mtm * 100)
+        fsessv(indfsessv).Fields(11) = CInt(facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).mtm * 100)
         Return CShort(1)
     End Function
 
@@ -245,7 +245,7 @@ Partial Public Module ssvfse
         fsessv(indfsessv).Type = 1630
 
         fsessv(indfsessv).Fields(0) = noprest.ToString("0000")
-        fsessv(indfsessv).Fields(1) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddmmss")
+        fsessv(indfsessv).Fields(1) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddHHmm")
         fsessv(indfsessv).Fields(2) = Trim(facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).presta_Renamed)
         fsessv(indfsessv).Fields(3) = CStr(params.quantite)
 
@@ -370,7 +370,7 @@ Partial Public Module ssvfse
         fsessv(indfsessv).Fields(1) = CInt(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).detaildent).ToString("0000000")
         fsessv(indfsessv).Fields(2) = "A"
         fsessv(indfsessv).Fields(3) = ""
-        fsessv(indfsessv).Fields(4) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddmmss")
+        fsessv(indfsessv).Fields(4) = CDate(saisiefse(indfse1).datesaisie).ToString("yyyyMMddHHmm")
         fsessv(indfsessv).Fields(5) = ""
         fsessv(indfsessv).Fields(6) = CInt(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prixunitaire * 100)
         fsessv(indfsessv).Fields(7) = "1"
