@@ -563,7 +563,7 @@ l10:        trindfse1 = trindfse1 + 1
         ' scans all 202 lines without stopping at an empty one.
         trindfse1 = 0
         While trindfse1 <= 201
-            If saisiefse(trindfse1).prestasaisie <> "" And saisiefse(trindfse1).datesaisie <> "" Then
+            If saisiefse(trindfse1).prestasaisie <> "" And saisiefse(trindfse1).datesaisie <> "" And IsDate(saisiefse(trindfse1).datesaisie) Then
                 If Trim(saisiefse(trindfse1).executantligne.numident) = "" Then
                     CODESPE = situcps(situec).Fields(13)    ' Spécialité
                     CODEZONE = situcps(situec).Fields(14)    ' Convention
@@ -616,8 +616,8 @@ l10:        trindfse1 = trindfse1 + 1
             If b Then initSTSfds()
             STS.STS_Tarification(False, STS.STS_DernierMotifAppel, 0, False)
         End If
-        Cursor.Current = Cursors.Default
 l1:
+        Cursor.Current = Cursors.Default
     End Sub
 
 End Module
