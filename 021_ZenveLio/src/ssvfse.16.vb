@@ -51,9 +51,13 @@ Partial Public Module ssvfse
 
         If (rs.EOF And rs.BOF) = False Then
             NGAP_acteCompatibleAvecSpecialite = True
+            rs.Close()
+            rs = Nothing
             Exit Function
         Else
             NGAP_acteCompatibleAvecSpecialite = False
+            rs.Close()
+            rs = Nothing
         End If
     End Function
 
