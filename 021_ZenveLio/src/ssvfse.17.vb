@@ -217,7 +217,7 @@ Partial Public Module ssvfse
                         Else
                             resultat = Tauremb.tauxremb(Val(VITALE.assure.Fields(VITALE_CODE_REGIME)), typps, Val(wspeci), interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie) & getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie)), saisiefse(wwindfse1).wald, facfse.ident.accfse, CDate(saisiefse(wwindfse1).datesaisie), Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 7, 2) & "/" & _
                             Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 5, 2) & "/" & Mid(VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE), 1, 4), facfse.ident.datpres, facfse.ident.datfse, date_de_reference_AMO, acti_en_serie, facfse.prest(facfse.wprest(indicework).wnoprestfac).presta_Renamed, donfds.arrondi1(facfse.prest(facfse.wprest(indicework).wnoprestfac).coefficient / _
-                            facfse.prest(facfse.wprest(indicework).wnoprestfac).diviseur), VITALE.assure.Fields(VITALE_CODE_GESTION), coderegl, BM, coderegl2, facfse.prest(facfse.wprest(indicework).wnoprestfac).tauxremb, tauxmemo, facfse.wprest(indicework).wcodjustif)
+                            facfse.prest(facfse.wprest(indicework).wnoprestfac).diviseur), VITALE.assure.Fields(VITALE_CODE_GESTION), coderegl, BM, coderegl2, facfse.prest(facfse.wprest(indicework).wnoprestfac).tauxremb, tauxmemo, facfse.prest(facfse.wprest(indicework).wnoprestfac).codjustif)
                             saisiefse(wwindfse1).couvertureligne.ald = interface_entree_vitale.voirald(benec, date_de_reference_AMO, saisiefse(wwindfse1).datesaisie)
                             saisiefse(wwindfse1).couvertureligne.situation = getCodeSituationADate(CDate(saisiefse(wwindfse1).datesaisie))
 
