@@ -183,6 +183,8 @@ Partial Public Module ssvfse
         ' The duplicate check is skipped when encoursagrement is 1. Any exception is only logged,
         ' so a database error never blocks signing.
         If encoursagrement <> 1 Then
+            Dim _stockSnap As DAO.Recordset = Nothing
+            Dim _fseSnap As DAO.Recordset = Nothing
             Try
                 Dim _actesStr As String = ""
                 Dim _actesFacture As List(Of structures_publiques_fse.tPresta) = getActesFacture()
@@ -195,12 +197,12 @@ Partial Public Module ssvfse
                 Dim _stockSqlStr As String = "Select * FROM STOCKAGE_DES WHERE SDES_ANNULEE = False AND SDES_NOSECU='" +
                     Replace(VITALE.assure.Fields(VITALE_NUMERO_IMMAT), "'", "''") +
                     "' AND SDES_PRENOMPATIENT='" + Replace(VITALE.benef(benec).Fields(VITALE_PRENOM), "'", "''") + "' AND SDES_ACTES_FACTURE='" + Replace(_actesStr, "'", "''") + "'"
-                Dim _stockSnap = bdd.OpenRecordset(_stockSqlStr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+                _stockSnap = bdd.OpenRecordset(_stockSqlStr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                 Dim bDejaFacture As Boolean = False
                 While Not _stockSnap.EOF
                     Dim dessCode As String = _stockSnap.Fields("SDES_CODE").Value
                     ' dessCode goes in unquoted, so SDES_CODE must be numeric.
-                    Dim _fseSnap = bdd.OpenRecordset("select * from STOCKAGE_FSE where (SFSE_SIGNEE = False AND SFSE_CODE_STOCK = " + dessCode + ") order by SFSE_CODE", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+                    _fseSnap = bdd.OpenRecordset("select * from STOCKAGE_FSE where (SFSE_SIGNEE = False AND SFSE_CODE_STOCK = " + dessCode + ") order by SFSE_CODE", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                     While Not _fseSnap.EOF
                         Dim _blocStr As String = _fseSnap.Fields("SFSE_SSVBLOC").Value
                         ' Only unsigned blocks with this prefix are compared. Field 3 is read as
@@ -221,9 +223,12 @@ Partial Public Module ssvfse
                         End If
                         _fseSnap.MoveNext()
                     End While
+                    _fseSnap.Close()
+                    _fseSnap = Nothing
                     _stockSnap.MoveNext()
                 End While
                 _stockSnap.Close()
+                _stockSnap = Nothing
                 If bDejaFacture Then
                     Cursor.Current = Cursors.Default
                     Dim valToto As Integer = VB.MsgBox("Attention ces actes ont déjà étés facturés le même jour pour le même patient, êtes vous sûr de vouloir continuer ? (ces actes pourraient être rejetés)", MsgBoxStyle.YesNo)
@@ -235,6 +240,8 @@ Partial Public Module ssvfse
                 End If
             Catch ex As Exception
                 Log(ex.Message)
+                If _fseSnap IsNot Nothing Then _fseSnap.Close()
+                If _stockSnap IsNot Nothing Then _stockSnap.Close()
             End Try
         End If
 
