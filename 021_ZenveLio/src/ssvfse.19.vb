@@ -173,6 +173,7 @@ Partial Public Module ssvfse
                             forcagehors150 = True
                         Case "T"
                             forcagehors300 = True
+                            forcagehors650 = True
                         Case "W"
                             forcagehors705 = True
                         Case "Y"
