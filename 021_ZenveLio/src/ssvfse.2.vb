@@ -298,7 +298,7 @@ Partial Public Module ssvfse
         Dim complementaireils As Single
         Dim montantSansminoration As Single
         Dim mutliplicateur As Single
-        pourcentageDDT = 9
+        pourcentageDDT = 0.5
         bound = UBound(facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto)
         complementaireils = 0
         montantSansminoration = 0
@@ -347,7 +347,7 @@ Partial Public Module ssvfse
         If facfse.prest(saisiefse(ind1).prestfac(ind2)).montantpaye > facfse.prest(saisiefse(ind1).prestfac(ind2)).baseremb Then
             complementaireils = facfse.prest(saisiefse(ind1).prestfac(ind2)).montantpaye - arrondi1(facfse.prest(saisiefse(ind1).prestfac(ind2)).baseremb)
             montantSansminoration = facfse.prest(saisiefse(ind1).prestfac(ind2)).baseremb * pourcentagedeFacturation
-            ReDim facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto(bound + 1)
+            ReDim Preserve facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto(bound + 1)
             bound = bound + 1
             facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto(bound).typepresta = typeprestaagenererenum.atd
             If complementaireils > montantSansminoration Then
@@ -391,7 +391,7 @@ Partial Public Module ssvfse
         If facfse.prest(saisiefse(ind1).prestfac(ind2)).montantpaye > facfse.prest(saisiefse(ind1).prestfac(ind2)).baseremb Then
             complementaireils = facfse.prest(saisiefse(ind1).prestfac(ind2)).montantpaye - facfse.prest(saisiefse(ind1).prestfac(ind2)).baseremb
             montantSansminoration = facfse.prest(saisiefse(ind1).prestfac(ind2)).baseremb * pourcentagedeFacturationcalcul
-            ReDim facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto(bound + 1)
+            ReDim Preserve facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto(bound + 1)
             bound = bound + 1
             facfse.prest(saisiefse(ind1).prestfac(ind2)).prestaauto(bound).typepresta = typeprestaagenererenum.atl
             If complementaireils > montantSansminoration Then
@@ -555,6 +555,8 @@ Partial Public Module ssvfse
         Else
             regimecouvertAT = 0
         End If
+        descRegime.Close()
+        descRegime = Nothing
     End Function
 
     Public Function autoriseFSEAT(ByVal regime As String, ByVal caisse As String, ByVal centre As String, codeGestion As String) As Integer
@@ -601,6 +603,8 @@ Partial Public Module ssvfse
                 rs.MoveNext()
             Loop
         End If
+        rs.Close()
+        rs = Nothing
 
 
     End Function
@@ -616,6 +620,8 @@ Partial Public Module ssvfse
                 rs.MoveNext()
             Loop
         End If
+        rs.Close()
+        rs = Nothing
 
 
     End Function
@@ -631,6 +637,8 @@ Partial Public Module ssvfse
                 rs.MoveNext()
             Loop
         End If
+        rs.Close()
+        rs = Nothing
 
 
     End Function
