@@ -219,9 +219,9 @@ Partial Public Module ssvfse
                 Return prescont.T2Bis_S2_Contrat_Optam
             Else
                 If typeBeneficiaireDeSoins = 0 Then
-                    Return prescont.T2Bis_S2_Contrat_Aucun_BS_Autres
-                Else
                     Return prescont.T2Bis_S2_Contrat_Aucun_BS_CMU_ACS
+                Else
+                    Return prescont.T2Bis_S2_Contrat_Aucun_BS_Autres
                 End If
             End If
         End If
