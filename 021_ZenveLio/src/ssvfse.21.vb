@@ -251,6 +251,7 @@ retourSignerFSEStockee:
                     Case 1
                         If GetPrivateProfileint("options", "forcageoprecufait", 0, tcecini) = 0 Then
                             non_edit_rtf("modlrecu.rtf", My.Application.Info.DirectoryPath & "\recu.rtf")
+                            valret = 0
                             o = WritePrivateProfileString("options", "oprecu", "2", tcecini)
                             o = WritePrivateProfileString("options", "forcageoprecufait", "1", tcecini)
                         Else
