@@ -33,6 +33,8 @@ Partial Public Module ssvfse
 			' CShort(True) is -1, so any nonzero result means a holiday.
 			isferie = CShort(True)
 		End If
+		rs.Close()
+		rs = Nothing
 	End Function
 	
 	'vérifie si l'acte est secondaire ou complémentaire
@@ -113,6 +115,7 @@ Partial Public Module ssvfse
 						chaine2 = New String(" "c, 30000)
 						retcode = FISISV_RecupStruct(i, chaine2, 30000)
 						If retcode > 0 Then
+							groupe_courant = New groupesv
 							groupe_courant.Buffer = chaine2
 							If groupe_trouve.TypeDeGroupe = 0 Then
 								' groupe_trouve keeps TypeDeGroupe 0 when no structure comes back,
@@ -158,7 +161,7 @@ Partial Public Module ssvfse
 				' after the reset, so the test below fails and that slot is filled as a new sheet.
 				For indicefse = 1 To nombrefse
 					' si l'acte secondaire ou compl, on ne tient pas compte de l'acte soumis parcours
-					If (actepatientsoumisparcours(indfse1, indfse2) = facfse.ident.couvfse(indicefse).soumisparcours Or test_prest_secondaire) And saisiefse(indfse1).couvertureligne.ald = facfse.ident.couvfse(indicefse).ald And saisiefse(indfse1).couvertureligne.situation = facfse.ident.couvfse(indicefse).situation Then
+					If (facfse.prest(saisiefse(indfse1).prestfac(indfse2)).soumisparcours = facfse.ident.couvfse(indicefse).soumisparcours Or test_prest_secondaire) And saisiefse(indfse1).couvertureligne.ald = facfse.ident.couvfse(indicefse).ald And saisiefse(indfse1).couvertureligne.situation = facfse.ident.couvfse(indicefse).situation Then
 						Exit For
 					End If
 				Next 
