@@ -63,11 +63,12 @@ Partial Public Module ssvfse
 
         'Si le praticien est commissionné (pour MEDECIN typps A et H et cartes SSA)
         If typps = "A" Or typps = "H" Or situcps(situec).Fields(13) = "21" Then
-            ' In the benevole branch the 1214 result is not compared to 0. If datpres is not a
+            ' In the benevole branch the 1214 result is compared to 0. If datpres is not a
             ' date, no line is written and ind keeps the last non-negative result.
             If facfse.ident.benevole Then
                 If IsDate(facfse.ident.datpres) = True Then
                     ind = mef_1214()
+                    If ind < 0 Then Return ind
                 End If
             Else
                 If facfse.ident.salarie Then
