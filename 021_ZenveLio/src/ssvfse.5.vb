@@ -69,10 +69,10 @@ Namespace ZenveLio
                         Dim ligneIK As appel_1630 = New appel_1630
                         ' Per-unit amounts are taken once from the whole line, so every chunk is
                         ' priced from the same unit values.
-                        ligneIK.baseRembUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).baseremb / nbIK
-                        ligneIK.rembamoUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).rembamo / nbIK
-                        ligneIK.rembcompUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).rembcomp / nbIK
-                        ligneIK.mtmUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).mtm / nbIK
+                        ligneIK.baseRembUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).baseremb / If(nbIK = 0, 1, nbIK)
+                        ligneIK.rembamoUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).rembamo / If(nbIK = 0, 1, nbIK)
+                        ligneIK.rembcompUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).rembcomp / If(nbIK = 0, 1, nbIK)
+                        ligneIK.mtmUnitaire = facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).mtm / If(nbIK = 0, 1, nbIK)
                         ' A quantity of 250 gives chunks of 99, 99 and 52, each becoming its own
                         ' output line. Do...Loop While runs at least once, so a quantity of 0
                         ' still yields one line with quantity 0.
