@@ -146,11 +146,12 @@ Partial Public Module ssvfse
             If soinsdentaires And indfse2 = 0 Then
                 For i = indfse2 + 1 To 201
                     If facfse.prest(saisiefse(indfse1).prestfac(i)).presta_Renamed = "" Then Exit For
-                    ' This loop overwrites lprestanongap, so the later FTR/FTN, Z/ZN and LPP
-                    ' checks see the last scanned code, not the current line.
+                    ' This loop reuses lprestanongap, which is reset to the current line's code
+                    ' afterwards for the later FTR/FTN, Z/ZN and LPP checks.
                     lprestanongap = Trim(facfse.prest(saisiefse(indfse1).prestfac(i)).presta_Renamed)
                     If estforfaitdentaireCMU(lprestanongap) Then wforfaitdentaire = wforfaitdentaire + facfse.prest(saisiefse(indfse1).prestfac(i)).montantpaye
                 Next i
+                lprestanongap = facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed
 
                 montantf1910 = montantf1910 + wforfaitdentaire
                 cumulforfaitdentaire = cumulforfaitdentaire + wforfaitdentaire
@@ -275,11 +276,12 @@ saut50:
             Else
                 If UBound(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto, 1) > 0 Then
                     Dim libpresta As String
-                    ' Results from these calls do not stop the loop, and codeext is set to 1 once
-                    ' the line is done.
+                    ' A negative result from these calls is returned as is, and codeext is set to 1
+                    ' once the line is done.
                     For j = 1 To UBound(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto, 1)
                         libpresta = getNomPrestaAuto(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(j).typepresta)
                         codeext = mise_en_forme_ligne_fse_PrestaAuto(libpresta, indfse1, indfse2, j)
+                        If codeext < 0 Then GoTo saut100
                         ' An annex service adds only to the reimbursed total and never to the
                         ' billed total.
                         montantr1910 = montantr1910 + arrondi1(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(j).baseremb)
@@ -289,24 +291,30 @@ saut50:
 
                                 If facfse.ident.matfse <> "O" And facfse.ident.acctfse <> "O" And facfse.ident.SMGfse <> "O" Then
                                     codeext = mef_1820()                            'TAUX TICKET MODERATEUR
+                                    If codeext < 0 Then GoTo saut100
                                 End If
 
                                 codeext = mef_2020_Direct(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(j).baseremb)
+                                If codeext < 0 Then GoTo saut100
 
 
                             Case typeprestaagenererenum.ddt
                                 If facfse.ident.matfse <> "O" And facfse.ident.acctfse <> "O" And facfse.ident.SMGfse <> "O" Then
                                     codeext = mef_1820()                            'TAUX TICKET MODERATEUR
+                                    If codeext < 0 Then GoTo saut100
                                 End If
 
                                 codeext = mef_2020_Direct(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(j).baseremb)
+                                If codeext < 0 Then GoTo saut100
 
                             Case typeprestaagenererenum.dlt
                                 If facfse.ident.matfse <> "O" And facfse.ident.acctfse <> "O" And facfse.ident.SMGfse <> "O" Then
                                     codeext = mef_1820()                            'TAUX TICKET MODERATEUR
+                                    If codeext < 0 Then GoTo saut100
                                 End If
 
                                 codeext = mef_2020_Direct(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(j).baseremb)
+                                If codeext < 0 Then GoTo saut100
                         End Select
                     Next j
                 End If
