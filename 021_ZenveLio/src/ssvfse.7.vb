@@ -25,6 +25,8 @@ Partial Public Module ssvfse
 
         Dim retour As Short
 
+        Dim regleEnAttente As Boolean = False
+
         Dim nForcageAMOTrouve As Boolean
 
         Dim nForcage As Short
@@ -268,6 +270,7 @@ Partial Public Module ssvfse
                                             For nForcage = 1 To facfse.prest(saisiefse(indfse1).prestfac(indfse2)).nbforcageCCAM
                                                 If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).forcageCCAM(nForcage) <> "" Then
                                                     retour = mef_3530(nForcage)
+                                                    If retour < 0 Then Return retour
                                                 End If
                                             Next
 
@@ -409,6 +412,7 @@ Partial Public Module ssvfse
                             Next l
                             ' Sets retour to -1 at this point in the claim.
                             retour = -1
+                            regleEnAttente = True
                         Case 3531
                             MsgBox("Pb ICI")
                     End Select
@@ -438,6 +442,7 @@ Partial Public Module ssvfse
 
                 '-->E.T.S
                 'PROBLEME!!!
+                If retour >= 0 Then retour = -1
                 Return retour
 
 
@@ -453,6 +458,7 @@ Partial Public Module ssvfse
         End If
 
         'Fin du Mise_en_forme_FSE
+        If regleEnAttente Then retour = -1
         If retour < 0 Then
         Else
             ' Any non-negative outcome is reported as 1.
