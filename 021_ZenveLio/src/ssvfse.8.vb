@@ -186,9 +186,11 @@ Partial Public Module ssvfse
 
                     If facfse.ident.SMGSDR And facfse.prestSMGR.presta_Renamed <> "" Then
                         mise_en_forme_fse = mise_en_forme_ligne_fse_SMG(False, facfse.ident.SMGDATR, facfse.prestSMGR)
+                        If mise_en_forme_fse < 0 Then Exit Function
                     End If
                     If facfse.ident.SMGSDNR And facfse.prestSMGNR.presta_Renamed <> "" Then
                         mise_en_forme_fse = mise_en_forme_ligne_fse_SMG(False, facfse.ident.SMGDATNR, facfse.prestSMGNR)
+                        If mise_en_forme_fse < 0 Then Exit Function
                     End If
 
                 End If
@@ -196,6 +198,7 @@ Partial Public Module ssvfse
                 If facfse.ident.SMGfse <> "O" And facfse.ident.acctfse = "O" And facfse.ident.regime_accident_de_travail = "08" Then
                     If facfse.ident.SMGSDR And facfse.prestSMGR.presta_Renamed <> "" Then
                         mise_en_forme_fse = mise_en_forme_ligne_fse_SMG(False, facfse.ident.SMGDATR, facfse.prestSMGR)
+                        If mise_en_forme_fse < 0 Then Exit Function
                     End If
                 End If
 
@@ -280,6 +283,7 @@ Partial Public Module ssvfse
                     Log("Erreur stockage")
                     MsgBox("Erreur stockage")
                     mise_en_forme_fse = -1
+                    Exit Function
                 End If
             Catch ex As Exception
 
