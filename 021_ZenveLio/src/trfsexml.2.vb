@@ -355,8 +355,8 @@ Partial Module trfsexml
                         ' previous act count. A field an earlier act left out then keeps an empty
                         ' slot, and the new act's values land at the act's own index. Example: act
                         ' 1 had a PRIX but no QTE, so indacte is 1 and indqte is 0. qte grows to
-                        ' 1, and the next QTE goes to qte(2). tauxr and rmo are not padded here,
-                        ' so their index counts only the values actually present.
+                        ' 1, and the next QTE goes to qte(2). tauxr and rmo are padded the same
+                        ' way.
                         Case "ACTESLIGNEACTELDETAILACTE", "ACTESLIGNEACTELDETAILACTES"
                             If indactexml(nblignesxml) > indprixxml(nblignesxml) Then
                                 indprixxml(nblignesxml) += 1
@@ -398,6 +398,14 @@ Partial Module trfsexml
                             If indactexml(nblignesxml) > indformulexml(nblignesxml) Then
                                 indformulexml(nblignesxml) += 1
                                 ReDim Preserve saisiexml(nblignesxml).formule(indformulexml(nblignesxml))
+                            End If
+                            If indactexml(nblignesxml) > indtauxrxml(nblignesxml) Then
+                                indtauxrxml(nblignesxml) += 1
+                                ReDim Preserve saisiexml(nblignesxml).tauxr(indtauxrxml(nblignesxml))
+                            End If
+                            If indactexml(nblignesxml) > indrmoxml(nblignesxml) Then
+                                indrmoxml(nblignesxml) += 1
+                                ReDim Preserve saisiexml(nblignesxml).rmo(indrmoxml(nblignesxml))
                             End If
 
                             ' acte grows by one for every LDETAIL ACTE, and its count drives all
@@ -523,10 +531,12 @@ Partial Module trfsexml
                             If IsNumeric(strxml) Then
                                 saisiexml(nblignesxml).assccam(indassccamxml(nblignesxml)) = Trim(strxml)
                             End If
-                        ' Select Case does not fall through, so RECCAM and SCCCCAM are matched and
-                        ' dropped. Only MODCCAM reaches the assignment.
+                        ' Select Case does not fall through, so RECCAM, SCCCCAM and MODCCAM each
+                        ' have their own assignment.
                         Case "ACTESLIGNEACTELDETAILRECCAM"
+                            saisiexml(nblignesxml).reccam(indreccamxml(nblignesxml)) = Trim(strxml)
                         Case "ACTESLIGNEACTELDETAILSCCCCAM"
+                            saisiexml(nblignesxml).scccam(indscccamxml(nblignesxml)) = Trim(strxml)
                         Case "ACTESLIGNEACTELDETAILMODCCAM"
                             saisiexml(nblignesxml).modCCAM(indmodccamxml(nblignesxml)) = Trim(strxml)
                     End Select
@@ -552,11 +562,13 @@ Partial Module trfsexml
                     strxml = ""
 
                 Case "/"
-                    ' bec is only True between "<" and ">", so a slash there marks a closing tag.
+                    ' bec is only True between "<" and ">", so a slash there marks a closing tag,
+                    ' or a self-closing one whose name, never added to the path, is dropped here.
                     ' Anywhere else the slash is kept as text, which is what lets values such as
                     ' dd/MM/yyyy dates through.
                     If bec Then
                         balisefin = True
+                        strxml = ""
                     Else
                         strxml = strxml & carxml
                     End If
