@@ -142,6 +142,8 @@ Partial Module trfsexml
             ' When both EOF and BOF are true, no label matched.
             If rsvit.EOF And rsvit.BOF Then
                 MsgBox(" libellé vitale inconnu en mode sans VITALE")
+                rsvit.Close()
+                qdvit.Close()
                 Return -1
             End If
             ' An empty equivalent falls back to "00100".
@@ -155,6 +157,8 @@ Partial Module trfsexml
                 videsinothing(VITALE.assure.Fields(VITALE_CODE_REGIME)).PadLeft(2, "0") + _
                 Right(videsinull(rsvit.Fields("couvertequiv")).PadLeft(5, "0"), 2)
             End If
+            rsvit.Close()
+            qdvit.Close()
         End If
         Return 0
     End Function
