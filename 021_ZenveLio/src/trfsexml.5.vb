@@ -283,12 +283,20 @@ Partial Module trfsexml
                 End If
                 ' Runs after the mapping from attestationpapier and typeaccord, so its result is
                 ' the indictrt that stays in the context.
-                facfse.ident.cc.indictrt = traiteindictrt(facfse.ident.cc.modegestion, False, benec, True, True, facxml.ident.traitementcomp, mutm![attestationpapier])
-                facfse.ident.cc.criteresecondaire = videsinull(mutm![criteresecondaire])
-                ' Reloaded from the row, so it replaces the RO default set when the convention
-                ' type was blank.
-                facfse.ident.cc.typeconvention = videsinull(mutm![typeconvention])
+                If Not (mutm.EOF And mutm.BOF) Then
+                    facfse.ident.cc.indictrt = traiteindictrt(facfse.ident.cc.modegestion, False, benec, True, True, facxml.ident.traitementcomp, mutm![attestationpapier])
+                    facfse.ident.cc.criteresecondaire = videsinull(mutm![criteresecondaire])
+                    ' Reloaded from the row; a blank convention type on a contract routed RO
+                    ' again becomes RO.
+                    facfse.ident.cc.typeconvention = videsinull(mutm![typeconvention])
+                    If facfse.ident.cc.typeconvention = "  " And facfse.ident.cc.Routage = "RO" Then
+                        facfse.ident.cc.typeconvention = "RO"
+                    End If
+                End If
             End If
+        End If
+        If mutm IsNot Nothing Then
+            mutm.Close()
         End If
     End Sub
 End Module
