@@ -54,7 +54,7 @@ Partial Module trfsexml
             gsvmotcle.AjouterChamp(Trim(facfse.prest(j).supplementchargeCCAM))
             ' A blank executant identifier falls back to fields 8 and 9 of the card selected by
             ' situec.
-            If Trim(saisiefse(indc).executantligne.numident) = "" Then
+            If Trim(saisiefse(indice).executantligne.numident) = "" Then
                 gsvmotcle.AjouterChamp(situcps(situec).Fields(8))
                 gsvmotcle.AjouterChamp(situcps(situec).Fields(9))
             Else
@@ -63,6 +63,7 @@ Partial Module trfsexml
 
             End If
             ret = FISISV_SRT_CompleterZoneEntree(gsvmotcle.Buffer, gsvmotcle.Taillebuffer)
+            Call TrapSSVError(ret, -1, "")
 
             gsvmotcle.SupprimerChamps()
 
@@ -211,6 +212,7 @@ Partial Module trfsexml
                     If rs.Fields("nombre").Value > 1 Then
                         MsgBox("Le nom du prescripteur est ambigu : plusieurs noms correspondent. Le premier est pris.")
                     End If
+                    rs.Close()
                     SQL = "select * from prescripteur where nompresc like '" & Replace(normalizenomprenom(facxml.ident.nomprescrip), "'", "''") & "'"
                     rs = bdd.OpenRecordset(SQL, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
                     ' Identifiers are left-padded to 9 digits; for example 12345 becomes
