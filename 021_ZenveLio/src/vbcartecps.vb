@@ -537,9 +537,10 @@ oui:
             wdatefinrep = "31/12/3999"
         End If
 
-        ' DayOfWeek counts Monday as 1 through Saturday as 6, so character n is the flag for the
-        ' day of that number.
+        ' DayOfWeek counts Sunday as 0 and Monday as 1 through Saturday as 6; Sunday uses
+        ' character 7, so character n is the flag for the day of that number.
         jour_semaine = Now.DayOfWeek
+        If jour_semaine = 0 Then jour_semaine = 7
         If Mid(critremp, jour_semaine, 1) <> "O" Then Exit Function
         ' The time of day is dropped so both the start and end dates count as allowed days.
         aujourdhui = New Date(Now.Year, Now.Month, Now.Day)
@@ -579,15 +580,21 @@ oui:
         If rs.EOF Then
             'remplacant non declare
             MsgBox("Votre situation de remplaçant doit être définie dans TransCAM : " & vbCrLf & vbCrLf & "Identification nationale : " & Mid$(Trim$(bloc1cps.Fields(2)), 1, Len(Trim(bloc1cps.Fields(2))) - 1) & vbCrLf & "Clé de l'identification nationale : " & bloc1cps.Fields(3) & vbCrLf & vbCrLf & "Identification de facturation : " & situcps(situation).Fields(8) & vbCrLf & "Clé de l'identification de facturation : " & situcps(situation).Fields(9) & vbCrLf & "Nom du remplacant : " & bloc1cps.Fields(5) & vbCrLf & "Prénom du remplacant : " & bloc1cps.Fields(6) & vbCrLf, MsgBoxStyle.Exclamation, "TransCAM")
+            rs.Close()
+            rs = Nothing
         Else
             If remplacementsautorisecejour(rs) = 0 Then
                 MsgBox("Votre situation de remplaçant est définie dans TransCAM : " & vbCrLf & vbCrLf & "Mais le remplacement n'est pas possible aujourd'hui selon les règles définies par le remplacé", MsgBoxStyle.Exclamation, "TransCAM")
+                rs.Close()
+                rs = Nothing
                 Return -1
             End If
             ' choix entre remplacant et situation_remplacee
             interface_librairie.affiche_choix_situation_remplacement_praticien()
             If moderemplacement = -99 Then
                 moderemplacement = 0
+                rs.Close()
+                rs = Nothing
             Else
                 musql = "SELECT  * From praticien WHERE noidentfac='" & Replace(Trim(rs.Fields("identremplace").Value), "'", "''") & "' and idps=" & Trim(rs.Fields("IdPS").Value)
                 rs.Close()
@@ -595,6 +602,8 @@ oui:
                 rs = bdd.OpenRecordset(musql, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
                 If rs.EOF Then
                     MsgBox("Impossible de trouver les informations correspondant à la situation de facturation du remplacé")
+                    rs.Close()
+                    rs = Nothing
                 Else
                     'reinitialisation de la situation remplacée si choix 2 lignes
                     situcps(situation).Fields(14) = rs.Fields("zonetarifaire").Value
@@ -639,6 +648,7 @@ oui:
 
         If rs.EOF Then
             MsgBox("Impossible de trouver les informations correspondant à la situation de facturation de ce Centre de Santé : " & vbCrLf & vbCrLf & "Identification de facturation : " & situcps(situation).Fields(8) & vbCrLf & "Clé de l'identification de facturation : " & situcps(situation).Fields(9) & vbCrLf & "Nom du praticien : " & bloc1cps.Fields(5) & vbCrLf & "Prénom du praticien : " & bloc1cps.Fields(6) & vbCrLf & vbCrLf & "Vous devez définir ce praticien dans TransCAM avant d'utiliser cette carte.", MsgBoxStyle.Exclamation, "TransCAM")
+            rs.Close()
             Exit Function
         End If
         ' MoveLast fills RecordCount for a dynaset. When more than one practitioner matches, the
@@ -646,15 +656,18 @@ oui:
         rs.MoveLast(0)
         If rs.RecordCount <= 1 Then
             If Not verifZoneTarifaire_CS(rs.Fields("specialite").Value, rs.Fields("zonetarifaire").Value) Then
+                rs.Close()
                 Exit Function
             End If
             If (rs.Fields("zoneik").Value <> 0 And rs.Fields("zoneik").Value <> 1 And rs.Fields("zoneik").Value <> 2) Then
                 teleservices_librairie.afficherPopUp("Zone IK invalide", popupErreurType.gravissime)
+                rs.Close()
                 Exit Function
             End If
 
             If Trim(rs.Fields("codconventionnel").Value) <> "1" Then
                 teleservices_librairie.afficherPopUp("Le code conventionnel " & rs.Fields("codconventionnel").Value & " est invalide pour un Centre de Santé : seule la valeur 1 est acceptée", popupErreurType.gravissime)
+                rs.Close()
                 Exit Function
             End If
 
@@ -747,6 +760,7 @@ oui:
         rscarte = bdd.OpenRecordset(schaine, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If rscarte.EOF Then
             teleservices_librairie.afficherPopUp("Impossible de trouver le numéro de CPS correspondant à la situation de facturation '" & codecps & "'. Les télétransmissions pour cette situation ne seront pas effectuées.", popupErreurType.gravissime)
+            rscarte.Close()
             Return 0
         End If
         noadeli = rscarte.Fields!noidentnat.Value
@@ -848,11 +862,17 @@ oui:
     Public Sub lire_carte_ps2(ByRef contrtim As System.Windows.Forms.Timer, ByRef nouvelle_lecture As Boolean)
         Dim exec As Object
         Dim resultatLecture As Integer
+        Dim compt As Integer
         ' lecture petit lecteur PEIRANO
         nomcps2 = "####"
         nouvelle_lecture = False
         If pasdelecteur Then Exit Sub
 oui:
+        compt += 1
+        If compt > 10 Then
+            enlecturecps2 = False
+            Exit Sub
+        End If
         moderemplacement = 0
         enlecturecps2 = True
         tb = Space(64000)
@@ -863,13 +883,17 @@ oui:
         End If
         ServiceCommon.TrapError(resultatLecture)
         exec = controle_erreur_lecture_cps(resultatLecture)
-        ' Unlike lire_carte_ps, there is no attempt counter: codes 2 and 3 read again until
-        ' another code comes back, and 3 clears codepin2 first.
+        ' Like lire_carte_ps, passes are limited to ten: codes 2 and 3 read again, 2 after a
+        ' pause, and 3 clears codepin2 first.
         Select Case exec
             Case 1
                 enlecturecps2 = False
                 Exit Sub
             Case 2
+                Dim i As Integer
+                For i = 1 To 1000
+                    Application.DoEvents()
+                Next
                 GoTo oui
             Case 3
                 codepin2 = Chr(0)
@@ -960,6 +984,7 @@ suite:
             rs.Update(, False)
         End If
         CaisseExecutant = rs.Fields("caisseexecutant").Value
+        rs.Close()
     End Sub
     ''' <summary>
     ''' Accepts exactly three characters forming a non-zero number. IsNumeric accepts exponent
@@ -1109,6 +1134,9 @@ suite:
                 rsa.Close()
                 rsa = Nothing
             End If
+            snapcaisse.Close()
+            snapcaisse = Nothing
+        Else
             snapcaisse.Close()
             snapcaisse = Nothing
         End If
