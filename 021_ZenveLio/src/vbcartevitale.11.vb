@@ -198,7 +198,7 @@ Partial Module vbcartevitale
         If Not trouve Then
             presta.nbforcageCCAM += 1S
             ReDim Preserve presta.forcageCCAM(presta.nbforcageCCAM)
-            presta.forcageCCAM(presta.nbforcageCCAM) = "C"
+            presta.forcageCCAM(presta.nbforcageCCAM) = typ
         End If
     End Sub
 
@@ -226,7 +226,7 @@ Partial Module vbcartevitale
         If Not trouve Then
             presta.nbforcageAMO += 1S
             ReDim Preserve presta.forcageAMO(presta.nbforcageAMO)
-            presta.forcageAMO(presta.nbforcageAMO) = "C"
+            presta.forcageAMO(presta.nbforcageAMO) = typ
         End If
     End Sub
 
@@ -351,6 +351,7 @@ Partial Module vbcartevitale
 
         'récupération de la date debut de la situation maternité du bénéficiaire de l'assuré
         IndexTrouve = getIndexSituationActuelle(benec, date_de_reference_AMO)
+        If IndexTrouve = 0 Then Exit Function
         dateDebut = VITALE.cbenef(benec).percc(IndexTrouve).Fields(0)
         If dateDebut <> "" Then
             dateDebut = cvdatejjmmaaaa(dateDebut)
