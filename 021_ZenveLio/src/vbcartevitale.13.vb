@@ -269,10 +269,12 @@ GoBack1:
             If dtarret = "" Then
                 Return False
             End If
-            ' When forcefindroitsmaternite returns False, no "M" forcing is added, yet the
-            ' function still returns True.
+            ' When forcefindroitsmaternite returns False, no "M" forcing is added and the
+            ' function returns False.
             If forcefindroitsmaternite(index_beneficiaire, dtarret, cartevitale.date_de_reference_AMO) Then
                 ajouteforcageAMO("M")
+            Else
+                Return False
             End If
         Else
             ReponseMSGBOX1 = MsgBox("Confirmez-vous le forcage de la date de fin des droits au titre de la maternité ?", vbYesNoCancel, "Forçage droits Maternite")
