@@ -185,13 +185,13 @@ Partial Module vbcartevitale
 				If windcomp > 0 Then
 					If VITALE.cbenef(parametresComplementaire.index_beneficiaire).nbmutuelle > 0 Then
 						If parametresComplementaire.contrat = Trim(VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(windcomp).Fields(VITALE_MUT_IDENT)) Then
-							STSidentModule = VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(1).Fields(5)
+							STSidentModule = VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(windcomp).Fields(5)
 							If STSidentModule = "" Then
 								' When the card holds no STS routing, the value is taken from the
 								' table and written back into the card block.
 								STSidentModule = videsinull(wsnapmut("aiguillagests"))
 								'*** rechargement de l'aiguillage STS
-								VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(1).Fields(5) = STSidentModule
+								VITALE.cbenef(parametresComplementaire.index_beneficiaire).mutuelle(windcomp).Fields(5) = STSidentModule
 							End If
 						End If
 					End If
@@ -240,6 +240,7 @@ Partial Module vbcartevitale
 					widentct = 0
 				Else
 					' à la recherche dans mutuelles4 en fonction du N° de contrat ecrit dans les DC de la carte
+					wsnapmut.Close()
 					sqlstr = "select * from mutuelles4 where numero=" + Trim(Str(widentct))
 					wsnapmut = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
 
