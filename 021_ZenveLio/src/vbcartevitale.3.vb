@@ -325,9 +325,11 @@ Partial Module vbcartevitale
         listeLibelles.Add("")                                                    ' Tout é seul positionné sur la première ligne de la liste des libellés Vitale
         ' Identifier 0 pairs with the blank first line.
         listeIdentifiantsLibelleVitale.Add(0)
+        Dim set1 As Recordset = Nothing
+        Dim set2 As Recordset = Nothing
         Try
             sqlstr = "select * from libellevitale where libelle='Pas d''exo taux régime général'"
-            Dim set1 As Recordset = bdd.OpenRecordset(sqlstr, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            set1 = bdd.OpenRecordset(sqlstr, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             ' EOF together with BOF means the query returned no row.
             If (set1.EOF And set1.BOF) Then
             Else
@@ -338,7 +340,7 @@ Partial Module vbcartevitale
             set1 = Nothing
 
             sqlstr = "select * from libellevitale order by libelle"
-            Dim set2 As Recordset = bdd.OpenRecordset(sqlstr, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            set2 = bdd.OpenRecordset(sqlstr, RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             If (set2.EOF And set2.BOF) Then
             Else
                 Do Until set2.EOF
@@ -375,6 +377,9 @@ Partial Module vbcartevitale
             set2 = Nothing
 
         Catch ex As Exception
+        Finally
+            If set1 IsNot Nothing Then set1.Close()
+            If set2 IsNot Nothing Then set2.Close()
         End Try
         ' Any database error is swallowed, and the entries collected so far are returned.
         Return listeLibelles
