@@ -126,33 +126,34 @@ Partial Module vbcartevitale
                     scbdatedebut = Mid(VITALE.cbenef(indicebenef).perdmut(indicemutuelle).Fields(VITALE_MUT_DEBUTDROITS), 7, 2) + "/" +
                     Mid(VITALE.cbenef(indicebenef).perdmut(indicemutuelle).Fields(VITALE_MUT_DEBUTDROITS), 5, 2) + "/" +
                     Mid(VITALE.cbenef(indicebenef).perdmut(indicemutuelle).Fields(VITALE_MUT_DEBUTDROITS), 1, 4)
-                    ' A stored date that cannot be parsed ends the whole Sub at once. Later
-                    ' periods are not checked, and the fallback that overwrites block 1 never
-                    ' runs.
-                    If Not IsDate(scbdatedebut) Then Exit Sub
+                    ' A period whose stored date cannot be parsed is skipped. Later periods are
+                    ' still checked, and the fallback that overwrites block 1 runs when none
+                    ' matches.
+                    If Not IsDate(scbdatedebut) Then Continue For
                     dcbd = CDate(scbdatedebut)
 
                     scbdatefin = Mid(VITALE.cbenef(indicebenef).perdmut(indicemutuelle).Fields(VITALE_MUT_FINDROITS), 7, 2) + "/" +
                     Mid(VITALE.cbenef(indicebenef).perdmut(indicemutuelle).Fields(VITALE_MUT_FINDROITS), 5, 2) + "/" +
                     Mid(VITALE.cbenef(indicebenef).perdmut(indicemutuelle).Fields(VITALE_MUT_FINDROITS), 1, 4)
-                    If Not IsDate(scbdatefin) Then Exit Sub
+                    If Not IsDate(scbdatefin) Then Continue For
                     dcbdf = CDate(scbdatefin)
 
                     ' The match is inclusive at both ends: the period starts on or before
                     ' dateavoir and ends on or after it. The week arguments have no effect with a
                     ' Day interval.
                     If DateDiff(DateInterval.Day, dateavoir, dcbd, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) <= 0 _
-                    And DateDiff(DateInterval.Day, dateavoir, dcbdf, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 0 Then
+                    And DateDiff(DateInterval.Day, dateavoir, dcbdf, FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1) >= 0 _
+                    And VITALE.cbenef(indicebenef).nbmutuelle >= indicemutuelle Then
                         VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_IDENT) = SSV_CONTRAT
-                        ' When indicemutuelle equals nbmutuelle this overwrites the raw contract
+                        ' This overwrites the raw contract
                         ' written just above. The trimmed contract is zero-padded to 8 characters
                         ' ("1234" becomes "00001234") but longer values are not cut.
-                        VITALE.cbenef(indicebenef).mutuelle(VITALE.cbenef(indicebenef).nbmutuelle).Fields(VITALE_MUT_IDENT) = Trim(parametresComplementaire.contrat).PadLeft(8, "0"c)
-                        VITALE.cbenef(indicebenef).mutuelle(VITALE.cbenef(indicebenef).nbmutuelle).Fields(VITALE_MUT_GARANTIES) = "OOOOOOOO"
-                        VITALE.cbenef(indicebenef).mutuelle(VITALE.cbenef(indicebenef).nbmutuelle).Fields(VITALE_MUT_INDICTRT) = parametresComplementaire.indicateurDeTraitement.PadLeft(2, "0"c)
-                        VITALE.cbenef(indicebenef).mutuelle(VITALE.cbenef(indicebenef).nbmutuelle).Fields(VITALE_MUT_TYPSERVSTS) = ""
-                        VITALE.cbenef(indicebenef).mutuelle(VITALE.cbenef(indicebenef).nbmutuelle).Fields(VITALE_MUT_SERVICESSTS) = ""
-                        VITALE.cbenef(indicebenef).mutuelle(VITALE.cbenef(indicebenef).nbmutuelle).Fields(VITALE_MUT_AIGUILLAGESTS) = parametresComplementaire.codeSTS
+                        VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_IDENT) = Trim(parametresComplementaire.contrat).PadLeft(8, "0"c)
+                        VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_GARANTIES) = "OOOOOOOO"
+                        VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_INDICTRT) = parametresComplementaire.indicateurDeTraitement.PadLeft(2, "0"c)
+                        VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_TYPSERVSTS) = ""
+                        VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_SERVICESSTS) = ""
+                        VITALE.cbenef(indicebenef).mutuelle(indicemutuelle).Fields(VITALE_MUT_AIGUILLAGESTS) = parametresComplementaire.codeSTS
                         ' The first period covering dateavoir wins.
                         Exit Sub
                     End If
@@ -168,8 +169,9 @@ Partial Module vbcartevitale
                 Else
                     VITALE.cbenef(indicebenef).perdmut(1).Fields(VITALE_MUT_FINDROITS) = CDate(parametresComplementaire.finValidite).ToString("yyyyMMdd0000")
                 End If
-                ' Unlike the other branches, the contract is padded here without trimming.
-                VITALE.cbenef(indicebenef).mutuelle(1).Fields(VITALE_MUT_IDENT) = parametresComplementaire.contrat.PadLeft(8, "0"c)
+                ' As in the rebuild branch, the contract keeps its first 8 characters and is
+                ' right-trimmed before padding.
+                VITALE.cbenef(indicebenef).mutuelle(1).Fields(VITALE_MUT_IDENT) = RTrim(Left(parametresComplementaire.contrat, 8)).PadLeft(8, "0"c)
                 VITALE.cbenef(indicebenef).mutuelle(1).Fields(VITALE_MUT_GARANTIES) = "OOOOOOOO"
                 VITALE.cbenef(indicebenef).mutuelle(1).Fields(VITALE_MUT_INDICTRT) = parametresComplementaire.indicateurDeTraitement.PadLeft(2, "0"c)
                 VITALE.cbenef(indicebenef).mutuelle(1).Fields(VITALE_MUT_TYPSERVSTS) = ""
