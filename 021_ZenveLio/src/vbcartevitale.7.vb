@@ -97,8 +97,7 @@ Partial Module vbcartevitale
     Function controle_erreur_lecture_vitale(ByVal code As Integer, ByVal mode_desynchro As Boolean) As Short
 
         Dim rep As Integer
-        ' Branches that assign nothing leave this at 0. That applies to 61441 in desynchro mode
-        ' and to 61457 during a manual read.
+        ' Branches that assign nothing leave this at 0. That applies to 61441 in desynchro mode.
         controle_erreur_lecture_vitale = 0
         ' Select Case takes the first matching branch. The specific codes 65313 and 99999 must
         ' stay above "Case Is > 65280", or they would never be reached.
@@ -178,10 +177,15 @@ Partial Module vbcartevitale
 
             Case 61457 'carte vitale absente
 
-                ' During a manual read the message is shown, but the button pressed is ignored and
-                ' the function returns 0. Otherwise it returns 1 with no message.
+                ' During a manual read the message is shown: OK returns 2 (retry) and Cancel
+                ' returns 1. Otherwise it returns 1 with no message.
                 If lecturemanuellevitale = True Then
-                    MessageBox.Show("Carte vitale absente" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez", "Lecture Vitale", MessageBoxButtons.OKCancel, MessageBoxIcon.None, MessageBoxDefaultButton.Button2)
+                    rep = MessageBox.Show("Carte vitale absente" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez", "Lecture Vitale", MessageBoxButtons.OKCancel, MessageBoxIcon.None, MessageBoxDefaultButton.Button2)
+                    If rep <> DialogResult.Cancel Then
+                        controle_erreur_lecture_vitale = 2
+                    Else
+                        controle_erreur_lecture_vitale = 1
+                    End If
                 Else
                     controle_erreur_lecture_vitale = 1
                 End If
