@@ -67,6 +67,7 @@ Public Module ApcvService
                 ' Option Compare Text makes this string comparison case-insensitive.
                 If res.CodeStatut.ToString() = "Item0" Then
                     retourDestroy = "OK-0"
+                    lastContextAPCV = Nothing
                 Else
                     retourDestroy = "NOK-1"
                 End If
@@ -74,7 +75,8 @@ Public Module ApcvService
                 serializeToFile(Application.StartupPath & "/TLSI/DES_APCVResponse.xml", res, "http://www.sesam-vitale.fr/apcv/auth/1/0")
             End If
         Catch ex As Exception
-
+            retourDestroy = "NOK-1"
+            interneTeleservice.Log(ex.Message & vbCr & vbLf & ex.StackTrace)
         End Try
     End Sub
 
@@ -274,6 +276,9 @@ Public Module ApcvService
             End Try
 
         Catch pex As ServiceModel.CommunicationObjectAbortedException
+            Dim FichierFisiLog = Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") & ";REQUETE;ERR;" & pex.Message & vbCrLf
+            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiAPCV.log", FichierFisiLog, True)
+            gererErreur(pex.Message)
 
         Catch Ex As System.ServiceModel.CommunicationException
             Dim msg = ""
@@ -305,11 +310,14 @@ Public Module ApcvService
 
                     Dim stream As Stream = webex.Response.GetResponseStream()
                     Dim sr As New StreamReader(stream, System.Text.Encoding.UTF8)
-                    Dim xdoc As XDocument = XDocument.Parse(sr.ReadToEnd)
-                    ' The SOAP error body is saved to disk first, then read back from that file by
-                    ' handle_APCV_fault.
-                    xdoc.Save(Application.StartupPath & "/TLSI/AUTH_APCV_ERROR.xml")
-                    sr.Close()
+                    Try
+                        Dim xdoc As XDocument = XDocument.Parse(sr.ReadToEnd)
+                        ' The SOAP error body is saved to disk first, then read back from that file by
+                        ' handle_APCV_fault.
+                        xdoc.Save(Application.StartupPath & "/TLSI/AUTH_APCV_ERROR.xml")
+                    Finally
+                        sr.Close()
+                    End Try
                     msg = handle_APCV_fault(Application.StartupPath & "/TLSI/AUTH_APCV_ERROR.xml")
                 Catch exbis As Exception
                     msg = Ex.Message
@@ -795,6 +803,8 @@ Public Module ApcvService
 
             Return True
         Catch ex As Exception
+            interneTeleservice.Log(ex.Message & vbCr & vbLf & ex.StackTrace)
+            gererErreur(ex.Message)
             Return False
         End Try
 
@@ -818,7 +828,7 @@ Public Module ApcvService
         ' the one at index n in lettres_qwerty, so "a" at index 0 becomes "q". Both strings must
         ' stay aligned index for index.
         lettres_azerty = "azertyuiopqsdfghjklmwxcvbn,;:!AZERTYUIOPQSDFGHJKLMWXCVBN?./§&é""'(-è_çà)"
-        lettres_qwerty = "qwertyuiopasdfghjkl;zxcvbnm,./QWERTYUIOPASDFGHJKL;ZXCVBNM,./1234567890"
+        lettres_qwerty = "qwertyuiopasdfghjkl;zxcvbnm,./QWERTYUIOPASDFGHJKL;ZXCVBNM,./1234567890-"
         texte_modifie = ""
 
         For Each unechar As Char In strTexteAModifier

@@ -157,7 +157,7 @@ Public Module DMTiService
         If avecAPCV Then
             Dim renouvelerToken As Boolean = False
             ' A positive number of seconds means the expiry is still in the future.
-            If DateDiff(DateInterval.Second, DateTime.UtcNow, ApcvService.lastContextAPCV.DateFinValidite) > 0 Then
+            If ApcvService.lastContextAPCV IsNot Nothing AndAlso DateDiff(DateInterval.Second, DateTime.UtcNow, ApcvService.lastContextAPCV.DateFinValidite) > 0 Then
                 'Auth APCV toujours présent et valide
             Else
                 If (MsgBox("Données de l'ApCV périmées, voulez vous recommencer l'authentification ?", MsgBoxStyle.YesNo) = MsgBoxResult.Yes) Then

@@ -71,7 +71,7 @@ Public Module accesAPCV
         Dim ret As SignerVitaleRepType = Nothing
 
         'verification de la validité du contexte
-        If (DateAndTime.DateDiff(DateInterval.Second, DateTime.UtcNow, lastContextAPCV.DateFinValidite) > 0) Then
+        If lastContextAPCV IsNot Nothing AndAlso (DateAndTime.DateDiff(DateInterval.Second, DateTime.UtcNow, lastContextAPCV.DateFinValidite) > 0) Then
 
             ' Reached only while DateFinValidite is at least one second ahead of UtcNow.
             ret = SignerAPCV(facture)
