@@ -305,7 +305,7 @@ Public Module CDAReader
                                                                                     For Each child9 As XmlNode In child8.ChildNodes
                                                                                         If child9.Name = "code" Then
                                                                                             directCodeAct = child9.Attributes("code").Value
-                                                                                            directDisplayCodeAct = child9.Attributes("displayName").Value
+                                                                                            directDisplayCodeAct = child9.Attributes("displayName")?.Value
                                                                                         End If
                                                                                         If child9.Name = "entryRelationship" Then
                                                                                             For Each child10 As XmlNode In child9.ChildNodes
@@ -313,7 +313,7 @@ Public Module CDAReader
                                                                                                     For Each child11 As XmlNode In child10.ChildNodes
                                                                                                         If child11.Name = "code" Then
                                                                                                             Dim dCodeAct As String = child11.Attributes("code").Value
-                                                                                                            Dim dDisplayCodeAct As String = child11.Attributes("displayName").Value
+                                                                                                            Dim dDisplayCodeAct As String = child11.Attributes("displayName")?.Value
                                                                                                         End If
 
                                                                                                         ' This is reset for each child of the organizer. A
@@ -335,12 +335,12 @@ Public Module CDAReader
                                                                                                                     For Each child13 As XmlNode In child12.ChildNodes
                                                                                                                         If child13.Name = "code" Then
                                                                                                                             var.codeVariable = child13.Attributes("code").Value
-                                                                                                                            var.libelleVariable = child13.Attributes("displayName").Value
+                                                                                                                            var.libelleVariable = If(child13.Attributes("displayName")?.Value, "")
                                                                                                                         End If
                                                                                                                         If child13.Name = "value" Then
                                                                                                                             ' Only the value attribute is kept; any other
                                                                                                                             ' attribute on this element is ignored.
-                                                                                                                            var.valeurVariable = child13.Attributes("value").Value
+                                                                                                                            var.valeurVariable = If(child13.Attributes("value")?.Value, "")
                                                                                                                             Dim unite As New uneUniteVariable
                                                                                                                             unite.valeurVariable = var.valeurVariable
                                                                                                                             If child13.Attributes("unit") IsNot Nothing Then unite.uniteVariable = child13.Attributes("unit").Value
@@ -354,7 +354,7 @@ Public Module CDAReader
                                                                                                                                             ' The value of a nested observation fills
                                                                                                                                             ' oldValeurVariable. If several are nested, the last
                                                                                                                                             ' one wins.
-                                                                                                                                            var.oldValeurVariable = child15.Attributes("value").Value
+                                                                                                                                            var.oldValeurVariable = If(child15.Attributes("value")?.Value, "")
                                                                                                                                         End If
                                                                                                                                     Next
                                                                                                                                 End If
