@@ -196,8 +196,8 @@ Public Module CommunBiologie
         If posCrochet1 > 0 Then
             posCrochet2 = libelleOrigine.IndexOf("]", posCrochet1)
             If posCrochet2 > 0 Then
-                posSlash = libelleOrigine.IndexOf("/", posCrochet1)
-                If posSlash < posCrochet2 Then
+                posSlash = libelleOrigine.IndexOf("/", posCrochet2)
+                If posSlash < 0 OrElse posSlash > posCrochet2 Then
                     ' Left with posCrochet1 - 1 also drops the character just before "[", normally
                     ' the separating space.
                     Return Trim(Left(libelleOrigine, posCrochet1 - 1))
@@ -238,6 +238,7 @@ Public Module CommunBiologie
                     rsPs.Fields("presc_lign_ex").Value = Today
                     rsPs.Fields("result_lign_ex").Value = Today
                     rsPs.Fields("libelle_lign_ex").Value = getLibellePlusLisibleVarBio(ts.Item(i).libelleVariable)
+                    rsPs.Fields("code_loinc").Value = ts.Item(i).codeVariable
                     ' The value column keeps 50 characters. Longer text is cut there and kept
                     ' whole in the comment column.
                     If Len(ts.Item(i).uniteVariable(col).valeurVariable) > 50 Then
