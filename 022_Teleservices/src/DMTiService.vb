@@ -137,17 +137,19 @@ Public Module DMTiService
             qdCheck.Parameters("pPrenom").Value = Trim(prenom_beneficiaire)
             rt = qdCheck.OpenRecordset(DAO.RecordsetTypeEnum.dbOpenDynaset, Structures_Publiques_generales.dbOptions)
 
+            Dim resultat As Integer = 0
             If Not rt.EOF And Not rt.BOF Then
                 ' Only the first matching row decides. If both kinds of history exist, the result
                 ' depends on row order.
                 If rt.Fields("Teledeclaration").Value = True Then
-                    Return 1
+                    resultat = 1
                 Else
-                    Return -1
+                    resultat = -1
                 End If
-            Else
-                Return 0
             End If
+            rt.Close()
+            qdCheck.Close()
+            Return resultat
         Catch
             Return 0
         End Try
@@ -275,6 +277,10 @@ Public Module DMTiService
                 End Try
             End If
         Catch ex As CommunicationObjectAbortedException
+            Dim chainelog As String = Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") & ";REQUETE;ERR;" & ex.Message & vbNewLine
+            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiDMT.log", chainelog, True)
+            gereErreur(methode, "Une erreur est servenue lors de l'envoi de la déclaration")
+            Exit Sub
         Catch ex As CommunicationException
             Dim msgerr As String = ex.Message
             ' The ping only decides the wording. A failed or thrown ping replaces the service
@@ -297,7 +303,7 @@ Public Module DMTiService
         Catch ex As AssertionException
             Dim chaineXML As String = Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") & ";" & "REQUETE" &
                 ";" & "ERR" & ";" & ex.Message & "PRATICIEN:" & ServiceCommon.id_National & ";" & vbNewLine
-            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiINS.log", chaineXML, True)
+            My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiDMT.log", chaineXML, True)
             gereErreur(methode, ex.ToString)
             Exit Sub
         Catch ex As Exception
@@ -538,12 +544,14 @@ Public Module DMTiService
     ''' </summary>
     Sub PrintDocument1_PrintPage(ByVal sender As System.Object, ByVal e As System.Drawing.Printing.PrintPageEventArgs) Handles PrintDocRecap.PrintPage
         e.Graphics.DrawImage(My.Resources.DMTi_libelle_01, New PointF(10, 10))
-        e.Graphics.DrawString("Patient : " & declarationMT.nom.ToUpper & " " & declarationMT.prenom, New Font("Arial", 14, FontStyle.Bold), Brushes.Black, 350, 60)
-        e.Graphics.DrawString("Accusé de réception de la télédéclaration réussie : ", New Font("Arial", 14, FontStyle.Underline), Brushes.Black, 150, 140)
-        e.Graphics.DrawString("Date  : " & declarationMT.temps.ToShortDateString &
-                              vbNewLine & "Numéro  : " & declarationMT.numDeclaration &
-                              vbNewLine & "Organisme  : " & declarationMT.nomOrganisme &
-                              vbNewLine & "CodeOrganisme  : " & declarationMT.codeOrganisme, New Font("Arial", 14, FontStyle.Regular), Brushes.Black, 150, 180)
+        Using fontGras As New Font("Arial", 14, FontStyle.Bold), fontSouligne As New Font("Arial", 14, FontStyle.Underline), fontNormal As New Font("Arial", 14, FontStyle.Regular)
+            e.Graphics.DrawString("Patient : " & declarationMT.nom.ToUpper & " " & declarationMT.prenom, fontGras, Brushes.Black, 350, 60)
+            e.Graphics.DrawString("Accusé de réception de la télédéclaration réussie : ", fontSouligne, Brushes.Black, 150, 140)
+            e.Graphics.DrawString("Date  : " & declarationMT.temps.ToShortDateString &
+                                  vbNewLine & "Numéro  : " & declarationMT.numDeclaration &
+                                  vbNewLine & "Organisme  : " & declarationMT.nomOrganisme &
+                                  vbNewLine & "CodeOrganisme  : " & declarationMT.codeOrganisme, fontNormal, Brushes.Black, 150, 180)
+        End Using
 
     End Sub
 End Module
