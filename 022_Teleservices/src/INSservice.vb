@@ -70,7 +70,11 @@ Public Module INSservice
             ' The cache name joins the insured NIR, its key, the birth date, the rank and today's
             ' date as yyyyMMdd, with no separators. The date suffix means a file can only be
             ' matched on the day it was written.
-            Dim nom_fic = NIR_Assure + cle_NIR_Assure + date_Naissance + rang + annnee_courante
+            Dim date_naissance_fordate = videsinothing(date_Naissance)
+            If date_naissance_fordate.Contains("/") Then
+                date_naissance_fordate = Mid(date_Naissance, 7, 4) + Mid(date_Naissance, 4, 2) + Mid(date_Naissance, 1, 2) + "000000"
+            End If
+            Dim nom_fic = NIR_Assure + cle_NIR_Assure + date_naissance_fordate + rang + annnee_courante
             Dim doc As New XmlDocument
             Dim fic = nom_dossier + nom_fic + ".xml"
             If affiche_progress Then bar.Value = 40
@@ -98,8 +102,20 @@ Public Module INSservice
                                 ' written.
                                 doc.Save(Application.StartupPath + "/TLSI/INSResponse.xml")
                                 If affiche_progress Then bar.Value = 100
-                                ' On a cache hit this method exits here, without parsing the
-                                ' response or running methode.
+                                ' On a cache hit the cached response is parsed and its result
+                                ' handled before this method exits.
+                                handle_INS_response_verif(fic)
+                                If verificationSeulementSansInterface Then
+                                    If Not methode Is Nothing Then
+                                        If frmSync Is Nothing Then
+                                            methode.Invoke()
+                                        Else
+                                            frmSync.Invoke(methode)
+                                        End If
+                                    End If
+                                Else
+                                    afficheResultINS_verif(methode, Nothing)
+                                End If
                                 statutIMT_exec = statutIMTType.NonLancé
                                 Exit Sub
                             End If
@@ -230,7 +246,7 @@ Public Module INSservice
                 Exit Sub
             Catch ex As Threading.ThreadAbortException
             Catch ex As Exception
-
+                Throw
             End Try
 
         Catch ex As ServiceModel.CommunicationObjectAbortedException
@@ -874,7 +890,7 @@ Public Module INSservice
         ' the given day, so "yyyy-00-15" gives "yyyy-01-15". Only an unknown day becomes 01.
         If dateSplited(1) = "00" And dateSplited(2) = "00" Then
             moisN = "12"
-            jourN = "31 "
+            jourN = "31"
         Else
             If dateSplited(1) = "00" Then
                 moisN = "01"
