@@ -42,6 +42,7 @@ Public Module KapLink
     Function demanderSignature() As String
         If connecte = False Then Return ""
         If (KapLinkServerWebSocket.ClientCollection.Count = 0) Then Return ""
+        res.Reset()
         png = ""
         Dim msg As String = ""
         msg = msg & "{"
