@@ -11,11 +11,12 @@ Public Class MessageUrgent
             indexDebut = texte.IndexOf("[http", indexDebut)
             If indexDebut >= 0 Then
                 Dim indexFin As Integer = texte.IndexOf("]", indexDebut)
+                If indexFin < 0 Then Exit While
                 Dim hrefOriginal As String = texte.Substring(indexDebut, indexFin + 1 - indexDebut)
                 Dim href As String = "<a href=""" & hrefOriginal.Substring(1, hrefOriginal.Length - 2) & """>" & hrefOriginal & "</a>"
                 texte = texte.Remove(indexDebut, hrefOriginal.Length)
                 texte = texte.Insert(indexDebut, href)
-                indexDebut = indexFin + 2 + href.Length - hrefOriginal.Length
+                indexDebut = indexFin + 1 + href.Length - hrefOriginal.Length
             End If
         End While
         Me._WebBrowser_0.DocumentText = texte.Replace(vbCrLf, "<br/>")
@@ -46,6 +47,7 @@ Public Class MessageUrgent
         Dim formulaire As New MessageUrgent(texte)
         formulaire.ShowDialog()
         formulaire.Close()
+        formulaire.Dispose()
         Return True
     End Function
 
