@@ -90,6 +90,8 @@ Public Class PopUtil
             Dim receiveStream As IO.Stream = response.GetResponseStream()
             Dim readStream As New IO.StreamReader(receiveStream)
             Dim source As String = readStream.ReadToEnd()
+            readStream.Close()
+            response.Close()
             Dim doc As System.Xml.XmlDocument = New System.Xml.XmlDocument
             doc.LoadXml(source)
 
@@ -133,8 +135,6 @@ Public Class PopUtil
                 Next
             Next
 
-            readStream.Close()
-            response.Close()
         Catch ex As Exception
             ' On any error this shows a message and returns the values filled so far, without
             ' throwing.
