@@ -474,6 +474,7 @@ Public Class RtfPrinter
         s = s.Replace("}", "")
 
         While s(0) = "\"
+            s = s.Substring(1)
             Dim str2 As String = lireChaine(s)
 
             str2 = lireNombre(s)
@@ -804,8 +805,10 @@ Public Class RtfPrinter
             If reinitTableau Then
                 estTableau = False
                 niveauImbricationTableau = 0
-                savePrinterXAvantTableau = tabInfosList(0).posXTableau
-                savePrinterYAvantTableau = tabInfosList(0).yRowTableau
+                If tabInfosList(0).tableauAligneSurTexte Then
+                    savePrinterXAvantTableau = tabInfosList(0).posXTableau
+                    savePrinterYAvantTableau = tabInfosList(0).yRowTableau
+                End If
                 If tabInfosList.Count > 1 Then
                     tabInfosList.RemoveRange(1, tabInfosList.Count - 1)
                 End If
@@ -854,37 +857,49 @@ Public Class RtfPrinter
                 printerX += optionsImpressionRTFActuelles.styllRTF.tailleCaracterePolice
             End If
         ElseIf balise = "b" Then
-            ' A numeric parameter (\b0, \b1) flips the style bit with Xor, while the bare word
-            ' sets it.
+            ' A parameter of 0 (\b0) clears the style bit, while another parameter or the bare
+            ' word sets it.
             If estNombre(tmpstr(0)) Then
-                lireNombre(tmpstr)
-                styllRTF.fontStl = styllRTF.fontStl Xor FontStyle.Bold
+                If Val(lireNombre(tmpstr)) = 0 Then
+                    styllRTF.fontStl = styllRTF.fontStl And Not FontStyle.Bold
+                Else
+                    styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Bold
+                End If
             Else
                 styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Bold
             End If
         ElseIf balise = "i" Then
             If estNombre(tmpstr(0)) Then
-                lireNombre(tmpstr)
-                styllRTF.fontStl = styllRTF.fontStl Xor FontStyle.Italic
+                If Val(lireNombre(tmpstr)) = 0 Then
+                    styllRTF.fontStl = styllRTF.fontStl And Not FontStyle.Italic
+                Else
+                    styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Italic
+                End If
             Else
                 styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Italic
             End If
         ElseIf balise = "strike" Then
             If estNombre(tmpstr(0)) Then
-                lireNombre(tmpstr)
-                styllRTF.fontStl = styllRTF.fontStl Xor FontStyle.Strikeout
+                If Val(lireNombre(tmpstr)) = 0 Then
+                    styllRTF.fontStl = styllRTF.fontStl And Not FontStyle.Strikeout
+                Else
+                    styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Strikeout
+                End If
             Else
                 styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Strikeout
             End If
         ElseIf balise = "ul" Then
             If estNombre(tmpstr(0)) Then
-                lireNombre(tmpstr)
-                styllRTF.fontStl = styllRTF.fontStl Xor FontStyle.Underline
+                If Val(lireNombre(tmpstr)) = 0 Then
+                    styllRTF.fontStl = styllRTF.fontStl And Not FontStyle.Underline
+                Else
+                    styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Underline
+                End If
             Else
                 styllRTF.fontStl = styllRTF.fontStl Or FontStyle.Underline
             End If
         ElseIf balise = "ulnone" Then
-            styllRTF.fontStl = styllRTF.fontStl Xor FontStyle.Underline
+            styllRTF.fontStl = styllRTF.fontStl And Not FontStyle.Underline
         ElseIf balise = "fi" Then
             If (estNombre(tmpstr(0)) Or tmpstr.Chars(0) = "-") Then
                 Dim nb As Integer = fonctionsCommunes.zerosivideInt(lireNombre(tmpstr))
@@ -1080,7 +1095,7 @@ Public Class RtfPrinter
 
         If Not pourmesure Then
             Try
-                graphic.drawImage(image, CSng(_TwipsToPixelsX(printerX) + graphic.getBounds.Left), CSng(_TwipsToPixelsY(printerY)), wImage, hImage)
+                graphic.drawImage(image, CSng(_TwipsToPixelsX(printerX) + graphic.getBounds.Left), CSng(_TwipsToPixelsY(printerY - optionsImpressionRTFActuelles.decalagePageY)), wImage, hImage)
             Catch ex As Exception
                 Structures_publiques_services.teleservices_librairie.afficherPopUp(ex.Message, popupErreurType.erreur)
             End Try
@@ -1089,6 +1104,8 @@ Public Class RtfPrinter
         ' The pen moves below the picture and to its right.
         printerY += Convert.ToInt32(_PixelsToTwipsY(hImage))
         printerX += Convert.ToInt32(_PixelsToTwipsY(wImage))
+        image.Dispose()
+        memStream.Dispose()
     End Sub
     ''' <summary>
     ''' superScript and lowerScript are not copied, so a new group starts with both off.
@@ -1420,14 +1437,14 @@ Public Class RtfPrinter
     Public Shared Function LowerscriptToNormal(ByVal str As String) As String
         Dim retour As String = ""
         For p As Integer = 0 To str.Length - 1
-            For p2 As Short = 0 To superscriptNbr.Length - 1
-                If superscriptNbr(p2) = str.Chars(p) Then
+            For p2 As Short = 0 To lowerscriptNbr.Length - 1
+                If lowerscriptNbr(p2) = str.Chars(p) Then
                     retour += CStr(Chr(Asc("0") + p2))
                     Exit For
                 End If
             Next
-            For p2 As Short = 0 To superscriptChr.Length - 1
-                If superscriptChr(p2) = str.Chars(p) Then
+            For p2 As Short = 0 To lowerscriptChr.Length - 1
+                If lowerscriptChr(p2) = str.Chars(p) And lowerscriptChr(p2) <> " "c Then
                     retour += CStr(Chr(Asc("a") + p2))
                     Exit For
                 End If
@@ -1450,7 +1467,7 @@ Public Class RtfPrinter
                 End If
             Next
             For p2 As Short = 0 To superscriptChr.Length - 1
-                If superscriptChr(p2) = str.Chars(p) Then
+                If superscriptChr(p2) = str.Chars(p) And superscriptChr(p2) <> " "c Then
                     retour += CStr(Chr(Asc("a") + p2))
                     Exit For
                 End If
@@ -1939,7 +1956,7 @@ Public Class RtfPrinter
                     ' font height, plus the top margin. It is added to every later h entry so
                     ' those lines land below the top margin of the next page. Entries up to
                     ' indexHFooter belong to the footer and keep their positions.
-                    Dim decalagePage As Integer = (printerY - optionsImpressionRTFActuelles.h(optionsImpressionRTFActuelles.h(0)) - printerFont.Height) + _PixelsToTwipsY(graphic.getMarginBounds.Top)
+                    Dim decalagePage As Integer = (printerY - optionsImpressionRTFActuelles.h(optionsImpressionRTFActuelles.h(0)) - _PixelsToTwipsY(printerFont.Height)) + _PixelsToTwipsY(graphic.getMarginBounds.Top)
                     If decalagePage > 0 Then
                         Dim indexH As Integer = optionsImpressionRTFActuelles.h(0)
                         If optionsImpressionRTFActuelles.indexHFooter > 0 Then
@@ -2045,9 +2062,10 @@ Public Class RtfPrinter
 
     Public Shared Function rtfTexteToTexte(ByVal rtf As String) As String
 
-        Dim r As New System.Windows.Forms.RichTextBox()
-        r.Rtf = rtf
-        Return r.Text
+        Using r As New System.Windows.Forms.RichTextBox()
+            r.Rtf = rtf
+            Return r.Text
+        End Using
 
     End Function
 
@@ -2108,11 +2126,10 @@ Public Class RtfPrinter
             ' The four characters of the escape are removed and replaced by one character, so x +
             ' 1 continues right after it.
             ss = optionsImpressionRTFActuelles.texteEntete.Chars(x + 2) & optionsImpressionRTFActuelles.texteEntete.Chars(x + 3)
-            Dim myStr As Char = Convert.ToChar(Convert.ToUInt32(ss, 16))
+            Dim myStr As Char = Encoding.GetEncoding(1252).GetChars(New Byte() {Convert.ToByte(ss, 16)})(0)
             optionsImpressionRTFActuelles.texteEntete = optionsImpressionRTFActuelles.texteEntete.Remove(x, 4)
-            ' The two hex digits after \' are taken directly as a Unicode code point. From A0 up
-            ' this gives the same character as Windows-1252. 9C and 8C, however, are œ and Œ in
-            ' Windows-1252 but control characters in Unicode, so they are mapped by hand.
+            ' The two hex digits after \' are decoded as a Windows-1252 byte, so 9C and 8C
+            ' already give œ and Œ.
             If myStr = Convert.ToChar(156) Then ' "œ"
                 optionsImpressionRTFActuelles.texteEntete = optionsImpressionRTFActuelles.texteEntete.Insert(x, "œ")
             ElseIf myStr = Convert.ToChar(140) Then ' "Œ"
