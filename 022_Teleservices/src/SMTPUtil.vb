@@ -70,11 +70,13 @@ Public Module SMTPUtil
         Dim data_c() As Byte
 
         ' ReDim takes an upper bound, so a decompressed size of 100 gives len1 = 101 and a
-        ' 102-byte array; the whole array is returned.
+        ' 102-byte array, trimmed to the decompressed size before it is returned.
         len1 = Fisisv32.FISISV_ZLIB_Get_Taille_Decompressee_buffer_GZIP(data, data.Length) + 1
         ReDim data_c(len1)
+        Dim tailleDecompressee As Integer = len1 - 1
 
         Dim res As Integer = Fisisv32.FISISV_ZLIB_Decompresser_buffer_GZIP(data_c, len1, data, data.Length)
+        ReDim Preserve data_c(tailleDecompressee - 1)
         Return data_c
     End Function
 
@@ -221,12 +223,11 @@ Public Module SMTPUtil
         client = New SmtpClient(smtpServeur, smtpPort)
         adresseExpediteur = adrExpediteur
 
-        ' EnableSsl is only set when credentials are given, so a server without authentication is
-        ' always reached without SSL whatever enableSSL says.
+        ' EnableSsl follows enableSSL whether or not credentials are given.
+        client.EnableSsl = enableSSL
         If identificationSMTP IsNot Nothing Then
             client.UseDefaultCredentials = False
             client.Credentials = identificationSMTP
-            client.EnableSsl = enableSSL
         End If
 
 
@@ -250,6 +251,7 @@ Public Module SMTPUtil
         If File.Exists(My.Application.Info.DirectoryPath + "\crl_facturation.crl") Then
             fichierCRL = File.Open(My.Application.Info.DirectoryPath + "\crl_facturation.crl", FileMode.Open)
             crl_data = getBytesFromStream(fichierCRL)
+            fichierCRL.Close()
         Else
             If encoursagrement = 1 Or carte_de_test Then
                 crl_data = CertificateUtil.getDataLDAP("cn=AC-FACTURATION-TEST,ou=AC-FACTURATION-TEST,ou=AC-SESAM-VITALE-TEST-2034,o=sesam-vitale,c=fr", "certificateRevocationList", "annuaire.sesam-vitale.fr")
@@ -261,9 +263,6 @@ Public Module SMTPUtil
             End If
         End If
         Dim revoque As Boolean = CertificateUtil.IsCertificateInCrl(cert, crl_data)
-        If fichierCRL IsNot Nothing Then
-            fichierCRL.Close()
-        End If
         Return revoque
     End Function
 
