@@ -107,6 +107,7 @@ Public Class VSM
                 ai.SubItems.Add(v.posologie)
                 ai.SubItems.Add(v.dateDebut)
                 ai.Checked = True
+                ai.Tag = v
                 lALD.Items.Add(ai)
             End If
         Next
@@ -269,7 +270,7 @@ Public Class VSM
     Public Sub ajoutListePathologies(ByRef rs As DAO.Recordset, ByRef rsDico As DAO.Recordset, liste As List(Of CDAReader.clUnePathologie), categorie As Integer)
         For Each p As CDAReader.clUnePathologie In liste
             ' Single quotes are doubled so the code can sit inside the SQL literal.
-            Dim rsEx As DAO.Recordset = integ_bd.OpenRecordset("Select * from S_Dictionnaire WHERE code = '" & Replace(p.codePatho, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            Dim rsEx As DAO.Recordset = ouvrirDictionnaire(integ_bd, p.codePatho, Strings.Left(p.nomPatho, 100), Len(p.codePatho) = 0, dbOptions)
             If rsEx.EOF Then
                 rsDico.AddNew()
                 rsDico.Fields("code").Value = p.codePatho
@@ -285,8 +286,8 @@ Public Class VSM
                 rsDico.Update(1, False)
                 rsEx.Close()
                 ' The new dictionary id is only known after the insert, so the row is read back by
-                ' code before being referenced.
-                rsEx = integ_bd.OpenRecordset("Select * from S_Dictionnaire WHERE code = '" & Replace(p.codePatho, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+                ' code (and label when the code is empty) before being referenced.
+                rsEx = ouvrirDictionnaire(integ_bd, p.codePatho, Strings.Left(p.nomPatho, 100), Len(p.codePatho) = 0, dbOptions)
             End If
             rs.AddNew()
             rs.Fields("idcategorie").Value = categorie
@@ -310,6 +311,18 @@ Public Class VSM
         strRes = strRes.Replace("e", "[eéèêë]")
         strRes = strRes.Replace("c", "[cç]")
         Return strRes
+    End Function
+
+    ''' <summary>
+    ''' Opens the S_Dictionnaire rows of code. An entry without code (sansCode) must match on its
+    ''' label too, or it would take the row of another entry without code.
+    ''' </summary>
+    Public Shared Function ouvrirDictionnaire(mydb As DAO.Database, code As String, libelle As String, sansCode As Boolean, dbOptions As Object) As DAO.Recordset
+        If Not sansCode Then Return mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & Replace(code, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        Dim qd As DAO.QueryDef = mydb.CreateQueryDef("", "PARAMETERS pCode Text(255), pLibelle Text(255); Select * from S_Dictionnaire where code=[pCode] AND libelle=[pLibelle]")
+        qd.Parameters("pCode").Value = code
+        qd.Parameters("pLibelle").Value = libelle
+        Return qd.OpenRecordset(DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
     End Function
 
     ''' <summary>
@@ -405,7 +418,7 @@ Public Class VSM
 
 
         For Each a As CDAReader.clUneAllergie In cda.pathologies.allergies
-            Dim rsEx As DAO.Recordset = integ_bd.OpenRecordset("Select * from S_Dictionnaire WHERE code = '" & Replace(a.codeCis, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+            Dim rsEx As DAO.Recordset = ouvrirDictionnaire(integ_bd, a.codeCis, Strings.Left(a.agent, 100), Len(a.codeCis) = 0, dbOptions)
             If rsEx.EOF Then
                 rsDico.AddNew()
                 rsDico.Fields("code").Value = a.codeCis
@@ -415,7 +428,7 @@ Public Class VSM
                 rsDico.Fields("BdM").Value = ""
                 rsDico.Update(1, False)
                 rsEx.Close()
-                rsEx = integ_bd.OpenRecordset("Select * from S_Dictionnaire WHERE code = '" & Replace(a.codeCis, "'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+                rsEx = ouvrirDictionnaire(integ_bd, a.codeCis, Strings.Left(a.agent, 100), Len(a.codeCis) = 0, dbOptions)
             End If
             rsDonneesPatient.AddNew()
             ' Allergies go into the fixed category id 3 rather than one looked up with
@@ -429,6 +442,9 @@ Public Class VSM
             rsDonneesPatient.Update(1, False)
             rsEx.Close()
         Next
+        rsDonneesPatient.Close()
+        rsDico.Close()
+        print_rs.Close()
     End Sub
 
     ''' <summary>
@@ -508,6 +524,8 @@ Public Class VSM
             If li.Checked Then
                 If li.BackColor = Color.White Then
                     Dim p As New CDAReader.clTraitementAuLongCours
+                    ' The row's treatment keeps the fields the list does not show (period, form, quantity).
+                    If TypeOf li.Tag Is CDAReader.clTraitementAuLongCours Then p = li.Tag
                     p.medicament = li.SubItems(1).Text
                     p.code = li.SubItems(2).Text
                     p.posologie = li.SubItems(3).Text
