@@ -44,12 +44,15 @@ Public Class clImpressionStandard
     End Sub
 
     Sub drawLine(col As System.Drawing.Color, x As Single, y As Single, width As Single, height As Single) Implements clImpression.drawLine
-        ev.Graphics.DrawLine(New Pen(col), x, y, width, height)
+        Using linePen As New Pen(col)
+            ev.Graphics.DrawLine(linePen, x, y, width, height)
+        End Using
     End Sub
 
     Sub drawRectangle(rect As RectangleF, color1 As Color, color2 As Color) Implements clImpression.drawRectangle
-        Dim myBrush As New Drawing2D.LinearGradientBrush(rect, color1, color2, Drawing2D.LinearGradientMode.Horizontal)
-        ev.Graphics.FillRectangle(myBrush, rect)
+        Using myBrush As New Drawing2D.LinearGradientBrush(rect, color1, color2, Drawing2D.LinearGradientMode.Horizontal)
+            ev.Graphics.FillRectangle(myBrush, rect)
+        End Using
     End Sub
 
     Sub setMorePage(morePage As Boolean) Implements clImpression.setMorePage
@@ -190,7 +193,8 @@ Public Class clImpressionSpirePDF
     End Sub
 
     Sub drawLine(col As System.Drawing.Color, x As Single, y As Single, width As Single, height As Single) Implements clImpression.drawLine
-        page.Canvas.DrawLine(New PdfPen(col), x, y, width, height)
+        Dim PX2MM As Single = 1.4151261F
+        page.Canvas.DrawLine(New PdfPen(col), x / PX2MM, y / PX2MM, width / PX2MM, height / PX2MM)
     End Sub
 
 
