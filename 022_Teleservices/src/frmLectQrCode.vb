@@ -127,7 +127,7 @@ Public Class frmLectQrCode
                 Dim match As String = "{""S"":{""V"":"
                 ' If the raw text already starts with the JSON header but the translated text does
                 ' not, the raw text is used. Substring throws when textTest is shorter than 10
-                ' characters, and the outer Catch then ends the read with no callback.
+                ' characters, and the outer Catch then reports the error to the callback.
                 If textTest.Substring(0, match.Length) = match And Not texteQrCode.Substring(0, match.Length) = match Then
                     texteQrCode = textTest
                 End If
@@ -156,8 +156,8 @@ Public Class frmLectQrCode
                     ' used for "P" below.
                     Dim macchaine As String = texteQrCode.Substring(pos1 + 5)
                     Dim nom As String = lireChaine(macchaine)
-                    If nom.Length < 90 Then
-                        messageErreur = "Les données du code 2D ne sont pas exploitables : nom du patient doit etre au minimum de 90 caractères (ici : " & nom.Length & " )"
+                    If nom.Length > 90 Then
+                        messageErreur = "Les données du code 2D ne sont pas exploitables : nom du patient doit etre au maximum de 90 caractères (ici : " & nom.Length & " )"
                         ePrescription.logEPrescription(messageErreur, "", "lire", "PR_L_CTR")
                         If Not Me.majIdPresc Is Nothing Then
                             Me.locSync.Invoke(Me.majIdPresc)
@@ -167,14 +167,14 @@ Public Class frmLectQrCode
                 End If
 
                 ' The search starts at pos1. When "N" is absent, pos1 is -1, IndexOf throws, and
-                ' the outer Catch ends the read with no callback.
+                ' the outer Catch reports the error to the callback.
                 Dim pos2 As Integer = texteQrCode.IndexOf("""P""", pos1)
 
                 If pos2 > 0 Then
                     Dim macchaine As String = texteQrCode.Substring(pos2 + 5)
                     Dim prenom As String = lireChaine(macchaine)
-                    If prenom.Length < 90 Then
-                        messageErreur = "Les données du code 2D ne sont pas exploitables : prénom du patient doit etre au minimum de 90 caractères (ici : " & prenom.Length & " )"
+                    If prenom.Length > 90 Then
+                        messageErreur = "Les données du code 2D ne sont pas exploitables : prénom du patient doit etre au maximum de 90 caractères (ici : " & prenom.Length & " )"
                         ePrescription.logEPrescription(messageErreur, "", "lire", "PR_L_CTR")
                         If Not Me.majIdPresc Is Nothing Then
                             Me.locSync.Invoke(Me.majIdPresc)
@@ -293,7 +293,17 @@ Public Class frmLectQrCode
             End If
             texteQrCode = texteQrCode
 
-        Catch ex As Exception
+        Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
+            ' Only the e-prescription's receiver tells a failed read apart, by messageErreur.
+            If type = typeLecture.ePrescription Or (type = typeLecture.generique And Microsoft.VisualBasic.Left(textTest, 6) = "{""S"":{") Then
+                messageErreur = "Les données du code 2D ne sont pas exploitables : " & ex.Message
+                If Not Me.majIdPresc Is Nothing Then
+                    Try
+                        Me.locSync.Invoke(Me.majIdPresc)
+                    Catch
+                    End Try
+                End If
+            End If
         End Try
 
     End Sub
@@ -445,20 +455,28 @@ Public Class frmLectQrCode
                 Case "%"
                     traduirecodebarre = traduirecodebarre & """"
 
+                Case "ç"
+                    traduirecodebarre = traduirecodebarre & "9"
+                Case "è"
+                    traduirecodebarre = traduirecodebarre & "7"
+                Case "é"
+                    traduirecodebarre = traduirecodebarre & "2"
+                Case "ù"
+                    traduirecodebarre = traduirecodebarre & "'"
                 Case "b" To "l", "n" To "p", "r" To "v", "x" To "y"
                     traduirecodebarre = traduirecodebarre & lu
                 Case "a"
-                    traduirecodebarre = traduirecodebarre & "q"
+                    traduirecodebarre = traduirecodebarre & If(Char.IsUpper(lu, 0), "Q", "q")
                 Case "m"
-                    traduirecodebarre = traduirecodebarre & ";"
+                    traduirecodebarre = traduirecodebarre & If(Char.IsUpper(lu, 0), ":", ";")
                 Case ","
                     traduirecodebarre = traduirecodebarre & "m"
                 Case "q"
-                    traduirecodebarre = traduirecodebarre & "a"
+                    traduirecodebarre = traduirecodebarre & If(Char.IsUpper(lu, 0), "A", "a")
                 Case "w"
-                    traduirecodebarre = traduirecodebarre & "z"
+                    traduirecodebarre = traduirecodebarre & If(Char.IsUpper(lu, 0), "Z", "z")
                 Case "z"
-                    traduirecodebarre = traduirecodebarre & "w"
+                    traduirecodebarre = traduirecodebarre & If(Char.IsUpper(lu, 0), "W", "w")
                 Case "B" To "L", "N" To "P", "R" To "V", "X" To "Y"
                     traduirecodebarre = traduirecodebarre & lu
                 Case "M"
@@ -580,9 +598,10 @@ Public Class frmLectQrCode
     End Sub
 
     Private Sub dataReceivedQrCode_Interne(type As typeLecture)
+        Dim lePort As SerialPort = If(type = typeLecture.AMC, Me.portAMC, Me.port)
         Try
-            Dim Buffer(Me.port.BytesToRead) As Byte
-            Me.port.Read(Buffer, 0, Me.port.BytesToRead)
+            Dim Buffer(lePort.BytesToRead) As Byte
+            lePort.Read(Buffer, 0, Buffer.Length - 1)
             ' The array holds BytesToRead + 1 bytes, and the last two are not decoded. With 10
             ' bytes received, the array has 11 and bytes 0 to 8 are decoded. The text is passed as
             ' both arguments without going through traduirecodebarre.
@@ -591,7 +610,17 @@ Public Class frmLectQrCode
             Me.LireTexteQrCode(str, str)
         Catch ex As Exception
             ' Clearing port makes the next generique display try to open the reader again.
-            port = Nothing
+            If lePort IsNot Nothing Then
+                Try
+                    lePort.Close()
+                Catch
+                End Try
+            End If
+            If type = typeLecture.AMC Then
+                portAMC = Nothing
+            Else
+                port = Nothing
+            End If
         End Try
     End Sub
 
@@ -656,7 +685,10 @@ Public Class frmLectQrCode
                 End If
             Catch
             End Try
+            info.Dispose()
         Next
+        list.Dispose()
+        query.Dispose()
     End Sub
 
 End Class

@@ -17,6 +17,10 @@ Namespace System.Management
     Public Class ManagementBaseObject
         Protected ReadOnly valeurs As New Generic.Dictionary(Of String, Object)(StringComparer.OrdinalIgnoreCase)
 
+        ' Nothing is held open: the values are read when the object is made.
+        Public Sub Dispose()
+        End Sub
+
         Default Public ReadOnly Property Item(ByVal propertyName As String) As Object
             Get
                 If Not valeurs.ContainsKey(propertyName) Then Throw New ManagementException()
@@ -73,6 +77,9 @@ Namespace System.Management
         Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
             Return objets.GetEnumerator()
         End Function
+
+        Public Sub Dispose()
+        End Sub
     End Class
 
     Public Class ManagementObjectSearcher
@@ -80,6 +87,9 @@ Namespace System.Management
 
         Public Sub New(ByVal queryString As String)
             requete = queryString
+        End Sub
+
+        Public Sub Dispose()
         End Sub
 
         Public Function [Get]() As ManagementObjectCollection
