@@ -106,6 +106,9 @@ Public Class frmTracesINS
                 Dim nom As String = ""
                 Dim prenom As String = ""
                 Dim matricule As String = ""
+                If (i + 7) >= lignesFichier.Length Then
+                    Exit While
+                End If
                 Dim ilModif As String = lignesFichier(i + 7).Split(":")(1).Trim 'type d'opération
                 Dim ilRPPS As String = lignesFichier(i + 5).Split(":")(1).Trim 'praticien
 
@@ -127,7 +130,9 @@ Public Class frmTracesINS
 
 
                         End If
-                        ligne = lignesFichier(i + 9).Replace(vbLf, "").Replace(vbCr, "")
+                        If (i + 9) < lignesFichier.Length Then
+                            ligne = lignesFichier(i + 9).Replace(vbLf, "").Replace(vbCr, "")
+                        End If
                         i = (i + 9)
                     Else
                         Dim lastIdent As String = lignesFichier(i + 6).Split(":")(1).Trim
@@ -147,6 +152,8 @@ Public Class frmTracesINS
                         ligne = lignesFichier(i + 8).Replace(vbLf, "").Replace(vbCr, "")
                         i = (i + 8)
                     End If
+                Else
+                    i = lignesFichier.Length
                 End If
 
                 Dim newItem As New ListViewItem()
