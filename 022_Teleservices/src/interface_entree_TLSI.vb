@@ -73,6 +73,7 @@ Public Module interface_entree_TLSI
             fen = New HRForm
             fen.avecAPCV = avecAPCV
             fen.ShowDialog()
+            fen.Dispose()
         End If
     End Sub
 
