@@ -12,8 +12,8 @@ Module interneTeleservice
         st = st & "teleservices.log"
         FileOpen(1, st, OpenMode.Append)
         PrintLine(1, Today & " " & TimeOfDay & " : " & msg)
-        FileClose(1)
 erreur:
+        FileClose(1)
         Debug.Print(Today & " " & TimeOfDay & " :  " & msg)
     End Sub
 End Module
