@@ -103,6 +103,7 @@ Public Module mOutils
             End If
         Catch ex As Exception
             If nomApplication = "TELTAREX" Then
+                MessageBox.Show("Impossible de Lancer la Teleassistance")
             Else
                 If MessageBox.Show("Impossible de Lancer la Teleassistance, veuillez la télécharger sur le site Web de DALNERIA" & ControlChars.CrLf & "Voulez vous ouvrir le Site Web ?", "Lancement Impossible", MessageBoxButtons.YesNo) = vbYes Then
                     SiteDALNERIA(frmSync)
@@ -193,7 +194,7 @@ Public Module mOutils
             hl7Message += "ADT^A31^ADT_A05|M" & DateTime.Now.ToString("yyMMddHHmmss") & "|P|2.5^FRA^2.4|" & vbCrLf
 
             ' EVN (Event Type Segment)
-            hl7Message += "EVN|A05|" & maintenant.ToString("yyyyMMddHHmmss") & "||" & vbCrLf
+            hl7Message += "EVN|A31|" & maintenant.ToString("yyyyMMddHHmmss") & "||" & vbCrLf
 
             ' PID (Patient Identification Segment)
             Dim dateAnnif As Date
@@ -216,7 +217,7 @@ Public Module mOutils
             End If
 
             Dim champADR As String = ""
-            champADR = info.adresse.Replace(vbCrLf, "\XOD\")
+            champADR = info.adresse.Replace(vbCrLf, "\X0D\")
             champADR = champADR.Replace(vbLf, "")
             Dim tNomPrenom As String = info.nomNaissance & "^" & info.prenom & "^^^^^L"
             If info.nom <> info.nomNaissance And info.nom.Length > 0 Then
