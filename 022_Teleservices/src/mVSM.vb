@@ -62,7 +62,7 @@ Public Module mVSM
         If cda.patient.dateNaissance = Nothing Then
             requete = requete & ";"
         Else
-            requete = requete & " AND dnaiss = #" & cda.patient.dateNaissance.ToString("dd/MM/yyyy") & "#;"
+            requete = requete & " AND dnaiss = #" & cda.patient.dateNaissance.ToString("MM/dd/yyyy", Globalization.CultureInfo.InvariantCulture) & "#;"
         End If
 
         getRequetePatientIxranix = requete
@@ -312,8 +312,8 @@ Public Module mVSM
             rsLoctmp.Fields("code").Value = it.codeCis.PadLeft(10, "0")
             rsLoctmp.Fields("libelle").Value = it.agent
             rsLoctmp.Update(1, False)
-            rsLoctmp.Close()
         End If
+        rsLoctmp.Close()
         ' Queried again after a possible insert, so that the id read next exists whether or not
         ' the entry was just created.
         rsLoctmp = mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & it.codeCis.PadLeft(10, "0").Replace("'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
@@ -347,8 +347,8 @@ Public Module mVSM
             ' The label of a new dictionary entry is cut to its first 100 characters.
             rsLoctmp.Fields("libelle").Value = Left(it.nomPatho, 100)
             rsLoctmp.Update(1, False)
-            rsLoctmp.Close()
         End If
+        rsLoctmp.Close()
         rsLoctmp = mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & it.codePatho.PadLeft(10, "0").Replace("'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
         rs.Fields("iddictionnaire").Value = rsLoctmp.Fields("id").Value
@@ -785,10 +785,10 @@ Public Module mVSM
         'afficher date de naissance et sexe
 
         Dim textDateDeNaissance As String = ""
-        ' DateDiff with DateInterval.Year counts calendar-year boundaries, not birthdays. A
-        ' patient born in December counts one year older from January 1st, so the under-18 rules
-        ' below can switch off a few months early.
+        ' DateDiff with DateInterval.Year counts calendar-year boundaries, not birthdays, so one
+        ' year is taken off while this year's birthday is still to come.
         Dim age As Integer = DateDiff(DateInterval.Year, CDate(infosPatient.datenais), Date.Now)
+        If CDate(infosPatient.datenais).AddYears(age) > Date.Today Then age -= 1
         ' The birth date is always shown for minors, and for adults only when
         ' afficherDateDeNaissanceAdultes is on.
         If age < 18 Then
@@ -1011,6 +1011,7 @@ Public Module mVSM
         ' Text is measured against the default printer's settings, even though the output is a
         ' PDF.
         Try
+            If measurementGraphicsVSM IsNot Nothing Then measurementGraphicsVSM.Dispose()
             measurementGraphicsVSM = (New Printing.PrinterSettings).CreateMeasurementGraphics()
         Catch ex As NotImplementedException
             ' Mono gives no printer measurement surface: an image's stands in.
@@ -1037,6 +1038,12 @@ Public Module mVSM
         'écriture du protocole pdfa1
         Dim pdf As Spire.Pdf.Conversion.PdfStandardsConverter = New Spire.Pdf.Conversion.PdfStandardsConverter(str(0))
         pdf.ToPdfA1A(cheminPdf)
+        Dim pdfDisposable As IDisposable = TryCast(CObj(pdf), IDisposable)
+        If pdfDisposable IsNot Nothing Then pdfDisposable.Dispose()
+        For Each s As IO.Stream In str
+            s.Dispose()
+        Next
+        myDoc.Close()
     End Sub
 
     ''' <summary>
@@ -1048,6 +1055,7 @@ Public Module mVSM
         identPatientLoc = numPatient
 
         Try
+            If measurementGraphicsVSM IsNot Nothing Then measurementGraphicsVSM.Dispose()
             measurementGraphicsVSM = PrintDocumentVSM.PrinterSettings.CreateMeasurementGraphics()
         Catch ex As NotImplementedException
             ' Mono gives no printer measurement surface: an image's stands in.

@@ -47,6 +47,10 @@ Namespace Spire.Pdf
             ms.Position = 0
             Return {ms}
         End Function
+
+        Public Sub Close()
+            Document.Dispose()
+        End Sub
     End Class
 
     Public Class PdfSectionCollection
