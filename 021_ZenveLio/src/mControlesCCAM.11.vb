@@ -23,7 +23,7 @@ Partial Module mControlesCCAM
         facfse.wprestCCAM(wmaxLignCCAM).Initialize()
 
         '---Calcul du nombre de lignes CCAM et TNB séparées CCAM et non séparées
-        If posErreurDebut >= 0 Then
+        If posErreurDebut > 0 Then
             ' Mid$ takes a start and a length, so posErreurFin is the number of characters copied
             ' from posErreurDebut, not an end position.
             selCCAM = Mid$(saisiefse(indc).prestasaisie, posErreurDebut, posErreurFin)
