@@ -46,9 +46,9 @@ Public Class choixat
                 Dim y08 As String = Microsoft.VisualBasic.Left(strnumt, 2)
                 valret.dateacc = CDate(m07 & "/" & d07 & "/" & y08).ToString("dd/MM/yyyy")
             Else
-                ' Other regimes store the date as yyyymmdd in the first eight digits, and it is
+                ' Other regimes store the date as yyyymmdd in the last eight digits, and it is
                 ' rewritten as dd/MM/yyyy.
-                valret.dateacc = CDate(Mid$(strnumt, 7, 2) & "/" & Mid$(strnumt, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnumt, 4)).ToString("dd/MM/yyyy")
+                valret.dateacc = CDate(Mid$(strnumt, 8, 2) & "/" & Mid$(strnumt, 6, 2) & "/" & Mid$(strnumt, 2, 4)).ToString("dd/MM/yyyy")
                 If Not IsDate(valret.dateacc) Then valret.dateacc = ""
             End If
         End If
@@ -73,7 +73,7 @@ Public Class choixat
                 Dim y08 As String = Microsoft.VisualBasic.Left(strnumt, 2)
                 valret.dateacc = CDate(m07 & "/" & d07 & "/" & y08).ToString("dd/MM/yyyy")
             Else
-                valret.dateacc = CDate(Mid$(strnumt, 7, 2) & "/" & Mid$(strnumt, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnumt, 4)).ToString("dd/MM/yyyy")
+                valret.dateacc = CDate(Mid$(strnumt, 8, 2) & "/" & Mid$(strnumt, 6, 2) & "/" & Mid$(strnumt, 2, 4)).ToString("dd/MM/yyyy")
             End If
         End If
 
@@ -140,7 +140,7 @@ Public Class choixat
             (Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(3) <> "" And
              Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(5) <> "") Then
 
-            Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(5).PadLeft(9, "0")
+            Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(5).PadLeft(8, "0")
             Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnum, 4)
             ' Regime 01, or a number that does not read as yyyymmdd, falls back to the
             ' yy/day+20/month layout.
@@ -168,7 +168,7 @@ Public Class choixat
              Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8) <> "" And
                 Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8) <> "0") Then
             Option2.Visible = True
-            Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8).PadLeft(9, "0")
+            Dim strnum As String = Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(8).PadLeft(8, "0")
             Dim strdate As String = Mid$(strnum, 7, 2) & "/" & Mid$(strnum, 5, 2) & "/" & Microsoft.VisualBasic.Left(strnum, 4)
             If Structures_publiques_cartevitale.VITALE.accidenttravail.Fields(7) = "01" Or Not IsDate(strdate) Then
                 '===> Normalement  Date d'accident = JJ | 20 + MM | yymmdd
