@@ -289,4 +289,21 @@ Public Class CartesTests
         Transmit.TransGenererErreurTraitement(0, 3, "Lot refusé", "Remarque", DBNull.Value, DBNull.Value, DBNull.Value)
         Assert.AreEqual("17", Valeur("select ERSP_NO_LOT_TRANS from ERREURS_RSP where ERSP_NO_LOT = 3"))
     End Sub
+
+    ' Un organisme d'AT de la carte dont le champ porte une date aaaammjj (8 chiffres) : la liste de
+    ' la feuille de soins donne cette date, pas un numéro d'accident à la date brouillée.
+    <Test>
+    Public Sub UneDateDAccidentDeHuitChiffres()
+        Dim at As New Structures_publiques_services.SSVBloc
+        at.Fields = {"", "", "", "011751234", "", "20240115", "", "", ""}
+        at.FieldsCount = 9
+        structures_publiques_cartevitale.VITALE.accidenttravail = at
+        Try
+            Dim o As structures_publiques_cartevitale.organismeAt = interface_entree_vitale.getOrganismesAt()(0)
+            Assert.AreEqual("15/01/2024", o.dateAt)
+            Assert.AreEqual("", o.numeroAt)
+        Finally
+            structures_publiques_cartevitale.VITALE.accidenttravail = Nothing
+        End Try
+    End Sub
 End Class
