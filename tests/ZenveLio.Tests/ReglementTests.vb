@@ -71,6 +71,34 @@ Public Class ReglementTests
         End Try
     End Sub
 
+    ' L'export vers Ag2035 d'une feuille à deux actes payée par le patient (mag2035.savfse2035) :
+    ' la ligne unique porte le total des actes, 31.50, et non le montant du dernier acte.
+    <Test>
+    Public Sub ExportAg2035DUneFeuilleADeuxActes()
+        Dim ini As String = structures_publiques_generales.tcecini
+        structures_publiques_generales.tcecini = Path.Combine(dossier, "tcsoin.ini")
+        Try
+            db.Execute("CREATE TABLE stockage_DES (SDES_CODE LONG, SDES_NO_FACT_TLA LONG, SDES_NOMPATIENT TEXT(50), SDES_PRENOMPATIENT TEXT(50), SDES_NOPATIENT LONG)")
+            db.Execute("INSERT INTO stockage_DES VALUES (42, 0, 'DUPONT', 'JEANNE', 5)")
+            Dim blocs As String() = {"001110<#F>1<#F>2<#F>20240315<#F>", "001410<#F>1<#F>",
+                "001610<#F>1<#F>20240315<#F>2<#F>G<#F>4<#F>2650<#F>6<#F>100<#F>1<#F>",
+                "001610<#F>1<#F>20240315<#F>2<#F>MCG<#F>4<#F>500<#F>6<#F>100<#F>1<#F>",
+                "001910<#F>1<#F>3150<#F>0<#F>0<#F>0<#F>0<#F>"}
+            For Each b As String In blocs
+                db.Execute("INSERT INTO stockage_FSE (SFSE_CODE_STOCK, SFSE_SIGNEE, SFSE_SSVBLOC) VALUES (42, False, '" & b & "')")
+            Next
+            mag2035.varag2035b = Path.Combine(dossier, "ag2035.mdb")
+            mag2035.varag2035c = Path.Combine(dossier, "ag2035.ag")
+            Assert.IsTrue(interface_entree_reglement.savfse2035(42, CObj(0), "01", "001", "0000"))
+            Dim champs As String() = File.ReadAllLines(mag2035.varag2035c)(0).Split(","c)
+            Assert.AreEqual("31.50", champs(3))
+        Finally
+            structures_publiques_generales.tcecini = ini
+            mag2035.varag2035b = ""
+            mag2035.varag2035c = ""
+        End Try
+    End Sub
+
     ' Une feuille sans groupe non signé stocké (la liste des lots en affiche le montant) : 0, sans erreur.
     <Test>
     Public Sub MontantDUneFeuilleSansGroupeStocke()
