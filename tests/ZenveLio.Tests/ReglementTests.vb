@@ -75,29 +75,44 @@ Public Class ReglementTests
     ' la ligne unique porte le total des actes, 31.50, et non le montant du dernier acte.
     <Test>
     Public Sub ExportAg2035DUneFeuilleADeuxActes()
+        Dim lignes As String() = ExporterAg2035("1", "3150<#F>0<#F>0<#F>0<#F>0")
+        Assert.AreEqual("31.50", lignes(0).Split(","c)(3))
+    End Sub
+
+    ' Avec une part patient et une part complémentaire en tiers payant, sans part AMO : la ligne
+    ' de règlement de la complémentaire (10.00) suit celle du patient (21.50).
+    <Test>
+    Public Sub ExportAg2035DeLaPartComplementaire()
+        Dim lignes As String() = ExporterAg2035("4", "3150<#F>0<#F>0<#F>0<#F>1000")
+        Assert.AreEqual(4, lignes.Length)
+        Assert.AreEqual("21.50", lignes(2).Split(","c)(3))
+        Assert.AreEqual("10.00", lignes(3).Split(","c)(3))
+    End Sub
+
+    ' La feuille 42 (deux actes du 15/03/2024, G 26.50 et MCG 5.00) exportée, puis les lignes écrites.
+    Private Function ExporterAg2035(npp As String, totaux As String) As String()
         Dim ini As String = structures_publiques_generales.tcecini
         structures_publiques_generales.tcecini = Path.Combine(dossier, "tcsoin.ini")
         Try
             db.Execute("CREATE TABLE stockage_DES (SDES_CODE LONG, SDES_NO_FACT_TLA LONG, SDES_NOMPATIENT TEXT(50), SDES_PRENOMPATIENT TEXT(50), SDES_NOPATIENT LONG)")
             db.Execute("INSERT INTO stockage_DES VALUES (42, 0, 'DUPONT', 'JEANNE', 5)")
-            Dim blocs As String() = {"001110<#F>1<#F>2<#F>20240315<#F>", "001410<#F>1<#F>",
+            Dim blocs As String() = {"001110<#F>1<#F>2<#F>20240315<#F>", "001410<#F>" & npp & "<#F>",
                 "001610<#F>1<#F>20240315<#F>2<#F>G<#F>4<#F>2650<#F>6<#F>100<#F>1<#F>",
                 "001610<#F>1<#F>20240315<#F>2<#F>MCG<#F>4<#F>500<#F>6<#F>100<#F>1<#F>",
-                "001910<#F>1<#F>3150<#F>0<#F>0<#F>0<#F>0<#F>"}
+                "001910<#F>1<#F>" & totaux & "<#F>"}
             For Each b As String In blocs
                 db.Execute("INSERT INTO stockage_FSE (SFSE_CODE_STOCK, SFSE_SIGNEE, SFSE_SSVBLOC) VALUES (42, False, '" & b & "')")
             Next
             mag2035.varag2035b = Path.Combine(dossier, "ag2035.mdb")
             mag2035.varag2035c = Path.Combine(dossier, "ag2035.ag")
             Assert.IsTrue(interface_entree_reglement.savfse2035(42, CObj(0), "01", "001", "0000"))
-            Dim champs As String() = File.ReadAllLines(mag2035.varag2035c)(0).Split(","c)
-            Assert.AreEqual("31.50", champs(3))
+            Return File.ReadAllLines(mag2035.varag2035c)
         Finally
             structures_publiques_generales.tcecini = ini
             mag2035.varag2035b = ""
             mag2035.varag2035c = ""
         End Try
-    End Sub
+    End Function
 
     ' Une feuille sans groupe non signé stocké (la liste des lots en affiche le montant) : 0, sans erreur.
     <Test>
