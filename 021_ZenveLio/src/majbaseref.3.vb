@@ -344,7 +344,7 @@ L0:
         ' The next N° is the current maximum plus one. It is read once, before any row is added.
         sqlstr = "select max(N°) as maxnum from prixdep" & posteuro
         numr = bdd.OpenRecordset(sqlstr, RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
-        Dim num As Integer = CInt(numr.Fields("maxnum").Value)
+        Dim num As Integer = If(IsDBNull(numr.Fields("maxnum").Value), 0, CInt(numr.Fields("maxnum").Value))
 
         ' Only the current record of rsts is compared. An empty recordset just gets a new row.
         If Not (rsts.EOF And rsts.BOF) Then
