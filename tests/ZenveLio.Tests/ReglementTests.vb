@@ -49,6 +49,33 @@ Public Class ReglementTests
         Assert.AreEqual("1", CStr(Valeur("select modereglement from paiements where nofse=42")))
     End Sub
 
+    ' Deux feuilles réglées ensemble, avec la part complémentaire en tiers payant : la ligne COMP
+    ' de la seconde feuille porte son propre numéro et le patient, pas ceux de la première.
+    <Test>
+    Public Sub LigneComplementaireDeLaSecondeFeuille()
+        NouvelleFeuille()
+        Strfse.facfse.ident.nofse(1) = 42
+        Strfse.facfse.ident.nofse(2) = 43
+        Strfse.facfse.ident.mttotal = 26.5
+        ssvfse.nombrefse = 2
+        ssvfse.montantc1910 = 5.3
+        Vitale_declaration.identpatient = 17
+        mreglement.ereglement.Initialize()
+        mreglement.ereglement.nbpai = 0
+        Dim params As New parametresSauvegardeReglement
+        params.nomCompletPatient = "DUPONT JEANNE"
+        params.dateFeuilleDeSoins = "15/03/2024"
+        params.tpComp = True
+        Try
+            interface_entree_reglement.enregistrerReglement(params, False, False)
+            Assert.AreEqual(1, CInt(Valeur("select count(*) from paiements where nofse=43 and typetierspayant='COMP'")))
+            Assert.AreEqual(17, CInt(Valeur("select identpatient from paiements where nofse=43")))
+        Finally
+            ssvfse.montantc1910 = 0
+            Vitale_declaration.identpatient = 0
+        End Try
+    End Sub
+
     ' L'export vers Ag2035 des retours de paiement d'un RSP (interface_entree_reglement.ev79exportrsp) :
     ' une ligne payée sans date comptable est écrite à sa date de soins, puis la ligne de règlement.
     <Test>
