@@ -49,6 +49,21 @@ Public Class TarifsTests
         Assert.AreEqual(-14, Mbaseremb.traitB14(New Date(2024, 3, 15), 1, 1, "A", 30, 0.0, 20.0, 0.0, base))
     End Sub
 
+    ' Un premier tarif écrit dans une table des prix encore vide (le plus grand numéro est Null) :
+    ' la ligne est créée avec le numéro 1.
+    <Test>
+    Public Sub PremierTarifDansUneTableVide()
+        db.Execute("DROP TABLE prixpreste")
+        db.Execute("CREATE TABLE prixpreste (numero LONG, prestation TEXT(10), specia LONG, zonetarif LONG, convention LONG, debutvalid DATETIME, finvalid DATETIME, prixconv DOUBLE, prixauto DOUBLE, majornuit DOUBLE, majordjf DOUBLE)")
+        structures_publiques_generales.tcecini = Path.Combine(dossier, "tcsoin.ini")
+        Try
+            interface_entree_tarifs.majbase_majprixprest("G", False, 1, 30, 26.5, 0, 1, 0, 0, New Date(2024, 1, 1), New Date(2099, 12, 31))
+            Assert.AreEqual(1, CInt(Valeur("select numero from prixpreste where prestation='G'")))
+        Finally
+            structures_publiques_generales.tcecini = "tcsoin.ini"
+        End Try
+    End Sub
+
     ' Un acte NGAP modifié déjà en tête de la liste (tcsoin.ini actesNGAPModifies) n'y est pas ajouté une seconde fois.
     <Test>
     Public Sub UnActeModifieEnTeteNEstPasAjouteDeNouveau()
