@@ -326,6 +326,7 @@ Partial Public Module ssvfse
         For i As Short = 1 To facfse.prest(saisiefse(indfse1).prestfac(indfse2)).nbforcageCCAM
             If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).forcageCCAM(i) <> "" Then
                 ind = mef_3530(i)
+                If ind < 0 Then Return ind
             End If
         Next
 
@@ -337,13 +338,16 @@ Partial Public Module ssvfse
                 Dim PrestaAgenerer As String = getNomPrestaAuto(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(k).typepresta)
 
                 ind = mise_en_forme_ligne_fse_PrestaAuto(PrestaAgenerer, indfse1, indfse2, k)
+                If ind < 0 Then Return ind
 
                 montantr1910 += arrondi1(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(k).baseremb)
                 montanta1910 = montantf1910 - montantr1910 'POUR le moment montanta1910 recoit le montantremb si pas de Tiers payant
                 If facfse.ident.matfse <> "O" And facfse.ident.acctfse <> "O" And facfse.ident.SMGfse <> "O" Then
                     ind = mef_1820CCAM()
+                    If ind < 0 Then Return ind
                 End If
                 ind = mef_2020_Direct(facfse.prest(saisiefse(indfse1).prestfac(indfse2)).prestaauto(k).baseremb)
+                If ind < 0 Then Return ind
 
             Next
         End If
