@@ -42,4 +42,21 @@ Public Class FeuilleTests
         gmanuelle.editionactesfacture(lignes, nbcell)
         Assert.AreEqual(7, (lignes.Length - lignes.Replace("\cell", "").Length) \ 5, lignes)
     End Sub
+
+    ' Soin dentaire d'une victime d'attentat, payé 60 pour une base de 20 : le supplément ATD est
+    ' plafonné à la moitié de la base (10), le DDT à la moitié du seuil de 1,5 fois la base (15).
+    <Test>
+    Public Sub LeDepassementDentaireEstPlafonne()
+        NouvelleFeuille()
+        UnActe("SC", "15/03/2024", 60, 20, 100)
+        ssvfse.atgenereprestaatd(0, 0)
+        ssvfse.generePrestaPriseEnChargeMontantRestant(0, 0, typeprestaagenererenum.ddt)
+        With Strfse.facfse.prest(1)
+            Assert.AreEqual(2, UBound(.prestaauto))
+            Assert.AreEqual(typeprestaagenererenum.atd, .prestaauto(1).typepresta)
+            Assert.AreEqual(10.0, .prestaauto(1).montantfacture, 0.001)
+            Assert.AreEqual(15.0, .prestaauto(2).montantfacture, 0.001)
+            Assert.AreEqual(15.0, .prestaauto(2).baseremb, 0.001)
+        End With
+    End Sub
 End Class
