@@ -213,7 +213,7 @@ Partial Public Module ssvfse
                             Dim codePresta As String = Bloc.Fields(3)
                             Dim dateActe As String = Bloc.Fields(1)
                             For ii = 0 To _actesFacture.Count - 1
-                                If codePresta = _actesFacture.Item(ii).codePresta And dateActe = CDate(_actesFacture.Item(ii).dateActe).ToString("yyyyMMddmmss") Then
+                                If codePresta = _actesFacture.Item(ii).codePresta And dateActe = CDate(_actesFacture.Item(ii).dateActe).ToString("yyyyMMddHHmm") Then
                                     bDejaFacture = True
                                     ' This leaves only the inner While; the outer loop keeps
                                     ' scanning, but bDejaFacture stays True.
