@@ -59,4 +59,27 @@ Public Class FeuilleTests
             Assert.AreEqual(15.0, .prestaauto(2).baseremb, 0.001)
         End With
     End Sub
+
+    ' Le groupe 1620 d'un déplacement (ID) porte le mtm de la ligne du déplacement, non celui de
+    ' l'acte de la même ligne de saisie.
+    <Test>
+    Public Sub Le1620PorteLeMtmDuDeplacement()
+        structures_publiques_sts.utilisationSTS = False
+        NouvelleFeuille()
+        UnActe("G", "15/03/2024", 30, 25, 70)
+        Strfse.saisiefse(0).prestfac(1) = 2
+        With Strfse.facfse.prest(2)
+            .presta_Renamed = "ID"
+            .quantite = 1
+            .montantpaye = 2.5
+            .mtm = 2
+        End With
+        ReDim Strfse.fsessv(0)
+        ssvfse.indfsessv = 0
+        ssvfse.indfse1 = 0
+        ssvfse.indfse2 = 0
+        ssvfse.deplafse2 = 1
+        ssvfse.mef_1620()
+        Assert.AreEqual("200", Strfse.fsessv(ssvfse.indfsessv).Fields(11))
+    End Sub
 End Class
