@@ -128,6 +128,25 @@ Public Class CartesTests
         Assert.AreEqual("11111119", structures_publiques_cartevitale.VITALE.cbenef(2).mutuelle(1).Fields(0))
     End Sub
 
+    ' Un contrat complémentaire forcé sur la carte lue sans date de début (laissée vide à
+    ' l'écran) : le contrat va tout de même au bloc mutuelle de l'enfant.
+    <Test>
+    Public Sub UnContratForceSansDateDeDebut()
+        codepin = "1234"
+        Assert.IsTrue(Interface_entree_cps.lire_carte_ps(False, False, 0))
+        Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
+        Dim minuterie As System.Windows.Forms.Timer = Nothing
+        Assert.IsTrue(interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True))
+        Strfse.facfse.ident.cc.modegestion = 1
+        Dim p As New structures_publiques_cartevitale.parametresComplementaireStructure
+        p.index_beneficiaire = 2
+        p.contrat = "22222228"
+        p.finValidite = "31/12/2035"
+        p.indicateurDeTraitement = "02"
+        vbcartevitale.forcecontratcomp(p, Today, "")
+        Assert.AreEqual("22222228", structures_publiques_cartevitale.VITALE.cbenef(2).mutuelle(1).Fields(0))
+    End Sub
+
     ' A care sheet stored by the engine (its groups unsigned) is formatted, encrypted and signed by
     ' the Vitale card and the CPS, its code given at the CPS's read (Stockage.SignerFSEStockee, as
     ' the care sheet's save and the FSE screen sign it): the signed invoice is stored, its lot's
