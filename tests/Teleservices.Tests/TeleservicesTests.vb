@@ -150,6 +150,70 @@ Public Class TeleservicesTests
         Assert.AreEqual("16", lu.variables(0).uniteVariable(0).highRef)
     End Sub
 
+    ' Un résultat en texte (valeur sans attribut value, code sans displayName) ne doit pas faire
+    ' perdre tout le compte rendu.
+    <Test>
+    Public Sub CDAReader_garde_le_compte_rendu_quand_un_resultat_est_du_texte()
+        Dim cda As String = "<ClinicalDocument><component><structuredBody><component><section><title>Biologie</title>" &
+            "<component><section><entry><act><code code=""X""/><entryRelationship><organizer><component>" &
+            "<observation><code code=""5196-1""/><value>Négatif</value></observation>" &
+            "<observation><code code=""718-7"" displayName=""Hémoglobine""/><value value=""13.5"" unit=""g/dL""/></observation>" &
+            "</component></organizer></entryRelationship></act></entry></section></component>" &
+            "<entry><organizer><component><observationMedia><value mediaType=""application/pdf"">JVBERg==</value></observationMedia></component></organizer></entry>" &
+            "</section></component></structuredBody></component></ClinicalDocument>"
+        Dim fichier As String = Path.Combine(dossier, "cr-texte.xml")
+        File.WriteAllText(fichier, cda)
+        ' Sans la correction, une boîte de message s'ouvre : on la ferme pour que le test échoue.
+        Dim minuteur As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler minuteur.Tick, Sub()
+                                      For Each f As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                          If f.GetType().Name.Contains("MessageBox") Then f.Close() : Exit For
+                                      Next
+                                  End Sub
+        minuteur.Start()
+        Dim lu As CDAReader.CDAFile = CDAReader.getBinaryFileFromCDA(fichier)
+        minuteur.Dispose()
+
+        Assert.AreEqual("Biologie", lu.titre)
+        Assert.IsNotNull(lu.variables)
+        Assert.AreEqual(2, lu.variables.Count)
+        Assert.AreEqual("", lu.variables(0).libelleVariable)
+        Assert.AreEqual("13.5", lu.variables(1).valeurVariable)
+    End Sub
+
+    ' \b0 hors du gras ne met pas le gras, et \'80 est l'euro de Windows-1252.
+    <Test>
+    Public Sub RtfPrinter_b0_sans_gras_et_euro_en_1252()
+        Dim rtf As String = "{\rtf1\ansi\ansicpg1252\deff0{\fonttbl{\f0\fnil\fcharset0 Arial;}}" & vbCrLf &
+            "\viewkind4\uc1\pard\f0\fs20 Debut \b0 Suite 30 \'80\par" & vbCrLf & "}" & vbCrLf
+        Dim textes As New List(Of String)
+        Dim doc As New PrintDocument()
+        doc.PrintController = New PreviewPrintController()
+        Dim printer As New RtfPrinter()
+        AddHandler doc.PrintPage, Sub(sender As Object, e As PrintPageEventArgs)
+                                      Dim impr As New EnregistreurImpression(e, textes)
+                                      printer.initialiserImpressionRTF(impr, rtf, New Font("Arial", 10))
+                                      printer.printerY = 0
+                                      printer.imprRTF(impr, New Font("Arial", 10), False)
+                                  End Sub
+        doc.Print()
+        Assert.IsTrue(textes.Exists(Function(t) t.Contains("Suite") AndAlso Not t.EndsWith("|B")), String.Join(" / ", textes))
+        Assert.IsTrue(textes.Exists(Function(t) t.Contains("30 €")), String.Join(" / ", textes))
+    End Sub
+
+    ' Le libellé étendu « libellé [consigne] / code » garde le libellé simple, pas un texte vide.
+    <Test>
+    Public Sub getLibellePlusLisibleVarBio_garde_le_libelle_avant_le_crochet()
+        Assert.AreEqual("1 Canal Carpien oui non", CommunBiologie.getLibellePlusLisibleVarBio("1 Canal Carpien oui non [Rechercher le signe de Tinel] / C28280"))
+    End Sub
+
+    ' Un message urgent qui finit par un lien s'ouvre.
+    <Test>
+    Public Sub MessageUrgent_accepte_un_lien_en_fin_de_texte()
+        Using f As New MessageUrgent("Mise à jour : [http://exemple.fr]")
+        End Using
+    End Sub
+
     <Test>
     Public Sub creerQrCodeINS_donne_le_texte_du_datamatrix()
         Dim ins As New Structures_publiques_services.INDIVIDU_INS
