@@ -303,7 +303,7 @@ Public Module mVSM
         ' The dictionary is keyed on the code left-padded with zeros to 10 characters, for example
         ' "1234" becomes "0000001234". The insert and the lookup must pad the same way. If the
         ' code already exists, its stored label is kept and agent is ignored.
-        rsLoctmp = mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & it.codeCis.PadLeft(10, "0").Replace("'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        rsLoctmp = VSM.ouvrirDictionnaire(mydb, it.codeCis.PadLeft(10, "0"), it.agent, it.codeCis.Length = 0, dbOptions)
         If rsLoctmp.EOF Then
             rsLoctmp.AddNew()
             rsLoctmp.Fields("type").Value = "PATHOLOGIE"
@@ -316,7 +316,7 @@ Public Module mVSM
         rsLoctmp.Close()
         ' Queried again after a possible insert, so that the id read next exists whether or not
         ' the entry was just created.
-        rsLoctmp = mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & it.codeCis.PadLeft(10, "0").Replace("'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        rsLoctmp = VSM.ouvrirDictionnaire(mydb, it.codeCis.PadLeft(10, "0"), it.agent, it.codeCis.Length = 0, dbOptions)
 
         rs.Fields("iddictionnaire").Value = rsLoctmp.Fields("id").Value
         rs.Fields("numero").Value = 1
@@ -337,7 +337,7 @@ Public Module mVSM
         rs.AddNew()
         rs.Fields("idPatient").Value = identPatient
         rs.Fields("idcategorie").Value = categorie
-        rsLoctmp = mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & it.codePatho.PadLeft(10, "0").Replace("'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        rsLoctmp = VSM.ouvrirDictionnaire(mydb, it.codePatho.PadLeft(10, "0"), Left(it.nomPatho, 100), it.codePatho.Length = 0, dbOptions)
         If rsLoctmp.EOF Then
             rsLoctmp.AddNew()
             rsLoctmp.Fields("type").Value = "PATHOLOGIE"
@@ -349,7 +349,7 @@ Public Module mVSM
             rsLoctmp.Update(1, False)
         End If
         rsLoctmp.Close()
-        rsLoctmp = mydb.OpenRecordset("Select * from S_Dictionnaire where code='" & it.codePatho.PadLeft(10, "0").Replace("'", "''") & "'", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+        rsLoctmp = VSM.ouvrirDictionnaire(mydb, it.codePatho.PadLeft(10, "0"), Left(it.nomPatho, 100), it.codePatho.Length = 0, dbOptions)
 
         rs.Fields("iddictionnaire").Value = rsLoctmp.Fields("id").Value
         rs.Fields("numero").Value = 1
