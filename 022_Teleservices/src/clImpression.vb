@@ -199,7 +199,8 @@ Public Class clImpressionSpirePDF
 
 
     Sub drawRectangle(rect As RectangleF, color1 As Color, color2 As Color) Implements clImpression.drawRectangle
-        page.Canvas.DrawRectangle(New PdfPen(color1), rect)
+        Dim PX2MM As Single = 1.4151261F
+        page.Canvas.DrawRectangle(New PdfPen(color1), New RectangleF(rect.X / PX2MM, rect.Y / PX2MM, rect.Width / PX2MM, rect.Height / PX2MM))
     End Sub
 
     Sub setMorePage(morePage As Boolean) Implements clImpression.setMorePage
