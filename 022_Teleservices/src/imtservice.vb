@@ -91,6 +91,9 @@ Public Module IMTservice
     ''' <param name="methode">Fonction de retour à appeler quand le retour du service est récupéré</param>
     Sub interrogerMedecin(Optional methode As BasicCallbackMethode = Nothing, Optional frmSync As Form = Nothing)
         'NOUVEL appel au service :
+        Dim lectureIMT As DMTServiceClient = Nothing
+        Dim frmSyncPrecedent As Form = IMTservice.frmSync
+        If frmSync IsNot Nothing Then IMTservice.frmSync = frmSync
         Try
             Dim Path As String = My.Application.Info.DirectoryPath + "\TLSI\Reponses_IMT\"
             If Not IO.Directory.Exists(Path) Then
@@ -162,7 +165,7 @@ Public Module IMTservice
 
             End If
 
-            Dim lectureIMT As DMTServiceClient = New DMTServiceClient()
+            lectureIMT = New DMTServiceClient()
             Dim securityHeaderVar As SecurityHeaderType = New SecurityHeaderType()
             Dim tryCount As Long = 0
             Dim str_DEB As String = Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") + ";REQUETE;DEB;" + Format(tryCount, "00000000") + vbNewLine
@@ -285,8 +288,6 @@ Public Module IMTservice
                 gereErreur(methode)
 
                 Exit Sub
-            Finally
-                lectureIMT.Abort()
             End Try
         Catch ct As ServiceModel.CommunicationObjectAbortedException
             My.Computer.FileSystem.WriteAllText(Application.StartupPath + "/TLSI/FisiIMT.log", Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") + ";REQUETE;ERR;" + ct.Message & vbNewLine, True)
@@ -318,7 +319,7 @@ Public Module IMTservice
 
                 PrintLine(98, "     <error>")
                 PrintLine(98, "         <code></code>")
-                PrintLine(98, "         <message>" & messageP & "</message>")
+                PrintLine(98, "         <message>" & System.Security.SecurityElement.Escape(messageP) & "</message>")
                 PrintLine(98, "     </error>")
                 PrintLine(98, "</errors>")
                 FileClose(98)
@@ -343,6 +344,9 @@ Public Module IMTservice
             medecinIMT.message = "CPS illisible ou mal introduite. " & System.Environment.NewLine & "Veuillez relire la CPS via le bouton du menu "
             gereErreur(methode)
             Exit Sub
+        Finally
+            If lectureIMT IsNot Nothing Then lectureIMT.Abort()
+            IMTservice.frmSync = frmSyncPrecedent
         End Try
     End Sub
 
@@ -369,8 +373,8 @@ Public Module IMTservice
                 While Not initOK
                     System.Threading.Thread.Sleep(200)
                 End While
-                ' This reads the module-level frmSync, not the parameter of interrogerMedecin with
-                ' the same name.
+                ' The module-level frmSync, which holds the form given to interrogerMedecin while
+                ' it runs.
                 If frmSync Is Nothing Then
                     methode.Invoke()
                 Else
