@@ -35,6 +35,24 @@ Public Class EPrescriptionMSSanteTests
         Assert.AreEqual(quand, ePrescription.getDateDeIdentifiantEPrescription(numero))
     End Sub
 
+    ' Un QR code dont les noms ne sont pas complétés à 90 caractères est lu sans erreur ; un QR code
+    ' tronqué rend une erreur au lieu d'être perdu en silence.
+    <Test>
+    Public Sub le_lecteur_prend_des_noms_courts_et_signale_un_QR_code_tronque()
+        Dim numero As String = ePrescription.creerIdentifiantUniquePrescription(New Date(2024, 3, 5, 14, 7, 9, 123))
+        Dim texte As String = "{""S"":{""V"":2,""ID"":""" & numero & """,""N"":""DUPONT"",""P"":""JEAN"",""D"":""1980-01-15""}}"
+        Dim lecteur As New frmLectQrCode()
+        lecteur.type = frmLectQrCode.typeLecture.ePrescription
+        lecteur.LireTexteQrCode(texte, texte)
+        Assert.AreEqual("", lecteur.messageErreur)
+        Assert.AreEqual(numero, lecteur.idPresc)
+
+        Dim tronque As New frmLectQrCode()
+        tronque.type = frmLectQrCode.typeLecture.ePrescription
+        tronque.LireTexteQrCode("{""S"":{", "{""S"":{")
+        StringAssert.StartsWith("Les données du code 2D ne sont pas exploitables", tronque.messageErreur)
+    End Sub
+
     <Test>
     Public Sub getInfosPSIdent_trouve_le_praticien_et_sa_boite_MSSante_dans_l_annuaire()
         File.WriteAllText(Path.Combine(dossier, "annuaire", "PS_LibreAcces_Personne_activite_202401.txt"),

@@ -214,6 +214,35 @@ Public Class TeleservicesTests
         End Using
     End Sub
 
+    ' Une douchette en clavier AZERTY tape é, è, ç pour 2, 7, 9 et A, Z pour Q, W.
+    <Test>
+    Public Sub traduirecodebarre_rend_les_chiffres_et_les_majuscules_d_un_clavier_AZERTY()
+        Assert.AreEqual("279", frmLectQrCode.traduirecodebarre("éèç"))
+        Assert.AreEqual("QWERTY", frmLectQrCode.traduirecodebarre("AZERTY"))
+    End Sub
+
+    Private vsmIntegre As CDAReader.CDAFile
+
+    Private Sub Integrer(ByRef cda As CDAReader.CDAFile)
+        vsmIntegre = cda
+    End Sub
+
+    ' Un traitement au long cours repris d'un VSM garde sa durée, son unité et sa forme.
+    <Test>
+    Public Sub VSM_integre_un_traitement_avec_sa_duree_et_sa_forme()
+        Dim cda As New CDAReader.CDAFile With {.pathologies = New CDAReader.clPathologies}
+        cda.pathologies.traitementAuLongCours.Add(New CDAReader.clTraitementAuLongCours With {.code = "3400930000001", .medicament = "DOLIPRANE", .period = "30", .periodUnit = "J", .codeForme = "3400930000002"})
+        Using f As New VSM
+            f.cda = cda
+            f.creerStructureDonneesVSM_Methode = Function() New CDAReader.clPathologies
+            f.IntegrerMethode = AddressOf Integrer
+            f.Show()
+            CType(f.Controls.Find("btIntegrer", True)(0), System.Windows.Forms.Button).PerformClick()
+        End Using
+        Dim t As CDAReader.clTraitementAuLongCours = vsmIntegre.pathologies.traitementAuLongCours(0)
+        Assert.AreEqual("DOLIPRANE|30|J|3400930000002", t.medicament & "|" & t.period & "|" & t.periodUnit & "|" & t.codeForme)
+    End Sub
+
     <Test>
     Public Sub creerQrCodeINS_donne_le_texte_du_datamatrix()
         Dim ins As New Structures_publiques_services.INDIVIDU_INS
