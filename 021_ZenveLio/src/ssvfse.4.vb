@@ -406,7 +406,7 @@ Partial Public Module ssvfse
         'Matricule=Si fse<> fse chez le patient, ce qui est le cas s'il y a un ou plusieurs lignes SSV=>pas de matricule
         fsessv(indfsessv).Fields(0) = Format(noprest, "0000")
         'Date et heure
-        fsessv(indfsessv).Fields(1) = Format(datesaisie, "yyyyMMddmmss")
+        fsessv(indfsessv).Fields(1) = Format(datesaisie, "yyyyMMddHHmm")
 
         'lieu execution 
         fsessv(indfsessv).Fields(2) = lieuexec
