@@ -288,16 +288,16 @@ Partial Module majbaseref
         majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 0, 55, True, 9, 35, 19.06, "01/04/2022")
         ' Rows 96, 97 and 98 are set to 66, which is 11 above the 55 base written just before with
         ' the same date.
-        majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 96, 66, True, 9, 35, 19.06, "01/04/2022")
-        majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 97, 66, True, 9, 35, 19.06, "01/04/2022")
-        majbase_majPrixActeListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 98, 66, True, 9, 35, 19.06, "01/04/2022")
+        majbase_majprixprestListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 96, 66, 0, 9, 0, 0, "01/04/2022", #12/31/3999#)
+        majbase_majprixprestListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 97, 66, 0, 9, 0, 0, "01/04/2022", #12/31/3999#)
+        majbase_majprixprestListeSpecialites("APC", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 98, 66, 0, 9, 0, 0, "01/04/2022", #12/31/3999#)
 
         ' Prestation APV
         nettoyerPrixprestation("APV", "01/04/2022")
         majbase_majPrixActeListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 0, 55, True, 9, 35, 19.06, "01/04/2022")
-        majbase_majPrixActeListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 96, 66, True, 9, 35, 19.06, "01/04/2022")
-        majbase_majPrixActeListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 97, 66, True, 9, 35, 19.06, "01/04/2022")
-        majbase_majPrixActeListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 98, 66, True, 9, 35, 19.06, "01/04/2022")
+        majbase_majprixprestListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 96, 66, 0, 9, 0, 0, "01/04/2022", #12/31/3999#)
+        majbase_majprixprestListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 97, 66, 0, 9, 0, 0, "01/04/2022", #12/31/3999#)
+        majbase_majprixprestListeSpecialites("APV", False, "1-16,18,20,22,23,31,34,35,37,38,41-49,69-74,76-80", 98, 66, 0, 9, 0, 0, "01/04/2022", #12/31/3999#)
 
         ' Prestation NFP
         majbase_majsaisieactes("NFP", False, "NFP", 12, "NFP", 10, True, Nothing, True)
