@@ -271,7 +271,7 @@ INSERT INTO __dao_meta VALUES
   ('smtp_data', '', 'reparation', 3, 1),
   ('compteur_ssv', 'i:num', 'Primary', 1, -1),
   ('vaccin_data', 'i:num', 'Primary', 1, -1);
--- The tables the program adds to the patients' base at its start (communTeltarex.6, FonctionsCommunesIxraNixTeltarex).
+-- The tables the program adds to the patients' base at its start (communTeltarex.NouveauxChampsBase, FonctionsCommunesIxraNixTeltarex).
 CREATE TABLE "BioLigneExamen" ("id_lign_ex" INTEGER PRIMARY KEY AUTOINCREMENT, "id_lign_ex_type" DOUBLE, "libelle_lign_ex" TEXT(50) COLLATE NOCASE, "valeur_lign_ex" TEXT(50) COLLATE NOCASE, "unite_lign_ex" TEXT(50) COLLATE NOCASE, "max_lign_ex" TEXT(50) COLLATE NOCASE, "min_lign_ex" TEXT(50) COLLATE NOCASE, "comment_lign_ex" MEMO COLLATE NOCASE, "id_exam" DOUBLE, "id_lign_ex_liee" SHORT, "code_loinc" TEXT(8) COLLATE NOCASE, "presc_lign_ex" DATETIME, "result_lign_ex" DATETIME);
 CREATE UNIQUE INDEX "BioLigneExamen.id_lign_ex" ON "BioLigneExamen" ("id_lign_ex");
 CREATE TABLE "BioPreferencesVariables" ("loinc_code" TEXT(8) COLLATE NOCASE, "unite_lign_ex" TEXT(50) COLLATE NOCASE);

@@ -35,7 +35,7 @@ Public Module Strfse
         sousMedicalisee
         Urgence = choixurgence
         ' The host's names (001): the attending doctor himself, and the pathway codes of its
-        ' lists (ssv_ecrans.7.vb:288-315, FRMIRIS.5, Interface_pour_library_transCAM_entree,
+        ' lists (ssv_ecrans.MedecinParcours.vb:288-315, frmiris.MajEcran, Interface_pour_library_transCAM_entree,
         ' interface_generale_TransCAM), which no code of the engine sets.
         jeSuisMedecinTraitant = medecinTraitant
         Coordination = 30
@@ -473,7 +473,7 @@ Public Module Strfse
         Public appasaisi As Short
         Public ald As String
         Public wald As String
-        ''' <summary>"O" when the line's acts relate to the ALD protocol (001 ssv_ecrans.9.vb:212).</summary>
+        ''' <summary>"O" when the line's acts relate to the ALD protocol (001 ssv_ecrans.EnregistrementFse.vb:212).</summary>
         Public aldfse As String
         Public couvertureligne As couverturefse
         Public executantligne As executant

@@ -4,7 +4,7 @@ Option Explicit On
 Namespace ZenveLio
 ''' <summary>
 ''' PIN of the CPS for signing the batch: Declarat.codepinFSE gets the code typed, or Chr(0) when
-''' the window is cancelled or closed (the sending then stops, SignFSE.2).
+''' the window is cancelled or closed (the sending then stops, SignFSE.BoutonsEnvoi).
 ''' </summary>
 Partial Public Class fcodepinFSE
 	Inherits System.Windows.Forms.Form

@@ -8,7 +8,7 @@ Namespace ZenveLio
 ''' <summary>
 ''' Sending to an OCT: the settings screen fills the controls from the practitioner's section of
 ''' fisisv32.ini; OK writes them back in the connection section of the current situation, where
-''' the library reads them (Transmit.3 and ssvfse.2: octType 1 for a single destination,
+''' the library reads them (Transmit.ListeOppositionEntetes and ssvfse.ControlesPrestations: octType 1 for a single destination,
 ''' octApplication, octTypeDestinataire, octNumeroDuDestinataire; Internet: octAdresseDeDestination,
 ''' octCertificat; useFseEnrichie).
 ''' </summary>

@@ -42,7 +42,7 @@ Public Module structures_publiques_fse
 
     ''' <summary>
     ''' Mode of the care sheet being made, as the host sets it (setModeFseEnCours) and tests it
-    ''' (001 FrmIris.6, frmiris.4, communTeltarex.4, ssv_ecrans.6). Indefini (0): no sheet.
+    ''' (001 frmiris.ChargementEcran, frmiris.MajBoutons, communTeltarex.InitGenerale, ssv_ecrans.InitPatient). Indefini (0): no sheet.
     ''' The names come from the host's callers; several of them name the same mode.
     ''' </summary>
     Public Enum eMode_fse
@@ -79,7 +79,7 @@ Public Module structures_publiques_fse
     End Enum
 
     ''' <summary>
-    ''' State of the sheet being made, for its label in the host (001 frmconsult.2.vb:48), on the
+    ''' State of the sheet being made, for its label in the host (001 frmconsult.FseEtCotation.vb:48), on the
     ''' same scale as getModeFseEnCours.
     ''' </summary>
     Public Enum EtatGlobalFSE

@@ -226,7 +226,7 @@ Public Module structures_publiques_librairie
         nonPosee
         sansDepassement
         depassement
-        ' The host's names (001 frmconsult.5.vb:431, ssv_ecrans.11.vb:45)
+        ' The host's names (001 frmconsult.TestReseauBoutons.vb:431, ssv_ecrans.DecompNomenFse.vb:45)
         Not_Set = nonPosee
         actionDepassementOK = depassement
     End Enum

@@ -8,7 +8,7 @@ Namespace ZenveLio
 Partial Module vbcartevitale
 
     ' Block numbers of the 1.40 card layout, under the names the reading loop of
-    ' charger_carte_vitale_xml_lib (vbcartevitale.14) tests. The values are the group codes 022
+    ' charger_carte_vitale_xml_lib (vbcartevitale.ChargementCarteXml) tests. The values are the group codes 022
     ' declares (structures_publiques_cartevitale.*_TYPE), where VITALE_NO_BLOC_ASSURE and
     ' VITALE_NO_BLOC_BENEFICIAIRE already take 101 and 104. 022 has no code for the attending
     ' doctor's group; 110 is the one left between 109 and 111.

@@ -12,7 +12,7 @@ Imports Teleservices.Structures_publiques_services
 ''' <summary>
 ''' The rights as the ADR service returned them (ADR_*) and as the card gave them (ADR_VITALE_*),
 ''' so that the engine can switch a care sheet from one to the other (021:
-''' interface_entree_vitale.vb:852-930, vbcartevitale.8/.9/.13, choixat.vb).
+''' interface_entree_vitale.vb:852-930, vbcartevitale.LectureCarte, .MiseAJourAdr, .ForcagesBeneficiaire, choixat.vb).
 ''' </summary>
 Partial Public Module accesAdr
 
@@ -34,7 +34,7 @@ Partial Public Module accesAdr
     Public ADR_codePresentationSupportAmoAT() As String = {"", "", ""}
     ''' <summary>True once the ADR answer has settled the AME question (no confirmation asked).</summary>
     Public ADR_AME_CHECKING As Boolean
-    ''' <summary>When the ADR service was last asked; its answer holds for one day (ssvfse.21.vb:40).</summary>
+    ''' <summary>When the ADR service was last asked; its answer holds for one day (ssvfse.EnregistrementFse.vb:40).</summary>
     Public dateInterrogationADR As Date
 
     Public ADR_VITALE_beneficiaire As SSVBloc
@@ -59,7 +59,7 @@ Partial Public Module accesAdr
 
     ''' <summary>
     ''' Keeps the card's own data of the current beneficiary (ADR_VITALE_*) before the ADR answer
-    ''' replaces them, so that useADR False can put them back (021 vbcartevitale.13.vb:104,231).
+    ''' replaces them, so that useADR False can put them back (021 vbcartevitale.ForcagesBeneficiaire.vb:104,231).
     ''' With useADR the ADR copies start from the card's data where the answer left them empty.
     ''' </summary>
     Public Sub initializeADRMutuelleFromVitale(ByVal useADR As Boolean)
@@ -105,7 +105,7 @@ End Module
 
 ''' <summary>
 ''' What differs between the card and the ADR answer, by category, with the texts shown to the
-''' user (021 vbcartevitale.9.vb:156-240 sets them; the windows read them).
+''' user (021 vbcartevitale.MiseAJourAdr.vb:156-240 sets them; the windows read them).
 ''' </summary>
 Public Module mDifferencesAdr
     Public differencesGenerales As Boolean
@@ -127,7 +127,7 @@ Public Module mDifferencesAdr
     ''' <summary>
     ''' A change of regime or office through ADR is taken only when the setting allows it
     ''' ([ADR] changementRegimeCaisse=1 in tcsoin.ini) or the user confirms it
-    ''' (021 vbcartevitale.9.vb:446).
+    ''' (021 vbcartevitale.MiseAJourAdr.vb:446).
     ''' </summary>
     Public Function accepteUnChangementDeRegimeOuCaisseAvecAdr(ByVal regime As String, ByVal caisse As String) As Boolean
         If GetPrivateProfileint("ADR", "changementRegimeCaisse", 0, tcecini) = 1 Then Return True
