@@ -4,7 +4,7 @@
 ' how they were started.
 <TestFixture, Apartment(Threading.ApartmentState.STA)>
 Public Class MenuInstallationTests
-    Private dossier As String = Path.GetDirectoryName(Type.GetType("Setup.Form1, Setup", True).Assembly.Location)
+    Private dossier As String = Path.GetDirectoryName(Type.GetType("Setup.frmMenuInstallation, Setup", True).Assembly.Location)
     Private ReadOnly fst As String = Path.Combine(dossier, "setup2.fst")
     Private ReadOnly trace As String = Path.Combine(dossier, "lance.txt")
     Private ReadOnly fisetup2 As String = "C:\Windows\fisetup2.ini"
@@ -27,7 +27,7 @@ Public Class MenuInstallationTests
             "[05]", "rep=outil", "titre=Module pédiatrie", "exe=lance.sh", "objet=pedia"}) & vbCrLf)
         File.Delete(trace)
         File.Delete(fisetup2)
-        Dim t As Type = Type.GetType("Setup.Form1, Setup", True)
+        Dim t As Type = Type.GetType("Setup.frmMenuInstallation, Setup", True)
         fenetre = CType(Activator.CreateInstance(t), Form)
         fenetre.Show()
         Application.DoEvents()

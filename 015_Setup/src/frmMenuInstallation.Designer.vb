@@ -1,4 +1,4 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class Form1
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmMenuInstallation
     Inherits System.Windows.Forms.Form
 
     'Form remplace la méthode Dispose pour nettoyer la liste des composants.
@@ -60,7 +60,7 @@
     <System.Diagnostics.DebuggerStepThrough()> _
     Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container()
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmMenuInstallation))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Command1 = New System.Windows.Forms.Button()
         Me.Command2 = New System.Windows.Forms.Button()
@@ -688,7 +688,7 @@
         'Labelcheck
         '
         '
-        'Form1
+        'frmMenuInstallation
         '
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.None
         Me.BackColor = System.Drawing.Color.DarkSeaGreen
@@ -711,7 +711,7 @@
         Me.Location = New System.Drawing.Point(217, 128)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = "Form1"
+        Me.Name = "frmMenuInstallation"
         Me.Opacity = 0R
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual

@@ -1,4 +1,4 @@
-Partial Class Form1
+Partial Class frmMenuInstallation
     ''' <summary>
     ''' Starts the program of the entry in myarray column col and waits for its end. The checked
     ''' specialities and the entry's objet go first to fisetup2.ini, where DradaVio reads them. An

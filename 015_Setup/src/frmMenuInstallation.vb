@@ -7,7 +7,7 @@ Imports Microsoft
 ''' Setup launcher window with three screens tracked in g_ecran: 1 is the first package list, 2 is
 ''' the speciality checkboxes (Frame3), 3 is the list filtered by the checked specialities.
 ''' </summary>
-Friend Class Form1
+Friend Class frmMenuInstallation
 	Inherits System.Windows.Forms.Form
 	Dim MyPath As String
 	Dim myNAme As String
@@ -349,7 +349,7 @@ Friend Class Form1
 		varpath = Microsoft.VisualBasic.Left(varpath, Len(varpath) - Len(vbNullChar))
 		
 		If varpath = "yes" Then
-			' This continues the Dir enumeration started in Form1_Load. No other Dir call may run
+			' This continues the Dir enumeration started in frmMenuInstallation_Load. No other Dir call may run
 			' between that start and this loop.
 			While myNAme <> ""
 				If myNAme <> "." And myNAme <> ".." And myNAme <> "picture" Then
@@ -481,10 +481,10 @@ Friend Class Form1
         Select Case g_ecran
             Case 1
             Case 2
-                Form1_Load(Me, New System.EventArgs())
+                frmMenuInstallation_Load(Me, New System.EventArgs())
             Case 3
                 If g_chekall = True Then
-                    Form1_Load(Me, New System.EventArgs())
+                    frmMenuInstallation_Load(Me, New System.EventArgs())
                 Else
                     Command1.Enabled = True
                     Command2.Enabled = True
@@ -605,7 +605,7 @@ Friend Class Form1
         Return stringWithQuotes
     End Function
 
-    Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmMenuInstallation_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 
         Dim mygraphics As System.Drawing.Graphics
         Dim xdpi As Single
@@ -758,7 +758,7 @@ Friend Class Form1
         End If
     End Sub
 
-    Private Sub Form1_LocationChanged(sender As Object, e As EventArgs) Handles Me.LocationChanged
+    Private Sub frmMenuInstallation_LocationChanged(sender As Object, e As EventArgs) Handles Me.LocationChanged
 
     End Sub
 End Class
