@@ -1,4 +1,4 @@
-Module Module1
+Module Globales
     ''' <summary>
     ''' The menu's INI file, setup2.fst in the program's folder.
     ''' </summary>
