@@ -472,8 +472,7 @@ ON_NEXT_LINE:
 
                 'PATH TO SHARE
                 uNetR.mcRemoteName = vPath
-                ' 1 is the same value as RESOURCETYPE_DISK.
-                uNetR.mcType = 1 '1 connects a disk resource
+                uNetR.mcType = RESOURCETYPE_DISK
 
                 uNetR.mcScope = RESOURCE_GLOBALNET
                 uNetR.mcDisplayType = RESOURCEDISPLAYTYPE_SHARE
