@@ -27,7 +27,7 @@ Public Class ChoixLecteurTests
     ' A message box (an unreachable pcscd, a galss.ini refused) is noted and closed.
     Private Sub minuterie_Tick(sender As Object, e As EventArgs) Handles minuterie.Tick
         For Each f As Form In Application.OpenForms.Cast(Of Form)().ToList()
-            If TypeOf f Is WindowsApplication1.Form1 Then Continue For
+            If TypeOf f Is WindowsApplication1.frmChoixLecteur Then Continue For
             dialogues.Add(String.Join(" ", f.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
             f.Close()
         Next
@@ -51,11 +51,11 @@ Public Class ChoixLecteurTests
     ' Shows the serial ports, selects the first, clicks "Utiliser ce lecteur"; gives its port. The
     ' resource names are the defaults (CPS, Log_SV): Load reads them from the command line's INI.
     Private Function ChoisirPremierPort() As String
-        Dim f As New WindowsApplication1.Form1()
+        Dim f As New WindowsApplication1.frmChoixLecteur()
         f.Show()
         Application.DoEvents()
         ' The program takes the INI from its command line (here NUnit's): it is given directly.
-        GetType(WindowsApplication1.Form1).GetField("filenameIni", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, appIni)
+        GetType(WindowsApplication1.frmChoixLecteur).GetField("filenameIni", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).SetValue(f, appIni)
         CType(f.Controls.Find("serialCb", True)(0), CheckBox).Checked = True
         Application.DoEvents()
         Dim liste As ListView = CType(f.Controls.Find("ListView2", True)(0), ListView)
@@ -102,7 +102,7 @@ Public Class ChoixLecteurTests
     <Test>
     Public Sub AnnulerFermeSansRienEcrire()
         EcrireGalss(Canal(1, 1, "", "CPS", "Log_SV"))
-        Dim f As New WindowsApplication1.Form1()
+        Dim f As New WindowsApplication1.frmChoixLecteur()
         f.Show()
         Application.DoEvents()
         CType(f.Controls.Find("AnnulerBt", True)(0), Button).PerformClick()

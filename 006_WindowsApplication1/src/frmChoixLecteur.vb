@@ -11,7 +11,7 @@ Imports System.Text
 ''' Reader selection form. Application settings go to filenameIni. Channel configuration goes to
 ''' galss.ini, which the profile functions resolve in the Windows folder.
 ''' </summary>
-Public Class Form1
+Public Class frmChoixLecteur
     Private filenameIni As String
     Private lecteurActuelVitale As String
     Private lecteurActuelCPS As String
@@ -56,7 +56,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Private Sub Form1_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub frmChoixLecteur_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Dim configFullPath As String
         Dim productvalue As String
         Dim resEM As String, resPCSC As String
