@@ -43,7 +43,7 @@ Public Class TransfertTests
         Next
         db.Close()
 
-        fenetre = CType(Activator.CreateInstance(Type.GetType("Transfert.Form1, Transfert", True)), Form)
+        fenetre = CType(Activator.CreateInstance(Type.GetType("Transfert.frmTransfert, Transfert", True)), Form)
         fenetre.Show()
         Application.DoEvents()
         Champ("Text1").Text = "c:\" & dossier & "\tcsoin.ini"

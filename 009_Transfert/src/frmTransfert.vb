@@ -1,5 +1,5 @@
 Imports Microsoft.VisualBasic.Compatibility
-Friend Class Form1
+Friend Class frmTransfert
 	Inherits System.Windows.Forms.Form
 	
 	Private bdd As DAO.Database
@@ -111,7 +111,7 @@ Friend Class Form1
 		End Try
 		
 	End Sub
-	Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+	Private Sub frmTransfert_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		Text1.Text = "c:\windows\tcsoin.ini"
 	End Sub
 	

@@ -1,4 +1,4 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class Form1
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmTransfert
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
 		MyBase.New()
@@ -29,7 +29,7 @@
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
         Me.components = New System.ComponentModel.Container
-        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
+        Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmTransfert))
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.Text3 = New System.Windows.Forms.TextBox
         Me.Text2 = New System.Windows.Forms.TextBox
@@ -128,7 +128,7 @@
         Me.Label1.TabIndex = 2
         Me.Label1.Text = "Fichier paramètres de TransCAM"
         '
-        'Form1
+        'frmTransfert
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -144,7 +144,7 @@
         Me.Cursor = System.Windows.Forms.Cursors.Default
         Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
         Me.Location = New System.Drawing.Point(171, 182)
-        Me.Name = "Form1"
+        Me.Name = "frmTransfert"
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.StartPosition = System.Windows.Forms.FormStartPosition.Manual
         Me.Text = "Module de Transfert TransCAM"
