@@ -1,4 +1,4 @@
-Module Module1
+Module Declare32
     ''' <summary>
     ''' ANSI entry point that returns the number of characters copied into lpReturnedString.
     ''' </summary>
