@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Form1
+Partial Class frmTerminalCB
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerNonUserCode()> _
@@ -46,12 +46,12 @@ Partial Class Form1
         Me.MenuQuitter.Name = "MenuQuitter"
         Me.MenuQuitter.Text = "Quitter"
         '
-        'Form1
+        'frmTerminalCB
         '
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(240, 40)
-        Me.Name = "Form1"
+        Me.Name = "frmTerminalCB"
         Me.ShowInTaskbar = False
         Me.Text = "FISI - Paiement Carte Bancaire (Ascom)"
         Me.MenuSysTray.ResumeLayout(False)

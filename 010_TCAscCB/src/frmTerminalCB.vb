@@ -3,23 +3,23 @@ Option Explicit On
 
 ' Fenêtre principale, cachée : elle porte le terminal de paiement et l'icône de la barre des
 ' tâches, dont le menu lance un paiement ou les fonctions du terminal.
-Friend Class Form1
+Friend Class frmTerminalCB
 
     ' Le contrôle du terminal, appelé sans type par FISI_CB
     Private terminal As Object
 
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmTerminalCB_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         terminal = New BrasaVelOcx.BrasaVel()
         AscomCB_Demarrer(Me, terminal, My.Application.Info.AssemblyName)
         AjouterSysTray(Me, cTitre)
     End Sub
 
-    Private Sub Form1_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmTerminalCB_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Hide()
     End Sub
 
     ' L'icône renvoie la souris en WM_MOUSEMOVE, le message de la souris à la place de X.
-    Private Sub Form1_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
+    Private Sub frmTerminalCB_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove
         Select Case e.X
             Case WM_LBUTTONUP, WM_RBUTTONUP
                 MenuSysTray.Show(Cursor.Position)
@@ -51,7 +51,7 @@ Friend Class Form1
         Close()
     End Sub
 
-    Private Sub Form1_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub frmTerminalCB_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         AscomCB_Arreter(terminal)
         EffacerSysTray()
     End Sub
