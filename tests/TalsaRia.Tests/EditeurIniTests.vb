@@ -19,7 +19,7 @@ Public Class EditeurIniTests
         fichier = Path.Combine(dossier, "essai.ini")
         File.WriteAllText(fichier, "[General]" & vbCrLf & "Nom=Cabinet" & vbCrLf & "Port=80" & vbCrLf & "[Lecteur]" & vbCrLf & "lecteurId=3" & vbCrLf)
         ' The program takes the file from its command line into curfile; here it is given directly.
-        Dim t As Type = Type.GetType("TalsaRia.Form1, TalsaRia", True)
+        Dim t As Type = Type.GetType("TalsaRia.frmEditeurIni, TalsaRia", True)
         fenetre = CType(Activator.CreateInstance(t), Form)
         t.GetField("curfile", BindingFlags.NonPublic Or BindingFlags.Instance).SetValue(fenetre, fichier)
         fenetre.Show()

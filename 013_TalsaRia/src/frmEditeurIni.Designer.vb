@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class Form1
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmEditeurIni
 #Region "Windows Form Designer generated code "
 	<System.Diagnostics.DebuggerNonUserCode()> Public Sub New()
 		MyBase.New()
@@ -25,7 +25,7 @@ Option Explicit On
 	'It can be modified using the Windows Form Designer.
 	'Do not modify it using the code editor.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
-        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(Form1))
+        Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frmEditeurIni))
         Me.components = New System.ComponentModel.Container()
         Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
         Me.CommonDialog1Open = New System.Windows.Forms.OpenFileDialog()
@@ -36,7 +36,7 @@ Option Explicit On
         '
         Me.ToolTip1.Active = True
         '
-        'Form1
+        'frmEditeurIni
         '
         Me.Text = "DALNERIA - Editeur de fichiers INI"
         Me.ClientSize = New System.Drawing.Size(711, 508)
@@ -56,7 +56,7 @@ Option Explicit On
         Me.RightToLeft = System.Windows.Forms.RightToLeft.No
         Me.ShowInTaskbar = True
         Me.HelpButton = False
-        Me.Name = "Form1"
+        Me.Name = "frmEditeurIni"
         '
         'TreeView1
         '

@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 Imports VB6 = Microsoft.VisualBasic.Compatibility.VB6
-Friend Class Form1
+Friend Class frmEditeurIni
 	Inherits System.Windows.Forms.Form
 	
 	''' <summary>
@@ -112,7 +112,7 @@ Friend Class Form1
         FileClose(1)
         Exit Sub
     End Sub
-	Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+	Private Sub frmEditeurIni_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
 		
 		' The whole command line is taken as the path. A bare name such as "win.ini" is then tried
 		' in the Windows folder.
@@ -148,7 +148,7 @@ Friend Class Form1
 	End Sub
 	
 	' changement de taille fenetre
-	Private Sub Form1_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
+	Private Sub frmEditeurIni_Resize(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Resize
 		TreeView1.Left = 0
 		TreeView1.Top = 0
 		TreeView1.Width = Me.ClientRectangle.Width
