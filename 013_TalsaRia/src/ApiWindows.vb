@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Module Module1
+Module ApiWindows
     ''' <summary>
     ''' The ANSI entry points are used, so strings are passed as ANSI text.
     ''' </summary>
