@@ -202,11 +202,11 @@ Friend Class frmEditeurIni
 					' If ind is below 2, there is no "=" or the name before it is empty. For
 					' "a=b=c", the name is "a".
 					If ind < 2 Then Exit Sub
-					Dim ssect As String = Microsoft.VisualBasic.Left(s2, ind - 1)
-					If ssect <> "" Then
-						If MsgBox("Voulez-vous vraiment supprimer la clé '" & ssect & "' ?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "Suppression d'une clé de '" & TreeView1.SelectedNode.Parent.Text & "'") = MsgBoxResult.Yes Then
+					Dim nomcle As String = Microsoft.VisualBasic.Left(s2, ind - 1)
+					If nomcle <> "" Then
+						If MsgBox("Voulez-vous vraiment supprimer la clé '" & nomcle & "' ?", MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, "Suppression d'une clé de '" & TreeView1.SelectedNode.Parent.Text & "'") = MsgBoxResult.Yes Then
                             ' A null value makes the profile API remove the key.
-                            ok = WritePrivateProfileString(TreeView1.SelectedNode.Parent.Text, ssect, CType(Nothing, String), curfile)
+                            ok = WritePrivateProfileString(TreeView1.SelectedNode.Parent.Text, nomcle, CType(Nothing, String), curfile)
                             ' The selection is moved first, to the node shown just above (the
                             ' previous key or the section), because LoadFile restores from the
                             ' selected node.
@@ -226,12 +226,12 @@ Friend Class frmEditeurIni
 							MsgBox("La clé doit être saisie sous la forme 'Nom=Valeur'", MsgBoxStyle.Critical, "Erreur")
 							Exit Sub
 						Else
-                            Dim ssect As String = Microsoft.VisualBasic.Left(s2, ind - 1)
+                            Dim nomcle As String = Microsoft.VisualBasic.Left(s2, ind - 1)
                             ' The value is everything after the first "=": "Port=80" gives
                             ' Right(s2, 7 - 5) = "80". Writing an existing name overwrites it.
                             Dim value As String = Microsoft.VisualBasic.Right(s2, Len(s2) - ind)
-                            If ssect <> "" Then
-                                ok = WritePrivateProfileString(TreeView1.SelectedNode.Parent.Text, ssect, value, curfile)
+                            If nomcle <> "" Then
+                                ok = WritePrivateProfileString(TreeView1.SelectedNode.Parent.Text, nomcle, value, curfile)
                                 LoadFile(curfile)
                             End If
                         End If
@@ -247,10 +247,10 @@ Friend Class frmEditeurIni
                             MsgBox("La clé doit être saisie sous la forme 'Nom=Valeur'", MsgBoxStyle.Critical, "Erreur")
                             Exit Sub
                         Else
-                            Dim ssect As String = Microsoft.VisualBasic.Left(s2, ind - 1)
+                            Dim nomcle As String = Microsoft.VisualBasic.Left(s2, ind - 1)
                             Dim value As String = Microsoft.VisualBasic.Right(s2, Len(s2) - ind)
-                            If ssect <> "" Then
-                                ok = WritePrivateProfileString(TreeView1.SelectedNode.Text, ssect, value, curfile)
+                            If nomcle <> "" Then
+                                ok = WritePrivateProfileString(TreeView1.SelectedNode.Text, nomcle, value, curfile)
                                 LoadFile(curfile)
                             End If
                         End If
@@ -301,13 +301,13 @@ Friend Class frmEditeurIni
                         Exit Sub
 
                     Else
-                        Dim ssect As String = Microsoft.VisualBasic.Left(s2, ind - 1)
+                        Dim nomcle As String = Microsoft.VisualBasic.Left(s2, ind - 1)
                         Dim value As String = Microsoft.VisualBasic.Right(s2, Len(s2) - ind)
-                        If ssect <> "" Then
+                        If nomcle <> "" Then
                             modnode = TreeView1.SelectedNode.Parent
                             ' Only the typed name is written. A changed name adds a new key and
                             ' leaves the old one in place.
-                            ok = WritePrivateProfileString(modnode.Text, ssect, value, curfile)
+                            ok = WritePrivateProfileString(modnode.Text, nomcle, value, curfile)
                             LoadFile(curfile)
                         End If
                     End If
