@@ -35,11 +35,11 @@ Module Module1
             ' in step if the required version changes.
             If CInt(regKey.GetValue("Release")) >= 393295 Then
                 maligne1 = "Version OK  Framework Version " & txtf & vbCrLf
-                Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                 Return True
             Else
                 maligne1 = "Version  Pas OK  Framework Version est " & txtf & vbCrLf & "Cliquez ici pour télécharger la version 4.6 " & vbCrLf
-                Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                 Return False
             End If
         Else
@@ -82,7 +82,7 @@ Module Module1
     End Function
 
     ''' <summary>
-    ''' Results are appended to Form1.TextBox1, not to tb.
+    ''' Results are appended to frmVerification.TextBox1, not to tb.
     ''' </summary>
     Public Sub TCfl(ByRef tb As TextBox)
         Dim ombre1, ombre2, maligne1 As String
@@ -93,25 +93,25 @@ Module Module1
 
         If File.Exists("C:\FISI\tcsoin.ini") Then
             maligne1 = "Fichier OK  C:\FISI\tcsoin.ini" & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         Else
             maligne1 = "Manque Fichier tcsoin C:\FISI\" & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         End If
         ' The folder checked is the real Windows folder, wherever it is installed.
         If File.Exists(DossierSpecial(System.Environment.SpecialFolder.Windows) & "\tcsoin.ini") Then
             maligne1 = "Fichier OK  C:\Windows\tcsoin.ini" & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         Else
             maligne1 = "Manque Fichier tcsoin C:\Windows\" & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         End If
         If File.Exists(ombre2) Then
             maligne1 = "Fichier OK " & ombre2 & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         Else
             maligne1 = "Manque Fichier tcsoin  " & ombre1 & "\Local\VirtualStore\windows\" & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         End If
 
     End Sub
@@ -247,16 +247,16 @@ Module Module1
                         maligne1 = maligne1 & drule.FileSystemRights & " "
                         maligne1 = maligne1 & d
                         maligne1 = maligne1 & vbCrLf
-                        Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                        frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                     Else
                         maligne1 = "Droits Controle Total pour le dossier " & d & vbCrLf
-                        Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                        frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                     End If
                 End If
             Next
             If droittranscam Then
                 maligne1 = "Pas de droits pour le dossier " & d & vbCrLf
-                Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
             End If
         Next
         ' The subfolders of fsv\<ssvVersion> are inside the Try, so a missing version folder
@@ -277,21 +277,21 @@ Module Module1
                             maligne1 = maligne1 & drule.FileSystemRights.ToString & " "
                             maligne1 = maligne1 & d
                             maligne1 = maligne1 & vbCrLf
-                            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                         Else
                             maligne1 = "Droits Controle Total pour le dossier " & d & vbCrLf
-                            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                         End If
                     End If
                 Next
                 If droittranscam Then
                     maligne1 = "Pas de droits pour le dossier " & d & vbCrLf
-                    Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+                    frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
                 End If
             Next
         Catch ex As Exception
             maligne1 = "Problème d'accès au dossier fsv\" & ssvVersion & ex.Message & vbCrLf
-            Form1.TextBox1.Text = Form1.TextBox1.Text & maligne1
+            frmVerification.TextBox1.Text = frmVerification.TextBox1.Text & maligne1
         End Try
         ' remplisterdossiers is never changed after it is set, so this returns False.
         Return remplisterdossiers

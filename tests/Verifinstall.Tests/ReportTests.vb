@@ -1,11 +1,11 @@
-' 014's job: Form1's Load runs the checks and shows their report. The Windows and Program Files
+' 014's job: frmVerification's Load runs the checks and shows their report. The Windows and Program Files
 ' folders are those the run's environment names (env.sh), on drive C:.
 <TestFixture>
 Public Class ReportTests
     Private c As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c")
 
     Private Function Report() As String
-        Using f As New Verifinstall.Form1()
+        Using f As New Verifinstall.frmVerification()
             f.Show()
             Return f.TextBox1.Text
         End Using
@@ -31,9 +31,9 @@ Public Class ReportTests
     Public Sub FindsTcsoinIniInTheWindowsFolder()
         Directory.CreateDirectory(Path.Combine(c, "windows"))
         File.WriteAllText(Path.Combine(c, "windows", "tcsoin.ini"), "[general]" & vbCrLf)
-        ' This check writes to the program's own window, Form1's default instance.
-        Dim formes As Object = GetType(Verifinstall.Form1).Assembly.GetType("Verifinstall.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
-        Using f As Verifinstall.Form1 = CType(formes.GetType().GetProperty("Form1").GetValue(formes), Verifinstall.Form1)
+        ' This check writes to the program's own window, frmVerification's default instance.
+        Dim formes As Object = GetType(Verifinstall.frmVerification).Assembly.GetType("Verifinstall.My.MyProject").GetProperty("Forms", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).GetValue(Nothing)
+        Using f As Verifinstall.frmVerification = CType(formes.GetType().GetProperty("frmVerification").GetValue(formes), Verifinstall.frmVerification)
             f.Show()
             StringAssert.Contains("Fichier OK  C:\Windows\tcsoin.ini", f.TextBox1.Text)
         End Using

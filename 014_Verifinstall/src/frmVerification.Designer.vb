@@ -1,4 +1,4 @@
-<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class Form1
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> Partial Class frmVerification
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerNonUserCode()> Protected Overrides Sub Dispose(ByVal disposing As Boolean)
@@ -23,11 +23,11 @@
         Me.TextBox1.ScrollBars = System.Windows.Forms.ScrollBars.Both
         Me.TextBox1.Name = "TextBox1"
         '
-        'Form1
+        'frmVerification
         '
         Me.ClientSize = New System.Drawing.Size(800, 500)
         Me.Controls.Add(Me.TextBox1)
-        Me.Name = "Form1"
+        Me.Name = "frmVerification"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
         Me.Text = "Vérification de l'installation"
         Me.ResumeLayout(False)

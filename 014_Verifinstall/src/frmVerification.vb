@@ -1,6 +1,6 @@
-Public Class Form1
+Public Class frmVerification
     ' Runs the checks of Module1 in their order; each one appends its lines to TextBox1.
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmVerification_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TesterVersionFramework()
         TCfl(TextBox1)
         changefichierlog(TextBox1)
