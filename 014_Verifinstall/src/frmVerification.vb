@@ -1,5 +1,5 @@
 Public Class frmVerification
-    ' Runs the checks of Module1 in their order; each one appends its lines to TextBox1.
+    ' Runs the checks of Verifications in their order; each one appends its lines to TextBox1.
     Private Sub frmVerification_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         TesterVersionFramework()
         TCfl(TextBox1)

@@ -4,7 +4,7 @@ Imports System.Runtime.InteropServices
 Imports System.Security.AccessControl
 Imports System.Security.Permissions
 Imports System.Security.Principal
-Module Module1
+Module Verifications
     ''' <summary>
     ''' This is the folder the fisisv32 log is redirected to. changefichierlog does nothing when it
     ''' does not exist.
