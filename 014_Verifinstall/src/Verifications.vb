@@ -334,7 +334,7 @@ Module Verifications
             Catch ex As Exception
                 ' Failures only surface as a message box. The function returns True whenever it
                 ' returns.
-                MsgBox(ex.Message.ToString)
+                MsgBox(ex.Message)
             End Try
             ' Security is read again after the first write, so the second rule is added to the ACL
             ' as it now stands.
@@ -347,7 +347,7 @@ Module Verifications
                 drule = Nothing
                 dinfo.SetAccessControl(dsecurity)
             Catch ex As Exception
-                MsgBox(ex.Message.ToString)
+                MsgBox(ex.Message)
             End Try
         End If
 
