@@ -5,7 +5,7 @@ Imports System.Runtime.InteropServices
 Namespace My
     ' My.Computer.Info.OSPlatform et OSVersion tels que Windows les donne (GetVersionEx de kernel32) :
     ' Mono répond par sa plate-forme (Unix) et la version du noyau, que le choix de la sauvegarde de
-    ' Form1_Load (robocopy, zip, ntbackup) ne connaît pas.
+    ' frmSauvegarde_Load (robocopy, zip, ntbackup) ne connaît pas.
     Partial Friend Class MyComputer
         Public Shadows ReadOnly Property Info As InfoSysteme
             Get

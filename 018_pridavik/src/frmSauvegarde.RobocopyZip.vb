@@ -1,7 +1,7 @@
 Option Strict Off
 Option Explicit On
 
-Partial Friend Class Form1
+Partial Friend Class frmSauvegarde
 
     'robocopy est disponible sur ce poste
     Function UtiliserRobocopy() As Boolean

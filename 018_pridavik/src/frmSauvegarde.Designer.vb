@@ -1,5 +1,5 @@
 <Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
-Partial Class Form1
+Partial Class frmSauvegarde
 #Region "Code généré par le Concepteur Windows Form "
     'REMARQUE : La procédure suivante est requise par le Concepteur Windows Form
     'Elle peut être modifiée à l'aide du Concepteur Windows Form.  
@@ -27,12 +27,12 @@ Partial Class Form1
 	'Ne la modifiez pas à l'aide de l'éditeur de code.
 	<System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponent()
 		Me.components = New System.ComponentModel.Container()
-		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(Form1))
+		Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(frmSauvegarde))
 		Me.ToolTip1 = New System.Windows.Forms.ToolTip(Me.components)
 		Me.CMDialog1Open = New System.Windows.Forms.OpenFileDialog()
 		Me.SuspendLayout()
 		'
-		'Form1
+		'frmSauvegarde
 		'
 		Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
 		Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
@@ -41,7 +41,7 @@ Partial Class Form1
 		Me.Cursor = System.Windows.Forms.Cursors.Default
 		Me.Icon = CType(resources.GetObject("$this.Icon"), System.Drawing.Icon)
 		Me.Location = New System.Drawing.Point(55, 167)
-		Me.Name = "Form1"
+		Me.Name = "frmSauvegarde"
 		Me.RightToLeft = System.Windows.Forms.RightToLeft.No
 		Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
 		Me.Text = "Form1"

@@ -1,6 +1,6 @@
 Imports Microsoft.VisualBasic.Compatibility
 
-Partial Friend Class Form1
+Partial Friend Class frmSauvegarde
     Inherits System.Windows.Forms.Form
     'lancement du backup basé sur le logiciel en service
     Sub backupxp501(ByVal overrideBackupFilePath As String)
@@ -116,7 +116,7 @@ vcursor99:
 
     End Sub
 
-    Private Sub Form1_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
+    Private Sub frmSauvegarde_Load(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles MyBase.Load
         Dim buffer As String
         'chargement du fichier ini
         Dim vparam As String = ""
