@@ -1,6 +1,6 @@
 Option Strict Off
 Option Explicit On
-Module Module1
+Module OutilsSauvegarde
 
     ' Fichier ini des paramètres de sauvegarde (premier argument, tcsoin.ini par défaut)
     Public Filenameini As String

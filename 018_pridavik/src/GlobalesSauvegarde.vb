@@ -2,7 +2,7 @@ Imports System.IO
 Imports Microsoft.VisualBasic.Compatibility
 
 
-Module Module2
+Module GlobalesSauvegarde
 
     Public vprofile, vmsbackup, vbackup, vname, Filebdini As String
     Public tempsprevu As Integer
