@@ -18,8 +18,7 @@ Public Class ProblemeSauvegardeForm
 
         form_validated = False
         custom_path = False   ' lien d'un chemin pour une sauvegardde enregistree
-        Dim drive As String = RacineChemin(save_path)
-        UniteLbl.Text = drive
+        UniteLbl.Text = RacineChemin(save_path)
 
         maj_lecteurs()
 
