@@ -146,8 +146,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsSetupModem", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsSetupModem();
-            return pVal;
+            return this.ocx.IsSetupModem();
         }
         
         /// <summary>
@@ -158,56 +157,49 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetupModemByName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetupModemByName(strLiaisonName);
-            return pVal;
+            return this.ocx.SetupModemByName(strLiaisonName);
         }
         
         public virtual bool SetupModemByID(int lDeviceID) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetupModemByID", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetupModemByID(lDeviceID);
-            return pVal;
+            return this.ocx.SetupModemByID(lDeviceID);
         }
         
         public virtual string GetTranslateModem() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetTranslateModem", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.GetTranslateModem();
-            return pVal;
+            return this.ocx.GetTranslateModem();
         }
         
         public virtual bool IsLecteurFree() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsLecteurFree", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsLecteurFree();
-            return pVal;
+            return this.ocx.IsLecteurFree();
         }
         
         public virtual bool IsSuspend() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsSuspend", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsSuspend();
-            return pVal;
+            return this.ocx.IsSuspend();
         }
         
         public virtual bool IsProcessing() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsProcessing", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsProcessing();
-            return pVal;
+            return this.ocx.IsProcessing();
         }
         
         public virtual bool IsConnection() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsConnection", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsConnection();
-            return pVal;
+            return this.ocx.IsConnection();
         }
         
         /// <summary>
@@ -218,8 +210,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetTranslateModem", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetTranslateModem(strTranslate);
-            return pVal;
+            return this.ocx.SetTranslateModem(strTranslate);
         }
         
         /// <summary>
@@ -230,8 +221,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("StartSession", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.StartSession();
-            return pVal;
+            return this.ocx.StartSession();
         }
         
         /// <summary>
@@ -242,16 +232,14 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadNbAlias", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.ReadNbAlias(lLiaisonID);
-            return pVal;
+            return this.ocx.ReadNbAlias(lLiaisonID);
         }
         
         public virtual string ReadLiaisonName(int lLiaisonID) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadLiaisonName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.ReadLiaisonName(lLiaisonID);
-            return pVal;
+            return this.ocx.ReadLiaisonName(lLiaisonID);
         }
         
         /// <summary>
@@ -262,16 +250,14 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadAliasName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.ReadAliasName(lLiaisonID, lAliasID);
-            return pVal;
+            return this.ocx.ReadAliasName(lLiaisonID, lAliasID);
         }
         
         public virtual int ReadNbModems() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadNbModems", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.ReadNbModems();
-            return pVal;
+            return this.ocx.ReadNbModems();
         }
         
         /// <summary>
@@ -281,8 +267,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadModemName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.ReadModemName(lModemID);
-            return pVal;
+            return this.ocx.ReadModemName(lModemID);
         }
         
         /// <summary>
@@ -292,8 +277,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetLastError", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.GetLastError();
-            return pVal;
+            return this.ocx.GetLastError();
         }
         
         /// <summary>
@@ -305,8 +289,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetParentWnd", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetParentWnd(hParentWnd);
-            return pVal;
+            return this.ocx.SetParentWnd(hParentWnd);
         }
         
         /// <summary>
@@ -317,56 +300,49 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetParentWnd", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.GetParentWnd();
-            return pVal;
+            return this.ocx.GetParentWnd();
         }
         
         public virtual bool IsLecteurUsePrinter() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsLecteurUsePrinter", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsLecteurUsePrinter();
-            return pVal;
+            return this.ocx.IsLecteurUsePrinter();
         }
         
         public virtual bool IsLecteurUseModem() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsLecteurUseModem", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsLecteurUseModem();
-            return pVal;
+            return this.ocx.IsLecteurUseModem();
         }
         
         public virtual bool IsLecteurUseFunction() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsLecteurUseFunction", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsLecteurUseFunction();
-            return pVal;
+            return this.ocx.IsLecteurUseFunction();
         }
         
         public virtual string GetLecteurName() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetLecteurName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.GetLecteurName();
-            return pVal;
+            return this.ocx.GetLecteurName();
         }
         
         public virtual int GetLecteurID() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetLecteurID", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.GetLecteurID();
-            return pVal;
+            return this.ocx.GetLecteurID();
         }
         
         public virtual bool SetLecteurByName(string strLecteurName) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetLecteurByName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetLecteurByName(strLecteurName);
-            return pVal;
+            return this.ocx.SetLecteurByName(strLecteurName);
         }
         
         /// <summary>
@@ -377,24 +353,21 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetLecteurByID", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetLecteurByID(nLecteurName);
-            return pVal;
+            return this.ocx.SetLecteurByID(nLecteurName);
         }
         
         public virtual string DetectLecteurName() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DetectLecteurName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.DetectLecteurName();
-            return pVal;
+            return this.ocx.DetectLecteurName();
         }
         
         public virtual int DetectLecteurID() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("DetectLecteurID", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.DetectLecteurID();
-            return pVal;
+            return this.ocx.DetectLecteurID();
         }
         
         /// <summary>
@@ -415,40 +388,35 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EventTransaction", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.EventTransaction(dMontant, lDevise);
-            return pVal;
+            return this.ocx.EventTransaction(dMontant, lDevise);
         }
         
         public virtual bool EventFunction() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EventFunction", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.EventFunction();
-            return pVal;
+            return this.ocx.EventFunction();
         }
         
         public virtual bool EventStatus() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EventStatus", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.EventStatus();
-            return pVal;
+            return this.ocx.EventStatus();
         }
         
         public virtual bool EventCancel() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EventCancel", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.EventCancel();
-            return pVal;
+            return this.ocx.EventCancel();
         }
         
         public virtual bool EventSuspend() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("EventSuspend", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.EventSuspend();
-            return pVal;
+            return this.ocx.EventSuspend();
         }
         
         /// <summary>
@@ -459,8 +427,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetErrorMessage", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.GetErrorMessage(lErrCode);
-            return pVal;
+            return this.ocx.GetErrorMessage(lErrCode);
         }
         
         /// <summary>
@@ -471,16 +438,14 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetTAPILastError", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.GetTAPILastError();
-            return pVal;
+            return this.ocx.GetTAPILastError();
         }
         
         public virtual string GetDialNumber() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetDialNumber", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.GetDialNumber();
-            return pVal;
+            return this.ocx.GetDialNumber();
         }
         
         /// <summary>
@@ -491,8 +456,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("StopSession", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.StopSession();
-            return pVal;
+            return this.ocx.StopSession();
         }
         
         /// <summary>
@@ -504,8 +468,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("LoadConfig", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.LoadConfig(lpKey);
-            return pVal;
+            return this.ocx.LoadConfig(lpKey);
         }
         
         /// <summary>
@@ -516,16 +479,14 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SaveConfig", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SaveConfig(lpKey);
-            return pVal;
+            return this.ocx.SaveConfig(lpKey);
         }
         
         public virtual int ReadNbLiaisons() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ReadNbLiaisons", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.ReadNbLiaisons();
-            return pVal;
+            return this.ocx.ReadNbLiaisons();
         }
         
         /// <summary>
@@ -536,32 +497,28 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("ConfigModemDlg", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.ConfigModemDlg(hParentWnd);
-            return pVal;
+            return this.ocx.ConfigModemDlg(hParentWnd);
         }
         
         public virtual bool SetupLiaisonDlg(int hParentWnd) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetupLiaisonDlg", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetupLiaisonDlg(hParentWnd);
-            return pVal;
+            return this.ocx.SetupLiaisonDlg(hParentWnd);
         }
         
         public virtual bool SetupModemDlg(int hParentWnd) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetupModemDlg", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetupModemDlg(hParentWnd);
-            return pVal;
+            return this.ocx.SetupModemDlg(hParentWnd);
         }
         
         public virtual bool SetupPrinterDlg(int hParentWnd) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetupPrinterDlg", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetupPrinterDlg(hParentWnd);
-            return pVal;
+            return this.ocx.SetupPrinterDlg(hParentWnd);
         }
         
         /// <summary>
@@ -573,8 +530,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Transaction", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.Transaction(hParentWnd, dMontant, lDevise);
-            return pVal;
+            return this.ocx.Transaction(hParentWnd, dMontant, lDevise);
         }
         
         /// <summary>
@@ -585,88 +541,77 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("Function", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.Function(hParentWnd);
-            return pVal;
+            return this.ocx.Function(hParentWnd);
         }
         
         public virtual bool IsStartSession() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsStartSession", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsStartSession();
-            return pVal;
+            return this.ocx.IsStartSession();
         }
         
         public virtual bool IsSetupLiaison() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsSetupLiaison", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsSetupLiaison();
-            return pVal;
+            return this.ocx.IsSetupLiaison();
         }
         
         public virtual int GetLiaisonID() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetLiaisonID", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.GetLiaisonID();
-            return pVal;
+            return this.ocx.GetLiaisonID();
         }
         
         public virtual string GetLiaisonName() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetLiaisonName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.GetLiaisonName();
-            return pVal;
+            return this.ocx.GetLiaisonName();
         }
         
         public virtual bool SetLiaisonByID(int lLiaisonID) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetLiaisonByID", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetLiaisonByID(lLiaisonID);
-            return pVal;
+            return this.ocx.SetLiaisonByID(lLiaisonID);
         }
         
         public virtual bool SetLiaisonByName(string strLiaisonName) {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetLiaisonByName", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetLiaisonByName(strLiaisonName);
-            return pVal;
+            return this.ocx.SetLiaisonByName(strLiaisonName);
         }
         
         public virtual bool IsSetupPrinter() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("IsSetupPrinter", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.IsSetupPrinter();
-            return pVal;
+            return this.ocx.IsSetupPrinter();
         }
         
         public virtual string GetPrintDevice() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPrintDevice", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            string pVal = this.ocx.GetPrintDevice();
-            return pVal;
+            return this.ocx.GetPrintDevice();
         }
         
         public virtual short GetPrintOrientation() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPrintOrientation", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            short pVal = this.ocx.GetPrintOrientation();
-            return pVal;
+            return this.ocx.GetPrintOrientation();
         }
         
         public virtual short GetPrintDocSize() {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPrintDocSize", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            short pVal = this.ocx.GetPrintDocSize();
-            return pVal;
+            return this.ocx.GetPrintDocSize();
         }
         
         /// <summary>
@@ -676,8 +621,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("GetPrintDevMode", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            int pVal = this.ocx.GetPrintDevMode();
-            return pVal;
+            return this.ocx.GetPrintDevMode();
         }
         
         /// <summary>
@@ -688,8 +632,7 @@ namespace AxJalriTia {
             if ((this.ocx == null)) {
                 throw new System.Windows.Forms.AxHost.InvalidActiveXStateException("SetPrintSetup", System.Windows.Forms.AxHost.ActiveXInvokeKind.MethodInvoke);
             }
-            bool pVal = this.ocx.SetPrintSetup(lDevNames, lDevMode);
-            return pVal;
+            return this.ocx.SetPrintSetup(lDevNames, lDevMode);
         }
         
         /// <summary>
