@@ -3,7 +3,7 @@ namespace cryptoki.Internal {
 	/// Values mirror PKCS #11 certificate types; vendor-defined kinds start at 0x80000000, hence
 	/// the uint base.
 	/// </summary>
-	internal enum CK_VERTIFICATE_TYPE : uint {
+	internal enum CK_CERTIFICATE_TYPE : uint {
 		CKC_X_509 = 0,
 		CKC_X_509_ATTR_CERT = 1,
 		CKC_WTLS = 2,
