@@ -400,8 +400,7 @@ namespace TLSi_AssertionLibrary
         {
             get
             {
-                Assembly a = typeof(AssertionFactory).Assembly;
-                return a.GetName().Version.ToString();
+                return typeof(AssertionFactory).Assembly.GetName().Version.ToString();
             }
         }
         /// <summary>
