@@ -109,7 +109,7 @@ Module vistareconnect
                 For Each prp In wmi.Properties
                     If Not IsNothing(prp.Value) Then
 
-                        ds = prp.Name.ToString & " : " & prp.Value.ToString
+                        ds = prp.Name & " : " & prp.Value.ToString
                         If prp.Name = "DeviceID" Then
                             index = index + 1
                             ' Entries start at index 1 and slot 0 stays empty. The array grows by
