@@ -135,7 +135,7 @@ Module vistareconnect
                         ' viden sla c'est un dvd rom vide ou un lecteur de disquette vide'
                         ' il faut le sauter'
                     Else
-                        valeur = mdata.Name.ToString + " : " + mdata.Value.ToString
+                        valeur = mdata.Name + " : " + mdata.Value.ToString
                         If mdata.Name = "DeviceID" Then
                             nbdisquereseauousubst = nbdisquereseauousubst + 1
                             ' The array is resized to exactly the entries found. If the count
