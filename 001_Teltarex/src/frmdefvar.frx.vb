@@ -466,7 +466,7 @@ Partial Class frmdefvar
             Case 4
                 ' F1 to F8 (key codes 112 to 119) set Tag 0 to 7, which picks the colour from
                 ' color8.
-                If KeyCode >= 112 And KeyCode <= 119 And num_type_var = 4 Then
+                If KeyCode >= Keys.F1 And KeyCode <= Keys.F8 And num_type_var = 4 Then
                     choix(Index).Tag = VB6.Format((KeyCode - 112), "0")
                     choix(Index).ForeColor = System.Drawing.ColorTranslator.FromOle(color8(CInt(Val(choix(Index).Tag))))
                 End If

@@ -531,7 +531,7 @@ Partial Friend Class frmdefvar1
 				' Key 45 is Insert. On even boxes it opens frmselvar. tampon(1) carries the
 				' current tag in and the chosen number out, and tampon(2) carries the folder
 				' number in and the text to show out.
-				If KeyCode = 45 Then
+				If KeyCode = Keys.Insert Then
 					If index Mod 2 = 0 Then
 						tampon(1) = choix(index).Tag
 						tampon(2) = num_dossier
@@ -557,7 +557,7 @@ Partial Friend Class frmdefvar1
 				End If
 			Case 4
 				' F1 to F8 (112 to 119) pick colour 0 to 7 of color8 and store it as the tag.
-				If KeyCode >= 112 And KeyCode <= 119 And num_type_var = 4 Then
+				If KeyCode >= Keys.F1 And KeyCode <= Keys.F8 And num_type_var = 4 Then
 					choix(index).Tag = VB6.Format(KeyCode - 112, "0")
 					choix(index).ForeColor = System.Drawing.ColorTranslator.FromOle(color8(Val(choix(index).Tag)))
 				End If
@@ -841,7 +841,7 @@ Partial Friend Class frmdefvar1
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		
-		If KeyCode >= 112 And KeyCode <= 119 Then
+		If KeyCode >= Keys.F1 And KeyCode <= Keys.F8 Then
 			libelle.Tag = VB6.Format(KeyCode - 112, "0")
 			libelle.ForeColor = System.Drawing.ColorTranslator.FromOle(color8(Val(libelle.Tag)))
 		End If
@@ -938,7 +938,7 @@ Partial Friend Class frmdefvar1
 	Private Sub max_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles max.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
-		If KeyCode >= 112 And KeyCode <= 119 Then
+		If KeyCode >= Keys.F1 And KeyCode <= Keys.F8 Then
 			max.Tag = VB6.Format(KeyCode - 112, "0")
 			max.ForeColor = System.Drawing.ColorTranslator.FromOle(color8(Val(max.Tag)))
 		End If
@@ -947,7 +947,7 @@ Partial Friend Class frmdefvar1
 	Private Sub min_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles min.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
-		If KeyCode >= 112 And KeyCode <= 119 Then
+		If KeyCode >= Keys.F1 And KeyCode <= Keys.F8 Then
 			min.Tag = VB6.Format(KeyCode - 112, "0")
 			min.ForeColor = System.Drawing.ColorTranslator.FromOle(color8(Val(min.Tag)))
 		End If
@@ -960,7 +960,7 @@ Partial Friend Class frmdefvar1
 	Private Sub nom_KeyDown(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles nom.KeyDown
 		Dim KeyCode As Short = eventArgs.KeyCode
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
-		If KeyCode >= 112 And KeyCode <= 119 Then
+		If KeyCode >= Keys.F1 And KeyCode <= Keys.F8 Then
 			nom.Tag = VB6.Format(KeyCode - 112, "0")
 			nom.ForeColor = System.Drawing.ColorTranslator.FromOle(color8(Val(nom.Tag)))
 		End If

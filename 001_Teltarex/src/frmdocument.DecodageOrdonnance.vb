@@ -350,7 +350,7 @@ Partial Friend Class frmdocument
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
         Select Case KeyCode
-            Case 65 To 90
+            Case System.Windows.Forms.Keys.A To System.Windows.Forms.Keys.Z
                 ' A letter typed in the list restarts the search in tnom with that letter alone.
                 tnom.Text = Chr(KeyCode)
                 tnom.SelectionStart = 9999

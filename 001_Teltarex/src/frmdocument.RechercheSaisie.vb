@@ -313,7 +313,7 @@ Partial Friend Class frmdocument
 		Dim changed As Boolean
 		Dim l_tnom_en_cours As Short
 		' Key 116 does not start a search.
-		If KeyCode = 116 Then Exit Sub
+		If KeyCode = Keys.F5 Then Exit Sub
 		tnom_en_cours = Reduc(Strings.Left(tnom.Text, tnom.SelectionStart), 0)
 		pls = Strings.Left(tnom.Text, tnom.SelectionStart)
 		' The reduced text is kept only if Reduc removed two or more characters. For example, with
@@ -328,7 +328,7 @@ Partial Friend Class frmdocument
 		i_pls = cpt_recherche
 		Select Case KeyCode
 			' Key 150 pages through the list and keeps the entries already shown.
-			Case 65 To 90, 8, 32, 37, 39, 0, 48 To 57, 96 To 105, 106, 220, 150
+			Case Keys.A To Keys.Z, Keys.Back, Keys.Space, Keys.Left, Keys.Right, 0, Keys.D0 To Keys.D9, Keys.NumPad0 To Keys.NumPad9, Keys.Multiply, Keys.Oem5, 150
 				If _recherche_0.Checked Then 'recherche progressive
 					lnom.Visible = True
 					frame_poso.Visible = False

@@ -322,8 +322,8 @@ Friend Class frmimage
         Dim Searchvar As String
 
         ' F5 is excluded explicitly because its key code 116 passes the ">= 48" test below.
-        If KeyCode = 116 Then Exit Sub 'VK_F5
-        If KeyCode >= 48 Then
+        If KeyCode = System.Windows.Forms.Keys.F5 Then Exit Sub 'VK_F5
+        If KeyCode >= System.Windows.Forms.Keys.D0 Then
             old_indice = cvariable.SelectionStart
             Searchvar = Microsoft.VisualBasic.Left(cvariable.Text, old_indice)
             n_variable = 1

@@ -76,7 +76,7 @@ Partial Friend Class frmimage_adm
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		
 		' Key code 74 is the J key; it fills in today's date.
-		If KeyCode = 74 Then date_preleve.Text = sDateJour
+		If KeyCode = Keys.J Then date_preleve.Text = sDateJour
 		
 	End Sub
 	
@@ -104,7 +104,7 @@ Partial Friend Class frmimage_adm
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		
 		' Same J shortcut as for date_preleve.
-		If KeyCode = 74 Then
+		If KeyCode = Keys.J Then
 			date_prescrit.Text = sDateJour
 		End If
 		

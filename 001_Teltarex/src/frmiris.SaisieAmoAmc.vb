@@ -456,7 +456,7 @@ Partial Friend Class frmiris
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		
 		' Backspace (8) or Delete (46) clears the choice instead of editing text.
-		If KeyCode = 8 Or KeyCode = 46 Then
+		If KeyCode = Keys.Back Or KeyCode = Keys.Delete Then
 			cSTS.SelectedIndex = -1
 		End If
 	End Sub
@@ -530,7 +530,7 @@ Partial Friend Class frmiris
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		Dim index As Short = cald.GetIndex(eventSender)
 		
-		If KeyCode = 8 Or KeyCode = 46 Then
+		If KeyCode = Keys.Back Or KeyCode = Keys.Delete Then
 			cald(index).SelectedIndex = -1
 		End If
 	End Sub

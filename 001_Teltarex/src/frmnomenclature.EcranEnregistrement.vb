@@ -353,7 +353,7 @@ next_presta:
 		
 		num_presta = CShort(Mid(eventSender.name, Len(eventSender.name), 1))
 		' Delete (46) clears the act from this combo.
-		If keyCode = 46 Then
+		If keyCode = Keys.Delete Then
 			cprestation(num_presta).SelectedIndex = -1
 		End If
 	End Sub
