@@ -325,9 +325,9 @@ Partial Friend Class frmdefssv
                                 If sReponse <> "" Then
                                     ' DAO type 4 is Long and 1 is Boolean. A value of the wrong
                                     ' kind is emptied, so the grid cell keeps its old text.
-                                    If db_com.TableDefs(sTable).Fields(sChamp).Type = 4 Then
+                                    If db_com.TableDefs(sTable).Fields(sChamp).Type = DAO.DataTypeEnum.dbLong Then
                                         If Not IsNumeric(sReponse) Then sReponse = ""
-                                    ElseIf db_com.TableDefs(sTable).Fields(sChamp).Type = 1 Then
+                                    ElseIf db_com.TableDefs(sTable).Fields(sChamp).Type = DAO.DataTypeEnum.dbBoolean Then
                                         If Not IsBool(sReponse) Then sReponse = ""
                                     End If
                                     ' Field names containing "prestation", "acte" or "code" (in
@@ -350,10 +350,10 @@ Partial Friend Class frmdefssv
                                         ' Only Text (10), Memo (12) and Boolean (1) columns go
                                         ' into the filter. Text is quoted through SqlStr. Columns
                                         ' of any other type are left out.
-                                        If db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 10 Or db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 12 Then
+                                        If db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbText Or db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbMemo Then
                                             If sWhere <> "" Then sWhere = sWhere & " and "
                                             sWhere = sWhere & Me.GridTable.get_TextMatrix(0, iCol) & " = '" & SqlStr(Me.GridTable.get_TextMatrix(iRowSel, iCol)) & "'"
-                                        ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 1 Then
+                                        ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbBoolean Then
                                             If sWhere <> "" Then sWhere = sWhere & " and "
                                             sWhere = sWhere & Me.GridTable.get_TextMatrix(0, iCol) & " = " & CType(Me.GridTable.get_TextMatrix(iRowSel, iCol), Boolean)
                                         Else
@@ -374,11 +374,11 @@ Partial Friend Class frmdefssv
                                         ' not convert raises an error and goes to
                                         ' GridTable_DblClick_Error without saving.
                                         For iCol = 0 To Me.GridTable.Cols - 1
-                                            If db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 10 Or db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 12 Then
+                                            If db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbText Or db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbMemo Then
                                                 SqlAjout(Me.GridTable.get_TextMatrix(0, iCol), Me.GridTable.get_TextMatrix(iRowSel, iCol), False)
-                                            ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 1 Then
+                                            ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbBoolean Then
                                                 SqlAjout(Me.GridTable.get_TextMatrix(0, iCol), CType(Me.GridTable.get_TextMatrix(iRowSel, iCol), Boolean), False)
-                                            ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = 4 Then
+                                            ElseIf db.TableDefs(sTable).Fields(Me.GridTable.get_TextMatrix(0, iCol)).Type = DAO.DataTypeEnum.dbLong Then
                                                 SqlAjout(Me.GridTable.get_TextMatrix(0, iCol), CType(Me.GridTable.get_TextMatrix(iRowSel, iCol), Long), False)
                                             Else
                                                 SqlAjout(Me.GridTable.get_TextMatrix(0, iCol), Me.GridTable.get_TextMatrix(iRowSel, iCol), False)
