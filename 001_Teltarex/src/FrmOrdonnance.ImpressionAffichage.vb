@@ -350,7 +350,7 @@ Partial Friend Class FrmOrdonnance
             If chDem = "" Then
                 ' The DCI label is shown when IdSubstitution is 2 or the specialty is marked as
                 ' DCI. Otherwise the public name is used.
-                If CBool(Medicament.IdSubstitution = 2) Or Medicament.FlgSpecialiteDCI Then
+                If CBool(Medicament.IdSubstitution = enumSubstitution.ParDenomination) Or Medicament.FlgSpecialiteDCI Then
                     chDem = Medicament.LibelleDci
                 Else
                     chDem = Medicament.LibellePublicMed
@@ -382,7 +382,7 @@ Partial Friend Class FrmOrdonnance
             If Medicament.Posologie.FlgNs = True Then
                 chDem = chDem & "    ""Non Substituable"
                 ' A negative typeNS adds no qualifier after "Non Substituable".
-                If Medicament.Posologie.typeNS > -1 Then
+                If Medicament.Posologie.typeNS > eTypeNS.Aucun Then
                     Select Case Medicament.Posologie.typeNS
                         Case eTypeNS.MTE
                             chDem = chDem & " (MTE)"

@@ -63,7 +63,7 @@ Partial Friend Class FrmOrdonnance
 		If temptext = "" Then
             ' Substitution type 2 or a generic-name speciality prints the generic label instead of
             ' the public name.
-            If Medicament.IdSubstitution = 2 Or Medicament.FlgSpecialiteDCI Then
+            If Medicament.IdSubstitution = enumSubstitution.ParDenomination Or Medicament.FlgSpecialiteDCI Then
                 temptext = Medicament.LibelleDci
             Else
                 temptext = Medicament.LibellePublicMed
@@ -89,13 +89,13 @@ Partial Friend Class FrmOrdonnance
 		End If
 		If Medicament.Posologie.FlgNs Then
 			temptext = temptext & "    ""Non Substituable"
-			If Medicament.Posologie.typeNS > -1 Then temptext = temptext & " (" & getTexteMotifNS(Medicament.Posologie.typeNS) & ")"
+			If Medicament.Posologie.typeNS > eTypeNS.Aucun Then temptext = temptext & " (" & getTexteMotifNS(Medicament.Posologie.typeNS) & ")"
 			temptext = temptext & """"
 		End If
 
 		Dim st As String
 
-		If Medicament.TypeMedicamentSpecial > -1 Then
+		If Medicament.TypeMedicamentSpecial > eTypeMedicamentSpecial.Aucun Then
 			st = getTexteTypeMedicamentSpecial(Medicament.TypeMedicamentSpecial)
 			If st.Length > 0 Then temptext = temptext & " (" & st & ")"
 		End If

@@ -46,12 +46,12 @@ Partial Friend Class FrmOrdonnance
 			If FrmMdi.Menu_prescription_listeperso.Checked = False Or Medecin.NumMedecin = Medecin.NumMedecinTitulaire Then
 				OuvertureTable(db_docu, R21, "docu_data", 0, False, "")
 				R21.Index = "classe-num_medecin-num_patient"
-				R21.Seek("=", CShort(12), Medecin.NumMedecin, 0)
+				R21.Seek("=", BasCommun.Med, Medecin.NumMedecin, 0)
 
 				' Seek lands on the first matching key; the index keeps matches together, so the
 				' loop stops at the first record whose key differs.
 				While Not R21.EOF And Not R21.NoMatch
-					If R21.Fields("classe").Value <> CShort(12) Or R21.Fields("num_medecin").Value <> Medecin.NumMedecin Or R21.Fields("num_patient").Value <> 0 Then Exit While
+					If R21.Fields("classe").Value <> BasCommun.Med Or R21.Fields("num_medecin").Value <> Medecin.NumMedecin Or R21.Fields("num_patient").Value <> 0 Then Exit While
 					.Items.Add(New VB6.ListBoxItem(BasChaine.Reduc(R21.Fields("nom").Value), R21.Fields("num").Value))
 					R21.MoveNext()
 				End While

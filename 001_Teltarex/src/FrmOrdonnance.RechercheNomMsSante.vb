@@ -44,7 +44,7 @@ Partial Class FrmOrdonnance
         End If
         lnom.Items.Clear() ' drogue => la liste Bdm doit être à "" pour la reconstruire
         lnom.Tag = "" ' Pour empecher le controle de désectivation des listbox
-        TransfertMedicament(-6, -8)
+        TransfertMedicament(IdPtAbandonSaisie, IdPtCorbeille)
 
         ' A limit of 0 means none was set, so "LISTE INCOMPLETE" is only added when the search set
         ' a positive limit and the list reached it.

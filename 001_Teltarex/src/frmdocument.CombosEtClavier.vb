@@ -347,7 +347,7 @@ Partial Friend Class frmdocument
             Case Keys.Delete
                 ' A flgmod1 of 8 or more means a sheet line is selected; it is deselected before
                 ' the entry is cleared.
-                If flgmod1 >= 8 Then
+                If flgmod1 >= id_flgmod1_modif Then
                     'deselect
                     transfert(pt_tempo, -3, 0)
                     pt_mouse_down = -1
@@ -366,15 +366,15 @@ Partial Friend Class frmdocument
                         Select Case NumClasseDoc
                             Case 16
                                 tampon(0) = "image"
-                                tampon(1) = calcul_num_var_ext(3, num_med)
+                                tampon(1) = calcul_num_var_ext(BasCommun.extension.Imagerie, num_med)
 
                             Case 14
                                 tampon(0) = "para"
-                                tampon(1) = calcul_num_var_ext(2, num_med)
+                                tampon(1) = calcul_num_var_ext(BasCommun.extension.Parametres, num_med)
 
                             Case 13
                                 tampon(0) = "bio"
-                                tampon(1) = calcul_num_var_ext(4, num_med)
+                                tampon(1) = calcul_num_var_ext(BasCommun.extension.Biologie, num_med)
 
                         End Select
 

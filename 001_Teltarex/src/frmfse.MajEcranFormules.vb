@@ -496,19 +496,19 @@ Partial Friend Class frmfse
                 ' columns.
                 Select Case .MouseCol
 
-                    Case 4
-                        forcage_taux(num_presta, CType(.get_TextMatrix(.MouseRow, 4), String))
-                    Case 5
-                        forcage_montant_amo(num_presta, CType(.get_TextMatrix(.MouseRow, 5), String))
-                    Case 6
-                        forcage_montant_amc(num_presta, CType(.get_TextMatrix(.MouseRow, 6), String))
-                    Case 7
-                        forcage_code_exo(num_presta, Val(.get_TextMatrix(.MouseRow, 7)))
-                    Case 8
+                    Case id_col_taux
+                        forcage_taux(num_presta, CType(.get_TextMatrix(.MouseRow, id_col_taux), String))
+                    Case id_col_amo
+                        forcage_montant_amo(num_presta, CType(.get_TextMatrix(.MouseRow, id_col_amo), String))
+                    Case id_col_AMC
+                        forcage_montant_amc(num_presta, CType(.get_TextMatrix(.MouseRow, id_col_AMC), String))
+                    Case id_col_exo
+                        forcage_code_exo(num_presta, Val(.get_TextMatrix(.MouseRow, id_col_exo)))
+                    Case id_col_prev
                         ' Toggles the flag: True is passed when the cell does not currently show
                         ' "O".
-                        maj_prevention_amo_amc(num_presta, (.get_TextMatrix(.MouseRow, 8) <> "O"))
-                    Case 10
+                        maj_prevention_amo_amc(num_presta, (.get_TextMatrix(.MouseRow, id_col_prev) <> "O"))
+                    Case id_col_formule
                         maj_formule_acte(num_presta)
 
                 End Select

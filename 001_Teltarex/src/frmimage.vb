@@ -282,9 +282,9 @@ Friend Class frmimage
                     ' search string in tampon(1) when an exam type was created.
                     tampon(0) = "image"
                     If cvariable.SelectedIndex > -1 Then
-                        tampon(1) = calcul_num_var_ext(3, VB6.Support.GetItemData(cvariable, cvariable.SelectedIndex))
+                        tampon(1) = calcul_num_var_ext(BasCommun.extension.Imagerie, VB6.Support.GetItemData(cvariable, cvariable.SelectedIndex))
                     Else
-                        tampon(1) = calcul_num_var_ext(3, 1)
+                        tampon(1) = calcul_num_var_ext(BasCommun.extension.Imagerie, 1)
                     End If
                     AffichageFrm(My.Forms.frmdefvar1, Nothing, False)
 
@@ -560,7 +560,7 @@ Friend Class frmimage
 		If id_courbe = 0 Then
 			Exit Sub
 		End If
-		tampon(0) = calcul_num_var_ext(3, id_courbe)
+		tampon(0) = calcul_num_var_ext(BasCommun.extension.Imagerie, id_courbe)
         AffichageFrm(My.Forms.frmcourbe1, Nothing, False)
 	End Sub
 

@@ -452,17 +452,17 @@ Partial Friend Class frmiris
         ' unchanged.
         Select Case NomOnglet
             Case "ssv"
-                tabSesam.SelectedIndex = 0
+                tabSesam.SelectedIndex = id_tabSSV
             Case "confidentiel"
-                tabSesam.SelectedIndex = 4
+                tabSesam.SelectedIndex = id_tabconf
             Case "carnet"
-                tabSesam.SelectedIndex = 3
+                tabSesam.SelectedIndex = id_tabref
             Case "amc"
-                tabSesam.SelectedIndex = 2
+                tabSesam.SelectedIndex = id_tabAMC
             Case "amo"
-                tabSesam.SelectedIndex = 1
+                tabSesam.SelectedIndex = id_tabALDAMO
             Case "ald"
-                tabSesam.SelectedIndex = 1
+                tabSesam.SelectedIndex = id_tabALDAMO
         End Select
     End Sub
 

@@ -53,7 +53,7 @@ Partial Friend Class frmmaquette
 					
 					' Here values of type 2 fields are passed through VerifSepDeci before they are
 					' stored.
-					If ts(n_champ).Type = 2 Then
+					If ts(n_champ).Type = code_numerique Then
 						ts(n_champ).Texte = VerifSepDeci(Mid(chaine, 6))
 					Else
 						ts(n_champ).Texte = Mid(chaine, 6)

@@ -965,7 +965,7 @@ Partial Friend Class frmmaquette
         '
 
 
-        If ts(i).Type = 2 Then
+        If ts(i).Type = code_numerique Then
 
             'variable numérique
             ts(i).Texte = calcul_num(i)
