@@ -162,7 +162,7 @@ Partial Friend Class FrmMdi
             ' Each mode entry is disabled when that mode is already current. Iris and secu also
             ' need the CPS. Secu also needs mode_fse_patient to be 2. Desynchro needs both the
             ' Vitale card and the CPS.
-            menu_outil_sesam_mode_papier.Enabled = CInt(interface_entree_Transmission.getModeFseEnCours()) <> 0
+            menu_outil_sesam_mode_papier.Enabled = interface_entree_Transmission.getModeFseEnCours() <> 0
             menu_outil_sesam_mode_iris.Enabled = (interface_entree_Transmission.getModeFseEnCours() <> 1) And Medecin.flg_cps
             menu_outil_sesam_mode_secu.Enabled = (interface_entree_Transmission.getModeFseEnCours() <> 2) And Medecin.flg_cps And mode_fse_patient = 2
             menu_outil_sesam_mode_desynchro.Enabled = (interface_entree_Transmission.getModeFseEnCours() <> 4) And vitale_presente And Medecin.flg_cps

@@ -147,13 +147,13 @@ Partial Friend Class FrmMdi
 				TextePatient = TextePatient & " Mode ................... Mode Papier" & vbCrLf
 			Case structures_publiques_fse.eMode_fse.iris ' iris
 				TextePatient = TextePatient & " Mode ................... Mode Iris" & vbCrLf
-				TextePatient = TextePatient & " Nature de la piece...... " & CInt(Strfse.facfse.ident.code_piece_justificative) & vbCrLf
+				TextePatient = TextePatient & " Nature de la piece...... " & Strfse.facfse.ident.code_piece_justificative & vbCrLf
 				TextePatient = TextePatient & " Date de validité........ " & Strfse.facfse.ident.date_piece_justificative & vbCrLf
 				TextePatient = TextePatient & " Origine de la pièce..... " & Strfse.facfse.ident.origine_piece_justificative & vbCrLf
 				TextePatient = TextePatient & " Regime Alsace Moselle .. " & Strfse.facfse.ident.alsacemoselle & vbCrLf
 			Case structures_publiques_fse.eMode_fse.sansvitale ' sans vitale
 				TextePatient = TextePatient & " Mode ................... Mode Sans Vitale" & vbCrLf
-				TextePatient = TextePatient & " Nature de la piece...... " & CInt(Strfse.facfse.ident.code_piece_justificative) & vbCrLf
+				TextePatient = TextePatient & " Nature de la piece...... " & Strfse.facfse.ident.code_piece_justificative & vbCrLf
 				TextePatient = TextePatient & " Date de validité........ " & Strfse.facfse.ident.date_piece_justificative & vbCrLf
 				TextePatient = TextePatient & " Origine de la pièce..... " & Strfse.facfse.ident.origine_piece_justificative & vbCrLf
 				TextePatient = TextePatient & " Regime Alsace Moselle .. " & Strfse.facfse.ident.alsacemoselle & vbCrLf

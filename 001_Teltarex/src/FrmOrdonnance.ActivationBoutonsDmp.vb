@@ -53,7 +53,7 @@ Partial Friend Class FrmOrdonnance
         ' puts Tout back in place (the button would stay where the slide put it, off the screen).
         If BDecale4_3.Text = "<" Then BDecale4_3_Click(BDecale4_3, EventArgs.Empty)
 
-        Kfeuille = CDbl(LecIniVal("Font.Size", NomFrmControleIndex(Feuille) & "-Feuille", 1, NomCompletControleIni))
+        Kfeuille = LecIniVal("Font.Size", NomFrmControleIndex(Feuille) & "-Feuille", 1, NomCompletControleIni)
 
         time = New System.Windows.Forms.Timer
         time.Interval = CInt(LecIniString("Ordonnance", "TempsAttenteCaractere", 500, Nothing))

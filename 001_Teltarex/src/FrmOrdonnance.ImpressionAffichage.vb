@@ -350,7 +350,7 @@ Partial Friend Class FrmOrdonnance
             If chDem = "" Then
                 ' The DCI label is shown when IdSubstitution is 2 or the specialty is marked as
                 ' DCI. Otherwise the public name is used.
-                If CBool(Medicament.IdSubstitution = enumSubstitution.ParDenomination) Or Medicament.FlgSpecialiteDCI Then
+                If Medicament.IdSubstitution = enumSubstitution.ParDenomination Or Medicament.FlgSpecialiteDCI Then
                     chDem = Medicament.LibelleDci
                 Else
                     chDem = Medicament.LibellePublicMed

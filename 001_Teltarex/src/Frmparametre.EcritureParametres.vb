@@ -80,8 +80,8 @@ Partial Friend Class Frmparametre
         EcritureFichierIni(item_data_combo(CVitesse), "ssv", "Vitesse")
 
         For j = 1 To 10
-            EcritureFichierIni(CType(Controls.Find("_nom_logiciel_ext_" & j, True)(0), Control).Text, "logiciel", "nom_logiciel n°" & j)
-            EcritureFichierIni(CType(Controls.Find("_chemin_logiciel_" & j, True)(0), Control).Text, "logiciel", "chemin_logiciel n°" & j)
+            EcritureFichierIni(Controls.Find("_nom_logiciel_ext_" & j, True)(0).Text, "logiciel", "nom_logiciel n°" & j)
+            EcritureFichierIni(Controls.Find("_chemin_logiciel_" & j, True)(0).Text, "logiciel", "chemin_logiciel n°" & j)
         Next j
 
         EcritureFichierIni(multi_utilisateur.CheckState = CheckState.Checked, "reseau", "multi_utilisateur")

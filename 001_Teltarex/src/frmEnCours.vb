@@ -280,7 +280,7 @@ Partial Friend Class frmEnCours
                 ' seules les dates peuvent être changés à part si changement
                 ' de médicament qui entraine un nouveau calcul par le moteur
 
-                NumNom = CInt(VB6.GetItemData(CNom, CNom.SelectedIndex))
+                NumNom = VB6.GetItemData(CNom, CNom.SelectedIndex)
 
                 Dim NumOrdo As Integer
                 CalculIndexTraitement(NumNom, NumOrdo, iPos, iPoso)

@@ -497,11 +497,11 @@ Partial Friend Class frmfse
                 Select Case .MouseCol
 
                     Case id_col_taux
-                        forcage_taux(num_presta, CType(.get_TextMatrix(.MouseRow, id_col_taux), String))
+                        forcage_taux(num_presta, .get_TextMatrix(.MouseRow, id_col_taux))
                     Case id_col_amo
-                        forcage_montant_amo(num_presta, CType(.get_TextMatrix(.MouseRow, id_col_amo), String))
+                        forcage_montant_amo(num_presta, .get_TextMatrix(.MouseRow, id_col_amo))
                     Case id_col_AMC
-                        forcage_montant_amc(num_presta, CType(.get_TextMatrix(.MouseRow, id_col_AMC), String))
+                        forcage_montant_amc(num_presta, .get_TextMatrix(.MouseRow, id_col_AMC))
                     Case id_col_exo
                         forcage_code_exo(num_presta, Val(.get_TextMatrix(.MouseRow, id_col_exo)))
                     Case id_col_prev

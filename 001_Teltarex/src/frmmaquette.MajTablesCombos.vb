@@ -617,7 +617,7 @@ Partial Friend Class frmmaquette
                 gestion_arret(Form.ActiveForm.Name, "selvar - 2", "num_classe: " & num_classe)
         End Select
 
-        selvar = SelEnrTb(CInt(num_var), tb, NoIndex)
+        selvar = SelEnrTb(num_var, tb, NoIndex)
 
     End Function
 

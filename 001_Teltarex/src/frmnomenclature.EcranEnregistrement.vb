@@ -227,8 +227,8 @@ next_presta:
 		nom_nomenclature = ItemCNomen(Nomen, False)
 		Nomen.Fields("detail").Value = st
 		' Amounts are stored in hundredths, e.g. 12.34 is stored as 1234.
-		Nomen.Fields("montant").Value = CDbl(facfse.ident.mttotal * 100)
-		Nomen.Fields("montant_ss").Value = CDbl(getBaseRembTotale() * 100)
+		Nomen.Fields("montant").Value = facfse.ident.mttotal * 100
+		Nomen.Fields("montant_ss").Value = getBaseRembTotale() * 100
 		Nomen.Fields("description").Value = TtexteActe.Text
 		Nomen.Fields("infirmier").Value = FlgVersionInfirmiere
 		Nomen.Fields("kine").Value = FlgVersionKine
