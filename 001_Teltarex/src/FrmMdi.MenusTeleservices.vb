@@ -667,8 +667,7 @@ Partial Friend Class FrmMdi
 
 
             Dim PrintDoc As New System.Drawing.Printing.PrintDocument
-            Dim prvFile As System.Drawing.Printing.PrinterSettings = dialogue.PrinterSettings
-            PrintDoc.PrinterSettings = prvFile
+            PrintDoc.PrinterSettings = dialogue.PrinterSettings
 
             syntheseImpression = vsm
             ' These display options are shared settings of mVSM and must be set before

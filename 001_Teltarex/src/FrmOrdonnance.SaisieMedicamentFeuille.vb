@@ -1015,8 +1015,7 @@ Partial Friend Class FrmOrdonnance
     ' Suppr efface l'ancienne ordonnance choisie (si le médecin en a le droit).
     Private Sub COrdoAnc_KeyDown(ByVal eventSender As Object, ByVal eventArgs As KeyEventArgs) Handles COrdoAnc.KeyDown
         If eventArgs.KeyCode <> Keys.Delete Or COrdoAnc.SelectedIndex < 0 Then Exit Sub
-        Dim num As Integer = CInt(Val(itemDataOrdoAnc(COrdoAnc.SelectedIndex)))
-        EffaceOrdonnanceChoisie(num)
+        EffaceOrdonnanceChoisie(CInt(Val(itemDataOrdoAnc(COrdoAnc.SelectedIndex))))
         eventArgs.Handled = True
     End Sub
 
