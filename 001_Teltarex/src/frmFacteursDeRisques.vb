@@ -15,7 +15,7 @@ Public Class frmFacteursDeRisques
         tbPatient.Edit()
         tbPatient("fact_famil").Value = Me._ant_0.Text
         tbPatient("fact_pro").Value = Me._ant_1.Text
-        tbPatient.Update(1, False)
+        tbPatient.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
         Me.Close()
     End Sub
 

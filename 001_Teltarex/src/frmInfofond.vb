@@ -715,7 +715,7 @@ finCharge:
                         rs.Edit()
                         rs.Fields("subPSC").Value = accesPSC.dicAccessTokenPSC.Item("sub")
                         rs.Fields("numidentification").Value = rpps
-                        rs.Update(1, False)
+                        rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                     End If
                     rs.Close()
                     rs = Nothing
