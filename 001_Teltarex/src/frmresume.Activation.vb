@@ -11,7 +11,7 @@ Partial Friend Class frmresume
         On Error GoTo L0
         Exit Sub
 L0:
-        MsgBox(Err.Number & " : " & Err.Description, 48, "souligne_motcle")
+        MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "souligne_motcle")
     End Sub
 
     Public Sub frmresume_FormClosed(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed

@@ -1524,7 +1524,7 @@ gestion_erreur:
         End If
 
         ' 4 + 48 gives Yes/No buttons with the exclamation icon.
-        If MsgBox("Voulez-vous effacer la liste des actes sélectionnés pour la recherche ?", 4 + 48) = MsgBoxResult.No Then
+        If MsgBox("Voulez-vous effacer la liste des actes sélectionnés pour la recherche ?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation) = MsgBoxResult.No Then
             Exit Sub
         End If
 
