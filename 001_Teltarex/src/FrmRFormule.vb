@@ -75,7 +75,7 @@ Partial Friend Class frmrformule
 		Dim Shift As Short = eventArgs.KeyData \ &H10000
 		' Key code 8 is Backspace. It clears the selection, leaving SelectedIndex at -1, which
 		' bparamformule_Click refuses.
-		If KeyCode = 8 Then CFormuleAMC.SelectedIndex = -1
+		If KeyCode = Keys.Back Then CFormuleAMC.SelectedIndex = -1
 	End Sub
 	
 	Private Sub ok_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles ok.Click

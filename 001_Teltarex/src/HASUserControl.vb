@@ -76,7 +76,7 @@ Public Class HASUserControl
         Dim i As Short
         With LNomHas(Index)
             i = .SelectedIndex
-            If i > -1 And KeyCode = 46 Then
+            If i > -1 And KeyCode = Keys.Delete Then
                 .Items.RemoveAt(i)
                 If i > .Items.Count - 1 Then
                     i = .Items.Count - 1
@@ -129,10 +129,10 @@ Public Class HASUserControl
         Dim OldCursor As Cursor
         With CnomHas(Index)
             Select Case KeyCode
-                Case 116
+                Case Keys.F5
                     'F5
 
-                Case 46
+                Case Keys.Delete
                     ' Delete empties the combo's suggestions.
                     .Items.Clear()
 
@@ -140,12 +140,12 @@ Public Class HASUserControl
                     System.Windows.Forms.SendKeys.Send("{tab}")
                 ' Enter adds the combo choice as a click on the list would. It is ignored while a
                 ' lookup is running.
-                Case 13
+                Case Keys.Return
                     If Not FlgRechercheEnCours Then
                         LNomHas_MouseUp(LNomHas(Index), New System.Windows.Forms.MouseEventArgs(System.Windows.Forms.MouseButtons.Left, 0, 0, 0, 0))
                         CnomHas(Index).Focus()
                     End If
-                Case 46
+                Case Keys.Delete
                     .Text = ""
                 ' Typed characters (codes 48 to 98) and Backspace relaunch the lookup with the
                 ' combo text.

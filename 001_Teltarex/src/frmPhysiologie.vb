@@ -484,7 +484,7 @@ Friend Class frmPhysiologie
         With _LMed_0
             Index = .SelectedIndex
             ' 46 is Keys.Delete.
-            If Index > -1 And KeyCode = 46 Then
+            If Index > -1 And KeyCode = System.Windows.Forms.Keys.Delete Then
                 .Items.RemoveAt(Index)
                 ' The selection moves to the new last item when the last one was removed, or to -1
                 ' when the list is now empty.

@@ -145,7 +145,7 @@ erreur_:
         Dim KeyCode As Short = eventArgs.keyCode
 
         ' Delete (46) or Backspace (8) removes the selected sessions.
-        If KeyCode = 46 Or KeyCode = 8 Then                                     '  Suppr ou BackSPace
+        If KeyCode = Keys.Delete Or KeyCode = Keys.Back Then                                     '  Suppr ou BackSPace
             Call BEffaceSeance_Click(BEffaceSeance, New System.EventArgs())
         End If
 

@@ -465,7 +465,7 @@ Partial Friend Class frmrecette
         If limpaye.SelectedIndex = -1 Then Exit Sub
 
         Select Case KeyCode
-            Case 46 '  touche delete
+            Case Keys.Delete '  touche delete
                 ' Math.Abs turns the signed ItemData back into the record number.
                 m = Math.Abs(Compatibility.VB6.GetItemData(limpaye, limpaye.SelectedIndex))
                 ' DefaultButton2 makes No the default, so pressing Enter does not delete.

@@ -246,7 +246,7 @@ Private Sub montant_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As
 	Dim Shift As Short = eventArgs.KeyData \ &H10000
 	
 	' 116 is the F5 key code. F5 is ignored here.
-	If KeyCode = 116 Then Exit Sub
+	If KeyCode = Keys.F5 Then Exit Sub
 	
 	prix_keyup(montant, KeyCode, DateUnite, "")
 	AjouteJournal("montant_KeyUp transfert_ecran_tmontant montant = " & montant.Text, True)

@@ -1572,7 +1572,7 @@ gestion_erreur:
 
         ' The combo is a drop-down list, so Delete or Backspace (8) is the way to clear the chosen
         ' act.
-        If KeyCode = System.Windows.Forms.Keys.Delete Or KeyCode = 8 Then
+        If KeyCode = System.Windows.Forms.Keys.Delete Or KeyCode = System.Windows.Forms.Keys.Back Then
             CActeNgap.SelectedIndex = -1
         End If
     End Sub

@@ -493,7 +493,7 @@ Friend Class frmtransfert
 
         Select Case KeyCode
             ' Up and down arrows in tnom select the second entry when there are at least two.
-            Case 38, 40
+            Case Keys.Up, Keys.Down
                 If lnom.Items.Count > 0 Then
                     If lnom.Items.Count > 1 Then lnom.SelectedIndex = 1
                 End If
@@ -511,20 +511,20 @@ Friend Class frmtransfert
         index_list = lnom.SelectedIndex
 
         Select Case KeyCode
-            Case 36 'Home 
+            Case Keys.Home 'Home 
                 index_list = 0
-            Case 35 'End
+            Case Keys.End 'End
                 index_list = lnom.Items.Count - 1
-            Case 33 'Page Up
+            Case Keys.PageUp 'Page Up
                 ' Pages move by 18 rows and are clamped. From row 10 of 25, Page Down gives 24.
                 index_list = index_list - 18
                 If index_list < 0 Then index_list = 0
-            Case 34 'Page Down
+            Case Keys.PageDown 'Page Down
                 index_list = index_list + 18
                 If index_list > lnom.Items.Count - 1 Then index_list = lnom.Items.Count - 1
-            Case 46 'del
+            Case Keys.Delete 'del
                 tnom.Text = ""
-            Case 13 'enter
+            Case Keys.Return 'enter
                 If transfert.Enabled = True Then
                     transfert_Click(transfert, New System.EventArgs())
                     Exit Sub
