@@ -159,16 +159,16 @@ Public Class HASUserControl
                         ' combo.
                         FlgRechercheEnCours = True
                         Select Case Index
-                            Case 0
+                            Case idUv
                                 'UV
                                 RechercheUv((SRecherche), CnomHas(Index))
-                            Case 1
+                            Case idSpecialite
                                 'med
                                 RechercheMedicament((SRecherche), CnomHas(Index), 2, False)
-                            Case 2
+                            Case idSubstance
                                 'Subst
                                 RechercheSubstance((SRecherche), CnomHas(Index))
-                            Case 3
+                            Case idatc
                                 'Classe
                                 RechercheClasseAtc(SRecherche, CnomHas(Index))
                             Case idMotif
@@ -526,31 +526,31 @@ Public Class HASUserControl
                 If Trim(VB6.GetItemString(LNomHas(CShort(i)), j)) <> "" Then
                     t(i, 0) = t(i, 0) + 1
                     Select Case i
-                        Case 0
+                        Case idUv
                             s = "Unite de Vente: "
                             t(i, CInt(t(i, 0))) = VB6.GetItemData(LNomHas(CShort(i)), j)
-                        Case 1
+                        Case idSpecialite
                             s = "Spécialité: "
                             ' A nonzero item data is turned into the class code that is compared
                             ' with the medicine's CodeSpecialiteGlobal.
                             If VB6.GetItemData(LNomHas(CShort(i)), j) Then
                                 t(i, CInt(t(i, 0))) = interface_vidal.getCodeClasseMedicamentPourRecherche(CInt(VB6.GetItemData(LNomHas(CShort(i)), j)), False)
                             End If
-                        Case 2
+                        Case idSubstance
                             s = "Substance: "
                             If VB6.GetItemData(LNomHas(CShort(i)), j) Then
                                 t(i, CInt(t(i, 0))) = interface_vidal.getCodeClasseSubstance(VB6.GetItemData(LNomHas(CShort(i)), j), False)
                             End If
-                        Case 3
+                        Case idatc
                             s = "Code ATC: "
                             t(i, CInt(t(i, 0))) = VB6.GetItemString(LNomHas(CShort(i)), j)
-                        Case 4
+                        Case idMotif
                             s = "Motif de la consultation: "
                             t(i, CInt(t(i, 0))) = VB6.GetItemString(LNomHas(CShort(i)), j)
-                        Case 5
+                        Case idPatho
                             s = "Pathologie: "
                             t(i, CInt(t(i, 0))) = VB6.GetItemData(LNomHas(CShort(i)), j) 'passe le code de la pathologie
-                        Case 6
+                        Case idEffetIndesirable
                             'effet indesirable
                             t(i, CInt(t(i, 0))) = VB6.GetItemData(LNomHas(CShort(i)), j)
                     End Select
@@ -656,7 +656,7 @@ Public Class HASUserControl
                 If FlgAgeOk Then
                     'on charge les ordonnances si requises
 
-                    FlgAgeOk = t(0, 0) = 0 And t(1, 0) = 0 And t(2, 0) = 0 And t(3, 0) = 0
+                    FlgAgeOk = t(idUv, 0) = 0 And t(idSpecialite, 0) = 0 And t(idSubstance, 0) = 0 And t(idatc, 0) = 0
                     ' s was emptied at the top of this pass, so it holds only this consultation's
                     ' prescriptions.
                     checkPresc(t, s, ii, rPatient, r)
@@ -681,7 +681,7 @@ Public Class HASUserControl
 
             ' The adverse-effect check reads every document of the patient titled 'Ordonnance',
             ' without the date or age filters.
-            If t(6, 0) > 0 Then
+            If t(idEffetIndesirable, 0) > 0 Then
                 r = SqlSelect(db_docu, "docu_data", "num_patient = " & CStr(rPatient.Fields("num").Value) & " " & "AND titre = 'Ordonnance'", "", "", "", "", 0, False)
                 Do While Not r.EOF
                     Dim ordonance As New TypeOrdonnance
@@ -695,13 +695,13 @@ Public Class HASUserControl
                         numMed = CInt(Microsoft.VisualBasic.Right(CStr(ordonance.Medicament(i).NumMed), CStr(ordonance.Medicament(i).NumMed).Length - 1)) 'retire le "m" devant le code medicament
                         listCodeMedicamenstDebutes.Add(numMed)
                     Next
-                    For i = 1 To t(6, 0)
+                    For i = 1 To t(idEffetIndesirable, 0)
                         ' Only the first medicine returned for the effect is printed.
-                        Dim listeEffetsIndesirables As List(Of String) = interface_vidal.getEffetsIndesirablesPourProduits(CInt(t(6, i)), listCodeMedicamenstDebutes)
+                        Dim listeEffetsIndesirables As List(Of String) = interface_vidal.getEffetsIndesirablesPourProduits(CInt(t(idEffetIndesirable, i)), listCodeMedicamenstDebutes)
                         If listeEffetsIndesirables.Count > 0 Then
                             sConsultations = sConsultations & "   ordonnance du " & ChaineCadreGauche(CStr(r.Fields("date").Value), 12, " ", 0, 0) & " " + r.Fields("nom").Value & vbNewLine
                             sConsultations = sConsultations & "  Médicament : " + listeEffetsIndesirables.Item(0) & vbNewLine
-                            sConsultations = sConsultations & "Effet: " & interface_vidal.getEffetIndesirable(CInt(t(6, i))) & vbNewLine
+                            sConsultations = sConsultations & "Effet: " & interface_vidal.getEffetIndesirable(CInt(t(idEffetIndesirable, i))) & vbNewLine
                             If Teleservices.fonctionsCommunes.FlgDev Then
                                 sConsultations = sConsultations & "  Ordonnance N° " & CStr(r.Fields("num").Value)
                             End If
@@ -717,7 +717,7 @@ Public Class HASUserControl
 
             End If
             'sans consultation au dela d'un certain age
-            If Not FlgInfoConsultation And t(4, 0) <= 0 Then
+            If Not FlgInfoConsultation And t(idMotif, 0) <= 0 Then
                 ' Prescriptions outside any consultation are looked at only when nothing was
                 ' listed and there is no motif criterion. The age at each prescription date must
                 ' then be within the range.

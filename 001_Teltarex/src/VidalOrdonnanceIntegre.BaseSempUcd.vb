@@ -439,13 +439,13 @@ Partial Friend Class VidalOrdonnanceIntegre
         If TestPresenceTable(db, "version") = False Or FlgForceMaj = True Then
 
             If TestPresenceTable(db, "version") = False Then
-                AjouteChamp(db, "Version", "num", 4, , 0)
-                AjouteChamp(db, "Version", "version", 10, 20, "0")
-                AjouteChamp(db, "Version", "date", 8, , CDate("1/1/2000"))
-                AjouteChamp(db, "Version", "commentaire", 12, , "")
-                AjouteChamp(db, "Version", "commentaire", 12, , "")
-                AjouteChamp(db, "Version", "flg", 4, , 0)
-                AjouteChamp(db, "Version", "euro", 4, , 0)
+                AjouteChamp(db, "Version", "num", DB_LONG, , 0)
+                AjouteChamp(db, "Version", "version", DB_TEXT, 20, "0")
+                AjouteChamp(db, "Version", "date", DB_DATE, , CDate("1/1/2000"))
+                AjouteChamp(db, "Version", "commentaire", DB_MEMO, , "")
+                AjouteChamp(db, "Version", "commentaire", DB_MEMO, , "")
+                AjouteChamp(db, "Version", "flg", DB_LONG, , 0)
+                AjouteChamp(db, "Version", "euro", DB_LONG, , 0)
                 AjouteIndex(db, "Version", "num", True, , , , , , )
 
                 ' One row with version and num 0 is seeded so the new version table is never

@@ -57,7 +57,7 @@ Friend Class frmPhysiologie
     '============================================================================
     Sub MajVar(ByRef Index As Short, ByRef tb As DAO.Recordset, ByRef NumVar As Integer, ByRef Valeur As String, ByRef VDate As Date)
         'chargement de variables physiologique
-        If SelEnrTb(NumVar, tb, 2, "") Then 'si la variable est definie
+        If SelEnrTb(NumVar, tb, IdErreurSelEnrTbEnr0, "") Then 'si la variable est definie
             ' This runs only when SelEnrTb has positioned tb on the variable's record. The unit
             ' label below is read from that record.
             Select Case Index
@@ -246,7 +246,7 @@ Friend Class frmPhysiologie
         ' The table is opened and closed on every call. If the variable is not defined in
         ' var_base, nothing is saved, but the table is still closed.
         OuvertureTable(db_com, tb, "var_base", 4, False, "")
-        If SelEnrTb(NumVar, tb, 2, "") Then
+        If SelEnrTb(NumVar, tb, IdErreurSelEnrTbEnr0, "") Then
             Dim NumVaVarPatient As Integer = calcul_num_var_ext(9, NumVar)
             Dim NumDoc As Integer = calcul_num_doc_ext(21, n_data)
 
@@ -406,7 +406,7 @@ Friend Class frmPhysiologie
         Dim i As Short
         Dim X, Y As String
         OuvertureTable(db_com, tb, "var_base", 4, False, "")
-        If SelEnrTb(n_data, consult, 0, "") Then
+        If SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "") Then
             X = Reduc(consult.Fields("texte"), 0)
             Y = Extr(X, 0)
             Y = Extr(X, 0)
@@ -419,7 +419,7 @@ Friend Class frmPhysiologie
                 ' variable numbers 2 to 7, only if var_base marks that variable as followed, and
                 ' dated with the consultation date.
                 If ExtrNum(X, 0) = 0 And Y <> "" Then
-                    If SelEnrTb(i + 2, tb, 0, "") AndAlso tb.Fields("suivie").Value Then
+                    If SelEnrTb(i + 2, tb, IdErreurSelEnrTbMessageEtEnr0, "") AndAlso tb.Fields("suivie").Value Then
                         enr_variable(calcul_num_var_ext(9, i + 2), calcul_num_doc_ext(21, n_data), tb.Fields("unique").Value, consult.Fields("date").Value, Y)
                     End If
                 End If

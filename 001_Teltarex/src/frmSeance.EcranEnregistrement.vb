@@ -226,7 +226,7 @@ erreur:
                                 If GetItemData(cserie, cserie.SelectedIndex) > 0 Then
                                     'modification d'une série
                                     i = GetItemData(cserie, cserie.SelectedIndex)
-                                    Call SelEnrTb(i, rs, 0, "")
+                                    Call SelEnrTb(i, rs, IdErreurSelEnrTbMessageEtEnr0, "")
                                     FlgAjoutSerie = False
                                 Else
                                     'Création d'une nouvelle série
@@ -284,7 +284,7 @@ erreur:
                                     Call SqlUpdate(db_pat, "serie_data", "where num = " & i, 0, False)
                                 End If
 
-                                Call SelEnrTb(i, rs, 0, "")
+                                Call SelEnrTb(i, rs, IdErreurSelEnrTbMessageEtEnr0, "")
                                 ' The flag stays raised while the series list is refilled and the
                                 ' saved series is reselected by its number.
                                 flg_maj_ecran = True

@@ -261,7 +261,7 @@ erreur_:
 
         lmessage.BringToFront()
 
-        Call SelEnrTb(num_consult, consult, 2, "")
+        Call SelEnrTb(num_consult, consult, IdErreurSelEnrTbEnr0, "")
         enr_fse = 1
         Call Chargepreferences()
         ' A patient with no series goes straight into creating one.
@@ -530,7 +530,7 @@ erreur_:
             Else
                 If MsgBox("Voulez-vous vraiment effacer cette série ?", MsgBoxStyle.Question + MsgBoxStyle.YesNo) = MsgBoxResult.Yes Then
                     Call Teleservices.BaseUtil.OuvertureTable(db_pat, rs, "serie_data", 0, False, "")
-                    Call SelEnrTb(VB6.GetItemData(cserie, cserie.SelectedIndex), rs, 0, "")
+                    Call SelEnrTb(VB6.GetItemData(cserie, cserie.SelectedIndex), rs, IdErreurSelEnrTbMessageEtEnr0, "")
                     ' num_consult is read before the series record is deleted, so the linked
                     ' invoice can still be removed after it.
                     lnum_consult = rs.Fields("num_consult").Value

@@ -241,7 +241,7 @@ Partial Friend Class frmSeance
             rst_consult = SqlSelect(db_consult, "consult_data", "where num = " & num_consult, "", "", "", "", 0, False)
             If rst_consult.RecordCount > 0 Then
                 'consult existante, 
-                SelEnrTb(rst_consult.Fields("num_impaye").Value, impaye, 0, "")
+                SelEnrTb(rst_consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
             End If
             maj_TP_ecran(frmconsult, False, False)
             ' For codes 6 and 7, erreur is set, so frmfse is never shown and the second

@@ -281,7 +281,7 @@ Friend Class frmpensebete
                 ' j is a Short, so True stores -1. Any non-zero value means at least one ALD was
                 ' named.
                 j = True
-                SelEnrTb(nu, record_ALD, 0, "")
+                SelEnrTb(nu, record_ALD, IdErreurSelEnrTbMessageEtEnr0, "")
                 t.Add(CStr(record_ALD.Fields("nom").Value))
             Else
                 t.Add("")
@@ -586,12 +586,12 @@ Friend Class frmpensebete
             i = 0
             num = CInt(ExtrNum(s3, i))
             If TestEnrExiste(num, i2_ss) Then
-                SelEnrTb(num, i2_ss, 0, "")
+                SelEnrTb(num, i2_ss, IdErreurSelEnrTbMessageEtEnr0, "")
                 texte_interdit = texte_interdit & s1 + i2_ss.Fields("nom").Value + CrLf
             Else
                 'La classe n'existe plus, génération d'un message
                 MsgBox("Attention, l'une de vos classes est devenue obsolète, veuillez la mettre à jour", MsgBoxStyle.Exclamation, "Problème de classe")
-                SelEnrTb(num, i_ss, 0, "")
+                SelEnrTb(num, i_ss, IdErreurSelEnrTbMessageEtEnr0, "")
                 s4 = s4 & s1 + i_ss.Fields("nom").Value + CrLf
             End If
         Next j
@@ -712,7 +712,7 @@ Friend Class frmpensebete
             'récupération de l'enregistrement de la consultation en cours
 
             numConsult = consult.Fields("num").Value
-            SelEnrTb(num_consult, consult, 0, "")
+            SelEnrTb(num_consult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
 
             s = consult.Fields("texte").Value
             i = 0
@@ -723,7 +723,7 @@ Friend Class frmpensebete
             End If
 
             'on revient sur l'enregistrement précédent
-            SelEnrTb(numConsult, consult, 0, "")
+            SelEnrTb(numConsult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
 
         End If
 

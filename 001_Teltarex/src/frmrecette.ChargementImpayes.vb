@@ -374,7 +374,7 @@ Partial Friend Class frmrecette
 
 
                 n = Math.Abs(Compatibility.VB6.GetItemData(limpaye, i))
-                BasBase.SelEnrTb(n, BasCommun.impaye, 0, "")
+                BasBase.SelEnrTb(n, BasCommun.impaye, IdErreurSelEnrTbMessageEtEnr0, "")
                 montant = BasCommun.impaye.Fields("montant").Value
                 ' Amounts dated before 2002 are held in francs and are converted once the euro
                 ' phase is on.
@@ -393,7 +393,7 @@ Partial Friend Class frmrecette
         For i = 0 To limpaye.Items.Count - 1
             If limpaye.GetSelected(i) And Compatibility.VB6.GetItemData(limpaye, i) < 0 Then
                 n = -Compatibility.VB6.GetItemData(limpaye, i)
-                BasBase.SelEnrTb(n, BasCommun.impaye, 0, "")
+                BasBase.SelEnrTb(n, BasCommun.impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
                 SFse = BasCommun.impaye.Fields("montant_fse").Value
                 MontantFse = ExtrNum(SFse, 0)
@@ -471,7 +471,7 @@ Partial Friend Class frmrecette
                 ' DefaultButton2 makes No the default, so pressing Enter does not delete.
                 If MsgBox("Voulez_vous effacer cet impaye ?", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Exclamation Or MsgBoxStyle.DefaultButton2) = MsgBoxResult.Yes Then
 
-                    i = BasBase.SelEnrTb(m, BasCommun.impaye, 0, "")
+                    i = BasBase.SelEnrTb(m, BasCommun.impaye, IdErreurSelEnrTbMessageEtEnr0, "")
                     If i Then
                         ' A receipt linked to the entry is removed before the entry itself.
                         If BasCommun.impaye.Fields("num_recette").Value > 0 Then efface_recette(CInt(BasCommun.impaye.Fields("num_recette").Value))

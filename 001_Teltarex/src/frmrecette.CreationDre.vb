@@ -316,25 +316,25 @@ Public Sub factivate()
 	Select Case tampon(0)
 		Case ""
 			' appel normal sans parametre
-			ModeForm = 1
+			ModeForm = IdModeFormInit
 		Case "init"
 			' appel de la creation d'une fiche
 			' on recupere le numero de la fiche
 			' a mettre en evidence en premier
 			num_select = 1
-			ModeForm = 1
+			ModeForm = IdModeFormInit
 		' "modif" and "edit" take the record number from tampon(1) and set ModeForm to 2 and 3.
 		' Every other value falls back to mode 1.
 		Case "modif"
 			num_select = tampon(1)
-			ModeForm = 2
+			ModeForm = IdModeFormModif
 		Case "edit"
 			' appel de la lecture des data
 			num_select = tampon(1)
-			ModeForm = 3
+			ModeForm = IdModeFormEdit
 		Case Else
 			' neutralise l'init du mode
-			ModeForm = 1
+			ModeForm = IdModeFormInit
 	End Select
 	
     NumFrmRetour = FrmMdi.maj_frm(Me, -1, CStr(My.Forms.FrmMdi.menu_administratif_recette.Enabled), True)

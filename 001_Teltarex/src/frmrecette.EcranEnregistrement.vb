@@ -182,7 +182,7 @@ Partial Friend Class frmrecette
         Else
             OuvertureTableClone(rsImpaye, impaye)
             ' Item data may be negative; Abs gives the record number.
-            Call SelEnrTb(Math.Abs(num_item_selected(limpaye)), rsImpaye, 0)
+            Call SelEnrTb(Math.Abs(num_item_selected(limpaye)), rsImpaye, IdErreurSelEnrTbMessageEtEnr0)
         End If
 
         recette_seule = False
@@ -296,7 +296,7 @@ Partial Friend Class frmrecette
 
         flag = ""
         date_unite = ""
-        If n_data <= 0 Then Call sp_arret(1)
+        If n_data <= 0 Then Call sp_arret(id_arret)
 
         ' Patient number 1 is never saved.
         If patient.NumPatient = 1 Then Exit Sub

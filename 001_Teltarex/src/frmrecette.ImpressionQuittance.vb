@@ -20,11 +20,11 @@ Partial Friend Class frmrecette
         ' impaye.
         OuvertureTableClone(r_cs, consult)
         OuvertureTableClone(r_impaye, impaye)
-        SelEnrTb(impaye.Fields("num").Value, r_impaye, 0, "")
+        SelEnrTb(impaye.Fields("num").Value, r_impaye, IdErreurSelEnrTbMessageEtEnr0, "")
         OuvertureTableClone(r_pat, tbPatient)
-        SelEnrTb(r_impaye.Fields("num_patient").Value, r_pat, 0, "")
+        SelEnrTb(r_impaye.Fields("num_patient").Value, r_pat, IdErreurSelEnrTbMessageEtEnr0, "")
         IndexEnr(r_cs, "num_impaye")
-        SelEnrTb(r_impaye.Fields("num_origine").Value, r_cs, 2, "")
+        SelEnrTb(r_impaye.Fields("num_origine").Value, r_cs, IdErreurSelEnrTbEnr0, "")
         ' And does not short-circuit, so both tests are evaluated. With no matching consultation
         ' the function returns only a line break, which prints as a blank line.
         If Not NoMatch(r_cs) And r_cs.Fields("num").Value > 0 Then
@@ -209,7 +209,7 @@ Partial Friend Class frmrecette
             frm.Print()
             frm.Print("Docteur " & Medecin.nom & " " & Medecin.prenom)
             OuvertureTable(db_com, r_ssv, "ssv_specialite_base")
-            SelEnrTb(Val(Medecin.code_specialite), r_ssv, 0, "")
+            SelEnrTb(Val(Medecin.code_specialite), r_ssv, IdErreurSelEnrTbMessageEtEnr0, "")
             If r_ssv.Fields("num").Value > 0 Then
                 frm.Print(r_ssv.Fields("nom").Value)
             End If
@@ -256,7 +256,7 @@ Partial Friend Class frmrecette
             frm.Print()
             ' The patient row must be current before the loop, because every mode except 3 prints
             ' the patient's name. Mode 3 uses the payer text instead.
-            SelEnrTb(recette.Fields("num_patient").Value, tbPatient, 0, "")
+            SelEnrTb(recette.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
             ' Entry 0 holds the balance, so payment lines start at 1. Column widths add up to 79,
             ' for example 8 + 11 + 5 + 45 + 10, to stay inside the 80-dash rule.
             For i = 1 To UBound(Tmontant)
@@ -406,7 +406,7 @@ Partial Friend Class frmrecette
             bascommun_frm.AffichageFrm(frmadmin)
             ' The new date is only written when the dialog returns "ok" and ModeForm is not 3.
             ' Combo and screen are then reloaded to show it.
-            If .retour = "ok" And ModeForm <> 3 Then
+            If .retour = "ok" And ModeForm <> IdModeFormEdit Then
                 SqlInit()
                 ' CDate throws if the dialog returns text that is not a date.
                 SqlAjout("date", CDate(.Sdate))

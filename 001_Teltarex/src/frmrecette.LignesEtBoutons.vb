@@ -33,7 +33,7 @@ Partial Friend Class frmrecette
         ' record.
         SelEnrTb(CInt(impaye.Fields("num_medecin").Value), tb_lnk_medecin)
         SelEnrTb(CInt(impaye.Fields("num_patient").Value), tb_lnk_patient)
-        SelEnrTb(CInt(impaye.Fields("num_origine").Value), tb_lnk_consultation, 2)
+        SelEnrTb(CInt(impaye.Fields("num_origine").Value), tb_lnk_consultation, IdErreurSelEnrTbEnr0)
         code_acte = tb_lnk_consultation.Fields("code_consult").Value
 
         n = Microsoft.VisualBasic.Left(impaye.Fields("date").Value, 15)
@@ -139,7 +139,7 @@ Partial Friend Class frmrecette
         add_space(n)
 
         If flg_debug Then
-            SelEnrTb(CInt(impaye.Fields("num_origine").Value), tb_lnk_consultation, 2)
+            SelEnrTb(CInt(impaye.Fields("num_origine").Value), tb_lnk_consultation, IdErreurSelEnrTbEnr0)
             ' In debug mode the row is cut to 88 characters and the record ids and nomenclature
             ' are appended.
             n = Microsoft.VisualBasic.Left(n, 88) & " (" & impaye.Fields("num").Value & " " & impaye.Fields("type_origine").Value & " " & impaye.Fields("num_origine").Value & ")" & tb_lnk_consultation.Fields("nomenclature").Value
@@ -337,7 +337,7 @@ Partial Friend Class frmrecette
                 Case 0, 6
 
                 Case Else
-                    sp_arret(1, "maj_bouton")
+                    sp_arret(id_arret, "maj_bouton")
 
             End Select
 
@@ -362,7 +362,7 @@ Partial Friend Class frmrecette
                 Case 0, 6
 
                 Case Else
-                    sp_arret(1, "maj_bouton")
+                    sp_arret(id_arret, "maj_bouton")
 
             End Select
 

@@ -105,7 +105,7 @@ Partial Friend Class frmrecette
 					' limits rows to num_recette = 0, while the other queries check it in the
 					' loop.
 					If rs2.Fields("num_patient").Value > 1 And rs2.Fields("montant").Value <> 0 Then
-						Call SelEnrTb(rs2.Fields("num").Value, impaye, 0, "")
+						Call SelEnrTb(rs2.Fields("num").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 						' The header is added only before the first kept row. n is passed to
 						' additem_tri and then used as that row's index.
@@ -137,7 +137,7 @@ Partial Friend Class frmrecette
 			If rs2.RecordCount > 0 Then
 				Do Until rs2.EOF
 					If rs2.Fields("num_recette").Value = 0 And rs2.Fields("num_patient").Value > 1 And rs2.Fields("montant").Value <> 0 Then
-						Call SelEnrTb(rs2.Fields("num").Value, impaye, 0, "")
+						Call SelEnrTb(rs2.Fields("num").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 						If n = 0 Then iLigne = c.Items.Add("- - - Tous les impayés du jour - - -")
 						n = iLigne + 1
@@ -167,7 +167,7 @@ Partial Friend Class frmrecette
 					If rs2.Fields("num_recette").Value = 0 And rs2.Fields("num_patient").Value > 1 And rs2.Fields("montant").Value <> 0 Then
 						Call BaseUtil.IndexEnr(impaye, "num")
 
-						Call SelEnrTb(rs2.Fields("num").Value, impaye, 0, "")
+						Call SelEnrTb(rs2.Fields("num").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 						If n = 0 Then iLigne = c.Items.Add("- - - Tous vos impayés ( vous et vos remplaçants ) - - -")
 						n = iLigne + 1
@@ -216,7 +216,7 @@ Partial Friend Class frmrecette
 			If rs2.RecordCount > 0 Then
 				Do Until rs2.EOF
 					If rs2.Fields("num_recette").Value = 0 And rs2.Fields("num_patient").Value > 1 And rs2.Fields("montant").Value <> 0 Then
-						Call SelEnrTb(rs2.Fields("num").Value, impaye, 0, "")
+						Call SelEnrTb(rs2.Fields("num").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 						If n = 0 Then iLigne = c.Items.Add(q)
 						n = iLigne + 1
@@ -404,7 +404,7 @@ Partial Friend Class frmrecette
 
 		For i = 0 To lpaye.Items.Count - 1
 			i1 = Abs(VB6.GetItemData(lpaye, i))
-			Call SelEnrTb(i1, impaye, 0, "")
+			Call SelEnrTb(i1, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 			montant_recette = montant_recette + impaye.Fields("montant").Value
 		Next i
@@ -414,7 +414,7 @@ Partial Friend Class frmrecette
 
 				i1 = Abs(VB6.GetItemData(limpaye, i))
 
-				Call SelEnrTb(i1, impaye, 0, "")
+				Call SelEnrTb(i1, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 				montant_recette = montant_recette + impaye.Fields("montant").Value
 			End If

@@ -624,13 +624,13 @@ End Sub
 			If Not VB6.GetItemString(cnom, cpt) = sItemReglementEnAttente Then
 				' Each receipt is selected in turn so its combo text can be rebuilt from the
 				' current record. The pending-payment entry is left alone.
-				SelEnrTb(VB6.GetItemData(cnom, cpt), recette, 0, "")
+				SelEnrTb(VB6.GetItemData(cnom, cpt), recette, IdErreurSelEnrTbMessageEtEnr0, "")
 				VB6.SetItemString(cnom, cpt, item_combo(cnom))
 			End If
 		Next cpt
 		
 		' The loop leaves recette on the last item, so the starting receipt is selected again.
-		SelEnrTb(num_recette, recette, 0, "")
+		SelEnrTb(num_recette, recette, IdErreurSelEnrTbMessageEtEnr0, "")
 		
 	End Sub
 

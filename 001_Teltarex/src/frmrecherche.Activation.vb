@@ -75,20 +75,20 @@ Partial Friend Class frmrecherche
         ' Option Compare Text makes these cases match regardless of letter case.
         Select Case tampon(0)
             Case ""
-                ModeForm = 1
+                ModeForm = IdModeFormInit
             Case "init"
                 j_local = 1
-                ModeForm = 1
+                ModeForm = IdModeFormInit
             Case "modif"
                 ' Option Strict Off converts tampon(1) implicitly, so a non-numeric value raises
                 ' an error.
                 j_local = tampon(1)
-                ModeForm = 2
+                ModeForm = IdModeFormModif
             Case "edit"
                 j_local = tampon(1)
-                ModeForm = 3
+                ModeForm = IdModeFormEdit
             Case Else
-                ModeForm = 1
+                ModeForm = IdModeFormInit
         End Select
 
         NumFrmRetour = FrmMdi.maj_frm(Me, -1, FrmMdi.menu_document_bio.Enabled, True)

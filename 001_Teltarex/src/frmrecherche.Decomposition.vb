@@ -284,7 +284,7 @@ Partial Friend Class frmrecherche
                     ' once. Each pass then takes the next number.
                     For i = 1 To StringUtil.ExtrNum(col, 0)
                         NumMed = StringUtil.ExtrNum(col, 0)
-                        SelEnrTb(NumMed, med, 0, "")
+                        SelEnrTb(NumMed, med, IdErreurSelEnrTbMessageEtEnr0, "")
                         liste.Item(it).Items.Add(New VB6.ListBoxItem(item_med(Nothing), med.Fields("num").Value))
                     Next i
 

@@ -197,7 +197,7 @@ Partial Friend Class frmrecherche
         Dim trouve As Boolean
         If num_onglet = 8 Then Exit Sub
         flg_maj_ecran = True
-        If n_data > 1 Then trouve = SelEnrTb(n_data, recherche, 0, "")
+        If n_data > 1 Then trouve = SelEnrTb(n_data, recherche, IdErreurSelEnrTbMessageEtEnr0, "")
         If trouve Then
             nom(NumFrm).Text = BasChaine.Reduc(recherche.Fields("nom").Value, 0)
             s = BasChaine.Reduc(recherche.Fields("texte").Value, 0)
@@ -205,7 +205,7 @@ Partial Friend Class frmrecherche
         Else
             n_data = -1
             nom(NumFrm).Text = ""
-            SelEnrTb(1, recherche, 0, "")
+            SelEnrTb(1, recherche, IdErreurSelEnrTbMessageEtEnr0, "")
         End If
         numero_enregistrement_dans_table_recherche(num_onglet) = n_data
         If Not (recherche.EOF Or recherche.BOF) Then decomp(s)
@@ -328,7 +328,7 @@ Partial Friend Class frmrecherche
         Dim n As Integer
         Dim i As Integer
         Dim s As String = StringUtil.sep0 & CStr(num_onglet) & comp()
-        If n_data > 1 AndAlso SelEnrTb(n_data, recherche, 0, "") Then
+        If n_data > 1 AndAlso SelEnrTb(n_data, recherche, IdErreurSelEnrTbMessageEtEnr0, "") Then
             EditEnr(recherche)
             n = n_data
         Else
@@ -589,7 +589,7 @@ Partial Friend Class frmrecherche
             num_onglet = k
             NumFrm = FormeOnglet(k)
             If k >= 3 And k <= 6 Then OuvrirMed(k)
-            If num > 1 AndAlso SelEnrTb(num, recherche, 0, "") Then
+            If num > 1 AndAlso SelEnrTb(num, recherche, IdErreurSelEnrTbMessageEtEnr0, "") Then
                 s = BasChaine.Reduc(recherche.Fields("texte").Value, 0)
                 StringUtil.Extr(s, 0)
                 decomp(s)
@@ -687,7 +687,7 @@ Partial Friend Class frmrecherche
             System.Windows.Forms.Application.DoEvents()
             tbPatient.MoveNext()
         Loop
-        If memPatient >= 0 Then SelEnrTb(memPatient, tbPatient, 0, "")
+        If memPatient >= 0 Then SelEnrTb(memPatient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
         texte.Text = t_res.ToString()
         lab_nb_pat.Text = CStr(nb)
 

@@ -39,11 +39,11 @@ Partial Friend Class frmreparation
             serr = serr & "Champ prenom vide" & CrLf
             tb.Fields("prenom").Value = CStr(tb.Fields("num").Value)
         End If
-        If Not SelEnrTb(CInt(tb.Fields("num_medecin").Value), tbMedecin, 2, "") Then
+        If Not SelEnrTb(CInt(tb.Fields("num_medecin").Value), tbMedecin, IdErreurSelEnrTbEnr0, "") Then
             serr = serr & "Champ nummedecin erroné: " & CStr(tb.Fields("num_medecin").Value) & CrLf
             tb.Fields("num_medecin").Value = Medecin.NumMedecin
         End If
-        If Not SelEnrTb(CInt(tb.Fields("n_medecin").Value), tbMedecin, 2, "") Then
+        If Not SelEnrTb(CInt(tb.Fields("n_medecin").Value), tbMedecin, IdErreurSelEnrTbEnr0, "") Then
             serr = serr & "Champ n_medecin erroné: " & CStr(tb.Fields("n_medecin").Value) & CrLf
             tb.Fields("n_medecin").Value = Medecin.NumMedecin
         End If

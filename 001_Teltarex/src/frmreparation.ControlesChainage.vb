@@ -155,7 +155,7 @@ Partial Friend Class frmreparation
                         If NumMedecin < 100 Then NumMedecin = 100
                         ' Positions tbMedecin on the chosen doctor, so the name logged below is
                         ' that doctor's.
-                        SelEnrTb(NumMedecin, tbMedecin, 0, "")
+                        SelEnrTb(NumMedecin, tbMedecin, IdErreurSelEnrTbMessageEtEnr0, "")
                         tbNew.Fields("num_medecin").Value = NumMedecin
                         sLog = s_nom_table(tbNew) & " est mis(e) en relation avec le medecin " + tbMedecin.Fields("nom").Value + "   " + tbMedecin.Fields("prenom").Value + BasChaine.CrLf
                         ajout_warning(sLog, Nothing)
@@ -357,7 +357,7 @@ Partial Friend Class frmreparation
 
             If tbPaiement.Fields("num").Value <> tbPaiement.Properties("sep_demo").Value Then
                 sLog = ""
-                If Not SelEnrTb(tbPaiement.Fields("num_recette").Value, tbrecette, 2, "") Then
+                If Not SelEnrTb(tbPaiement.Fields("num_recette").Value, tbrecette, IdErreurSelEnrTbEnr0, "") Then
                     sLog = "Champ num_recette erroné: " & tb2.Fields("num_recette").Value & s_sep
                     DeleteEnr(tbPaiement, Nothing, Nothing)
                 End If

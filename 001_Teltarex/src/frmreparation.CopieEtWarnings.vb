@@ -153,7 +153,7 @@ Partial Friend Class frmreparation
         s_req = BasSysteme.s_tab1 & BasSysteme.s_tab1 & "Date de naissance: " & Reduc(tbPatient("date_nais").Value) & CrLf
         ajout_warning(s_req, flg_warning_complet)
 
-        SelEnrTb(tbPatient("num_medecin").Value, tbMedecin, 2)
+        SelEnrTb(tbPatient("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0)
         s_req = BasSysteme.s_tab1 & BasSysteme.s_tab1 & "Medecin: " & tbMedecin("nom").Value & "   " & tbMedecin("prenom").Value & "   " & tbMedecin("Initiale").Value & CrLf
         ajout_warning(s_req, flg_warning_complet)
 
@@ -187,7 +187,7 @@ Partial Friend Class frmreparation
         s_req = BasSysteme.s_tab1 & BasSysteme.s_tab1 & "Patient: " & Reduc(tbPatient("nom").Value) & "   " & Reduc(tbPatient("prenom").Value) & CrLf
         ajout_warning(s_req, flg_warning_complet)
 
-        SelEnrTb(tbconsult("num_medecin").Value, tbMedecin, 2)
+        SelEnrTb(tbconsult("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0)
         s_req = BasSysteme.s_tab1 & BasSysteme.s_tab1 & "Medecin: " & tbMedecin("nom").Value & "   " & tbMedecin("prenom").Value & "   " & tbMedecin("Initiale").Value & CrLf
         ajout_warning(s_req, flg_warning_complet)
 
@@ -222,7 +222,7 @@ Partial Friend Class frmreparation
         s_req = BasSysteme.s_tab1 & BasSysteme.s_tab1 & "Patient: " & Reduc(tbPatient("nom").Value) & "   " & Reduc(tbPatient("prenom").Value) & CrLf
         ajout_warning(s_req, flg_warning_complet)
 
-        SelEnrTb(tbrecette("num_medecin").Value, tbMedecin, 2)
+        SelEnrTb(tbrecette("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0)
         s_req = BasSysteme.s_tab1 & BasSysteme.s_tab1 & "Medecin: " & tbMedecin("nom").Value & "   " & tbMedecin("prenom").Value & "   " & tbMedecin("Initiale").Value & CrLf
         ajout_warning(s_req, flg_warning_complet)
 

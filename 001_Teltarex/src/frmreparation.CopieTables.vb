@@ -39,7 +39,7 @@ Partial Friend Class frmreparation
                 ' Patients failing the check are still copied. The warning is only raised for
                 ' patients not marked as cancelled.
                 If Not ControlePatient(tbpatNew, er) And tbpatientOld.Fields("annule").Value = False Then
-                    SelEnrTb(tbpatientOld.Fields("num").Value, BasCommun.tbPatient, 2, "")
+                    SelEnrTb(tbpatientOld.Fields("num").Value, BasCommun.tbPatient, IdErreurSelEnrTbEnr0, "")
                     e = BasCommun.s_nom_table(BasCommun.tbPatient) & " est erroné :  "
                     ajout_warning(e, Nothing)
                     e = er & CrLf
@@ -344,7 +344,7 @@ Partial Friend Class frmreparation
                 Else
                     ' Positions the shared patient recordset so that the invoice name and
                     ' warning_patient use this consultation's patient.
-                    SelEnrTb(tbconsult.Fields("num_patient").Value, BasCommun.tbPatient, 2, "")
+                    SelEnrTb(tbconsult.Fields("num_patient").Value, BasCommun.tbPatient, IdErreurSelEnrTbEnr0, "")
                     tbImpayeNew.Fields("num").Value = numimpaye
                     numimpaye += 1
                     tbImpayeNew.Fields("nom").Value = CStr(tbconsult.Fields("date").Value) & " - " + BasCommun.tbPatient.Fields("nom").Value + " " + BasCommun.tbPatient.Fields("prenom").Value + " - " + tbconsult.Fields("nomenclature").Value

@@ -561,7 +561,7 @@ bye:
 			tb.Fields("date").Value = "01/01/1900"
 		End If
 
-		If Not SelEnrTb(tb.Fields("num_medecin").Value, tbMedecin, 2, "") Then
+		If Not SelEnrTb(tb.Fields("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0, "") Then
 			serr = serr & "Champ nummedecin erroné: " & tb.Fields("num_medecin").Value & s_sep
 			' A doctor number not found in tbMedecin is replaced with 100.
 			tb.Fields("num_medecin").Value = 100

@@ -23,11 +23,11 @@ Partial Friend Class frmreparation
 
         ' SelEnrTb moves the shared tbPatient and tbMedecin recordsets, so their current record
         ' changes after this call.
-        SelEnrTb(tbpaiement.Fields("num_patient").Value, tbPatient, 2)
+        SelEnrTb(tbpaiement.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbEnr0)
         ajout_warning(s_tab1 & s_tab1 & "Patient: " & Reduc(tbPatient.Fields("nom").Value) & "   " & _
                                             Reduc(tbPatient.Fields("prenom").Value) & CrLf, flg_warning_complet)
 
-        SelEnrTb(tbpaiement.Fields("num_medecin").Value, tbMedecin, 2)
+        SelEnrTb(tbpaiement.Fields("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0)
         ajout_warning(s_tab1 & s_tab1 & "Medecin: " & tbMedecin.Fields("nom").Value & "   " & tbMedecin.Fields("prenom").Value & "   " & _
                                             tbMedecin.Fields("Initiale").Value & CrLf, flg_warning_complet)
 
@@ -44,11 +44,11 @@ Partial Friend Class frmreparation
         ajout_warning(s_tab1 & s_nom_table(tbimpaye) & CrLf, flg_warning_complet)
         ajout_warning(s_tab1 & s_tab1 & "Date: " & Reduc(tbimpaye.Fields("date").Value) & CrLf, flg_warning_complet)
 
-        SelEnrTb(tbimpaye.Fields("num_patient").Value, tbPatient, 2)
+        SelEnrTb(tbimpaye.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbEnr0)
         ajout_warning(s_tab1 & s_tab1 & "Patient: " & Reduc(tbPatient.Fields("nom").Value) & "   " & _
                                             Reduc(tbPatient.Fields("prenom")) & CrLf, flg_warning_complet)
 
-        SelEnrTb(tbimpaye.Fields("num_medecin").Value, tbMedecin, 2)
+        SelEnrTb(tbimpaye.Fields("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0)
         ajout_warning(s_tab1 & s_tab1 & "Medecin: " & tbMedecin.Fields("nom").Value & "   " & tbMedecin.Fields("prenom").Value & "   " & _
                                             tbMedecin.Fields("Initiale").Value & CrLf, flg_warning_complet)
 
@@ -81,11 +81,11 @@ Partial Friend Class frmreparation
         ajout_warning(s_tab1 & s_tab1 & "Titre: " & Reduc(tb2.Fields("nom").Value) & CrLf, flg_warning_complet)
         ajout_warning(s_tab1 & s_tab1 & "Date: " & Reduc(tb2.Fields("date").Value) & CrLf, flg_warning_complet)
 
-        SelEnrTb(tb2.Fields("num_patient").Value, tbPatient, 2)
+        SelEnrTb(tb2.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbEnr0)
         ajout_warning(s_tab1 & s_tab1 & "Patient: " & Reduc(tbPatient.Fields("nom").Value) & "   " & _
                                             Reduc(tbPatient.Fields("prenom").Value) & CrLf, flg_warning_complet)
 
-        SelEnrTb(tb2.Fields("num_medecin").Value, tbMedecin, 2)
+        SelEnrTb(tb2.Fields("num_medecin").Value, tbMedecin, IdErreurSelEnrTbEnr0)
         ajout_warning(s_tab1 & s_tab1 & "Medecin: " & tbMedecin.Fields("nom").Value & "   " & tbMedecin.Fields("prenom").Value & "   " & _
             tbMedecin.Fields("Initiale").Value & CrLf, flg_warning_complet)
 

@@ -190,7 +190,7 @@ L0:
                 File.Visible = False
 
             Case Else
-                sp_arret(1, "Form_Load")
+                sp_arret(id_arret, "Form_Load")
 
         End Select
 

@@ -50,7 +50,7 @@ Partial Friend Class frmresume
         nb_selection = 0
         num_selection = -1
 
-        SelEnrTb(patient.NumPatient, tbPatient, 0, "")
+        SelEnrTb(patient.NumPatient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
         lDossierRTF.Font = FontChangeBold(lDossierRTF.Font, True)
         lDossierRTF.SelectionFont = lDossierRTF.Font
         ajoute_texteRTF(lDossierRTF, "Synthèse du dossier de " & Reduc(tbPatient.Fields("nom").Value, 0) & " " & Reduc(tbPatient.Fields("prenom").Value, 0) & " au " & sDateJour)
@@ -149,7 +149,7 @@ Partial Friend Class frmresume
         While Not rConsult.EOF
             If rConsult.Fields("num").Value > 1 Then
                 sItem = Format(rConsult.Fields("date").Value, "dd/mm/yyyy")
-                If SelEnrTb(rConsult.Fields("num_medecin").Value, tb, 2, "") Then sItem = sItem & " (Dr " & Reduc(tb.Fields("nom").Value, 0) & ")"
+                If SelEnrTb(rConsult.Fields("num_medecin").Value, tb, IdErreurSelEnrTbEnr0, "") Then sItem = sItem & " (Dr " & Reduc(tb.Fields("nom").Value, 0) & ")"
                 sItem = sItem & " : " & Reduc(rConsult.Fields("nom").Value, 0)
                 If Reduc(rConsult.Fields("nomenclature").Value, 0) <> "" Then sItem = sItem & "   [" & Reduc(rConsult.Fields("nomenclature").Value, 0) & "]"
                 ajoute_texteRTF(lDossierRTF, sItem, calcul_num_doc_ext(21, rConsult.Fields("num").Value))
@@ -293,7 +293,7 @@ Partial Friend Class frmresume
     Private Sub BPrintFSP_Click(ByVal sender As Object, ByVal e As EventArgs) Handles BPrintFSP.Click
         Dim n As Integer = FactureSelectionnee()
         If n <= 0 Then Exit Sub
-        If Not SelEnrTb(n, consult, 0, "") Then Exit Sub
+        If Not SelEnrTb(n, consult, IdErreurSelEnrTbMessageEtEnr0, "") Then Exit Sub
         Dim duplicata As Boolean = consult.Fields("edition_feuille").Value
         If InitPrinter(basImprimante.Printer, Imprimante) Then
             edition_feuille_soins(Imprimante, duplicata)

@@ -56,7 +56,7 @@ Friend Class frmrmo
 
         If cnom.SelectedIndex = -1 Then Exit Sub
         num = VB6.GetItemData(cnom, cnom.SelectedIndex)
-        SelEnrTb(num, tb, 0, "")
+        SelEnrTb(num, tb, IdErreurSelEnrTbMessageEtEnr0, "")
 
         text_Renamed.Text = tb.Fields("texte").Value
         t_sexe.Text = tb.Fields("sexe").Value
@@ -275,7 +275,7 @@ e_inter:
             Case Else : Return "ERREUR DANS LE TYPE DE VARIABLE"
         End Select
 
-        If SelEnrTb(i1, tb_inter, 0, "") Then
+        If SelEnrTb(i1, tb_inter, IdErreurSelEnrTbMessageEtEnr0, "") Then
             titre_inter = tb_inter.Fields("nom").Value
         Else
             tb_inter.Close()

@@ -1009,7 +1009,7 @@ gestion_erreur:
                     If patient <> rstSqlExec.Fields("num_patient").Value Then
                         patient = rstSqlExec.Fields("num_patient").Value
                         nb_patient = nb_patient + 1
-                        SelEnrTb(patient, tbPatient, 0, "")
+                        SelEnrTb(patient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
                         age = Val(age_calcul(CStr(tbPatient.Fields("date_nais").Value), 1, 1, Nothing))
                         ' Age bands are under 16, 16 to 59, 60 to 69, and 70 and over.
@@ -1083,7 +1083,7 @@ gestion_erreur:
                                 num_prestation = ExtrNum(nom_prest, 0)
                                 For i = 1 To num_prestation
                                     num_prestation2 = ExtrNum(nom_prest, 0)
-                                    If SelEnrTb(num_prestation2, rs_exclu, 2, "") Then
+                                    If SelEnrTb(num_prestation2, rs_exclu, IdErreurSelEnrTbEnr0, "") Then
                                         coeff_bio = coeff_bio + rs_exclu.Fields("coeff").Value
                                     End If
                                     nom_prest2 = Extr(nom_prest, 6)
@@ -1099,7 +1099,7 @@ gestion_erreur:
                                     nom_prest2 = Extr(nom_prest, 0)
                                     lp = Extr(nom_prest2, 9)
                                     num_prest3 = ExtrNum(lp, 0)
-                                    If SelEnrTb(num_prestation2, rs_para, 2, "") Then
+                                    If SelEnrTb(num_prestation2, rs_para, IdErreurSelEnrTbEnr0, "") Then
                                         If rs_para.Fields("clasthe01").Value = 5 Then
                                             coeff_para_inf = coeff_para_inf + num_prest3 * rs_para.Fields("coeff").Value
                                         ElseIf rs_para.Fields("clasthe01").Value = 2 Then

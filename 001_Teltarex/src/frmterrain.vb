@@ -245,7 +245,7 @@ Friend Class frmterrain
     ''' </summary>
     Private Sub maj_color_var(ByRef n As Short)
 
-        SelEnrTb(n + 1, physio, 0, "")
+        SelEnrTb(n + 1, physio, IdErreurSelEnrTbMessageEtEnr0, "")
         Select Case n
             Case 0
                 maj_color_var_tag(_var_0)
@@ -388,7 +388,7 @@ Friend Class frmterrain
     ''' decomp_physio runs.
     ''' </summary>
     Public Sub chargevar(ByRef var As System.Windows.Forms.CheckBox, ByVal i As Short)
-        If SelEnrTb(i + 1, physio, 0, "") Then
+        If SelEnrTb(i + 1, physio, IdErreurSelEnrTbMessageEtEnr0, "") Then
             If physio.Fields("sexe").Value = 0 Or (physio.Fields("sexe").Value = 1 And (tbPatient.Fields("sexe").Value = 1 Or tbPatient.Fields("sexe").Value = 4)) Or (physio.Fields("sexe").Value = 2 And (tbPatient.Fields("sexe").Value = 2 Or tbPatient.Fields("sexe").Value = 3 Or tbPatient.Fields("sexe").Value = 5)) Then
                 var.Text = Reduc(physio.Fields("nom"), 0)
                 var.Tag = 0

@@ -107,7 +107,7 @@ Friend Class frmtexte
 				num.Text = tampon(2)
 				' Positions the Aide record on that number so its "liaison" field can be read on
 				' the next line.
-				SelEnrTb(CInt(num.Text), Aide, 2, "")
+				SelEnrTb(CInt(num.Text), Aide, IdErreurSelEnrTbEnr0, "")
 				liaison.Text = Aide.Fields.Item("liaison").Value
 				_l_texte_0.Visible = True
 				_l_texte_1.Visible = True
@@ -118,7 +118,7 @@ Friend Class frmtexte
                 Texte.Font = VB6.FontChangeSize(Texte.Font, 8)
                 Texte.Text = tampon(1)
             Case Else
-                If flg_debug Then sp_arret(1, "")
+                If flg_debug Then sp_arret(id_arret, "")
 		End Select
 		Me.Text = tampon(2)
 	End Sub

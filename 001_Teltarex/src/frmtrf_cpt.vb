@@ -286,7 +286,7 @@ Friend Class frmtrf_cpt
                 nom_fichier.Text = s_fich
 
             Case Else
-                sp_arret(2, "erreur nom de la compatabilite")
+                sp_arret(id_arreTMessage, "erreur nom de la compatabilite")
                 Me.Hide()
         End Select
 
@@ -640,7 +640,7 @@ Friend Class frmtrf_cpt
                                     Print(can_write, "CBL" & vbTab) ' 11 type de reglement
                                     Print(can_write, "CB" & vbTab) ' 13
                                 Case Else
-                                    sp_arret(1, "erreur mode de paiement")
+                                    sp_arret(id_arret, "erreur mode de paiement")
                             End Select
                             ligne = ligne & montant_ag2035(montant)
                             Print(can_write, CStr(recette.Fields("num").Value) & vbTab)       ' 15 num de bordereau
@@ -700,7 +700,7 @@ Friend Class frmtrf_cpt
                                     champ_numero = "  /  /  "
 
                                 Case Else
-                                    sp_arret(1, "erreur mode de paiement")
+                                    sp_arret(id_arret, "erreur mode de paiement")
                             End Select
                             '' montant
                             ligne = ligne & montant_ag2035(montant)
@@ -798,7 +798,7 @@ Friend Class frmtrf_cpt
                                     Print(can_write, "CBL" & vbTab) ' 11 type de reglement
                                     Print(can_write, "CB" & vbTab) ' 13
                                 Case Else
-                                    sp_arret(1, "erreur mode de paiement")
+                                    sp_arret(id_arret, "erreur mode de paiement")
                             End Select
                             ligne = ligne & montant_ag2035(montant)
                             Print(can_write, CStr(recette.Fields("num").Value) & vbTab)       ' 15 num de bordereau
@@ -851,7 +851,7 @@ Friend Class frmtrf_cpt
                                     champ_numero = "  /  /  "
 
                                 Case Else
-                                    sp_arret(1, "erreur mode de paiement")
+                                    sp_arret(id_arret, "erreur mode de paiement")
                             End Select
                             '' montant
                             ligne = ligne & montant_ag2035(montant)

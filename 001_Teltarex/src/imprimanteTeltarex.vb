@@ -396,7 +396,7 @@ ErrImprimeTournee:
             p.Print("Docteur" & " " & Medecin.nom & " " & Medecin.prenom)
             BaseUtil.OuvertureTable(db_com, ce, "ssv_specialite_base", 0, False, "")
 
-            SelEnrTb(Val(Medecin.code_specialite), ce, 0, "")
+            SelEnrTb(Val(Medecin.code_specialite), ce, IdErreurSelEnrTbMessageEtEnr0, "")
             If ce.Fields("num").Value > 0 Then p.Print(ce.Fields("nom").Value)
             ce.Close()
 
@@ -461,7 +461,7 @@ ErrImprimeTournee:
             p.Print()
 
             'détail des paiements
-            SelEnrTb(recette.Fields("num_patient").Value, tbPatient, 0, "")
+            SelEnrTb(recette.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
             ' Index 0 is handled apart as the other receipt or overpayment. Entries with mode 0 or
             ' less are skipped. Card payments (mode 3) show f1.payeur; the others show the patient
@@ -523,13 +523,13 @@ ErrImprimeTournee:
 
         BasBase.OuvertureTableClone(aa, consult)
         BasBase.OuvertureTableClone(ab, impaye)
-        SelEnrTb(impaye.Fields("num").Value, ab, 0, "")          ' Lit l'enregistrement de l'impayé
+        SelEnrTb(impaye.Fields("num").Value, ab, IdErreurSelEnrTbMessageEtEnr0, "")          ' Lit l'enregistrement de l'impayé
 
         BasBase.OuvertureTableClone(pa, tbPatient)
-        BasBase.SelEnrTb(ab.Fields("num_patient").Value, pa, 0, "")  ' Lit l'enregistrement du patient
+        BasBase.SelEnrTb(ab.Fields("num_patient").Value, pa, IdErreurSelEnrTbMessageEtEnr0, "")  ' Lit l'enregistrement du patient
 
         BaseUtil.IndexEnr(aa, "num_impaye")       ' Index sur num_impaye
-        SelEnrTb(ab.Fields("num_origine").Value, aa, 2, "")
+        SelEnrTb(ab.Fields("num_origine").Value, aa, IdErreurSelEnrTbEnr0, "")
         If BasBase.NoMatch(aa) = False Then
 
             sChaine = CStr(impaye.Fields("date").Value) & " "

@@ -784,7 +784,7 @@ Friend Module interface_generale_TransCAM
             iEtatParcours = EstReferant
         End If
 
-        If gere_top_parcours(iEtatParcours = 1 Or iEtatParcours = 2, iDeclareTraitant = 2, iDeclareTraitant = 1, Strfse.facfse.ident.en_AME, Strfse.facfse.ident.regime_accident_de_travail, Strfse.facfse.ident.datfse) Then
+        If gere_top_parcours(iEtatParcours = iEtatNouveauMedTraitant Or iEtatParcours = iEtatMedTraitant, iDeclareTraitant = 2, iDeclareTraitant = 1, Strfse.facfse.ident.en_AME, Strfse.facfse.ident.regime_accident_de_travail, Strfse.facfse.ident.datfse) Then
 
             If Strfse.facfse.ident.parcours_de_soins = Strfse.ParcoursDeSoin.DEGAGEMENT_DE_RESPONSABILITE Then
             End If

@@ -150,7 +150,7 @@ Partial Module ssv_ecrans
             Else
 
                 'Verif si la prestation a un coéf
-                Call SelEnrTb(facfse.prest(IndicePresta).num_prestation, PrestationNgap, 0, "")
+                Call SelEnrTb(facfse.prest(IndicePresta).num_prestation, PrestationNgap, IdErreurSelEnrTbMessageEtEnr0, "")
 
                 ' A coeff value above 0 shows the coefficient box. A value of 2 also pre-fills it
                 ' with the "min" field.
@@ -298,7 +298,7 @@ Partial Module ssv_ecrans
             num_code_qualificatif = VB6.GetItemData(f.cqualificatif, f.cqualificatif.selectedIndex)
 
             '--- recherche de la chaine de la specialité que l'on utilisera dans la fse
-            Call SelEnrTb(num_code_qualificatif, PrestationNgap, 0, "")
+            Call SelEnrTb(num_code_qualificatif, PrestationNgap, IdErreurSelEnrTbMessageEtEnr0, "")
             Dim qual_temp As String = LTrim(PrestationNgap.Fields("nom").Value)
             facfse.prest(1).qualifdep = qual_temp
 

@@ -321,12 +321,12 @@ suite:
         If TypeActe(Index, "", Nothing) = 3 Then
             ' Service number 500 skips the table lookup and keeps the existing code.
             If Not ZenveLio.Strfse.facfse.prest(Index).num_prestation = 500 Then
-                Call SelEnrTb(ZenveLio.Strfse.facfse.prest(Index).num_prestation, PrestationCcam, 0, "")
+                Call SelEnrTb(ZenveLio.Strfse.facfse.prest(Index).num_prestation, PrestationCcam, IdErreurSelEnrTbMessageEtEnr0, "")
                 ZenveLio.Strfse.facfse.prest(Index).presta_Renamed = Trim(PrestationCcam.Fields("code_acte").Value)
             End If
         Else
             If Not ZenveLio.Strfse.facfse.prest(Index).num_prestation = 500 Then
-                Call SelEnrTb(ZenveLio.Strfse.facfse.prest(Index).num_prestation, PrestationNgap, 0, "")
+                Call SelEnrTb(ZenveLio.Strfse.facfse.prest(Index).num_prestation, PrestationNgap, IdErreurSelEnrTbMessageEtEnr0, "")
                 ZenveLio.Strfse.facfse.prest(Index).presta_Renamed = Trim(PrestationNgap.Fields("nom").Value)
             End If
         End If

@@ -224,7 +224,7 @@ Partial Module ssv_ecrans
         On Error Resume Next
         code = Val(s)
         On Error GoTo 0 ' rétablit la gestion d'erreur standard
-        SelEnrTb(code, tb, 2)
+        SelEnrTb(code, tb, IdErreurSelEnrTbEnr0)
         ' The code shown is the Val result, not s, so non-numeric text is displayed as (0).
         Return tb.Fields("nom").Value + " (" + CStr(code) + ")"
     End Function
@@ -238,7 +238,7 @@ Partial Module ssv_ecrans
         On Error GoTo 0 ' rétablit la gestion d'erreur standard
         OuvertureTable(db_com, code_table, "ssv_civilite_base")
 
-        SelEnrTb(code, code_table, 2)
+        SelEnrTb(code, code_table, IdErreurSelEnrTbEnr0)
         ' Unlike code_table, the raw string s is shown here.
         Dim nom As String = code_table.Fields("nom").Value + "    (" + s + ")"
         code_table.Close()

@@ -23,7 +23,7 @@ Partial Module ssv_ecrans
         Else
 
             facfse.prest(indexPrestation).num_prestation = CInt(strPrestation)
-            SelEnrTb(facfse.prest(indexPrestation).num_prestation, PrestationNgap, 0, "")
+            SelEnrTb(facfse.prest(indexPrestation).num_prestation, PrestationNgap, IdErreurSelEnrTbMessageEtEnr0, "")
             facfse.prest(indexPrestation).presta_Renamed = LTrim(PrestationNgap.Fields("nom").Value)
         End If
         facfse.prest(indexPrestation).prestaCCAM = False

@@ -81,7 +81,7 @@ Partial Module ssv_ecrans
         ' With 0 or a negative number no seek is made, and the record already current in
         ' impaye is reloaded.
         If num_impaye > 0 Then
-            SelEnrTb(num_impaye, impaye, 0, "")
+            SelEnrTb(num_impaye, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
         End If
         set_consult(impaye, consult)
         structuresGeneralesTeltarexTranscam.code_fse = consult.Fields("code_consult").Value

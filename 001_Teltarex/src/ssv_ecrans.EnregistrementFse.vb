@@ -267,7 +267,7 @@ Partial Module ssv_ecrans
                     ElseIf Type_prestation = "IK" Then
                         s = Sep1 + "1630"
                     Else
-                        sp_arret(1, "erreur dans la prestation n°" & k)
+                        sp_arret(id_arret, "erreur dans la prestation n°" & k)
                     End If
                 Else
                     s = Sep1 + "1610"

@@ -118,7 +118,7 @@ Partial Module ssv_ecrans
             Call StopDev("")
         End If
 
-        Call SelEnrTb(NumPatient, tbPatient, 0, "")
+        Call SelEnrTb(NumPatient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
 
         If NumPatient > 1 Then
@@ -156,7 +156,7 @@ Partial Module ssv_ecrans
                 ' The file is refused and record 1 is reloaded, so the steps below work on the
                 ' placeholder.
                 NumPatient = 1
-                Call SelEnrTb(NumPatient, tbPatient, 0, "")
+                Call SelEnrTb(NumPatient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
             End If
             RsRecord.Close()
             RsRecord = Nothing
@@ -179,7 +179,7 @@ Partial Module ssv_ecrans
 
             ' Reselect the record before building the update, since the checks above may have
             ' moved the recordset.
-            Call SelEnrTb(NumPatient, tbPatient, 0, "")
+            Call SelEnrTb(NumPatient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
 
             ' Fields collected from here on are written to patient_data by the SqlUpdate after the

@@ -259,7 +259,7 @@ Partial Module ssv_ecrans
                         If IsNumeric(Mid(sData, posSep3 + 1, posSep4 - posSep3 - 1)) Then
                             '2 possibilités, soit c'est un etat choisi par l'utilisateur 1 "Adresse modifiée" ou 2 "traitant adressé par"
                             ' soit c'est un état intermédiare du a la facturation
-                            If iEtatParcours <> -1 And iEtatParcours <> -2  Then
+                            If iEtatParcours <> iEtatNouvelleInstall And iEtatParcours <> iEtatZoneSousMedicalise  Then
                                 iEtat = Val(Mid(sData, posSep3 + 1, posSep4 - posSep3 - 1))
                             Else
                                 iEtat = iEtatParcours

@@ -59,7 +59,7 @@ Partial Module ssv_ecrans
                 If fse_prestation(presta_en_cours).num_prestation = 500 Then
                     nom_prestation = fse_prestation(presta_en_cours).presta_Renamed
                 Else
-                    SelEnrTb(fse_prestation(presta_en_cours).num_prestation, PrestationNgap, 0, "")
+                    SelEnrTb(fse_prestation(presta_en_cours).num_prestation, PrestationNgap, IdErreurSelEnrTbMessageEtEnr0, "")
                     nom_prestation = PrestationNgap.Fields("nom").Value
                 End If
                 nombre_presta = fse_prestation(presta_en_cours).quantite

@@ -248,7 +248,7 @@ Partial Module ssv_ecrans
                 ' strCCAM is reset first, and its value after the call is stored in ccam.
                 CompNomenFse(fse_prestation, strCCAM, False, "")
                 AjouteJournal("ajoute patient XYZ avt CompNomenFse2", True)
-                SelEnrTb(num_consult, consult, 0, "")
+                SelEnrTb(num_consult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
 
 
                 EditEnr(consult)
@@ -282,7 +282,7 @@ Partial Module ssv_ecrans
 
                 ' This relies on num_impaye, which is read after CtrlConsultImpaye has run, so
                 ' that call must come first.
-                SelEnrTb(consult.Fields("num_impaye").Value, impaye, 0, "")
+                SelEnrTb(consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
 
                 ' Field amounts are divided by 100, so "5000" becomes 50.
