@@ -228,7 +228,7 @@ Partial Friend Class frmSeance
 
     Private Sub tTelMed_Leave(sender As Object, e As EventArgs) Handles tTelMed.Leave
         ' The number is reformatted each time the field loses focus.
-        tTelMed.Text = (Teleservices.StringUtil.formatel(CStr(tTelMed.Text)))
+        tTelMed.Text = (Teleservices.StringUtil.formatel(tTelMed.Text))
     End Sub
 
 End Class

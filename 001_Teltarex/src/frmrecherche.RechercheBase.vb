@@ -74,7 +74,7 @@ suivant_ctrl:
         Dim TbClone As DAO.Recordset = Nothing
         BasBase.OuvertureTableClone(TbClone, recherche)
         'si cet enregistrement ne respecte pas les conditions de controle il est effacé
-        If BasBase.SelEnrTb(CInt(n), TbClone, IdErreurSelEnrTbMessageEtEnr0, "") Then
+        If BasBase.SelEnrTb(n, TbClone, IdErreurSelEnrTbMessageEtEnr0, "") Then
         Else
             ctrl_eff_enr = False
         End If
@@ -114,8 +114,8 @@ suivant_ctrl:
         BasBase.OuvertureTableClone(TbClone, recherche)
         ' ctrl_eff_enr runs only when record n exists. The record is deleted only when it also
         ' passes those checks, and the return value tells whether it was deleted.
-        If BasBase.SelEnrTb(CInt(n), TbClone, IdErreurSelEnrTbMessageEtEnr0, "") Then eff_enr = ctrl_eff_enr(n)
-        If eff_enr Then BasBase.DeleteEnr(TbClone, CInt(n), Nothing)
+        If BasBase.SelEnrTb(n, TbClone, IdErreurSelEnrTbMessageEtEnr0, "") Then eff_enr = ctrl_eff_enr(n)
+        If eff_enr Then BasBase.DeleteEnr(TbClone, n, Nothing)
         TbClone.Close()
         TbClone = Nothing
     End Function
