@@ -255,8 +255,7 @@ fin:
         Dim IdLib As Short
         Dim Item As Integer
         Dim rs As Recordset = Nothing
-        Dim where As String = CalculWhereLibelle(SRecherche, "f2", False)
-        rs = basSQL.SqlSelect(BasCommun.db_med, "t4n", where, "f2", "f0,f2,f3", , , , False)
+        rs = basSQL.SqlSelect(BasCommun.db_med, "t4n", CalculWhereLibelle(SRecherche, "f2", False), "f2", "f0,f2,f3", , , , False)
 
         Application.DoEvents()
 
@@ -331,8 +330,7 @@ fin:
             Do While Not recordSetAutresMedicaments.EOF()
                 ' Rows whose code equals medicament.CodeSpecialiteGlobal are left out.
                 If recordSetAutresMedicaments("t00.f0").Value <> medicament.CodeSpecialiteGlobal Then
-                    Dim element As KeyValuePair(Of Integer, String) = New KeyValuePair(Of Integer, String)(recordSetAutresMedicaments("t00.f0").Value, recordSetAutresMedicaments("t00.f3").Value)
-                    getListeMedicamentsBiosimilaires.Add(element)
+                    getListeMedicamentsBiosimilaires.Add(New KeyValuePair(Of Integer, String)(recordSetAutresMedicaments("t00.f0").Value, recordSetAutresMedicaments("t00.f3").Value))
                 End If
                 recordSetAutresMedicaments.MoveNext()
             Loop

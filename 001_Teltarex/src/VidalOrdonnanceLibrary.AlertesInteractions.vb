@@ -255,8 +255,7 @@ Partial Friend Class VidalOrdonnanceLibrary
                 (OrdonnanceTraitement.Medicament(i).FlgAlerte Or OrdonnanceTraitement.FlgToutesLesAlertes) And
                 OrdonnanceTraitement.Medicament(i).FlgInteraction Then
 
-                Dim prescriptionJson As String = getJSonLignePrescription(OrdonnanceTraitement.Medicament(i))
-                prescriptions.Add(prescriptionJson)
+                prescriptions.Add(getJSonLignePrescription(OrdonnanceTraitement.Medicament(i)))
                 ' Alerts are mapped back by drug id. When the same NumUv is prescribed twice, the
                 ' first line index wins and receives all the alerts.
                 If Not dictPrescForMed.ContainsKey(OrdonnanceTraitement.Medicament(i).NumUv) Then
@@ -296,8 +295,7 @@ Partial Friend Class VidalOrdonnanceLibrary
 
         ' Second pass: every line, whatever its dates or flags, for types 9 and 12 only.
         For i As Integer = 0 To OrdonnanceTraitement.NbMedicament - 1
-            Dim prescriptionJson As String = getJSonLignePrescription(OrdonnanceTraitement.Medicament(i))
-            prescriptions.Add(prescriptionJson)
+            prescriptions.Add(getJSonLignePrescription(OrdonnanceTraitement.Medicament(i)))
             If Not dictPrescForMed.ContainsKey(OrdonnanceTraitement.Medicament(i).NumUv) Then
                 dictPrescForMed.Add(OrdonnanceTraitement.Medicament(i).NumUv, i)
             End If

@@ -42,13 +42,11 @@ Partial Friend Class VidalOrdonnanceLibrary
                     ' The substring starts at the last slash and keeps it, so "a/b/mono.htm" gives
                     ' "/mono.htm". An address with no slash makes LastIndexOf return -1, and
                     ' Substring then throws.
-                    Dim file As String = doc.UrlAsString.Substring(doc.UrlAsString.LastIndexOf("/"))
-                    lancerMonographie(WebBrowser, file, 5)
+                    lancerMonographie(WebBrowser, doc.UrlAsString.Substring(doc.UrlAsString.LastIndexOf("/")), 5)
                 Else
                     If (Not lancerMonographie(WebBrowser, doc.UrlAsString, 10)) Then
                         jeRepondPasEnLocal = True
-                        Dim file As String = doc.UrlAsString.Substring(doc.UrlAsString.LastIndexOf("/"))
-                        lancerMonographie(WebBrowser, file, 5)
+                        lancerMonographie(WebBrowser, doc.UrlAsString.Substring(doc.UrlAsString.LastIndexOf("/")), 5)
                     End If
 
                 End If
@@ -329,8 +327,7 @@ Partial Friend Class VidalOrdonnanceLibrary
         For i = 0 To patient.NbClassePatho - 1
             allergicPathoes.Add(patient.ClassePatho(i).NumClasse)
         Next
-        Dim jsonPatient As String = vidal.vapi.GetService(Of DrugPrescriptionAnalysisService).PatientFromObjToJson2018(birthdate, genre, weight, height, amenorrhea, patient.DateAllaitement, creatineClearance, insuffisanceHepatique, allergicClass, allergicsubstances, allergicPathoes)
-        Return jsonPatient
+        Return vidal.vapi.GetService(Of DrugPrescriptionAnalysisService).PatientFromObjToJson2018(birthdate, genre, weight, height, amenorrhea, patient.DateAllaitement, creatineClearance, insuffisanceHepatique, allergicClass, allergicsubstances, allergicPathoes)
     End Function
     Function getJSonLignePrescription(medicament As BBasFrmOrdonnance.TypeMedicament) As String
         Dim multiplFrequency As Double = 0

@@ -1873,8 +1873,7 @@ gestion_erreur:
             courbe.ChartAreas.Item(0).AxisY.IntervalAutoMode = DataVisualization.Charting.IntervalAutoMode.VariableCount
 
         Catch ex As Exception
-            Dim mes As String = ex.Message + vbNewLine + ex.StackTrace
-            AjouteJournal(mes, False)
+            AjouteJournal(ex.Message + vbNewLine + ex.StackTrace, False)
         End Try
 
     End Sub
@@ -2242,8 +2241,7 @@ gestion_erreur:
 
 
         Catch ex As Exception
-            Dim mes As String = ex.Message + vbNewLine + ex.StackTrace
-            AjouteJournal(mes, True)
+            AjouteJournal(ex.Message + vbNewLine + ex.StackTrace, True)
         End Try
 
     End Sub

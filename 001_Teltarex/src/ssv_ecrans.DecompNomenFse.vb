@@ -410,8 +410,7 @@ Partial Module ssv_ecrans
         Catch ex As Exception
             ' Errors are logged and swallowed, so a caller may receive partly decoded lines
             ' without any exception.
-            Dim message As String = ex.Message & vbCrLf & ex.StackTrace
-            AjouteJournal(message, False)
+            AjouteJournal(ex.Message & vbCrLf & ex.StackTrace, False)
         End Try
 
     End Sub
