@@ -509,7 +509,7 @@ Partial Friend Class frmrecette
 
         ' A table-type recordset is read through num_patient-date starting at 1/1/1900, which
         ' gives the receipts in date order.
-        If BasCommun.recette.Type = 1 Then
+        If BasCommun.recette.Type = DAO.RecordsetTypeEnum.dbOpenTable Then
             strOrder = "num_patient-date"
             Teleservices.BaseUtil.IndexEnr(BasCommun.recette, strOrder)
             Teleservices.BaseUtil.SeekEnr(BasCommun.recette, ">=", BasCommun.patient.NumPatient, "1/1/1900", Nothing, Nothing, Nothing)
