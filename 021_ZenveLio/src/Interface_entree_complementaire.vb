@@ -213,7 +213,7 @@ Public Module Interface_entree_complementaire
         For i = 1 To STS_NbEntrees
             som.Buffer = SSVBloc2Buffer(STS_Entrees(i))
             ' Cancel stops the debug display for the remaining groups.
-            If som.AfficherPourDebug("STS - En entrée", 65, "", 0) = MsgBoxResult.Cancel Then Exit Sub
+            If som.AfficherPourDebug("STS - En entrée", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "", 0) = MsgBoxResult.Cancel Then Exit Sub
         Next
 
     End Sub
@@ -226,7 +226,7 @@ Public Module Interface_entree_complementaire
 
         For i = 1 To STS_NbResultats
             som.Buffer = SSVBloc2Buffer(STS_Resultats(i))
-            If som.AfficherPourDebug("STS - En sortie", 65, "", 0) = MsgBoxResult.Cancel Then Exit Sub
+            If som.AfficherPourDebug("STS - En sortie", MsgBoxStyle.OkCancel + MsgBoxStyle.Information, "", 0) = MsgBoxResult.Cancel Then Exit Sub
         Next
 
     End Sub

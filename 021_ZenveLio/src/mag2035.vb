@@ -301,7 +301,7 @@ err_majlien:
 					msg = "Le fichier d'échange Ag2035 contient le resultat d'un export." & Chr(10) & Chr(13)
 					msg = msg & "Voulez vous l'effacer pour enregistrer ?"
 					' 52 is 4 (Yes/No buttons) plus 48 (exclamation icon).
-					Rep = MsgBox(msg, 52, titre)
+					Rep = MsgBox(msg, MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation, titre)
 					If Rep = MsgBoxResult.Yes Then
 						Kill(varag2035c)
 					Else
