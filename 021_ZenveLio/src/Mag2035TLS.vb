@@ -659,7 +659,7 @@ erropen2035:
         Select Case erreur
             'une session 2035 est ouverte l'utilisateur doit la fermer
             Case 3051
-                MsgBox("Une session d'AG2035 est ouverte !" & Chr(13) & Chr(10) & "Fermer cette session pour comptabiliser des actes.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Attention")
+                MsgBox("Une session d'AG2035 est ouverte !" & vbCrLf & "Fermer cette session pour comptabiliser des actes.", MsgBoxStyle.Critical + MsgBoxStyle.OkOnly, "Attention")
                 Resume sortie2035
         End Select
         MsgBox("Lien Ag2035 Erreur n° " & Err.Number & ". impossible enregistrement!", MsgBoxStyle.Critical, "Annulé")
