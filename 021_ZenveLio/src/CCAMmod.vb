@@ -122,8 +122,8 @@ Public Module CCAMmod
             Return False
         End If
 
-        buffer_ref = New String(" "c, 100000)
-        s_ref = FISISV_RecupStruct(0, buffer_ref, 100000)
+        buffer_ref = New String(" "c, CCAM_TAILLE_BUFFER_LISTE_ACTE)
+        s_ref = FISISV_RecupStruct(0, buffer_ref, CCAM_TAILLE_BUFFER_LISTE_ACTE)
         If s_ref < 0 Then TrapSSVError(s_ref)
         gsvacte.Buffer = buffer_ref
         buffer_ref = ""

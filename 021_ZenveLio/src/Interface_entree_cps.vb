@@ -567,15 +567,15 @@ Public Module Interface_entree_cps
 
             ' activation
             If (GetPrivateProfileint("general", "tarifantilles", 0, tcecini) = 1) Then
-                optionsRetour.tarifsOutreMer = 1 ' DOM: Antilles les olles du vent
+                optionsRetour.tarifsOutreMer = eTarifsOutreMer.eTarifAntilles ' DOM: Antilles les olles du vent
             End If
 
             If (GetPrivateProfileint("general", "tarifguyanereunion", 0, tcecini) = 1) Then
-                optionsRetour.tarifsOutreMer = 2 ' DOM: Guyane et Réunion
+                optionsRetour.tarifsOutreMer = eTarifsOutreMer.eTarifGuyaneReunion ' DOM: Guyane et Réunion
             End If
 
             If (GetPrivateProfileint("general", "tarifmayotte", 0, tcecini) = 1) Then
-                optionsRetour.tarifsOutreMer = 3 ' DOM: Mayotte
+                optionsRetour.tarifsOutreMer = eTarifsOutreMer.eTarifMayotte ' DOM: Mayotte
             End If
         End If
 
