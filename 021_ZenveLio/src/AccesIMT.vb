@@ -122,7 +122,7 @@ Public Module accesIMT
 
         ' A national identifier starting with "99" marks a test card. This module only ever sets
         ' carte_de_test to True.
-        If Left(bloc1cps.Fields(2), 2) = "99" Then
+        If Left(bloc1cps.Fields(CPS_NUMERO_IDENT), 2) = "99" Then
             carte_de_test = True
         End If
 
@@ -175,20 +175,20 @@ Public Module accesIMT
 
             IMTservice.datereference = getDateText_DD_MM_YYYY_FromXMLDate(datereference8car)
 
-            ServiceCommon.type_Carte = bloc1cps.Fields(0)
-            ServiceCommon.type_Id_National = bloc1cps.Fields(1)
-            ServiceCommon.id_National = bloc1cps.Fields(2)
+            ServiceCommon.type_Carte = bloc1cps.Fields(CPS_TYPE_CARTE)
+            ServiceCommon.type_Id_National = bloc1cps.Fields(CPS_TYPE_IDENT)
+            ServiceCommon.id_National = bloc1cps.Fields(CPS_NUMERO_IDENT)
 
             If Left(ServiceCommon.id_National, 2) = "99" Then
                 carte_de_test = True
             End If
 
-            ServiceCommon.cle_Id_National = bloc1cps.Fields(3)
-            ServiceCommon.nom_Patronymique = bloc1cps.Fields(5)
-            ServiceCommon.prenom_Usuel = bloc1cps.Fields(6)
-            ServiceCommon.identifiant_Type = situcps(situec).Fields(8)
-            ServiceCommon.cle_Identifiant_Type = situcps(situec).Fields(9)
-            ServiceCommon.code_specialite = situcps(situec).Fields(13)
+            ServiceCommon.cle_Id_National = bloc1cps.Fields(CPS_CLE_IDENT)
+            ServiceCommon.nom_Patronymique = bloc1cps.Fields(CPS_NOM)
+            ServiceCommon.prenom_Usuel = bloc1cps.Fields(CPS_PRENOM)
+            ServiceCommon.identifiant_Type = situcps(situec).Fields(CPS_IDENT_FACTURATION)
+            ServiceCommon.cle_Identifiant_Type = situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION)
+            ServiceCommon.code_specialite = situcps(situec).Fields(CPS_CODE_SPECIALITE)
 
         Catch ioe As IO.IOException
 
@@ -257,7 +257,7 @@ Public Module accesIMT
             Else
                 ' The PS assertion is checked before the thread starts, and the 4000 ms timeout
                 ' timer runs only when it is valid.
-                assertionPsValide = ServiceCommon.isAssertionPsValide(bloc1cps.Fields(1) & bloc1cps.Fields(2))
+                assertionPsValide = ServiceCommon.isAssertionPsValide(bloc1cps.Fields(CPS_TYPE_IDENT) & bloc1cps.Fields(CPS_NUMERO_IDENT))
                 synchronizingObject = parametresIMT.synchronizingObject
                 imt_thread.Start(retour_imt)
 

@@ -131,7 +131,7 @@ Public Module AnnuaireAMCService
         Dim cacheconv() As String
 
         cacheconv = qrCodeTypeConv.Split("#")
-        Dim domainexvaleur = getDomainePS(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(13))
+        Dim domainexvaleur = getDomainePS(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE))
 
 
         For indexconv As Integer = 0 To cacheconv.Length - 1
@@ -159,7 +159,7 @@ Public Module AnnuaireAMCService
     Public Function getDomainePS(ByVal specialite As Int16) As String
 
         ' When the third character of Fields(8) is "0", "CSTE" is returned whatever the specialty.
-        Dim typecpsofficielle As Boolean = IIf(Mid(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(8), 3, 1) = "0", True, False)
+        Dim typecpsofficielle As Boolean = IIf(Mid(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(CPS_IDENT_FACTURATION), 3, 1) = "0", True, False)
 
         If typecpsofficielle Then
             Return "CSTE"
@@ -316,7 +316,7 @@ Public Module AnnuaireAMCService
             requete.adressage.numero_amc = numero_amc
             requete.adressage.code_type_convention = code_type_convention
             requete.adressage.code_csr = code_csr
-        requete.adressage.domaine_conventionnel = getDomainePS(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(13))
+        requete.adressage.domaine_conventionnel = getDomainePS(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE))
         If (horsTP = True) Then
             requete.adressage.code_service = "FHP"
         Else

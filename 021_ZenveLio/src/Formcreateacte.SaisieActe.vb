@@ -164,7 +164,7 @@ Partial Friend Class Formcreateacte
         remplirCombo(Combogfd, "groupefonctdetail")
         Dim specia As String = ""
         Try
-            specia = CStr(Val(Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(13)))
+            specia = CStr(Val(Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE)))
         Catch
         End Try
         If Val(specia) > 0 Then ComboBox3.Items.Add(specia)

@@ -337,7 +337,7 @@ Public Module Interface_entree_complementaire
                 ' For this situation code and entry dates before the cutoff, the holiday floor is
                 ' 7.8 instead of complementprestationferie. The add branch below repeats this test
                 ' so removal and addition stay symmetric.
-                If situcps(situec).Fields(13) = "24" And DateDiff("d", saisiefse(detpremlig + index).datesaisie, "01/01/2009") > 0 Then
+                If situcps(situec).Fields(CPS_CODE_SPECIALITE) = "24" And DateDiff("d", saisiefse(detpremlig + index).datesaisie, "01/01/2009") > 0 Then
                     If wmajornuitferie > 7.8 Then
                         facfse.wprest(detpremlig + index + 1).wmontantpaye -= wmajornuitferie
                     Else
@@ -384,7 +384,7 @@ Public Module Interface_entree_complementaire
             If presta <> "SFI" Then
                 wmajornuitferie = 0
                 CalculBaseTauxRembW_140_NGAP(detpremlig + index + 1, indc, detpremlig + index)
-                If situcps(situec).Fields(13) = "24" And DateDiff("d", saisiefse(detpremlig + index).datesaisie, "01/01/2009") > 0 Then
+                If situcps(situec).Fields(CPS_CODE_SPECIALITE) = "24" And DateDiff("d", saisiefse(detpremlig + index).datesaisie, "01/01/2009") > 0 Then
                     If wmajornuitferie > 7.8 Then
                         facfse.wprest(detpremlig + index + 1).wmontantpaye += wmajornuitferie
                     Else
@@ -482,7 +482,7 @@ Public Module Interface_entree_complementaire
         rs.Fields("typecontrat").Value = Val(typeContrat)
 
         'situations Carte Vitale
-        rs.Fields("specialite").Value = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(13)
+        rs.Fields("specialite").Value = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE)
 
         rs.Update(1, False)
         rs.Close()

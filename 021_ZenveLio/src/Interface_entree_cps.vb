@@ -116,7 +116,7 @@ Public Module Interface_entree_cps
         ' The key is field 8 of the situation followed by "desactivee". This is the same form
         ' maj_praticien_complete writes from noidentfac when a practitioner is locked. A value of
         ' 1 in section "general" blocks the situation on this workstation.
-        entree_section = situcps(wsituec).Fields(8) & "desactivee"
+        entree_section = situcps(wsituec).Fields(CPS_IDENT_FACTURATION) & "desactivee"
         If GetPrivateProfileint(nom_section, entree_section, 0, tcecini) = 1 Then
             rep = MsgBox("Cette situation est désactivée sur ce poste" & vbCrLf & "Utilisez une autre situation d'exercice")
             Return False
@@ -125,7 +125,7 @@ Public Module Interface_entree_cps
         ' Speciality "99" is the substitute or health-centre situation, and any other speciality
         ' is refused while the workstation is in health-centre mode. In both refusals the card is
         ' removed and the current practitioner is cleared.
-        If situcps(wsituec).Fields(13) = "99" Then
+        If situcps(wsituec).Fields(CPS_CODE_SPECIALITE) = "99" Then
             If cpsremplacantouCS(wsituec) < 0 Then
                 MsgBox("Cette situation ne peut être utilisée actuellement")
                 identtableprat = 0
@@ -145,7 +145,7 @@ Public Module Interface_entree_cps
             End If
         End If
 
-        If (verifspecialitevalide(Val(situcps(wsituec).Fields(13))) = False) Then
+        If (verifspecialitevalide(Val(situcps(wsituec).Fields(CPS_CODE_SPECIALITE))) = False) Then
             Return False
         End If
         ' situec must be set before the steps below, because dettypps and the loaders read
@@ -158,8 +158,8 @@ Public Module Interface_entree_cps
             Application.DoEvents()
         Next
 
-        nomcps = bloc1cps.Fields(5)
-        typps = dettypps(situcps(situec).Fields(13))
+        nomcps = bloc1cps.Fields(CPS_NOM)
+        typps = dettypps(situcps(situec).Fields(CPS_CODE_SPECIALITE))
         chargementprestanuitferie()
         detlibspe()
 
@@ -683,7 +683,7 @@ Public Module Interface_entree_cps
         ' card being read. Editing a record whose name differs from the card leaves its password
         ' unchanged.
         If Not bloc1cps.Fields Is Nothing Then
-            If (options.nomPs = bloc1cps.Fields(5)) Then
+            If (options.nomPs = bloc1cps.Fields(CPS_NOM)) Then
                 rs.Fields("Password").Value = options.motDePasse
             End If
         End If
@@ -1170,7 +1170,7 @@ Public Module Interface_entree_cps
         ' The name is saved as lastcps in section "general" of tcecini.
         var = WritePrivateProfileString(nom_section, entree_section, nom, tcecini)
 
-        typps = dettypps(situcps(situec).Fields(13))
+        typps = dettypps(situcps(situec).Fields(CPS_CODE_SPECIALITE))
         pasdemessagecpsnonpresente = True
         Return True
     End Function
@@ -1232,7 +1232,7 @@ Public Module Interface_entree_cps
 
         ' When the AMO reference date search does not return 1, the AMC reference date is used for
         ' the organism lookup.
-        If rech_date_AMO(CStr(date_de_reference_AMO), facfse.ident.datpres, CStr(facfse.ident.datfse), vbcartecps.typps, situcps(situec).Fields(13), False, CStr(date_de_reference_AMO), daterefamc, VITALE.assure.Fields(VITALE_CODE_REGIME)) <> 1 Then
+        If rech_date_AMO(CStr(date_de_reference_AMO), facfse.ident.datpres, CStr(facfse.ident.datfse), vbcartecps.typps, situcps(situec).Fields(CPS_CODE_SPECIALITE), False, CStr(date_de_reference_AMO), daterefamc, VITALE.assure.Fields(VITALE_CODE_REGIME)) <> 1 Then
             daterefamc = date_de_reference_AMC
         End If
 
@@ -1379,7 +1379,7 @@ Public Module Interface_entree_cps
             Return Nothing
         End If
 
-        Select Case dettypps(situcps(situec).Fields(13))
+        Select Case dettypps(situcps(situec).Fields(CPS_CODE_SPECIALITE))
             Case "R"
                 Return typeCps.Generaliste
             Case "A"

@@ -1185,8 +1185,8 @@ sortieok:
         ' The footer names the practitioner from the CPS data only when it has been read.
         ' Otherwise it stays empty.
         If bloc1cps.Fields IsNot Nothing Then
-            foot2 = bloc1cps.Fields(5) & " " & bloc1cps.Fields(6) & " (" &
-                               situcps(situec).Fields(8) & situcps(situec).Fields(9) & ")"
+            foot2 = bloc1cps.Fields(CPS_NOM) & " " & bloc1cps.Fields(CPS_PRENOM) & " (" &
+                               situcps(situec).Fields(CPS_IDENT_FACTURATION) & situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION) & ")"
         End If
 
         Dim comment() As String = {"%date     Bordereau d'accompagnement    titre   %page / %totalpages", foot2,
@@ -1878,7 +1878,7 @@ sortieok:
     Public Function gererChangementTarif(datemintarif As Date, datemaxtarif As Date, premiereLigne As Short) As Boolean
 
         ' Val drops leading zeros and the result is stored as text, so "01" gives "1".
-        Dim rcritconvt As String = Val(situcps(situec).Fields(13))
+        Dim rcritconvt As String = Val(situcps(situec).Fields(CPS_CODE_SPECIALITE))
         Return donfds.gererchangementdetarif(datemintarif, datemaxtarif, premiereLigne, rcritconvt)
 
     End Function

@@ -390,7 +390,7 @@ erreur:
                 Dim configConnectionSection As String = ""
 
                 ' The connection ini is chosen from the current situation record, not from nocps.
-                Call SMTPUtil.retrieveConnectionIniInfos(configGeneralSection, configConnectionSection, situcps(situec).Fields(8), situcps(situec).Fields(9))
+                Call SMTPUtil.retrieveConnectionIniInfos(configGeneralSection, configConnectionSection, situcps(situec).Fields(CPS_IDENT_FACTURATION), situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
 
                 clientPop = New PopInterface()
                 clientPop.modeDiagnostic = False
@@ -683,7 +683,7 @@ erreur:
 
                 Dim welcomeIni = ""
                 Dim serverIni = ""
-                Call SMTPUtil.retrieveConnectionIniInfos(welcomeIni, serverIni, situcps(situec).Fields(8), situcps(situec).Fields(9))
+                Call SMTPUtil.retrieveConnectionIniInfos(welcomeIni, serverIni, situcps(situec).Fields(CPS_IDENT_FACTURATION), situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
 
                 ligne = VB.Space(255)
                 ' With useOct = 1 the destination comes from octAdresseDeDestination in the
@@ -779,7 +779,7 @@ erreur:
                     ' never resets it.
                     If Not (bloc1cps.Fields Is Nothing) Then
                         If (bloc1cps.Fields.Count() >= 2) Then
-                            If (VB.Left(bloc1cps.Fields(2), 2) = "99") Then
+                            If (VB.Left(bloc1cps.Fields(CPS_NUMERO_IDENT), 2) = "99") Then
                                 carte_de_test = True
                             End If
                         End If
@@ -846,7 +846,7 @@ erreur:
 
                             If Not (bloc1cps.Fields Is Nothing) Then
                                 If (bloc1cps.Fields.Count()) >= 2 Then
-                                    If (VB.Left(bloc1cps.Fields(2), 2) = "99") Then
+                                    If (VB.Left(bloc1cps.Fields(CPS_NUMERO_IDENT), 2) = "99") Then
                                         carte_de_test = True
                                     End If
                                 End If

@@ -197,7 +197,7 @@ Module LOI
 
         Dim retour As Integer
         Dim INIFile As String = "DEMANDE/dLOI"
-        Dim RSS_distributeur As String = Teleservices.structures_publiques_cps.bloc1cps.Fields(2) & Teleservices.structures_publiques_cps.bloc1cps.Fields(3)
+        Dim RSS_distributeur As String = Teleservices.structures_publiques_cps.bloc1cps.Fields(CPS_NUMERO_IDENT) & Teleservices.structures_publiques_cps.bloc1cps.Fields(CPS_CLE_IDENT)
         Dim bal As String = RSS.RecupRSSid(RSS_distributeur)
 
         retour = FISISV_INTERNETsend(bal, serveur_distribution, "dLOI/compostage", INIFile, fichierLOi)

@@ -800,7 +800,7 @@ Module mdetailCCAM
 
         'détail CCAM
 
-        If situcps(situec).Fields(13) = 37 And detail <> "" Then
+        If situcps(situec).Fields(CPS_CODE_SPECIALITE) = 37 And detail <> "" Then
             ReDim tableau(1)
             i = 0
             pos2 = 1
@@ -1143,7 +1143,7 @@ Module mdetailCCAM
             facfse.wprestCCAM(wmaxLignCCAM).wprixunitaire = montantActe
         End If
 
-        BC1_LigneWork(situcps(situec).Fields(12), wmaxLignCCAM, CDate(datePrestation))
+        BC1_LigneWork(situcps(situec).Fields(CPS_CODE_CONVENTION), wmaxLignCCAM, CDate(datePrestation))
 
         CalculBaseTauxRembW_140_CCAM(wmaxLignCCAM, datePrestation)
         ' pour fausser le quant

@@ -160,7 +160,7 @@ Public Module accesbd32
     End Sub
     Public Sub enregcps(ByRef situ As Integer, ByRef nouveau_praticien As Boolean)
         Dim seule_situ As Boolean
-        sqlstr = "select * from praticien where nomps='" & Trim(Replace(structures_publiques_cps.bloc1cps.Fields(5), "'", "''")) & "' and noidentfac='" & Trim(Replace(structures_publiques_cps.situcps(situ).Fields(8), "'", "''")) & "'"
+        sqlstr = "select * from praticien where nomps='" & Trim(Replace(structures_publiques_cps.bloc1cps.Fields(CPS_NOM), "'", "''")) & "' and noidentfac='" & Trim(Replace(structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_FACTURATION), "'", "''")) & "'"
         Vitale_declaration.snappass = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         seule_situ = Vitale_declaration.snappass.EOF And Vitale_declaration.snappass.BOF
         If seule_situ Then
@@ -182,37 +182,37 @@ Public Module accesbd32
             DAODBEngine_definst.BeginTrans()
             Vitale_declaration.snappass.AddNew()
             Vitale_declaration.snappass.Fields("Password").Value = passassai
-            Vitale_declaration.snappass.Fields("nomps").Value = structures_publiques_cps.bloc1cps.Fields(5)
-            Vitale_declaration.snappass.Fields("codecivilite").Value = structures_publiques_cps.bloc1cps.Fields(4)
-            Vitale_declaration.snappass.Fields("noidentnat").Value = structures_publiques_cps.bloc1cps.Fields(2)
-            Vitale_declaration.snappass.Fields("typidentnat").Value = structures_publiques_cps.bloc1cps.Fields(1)
-            Vitale_declaration.snappass.Fields("prenomps").Value = structures_publiques_cps.bloc1cps.Fields(6)
-            Vitale_declaration.snappass.Fields("typcarteps").Value = structures_publiques_cps.bloc1cps.Fields(0)
-            Vitale_declaration.snappass.Fields("cleidentnat").Value = structures_publiques_cps.bloc1cps.Fields(3)
-            Vitale_declaration.snappass.Fields("modeexercice").Value = structures_publiques_cps.situcps(situ).Fields(1)
-            Vitale_declaration.snappass.Fields("secteuractivite").Value = structures_publiques_cps.situcps(situ).Fields(3)
+            Vitale_declaration.snappass.Fields("nomps").Value = structures_publiques_cps.bloc1cps.Fields(CPS_NOM)
+            Vitale_declaration.snappass.Fields("codecivilite").Value = structures_publiques_cps.bloc1cps.Fields(CPS_CIVILITE)
+            Vitale_declaration.snappass.Fields("noidentnat").Value = structures_publiques_cps.bloc1cps.Fields(CPS_NUMERO_IDENT)
+            Vitale_declaration.snappass.Fields("typidentnat").Value = structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_IDENT)
+            Vitale_declaration.snappass.Fields("prenomps").Value = structures_publiques_cps.bloc1cps.Fields(CPS_PRENOM)
+            Vitale_declaration.snappass.Fields("typcarteps").Value = structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_CARTE)
+            Vitale_declaration.snappass.Fields("cleidentnat").Value = structures_publiques_cps.bloc1cps.Fields(CPS_CLE_IDENT)
+            Vitale_declaration.snappass.Fields("modeexercice").Value = structures_publiques_cps.situcps(situ).Fields(CPS_MODE_EXERCICE)
+            Vitale_declaration.snappass.Fields("secteuractivite").Value = structures_publiques_cps.situcps(situ).Fields(CPS_SECTEUR_ACTIVITE)
             'convertir string en byte
-            Vitale_declaration.snappass.Fields("numerosituation").Value = Asc(structures_publiques_cps.situcps(situ).Fields(0))
-            Vitale_declaration.snappass.Fields("statutexercice").Value = structures_publiques_cps.situcps(situ).Fields(2)
-            Vitale_declaration.snappass.Fields("typidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(4)
-            Vitale_declaration.snappass.Fields("noidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(5)
-            Vitale_declaration.snappass.Fields("cleidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(6)
-            Vitale_declaration.snappass.Fields("raisonsocstruc").Value = structures_publiques_cps.situcps(situ).Fields(7)
+            Vitale_declaration.snappass.Fields("numerosituation").Value = Asc(structures_publiques_cps.situcps(situ).Fields(CPS_NUMERO_SITUATION))
+            Vitale_declaration.snappass.Fields("statutexercice").Value = structures_publiques_cps.situcps(situ).Fields(CPS_STATUT_EXERCICE)
+            Vitale_declaration.snappass.Fields("typidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_TYPE_IDENT_STRUCTURE)
+            Vitale_declaration.snappass.Fields("noidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_STRUCTURE)
+            Vitale_declaration.snappass.Fields("cleidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_STRUCTURE)
+            Vitale_declaration.snappass.Fields("raisonsocstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_RAISON_SOCIALE_STRUCTURE)
             'definition du type de numero facturant
             Vitale_declaration.snappass.Fields("typidentfacps").Value = 0
-            Vitale_declaration.snappass.Fields("noidentfac").Value = structures_publiques_cps.situcps(situ).Fields(8)
-            Vitale_declaration.snappass.Fields("cleidentfac").Value = structures_publiques_cps.situcps(situ).Fields(9)
-            Vitale_declaration.snappass.Fields("noidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(10)
-            Vitale_declaration.snappass.Fields("cleidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(11)
-            Vitale_declaration.snappass.Fields("codconventionnel").Value = structures_publiques_cps.situcps(situ).Fields(12)
-            Vitale_declaration.snappass.Fields("specialite").Value = structures_publiques_cps.situcps(situ).Fields(13)
-            Vitale_declaration.snappass.Fields("zonetarifaire").Value = structures_publiques_cps.situcps(situ).Fields(14)
-            Vitale_declaration.snappass.Fields("zoneik").Value = structures_publiques_cps.situcps(situ).Fields(15)
-            Vitale_declaration.snappass.Fields("agrement1").Value = structures_publiques_cps.situcps(situ).Fields(16)
-            Vitale_declaration.snappass.Fields("agrement2").Value = structures_publiques_cps.situcps(situ).Fields(17)
-            Vitale_declaration.snappass.Fields("agrement3").Value = structures_publiques_cps.situcps(situ).Fields(18)
-            Vitale_declaration.snappass.Fields("habfse").Value = structures_publiques_cps.situcps(situ).Fields(19)
-            Vitale_declaration.snappass.Fields("hablot").Value = structures_publiques_cps.situcps(situ).Fields(20)
+            Vitale_declaration.snappass.Fields("noidentfac").Value = structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_FACTURATION)
+            Vitale_declaration.snappass.Fields("cleidentfac").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_FACTURATION)
+            Vitale_declaration.snappass.Fields("noidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_REMPLACE)
+            Vitale_declaration.snappass.Fields("cleidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_REMPLACE)
+            Vitale_declaration.snappass.Fields("codconventionnel").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CODE_CONVENTION)
+            Vitale_declaration.snappass.Fields("specialite").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CODE_SPECIALITE)
+            Vitale_declaration.snappass.Fields("zonetarifaire").Value = structures_publiques_cps.situcps(situ).Fields(CPS_ZONE_TARIFAIRE)
+            Vitale_declaration.snappass.Fields("zoneik").Value = structures_publiques_cps.situcps(situ).Fields(CPS_ZONE_IK)
+            Vitale_declaration.snappass.Fields("agrement1").Value = structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT1)
+            Vitale_declaration.snappass.Fields("agrement2").Value = structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT2)
+            Vitale_declaration.snappass.Fields("agrement3").Value = structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT3)
+            Vitale_declaration.snappass.Fields("habfse").Value = structures_publiques_cps.situcps(situ).Fields(CPS_HABILITATION_FSE)
+            Vitale_declaration.snappass.Fields("hablot").Value = structures_publiques_cps.situcps(situ).Fields(CPS_HABILITATION_LOT)
             Vitale_declaration.snappass.Update()
             DAODBEngine_definst.CommitTrans()
             Vitale_declaration.snappass.MoveFirst()
@@ -248,37 +248,37 @@ Public Module accesbd32
             Dim lecture_base_seule_situ As Boolean = False
             nouveau_praticien = False
             'est que les informations sont identiques
-            If Vitale_declaration.snappass.Fields("noidentnat").Value <> structures_publiques_cps.bloc1cps.Fields(2) Or
-                Vitale_declaration.snappass.Fields("typidentnat").Value <> structures_publiques_cps.bloc1cps.Fields(1) Or
-                Vitale_declaration.snappass.Fields("prenomps").Value <> structures_publiques_cps.bloc1cps.Fields(6) Or
-                Vitale_declaration.snappass.Fields("typcarteps").Value <> structures_publiques_cps.bloc1cps.Fields(0) Or
-                Vitale_declaration.snappass.Fields("cleidentnat").Value <> structures_publiques_cps.bloc1cps.Fields(3) Or
-                videsinull(Vitale_declaration.snappass.Fields("modeexercice")) <> structures_publiques_cps.situcps(situ).Fields(1) Or
-                    Not zerosinull(Vitale_declaration.snappass.Fields("numerosituation")) = Asc(structures_publiques_cps.situcps(situ).Fields(0)) Or
-                Vitale_declaration.snappass.Fields("cleidentfac").Value <> structures_publiques_cps.situcps(situ).Fields(9) Or
-                videsinull(Vitale_declaration.snappass.Fields("noidentremplace")) <> structures_publiques_cps.situcps(situ).Fields(10) Or
-                videsinull(Vitale_declaration.snappass.Fields("cleidentremplace")) <> structures_publiques_cps.situcps(situ).Fields(11) Or
-                videsinull(Vitale_declaration.snappass.Fields("codconventionnel")) <> structures_publiques_cps.situcps(situ).Fields(12) Or
-                Vitale_declaration.snappass.Fields("specialite").Value <> structures_publiques_cps.situcps(situ).Fields(13) Or
-                Vitale_declaration.snappass.Fields("zonetarifaire").Value <> structures_publiques_cps.situcps(situ).Fields(14) Or
-                Vitale_declaration.snappass.Fields("zoneik").Value <> structures_publiques_cps.situcps(situ).Fields(15) Or
-                videsinull(Vitale_declaration.snappass.Fields("agrement1")) <> structures_publiques_cps.situcps(situ).Fields(16) Or
-                videsinull(Vitale_declaration.snappass.Fields("agrement2")) <> structures_publiques_cps.situcps(situ).Fields(17) Or
-                videsinull(Vitale_declaration.snappass.Fields("agrement3")) <> structures_publiques_cps.situcps(situ).Fields(18) Or
-                videsinull(Vitale_declaration.snappass.Fields("habfse")) <> structures_publiques_cps.situcps(situ).Fields(19) Or
-                videsinull(Vitale_declaration.snappass.Fields("hablot")) <> structures_publiques_cps.situcps(situ).Fields(20) Then
+            If Vitale_declaration.snappass.Fields("noidentnat").Value <> structures_publiques_cps.bloc1cps.Fields(CPS_NUMERO_IDENT) Or
+                Vitale_declaration.snappass.Fields("typidentnat").Value <> structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_IDENT) Or
+                Vitale_declaration.snappass.Fields("prenomps").Value <> structures_publiques_cps.bloc1cps.Fields(CPS_PRENOM) Or
+                Vitale_declaration.snappass.Fields("typcarteps").Value <> structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_CARTE) Or
+                Vitale_declaration.snappass.Fields("cleidentnat").Value <> structures_publiques_cps.bloc1cps.Fields(CPS_CLE_IDENT) Or
+                videsinull(Vitale_declaration.snappass.Fields("modeexercice")) <> structures_publiques_cps.situcps(situ).Fields(CPS_MODE_EXERCICE) Or
+                    Not zerosinull(Vitale_declaration.snappass.Fields("numerosituation")) = Asc(structures_publiques_cps.situcps(situ).Fields(CPS_NUMERO_SITUATION)) Or
+                Vitale_declaration.snappass.Fields("cleidentfac").Value <> structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_FACTURATION) Or
+                videsinull(Vitale_declaration.snappass.Fields("noidentremplace")) <> structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_REMPLACE) Or
+                videsinull(Vitale_declaration.snappass.Fields("cleidentremplace")) <> structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_REMPLACE) Or
+                videsinull(Vitale_declaration.snappass.Fields("codconventionnel")) <> structures_publiques_cps.situcps(situ).Fields(CPS_CODE_CONVENTION) Or
+                Vitale_declaration.snappass.Fields("specialite").Value <> structures_publiques_cps.situcps(situ).Fields(CPS_CODE_SPECIALITE) Or
+                Vitale_declaration.snappass.Fields("zonetarifaire").Value <> structures_publiques_cps.situcps(situ).Fields(CPS_ZONE_TARIFAIRE) Or
+                Vitale_declaration.snappass.Fields("zoneik").Value <> structures_publiques_cps.situcps(situ).Fields(CPS_ZONE_IK) Or
+                videsinull(Vitale_declaration.snappass.Fields("agrement1")) <> structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT1) Or
+                videsinull(Vitale_declaration.snappass.Fields("agrement2")) <> structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT2) Or
+                videsinull(Vitale_declaration.snappass.Fields("agrement3")) <> structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT3) Or
+                videsinull(Vitale_declaration.snappass.Fields("habfse")) <> structures_publiques_cps.situcps(situ).Fields(CPS_HABILITATION_FSE) Or
+                videsinull(Vitale_declaration.snappass.Fields("hablot")) <> structures_publiques_cps.situcps(situ).Fields(CPS_HABILITATION_LOT) Then
 
                 lecture_base_seule_situ = True
 
             End If
 
 
-            If videsinull(Vitale_declaration.snappass.Fields("statutexercice")) <> structures_publiques_cps.situcps(situ).Fields(2) Or
-                videsinull(Vitale_declaration.snappass.Fields("typidentstruc")) <> structures_publiques_cps.situcps(situ).Fields(4) Or
-                videsinull(Vitale_declaration.snappass.Fields("noidentstruc")) <> structures_publiques_cps.situcps(situ).Fields(5) Or
-                videsinull(Vitale_declaration.snappass.Fields("cleidentstruc")) <> structures_publiques_cps.situcps(situ).Fields(6) Or
-                videsinull(Vitale_declaration.snappass.Fields("raisonsocstruc")) <> structures_publiques_cps.situcps(situ).Fields(7) Or
-                videsinull(Vitale_declaration.snappass.Fields("secteuractivite")) <> structures_publiques_cps.situcps(situ).Fields(3) Then
+            If videsinull(Vitale_declaration.snappass.Fields("statutexercice")) <> structures_publiques_cps.situcps(situ).Fields(CPS_STATUT_EXERCICE) Or
+                videsinull(Vitale_declaration.snappass.Fields("typidentstruc")) <> structures_publiques_cps.situcps(situ).Fields(CPS_TYPE_IDENT_STRUCTURE) Or
+                videsinull(Vitale_declaration.snappass.Fields("noidentstruc")) <> structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_STRUCTURE) Or
+                videsinull(Vitale_declaration.snappass.Fields("cleidentstruc")) <> structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_STRUCTURE) Or
+                videsinull(Vitale_declaration.snappass.Fields("raisonsocstruc")) <> structures_publiques_cps.situcps(situ).Fields(CPS_RAISON_SOCIALE_STRUCTURE) Or
+                videsinull(Vitale_declaration.snappass.Fields("secteuractivite")) <> structures_publiques_cps.situcps(situ).Fields(CPS_SECTEUR_ACTIVITE) Then
 
                 lecture_base_seule_situ = True
             End If
@@ -288,7 +288,7 @@ Public Module accesbd32
                 'savoir si la plateforme est 2000
                 If iswin2000 Then
                     'appel du nouvelle fonction qui va trouve la nouvelle valeur a mettre a la place de l'ancienne via MSi_API_DLL
-                    RSS.majspecialrss(Vitale_declaration.snappass.Fields("noidentnat"), structures_publiques_cps.bloc1cps.Fields(2), structures_publiques_cps.bloc1cps.Fields(1))
+                    RSS.majspecialrss(Vitale_declaration.snappass.Fields("noidentnat"), structures_publiques_cps.bloc1cps.Fields(CPS_NUMERO_IDENT), structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_IDENT))
                 End If
                 If Not structures_publiques_cps.moderemplacement Then
 
@@ -296,34 +296,34 @@ Public Module accesbd32
                 End If
 
                 Vitale_declaration.snappass.Edit()
-                Vitale_declaration.snappass.Fields("noidentnat").Value = structures_publiques_cps.bloc1cps.Fields(2)
-                Vitale_declaration.snappass.Fields("typidentnat").Value = structures_publiques_cps.bloc1cps.Fields(1)
-                Vitale_declaration.snappass.Fields("prenomps").Value = structures_publiques_cps.bloc1cps.Fields(6)
-                Vitale_declaration.snappass.Fields("typcarteps").Value = structures_publiques_cps.bloc1cps.Fields(0)
-                Vitale_declaration.snappass.Fields("cleidentnat").Value = structures_publiques_cps.bloc1cps.Fields(3)
-                Vitale_declaration.snappass.Fields("modeexercice").Value = structures_publiques_cps.situcps(situ).Fields(1)
-                Vitale_declaration.snappass.Fields("numerosituation").Value = Asc(structures_publiques_cps.situcps(situ).Fields(0))
-                Vitale_declaration.snappass.Fields("secteuractivite").Value = structures_publiques_cps.situcps(situ).Fields(3)
+                Vitale_declaration.snappass.Fields("noidentnat").Value = structures_publiques_cps.bloc1cps.Fields(CPS_NUMERO_IDENT)
+                Vitale_declaration.snappass.Fields("typidentnat").Value = structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_IDENT)
+                Vitale_declaration.snappass.Fields("prenomps").Value = structures_publiques_cps.bloc1cps.Fields(CPS_PRENOM)
+                Vitale_declaration.snappass.Fields("typcarteps").Value = structures_publiques_cps.bloc1cps.Fields(CPS_TYPE_CARTE)
+                Vitale_declaration.snappass.Fields("cleidentnat").Value = structures_publiques_cps.bloc1cps.Fields(CPS_CLE_IDENT)
+                Vitale_declaration.snappass.Fields("modeexercice").Value = structures_publiques_cps.situcps(situ).Fields(CPS_MODE_EXERCICE)
+                Vitale_declaration.snappass.Fields("numerosituation").Value = Asc(structures_publiques_cps.situcps(situ).Fields(CPS_NUMERO_SITUATION))
+                Vitale_declaration.snappass.Fields("secteuractivite").Value = structures_publiques_cps.situcps(situ).Fields(CPS_SECTEUR_ACTIVITE)
 
-                Vitale_declaration.snappass.Fields("cleidentfac").Value = structures_publiques_cps.situcps(situ).Fields(9)
-                Vitale_declaration.snappass.Fields("noidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(10)
-                Vitale_declaration.snappass.Fields("cleidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(11)
-                Vitale_declaration.snappass.Fields("codconventionnel").Value = structures_publiques_cps.situcps(situ).Fields(12)
-                Vitale_declaration.snappass.Fields("specialite").Value = structures_publiques_cps.situcps(situ).Fields(13)
-                Vitale_declaration.snappass.Fields("zonetarifaire").Value = structures_publiques_cps.situcps(situ).Fields(14)
-                Vitale_declaration.snappass.Fields("zoneik").Value = structures_publiques_cps.situcps(situ).Fields(15)
-                Vitale_declaration.snappass.Fields("agrement1").Value = structures_publiques_cps.situcps(situ).Fields(16)
-                Vitale_declaration.snappass.Fields("agrement2").Value = structures_publiques_cps.situcps(situ).Fields(17)
-                Vitale_declaration.snappass.Fields("agrement3").Value = structures_publiques_cps.situcps(situ).Fields(18)
-                Vitale_declaration.snappass.Fields("habfse").Value = structures_publiques_cps.situcps(situ).Fields(19)
-                Vitale_declaration.snappass.Fields("hablot").Value = structures_publiques_cps.situcps(situ).Fields(20)
+                Vitale_declaration.snappass.Fields("cleidentfac").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_FACTURATION)
+                Vitale_declaration.snappass.Fields("noidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_REMPLACE)
+                Vitale_declaration.snappass.Fields("cleidentremplace").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_REMPLACE)
+                Vitale_declaration.snappass.Fields("codconventionnel").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CODE_CONVENTION)
+                Vitale_declaration.snappass.Fields("specialite").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CODE_SPECIALITE)
+                Vitale_declaration.snappass.Fields("zonetarifaire").Value = structures_publiques_cps.situcps(situ).Fields(CPS_ZONE_TARIFAIRE)
+                Vitale_declaration.snappass.Fields("zoneik").Value = structures_publiques_cps.situcps(situ).Fields(CPS_ZONE_IK)
+                Vitale_declaration.snappass.Fields("agrement1").Value = structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT1)
+                Vitale_declaration.snappass.Fields("agrement2").Value = structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT2)
+                Vitale_declaration.snappass.Fields("agrement3").Value = structures_publiques_cps.situcps(situ).Fields(CPS_AGREMENT3)
+                Vitale_declaration.snappass.Fields("habfse").Value = structures_publiques_cps.situcps(situ).Fields(CPS_HABILITATION_FSE)
+                Vitale_declaration.snappass.Fields("hablot").Value = structures_publiques_cps.situcps(situ).Fields(CPS_HABILITATION_LOT)
 
-                Vitale_declaration.snappass.Fields("numerosituation").Value = Asc(structures_publiques_cps.situcps(situ).Fields(0))
-                Vitale_declaration.snappass.Fields("statutexercice").Value = structures_publiques_cps.situcps(situ).Fields(2)
-                Vitale_declaration.snappass.Fields("typidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(4)
-                Vitale_declaration.snappass.Fields("noidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(5)
-                Vitale_declaration.snappass.Fields("cleidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(6)
-                Vitale_declaration.snappass.Fields("raisonsocstruc").Value = structures_publiques_cps.situcps(situ).Fields(7)
+                Vitale_declaration.snappass.Fields("numerosituation").Value = Asc(structures_publiques_cps.situcps(situ).Fields(CPS_NUMERO_SITUATION))
+                Vitale_declaration.snappass.Fields("statutexercice").Value = structures_publiques_cps.situcps(situ).Fields(CPS_STATUT_EXERCICE)
+                Vitale_declaration.snappass.Fields("typidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_TYPE_IDENT_STRUCTURE)
+                Vitale_declaration.snappass.Fields("noidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_IDENT_STRUCTURE)
+                Vitale_declaration.snappass.Fields("cleidentstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_CLE_IDENT_STRUCTURE)
+                Vitale_declaration.snappass.Fields("raisonsocstruc").Value = structures_publiques_cps.situcps(situ).Fields(CPS_RAISON_SOCIALE_STRUCTURE)
                 Vitale_declaration.snappass.Update()
             End If
             'pas en nouveau praticien

@@ -20,7 +20,7 @@ Partial Public Class choixsitucps
 		If indbcps > 11 Then indbcps = 11
 		List1.Items.Clear()
 		For i As Integer = 1 To indbcps - 1
-			List1.Items.Add(situcps(i).Fields(5) & " " & situcps(i).Fields(12) & " " & situcps(i).Fields(8) & " " & bloc1cps.Fields(5) & " " & situcps(i).Fields(15))
+			List1.Items.Add(situcps(i).Fields(CPS_IDENT_STRUCTURE) & " " & situcps(i).Fields(CPS_CODE_CONVENTION) & " " & situcps(i).Fields(CPS_IDENT_FACTURATION) & " " & bloc1cps.Fields(CPS_NOM) & " " & situcps(i).Fields(CPS_ZONE_IK))
 		Next
 		If situec >= 1 And situec <= List1.Items.Count Then
 			List1.SelectedIndex = situec - 1

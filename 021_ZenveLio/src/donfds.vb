@@ -345,7 +345,7 @@ Public Module donfds
                             ' Only the first row in specialite order is read; the specialty comes
                             ' from card field 13.
                             sqlstr = "select * from saisie_actes" & posteuro &
-                                " where (specialite='" & Trim(Val(situcps(situec).Fields(13))) & "' or specialite ='ALL')" &
+                                " where (specialite='" & Trim(Val(situcps(situec).Fields(CPS_CODE_SPECIALITE))) & "' or specialite ='ALL')" &
                                 " and acte_saisi='" & Replace(.prest(saisiefse(indiceorigine).prestfac(indsp1)).presta_Renamed, "'", "''") & "'" &
                                 " order by specialite"
                             rstarif = accesbd32.bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, structures_publiques_generales.dbOptions)
@@ -871,7 +871,7 @@ Public Module donfds
 			i = GetPrivateProfileString("defaut", "fse", "fse01", Hvalsp, 250, fisisoinini)
             wsnouf = Trim(Left(Hvalsp, i))
 		Else
-			wspecia = Right("00" & situcps(situec).Fields(13), 2)
+			wspecia = Right("00" & situcps(situec).Fields(CPS_CODE_SPECIALITE), 2)
 			Hvalsp = Space(255)
 			i = GetPrivateProfileString("specia" & wspecia, "recto", "recto01", Hvalsp, 250, fisisoinini)
 			wsrecto = Trim(Left(Hvalsp, i))
@@ -1403,7 +1403,7 @@ Public Module donfds
 
                 'Test pour afficher un encart d'information EP en temps
                 'reel en fonction Code specialite/zonetarif pour les caisses locales
-                If controle_entente_prealable(facfse.prest(ijc1).presta_Renamed, situcps(situec).Fields(13), facfse.prest(ijc1).coefficient) < 0 Then
+                If controle_entente_prealable(facfse.prest(ijc1).presta_Renamed, situcps(situec).Fields(CPS_CODE_SPECIALITE), facfse.prest(ijc1).coefficient) < 0 Then
                     ' ep takes the default code only when controle_entente_prealable returns a
                     ' negative value.
                     facfse.prest(ijc1).ep = getPrivateProfileint("options", "defautcodeep", 0, tcecini)

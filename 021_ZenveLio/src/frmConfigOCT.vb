@@ -28,7 +28,7 @@ Partial Public Class frmConfigOCT
 		End If
 		Dim section As String = ""
 		Dim fichier As String = Teleservices.structures_publiques_generales.fisisv32ini
-		Teleservices.SMTPUtil.retrieveConnectionIniInfos(section, fichier, situcps(situec).Fields(8), situcps(situec).Fields(9))
+		Teleservices.SMTPUtil.retrieveConnectionIniInfos(section, fichier, situcps(situec).Fields(CPS_IDENT_FACTURATION), situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
 		WritePrivateProfileString(section, "octType", If(octType2.Checked, "1", "0"), fichier)
 		WritePrivateProfileString(section, "useFseEnrichie", If(FseEnrichieCb.Checked, "1", "0"), fichier)
 		WritePrivateProfileString(section, "octApplication", Trim(octApplication.Text), fichier)

@@ -20,7 +20,7 @@ Partial Public Class frmEchangesOCT
 		If situec > 0 Then
 			Dim section As String = ""
 			Dim fichier As String = Teleservices.structures_publiques_generales.fisisv32ini
-			Teleservices.SMTPUtil.retrieveConnectionIniInfos(section, fichier, situcps(situec).Fields(8), situcps(situec).Fields(9))
+			Teleservices.SMTPUtil.retrieveConnectionIniInfos(section, fichier, situcps(situec).Fields(CPS_IDENT_FACTURATION), situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
 			Dim s As String = New String(" "c, 256)
 			Dim n As Integer = GetPrivateProfileString(section, "octAdresseDeDestination", "", s, 255, fichier)
 			adresseOCT = Trim(Microsoft.VisualBasic.Left(s, n))

@@ -70,7 +70,7 @@ Partial Public Class frmimptab
 	''' </summary>
 	Private Function mutuelleExistante(ByVal r As structures_publiques_sts.frecord) As String
 		Dim specialite As Integer = 0
-		If situec > 0 Then specialite = CInt(Val(situcps(situec).Fields(13)))
+		If situec > 0 Then specialite = CInt(Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)))
 		Dim qd As DAO.QueryDef = bdd.CreateQueryDef("", "PARAMETERS pContrat Text(255), pSpecialite Long; SELECT numero, criteresecondaire FROM mutuelles4 WHERE numcontrat = pContrat AND specialite = pSpecialite")
 		qd.Parameters("pContrat").Value = r.wnumcontrat
 		qd.Parameters("pSpecialite").Value = specialite

@@ -223,7 +223,7 @@ Partial Public Class frmparspecia
                 ' item data keeps the integer, so 7 stays 7.
                 addItemList1(CInt(rs.Fields("code").Value).ToString("00") & " " & Trim(rs.Fields("libelle").Value), CInt(CInt(rs.Fields("code").Value).ToString("00")))
                 ' Preselects the row whose code matches field 13 of situcps(situec).
-                If CInt(rs.Fields("code").Value).ToString("00") = CInt(situcps(situec).Fields(13)).ToString("00") Then
+                If CInt(rs.Fields("code").Value).ToString("00") = CInt(situcps(situec).Fields(CPS_CODE_SPECIALITE)).ToString("00") Then
                     idx = List1.Items.Count - 1
                 End If
                 rs.MoveNext()

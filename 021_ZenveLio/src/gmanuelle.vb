@@ -533,15 +533,15 @@ erreur_rez:
                                 basereembtotal = Interface_entree_librairie.getBaseRembTotale()
                                 Select Case J
                                     Case "NOMPS"
-                                        J = structures_publiques_cps.bloc1cps.Fields(5)
+                                        J = structures_publiques_cps.bloc1cps.Fields(CPS_NOM)
 
                                     Case "PRENOMPS"
-                                        J = structures_publiques_cps.bloc1cps.Fields(6)
+                                        J = structures_publiques_cps.bloc1cps.Fields(CPS_PRENOM)
                                     Case "ADRESSEPS"
                                         J = ""
                                     Case "IDPS"
                                         'identif
-                                        J = Mid(situcps(situec).Fields(8), 1, 2) & " " & Mid(situcps(situec).Fields(8), 3, 1) & " " & Mid(situcps(situec).Fields(8), 4, 5) & Mid(situcps(situec).Fields(8), 9, 1) & " " & situcps(situec).Fields(1) & " " & situcps(situec).Fields(12) & " " & Convert.ToInt32(situcps(situec).Fields(14)).ToString("00") & "  " & Convert.ToInt32(situcps(situec).Fields(15)).ToString("00")
+                                        J = Mid(situcps(situec).Fields(CPS_IDENT_FACTURATION), 1, 2) & " " & Mid(situcps(situec).Fields(CPS_IDENT_FACTURATION), 3, 1) & " " & Mid(situcps(situec).Fields(CPS_IDENT_FACTURATION), 4, 5) & Mid(situcps(situec).Fields(CPS_IDENT_FACTURATION), 9, 1) & " " & situcps(situec).Fields(CPS_MODE_EXERCICE) & " " & situcps(situec).Fields(CPS_CODE_CONVENTION) & " " & Convert.ToInt32(situcps(situec).Fields(CPS_ZONE_TARIFAIRE)).ToString("00") & "  " & Convert.ToInt32(situcps(situec).Fields(CPS_ZONE_IK)).ToString("00")
 
                                     Case "PRESCRIPTEUR"
                                         J = facfse.ident.nomprescrip
@@ -848,40 +848,40 @@ erreur_replace:
         ReDim structures_publiques_cps.situcps(indfsem).Fields(20)
 
         identtableprat = snappass.Fields("IdPS").Value
-        bloc1cps.Fields(5) = fonctionsCommunes.videsinull(snappass.Fields("nomps"))
-        bloc1cps.Fields(4) = fonctionsCommunes.videsinull(snappass.Fields("codecivilite"))
-        bloc1cps.Fields(2) = fonctionsCommunes.videsinull(snappass.Fields("noidentnat"))
-        bloc1cps.Fields(1) = fonctionsCommunes.videsinull(snappass.Fields("typidentnat"))
-        bloc1cps.Fields(6) = fonctionsCommunes.videsinull(snappass.Fields("prenomps"))
-        bloc1cps.Fields(0) = fonctionsCommunes.videsinull(snappass.Fields("typcarteps"))
-        bloc1cps.Fields(3) = fonctionsCommunes.videsinull(snappass.Fields("cleidentnat"))
-        situcps(indfsem).Fields(1) = fonctionsCommunes.videsinull(snappass.Fields("modeexercice"))
-        situcps(indfsem).Fields(3) = fonctionsCommunes.videsinull(snappass.Fields("secteuractivite"))
+        bloc1cps.Fields(CPS_NOM) = fonctionsCommunes.videsinull(snappass.Fields("nomps"))
+        bloc1cps.Fields(CPS_CIVILITE) = fonctionsCommunes.videsinull(snappass.Fields("codecivilite"))
+        bloc1cps.Fields(CPS_NUMERO_IDENT) = fonctionsCommunes.videsinull(snappass.Fields("noidentnat"))
+        bloc1cps.Fields(CPS_TYPE_IDENT) = fonctionsCommunes.videsinull(snappass.Fields("typidentnat"))
+        bloc1cps.Fields(CPS_PRENOM) = fonctionsCommunes.videsinull(snappass.Fields("prenomps"))
+        bloc1cps.Fields(CPS_TYPE_CARTE) = fonctionsCommunes.videsinull(snappass.Fields("typcarteps"))
+        bloc1cps.Fields(CPS_CLE_IDENT) = fonctionsCommunes.videsinull(snappass.Fields("cleidentnat"))
+        situcps(indfsem).Fields(CPS_MODE_EXERCICE) = fonctionsCommunes.videsinull(snappass.Fields("modeexercice"))
+        situcps(indfsem).Fields(CPS_SECTEUR_ACTIVITE) = fonctionsCommunes.videsinull(snappass.Fields("secteuractivite"))
 
         If interface_entree_generale_librairie.NullDonneZero(snappass.Fields("numerosituation")) <> 0 Then
             ' The situation number is stored as a character code. Zero or null becomes Chr(1).
-            situcps(indfsem).Fields(0) = Chr(snappass.Fields("numerosituation").Value)
+            situcps(indfsem).Fields(CPS_NUMERO_SITUATION) = Chr(snappass.Fields("numerosituation").Value)
         Else
-            situcps(indfsem).Fields(0) = Chr(1)
+            situcps(indfsem).Fields(CPS_NUMERO_SITUATION) = Chr(1)
         End If
-        situcps(indfsem).Fields(2) = fonctionsCommunes.videsinull(snappass.Fields("statutexercice"))
-        situcps(indfsem).Fields(4) = fonctionsCommunes.videsinull(snappass.Fields("typidentstruc"))
-        situcps(indfsem).Fields(5) = fonctionsCommunes.videsinull(snappass.Fields("noidentstruc"))
-        situcps(indfsem).Fields(6) = fonctionsCommunes.videsinull(snappass.Fields("cleidentstruc"))
-        situcps(indfsem).Fields(7) = fonctionsCommunes.videsinull(snappass.Fields("raisonsocstruc"))
-        situcps(indfsem).Fields(8) = fonctionsCommunes.videsinull(snappass.Fields("noidentfac"))
-        situcps(indfsem).Fields(9) = fonctionsCommunes.videsinull(snappass.Fields("cleidentfac"))
-        situcps(indfsem).Fields(10) = fonctionsCommunes.videsinull(snappass.Fields("noidentremplace"))
-        situcps(indfsem).Fields(11) = fonctionsCommunes.videsinull(snappass.Fields("cleidentremplace"))
-        situcps(indfsem).Fields(12) = fonctionsCommunes.videsinull(snappass.Fields("codconventionnel"))
-        situcps(indfsem).Fields(13) = fonctionsCommunes.videsinull(snappass.Fields("specialite"))
-        situcps(indfsem).Fields(14) = fonctionsCommunes.videsinull(snappass.Fields("zonetarifaire"))
-        situcps(indfsem).Fields(15) = fonctionsCommunes.videsinull(snappass.Fields("zoneik"))
-        situcps(indfsem).Fields(16) = fonctionsCommunes.videsinull(snappass.Fields("agrement1"))
-        situcps(indfsem).Fields(17) = fonctionsCommunes.videsinull(snappass.Fields("agrement2"))
-        situcps(indfsem).Fields(18) = fonctionsCommunes.videsinull(snappass.Fields("agrement3"))
-        situcps(indfsem).Fields(19) = fonctionsCommunes.videsinull(snappass.Fields("habfse"))
-        situcps(indfsem).Fields(20) = fonctionsCommunes.videsinull(snappass.Fields("hablot"))
+        situcps(indfsem).Fields(CPS_STATUT_EXERCICE) = fonctionsCommunes.videsinull(snappass.Fields("statutexercice"))
+        situcps(indfsem).Fields(CPS_TYPE_IDENT_STRUCTURE) = fonctionsCommunes.videsinull(snappass.Fields("typidentstruc"))
+        situcps(indfsem).Fields(CPS_IDENT_STRUCTURE) = fonctionsCommunes.videsinull(snappass.Fields("noidentstruc"))
+        situcps(indfsem).Fields(CPS_CLE_IDENT_STRUCTURE) = fonctionsCommunes.videsinull(snappass.Fields("cleidentstruc"))
+        situcps(indfsem).Fields(CPS_RAISON_SOCIALE_STRUCTURE) = fonctionsCommunes.videsinull(snappass.Fields("raisonsocstruc"))
+        situcps(indfsem).Fields(CPS_IDENT_FACTURATION) = fonctionsCommunes.videsinull(snappass.Fields("noidentfac"))
+        situcps(indfsem).Fields(CPS_CLE_IDENT_FACTURATION) = fonctionsCommunes.videsinull(snappass.Fields("cleidentfac"))
+        situcps(indfsem).Fields(CPS_IDENT_REMPLACE) = fonctionsCommunes.videsinull(snappass.Fields("noidentremplace"))
+        situcps(indfsem).Fields(CPS_CLE_IDENT_REMPLACE) = fonctionsCommunes.videsinull(snappass.Fields("cleidentremplace"))
+        situcps(indfsem).Fields(CPS_CODE_CONVENTION) = fonctionsCommunes.videsinull(snappass.Fields("codconventionnel"))
+        situcps(indfsem).Fields(CPS_CODE_SPECIALITE) = fonctionsCommunes.videsinull(snappass.Fields("specialite"))
+        situcps(indfsem).Fields(CPS_ZONE_TARIFAIRE) = fonctionsCommunes.videsinull(snappass.Fields("zonetarifaire"))
+        situcps(indfsem).Fields(CPS_ZONE_IK) = fonctionsCommunes.videsinull(snappass.Fields("zoneik"))
+        situcps(indfsem).Fields(CPS_AGREMENT1) = fonctionsCommunes.videsinull(snappass.Fields("agrement1"))
+        situcps(indfsem).Fields(CPS_AGREMENT2) = fonctionsCommunes.videsinull(snappass.Fields("agrement2"))
+        situcps(indfsem).Fields(CPS_AGREMENT3) = fonctionsCommunes.videsinull(snappass.Fields("agrement3"))
+        situcps(indfsem).Fields(CPS_HABILITATION_FSE) = fonctionsCommunes.videsinull(snappass.Fields("habfse"))
+        situcps(indfsem).Fields(CPS_HABILITATION_LOT) = fonctionsCommunes.videsinull(snappass.Fields("hablot"))
 
         ' Must run before snappass is closed below, since it reads from the same record.
         chargerOptionsAg2035()
@@ -899,7 +899,7 @@ erreur_replace:
         snappass.Close()
         snappass = Nothing
         ' Uses the specialty just loaded into Fields(13).
-        voirbaseselonspecialite(situcps(indfsem).Fields(13))
+        voirbaseselonspecialite(situcps(indfsem).Fields(CPS_CODE_SPECIALITE))
     End Sub
     Public Sub razdonnesspatient()
 

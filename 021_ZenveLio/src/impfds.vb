@@ -429,15 +429,15 @@ fin:
         ' defined order.
         If triencours2comp = "" Then
             If triencourscomp = "" And descencourscomp = "" Then
-                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(13) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*')"
+                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(CPS_CODE_SPECIALITE) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*')"
             Else
-                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(13) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*') order by " & triencourscomp & descencourscomp
+                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(CPS_CODE_SPECIALITE) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*') order by " & triencourscomp & descencourscomp
             End If
         Else
             If triencourscomp = "" And descencourscomp = "" Then
-                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(13) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*') order by " & triencours2comp
+                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(CPS_CODE_SPECIALITE) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*') order by " & triencours2comp
             Else
-                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(13) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*') order by " & triencourscomp & descencourscomp _
+                sql = "select * from mutuelles4 where (specialite=" & situcps(situec).Fields(CPS_CODE_SPECIALITE) & ") and (numcontrat like '" & critere & "*' or criteresecondaire like '" & critere & "*' or identsignataire like '" & critere & "*' or libellesignataire like '" & critere & "*' or libelleorganisme like '" & critere & "*') order by " & triencourscomp & descencourscomp _
                 & ", " & triencours2comp
             End If
         End If

@@ -958,7 +958,7 @@ Public Module interface_entree_CCAM
 
         Dim i As Integer
         For i = debut_recalcul To fin_recalcul
-            CalculMontantPrestation(situcps(situec).Fields(12), i, dateRecalcul) 'le field 12 du cps ce trouve le prix unitaire
+            CalculMontantPrestation(situcps(situec).Fields(CPS_CODE_CONVENTION), i, dateRecalcul) 'le field 12 du cps ce trouve le prix unitaire
             ssvfse.CalculBaseTauxRembW_140_CCAM(i, dateRecalcul)
         Next
 
@@ -1654,7 +1654,7 @@ Public Module interface_entree_CCAM
                 facfse.wprestCCAM(i).wprixunitaire = montant
             End If
 
-            mControlesCCAM.BC1_LigneWork(situcps(situec).Fields(12), i, CDate(DateReference))
+            mControlesCCAM.BC1_LigneWork(situcps(situec).Fields(CPS_CODE_CONVENTION), i, CDate(DateReference))
             ssvfse.CalculBaseTauxRembW_140_CCAM(i, CDate(DateReference))
 
 

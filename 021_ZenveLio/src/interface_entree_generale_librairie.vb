@@ -462,7 +462,7 @@ L0:
         If situec > 0 Then
             Dim teleserviceEct As String = ""
             Dim fichier_ini As String = ""
-            retrieveConnectionIniInfos(teleserviceEct, fichier_ini, situcps(situec).Fields(8), situcps(situec).Fields(9))
+            retrieveConnectionIniInfos(teleserviceEct, fichier_ini, situcps(situec).Fields(CPS_IDENT_FACTURATION), situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
 
             Dim res As Integer = 0
             res = GetPrivateProfileint(teleserviceEct, "useOct", 0, fichier_ini)
@@ -514,17 +514,17 @@ L0:
             ' --- Chargement LPP ou plafond LPP (si point TARMED autorise)
             Try
                 ' types de prestations concernees
-                If situcps(situec).Fields(13) = "27" Then
+                If situcps(situec).Fields(CPS_CODE_SPECIALITE) = "27" Then
                     mResources.chargerListeLpp()
                 End If
 
-                If situcps(situec).Fields(13) = "18" Or
-                    situcps(situec).Fields(13) = "19" Or
-                    situcps(situec).Fields(13) = "44" Or
-                    situcps(situec).Fields(13) = "45" Or
-                    situcps(situec).Fields(13) = "53" Or
-                    situcps(situec).Fields(13) = "54" Or
-                    situcps(situec).Fields(13) = "69" Then
+                If situcps(situec).Fields(CPS_CODE_SPECIALITE) = "18" Or
+                    situcps(situec).Fields(CPS_CODE_SPECIALITE) = "19" Or
+                    situcps(situec).Fields(CPS_CODE_SPECIALITE) = "44" Or
+                    situcps(situec).Fields(CPS_CODE_SPECIALITE) = "45" Or
+                    situcps(situec).Fields(CPS_CODE_SPECIALITE) = "53" Or
+                    situcps(situec).Fields(CPS_CODE_SPECIALITE) = "54" Or
+                    situcps(situec).Fields(CPS_CODE_SPECIALITE) = "69" Then
                     mResources.chargerTableDesPlafonds()
                 End If
 

@@ -110,7 +110,7 @@ Public Module interface_entree_tarifs
         If IsNothing(situcps(situec).Fields) Then
             Return "20"
         End If
-        getZoneTarifaire = situcps(situec).Fields(14)
+        getZoneTarifaire = situcps(situec).Fields(CPS_ZONE_TARIFAIRE)
         ' The overseas flags count only when tarifOM is 1. When several are set, the last one
         ' wins: mayotte gives 96, then guyanereunion 97, then antilles 98.
         If GetPrivateProfileint("general", "tarifOM", 0, tcecini) = 1 Then
@@ -137,7 +137,7 @@ Public Module interface_entree_tarifs
         ' the match, so the first non-empty step decides the tariff. The # literals take
         ' month/day/year whatever the Windows locale, and "order by debutvalid desc" puts the most
         ' recent validity period on the current row.
-        sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and zonetarif=" & zonetarifaire & " and convention=" & situcps(situec).Fields(12) & " and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
+        sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and zonetarif=" & zonetarifaire & " and convention=" & situcps(situec).Fields(CPS_CODE_CONVENTION) & " and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
         rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
         ' Zones 96 to 98 are the overseas codes set by getZoneTarifaire, and only they get these
@@ -149,14 +149,14 @@ Public Module interface_entree_tarifs
                 'recherche soins dentaires CMU/non CMU
                 rs_select.Close()
                 rs_select = Nothing
-                sqlstr = "select * from prixprest" & posteuro & " where specia=0 and (zonetarif=" & zonetarifaire & ") and convention=" & situcps(situec).Fields(12) & " and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
+                sqlstr = "select * from prixprest" & posteuro & " where specia=0 and (zonetarif=" & zonetarifaire & ") and convention=" & situcps(situec).Fields(CPS_CODE_CONVENTION) & " and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
                 rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             End If
             If rs_select.EOF = True And rs_select.BOF = True Then
                 'recherche soins dentaires CMU/non CMU
                 rs_select.Close()
                 rs_select = Nothing
-                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and (zonetarif = " & zonetarifaire & ") And prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
+                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and (zonetarif = " & zonetarifaire & ") And prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
                 rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             End If
             If rs_select.EOF = True And rs_select.BOF = True Then
@@ -173,7 +173,7 @@ Public Module interface_entree_tarifs
             'recherche soins dentaires CMU/non CMU
             rs_select.Close()
             rs_select = Nothing
-            sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and (zonetarif=" & zonetarifaire & ") and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
+            sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and (zonetarif=" & zonetarifaire & ") and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
             rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         End If
 
@@ -181,7 +181,7 @@ Public Module interface_entree_tarifs
             rs_select.Close()
             rs_select = Nothing
 
-            sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and (zonetarif=" & zonetarifaire & " Or zonetarif=0) and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
+            sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and (zonetarif=" & zonetarifaire & " Or zonetarif=0) and prestation='" & texteSql(Trim(codePrestation)) & "' AND debutvalid <= #" & Format(datebase, "MM/dd/yyyy") & "# and finvalid >= #" & Format(datebase, "MM/dd/yyyy") & "#order by debutvalid desc"
             rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         End If
 
@@ -202,19 +202,19 @@ Public Module interface_entree_tarifs
                 rs_select.Close()
                 rs_select = Nothing
 
-                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and zonetarif=" & zonetarifaire & " and convention=" & situcps(situec).Fields(12) & " and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
+                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and zonetarif=" & zonetarifaire & " and convention=" & situcps(situec).Fields(CPS_CODE_CONVENTION) & " and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
                 rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             End If
             If rs_select.EOF = True And rs_select.BOF = True Then
                 rs_select.Close()
                 rs_select = Nothing
-                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and zonetarif=" & zonetarifaire & " and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
+                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and zonetarif=" & zonetarifaire & " and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
                 rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             End If
             If rs_select.EOF = True And rs_select.BOF = True Then
                 rs_select.Close()
                 rs_select = Nothing
-                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(13)) & " and zonetarif= 0  and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
+                sqlstr = "select * from prixprest" & posteuro & " where specia=" & Val(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and zonetarif= 0  and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
                 rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             End If
             If rs_select.EOF = True And rs_select.BOF = True Then
@@ -222,7 +222,7 @@ Public Module interface_entree_tarifs
                 rs_select = Nothing
                 ' CInt is used here where the other steps use Val, so a non-numeric field 13
                 ' raises instead of becoming 0.
-                sqlstr = "select * from prixprest" & posteuro & " where specia=" & CInt(situcps(situec).Fields(13)) & " and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
+                sqlstr = "select * from prixprest" & posteuro & " where specia=" & CInt(situcps(situec).Fields(CPS_CODE_SPECIALITE)) & " and prestation='" & texteSql(Trim(codePrestation)) & "' order by debutvalid desc"
                 rs_select = bdd.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             End If
             If rs_select.EOF = True And rs_select.BOF = True Then

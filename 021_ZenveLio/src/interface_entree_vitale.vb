@@ -396,7 +396,7 @@ Public Module interface_entree_vitale
     End Function
     Public Function getDateLectureVitale(ByRef libelle As String) As Date
         Dim dat As Date
-        dat = vbcartevitale.determinedatelecturevitale(typps, situcps(situec).Fields(13), date_de_reference_AMO, facfse.ident.datpres, saisiefse(0).datesaisie, libelle)
+        dat = vbcartevitale.determinedatelecturevitale(typps, situcps(situec).Fields(CPS_CODE_SPECIALITE), date_de_reference_AMO, facfse.ident.datpres, saisiefse(0).datesaisie, libelle)
         Return dat
     End Function
 
@@ -406,7 +406,7 @@ Public Module interface_entree_vitale
     Function getDateDeReferenceAMO(ByVal acteEnSerie As Boolean) As Date
         Dim t As Date
         Dim retourHop As Short
-        retourHop = rech_date_AMO(CStr(date_de_reference_AMO), facfse.ident.datpres, CStr(facfse.ident.datfse), typps, situcps(situec).Fields(13), Not acteEnSerie, CStr(date_de_reference_AMO), t, Vitale.assure.Fields(VITALE_CODE_REGIME))
+        retourHop = rech_date_AMO(CStr(date_de_reference_AMO), facfse.ident.datpres, CStr(facfse.ident.datfse), typps, situcps(situec).Fields(CPS_CODE_SPECIALITE), Not acteEnSerie, CStr(date_de_reference_AMO), t, Vitale.assure.Fields(VITALE_CODE_REGIME))
         If Not retourHop = 1 Then t = date_de_reference_AMO
         Return t
     End Function
@@ -1063,7 +1063,7 @@ Public Module interface_entree_vitale
                                         facfse.ident.datpres,
                                         CStr(facfse.ident.datfse),
                                         typps,
-                                        situcps(situec).Fields(13),
+                                        situcps(situec).Fields(CPS_CODE_SPECIALITE),
                                         False, CStr(date_de_reference_AMO), wdreferenceamc,
                                         Vitale.assure.Fields(VITALE_CODE_REGIME)) = 1
 
@@ -1167,7 +1167,7 @@ Public Module interface_entree_vitale
 
         Dim local As Date
         Dim resu As Short
-        resu = rech_date_AMO(CStr(date_de_reference_AMO), facfse.ident.datpres, CStr(facfse.ident.datfse), typps, situcps(situec).Fields(13), Not acteEnSerie, CStr(date_de_reference_AMO), local, Vitale.assure.Fields(VITALE_CODE_REGIME))
+        resu = rech_date_AMO(CStr(date_de_reference_AMO), facfse.ident.datpres, CStr(facfse.ident.datfse), typps, situcps(situec).Fields(CPS_CODE_SPECIALITE), Not acteEnSerie, CStr(date_de_reference_AMO), local, Vitale.assure.Fields(VITALE_CODE_REGIME))
         If resu <> 1 Then local = date_de_reference_AMO
 
         ' With conserversaisie, no lookup is made and the entered fields stay as they are.

@@ -103,8 +103,8 @@ Partial Module mControlesCCAM
                             ' When the line has no executant of its own, fields 8 and 9 of the
                             ' current CPS situation are sent instead.
                             If Trim(saisiefse(i1).executantligne.numident) = "" Then
-                                gsvmotcle.AjouterChamp(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(8))
-                                gsvmotcle.AjouterChamp(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(9))
+                                gsvmotcle.AjouterChamp(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(CPS_IDENT_FACTURATION))
+                                gsvmotcle.AjouterChamp(structures_publiques_cps.situcps(structures_publiques_cps.situec).Fields(CPS_CLE_IDENT_FACTURATION))
                             Else
                                 gsvmotcle.AjouterChamp(Trim(saisiefse(i1).executantligne.numident))
                                 gsvmotcle.AjouterChamp(Trim(saisiefse(i1).executantligne.cleident))

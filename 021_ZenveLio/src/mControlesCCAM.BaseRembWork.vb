@@ -53,8 +53,8 @@ Partial Module mControlesCCAM
                 ' With no executant on the line, the identifiers come from fields 8 and 9 of the
                 ' current situation.
                 If Trim(saisiefse(indc).executantligne.numident) = "" Then
-                    gsvmotcle.AjouterChamp(situcps(situec).Fields(8))
-                    gsvmotcle.AjouterChamp(situcps(situec).Fields(9))
+                    gsvmotcle.AjouterChamp(situcps(situec).Fields(CPS_IDENT_FACTURATION))
+                    gsvmotcle.AjouterChamp(situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
                 Else
                     gsvmotcle.AjouterChamp(Trim(saisiefse(indc).executantligne.numident))
                     gsvmotcle.AjouterChamp(Trim(saisiefse(indc).executantligne.cleident))

@@ -176,7 +176,7 @@ Partial Module mControlesCCAM
                     ' Option Compare Text makes this comparison case-insensitive, so "f" also
                     ' triggers the holiday check.
                     If t_phases(y).code = "F" Then
-                        If Not controleokferie("", datePrestation, Val(situcps(situec).Fields(13))) Then detailcodecho = False
+                        If Not controleokferie("", datePrestation, Val(situcps(situec).Fields(CPS_CODE_SPECIALITE))) Then detailcodecho = False
                     End If
                     ' This first pass adds only the valid modifiers, enabled. The second pass adds
                     ' the rejected ones, disabled, so the valid choices come first.
@@ -210,7 +210,7 @@ Partial Module mControlesCCAM
                     End If
                     If detailcodecho Then detailcodecho = RC3(listemodificateurs, t_phases(y).code, libelleretour)
                     If t_phases(y).code = "F" Then
-                        If Not controleokferie("", datePrestation, Val(situcps(situec).Fields(13))) Then detailcodecho = False
+                        If Not controleokferie("", datePrestation, Val(situcps(situec).Fields(CPS_CODE_SPECIALITE))) Then detailcodecho = False
                     End If
                     If Not detailcodecho Then
                         listeChoix.Add(New structures_publiques_fse.choixDetail(t_phases(y).code & " - " & t_phases(y).libelle, t_phases(y).code, detailcodecho))

@@ -48,8 +48,8 @@ Partial Module mControlesCCAM
             ' When the executant on the current entry (indc) has a non-blank ident, its ident and
             ' key replace card fields 8 and 9. The same executant is sent for every line.
             If Trim(saisiefse(indc).executantligne.numident) = "" Then
-                gsv.AjouterChamp(situcps(situec).Fields(8))
-                gsv.AjouterChamp(situcps(situec).Fields(9))
+                gsv.AjouterChamp(situcps(situec).Fields(CPS_IDENT_FACTURATION))
+                gsv.AjouterChamp(situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
             Else
                 gsv.AjouterChamp(Trim(saisiefse(indc).executantligne.numident))
                 gsv.AjouterChamp(Trim(saisiefse(indc).executantligne.cleident))
@@ -226,18 +226,18 @@ Partial Module mControlesCCAM
         If dateReference.Year < 2017 Then
             Retour = "1"
             'On cherche le code specialité
-            Select Case Format(situcps(situec).Fields(13), "00")
+            Select Case Format(situcps(situec).Fields(CPS_CODE_SPECIALITE), "00")
                 ' Before 2017, "21" shares codes 10 and 11 with these specialties. From 2017 it
                 ' has its own half-rate codes 12 and 13.
                 Case "19", "36", "53", "54", "21"
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             Retour = "11"
                         Case Else
                             Retour = "10"
                     End Select
                 Case Else
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "1"
                             ' Before 2017 only "O" counts as coordination, and "C" takes the code
                             ' without coordination. From 2017 "C" counts as well. Option Compare
@@ -276,10 +276,10 @@ Partial Module mControlesCCAM
             ' before 2017. A one-digit value such as "2" does not match "02" and falls into Case
             ' Else. Except for the 19/36/53/54 and 21 groups, a fee sector outside "0" to "3"
             ' matches no case, and the function returns an empty string.
-            Select Case situcps(situec).Fields(13)
+            Select Case situcps(situec).Fields(CPS_CODE_SPECIALITE)
                 Case "02", "20"
                     'Associe et Radiologique associé
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             'Tarif secu
                             Retour = "48"
@@ -314,7 +314,7 @@ Partial Module mControlesCCAM
                     End Select
                 Case "19", "36", "53", "54"
                     'Cherche AE
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             Retour = "11"
                         Case Else
@@ -324,7 +324,7 @@ Partial Module mControlesCCAM
                     'convention ou non assimilés ou differents de tarif secu
                     'specialiste
                     'ces professionnels peuvent facturer hors secteur latarif secu ou le dépassement
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             'Tarif secu
                             Retour = "47"
@@ -366,7 +366,7 @@ Partial Module mControlesCCAM
                     End Select
                 Case "01", "22", "23"
                     'acu ou convention ou nn assimilé
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             'Tarif acu ou non assimilé
                             Retour = "50"
@@ -400,7 +400,7 @@ Partial Module mControlesCCAM
                     End Select
                 Case "12"
                     'acu ou conventione ou nn assimile
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             'Tarif acu ou non assimilé
                             Retour = "49"
@@ -434,7 +434,7 @@ Partial Module mControlesCCAM
                     End Select
                 Case "21"
                     'acu ou conventionnel ou demitarif
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             'Tarif acu ou non assimilé
                             Retour = "13"
@@ -444,7 +444,7 @@ Partial Module mControlesCCAM
                 Case Else
                     'convention ou non assimile ou opposable
                     'acu ou convention ou nn assimile
-                    Select Case situcps(situec).Fields(12)
+                    Select Case situcps(situec).Fields(CPS_CODE_CONVENTION)
                         Case "0"
                             'Tarif acu ou non assimilé
                             Retour = "51"

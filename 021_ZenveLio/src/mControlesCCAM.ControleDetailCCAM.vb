@@ -212,7 +212,7 @@ suivant_mod_AMO_1:
                                 ' its reference key in idtaux, both by reference. idtaux stays ""
                                 ' when no key comes back, and then nothing is compared.
                                 facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = _
-                                TC2TC3_LigneWork(situcps(situec).Fields(12), wprestligne, date_prestation, wcodjustiftaux, idtaux)
+                                TC2TC3_LigneWork(situcps(situec).Fields(CPS_CODE_CONVENTION), wprestligne, date_prestation, wcodjustiftaux, idtaux)
 
                                 If idtaux <> "" Then 'Taux de remboursement calculé = clé dans la  BDD (ex M = 13)
 
@@ -252,7 +252,7 @@ suivant_mod_AMO_1:
                                 Or facfse.wprestCCAM(wprestligne).wdonneeforcee(0)) Then
 
                                 facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = _
-                                     TC2TC3_LigneWork(situcps(situec).Fields(12), wprestligne, date_prestation, wcodjustiftaux, idtaux)
+                                     TC2TC3_LigneWork(situcps(situec).Fields(CPS_CODE_CONVENTION), wprestligne, date_prestation, wcodjustiftaux, idtaux)
 
                                 ' Mismatches found by this check are filed under check 7, the same
                                 ' as the rate check above, not under 8.
@@ -346,7 +346,7 @@ suivant_mod_AMO_1:
 
                         Case 14
                             'vérification du type de prestation / jour de validité
-                            facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = RC5(date_prestation, Convert.ToInt32(situcps(situec).Fields(13)).ToString("00"), facfse.wprestCCAM(wprestligne).wacteCCAM, facfse.wprestCCAM(wprestligne).wactiviteCCAM)
+                            facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = RC5(date_prestation, Convert.ToInt32(situcps(situec).Fields(CPS_CODE_SPECIALITE)).ToString("00"), facfse.wprestCCAM(wprestligne).wacteCCAM, facfse.wprestCCAM(wprestligne).wactiviteCCAM)
 
                             If Not facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok Then
                                 Call AjouterForcage(facfse.wprestCCAM(wprestligne).wacteCCAM, wprestligne, wcontrole)
@@ -407,7 +407,7 @@ suivant_mod_AMO_1:
                             ' A nonzero FORCAGE_DEBUG/agrementradio entry in the ini file turns
                             ' this check off. The default of 0 keeps it on.
                             If GetPrivateProfileint("FORCAGE_DEBUG", "agrementradio", 0, tcecini) = 0 Then
-                                If Not RC9(date_prestation, facfse.wprestCCAM(wprestligne).wacteCCAM, facfse.wprestCCAM(wprestligne).wactiviteCCAM, situcps(situec).Fields(16)) Then 'l'Acte ne peut être accompagné d'un code d'agrément ou code radio
+                                If Not RC9(date_prestation, facfse.wprestCCAM(wprestligne).wacteCCAM, facfse.wprestCCAM(wprestligne).wactiviteCCAM, situcps(situec).Fields(CPS_AGREMENT1)) Then 'l'Acte ne peut être accompagné d'un code d'agrément ou code radio
                                     facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False
                                     Call AjouterForcage(facfse.wprestCCAM(wprestligne).wacteCCAM, wprestligne, wcontrole)
                                 End If
@@ -422,7 +422,7 @@ suivant_mod_AMO_1:
                                 If facfse.wprestCCAM(wprestligne).wmodCCAM.modAMO(w) = "F" Then
 
                                     'si date férié, controle impliqué
-                                    If Not controleokferie("", date_prestation, Val(situcps(situec).Fields(13))) Then
+                                    If Not controleokferie("", date_prestation, Val(situcps(situec).Fields(CPS_CODE_SPECIALITE))) Then
 
                                         facfse.wprestCCAM(wprestligne).tControles_Renamed(wcontrole).ok = False
                                         Call AjouterForcage(date_prestation, wprestligne, wcontrole)

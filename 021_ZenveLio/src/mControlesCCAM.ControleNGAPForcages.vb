@@ -54,7 +54,7 @@ Module mControlesCCAM
             ' For these specialty codes, a non-blank tooth number must be numeric and either 0 or
             ' between 11 and 88. For example, "48" passes and "10" fails. The code is compared as
             ' text, so "1" does not match "01".
-            If situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "19" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "36" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "18" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "01" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "45" Then
+            If situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "19" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "36" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "18" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "01" Or situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "45" Then
                 lR = Trim(facfse.wprest(j).wdetaildent)
 
                 If lR <> "" Then
@@ -73,7 +73,7 @@ Module mControlesCCAM
                 End If
             End If
 
-            If situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "37" Then
+            If situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "37" Then
                 lR = Trim(facfse.wprest(j).wdetaildent)
                 If lR <> "" Then
                     If controleprestadetCCAM(lR) = False Then
@@ -85,7 +85,7 @@ Module mControlesCCAM
 
             ' For LPP items other than "PA", the detail field must hold exactly 7 characters after
             ' trimming and must be numeric.
-            If situcps(Teleservices.structures_publiques_cps.situec).Fields(13) = "27" Then
+            If situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE) = "27" Then
                 If typenomenclature(facfse.prest(facfse.wprest(j).wnoprestfac).presta) = "LPP" And facfse.prest(facfse.wprest(j).wnoprestfac).presta <> "PA" Then
                     lR = Trim(facfse.wprest(j).wdetaildent)
                     If Len(lR) <> 7 Or Not IsNumeric(lR) Then
@@ -145,7 +145,7 @@ Module mControlesCCAM
             If facfse.prest(facfse.wprest(j).wnoprestfac).presta <> "" Then
                 ' The specialty code is converted to an integer and padded to two digits, so "7"
                 ' becomes "07". CInt raises an error if the field is not numeric.
-                msgerr = CInt(situcps(Teleservices.structures_publiques_cps.situec).Fields(13)).ToString("00")
+                msgerr = CInt(situcps(Teleservices.structures_publiques_cps.situec).Fields(CPS_CODE_SPECIALITE)).ToString("00")
                 ' This runs only when the line has a prestation code.
                 If Not CC6(date_prestation, msgerr, facfse.prest(facfse.wprest(j).wnoprestfac).presta) Then
                     MsgBox("Le code prestation '" & facfse.prest(facfse.wprest(j).wnoprestfac).presta & "' doit obligatoirement être codé en CCAM", MsgBoxStyle.Information)

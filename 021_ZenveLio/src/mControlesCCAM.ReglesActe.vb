@@ -335,8 +335,8 @@ Partial Module mControlesCCAM
             ' When the line has no executant of its own, identifier and key come from fields 8 and
             ' 9 of the current card situation.
             If Trim(saisiefse(indc).executantligne.numident) = "" Then
-                gsv.AjouterChamp(situcps(situec).Fields(8))
-                gsv.AjouterChamp(situcps(situec).Fields(9))
+                gsv.AjouterChamp(situcps(situec).Fields(CPS_IDENT_FACTURATION))
+                gsv.AjouterChamp(situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
             Else
                 gsv.AjouterChamp(Trim(saisiefse(indc).executantligne.numident))
                 gsv.AjouterChamp(Trim(saisiefse(indc).executantligne.cleident))

@@ -51,14 +51,14 @@ Module mbiolog
 
         While (Not r.EOF)
             '' est ce que le code existe dans la saisie_actes ?
-            requete = "select * from saisie_actes" + posteuro + " where specialite='" + zerosivide(situcps(situec).Fields(13)) + "' and acte_saisi='B" + zerosinull(r.Fields("code")).ToString("0000") + "'"
+            requete = "select * from saisie_actes" + posteuro + " where specialite='" + zerosivide(situcps(situec).Fields(CPS_CODE_SPECIALITE)) + "' and acte_saisi='B" + zerosinull(r.Fields("code")).ToString("0000") + "'"
             Dim rbio As DAO.Recordset
             ' A dynaset is needed here so the act can be added or edited in place.
             rbio = bdd.OpenRecordset(requete, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             '' si EOF alors on doit l'ajouter
             If rbio.EOF And rbio.EOF Then
                 rbio.AddNew()
-                rbio.Fields("specialite").Value = zerosivide(situcps(situec).Fields(13))
+                rbio.Fields("specialite").Value = zerosivide(situcps(situec).Fields(CPS_CODE_SPECIALITE))
                 ' The code is padded to four digits, so code 35 gives act B0035.
                 rbio.Fields("acte_saisi").Value = "B" + zerosinull(r.Fields("code")).ToString("0000")
                 ' For example, a base price of 0.27 with coefficient 20 gives 5.4.
