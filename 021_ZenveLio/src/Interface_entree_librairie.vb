@@ -1268,14 +1268,14 @@ sortieok:
 
         ' Balayage de la facture pour identifier les actes de Télémédecine
         j = 0
-        While j <= 201
+        While j <= MAX_LIGNES
 
             If (saisiefse(j).prestasaisie = "") Then
                 Exit While
             End If
 
             i = 0
-            While i <= 201
+            While i <= MAX_LIGNES
                 If (facfse.prest(saisiefse(j).prestfac(i)).presta_Renamed = "") Then
                     Exit While
                 End If
@@ -1302,14 +1302,14 @@ sortieok:
 
         ' Balayage de la facture pour identifier les actes d'IVG
         j = 0
-        While j <= 201
+        While j <= MAX_LIGNES
 
             If (saisiefse(j).prestasaisie = "") Then
                 Exit While
             End If
 
             i = 0
-            While i <= 201
+            While i <= MAX_LIGNES
                 If (facfse.prest(saisiefse(j).prestfac(i)).presta_Renamed = "") Then
                     Exit While
                 End If
@@ -1441,10 +1441,10 @@ sortieok:
         ' indsto1 and indsto2 are shared module variables. This scan leaves them past the last
         ' line read.
         indsto1 = 0
-        While indsto1 <= 201
+        While indsto1 <= MAX_LIGNES
             If saisiefse(indsto1).prestasaisie = "" Then Exit While
             indsto2 = 0
-            While indsto2 <= 201
+            While indsto2 <= MAX_LIGNES
                 If facfse.prest(saisiefse(indsto1).prestfac(indsto2)).presta_Renamed = "" Then Exit While
                 pres = Nothing
                 pres.codePresta = facfse.prest(saisiefse(indsto1).prestfac(indsto2)).presta_Renamed
@@ -1487,10 +1487,10 @@ sortieok:
         'detecter une prestation auto multiple
         'ajouter les baseremb
         indsto1 = 0
-        While indsto1 <= 201
+        While indsto1 <= MAX_LIGNES
             If saisiefse(indsto1).prestasaisie = "" Then Exit While
             indsto2 = 0
-            While indsto2 <= 201
+            While indsto2 <= MAX_LIGNES
                 If facfse.prest(saisiefse(indsto1).prestfac(indsto2)).presta_Renamed = "" Then Exit While
                 ' The main base is rounded with arrondi1, but auto-prestation bases are added
                 ' unrounded.
@@ -1720,7 +1720,7 @@ sortieok:
         ligneModifiee = -1
 
         Dim ligneLibre As Integer = 0
-        While ligneLibre <= 201
+        While ligneLibre <= MAX_LIGNES
             If saisiefse(ligneLibre).prestasaisie = "" Then
                 If ligneLibre <> 0 Then
                     saisiefse(ligneLibre).prestasaisie = saisiefse(lignePrestation).prestasaisie
@@ -1900,7 +1900,7 @@ sortieok:
             datecalc = DateAdd(DateInterval.Day, i, CDate(saisiefse(0).datesaisie))
             'recherche premiere ligne disponible
             Dim ligneLibre As Integer = 0
-            While ligneLibre <= 201
+            While ligneLibre <= MAX_LIGNES
                 If saisiefse(ligneLibre).prestasaisie = "" Then
                     If ligneLibre <> 0 Then
                         saisiefse(ligneLibre).prestasaisie = saisiefse(premiereLigne).prestasaisie
@@ -1970,7 +1970,7 @@ sortieok:
         indsto1 = 1
         ' Counts facfse.prest entries from index 1 up to the first empty code. Example: entries 1
         ' to 3 filled gives 3. The ligne argument plays no part, and indsto1 is changed.
-        While indsto1 <= 201
+        While indsto1 <= MAX_LIGNES
             If facfse.prest(indsto1).presta_Renamed = "" Then
                 Exit While
             End If

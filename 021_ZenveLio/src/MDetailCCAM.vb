@@ -903,20 +903,20 @@ Module mdetailCCAM
                     ' A free prest slot is the first one from 1 to 201 with an empty
                     ' presta_Renamed. If none is free, the Sub exits after the message. Earlier
                     ' lines stay written, and forcings and frequencies are skipped.
-                    For l = 1 To 201
+                    For l = 1 To MAX_LIGNES
                         If .prest(l).presta_Renamed = "" Then Exit For
                     Next l
-                    If l > 201 Then
+                    If l > MAX_LIGNES Then
                         MsgBox("DET_StockageTravail : Impossible de trouver une place dans le tableau des prestations pour l'acte " & .wprestCCAM(a).wacteCCAM, MsgBoxStyle.Critical, "TransCAM")
                         Exit Sub
                     End If
                     .wprestCCAM(a).wnoprestfac = l
                     ' A free saisiefse slot is the first prestfac entry equal to 0 between 0 and
                     ' 201.
-                    For posi = 0 To 201
+                    For posi = 0 To MAX_LIGNES
                         If saisiefse(indc).prestfac(posi) = 0 Then Exit For
                     Next posi
-                    If posi > 201 Then
+                    If posi > MAX_LIGNES Then
                         MsgBox("DET_StockageTravail : Impossible de trouver une place dans le tableau de saisie pour l'acte " & .wprestCCAM(a).wacteCCAM, MsgBoxStyle.Critical, "TransCAM")
                         Exit Sub
                     End If

@@ -181,7 +181,7 @@ Partial Public Module mag2035
             FileOpen(1, varag2035c, OpenMode.Append, , , -1)
             ' Entered services are read in order until the first empty one, and at most 202 are
             ' scanned.
-            For prestfse = 0 To 201
+            For prestfse = 0 To MAX_LIGNES
                 If saisiefse(prestfse).prestasaisie = "" Then Exit For
 
                 datefacture2035 = Trim(VB6.Format(saisiefse(prestfse).datesaisie, "dd/mm/yy"))
@@ -193,7 +193,7 @@ Partial Public Module mag2035
                     tauxremb = "1.0"
                     montantsaisifse = 0 : baseremb = 0
 
-                    For prestes = 0 To 201
+                    For prestes = 0 To MAX_LIGNES
                         ' Stops at the first billed act with an empty code, so only the acts
                         ' before that gap are summed.
                         If facfse.prest(saisiefse(prestfse).prestfac(prestes)).presta_Renamed = "" Then Exit For
@@ -225,7 +225,7 @@ Partial Public Module mag2035
 
                     ' Unlike the loop above, this one does not stop at an empty act: it scans all
                     ' 202 slots and writes only the non-empty ones.
-                    For prestes = 0 To 201
+                    For prestes = 0 To MAX_LIGNES
 
                         ' And does not short-circuit, so indicateurdeparcours is called for every
                         ' slot even when the option is off.

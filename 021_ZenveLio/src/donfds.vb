@@ -408,10 +408,10 @@ Public Module donfds
                         Exit Do
                     End If
                     indpfse = indpfse + 1
-                Loop While indpfse <= 201
+                Loop While indpfse <= MAX_LIGNES
             End If
             ' indpfse is 202 when no slot is free; elements already processed stay on the sheet.
-            If (indpfse > 201) Then
+            If (indpfse > MAX_LIGNES) Then
                 Structures_publiques_services.teleservices_librairie.afficherPopUp("Nombre maximum de prestations atteint pour une feuille de soins ... La saisie est ignorée", popupErreurType.ERREUR_BLOQUANTE)
                 Exit Sub
             End If
@@ -425,7 +425,7 @@ Public Module donfds
         Loop
         ' Release stops at the first slot already 0. Each released slot gets an empty presta, so
         ' later searches see it as free.
-        For indsp1 = STRUCTURES_PUBLIQUES_LIBRAIRIE.NDecSP1 To 201
+        For indsp1 = STRUCTURES_PUBLIQUES_LIBRAIRIE.NDecSP1 To MAX_LIGNES
             'on efface les prestations suivantes
             If (saisiefse(indlig).prestfac(indsp1) = 0) Then Exit Sub
             facfse.prest(saisiefse(indlig).prestfac(indsp1)).presta_Renamed = ""
@@ -445,7 +445,7 @@ Public Module donfds
         ' slots hold the same act code. Stops at the first empty slot of indice2.
         Dim i As Short
         i = 0
-        Do While (i <= 201)
+        Do While (i <= MAX_LIGNES)
             If (saisiefse(indice2).prestfac(i) = 0) Then Exit Sub
             If facfse.prest(saisiefse(indice2).prestfac(i)).presta_Renamed = facfse.prest(saisiefse(indice1).prestfac(i)).presta_Renamed Then
                 facfse.prest(saisiefse(indice1).prestfac(i)).ep = facfse.prest(saisiefse(indice2).prestfac(i)).ep
@@ -468,7 +468,7 @@ Public Module donfds
         ' codjustif otherwise.
         Dim i As Short
         i = 0
-        Do While (i <= 201)
+        Do While (i <= MAX_LIGNES)
             If (saisiefse(indice2).prestfac(i) = 0) Then Exit Sub
             If facfse.prest(saisiefse(indice2).prestfac(i)).presta_Renamed = facfse.prest(saisiefse(indice1).prestfac(i)).presta_Renamed Then
                 If facfse.prest(saisiefse(indice2).prestfac(i)).prestaCCAM Then
@@ -516,7 +516,7 @@ Public Module donfds
                 End If
             End If
             i = CShort(i + 1)
-        Loop Until i > 201
+        Loop Until i > MAX_LIGNES
 
     End Sub
 
@@ -548,7 +548,7 @@ Public Module donfds
 
         STS.b_test629_fonc_rev25 = False
         STS_DernierMotifAppel = "P"
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             facfse.prest(i).rembcomp = 0 'REMITEMCO
             facfse.prest(i).rembcompforce = False
         Next i
@@ -560,7 +560,7 @@ Public Module donfds
         facfse.ident.LibFormuleSTSfacture.Type = 0
         facfse.ident.nbChoixFormuleSTSfacture = 0
         ReDim facfse.ident.ChoixFormuleSTSfacture(0)
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             facfse.prest(i).FormuleSTSacte.Type = 0
             facfse.prest(i).DescFormuleSTSacte.Type = 0
             facfse.prest(i).LibFormuleSTSacte.Type = 0
@@ -722,7 +722,7 @@ Public Module donfds
         'PASSAGE EN PW 1998
 
 
-        For i = 0 To 201 'initialisation acte saisie
+        For i = 0 To MAX_LIGNES 'initialisation acte saisie
             saisiefse(i).Initialize()
             saisiefse(i).prestasaisie = ""
             saisiefse(i).executantligne.numident = ""
@@ -802,7 +802,7 @@ Public Module donfds
             ' Each slot referenced by line i is cleared before its reference is set to 0. Unused
             ' references point at prest(0), so prest(0) is cleared too, keeping the empty sentinel
             ' that calcultotfds relies on.
-            For j = 0 To 201
+            For j = 0 To MAX_LIGNES
                 facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed = ""
                 facfse.prest(saisiefse(i).prestfac(j)).actedetail = "" 'FA n
                 facfse.prest(saisiefse(i).prestfac(j)).prestaCCAM = False
@@ -1525,7 +1525,7 @@ Public Module donfds
 
                 indsto2 = indsto2 + 1
                 ' With all 202 slots used, this bound ends the loop.
-                If indsto2 > 201 Then Exit Do
+                If indsto2 > MAX_LIGNES Then Exit Do
             Loop
         Next indsto1
         'CG calcul du montant complementaire 

@@ -407,7 +407,7 @@ Public Module interface_entree_CCAM
             ' Because the assignment below claims the slot, the next saved line finds the
             ' following free one. A saved line with an empty acte leaves its slot to be picked
             ' again by the next line.
-            For j = 1 To 201 'The maximum range of "prestfac" is 201
+            For j = 1 To MAX_LIGNES 'The maximum range of "prestfac" is 201
                 If facfse.prest(j).presta_Renamed = "" Then
                     indexPresta = j
                     Exit For

@@ -26,10 +26,10 @@ Partial Module mControlesCCAM
         ' First pass, before anything is sent: it flags any CCAM act that is absent from the
         ' referential on its entry date. That flag later silences the engine warning. It stops at
         ' the first entry with an empty date, so entries after a gap are never checked.
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             If saisiefse(i).datesaisie = "" Then Exit For
             If saisiefse(i).prestasaisie <> "" And saisiefse(i).datesaisie <> "" Then
-                For j = 0 To 201
+                For j = 0 To MAX_LIGNES
                     ' This test does not depend on j. Without a card beneficiary and a CPS
                     ' situation, no act is counted here or in the second pass, so the rule is
                     ' never applied.
@@ -71,10 +71,10 @@ Partial Module mControlesCCAM
         '*************************************************
         i = 0
         i1 = 0
-        For i1 = 0 To 201
+        For i1 = 0 To MAX_LIGNES
             If saisiefse(i1).datesaisie = "" Then Exit For
             If saisiefse(i1).prestasaisie <> "" And saisiefse(i1).datesaisie <> "" Then
-                For j = 0 To 201
+                For j = 0 To MAX_LIGNES
                     If structures_publiques_cartevitale.benec > 0 And structures_publiques_cps.situec > 0 Then
                         If saisiefse(i1).prestfac(j) = 0 Then Exit For
                         If facfse.prest(saisiefse(i1).prestfac(j)).prestaCCAM = True Then

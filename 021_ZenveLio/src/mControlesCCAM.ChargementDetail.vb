@@ -41,7 +41,7 @@ Partial Module mControlesCCAM
         saisiefse(indc).wald = saisiefse(indc).ald
         ' At most 202 line numbers are read, and a zero ends the list, so entries after the first
         ' zero are ignored.
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             If saisiefse(indc).prestfac(i) = 0 Then Exit For
 
             ' Each line goes to exactly one of the two work arrays: CCAM acts to wprestCCAM, all

@@ -114,14 +114,14 @@ Partial Module mControlesCCAM
         t = 0
         v = 0
         i = 0
-        For j = 0 To 201
+        For j = 0 To MAX_LIGNES
             ' saisiefse ends at the first entry without a date. Entries without a procedure are
             ' skipped.
             If saisiefse(j).datesaisie = "" Then Exit For
             If saisiefse(j).prestasaisie <> "" And saisiefse(j).datesaisie <> "" Then
 
 
-                For k = 0 To 201
+                For k = 0 To MAX_LIGNES
                     If benec > 0 And situec > 0 Then
                         If saisiefse(j).prestfac(k) = 0 Then Exit For
 

@@ -222,12 +222,12 @@ Partial Module mControlesCCAM
 
         ' This pre-scan only flags CCAM procedures that are unknown for their date. Nothing is
         ' sent to the engine yet.
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             ' Entries are contiguous, so the first empty date ends the list. The bound 201 caps it
             ' at 202 entries.
             If saisiefse(i).datesaisie = "" Then Exit For
             If saisiefse(i).prestasaisie <> "" And saisiefse(i).datesaisie <> "" Then
-                For j = 0 To 201
+                For j = 0 To MAX_LIGNES
                     ' No line is considered unless both benec and situec are positive.
                     If structures_publiques_cartevitale.benec > 0 And situec > 0 Then
                         ' A zero index ends the list of invoice lines for this entry.
@@ -262,10 +262,10 @@ Partial Module mControlesCCAM
         TrapSSVError(f, -1)
 
         NbLigneBC1 = 0
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             If saisiefse(i).datesaisie = "" Then Exit For
             If saisiefse(i).prestasaisie <> "" And saisiefse(i).datesaisie <> "" Then
-                For j = 0 To 201
+                For j = 0 To MAX_LIGNES
                     If structures_publiques_cartevitale.benec > 0 And situec > 0 Then
                         If saisiefse(i).prestfac(j) = 0 Then Exit For
                         If (facfse.prest(saisiefse(i).prestfac(j)).prestaCCAM = True) Then
