@@ -205,7 +205,7 @@ Partial Public Class AutoPurg
         ' both assignments and keep them in this order.
         cPurgeAuto.CheckState = CInt(userType)
         cDuree.SelectedIndex = userInterval
-        CheckCompact.CheckState = CInt(GetPrivateProfileint("AutoPurge", "CompactDB", 1, tcecini))
+        CheckCompact.CheckState = GetPrivateProfileint("AutoPurge", "CompactDB", 1, tcecini)
     End Sub
 
     Public Sub WriteParam()

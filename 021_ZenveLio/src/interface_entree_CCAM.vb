@@ -1300,7 +1300,7 @@ Public Module interface_entree_CCAM
             ' act.
             System.Windows.Forms.Application.DoEvents()
             If Not codeRegroupement = "" Then
-                codRegroup = CCAM_RecupCodeRegroupement(rs.Fields("acte").Value, "1", CDate(Now))
+                codRegroup = CCAM_RecupCodeRegroupement(rs.Fields("acte").Value, "1", Now)
                 ' The grouping code, taken at activity "1" and the current date, must start with
                 ' the upper-cased filter. For example, filter "ab" keeps "ABC".
                 If Not Left(codRegroup, Len(codeRegroupement)) = UCase(codeRegroupement) Then ctrlRegrp = False

@@ -56,7 +56,7 @@ Partial Module mControlesCCAM
         gsvmotcle.AjouterChamp(codeconvention)
         '*******************************
         'Carte Inter-Orga TIERS MEDIC
-        If CInt(declare32.GetPrivateProfileint("general", "tarifOM", 0, structures_publiques_generales.tcecini)) = 1 Then
+        If declare32.GetPrivateProfileint("general", "tarifOM", 0, structures_publiques_generales.tcecini) = 1 Then
             gsvmotcle.AjouterChamp(CStr(971))
             '      Carte Mutuelle
         Else

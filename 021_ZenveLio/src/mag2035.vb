@@ -149,7 +149,7 @@ err_majlien:
 				Exit For
 			End If
 		Next 
-		jusqua = Trim(CStr(s))
+		jusqua = Trim(s)
 		
 	End Function
 	

@@ -94,7 +94,7 @@ Public Module majcsv
         For Each l As ligneSelectionnesCSV In listSelectionnes
             If l.index < 1 Or l.index > nblignesw Then Continue For
             Dim r As frecordc = wrecordc(l.index)
-            Dim rs As DAO.Recordset = ouvrirRequete(bdd, "select * from mutregroup where critsec = [p0] and typconv = [p1] and orgsignataire = [p2] and amc = [p3]", DAO.RecordsetTypeEnum.dbOpenDynaset, CStr(r.wcritsec), CStr(r.wtypconv), CStr(r.worgsignataire), CStr(r.wAMC))
+            Dim rs As DAO.Recordset = ouvrirRequete(bdd, "select * from mutregroup where critsec = [p0] and typconv = [p1] and orgsignataire = [p2] and amc = [p3]", DAO.RecordsetTypeEnum.dbOpenDynaset, r.wcritsec, r.wtypconv, r.worgsignataire, r.wAMC)
             If r.waction = "S" Then
                 If Not rs.EOF Then rs.Delete()
             Else
