@@ -578,10 +578,8 @@ L0:
     ''' only leading digits, so text that is not numeric gives 0.
     ''' </summary>
     Public Function CCAM_Montant2Currency(ByRef mt As String) As Decimal
-        Dim c As Decimal
 
-        c = CDec(Val(mt) / 100)
-        Return c
+        Return CDec(Val(mt) / 100)
     End Function
 
     Public Function CCAM_RecupMontantHR(acte As String) As Decimal

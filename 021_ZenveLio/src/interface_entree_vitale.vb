@@ -395,9 +395,7 @@ Public Module interface_entree_vitale
         End If
     End Function
     Public Function getDateLectureVitale(ByRef libelle As String) As Date
-        Dim dat As Date
-        dat = vbcartevitale.determinedatelecturevitale(typps, situcps(situec).Fields(CPS_CODE_SPECIALITE), date_de_reference_AMO, facfse.ident.datpres, saisiefse(0).datesaisie, libelle)
-        Return dat
+        Return vbcartevitale.determinedatelecturevitale(typps, situcps(situec).Fields(CPS_CODE_SPECIALITE), date_de_reference_AMO, facfse.ident.datpres, saisiefse(0).datesaisie, libelle)
     End Function
 
     ''' <summary>
