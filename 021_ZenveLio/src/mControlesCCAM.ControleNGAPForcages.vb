@@ -117,7 +117,7 @@ Module mControlesCCAM
             ' (result 2) rejects the whole invoice.
             If facfse.wprest(j).wmontantpaye - facfse.prest(facfse.wprest(j).wnoprestfac).baseremb > depassnum Then
                 rep = MsgBox("Attention montant en dépassement : " & facfse.wprest(j).wmontantpaye.ToString("0.00"), MsgBoxStyle.OkCancel)
-                If rep = 2 Then Return (-1)
+                If rep = MsgBoxResult.Cancel Then Return (-1)
             End If
 
             ' Only "0", "4", "5", an empty value or a single space are accepted.
