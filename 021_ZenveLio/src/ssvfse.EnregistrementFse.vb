@@ -100,8 +100,8 @@ Partial Public Module ssvfse
                                 "Voulez-vous faire du tiers payant ?", MsgBoxStyle.YesNoCancel)
                 ' A result of 2 (Cancel) aborts the save and 6 (Yes) switches to third-party
                 ' payment. No continues without third-party payment.
-                If valret = 2 Then Return False
-                If valret = 6 Then
+                If valret = MsgBoxResult.Cancel Then Return False
+                If valret = MsgBoxResult.Yes Then
                     facfse.ident.tpAmo_b = True
                     facfse.ident.tpamo = "O"
                     interface_librairie.geretopparcours()

@@ -84,7 +84,7 @@ Partial Public Module ssvfse
                 End If
             End If
             ' 2 is the Cancel button of an OkCancel box.
-            If (rep = 2) Then
+            If (rep = MsgBoxResult.Cancel) Then
                 meffsee = -1
                 oldnum = CStr(99999999) 'rechargement du patient
                 oldnompre = ""
@@ -109,7 +109,7 @@ Partial Public Module ssvfse
             End If
             ' A changed amount due always aborts, even after OK, so that the sheet is entered
             ' again. A change in the total alone continues if the user presses OK.
-            If l_montantdu <> facfse.ident.mtdu Or rep = 2 Then
+            If l_montantdu <> facfse.ident.mtdu Or rep = MsgBoxResult.Cancel Then
                 structures_publiques_librairie.interface_librairie.chdonfds() 'ajout le 9/8/2004
                 meffsee = -1
                 oldnum = CStr(99999999) 'rechargement du patient

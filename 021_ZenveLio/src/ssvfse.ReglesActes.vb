@@ -174,7 +174,7 @@ Partial Public Module ssvfse
                             intrep = MsgBox("Réinitialisation montant complémentaire forcé ? " + facfse.prest(saisiefse(indfse1).prestfac(indfse2)).rembcomp.ToString("0.00"), MsgBoxStyle.YesNo)
                             ' 6 is the Yes answer, and a No keeps the forced complementary amount.
                             ' Unforced amounts are cleared without asking.
-                            If intrep = 6 Then
+                            If intrep = MsgBoxResult.Yes Then
                                 facfse.prest(saisiefse(indfse1).prestfac(indfse2)).rembcomp = 0.0#
                             End If
                         Else

@@ -368,7 +368,7 @@ Partial Public Module ssvfse
             If facfse.ident.parcours_de_soins = ParcoursDeSoin.nonDefini Then
                 controleparcours = -2
                 rep = msgboxe("Dispositif médecin traitant : choisissez le parcours dans la liste", MsgBoxStyle.OkCancel)
-                If rep = 2 Then
+                If rep = MsgBoxResult.Cancel Then
                     controleparcours = -1
                     Exit Function
                 End If
@@ -377,7 +377,7 @@ Partial Public Module ssvfse
                 If facfse.ident.jeSuisMedecinTraitant = False Then
                     controleparcours = -2
                     rep = msgboxe("Nouveau médecin traitant implique que vous soyez le médecin traitant", MsgBoxStyle.OkCancel)
-                    If rep = 2 Then
+                    If rep = MsgBoxResult.Cancel Then
                         controleparcours = -1
                         Exit Function
                     End If
@@ -387,7 +387,7 @@ Partial Public Module ssvfse
                 If Not facfse.ident.autreMedecinTraitant Then
                     controleparcours = -2
                     rep = msgboxe("Patient orienté et pas de déclaration de médecin traitant", MsgBoxStyle.OkCancel)
-                    If rep = 2 Then
+                    If rep = MsgBoxResult.Cancel Then
                         controleparcours = -1
                         Exit Function
                     End If
@@ -401,7 +401,7 @@ Partial Public Module ssvfse
                 If Trim(facfse.ident.nomOriente) = "" Or Trim(facfse.ident.prenomOriente) = "" Then
                     controleparcours = -2
                     rep = msgboxe("Orientation par médecin des armées : indiquez les nom et prénom", MsgBoxStyle.OkCancel)
-                    If rep = 2 Then 'Cancel
+                    If rep = MsgBoxResult.Cancel Then 'Cancel
                         controleparcours = -1
                         Exit Function
                     End If
@@ -450,7 +450,7 @@ Partial Public Module ssvfse
                     If patientconcerne(facfse.ident.en_AME, saisiefse(indf).datesaisie, saisiefse(indf).datesaisie) Then
                         controleparcours = -2
                         rep = msgboxe("Parcours de soin : le patient est concerné à certaines dates" + vbCrLf + "Vous devez faire deux feuilles de soins", MsgBoxStyle.OkCancel)
-                        If rep = 2 Then controleparcours = -1
+                        If rep = MsgBoxResult.Cancel Then controleparcours = -1
                         Exit Function
                     End If
                 End If

@@ -123,7 +123,7 @@ Partial Module vbcartevitale
                     ' MsgBox returns 2 for Cancel, and closing an OK/Cancel box also counts as
                     ' Cancel. Any other answer means the user wants to retry, so the function
                     ' returns 2.
-                    If rep <> 2 Then
+                    If rep <> MsgBoxResult.Cancel Then
                         controle_erreur_lecture_vitale = 2
                     Else
                         controle_erreur_lecture_vitale = 0
@@ -135,7 +135,7 @@ Partial Module vbcartevitale
                 ' permet de ne pas mettre de soin sans ordonnance vitale si on est en mode serveur dossier offline en attendant que la cps soit remise
                 Teleservices.structures_publiques_cps.cpspresente = 0
                 rep = MsgBox("Carte CPS absente ou mal introduite" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez la lecture de la carte VITALE", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -145,7 +145,7 @@ Partial Module vbcartevitale
 
                 Teleservices.structures_publiques_cps.cpspresente = 0
                 rep = MsgBox("Carte CPS bloquée" & vbLf & vbCr & "Votre carte est inutilisable tant qu'elle n'a pas été remise en état", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -154,7 +154,7 @@ Partial Module vbcartevitale
 
                 Teleservices.structures_publiques_cps.cpspresente = 0
                 rep = MsgBox("Code porteur carte CPS erroné" & vbLf & vbCr & "Entrez à nouveau ce code et recommencez la lecture de la carte VITALE", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     ' The PIN prompt is skipped once pasdelecteur is -1. That value is set when
                     ' the user refuses compatibility mode under code 61474.
                     If pasdelecteur <> -1 Then
@@ -169,7 +169,7 @@ Partial Module vbcartevitale
 
                 Teleservices.structures_publiques_cps.cpspresente = 0
                 rep = MsgBox("Carte CPS non valide" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez la lecture de la carte VITALE" & vbLf & vbCr & "Si le problème persiste, vérifiez la date du lecteur ou contactez votre assistance technique", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -195,7 +195,7 @@ Partial Module vbcartevitale
             Case 61461
 
                 rep = MsgBox("Carte vitale absente" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez", MsgBoxStyle.OkCancel, Teleservices.structures_publiques_generales.nomApplication)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 1
@@ -204,7 +204,7 @@ Partial Module vbcartevitale
             Case 61463
 
                 rep = MsgBox("Anomalie dans la date d'exonération TM de l'assuré" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez" & vbLf & vbCr & "Si le problème persiste, la carte VITALE doit être hors d'usage", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -213,7 +213,7 @@ Partial Module vbcartevitale
             Case 61464
 
                 rep = MsgBox("Anomalie dans la date d'exonération TM du bénéficiaire" & vbLf & vbCr & "Vérifier si elle est bien introduite et recommencez" & vbLf & vbCr & "Si le problème persiste, la carte VITALE doit être hors d'usage", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -221,7 +221,7 @@ Partial Module vbcartevitale
             Case 61478
 
                 rep = MsgBox("Les cartes VITALE et CPS sont incompatibles" & vbLf & vbCr & "Une des cartes est carte de test et l'autre réelle", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -229,7 +229,7 @@ Partial Module vbcartevitale
             Case 61489
 
                 rep = MsgBox("Le délai de saisie du code porteur a été dépassé" & vbLf & vbCr & "Maximum 2 minutes pour saisir ce code sur le clavier du lecteur", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 0
@@ -238,7 +238,7 @@ Partial Module vbcartevitale
             Case 61460
 
                 rep = MsgBox("Carte VITALE introduite à l'envers" & vbLf & vbCr & "OU défaut de personnalisation de la carte VITALE" & vbCrLf & "OU date de fin de validité de la carte atteinte" & vbLf & vbCr & vbCrLf & "Si elle n'a pas été introduite à l'envers, cette carte n'est pas utilisable." & vbLf & vbCr & "Vous pouvez aussi facturer en mode dégradé", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 1
@@ -258,7 +258,7 @@ Partial Module vbcartevitale
                 If lecteurperime = True Then
 
                     rep = MsgBox("Sécurisation d'une série de lots en cours" & vbLf & vbCr & "Attendez la fin de cette action et recommencez la lecture", MsgBoxStyle.OkCancel)
-                    If rep <> 2 Then
+                    If rep <> MsgBoxResult.Cancel Then
                         controle_erreur_lecture_vitale = 2
                     Else
                         controle_erreur_lecture_vitale = 1
@@ -266,7 +266,7 @@ Partial Module vbcartevitale
                 Else
 
                     rep = MsgBox("Votre lecteur ne contient pas la bonne version du logiciel Sesam-Vitale. Vous devez charger une version plus récente de ce logiciel." & vbCrLf & vbCrLf & "Voulez-vous continuer en mode 'Compatibilité avec ancien lecteur périmé' ?", MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, "TransCAM")
-                    If rep <> 2 Then
+                    If rep <> MsgBoxResult.Cancel Then
                         controle_erreur_lecture_vitale = 2
                         lecteurperime = True
                     Else
@@ -277,7 +277,7 @@ Partial Module vbcartevitale
             Case 61488
 
                 rep = MsgBox("Erreur lecteur de cartes" & vbLf & vbCr & "Vérifier si la carte est bien introduite et recommencez", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 1
@@ -306,7 +306,7 @@ Partial Module vbcartevitale
             Case 65280
 
                 rep = MsgBox("Le lecteur de carte est en mode sécurisation des lots" & vbLf & vbCr & "Attendez la fin de cette action et recommencez la lecture", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 1
@@ -324,7 +324,7 @@ Partial Module vbcartevitale
             ' no branch, negative codes included, fall through to Case Else.
             Case Is > 65280
                 rep = MsgBox("Erreur interne aux services SESAM-vitale", MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 1
@@ -335,7 +335,7 @@ Partial Module vbcartevitale
                 ' Str puts a leading space before positive numbers, so code 5 is shown as "Erreur
                 ' 5".
                 rep = MsgBox("Erreur " & Str(code), MsgBoxStyle.OkCancel)
-                If rep <> 2 Then
+                If rep <> MsgBoxResult.Cancel Then
                     controle_erreur_lecture_vitale = 2
                 Else
                     controle_erreur_lecture_vitale = 1

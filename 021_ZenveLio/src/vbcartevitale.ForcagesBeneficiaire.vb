@@ -239,7 +239,7 @@ Partial Module vbcartevitale
         Dim ReponseMSGBOX1 As Integer
         ReponseMSGBOX1 = MsgBox("Confirmez-vous que les soins sont en rapport avec une ALD et qu'une attestation papier a été présentée ?", vbYesNoCancel, "Forçage droits ALD")
         ' 6 is vbYes. No and Cancel both return without forcing.
-        If ReponseMSGBOX1 <> 6 Then
+        If ReponseMSGBOX1 <> MsgBoxResult.Yes Then
             Return False
         End If
 
@@ -279,7 +279,7 @@ GoBack1:
         Else
             ReponseMSGBOX1 = MsgBox("Confirmez-vous le forcage de la date de fin des droits au titre de la maternité ?", vbYesNoCancel, "Forçage droits Maternite")
 
-            If ReponseMSGBOX1 = 6 Then
+            If ReponseMSGBOX1 = MsgBoxResult.Yes Then
                 ' "M" is recorded before forcedroitsmaternite runs and whatever it does.
                 ajouteforcageAMO("M")
                 Call forcedroitsmaternite(index_beneficiaire)
