@@ -151,7 +151,7 @@ Namespace ZenveLio
                 'permet de savoir si une fse qui a été transmise a été dégradée (fse sans image ou papier)
                 If listeFSEDegradees.Count > 0 Then
                     'gestion de l'impression des bordereaux irisés
-                    If MessageBox.Show("Il existe des FSE dégradées, dans les FSE en cours de transmission" & Chr(13) & Chr(10) & "Voulez vous imprimer le bordereau d'accompagnement ?", "Bordereaux d'accompagnements", MessageBoxButtons.YesNo) = DialogResult.Yes Then
+                    If MessageBox.Show("Il existe des FSE dégradées, dans les FSE en cours de transmission" & vbCrLf & "Voulez vous imprimer le bordereau d'accompagnement ?", "Bordereaux d'accompagnements", MessageBoxButtons.YesNo) = DialogResult.Yes Then
                         ' Offered only after every file and recordset is closed.
                         imprimerbordereauirisSimple(listeFSEDegradees)
                     End If
@@ -161,7 +161,7 @@ Namespace ZenveLio
                 TransGenerationFichiers = -1
                 Exit Function
             Catch ex As Exception
-                erreur("Erreur dans la fonction TransGenerationFichiers : " & ex.Message & Chr(13) & Chr(10) & ex.StackTrace)
+                erreur("Erreur dans la fonction TransGenerationFichiers : " & ex.Message & vbCrLf & ex.StackTrace)
                 Cursor.Current = Cursors.Default
                 TransGenerationFichiers = 0
             End Try

@@ -396,7 +396,7 @@ mauvaisecpsenvoi:
         While rdb.EOF = False
             noidentfac = rdb.Fields("noidentfac").Value & rdb.Fields("cleidentfac").Value
             If IsDBNull(rdb.Fields("noidentnat").Value) Then
-                MsgBox("Enregistrement PRATICIEN non valide (Champ noidentnat invalide)" & Chr(13) & Chr(10) & "Télétransmission IMPOSSIBLE" & Chr(13) & Chr(10) & "Contactez le support technique TransCAM", MsgBoxStyle.Critical, "TransCAM")
+                MsgBox("Enregistrement PRATICIEN non valide (Champ noidentnat invalide)" & vbCrLf & "Télétransmission IMPOSSIBLE" & vbCrLf & "Contactez le support technique TransCAM", MsgBoxStyle.Critical, "TransCAM")
                 ResultatTransec = "Enregistrement PRATICIEN non valide (Champ noidentnat invalide), télétransmission IMPOSSIBLE : contactez le support technique TransCAM"
                 ResultatTransecInt = 0
                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default

@@ -995,8 +995,8 @@ Module moduleValidationParametres
                 Return resultat
             End If
             If ssvfse.fseEnrichie Then
-                Select Case MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & Chr(13) & Chr(10) & _
-                       "Vous devez vérifier les critères d’accès à la table des conventions (N°AMC, CSR et type de convention)" & Chr(13) & Chr(10) & _
+                Select Case MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & vbCrLf & _
+                       "Vous devez vérifier les critères d’accès à la table des conventions (N°AMC, CSR et type de convention)" & vbCrLf & _
                        "Voulez-vous accéder à la table des conventions pour créer ce contrat ?", _
                        MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore)
                     Case MsgBoxResult.Yes
@@ -1005,9 +1005,9 @@ Module moduleValidationParametres
                     Case Else
                 End Select
             Else
-                Select Case MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & Chr(13) & Chr(10) & _
-                          "Pas de tiers payant sur part AMC ni de DRE possible" & Chr(13) & Chr(10) & _
-                          "Vous devez vérifier les critères d’accès à la table des conventions (N°AMC, CSR et type de convention)" & Chr(13) & Chr(10) & _
+                Select Case MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & vbCrLf & _
+                          "Pas de tiers payant sur part AMC ni de DRE possible" & vbCrLf & _
+                          "Vous devez vérifier les critères d’accès à la table des conventions (N°AMC, CSR et type de convention)" & vbCrLf & _
                           "Voulez-vous accéder à la table des conventions pour créer ce contrat ?", _
                           MsgBoxStyle.DefaultButton2 + MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore)
                     Case MsgBoxResult.Yes
@@ -1056,7 +1056,7 @@ Module moduleValidationParametres
             ' An empty result set has EOF and BOF both True. OK continues without convention data;
             ' Cancel aborts with contratIncorrect.
             If wssv1_mutuelle.EOF And wssv1_mutuelle.BOF Then
-                majcsv.rep = MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & Chr(13) & Chr(10) & _
+                majcsv.rep = MsgBox("Attention : Le numéro de contrat complémentaire n'est pas connu dans la table des conventions." & vbCrLf & _
                                     "Pas de tiers payant sur part AMC possible", MsgBoxStyle.OkCancel)
                 If majcsv.rep = MsgBoxResult.Cancel Then
                     wssv1_mutuelle.Close()

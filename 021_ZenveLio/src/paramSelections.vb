@@ -296,7 +296,7 @@ Public Class paramSelections
 	
 	Private Sub Command3_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command3.Click
 		' DefaultButton2 makes No the default, so pressing Enter does not reset anything.
-		If MsgBox("Voulez-vous vraiment revenir au paramétrage standard ?" & Chr(13) & Chr(10) & "(Paramétrage par défaut après installation de TransCAM)", (MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo), "TransCAM") = MsgBoxResult.Yes Then
+		If MsgBox("Voulez-vous vraiment revenir au paramétrage standard ?" & vbCrLf & "(Paramétrage par défaut après installation de TransCAM)", (MsgBoxStyle.DefaultButton2 Or MsgBoxStyle.YesNo), "TransCAM") = MsgBoxResult.Yes Then
 			' Only the sections visible in this mode are reset. Charger then refreshes the boxes
 			' from the file before the form closes.
 			Enregistrer(True)
