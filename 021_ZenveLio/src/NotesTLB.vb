@@ -241,7 +241,7 @@ Public Module NotesTLB
 
         ' Slots 0 to 201 are scanned, and a slot counts as used only when presta_Renamed is not
         ' empty.
-        For d = 0 To 201
+        For d = 0 To MAX_LIGNES
             If facfse.prest(d).presta_Renamed <> "" Then
                 t = t & VbTab & "facfse.prest(" & d & ") {prestation_facturee}" & vbCrLf
                 t = t & VbTab & VbTab & "presta:" & facfse.prest(d).presta_Renamed & vbCrLf
@@ -319,7 +319,7 @@ Public Module NotesTLB
         t = t & vbCrLf
         t = t & "saisiefse() {lignesaisie}" & vbCrLf
         ' A line counts as entered only when prestasaisie is not empty.
-        For d = 0 To 201
+        For d = 0 To MAX_LIGNES
             If saisiefse(d).prestasaisie <> "" Then
                 If saisiefse(d).prestasaisie <> "" Then
                     t = t & VbTab & "saisiefse(" & d & ") {lignesaisie}" & vbCrLf
@@ -337,7 +337,7 @@ Public Module NotesTLB
                     t = t & VbTab & VbTab & "prestfac() {Integer}" & vbCrLf
                     ' Only non-zero links are listed, so an entry line with no linked act shows
                     ' the heading alone.
-                    For b = 0 To 201
+                    For b = 0 To MAX_LIGNES
                         If saisiefse(d).prestfac(b) <> 0 Then
                             ' CInt prints the stored value as a plain number whatever its declared
                             ' type.

@@ -290,7 +290,7 @@ Module STS
             '   avis identifiant 131 - 17/06/2015
             '   fonction MLF *** contrôle pour une seule couverture
             '   *****************************************************
-            For indfse1 = 0 To 201
+            For indfse1 = 0 To MAX_LIGNES
                 ' Only lines whose ALD flag and situation match the coverage of this FSE are
                 ' formatted in this pass.
                 If saisiefse(indfse1).couvertureligne.ald = facfse.ident.couvfse(indicefse).ald _
@@ -304,7 +304,7 @@ Module STS
                     wmontZ080 = 0
 
                     If saisiefse(indfse1).prestasaisie <> "" Then
-                        For indfse2 = 0 To 201
+                        For indfse2 = 0 To MAX_LIGNES
                             ' The prestations of a line are listed without gaps, so the first
                             ' empty one ends the list.
                             If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed = "" Then

@@ -70,10 +70,10 @@ Module mSMG
         ' never clears them.
         Call initprestaSMG()
         ' Both loops stop at the first empty entry, so entries after a gap are never read.
-        For indfse1 = 0 To 201
+        For indfse1 = 0 To MAX_LIGNES
             If saisiefse(indfse1).prestasaisie = "" Then Exit For
             If IsDate(saisiefse(indfse1).datesaisie) Then
-                For indfse2 = 0 To 201
+                For indfse2 = 0 To MAX_LIGNES
                     If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed = "" Then Exit For
                     If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed <> "" Then
                         ' SMGSGSU starts True and stays True only if every act is SGS. In that
@@ -240,10 +240,10 @@ Module mSMG
 
         If avecmodiffacture Then
             If facfse.ident.mttotsmg > 0 Then
-                For indfse1 = 0 To 201
+                For indfse1 = 0 To MAX_LIGNES
                     If saisiefse(indfse1).prestasaisie = "" Then Exit For
                     If IsDate(saisiefse(indfse1).datesaisie) Then
-                        For indfse2 = 0 To 201
+                        For indfse2 = 0 To MAX_LIGNES
                             If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed = "" Then Exit For
                             'recherche des actes liés
                             If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed <> "" Then
@@ -297,9 +297,9 @@ Module mSMG
         facfse.prestSMGR.baseremb = 0
         facfse.prestSMGR.prixunitaire = 0
         facfse.prestSMGR.tauxremb = 0
-        For indice1 As Integer = 0 To 201
+        For indice1 As Integer = 0 To MAX_LIGNES
             If saisiefse(indice1).prestasaisie = "" Then Exit For
-            For indice2 As Integer = 0 To 201
+            For indice2 As Integer = 0 To MAX_LIGNES
                 If facfse.prest(saisiefse(indice1).prestfac(indice2)).presta_Renamed = "" Then Exit For
                 'recherche des actes liés
                 If facfse.prest(saisiefse(indice1).prestfac(indice2)).presta_Renamed <> "" Then

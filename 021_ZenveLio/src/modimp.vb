@@ -320,7 +320,7 @@ Public Module modimp
             j = 0
             ' Counts filled entries, at most 201. The first empty prestasaisie marks the end of
             ' the list.
-            Do Until j >= 201 Or saisiefse(j).prestasaisie = ""
+            Do Until j >= MAX_LIGNES Or saisiefse(j).prestasaisie = ""
                 j = j + 1
             Loop
 
@@ -335,7 +335,7 @@ Public Module modimp
             ' Reset on every PrintPage call, so each sheet lists only the appliance
             ' identifications of its own rows.
             radia_ion = "" 'preparation du radiation/ion pour impression
-            Do While impnfimp_i < 201 And saisiefse(j).prestasaisie <> ""
+            Do While impnfimp_i < MAX_LIGNES And saisiefse(j).prestasaisie <> ""
                 If impnfimp_i <> 0 Then
                     rechparam_actes_fse()
                     If msg_page Then
@@ -822,7 +822,7 @@ Public Module modimp
                 'impression lignes de la fse
                 j = 0
 
-                Do Until j >= 201 Or saisiefse(j).prestasaisie = ""
+                Do Until j >= MAX_LIGNES Or saisiefse(j).prestasaisie = ""
                     j = j + 1
 
                 Loop
@@ -839,7 +839,7 @@ Public Module modimp
                 Dim snumfac As String
                 snumfac = saisiefse(0).prestasaisie
                 radia_ion = "" 'preparation du radiation/ion pour impression
-                Do While j < 201 And saisiefse(j).prestasaisie <> ""
+                Do While j < MAX_LIGNES And saisiefse(j).prestasaisie <> ""
                     If j <> 0 Then
                         If GetPrivateProfileint("impressions", "apercu", 0, tcecini) = 1 Then
                         Else
@@ -1253,7 +1253,7 @@ Public Module modimp
                     End If
             End Select
             it = it + 1
-        Loop While it <= 201
+        Loop While it <= MAX_LIGNES
 
         ' impald stays set after this call, so later printer_Y calls keep the ALD shift until
         ' something resets it.
@@ -1641,7 +1641,7 @@ Public Module modimp
                     End If
             End Select
             it = it + 1
-        Loop While it <= 201
+        Loop While it <= MAX_LIGNES
 
         If facfse.ident.aldfse = "N" Then
             impald = 0

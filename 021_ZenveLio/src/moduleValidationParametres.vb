@@ -408,7 +408,7 @@ Module moduleValidationParametres
                 If parametresVitale.etat_ald = etatAld.alDSaisi And saisiefse(0).prestasaisie <> "" Then
                     waldautorisealamultiple = True
                     ' Stops at the first empty act; without one, saisiefse must hold 202 rows.
-                    For cpt = 0 To 201
+                    For cpt = 0 To MAX_LIGNES
                         If (saisiefse(cpt).prestasaisie = "") Then Exit For
                         saisiefse(cpt).ald = facfse.ident.aldfse
                         If parametresVitale.aldParActe Then

@@ -109,10 +109,10 @@ Module mpaiements
 		dnr = bdd.OpenRecordset(majcsv.sqlstr, CType(DAO.RecordsetTypeEnum.dbOpenDynaset, Object), CType(Teleservices.structures_publiques_generales.dbOptions, Object))
 		
 		If dnr.EOF And dnr.BOF Then
-			For i = 0 To 201 'Pour toutes les fiches de saisie
+			For i = 0 To MAX_LIGNES 'Pour toutes les fiches de saisie
 				' Entry forms are filled from index 0, so the first empty act ends the scan.
 				If Strfse.saisiefse(i).prestasaisie = "" Then Exit For 'Si l'acte est vide, alors plus d'actes dans cette fiche de saisie
-				For j = 0 To 201 'Pour tous les flags d'actes de la fiche de saisie
+				For j = 0 To MAX_LIGNES 'Pour tous les flags d'actes de la fiche de saisie
 					' prestfac(j) indexes into facfse.prest. Only entries with a non-empty act
 					' code produce a row.
 					If Strfse.facfse.prest(Strfse.saisiefse(i).prestfac(j)).presta_Renamed <> "" Then

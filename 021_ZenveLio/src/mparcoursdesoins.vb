@@ -551,13 +551,13 @@ Module mparcoursdesoins
         If benec <= 0 Or situec <= 0 Then
             Exit Function
         End If
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             ' An entry with both act and date empty ends the list. At most 202 entries, each with
             ' at most 202 prestations, are read.
             If saisiefse(i).prestasaisie = "" And saisiefse(i).datesaisie = "" Then
                 Exit For
             End If
-            For j = 0 To 201
+            For j = 0 To MAX_LIGNES
                 ' A prestfac value of 0 ends an entry's prestations.
                 If saisiefse(i).prestfac(j) = 0 Then
                     Exit For
@@ -641,7 +641,7 @@ Module mparcoursdesoins
         Dim rstu As DAO.Recordset
         Dim i, j As Integer
         conditionurgence = False
-        For i = 0 To 201
+        For i = 0 To MAX_LIGNES
             If saisiefse(i).prestasaisie = "" And saisiefse(i).datesaisie = "" Then
                 Exit For
             End If
@@ -649,7 +649,7 @@ Module mparcoursdesoins
             If saisiefse(i).prestasaisie = "" Then
                 GoTo suivant
             End If
-            For j = 0 To 201
+            For j = 0 To MAX_LIGNES
                 If benec > 0 And situec > 0 Then
                     If saisiefse(i).prestfac(j) = 0 Then
                         Exit For
@@ -693,7 +693,7 @@ suivant:
     Public Sub positionneparcourslignes(ByVal concerne As Boolean)
         Dim i, j As Integer
         If concerne = True Then
-            For i = 0 To 201
+            For i = 0 To MAX_LIGNES
                 If saisiefse(i).prestasaisie = "" Then
                     Exit For
                 End If
@@ -706,14 +706,14 @@ suivant:
                 End If
                 If facfse.prest(saisiefse(i).prestfac(j)).soumisparcours Then
                     If Not patientconcerne(facfse.ident.en_AME, saisiefse(i).datesaisie, saisiefse(i).datesaisie) Then
-                        For j = 0 To 201
+                        For j = 0 To MAX_LIGNES
                             If facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed = "" Then
                                 Exit For
                             End If
                             facfse.prest(saisiefse(i).prestfac(j)).soumisparcours = False
                         Next j
                     Else
-                        For j = 0 To 201
+                        For j = 0 To MAX_LIGNES
                             If facfse.prest(saisiefse(i).prestfac(j)).presta_Renamed = "" Then
                                 Exit For
                             End If

@@ -82,7 +82,7 @@ Module mtesttarifs
                         For k = 100 To 110
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -105,7 +105,7 @@ Module mtesttarifs
                         For k = 200 To 227
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
@@ -128,7 +128,7 @@ Module mtesttarifs
                         For k = 300 To 303
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -151,7 +151,7 @@ Module mtesttarifs
                         For k = 400 To 415
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -176,7 +176,7 @@ Module mtesttarifs
                             If k > 510 And k < 550 Then
                             Else
                                 testsitu = k.ToString("0000")
-                                For s = 0 To 201
+                                For s = 0 To MAX_LIGNES
                                     saisiefse(0).ald = "N"
                                     calculbasetauxremb()
                                     If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -200,7 +200,7 @@ Module mtesttarifs
                         For k = 600 To 610
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -223,7 +223,7 @@ Module mtesttarifs
                         For k = 700 To 721
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -255,7 +255,7 @@ Module mtesttarifs
                         For k = 900 To 904
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For
@@ -278,7 +278,7 @@ Module mtesttarifs
                         For k = 9000 To 9024
                             System.Windows.Forms.Application.DoEvents()
                             testsitu = k.ToString("0000")
-                            For s = 0 To 201
+                            For s = 0 To MAX_LIGNES
                                 saisiefse(0).ald = "N"
                                 calculbasetauxremb()
                                 If saisiefse(0).prestfac(s) = Nothing Then Exit For

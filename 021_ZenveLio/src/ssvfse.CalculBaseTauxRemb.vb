@@ -52,7 +52,7 @@ Partial Public Module ssvfse
         trindfse1 = 0
         ' At most 202 lines, indices 0 to 201. The first line with neither act nor date ends the
         ' scan; a line with only one of the two is passed over without ending it.
-        While trindfse1 <= 201   ' Ordonnances par actes distincts
+        While trindfse1 <= MAX_LIGNES   ' Ordonnances par actes distincts
             If saisiefse(trindfse1).prestasaisie = "" And saisiefse(trindfse1).datesaisie = "" Then Exit While
             If saisiefse(trindfse1).prestasaisie <> "" And saisiefse(trindfse1).datesaisie <> "" Then
                 ' A line whose date does not parse or falls before 1900 is skipped whole, and its
@@ -71,7 +71,7 @@ Partial Public Module ssvfse
                 trindfse2 = 0
                 ' prestfac holds indices into facfse.prest, and 0 marks the end of the list, so
                 ' facfse.prest(0) is never treated as a prestation in this pass.
-                While trindfse2 <= 201   ' Prestations par actes
+                While trindfse2 <= MAX_LIGNES   ' Prestations par actes
                     ' benec 0 is treated as no beneficiary: the loop still runs to 201 but touches
                     ' nothing.
                     If benec > 0 And situec > 0 Then
@@ -530,7 +530,7 @@ Partial Public Module ssvfse
                                 TROUVE = False
                                 ' Scans the whole line, up to 202 prestations, stopping at the
                                 ' first 0.
-                                While idem4 <= 201
+                                While idem4 <= MAX_LIGNES
                                     If saisiefse(trindfse1).prestfac(idem4) = 0 Then Exit While
                                     If facfse.prest(saisiefse(trindfse1).prestfac(idem4)).presta_Renamed = "ATL" Then
                                         TROUVE = True
@@ -562,7 +562,7 @@ l10:        trindfse1 = trindfse1 + 1
         ' the complementary amount are, from the tauxremb and baseremb in place after TC4TC5. It
         ' scans all 202 lines without stopping at an empty one.
         trindfse1 = 0
-        While trindfse1 <= 201
+        While trindfse1 <= MAX_LIGNES
             If saisiefse(trindfse1).prestasaisie <> "" And saisiefse(trindfse1).datesaisie <> "" And IsDate(saisiefse(trindfse1).datesaisie) Then
                 If Trim(saisiefse(trindfse1).executantligne.numident) = "" Then
                     CODESPE = situcps(situec).Fields(13)    ' Spécialité
@@ -573,7 +573,7 @@ l10:        trindfse1 = trindfse1 + 1
                 End If
                 If Not benec = 0 Then
                     trindfse2 = 0
-                    While trindfse2 <= 201
+                    While trindfse2 <= MAX_LIGNES
                         ' "G" and "N" CCAM acts arrive here with rate 0 from the first pass, so
                         ' their rembamo becomes minus arrondi1(mtm) unless donneeforcee(4) is set.
                         If facfse.prest(saisiefse(trindfse1).prestfac(trindfse2)).prestaCCAM Then   ' si actes CCAM

@@ -76,7 +76,7 @@ Partial Public Module ssvfse
                 montanttf1910 = 0
                 cumulforfaitdentaire = 0
 
-                For indfse1 = 0 To 201
+                For indfse1 = 0 To MAX_LIGNES
 
                     ' An empty prestasaisie ends the entry list.
                     If saisiefse(indfse1).prestasaisie = "" Then Exit For
@@ -94,7 +94,7 @@ Partial Public Module ssvfse
 
                         If saisiefse(indfse1).prestasaisie <> "" Then
 
-                            For indfse2 = 0 To 201
+                            For indfse2 = 0 To MAX_LIGNES
 
                                 ' An empty act code ends the acts of this line.
                                 If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed = "" Then Exit For

@@ -334,7 +334,7 @@ Partial Public Module ssvfse
                                 End If
                             End If
                             i = i + 1
-                        Loop Until i > 201
+                        Loop Until i > MAX_LIGNES
                     End If
                     Rs.MoveNext()
                 Loop
@@ -376,7 +376,7 @@ Partial Public Module ssvfse
                         End If
                     End If
                     j = j + 1
-                Loop Until j > 201
+                Loop Until j > MAX_LIGNES
 
                 If avertacte Then
                     controle_actes_obligatoirement_associes = -1
@@ -405,7 +405,7 @@ Partial Public Module ssvfse
             End If
             ' fin de la vérif pour une ligne
             i = i + 1
-        Loop Until i > 201
+        Loop Until i > MAX_LIGNES
     End Function
 
     ''' <summary>
@@ -433,7 +433,7 @@ Partial Public Module ssvfse
                             End If
                         End If
                         j = j + 1
-                    Loop Until j > 201
+                    Loop Until j > MAX_LIGNES
                 End If
             Else
                 If lepresta = "CRS" OrElse lepresta = "VRS" OrElse lepresta = "CRD" Then
@@ -455,13 +455,13 @@ Partial Public Module ssvfse
 
                             End If
                             j = j + 1
-                        Loop Until j > 201
+                        Loop Until j > MAX_LIGNES
                     End If
                 End If
 
             End If
             i = i + 1
-        Loop Until i > 201
+        Loop Until i > MAX_LIGNES
     End Function
 
     ''' <summary>

@@ -127,7 +127,7 @@ Partial Public Module ssvfse
                 nbgroup17101720 = 0
                 nbgroup2100 = 0
 
-                For indfse1 = 0 To 201
+                For indfse1 = 0 To MAX_LIGNES
 
                     ' Only lines whose ALD and situation match the current coverage go into this
                     ' form.
@@ -143,7 +143,7 @@ Partial Public Module ssvfse
                         If saisiefse(indfse1).prestasaisie <> "" Then
                             ' prestfac holds indexes into facfse.prest, and the first act with an
                             ' empty code ends the list for this line.
-                            For indfse2 = 0 To 201
+                            For indfse2 = 0 To MAX_LIGNES
                                 If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed = "" Then
                                     Exit For
                                 End If

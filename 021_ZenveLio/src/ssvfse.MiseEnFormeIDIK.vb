@@ -21,7 +21,7 @@ Namespace ZenveLio
         If indfse2 = 0 And Not indicateurdeparcours(facfse.prest(saisiefse(indfse1).prestfac(0)).presta_Renamed) Or indfse2 = 1 And indicateurdeparcours(facfse.prest(saisiefse(indfse1).prestfac(0)).presta_Renamed) Then
 
             ' A blank code ends the list, and flat-rate lines are laid out before any IK line.
-            For deplafse2 = 1 To 201
+            For deplafse2 = 1 To MAX_LIGNES
                 If facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).presta_Renamed = "" Then Exit For
 
                 'IF
@@ -55,7 +55,7 @@ Namespace ZenveLio
             Next deplafse2
 
             ' CAS DES PRESTATIONS RESIDUELLES IK
-            For deplafse2 = 1 To 201
+            For deplafse2 = 1 To MAX_LIGNES
                 If facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).presta_Renamed = "" Then Exit For
                 If Left(facfse.prest(saisiefse(indfse1).prestfac(deplafse2)).presta_Renamed, 2) = "IK" Then
                     Dim nbIK As Integer

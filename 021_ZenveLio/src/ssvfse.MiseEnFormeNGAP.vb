@@ -46,7 +46,7 @@ Partial Public Module ssvfse
                 ' then adds its own. It is only counted when at least one other matching line
                 ' follows.
                 If wdenombrement = 0 Then
-                    For i = indfse2 + 1 To 201
+                    For i = indfse2 + 1 To MAX_LIGNES
                         If facfse.prest(saisiefse(indfse1).prestfac(i)).presta_Renamed = "" Then
                             Exit For
                         End If
@@ -76,7 +76,7 @@ Partial Public Module ssvfse
                 ' This is the same grouping as Z1/Z2 but for coefficient 0.8, and it sums
                 ' quantities instead of coefficients.
                 If wnombrez080 = 0 Then
-                    For i = indfse2 + 1 To 201
+                    For i = indfse2 + 1 To MAX_LIGNES
                         If facfse.prest(saisiefse(indfse1).prestfac(i)).presta_Renamed = "" Then
                             Exit For
                         End If
@@ -144,7 +144,7 @@ Partial Public Module ssvfse
 
             End If
             If soinsdentaires And indfse2 = 0 Then
-                For i = indfse2 + 1 To 201
+                For i = indfse2 + 1 To MAX_LIGNES
                     If facfse.prest(saisiefse(indfse1).prestfac(i)).presta_Renamed = "" Then Exit For
                     ' This loop reuses lprestanongap, which is reset to the current line's code
                     ' afterwards for the later FTR/FTN, Z/ZN and LPP checks.

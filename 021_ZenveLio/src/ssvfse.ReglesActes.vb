@@ -166,9 +166,9 @@ Partial Public Module ssvfse
             ' The public indfse1 and indfse2 are the loop counters, so any code reading them after
             ' this call sees changed values. Both loops expect saisiefse and prestfac to hold at
             ' least 202 entries.
-            For indfse1 = 0 To 201
+            For indfse1 = 0 To MAX_LIGNES
                 If saisiefse(indfse1).prestasaisie <> "" And saisiefse(indfse1).datesaisie <> "" Then
-                    For indfse2 = 0 To 201
+                    For indfse2 = 0 To MAX_LIGNES
                         If saisiefse(indfse1).prestfac(indfse2) = 0 Then Exit For
                         If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).rembcompforce Then
                             intrep = MsgBox("Réinitialisation montant complémentaire forcé ? " + facfse.prest(saisiefse(indfse1).prestfac(indfse2)).rembcomp.ToString("0.00"), MsgBoxStyle.YesNo)

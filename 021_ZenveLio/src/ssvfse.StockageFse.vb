@@ -174,9 +174,9 @@ Partial Public Module ssvfse
 					facfse.ident.couvfse(indicefse).soumisparcours = facfse.prest(saisiefse(indfse1).prestfac(indfse2)).soumisparcours
 				End If
 				indfse2 = indfse2 + 1
-			Loop Until indfse2 > 201
+			Loop Until indfse2 > MAX_LIGNES
 			indfse1 = indfse1 + 1
-		Loop Until indfse1 > 201
+		Loop Until indfse1 > MAX_LIGNES
 		
 		If nombrefse > 1 Then
 			If Not IsDate(facfse.ident.datpres) Then

@@ -174,8 +174,8 @@ Partial Public Module ssvfse
         ' Walks all 202 by 202 slots using the module-level indfse1 and indfse2, which are left at
         ' 202 afterwards. A prestfac value of 0 is an empty slot. Acts whose qualifdep is "G" keep
         ' it, and every other entered act becomes "N".
-        For indfse1 = 0 To 201
-            For indfse2 = 0 To 201
+        For indfse1 = 0 To MAX_LIGNES
+            For indfse2 = 0 To MAX_LIGNES
                 If saisiefse(indfse1).prestfac(indfse2) > 0 Then
                     If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).presta_Renamed <> "" Then
                         If facfse.prest(saisiefse(indfse1).prestfac(indfse2)).qualifdep <> "G" Then
@@ -441,7 +441,7 @@ Partial Public Module ssvfse
 
             ' The per-date scan runs only when the pathway is marked non-concerned.
             If facfse.ident.parcours_de_soins <> ParcoursDeSoin.choixnonconcerne Then Exit Function
-            For indf = 0 To 201
+            For indf = 0 To MAX_LIGNES
                 ' The entered acts end at the first empty slot.
                 If saisiefse(indf).prestasaisie = "" Then Exit For
                 ' A patient not concerned overall but concerned on one act's date needs two

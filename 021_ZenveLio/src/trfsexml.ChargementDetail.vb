@@ -9,7 +9,7 @@ Partial Module trfsexml
         Dim xp As Integer
         ' A prestfac value of 0 ends the list of lines for this claim, so at most 202 lines are
         ' copied.
-        For j As Short = 0 To 201
+        For j As Short = 0 To MAX_LIGNES
             If saisiefse(indice).prestfac(j) = 0 Then Exit For
             ' Each count array is indexed by indice + 1 and gives how many values the import holds
             ' for that field. Line j reads value j + 1. A count of 0 leaves the field untouched.

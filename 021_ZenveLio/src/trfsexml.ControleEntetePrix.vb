@@ -191,7 +191,7 @@ sortiecontrolexml:
     ''' </summary>
     Public Sub chargeententexml(ByRef indice)
         Dim indpresta As Short
-        For indpresta = 0 To 201
+        For indpresta = 0 To MAX_LIGNES
             If saisiefse(indice).prestfac(indpresta) = 0 Then GoTo finchargeententexml
             ' Only a negative result from controle_entente_prealable means the service needs an
             ' agreement; every other result leaves ep and datep untouched.
@@ -242,7 +242,7 @@ finchargeententexml:
     Public Sub ajoutenuitxml(ByRef indice1)
         Dim indpresta As Short
 
-        For indpresta = 0 To 201
+        For indpresta = 0 To MAX_LIGNES
             If saisiefse(indice1).prestfac(indpresta) <> 0 Then
                 Dim prestasaisie As String
                 prestasaisie = saisiefse(indice1).prestasaisie
@@ -267,7 +267,7 @@ finchargeententexml:
     Public Sub chargeprixxml(ByRef indice)
         Dim myind As Short
 
-        For myind = 0 To 201
+        For myind = 0 To MAX_LIGNES
             If saisiefse(indice).prestfac(myind) = 0 Then Exit Sub
             If indprixxml(indice + 1) > 0 Then
                 If myind < indprixxml(indice + 1) Then

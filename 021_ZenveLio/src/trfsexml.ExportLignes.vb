@@ -75,7 +75,7 @@ Partial Module trfsexml
             ret = FISISV_SRT_CompleterZoneEntree(gsvmotcle.Buffer, gsvmotcle.Taillebuffer)
             Call TrapSSVError(ret, -1, "")
             j += 1
-            If j > 201 Then Exit Do
+            If j > MAX_LIGNES Then Exit Do
         Loop
         ' The bases are computed only after every line has been added to the input zone; a nonzero
         ' return means no base is read back.
