@@ -621,7 +621,7 @@ Module moduleValidationParametres
                                     ReDim VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle)
                                     ReDim VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle).Fields(1)
                                     VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle).FieldsCount = 2
-                                    VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle).Type = 108
+                                    VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle).Type = PERIODE_MUTUELLE_TYPE
                                     VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle).Fields(VITALE_MUT_DEBUTDROITS) = CType(parametresComplementaire.debutValidite, Date).ToString("yyyyMMdd0000")
                                     VITALE.cbenef(index_beneficiaire).perdmut(VITALE.cbenef(index_beneficiaire).nbpermutuelle).Fields(VITALE_MUT_FINDROITS) = CType(parametresComplementaire.finValidite, Date).ToString("yyyyMMdd0000")
                                 End If

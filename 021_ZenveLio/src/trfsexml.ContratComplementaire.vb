@@ -138,7 +138,7 @@ Partial Module trfsexml
                 VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle) = SSVBuffer2Bloc(vbcartevitale.tbv)
                 ReDim Preserve VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle).Fields(1)
                 VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle).FieldsCount = 2
-                VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle).Type = &H6C
+                VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle).Type = PERIODE_MUTUELLE_TYPE
                 VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle).Fields(VITALE_MUT_DEBUTDROITS) = CDate(facxml.ident.debvalidcomp).ToString("yyyyMMdd0000")
                 VITALE.cbenef(indicebenef).perdmut(VITALE.cbenef(indicebenef).nbpermutuelle).Fields(VITALE_MUT_FINDROITS) = CDate(facxml.ident.finvalidcomp).ToString("yyyyMMdd0000")
             End If

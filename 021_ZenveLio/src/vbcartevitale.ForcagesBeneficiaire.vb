@@ -27,7 +27,7 @@ Partial Module vbcartevitale
             ' VITALE_MUT_FINDROITS must stay within 0..1 or the writes below throw.
             ReDim cartevitale.VITALE.cbenef(index_beneficiaire).perdmut(cartevitale.VITALE.cbenef(index_beneficiaire).nbpermutuelle).Fields(1)
             cartevitale.VITALE.cbenef(index_beneficiaire).perdmut(cartevitale.VITALE.cbenef(index_beneficiaire).nbpermutuelle).FieldsCount = 2
-            cartevitale.VITALE.cbenef(index_beneficiaire).perdmut(cartevitale.VITALE.cbenef(index_beneficiaire).nbpermutuelle).Type = 108
+            cartevitale.VITALE.cbenef(index_beneficiaire).perdmut(cartevitale.VITALE.cbenef(index_beneficiaire).nbpermutuelle).Type = cartevitale.PERIODE_MUTUELLE_TYPE
 
             If Not structures_publiques_librairie.interface_librairie.okPatientBase() Then
                 ' Without a patient base, start and end both get the AMC reference date as eight
