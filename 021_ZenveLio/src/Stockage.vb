@@ -586,7 +586,7 @@ L0:
             retour = Teleservices.Fisisv32.FISISV_CommencerFSE()
 
             If Teleservices.Fisisv32.TrapSSVError(retour, -1, "") Then
-                SignerFSEStockee = 1
+                SignerFSEStockee = retSignerFSEStockee.Fail
                 Exit Function
             End If
 
@@ -639,7 +639,7 @@ L0:
                 retour = Teleservices.Fisisv32.FISISV_CompleterFSE(ssvbloc, size)
 
                 If Teleservices.Fisisv32.TrapSSVError(retour, -1, "") Then
-                    SignerFSEStockee = 1
+                    SignerFSEStockee = retSignerFSEStockee.Fail
                     rstocdre.Close()
                     rstocdre = Nothing
                     rstocssv.Close()
@@ -781,7 +781,7 @@ L0:
                             rstocdre.Close()
                             rstocdre = Nothing
                             If Inutilise Then
-                                SignerFSEStockee = 1
+                                SignerFSEStockee = retSignerFSEStockee.Fail
                                 Exit Function
                             Else
                                 Inutilise = True
@@ -789,7 +789,7 @@ L0:
                             End If
                         Else
                             If Teleservices.Fisisv32.TrapSSVError(retour, -1, "") Then
-                                SignerFSEStockee = 1
+                                SignerFSEStockee = retSignerFSEStockee.Fail
                                 rstocssv.Close()
                                 rstocssv = Nothing
                                 rstocdre.Close()
@@ -819,7 +819,7 @@ L0:
                     MsgBoxStyle.Critical, "Erreur RecupStruct")
                     Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
 
-                    SignerFSEStockee = 1
+                    SignerFSEStockee = retSignerFSEStockee.Fail
                     rstocssv.Close()
                     rstocdre.Close()
                     Exit Function
@@ -842,7 +842,7 @@ L0:
                 retour = Teleservices.Fisisv32.FISISV_SSV_ChiffrerFacture()
 
                 If Teleservices.Fisisv32.TrapSSVError(retour, -1, "") Then
-                    SignerFSEStockee = 1
+                    SignerFSEStockee = retSignerFSEStockee.Fail
                     rstocssv.Close()
                     rstocssv = Nothing
                     rstocdre.Close()
@@ -856,7 +856,7 @@ L0:
                     'CONSTITUE ICI LA LISTE DES PRESTATIONS ET LA PASSE A APCV
                     If Not Strfse.facfse.ident.avecAdr Then
                         MsgBox("Support droits amo non Adri, facturation impossible")
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocssv = Nothing
                         rstocdre.Close()
@@ -896,7 +896,7 @@ L0:
                             MsgBoxStyle.Critical, "Erreur RecupStruct")
                         Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
 
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocdre.Close()
                         Exit Function
@@ -922,7 +922,7 @@ L0:
                     ' new structs read next carry the hash values in field 3.
                     retour = Teleservices.Fisisv32.FISISV_SSV_CalculerHashFactureAssure(numserie)
                     If Teleservices.Fisisv32.TrapSSVError(retour, -1, "") Then
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocssv = Nothing
                         rstocdre.Close()
@@ -936,7 +936,7 @@ L0:
                         MsgBox("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()",
                                MsgBoxStyle.Critical, "Erreur RecupStruct")
                         Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocdre.Close()
                         Exit Function
@@ -981,7 +981,7 @@ L0:
                         MsgBox("Signature Appli Carte Vitale impossible dans SignerFSEStockee()",
                              MsgBoxStyle.Critical, "Erreur APCV")
                         Log("Signature Appli Carte Vitale impossible dans SignerFSEStockee()")
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocdre.Close()
                         Exit Function
@@ -1047,7 +1047,7 @@ L0:
                     retour = Teleservices.Fisisv32.FISISV_SSV_AjouterSignatureAssureFacture()
 
                     If Teleservices.Fisisv32.TrapSSVError(retour, -1, "FISISV_SSV_AjouterSignatureAssureFacture") Then
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocssv = Nothing
                         rstocdre.Close()
@@ -1066,7 +1066,7 @@ L0:
                             MsgBox("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()",
                             MsgBoxStyle.Critical, "Erreur RecupStruct")
                             Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
-                            SignerFSEStockee = 1
+                            SignerFSEStockee = retSignerFSEStockee.Fail
                             rstocssv.Close()
                             rstocdre.Close()
                             Exit Function
@@ -1175,7 +1175,7 @@ L0:
                                 SignerFSEStockee = SignerFSEStockee(db, racine_table, no, False)
                                 Exit Function
                             Else
-                                SignerFSEStockee = 1
+                                SignerFSEStockee = retSignerFSEStockee.Fail
                             End If
                             rstocssv.Close()
                             rstocssv = Nothing
@@ -1185,7 +1185,7 @@ L0:
                         End If
 
                         If Teleservices.Fisisv32.TrapSSVError(retour, -1, "FISISV_SSV_SignerFactureVitale") Then
-                            SignerFSEStockee = 1
+                            SignerFSEStockee = retSignerFSEStockee.Fail
                             rstocssv.Close()
                             rstocssv = Nothing
                             rstocdre.Close()
@@ -1201,7 +1201,7 @@ L0:
                         MsgBox("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()",
                         MsgBoxStyle.Critical, "Erreur RecupStruct")
                         Log("Structure récupérée différente de 150, 151, 152, 160, 161 ou 162 dans SignerFSEStockee()")
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocdre.Close()
                         Exit Function
@@ -1236,7 +1236,7 @@ L0:
 
 
                     If Teleservices.Fisisv32.TrapSSVError(retour, -1, "FISISV_SSV_SignerFactureCPS") Then
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocssv = Nothing
                         rstocdre.Close()
@@ -1288,7 +1288,7 @@ L0:
             MsgBox(msg, MsgBoxStyle.Critical, "Erreur RecupStruct")
             Log(msg)
 
-            SignerFSEStockee = 1
+            SignerFSEStockee = retSignerFSEStockee.Fail
             rstocdre.Close()
             Exit Function
         Else
@@ -1331,7 +1331,7 @@ L0:
                         If erreurpremiereoccurrence = False Then
                             erreurpremiereoccurrence = True
                         Else
-                            SignerFSEStockee = 1
+                            SignerFSEStockee = retSignerFSEStockee.Fail
                             Err_SignerFSEStockee()
                             rstocssv.Close()
                             rstocdre.Close()
@@ -1371,7 +1371,7 @@ L0:
                         End If
                         MsgBox("Structure récupérée différente de 160, 161 ou 162 dans SignerFSEStockee()",
                         MsgBoxStyle.Critical, "Erreur RecupStruct")
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         rstocssv.Close()
                         rstocdre.Close()
                         Exit Function
@@ -1397,7 +1397,7 @@ L0:
                         Dim msg As String = "La DRE N° " & NDRE & " n'a pas été stockée. Cette DRE ne peut pas être signée. Il est conseillé de la supprimer."
                         MsgBox(msg, MsgBoxStyle.Exclamation, "Signature d'une DRE")
 
-                        SignerFSEStockee = 1
+                        SignerFSEStockee = retSignerFSEStockee.Fail
                         Err_SignerFSEStockee()
                         rstocdrenew.Close()
                         rstocdrenew = Nothing
@@ -1441,7 +1441,7 @@ L0:
                             Teleservices.UpgradeSupport.DAODBEngine_definst.CommitTrans()
                         Catch ex1 As Exception
                             Log("Erreur sur Stockage_Fse SignerFseStockee CommitTrans no = " & no & " exception = " & ex1.Message)
-                            SignerFSEStockee = 1
+                            SignerFSEStockee = retSignerFSEStockee.Fail
                             Err_SignerFSEStockee()
                             rstocssv.Close()
                             rstocdre.Close()
@@ -1458,7 +1458,7 @@ L0:
                             Teleservices.UpgradeSupport.DAODBEngine_definst.CommitTrans()
                         Catch ex1 As Exception
                             Log("Erreur sur Stockage_Fse SignerFseStockee CommitTrans no = " & no & " exception = " & ex1.Message)
-                            SignerFSEStockee = 1
+                            SignerFSEStockee = retSignerFSEStockee.Fail
                             Err_SignerFSEStockee()
                             rstocssv.Close()
                             rstocdre.Close()
@@ -1468,7 +1468,7 @@ L0:
                 End If
             Catch ex As Exception
                 Log("Erreur sur Stockage_Fse1 SignerFseStockee exception = " & ex.Message & vbCrLf & ex.StackTrace)
-                SignerFSEStockee = 1
+                SignerFSEStockee = retSignerFSEStockee.Fail
                 Err_SignerFSEStockee()
                 rstocssv.Close()
                 rstocdre.Close()
@@ -1489,12 +1489,12 @@ L0:
             rstocdre = Nothing
         Catch ex As Exception
             Log("Erreur sur Stockage_Fse2 SignerFseStockee exception = " & ex.Message & vbCrLf & ex.StackTrace)
-            SignerFSEStockee = 1
+            SignerFSEStockee = retSignerFSEStockee.Fail
             Err_SignerFSEStockee()
             Exit Function
         End Try
 
-        SignerFSEStockee = 0
+        SignerFSEStockee = retSignerFSEStockee.Succes
 
     End Function
 
