@@ -995,14 +995,14 @@ fin:
             End If
             ' Leaves the loop instead of asking again, so the function ends.
             If Val(codedre) = 0 Then
-                MsgBox("ERREUR : Le numéro de DRE indiqué est incorrect...", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), "TransCAM")
+                MsgBox("ERREUR : Le numéro de DRE indiqué est incorrect...", MsgBoxStyle.Exclamation, "TransCAM")
                 Exit Do
             End If
 
             FermerRecordset(rs1)
             rs1 = bdd.OpenRecordset("select * from stockage_des where sdes_code = " & Val(codedre), DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
             If rs1.EOF Then
-                MsgBox("ERREUR : La DRE numéro " & Val(codedre) & " n'a pas été trouvée.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), "TransCAM")
+                MsgBox("ERREUR : La DRE numéro " & Val(codedre) & " n'a pas été trouvée.", MsgBoxStyle.Exclamation, "TransCAM")
                 Continue Do
             End If
             If NullDonneZero(rs1.Fields("SDES_NO_FSE_ASSOCIEE")) <> 0 Then
@@ -1022,13 +1022,13 @@ fin:
             End If
 
             If rs1.Fields("sdes_type_facture").Value <> 2 Then
-                MsgBox("ERREUR : La facture numéro " & Val(codedre) & " n'est pas une DRE.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), "TransCAM")
+                MsgBox("ERREUR : La facture numéro " & Val(codedre) & " n'est pas une DRE.", MsgBoxStyle.Exclamation, "TransCAM")
                 Continue Do
             End If
             '------------------------------------30/04/13---------------------------------------
             If rs1.Fields("sdes_transmise").Value = False And GetPrivateProfileint("FORCAGE_DEBUG", "DRE_RA_NE", 0, tcecini) = 0 Then
                 ' DRE_RA_NE in FORCAGE_DEBUG lets an untransmitted DRE through.
-                MsgBox("ERREUR : La DRE numéro " & Val(codedre) & " n'a pas été transmise.", CType(MsgBoxStyle.Exclamation, MsgBoxStyle), "TransCAM")
+                MsgBox("ERREUR : La DRE numéro " & Val(codedre) & " n'a pas été transmise.", MsgBoxStyle.Exclamation, "TransCAM")
                 Continue Do
             End If
             '---------------------------------------------------------------------------------

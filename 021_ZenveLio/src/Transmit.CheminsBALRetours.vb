@@ -64,7 +64,7 @@ Partial Module Transmit
     ''' </summary>
     Public Function DREassociee(ByVal noDre As Integer) As Integer
         DREassociee = 0
-        Dim rs As DAO.Recordset = ouvrirRequete(base_envoi, "select SDES_NO_FSE_ASSOCIEE from stockage_DES where SDES_CODE = [p0]", DAO.RecordsetTypeEnum.dbOpenSnapshot, CInt(noDre))
+        Dim rs As DAO.Recordset = ouvrirRequete(base_envoi, "select SDES_NO_FSE_ASSOCIEE from stockage_DES where SDES_CODE = [p0]", DAO.RecordsetTypeEnum.dbOpenSnapshot, noDre)
         If Not rs.EOF Then DREassociee = zerosinull(rs.Fields("SDES_NO_FSE_ASSOCIEE"))
         rs.Close()
     End Function

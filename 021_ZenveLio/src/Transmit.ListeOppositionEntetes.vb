@@ -157,7 +157,7 @@ Public Function YaNJoursOuvres(ByRef datedebut As Date, ByRef n As Short) As Dat
     dj = datedebut
     i = 0
     Do While (i < n)
-        dj = System.Convert.ToDateTime(DateAdd(DateInterval.Day, -1, System.Convert.ToDateTime(dj)))
+        dj = DateAdd(DateInterval.Day, -1, dj)
         ' Weekday defaults to Sunday = 1 and Saturday = 7, the same values as
         ' FirstDayOfWeek.Sunday and FirstDayOfWeek.Saturday, so the comparison holds.
         wTabjws = CShort(Weekday(dj))

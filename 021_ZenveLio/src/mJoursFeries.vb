@@ -125,13 +125,13 @@ Module mJoursFeries
         Dim requete As String
 
         ' Jet reads #...# date literals as month/day/year, hence MM/dd/yyyy.
-        requete = "select * from jourferies where dateferie=#" & CDate(dateJour).ToString("MM/dd/yyyy") & "#"
+        requete = "select * from jourferies where dateferie=#" & dateJour.ToString("MM/dd/yyyy") & "#"
         rb = bdd.OpenRecordset(requete, DAO.RecordsetTypeEnum.dbOpenDynaset, structures_publiques_generales.dbOptions)
         ' A row is inserted only when no row with that date exists.
         If rb.EOF() And rb.BOF() Then
             UpgradeSupport.DAODBEngine_definst.BeginTrans()
             rb.AddNew()
-            rb.Fields("dateferie").Value = CDate(dateJour)
+            rb.Fields("dateferie").Value = dateJour
             rb.Update( 1, False)
             UpgradeSupport.DAODBEngine_definst.CommitTrans()
         Else

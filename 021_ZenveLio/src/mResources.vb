@@ -248,7 +248,7 @@ Module mResources
                     ligneLppActuelle.dateDebut = fields(3)
                     ligneLppActuelle.dateFin = fields(4)
                     ' Only entries whose end date falls after 2016 are kept.
-                    If Convert.ToDateTime(ligneLppActuelle.dateFin).Year > 2016 Then
+                    If ligneLppActuelle.dateFin.Year > 2016 Then
                         listeLPP.Add(ligneLppActuelle)
                     End If
 

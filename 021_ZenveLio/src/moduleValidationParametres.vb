@@ -265,11 +265,11 @@ Module moduleValidationParametres
                 VITALE.benef(w_SSVcpt).Fields(VITALE_DEBUT_SERVICE_AMO) = accesAdr.ADR_beneficiaire.Fields(VITALE_DEBUT_SERVICE_AMO)
                 VITALE.benef(w_SSVcpt).Fields(VITALE_FIN_SERVICE_AMO) = accesAdr.ADR_beneficiaire.Fields(VITALE_FIN_SERVICE_AMO)
                 VITALE.amofamille = accesAdr.ADR_amoFamille
-                VITALE.cbenef(w_SSVcpt).nbperdamo = CType(accesAdr.ADR_nbPerAmo, Short)
+                VITALE.cbenef(w_SSVcpt).nbperdamo = accesAdr.ADR_nbPerAmo
                 VITALE.cbenef(w_SSVcpt).perdamo = accesAdr.ADR_perdAmo
             End If
             If parametresDegrade.useDifferencesGenerales Then
-                VITALE.cbenef(w_SSVcpt).nbpercc = CType(accesAdr.ADR_nbPerCc, Short)
+                VITALE.cbenef(w_SSVcpt).nbpercc = accesAdr.ADR_nbPerCc
                 VITALE.cbenef(w_SSVcpt).percc = accesAdr.ADR_percc
             End If
             If parametresDegrade.useDifferencesMutuelle Then
@@ -277,7 +277,7 @@ Module moduleValidationParametres
                 VITALE.cbenef(w_SSVcpt).nbpermutuelle = CType(ADR_infosComplementaires.nbPerMutuelle, Short)
                 VITALE.cbenef(w_SSVcpt).mutuelle = ADR_infosComplementaires.mutuelles
                 VITALE.cbenef(w_SSVcpt).perdmut = ADR_infosComplementaires.permuts
-                VITALE.cbenef(w_SSVcpt).nbrufcomp = CType(accesAdr.ADR_nbrufcomp, Short)
+                VITALE.cbenef(w_SSVcpt).nbrufcomp = accesAdr.ADR_nbrufcomp
                 VITALE.cbenef(w_SSVcpt).rufcomp = accesAdr.ADR_rufcomp
                 ' The ADR mutual is used when a mutual period exists or an ACS contract applies.
                 If ((ADR_infosComplementaires.nbPerMutuelle > 0) Or (estcontratcompACS(w_SSVcpt, parametresDegrade.AME) <> "")) Then
@@ -594,7 +594,7 @@ Module moduleValidationParametres
             If IsDate(parametresComplementaire.debutValidite) Then
                 ' A start date one day after the reference (DateDiff 1) is rejected; the same day
                 ' passes.
-                If DateDiff(DateInterval.Day, CType(date_de_reference_AMClocal, Date), CType(parametresComplementaire.debutValidite, Date)) > 0 Then
+                If DateDiff(DateInterval.Day, date_de_reference_AMClocal, CType(parametresComplementaire.debutValidite, Date)) > 0 Then
                     MsgBox("Contrat complémentaire et date de début postérieure à la date de référence")
                     Return False
                 End If
@@ -867,7 +867,7 @@ Module moduleValidationParametres
         ' well as "M". Every other character must be a digit. An empty contract skips the loop and
         ' passes this check.
         For cpt = 0 To parametresComplementaire.contrat.Length - 1
-            If Not (IsNumeric(CType(parametresComplementaire.contrat(cpt), Char)) Or CType(parametresComplementaire.contrat(cpt), String) = "M") Then
+            If Not (IsNumeric(parametresComplementaire.contrat(cpt)) Or CType(parametresComplementaire.contrat(cpt), String) = "M") Then
                 MsgBox("Contrat complémentaire invalide")
                 Return resultat
             End If
@@ -934,7 +934,7 @@ Module moduleValidationParametres
             If IsDate(parametresComplementaire.debutValidite) Then
                 ' DateDiff counts whole days from the reference date. A start one day after the
                 ' reference gives 1 and is rejected; a start on the same day gives 0 and passes.
-                If DateDiff(DateInterval.Day, CType(w_date_reference_AMClocal, Date), CType(parametresComplementaire.debutValidite, Date)) > 0 Then
+                If DateDiff(DateInterval.Day, w_date_reference_AMClocal, CType(parametresComplementaire.debutValidite, Date)) > 0 Then
                     MsgBox("Contrat complémentaire et date de début postérieure à la date de référence")
                     Return resultat
                 End If
@@ -942,7 +942,7 @@ Module moduleValidationParametres
             If IsDate(parametresComplementaire.finValidite) Then
                 ' An end one day before the reference gives -1 and is rejected; an end on the
                 ' reference day passes.
-                If DateDiff(DateInterval.Day, CType(w_date_reference_AMClocal, Date), CType(parametresComplementaire.finValidite, Date)) < 0 Then
+                If DateDiff(DateInterval.Day, w_date_reference_AMClocal, CType(parametresComplementaire.finValidite, Date)) < 0 Then
                     MsgBox("Contrat complémentaire et date de fin antérieure à la date de référence")
                     Return resultat
                 End If

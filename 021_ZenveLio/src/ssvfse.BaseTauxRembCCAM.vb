@@ -130,7 +130,7 @@ Partial Public Module ssvfse
                 If CCAM_getTauxModificateur(facfse.ident.datfse, modif, txForfaitAuxilaire) = True Then
                     ' The modifier rate is in thousandths, where 1000 means unchanged, so
                     ' subtracting 1000 leaves only the increase or decrease.
-                    tx = CInt(txForfaitAuxilaire) - 1000
+                    tx = txForfaitAuxilaire - 1000
                     prixUnitaire = prixUnitaire + (prixDuBase * (CDbl(tx) / 1000.0))
                 End If
             End If

@@ -35,7 +35,7 @@ Partial Public Module ssvfse
 			If VITALE.assure.Fields(VITALE_CAISSE_GESTIONNAIRE) = "835" Then
 				If VITALE.assure.Fields(VITALE_CENTRE_GESTIONNAIRE) = "0300" Then
 					'POUR TOUT LES MIGRANTS DE LA COTE D IVOIRE DE LA CAISSE DE DAKAR est en tiers payant le patient doit aller dans le service social
-					If facfse.ident.en_SMG = True And CStr(facfse.ident.SMGfse) = "O" Then
+					If facfse.ident.en_SMG = True And facfse.ident.SMGfse = "O" Then
                         'Le 06/02/2019
 					Else
 						Message = "Le patient entre dans le cadre des soins médicaux gratuits" & vbCrLf & "Vous ne pouvez le désactiver dans la facture"

@@ -126,7 +126,7 @@ Partial Public Module ssvfse
                 ' instead of -1.
                 facfse.ident.code_piece_justificative = 4
             End If
-            If facfse.ident.SMGfse = "O" Then fsessv(indfsessv).Fields(0) = "1" Else fsessv(indfsessv).Fields(0) = CStr(CInt(facfse.ident.code_piece_justificative))
+            If facfse.ident.SMGfse = "O" Then fsessv(indfsessv).Fields(0) = "1" Else fsessv(indfsessv).Fields(0) = CStr(facfse.ident.code_piece_justificative)
             ' Nothing is turned into "" so that .Length below cannot throw.
             If facfse.ident.date_piece_justificative Is Nothing Then facfse.ident.date_piece_justificative = ""
             If facfse.ident.date_piece_justificative.Length = 0 Then

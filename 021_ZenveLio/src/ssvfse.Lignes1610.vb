@@ -195,7 +195,7 @@ Partial Public Module ssvfse
         fsessv(indfsessv).Type = 1610
         fsessv(indfsessv).Fields(0) = noprest.ToString("0000")
         'datesaisie
-        fsessv(indfsessv).Fields(1) = CDate(datesaisie).ToString("yyyyMMddHHmm")
+        fsessv(indfsessv).Fields(1) = datesaisie.ToString("yyyyMMddHHmm")
         'lieuexec
         fsessv(indfsessv).Fields(2) = CStr(lieuexec)
         fsessv(indfsessv).Fields(3) = Trim(lignefacture.presta)

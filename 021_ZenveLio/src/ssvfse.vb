@@ -201,13 +201,13 @@ Partial Public Module ssvfse
         ' and one on the next day fails.
         If IsDate(Datenaissance) Then
             ' agecapitation s'exprime en mois
-            If prescont.agemaxm > 0 Then If datepresta > DateAdd(DateInterval.Month, CDbl(prescont.agemaxm), CDate(Datenaissance)) Then OKlimiteagepresta = False
+            If prescont.agemaxm > 0 Then If datepresta > DateAdd(DateInterval.Month, prescont.agemaxm, CDate(Datenaissance)) Then OKlimiteagepresta = False
             ' agecapitation s'exprime en années
-            If prescont.agemaxa > 0 Then If datepresta > DateAdd(DateInterval.Year, CDbl(prescont.agemaxa), CDate(Datenaissance)) Then OKlimiteagepresta = False
+            If prescont.agemaxa > 0 Then If datepresta > DateAdd(DateInterval.Year, prescont.agemaxa, CDate(Datenaissance)) Then OKlimiteagepresta = False
             ' agecapitation s'exprime en mois
-            If prescont.ageminm > 0 Then If datepresta < DateAdd(DateInterval.Month, CDbl(prescont.ageminm), CDate(Datenaissance)) Then OKlimiteagepresta = False
+            If prescont.ageminm > 0 Then If datepresta < DateAdd(DateInterval.Month, prescont.ageminm, CDate(Datenaissance)) Then OKlimiteagepresta = False
             ' agecapitation s'exprime en années
-            If prescont.agemina > 0 Then If datepresta < DateAdd(DateInterval.Year, CDbl(prescont.agemina), CDate(Datenaissance)) Then OKlimiteagepresta = False
+            If prescont.agemina > 0 Then If datepresta < DateAdd(DateInterval.Year, prescont.agemina, CDate(Datenaissance)) Then OKlimiteagepresta = False
         Else
             ' agecapitation s'exprime en mois
             If prescont.agemaxm > 0 Then If Format(DateAdd(DateInterval.Month, -1 * prescont.agemaxm, datepresta), "yyyyMMdd0000") > datenaissancelunaire Then OKlimiteagepresta = False

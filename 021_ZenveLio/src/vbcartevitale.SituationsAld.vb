@@ -284,7 +284,7 @@ Partial Module vbcartevitale
                     lire_carte_vitale_forcee(facfse.ident.timerLectureVitale, dateexecution, date_de_reference_AMO, facfse.ident.datpres)
                     ancienald = VITALE.benef(benec).Fields(VITALE_ALD)
                 End If
-                Return CStr(ancienald)
+                Return ancienald
             Else
                 Return getnouveausituald(0, indicebenef, dernieredate, 0, dateexecution)
             End If
@@ -303,7 +303,7 @@ Partial Module vbcartevitale
                     lire_carte_vitale_forcee(facfse.ident.timerLectureVitale, dateexecution, dernieredate, dateexecution)
                     ancienald = VITALE.benef(benec).Fields(VITALE_ALD)
                 End If
-                Return CStr(ancienald)
+                Return ancienald
             Else
                 Return getnouveausituald(0, indicebenef, dernieredate, 1, dateexecution)
             End If
