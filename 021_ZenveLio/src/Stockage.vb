@@ -571,8 +571,7 @@ L0:
              ") order by SFSE_CODE", DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
 
             If (rstocdre.EOF Or rstocssv.EOF) Then
-                Dim msg As String = "La FSE N° " & no & " n'a pas été stockée. Cette FSE ne peut pas être signée. Il est conseillé de la supprimer."
-                MsgBox(msg, MsgBoxStyle.Exclamation, "Signature d'une FSE")
+                MsgBox("La FSE N° " & no & " n'a pas été stockée. Cette FSE ne peut pas être signée. Il est conseillé de la supprimer.", MsgBoxStyle.Exclamation, "Signature d'une FSE")
 
                 SignerFSEStockee = 0
                 rstocdre.Close()
@@ -1394,8 +1393,7 @@ L0:
                                 DAO.RecordsetTypeEnum.dbOpenDynaset, Teleservices.structures_publiques_generales.dbOptions)
                     If rstocdrenew.EOF Or rstocssvnew.EOF Then
 
-                        Dim msg As String = "La DRE N° " & NDRE & " n'a pas été stockée. Cette DRE ne peut pas être signée. Il est conseillé de la supprimer."
-                        MsgBox(msg, MsgBoxStyle.Exclamation, "Signature d'une DRE")
+                        MsgBox("La DRE N° " & NDRE & " n'a pas été stockée. Cette DRE ne peut pas être signée. Il est conseillé de la supprimer.", MsgBoxStyle.Exclamation, "Signature d'une DRE")
 
                         SignerFSEStockee = retSignerFSEStockee.Fail
                         Err_SignerFSEStockee()

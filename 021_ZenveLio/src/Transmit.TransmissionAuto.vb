@@ -325,8 +325,7 @@ ErrorHandler:
         On Error GoTo erreur_lecture_message
 
         Dim message As String = Space(50)
-        Dim cle As String = "msg_" & noPrat
-        Dim longueur As Integer = GetPrivateProfileString("ParamEnv", cle, "", message, 50, tcecini)
+        Dim longueur As Integer = GetPrivateProfileString("ParamEnv", "msg_" & noPrat, "", message, 50, tcecini)
         message = Trim$(Left$(message, longueur))
         If (Len(message) = 0 And renvoyerdefaut = True) Then
             Return nomApplication & " " & My.Application.Info.Version.Major.ToString("00") & " " & My.Application.Info.Version.Minor.ToString("00") & " " & My.Application.Info.Version.Revision.ToString("00000")

@@ -218,8 +218,7 @@ Public Module modimp
             Try
                 Dim pINfos As Teleservices.structures_publiques_cartevitale.donnpatass = interface_librairie.getInfosPatientBase
                 If Not pINfos Is Nothing Then
-                    Dim adrs As String = pINfos.adresse & vbTab & pINfos.cp & vbTab & pINfos.ville
-                    imprimer_zone_de_texte_new(61, Trim(adrs), e)
+                    imprimer_zone_de_texte_new(61, Trim(pINfos.adresse & vbTab & pINfos.cp & vbTab & pINfos.ville), e)
                 End If
             Catch ex As Exception
 
