@@ -887,10 +887,10 @@ Public Module Fisisv32
                                                                                 ' For F62 only, four extra lines are appended after
                                                                                 ' the main text, so this message spans more lines
                                                                                 ' than the others.
-                                                                                chaine = chaine & Chr(13) & Chr(10) & "Si n=0, le fichier concerné par l’erreur est tablebin.smc"
-                                                                                chaine = chaine & Chr(13) & Chr(10) & "Si n=1, le fichier concerné par l’erreur est scripts.sms"
-                                                                                chaine = chaine & Chr(13) & Chr(10) & "Si n=2, le fichier concerné par l’erreur est tablebin.ssv"
-                                                                                chaine = chaine & Chr(13) & Chr(10) & "Si n=3, le fichier concerné par l’erreur est script.ssv"
+                                                                                chaine = chaine & vbCrLf & "Si n=0, le fichier concerné par l’erreur est tablebin.smc"
+                                                                                chaine = chaine & vbCrLf & "Si n=1, le fichier concerné par l’erreur est scripts.sms"
+                                                                                chaine = chaine & vbCrLf & "Si n=2, le fichier concerné par l’erreur est tablebin.ssv"
+                                                                                chaine = chaine & vbCrLf & "Si n=3, le fichier concerné par l’erreur est script.ssv"
                                                                             Else
                                                                                 err_num = clef = "F63"          ' Condition vérifiée si le fichier contenant les tables SSV, identifié par i est non intègre 
                                                                                 If err_num Then

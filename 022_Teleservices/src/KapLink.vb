@@ -48,7 +48,7 @@ Public Module KapLink
         msg = msg & "{"
         msg = msg & """messageType"": ""signatureRequest"","
         msg = msg & """displayText"": ""Devis"""
-        msg = msg & "}" & Chr(13) & Chr(10)
+        msg = msg & "}" & vbCrLf
         KapLinkServerWebSocket.ClientCollection(0).EnvoyerMessage(msg)
         res.WaitOne(10000)
         Return png

@@ -47,7 +47,7 @@ Public Module interface_entree_TLSI
                 ' 1 skips this check.
                 ddn16ans = VB6.Format(DateAdd(DateInterval.Year, -16, Now), "yyyymmdd0000")
                 If VITALE.benef(benec).Fields(VITALE_DATE_NAISSANCE) < ddn16ans Then
-                    teleservices_librairie.afficherPopUp("Bénéficiaire invalide pour accès à l'historique" & Chr(13) & Chr(10) & "Accès réservé au propriétaire de la carte et aux moins de 16 ans", popupErreurType.erreur)
+                    teleservices_librairie.afficherPopUp("Bénéficiaire invalide pour accès à l'historique" & vbCrLf & "Accès réservé au propriétaire de la carte et aux moins de 16 ans", popupErreurType.erreur)
                     Exit Sub
                 End If
             End If
