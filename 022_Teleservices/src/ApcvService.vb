@@ -572,10 +572,10 @@ Public Module ApcvService
 
         ' Fields 7 of situcps is used only when fields 5 and 7 are both non-empty. Otherwise the
         ' name is built from bloc1cps fields 6 and 5, joined by a space.
-        If situcps(situec).Fields(5) <> "" And situcps(situec).Fields(7) <> "" Then
-            req.ResumeFacture.ProfessionnelSante.Nom = StringUtil.ucasejc(situcps(situec).Fields(7))
+        If situcps(situec).Fields(CPS_IDENT_STRUCTURE) <> "" And situcps(situec).Fields(CPS_RAISON_SOCIALE_STRUCTURE) <> "" Then
+            req.ResumeFacture.ProfessionnelSante.Nom = StringUtil.ucasejc(situcps(situec).Fields(CPS_RAISON_SOCIALE_STRUCTURE))
         Else
-            req.ResumeFacture.ProfessionnelSante.Nom = StringUtil.ucasejc(bloc1cps.Fields(6)) & " " & StringUtil.ucasejc(bloc1cps.Fields(5))
+            req.ResumeFacture.ProfessionnelSante.Nom = StringUtil.ucasejc(bloc1cps.Fields(CPS_PRENOM)) & " " & StringUtil.ucasejc(bloc1cps.Fields(CPS_NOM))
         End If
 
         req.ResumeFacture.Resume = New ServiceSignAPCV.ResumeType
@@ -740,7 +740,7 @@ Public Module ApcvService
             ' String(14) gives 15 slots, 0 to 14, so every VITALE_* index used below must stay
             ' within that range.
             VITALE.assure.Fields = New String(14) {}
-            VITALE.assure.Type = 101    'TYPE ASSURE
+            VITALE.assure.Type = ASSURE_TYPE    'TYPE ASSURE
 
             VITALE.assure.Fields(VITALE_NUMERO_SERIE) = profilAPCV.Identification.numSerie  'Numero Serie
             VITALE.assure.Fields(VITALE_TYPE_IDENTIFICATION) = profilAPCV.Identification.type 'Type Identification
@@ -763,8 +763,8 @@ Public Module ApcvService
 
             ' String(17) gives 18 slots, which matches FieldsCount = 18.
             VITALE.benef(1).Fields = New String(17) {}
-            VITALE.benef(1).FieldsCount = 18
-            VITALE.benef(1).Type = 104  'Type Beneficiaire
+            VITALE.benef(1).FieldsCount = BENEFICIAIRE_FIELDS_COUNT
+            VITALE.benef(1).Type = BENEFICIAIRE_TYPE  'Type Beneficiaire
             VITALE.benef(1).Fields(VITALE_NOM_PATRO) = videsinothing(profilAPCV.Utilisateur.CarteVitaleIndividu.IdentiteAMO.NomFamille) 'Nom Patronymique
             VITALE.benef(1).Fields(VITALE_NOM_USUEL) = profilAPCV.Utilisateur.CarteVitaleIndividu.IdentiteAMO.NomUsage 'Nom Usuel
             VITALE.benef(1).Fields(VITALE_PRENOM) = profilAPCV.Utilisateur.CarteVitaleIndividu.IdentiteAMO.Prenom 'Prenom
@@ -785,8 +785,8 @@ Public Module ApcvService
                 For i As Integer = 0 To profilAPCV.Individu.Length - 1
 
                     VITALE.benef(i + 2).Fields = New String(17) {}
-                    VITALE.benef(i + 2).FieldsCount = 18
-                    VITALE.benef(i + 2).Type = 104  'Type Beneficiaire
+                    VITALE.benef(i + 2).FieldsCount = BENEFICIAIRE_FIELDS_COUNT
+                    VITALE.benef(i + 2).Type = BENEFICIAIRE_TYPE  'Type Beneficiaire
                     VITALE.benef(i + 2).Fields(VITALE_NOM_PATRO) = videsinothing(profilAPCV.Individu(i).CarteVitaleIndividu.IdentiteAMO.NomFamille) 'Nom Patronymique
                     VITALE.benef(i + 2).Fields(VITALE_NOM_USUEL) = videsinothing(profilAPCV.Individu(i).CarteVitaleIndividu.IdentiteAMO.NomUsage) 'Nom Usuel
                     VITALE.benef(i + 2).Fields(VITALE_PRENOM) = profilAPCV.Individu(i).CarteVitaleIndividu.IdentiteAMO.Prenom 'Prenom

@@ -182,7 +182,7 @@ Public Module SMTPUtil
         Dim strValue As String = New String(" ", 256)     'allouer espace de 256 car. 
         Dim configId As String = ""
         Dim confFile As String = ""
-        retrieveConnectionIniInfos(configId, confFile, situcps(situec).Fields(8), situcps(situec).Fields(9))
+        retrieveConnectionIniInfos(configId, confFile, situcps(situec).Fields(CPS_IDENT_FACTURATION), situcps(situec).Fields(CPS_CLE_IDENT_FACTURATION))
         lenval = GetPrivateProfileString(configId, "SmtpServer", "", strValue, 255, confFile)
         Dim infos_server = Left(strValue, lenval)
         Dim info_smtp_port = GetPrivateProfileint(configId, "Smtpport", 25, confFile)

@@ -24,7 +24,7 @@ Public Module interface_entree_TLSI
         If benec = 0 Or VITALE_PRESENTE = False Then
             teleservices_librairie.afficherPopUp("Choisissez d'abord un patient en lisant sa carte VITALE avant d'accéder à la déclaration médecin traitant", popupErreurType.erreur)
         Else
-            DMTiService.AppelerDMT(bloc1cps.Fields(5), bloc1cps.Fields(6), Nothing, avecAPCV)
+            DMTiService.AppelerDMT(bloc1cps.Fields(CPS_NOM), bloc1cps.Fields(CPS_PRENOM), Nothing, avecAPCV)
         End If
     End Sub
 

@@ -188,8 +188,8 @@ Public Module mOutils
                 Return ""
             End If
             ' MSH (Message Header Segment)
-            hl7Message = "MSH|^~\&|" & nomApplication & "|" & situcps(situec).Fields(7) & "|" & _
-                    nomApplication & "|" & situcps(situec).Fields(7) & "|" & _
+            hl7Message = "MSH|^~\&|" & nomApplication & "|" & situcps(situec).Fields(CPS_RAISON_SOCIALE_STRUCTURE) & "|" & _
+                    nomApplication & "|" & situcps(situec).Fields(CPS_RAISON_SOCIALE_STRUCTURE) & "|" & _
                     maintenant.ToString("yyyyMMddHHmmss") & "||"
             hl7Message += "ADT^A31^ADT_A05|M" & DateTime.Now.ToString("yyMMddHHmmss") & "|P|2.5^FRA^2.4|" & vbCrLf
 

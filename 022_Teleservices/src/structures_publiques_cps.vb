@@ -169,24 +169,24 @@ Public Module structures_publiques_cps
 
         ' Fields 13 and 14 are the positions named CPS_CODE_SPECIALITE and CPS_ZONE_TARIFAIRE.
         ' Field 12 is CPS_CODE_CONVENTION and field 15 is CPS_ZONE_IK.
-        If (situcps(situation).Fields(13) = "99") Then
-            If (situcps(situation).Fields(14) = "99") Then
+        If (situcps(situation).Fields(CPS_CODE_SPECIALITE) = "99") Then
+            If (situcps(situation).Fields(CPS_ZONE_TARIFAIRE) = "99") Then
                 'normalement 06 , si 09 alors version plus ancienne et c'est un "01", voir "09" quand la dernière version sera dispo
-                If (situcps(situation).Fields(12) = "9") Then
+                If (situcps(situation).Fields(CPS_CODE_CONVENTION) = "9") Then
 
 
                     'tpl262 >31
-                    If (situcps(situation).Fields(15) = "09") Then
+                    If (situcps(situation).Fields(CPS_ZONE_IK) = "09") Then
 
                         'situcps(situation).Fields(8) = le 3°caract doit etre a "0"
                         'si c'est a 1 alors c'est un struc
                         'si c'est a 0 alors c'est un prat
                         'situcps(situation).Fields(10) = le 4° caracte est le type d'identification
                         '0-FINESS et 1-ADELI
-                        If (Mid(situcps(situation).Fields(8), 3, 1) = "0" And Trim(situcps(situation).Fields(10)) = "") Then
+                        If (Mid(situcps(situation).Fields(CPS_IDENT_FACTURATION), 3, 1) = "0" And Trim(situcps(situation).Fields(CPS_IDENT_REMPLACE)) = "") Then
                             ' Field 5 of bloc1cps is the position named CPS_NOM. In a VB string
                             ' comparison a Nothing value equals "", so Nothing fails this test.
-                            If (bloc1cps.Fields(5) <> "") Then
+                            If (bloc1cps.Fields(CPS_NOM) <> "") Then
                                 Return True
                             End If
                         End If
