@@ -847,10 +847,10 @@ Public Module dmp
         Dim nomStructure As String = ""
         Dim savoirFaireRPPS As String = ""
         Try
-            code_specialite = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(13)
-            identifiant_structure = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(4) & Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(5)
-            secteurActiviteRPPS = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(3)
-            nomStructure = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(7)
+            code_specialite = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(Teleservices.structures_publiques_cps.CPS_CODE_SPECIALITE)
+            identifiant_structure = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(Teleservices.structures_publiques_cps.CPS_TYPE_IDENT_STRUCTURE) & Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(Teleservices.structures_publiques_cps.CPS_IDENT_STRUCTURE)
+            secteurActiviteRPPS = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(Teleservices.structures_publiques_cps.CPS_SECTEUR_ACTIVITE)
+            nomStructure = Teleservices.structures_publiques_cps.situcps(Teleservices.structures_publiques_cps.situec).Fields(Teleservices.structures_publiques_cps.CPS_RAISON_SOCIALE_STRUCTURE)
             savoirFaireRPPS = getDMPParameter("savoirFaireRPPS")
         Catch ex As Exception
         End Try
