@@ -1850,7 +1850,7 @@ Public Class RtfPrinter
                                         ' line's base font: half the height difference, rounded
                                         ' away from zero. With a base of 20 px, a 15 px font gives
                                         ' 2.5 → 3 and a 25 px font gives -3.
-                                        Dim ha As Double = (CType(baseHauteurFont, Integer) - printerFont.Height) / 2
+                                        Dim ha As Double = (baseHauteurFont - printerFont.Height) / 2
 
                                         'arrondi entier supérieur si positif (Math.Ceiling), inférieur si négatif (Math.Floor)
                                         Dim arrondi As Integer
@@ -1875,7 +1875,7 @@ Public Class RtfPrinter
                                     ' subtract this amount.
                                     optionsImpressionRTFActuelles.styllRTF.tailleCaracterePolice = x1 - (x2 - x1)
                                 End If
-                                Dim xTmp2 As Single = CType(x_tmp, Integer)
+                                Dim xTmp2 As Single = x_tmp
                                 If pourMesure Then
                                     max += x_tmp
                                 End If
