@@ -129,7 +129,7 @@ Public Class RechercheDocumentsDMP
                 HrDernModif = ""
             End If
 
-            HrCourante = CDate(Date.Now).ToString("yyyyMMddHHmm")
+            HrCourante = Date.Now.ToString("yyyyMMddHHmm")
             l_visibiliteDoc = New List(Of String)
             l_statusDoc = New List(Of String)
             l_statusDoc.Add("urn:oasis:names:tc:ebxml-regrep:StatusType:Approved")
