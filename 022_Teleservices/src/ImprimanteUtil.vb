@@ -133,8 +133,7 @@ Public Module ImprimanteUtil
         Dim doc As New Document()
         'converti le texte en image
         DirectCast(doc, Spire.Doc.Document).LoadRtf(DirectCast(m, IO.Stream))
-        Dim ir As System.Drawing.Image() = doc.SaveToImages(ImageType.Bitmap)
-        Return ir
+        Return doc.SaveToImages(ImageType.Bitmap)
     End Function
 
     ''impression du texte RTF dans un document pdf converti en pdfA1A

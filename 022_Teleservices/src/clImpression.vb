@@ -209,12 +209,10 @@ Public Class clImpressionSpirePDF
     End Sub
 
     Function getTotalSize() As SizeF Implements clImpression.getTotalSize
-        Dim cps As SizeF
         Dim PX2MM As Single = 1.4151261F
         ' Multiplies by PX2MM so callers lay out in the same units that the draw methods divide
         ' back. A width of 100 is reported as about 141.5.
-        cps = New SizeF(page.Canvas.Size.Width * PX2MM, page.Canvas.Size.Height * PX2MM)
-        Return cps
+        Return New SizeF(page.Canvas.Size.Width * PX2MM, page.Canvas.Size.Height * PX2MM)
 
     End Function
 
@@ -223,20 +221,16 @@ Public Class clImpressionSpirePDF
     End Function
 
     Function getBounds() As RectangleF Implements clImpression.getBounds
-        Dim cps As RectangleF
-        cps = New RectangleF(0, 0, 0, 0)
-        Return cps
+        Return New RectangleF(0, 0, 0, 0)
     End Function
 
     Function getMarginBounds() As RectangleF Implements clImpression.getMarginBounds
-        Dim cps As RectangleF
         Dim upperLeft As Single = page.Canvas.Size.Width - page.Canvas.ClientSize.Width
         Dim downRight As Single = page.Canvas.Size.Height - page.Canvas.ClientSize.Height
         ' Each side gets half the gap between the canvas Size and ClientSize plus 6, or 10 at the
         ' bottom. With a gap of 100 that gives 56. Width and Height carry these right and bottom
         ' offsets, not a content size.
-        cps = New RectangleF(upperLeft / 2 + 6, downRight / 2 + 6, upperLeft / 2 + 6, downRight / 2 + 10)
-        Return cps
+        Return New RectangleF(upperLeft / 2 + 6, downRight / 2 + 6, upperLeft / 2 + 6, downRight / 2 + 10)
     End Function
 
     Function measureString(str As String, ft As System.Drawing.Font) As SizeF Implements clImpression.measureString
