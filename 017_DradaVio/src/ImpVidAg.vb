@@ -34,7 +34,7 @@ Module ImpVidAg
 
 		setupo.filenameini = gstrWinDir & "fisim32.ini"
 		msg = "Utilisez vous le fichier standard de paramètre de Ixranix ?" & vbCrLf & setupo.filenameini
-		dgdef = 4 Or 64 ' Button constants
+		dgdef = MsgBoxStyle.YesNo Or MsgBoxStyle.Information ' Button constants
 		Response = MsgBox(msg, dgdef, "Lien Vidal")
 		If Response = vbNo Then
 			Do
@@ -325,7 +325,7 @@ ErrorHandler:
 
 		setupo.filenameini = Copie.Getpathini("fisim32.ini", gstrWinDir)
 		msg = "Utilisez vous le fichier standard de paramètre de Ixranix ?" & vbCrLf & setupo.filenameini
-		dgdef = 4 Or 64 ' Button constants
+		dgdef = MsgBoxStyle.YesNo Or MsgBoxStyle.Information ' Button constants
 		Response = MsgBox(msg, dgdef, "Module Import")
 		If Response = vbNo Then
 			Do

@@ -119,14 +119,14 @@ Partial Module MajBdIxranix
                     write_log = "Erreur : " & Err.Description & vbCrLf & "Lors du compactage de " & varpathcdbc & "ixranixc.mdb"
                     writelogFM(write_log)
                     ' MsgBox returns 3 for Abort, 4 for Retry and 5 for Ignore.
-                    If myreponse = 3 Then 'abort
+                    If myreponse = MsgBoxResult.Abort Then 'abort
                         lancemaj_base_compta = -1
                         Exit Function
                     End If
-                    If myreponse = 4 Then 'retry
+                    If myreponse = MsgBoxResult.Retry Then 'retry
                         essai = False
                     End If
-                    If myreponse = 5 Then 'ignore
+                    If myreponse = MsgBoxResult.Ignore Then 'ignore
                         Compact.Close()
                         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                         majmdb.Close()
@@ -217,14 +217,14 @@ Partial Module MajBdIxranix
 
                     Catch Exception As Exception
                         myreponse = MsgBox("Erreur : " & Err.Description & vbCrLf & "Lors de la purge de " & vardbold, MsgBoxStyle.AbortRetryIgnore)
-                        If myreponse = 3 Then 'abort
+                        If myreponse = MsgBoxResult.Abort Then 'abort
                             lancemaj_base_donnee = -1
                             Exit Function
                         End If
-                        If myreponse = 4 Then 'retry
+                        If myreponse = MsgBoxResult.Retry Then 'retry
                             essai = False
                         End If
-                        If myreponse = 5 Then 'ignore
+                        If myreponse = MsgBoxResult.Ignore Then 'ignore
                             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                             majmdb.Close()
                             Exit Function
@@ -256,14 +256,14 @@ Partial Module MajBdIxranix
 
                         Catch Exception As Exception
                             myreponse = MsgBox("Erreur : " & Err.Description & vbCrLf & "Lors du compactage de " & varpathcdb & "ixranix.mdb", MsgBoxStyle.AbortRetryIgnore)
-                            If myreponse = 3 Then 'abort
+                            If myreponse = MsgBoxResult.Abort Then 'abort
                                 lancemaj_base_donnee = -1
                                 Exit Function
                             End If
-                            If myreponse = 4 Then 'retry
+                            If myreponse = MsgBoxResult.Retry Then 'retry
                                 essai = False
                             End If
-                            If myreponse = 5 Then 'ignore
+                            If myreponse = MsgBoxResult.Ignore Then 'ignore
                                 Compact.Close()
                                 System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
                                 majmdb.Close()

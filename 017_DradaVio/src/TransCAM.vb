@@ -112,7 +112,7 @@ Module TransCAM
             bidon = "L'installation de TransCAM s'est terminée correctement." & Chr(13) & Chr(10) & "Vous devez redemarrer l'ordinateur avant de lancer TransCAM" & Chr(13) & Chr(10) & "Voulez-vous redémarrer immédiatement ?"
             ri = MsgBox(bidon, MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Installation FISI")
             ' 6 is the Yes answer of MsgBox.
-            If ri = 6 Then
+            If ri = MsgBoxResult.Yes Then
                 ' The restart begins after 2 seconds.
                 ri = Shell("shutdown /r /t 2")
             End If
