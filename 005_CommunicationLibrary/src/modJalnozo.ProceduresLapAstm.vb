@@ -302,18 +302,18 @@ Partial Public Module modJalnozo
 
         FileOpen(4, chemin, OpenMode.Binary, OpenAccess.Write)
 
-        ecritsor(entete & Chr(13) & Chr(10))
-        ecritsor(nompat & Chr(13) & Chr(10))
-        ecritsor(prepat & Chr(13) & Chr(10))
-        ecritsor(adr1pat & Chr(13) & Chr(10))
-        ecritsor(adr2pat & Chr(13) & Chr(10))
-        ecritsor(cpvilpat & Chr(13) & Chr(10))
-        ecritsor(dnaipat & Chr(13) & Chr(10))
-        ecritsor(secupat & Chr(13) & Chr(10))
-        ecritsor(dospat & Chr(13) & Chr(10))
-        ecritsor(datdospat & Chr(13) & Chr(10))
-        ecritsor(corespat & Chr(13) & Chr(10))
-        ecritsor(prespat & Chr(13) & Chr(10))
+        ecritsor(entete & vbCrLf)
+        ecritsor(nompat & vbCrLf)
+        ecritsor(prepat & vbCrLf)
+        ecritsor(adr1pat & vbCrLf)
+        ecritsor(adr2pat & vbCrLf)
+        ecritsor(cpvilpat & vbCrLf)
+        ecritsor(dnaipat & vbCrLf)
+        ecritsor(secupat & vbCrLf)
+        ecritsor(dospat & vbCrLf)
+        ecritsor(datdospat & vbCrLf)
+        ecritsor(corespat & vbCrLf)
+        ecritsor(prespat & vbCrLf)
 
 
         patientsuivant = False
