@@ -1074,12 +1074,12 @@ exitfunc:
                                 End If
 
                             Case Else
-                                s = "Ligne " & i & " : Le fichier '" & Fichier & "' contient une instruction non valide : " & UCase(Left(ligne, pMode - 1)) & Chr(13) & Chr(10) & "Cette ligne sera ignorée."
+                                s = "Ligne " & i & " : Le fichier '" & Fichier & "' contient une instruction non valide : " & UCase(Left(ligne, pMode - 1)) & vbCrLf & "Cette ligne sera ignorée."
                                 Log(s)
                                 MsgBox(s, MsgBoxStyle.Information, "Installation DALNERIA")
                         End Select
                     Else
-                        s = "Ligne " & i & " : Le fichier '" & Fichier & "' contient une instruction non valide." & Chr(13) & Chr(10) & "Cette ligne sera ignorée."
+                        s = "Ligne " & i & " : Le fichier '" & Fichier & "' contient une instruction non valide." & vbCrLf & "Cette ligne sera ignorée."
                         MsgBox(s, MsgBoxStyle.Information, "Installation DALNERIA")
                     End If
                 End If
@@ -1396,7 +1396,7 @@ Gestion_erreur:
             s = "Erreur en copie du fichier " & ori & " vers le fichier " & des & " : " & ErrorToString() & " (" & Err.Number & ")"
             Log(s)
 
-            ret = MsgBox("Impossible de copier le fichier " & ori & Chr(13) & Chr(10) & "Vers le fichier " & des & " : " & Chr(13) & erreur_txt & " (" & erreur_no & ")" & Chr(13) & Chr(13) & "Voulez-vous réessayer ?", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical, "Installation DALNERIA")
+            ret = MsgBox("Impossible de copier le fichier " & ori & vbCrLf & "Vers le fichier " & des & " : " & Chr(13) & erreur_txt & " (" & erreur_no & ")" & Chr(13) & Chr(13) & "Voulez-vous réessayer ?", MsgBoxStyle.Exclamation Or MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Critical, "Installation DALNERIA")
 
             If ret = MsgBoxResult.Yes Then
                 terminer = False

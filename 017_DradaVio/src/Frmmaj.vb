@@ -100,10 +100,10 @@ Public Class Frmmaj
         ' Any letter other than "A" means a network workstation was installed here before. An
         ' empty gstrposte means nothing was recorded, so no confirmation is asked.
         If UCase(gstrposte) <> "A" And UCase(gstrposte) <> "" Then
-            msg = "Une version de IxraNix en 'Poste reseau'" & Chr(13) & Chr(10)
-            msg = msg & "à été installée sur ce poste." & Chr(13) & Chr(10)
-            msg = msg & Chr(13) & Chr(10)
-            msg = msg & "Confirmez-vous l'installation en" & Chr(13) & Chr(10)
+            msg = "Une version de IxraNix en 'Poste reseau'" & vbCrLf
+            msg = msg & "à été installée sur ce poste." & vbCrLf
+            msg = msg & vbCrLf
+            msg = msg & "Confirmez-vous l'installation en" & vbCrLf
             msg = msg & "'Mono Poste ou Serveur de réseau'?"
             MsgTitle = "Installation DALNERIA"
             If MsgBox(msg, (vbYesNo + vbQuestion), MsgTitle) = vbNo Then Exit Sub
@@ -205,9 +205,9 @@ Command2_Click_Error:
         Dim msg As Object
         Dim MsgTitle As String
         If UCase(gstrposte) = "A" Then
-            msg = "Une version de IxraNix 'Mono Poste ou Serveur de réseau'" & Chr(13) & Chr(10)
-            msg = msg & "est présente sur ce poste." & Chr(13) & Chr(10)
-            msg = msg & Chr(13) & Chr(10)
+            msg = "Une version de IxraNix 'Mono Poste ou Serveur de réseau'" & vbCrLf
+            msg = msg & "est présente sur ce poste." & vbCrLf
+            msg = msg & vbCrLf
             msg = msg & "Confirmez-vous l'installation en 'Poste reseau'?"
             MsgTitle = "Installation DALNERIA"
             If MsgBox(msg, (vbYesNo + vbQuestion), MsgTitle) = vbNo Then Exit Sub

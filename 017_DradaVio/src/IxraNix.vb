@@ -604,7 +604,7 @@ Module IxraNix
             ' End stops the process at once, with no further cleanup and no return to the
             ' caller.
             If Errk = 1 Then
-                msg = "Erreur FATALE : arrêt de l'installation" & Chr(13) & Chr(10) & _
+                msg = "Erreur FATALE : arrêt de l'installation" & vbCrLf & _
                 "Supprimer le dossier IxraNix et essayer à nouveau."
                 MsgBox(msg, MsgBoxStyle.Critical, "Installation IxraNix")
                 End
@@ -825,7 +825,7 @@ L0:
                 netDestDir = sql
                 testSQLserver = True
             Else
-                reponse = MsgBox("Confirmez vous le dossier suivant pour les données réseau de IxraNix?" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+                reponse = MsgBox("Confirmez vous le dossier suivant pour les données réseau de IxraNix?" & vbCrLf & vbCrLf & _
                 "                                         ' " & sql & " ' ", vbYesNo + MsgBoxStyle.Question, "Configuration de 'installation")
                 Select Case reponse
                     Case vbYes

@@ -203,7 +203,7 @@ dotancontroleref:
 		itempc = vindex + 25
 		encours = encours & Chr(124)
 		System.Windows.Forms.Application.DoEvents()
-		fcMain.Label1.Text = "Traitement en cours " & Chr(13) & Chr(10) & encours
+		fcMain.Label1.Text = "Traitement en cours " & vbCrLf & encours
 		System.Windows.Forms.Application.DoEvents()
 suit: 
 		vindex = vindex + 1
@@ -254,7 +254,7 @@ ok:
 	''' Appends one field to table vtable of mydbold and logs the step in majmdb.Text2.
 	''' </summary>
 	Public Sub ajout_field(ByRef vtable As String, ByRef vfield As String, ByRef vtype As String, ByRef vsize As Short, ByRef vattributes As Integer, ByRef vallowZeroLength As Boolean, Optional ByRef l_SQL As Boolean = False)
-		majmdb.Text2.Text = majmdb.Text2.Text & "ajout champ " & vfield & " dans table " & vtable & Chr(13) & Chr(10)
+		majmdb.Text2.Text = majmdb.Text2.Text & "ajout champ " & vfield & " dans table " & vtable & vbCrLf
 		Fdnew = New DAO.Field
 		DAODBEngine_definst.BeginTrans()
 		Fdnew.Name = vfield
@@ -265,7 +265,7 @@ ok:
 		' produces a note that the counter must be added by hand.
 		If l_SQL = True Then
 			If vtype = DAO.FieldTypeEnum.dbLong And vattributes = (DAO.FieldAttributeEnum.dbFixedField Or DAO.FieldAttributeEnum.dbAutoIncrField) Then
-				majmdb.Text2.Text = majmdb.Text2.Text & "vous devrez ajouter 'compteur' pour le champ '" & vfield & "' de la table '" & vtable & "'" & Chr(13) & Chr(10)
+				majmdb.Text2.Text = majmdb.Text2.Text & "vous devrez ajouter 'compteur' pour le champ '" & vfield & "' de la table '" & vtable & "'" & vbCrLf
 			End If
 		Else
 			If Fdnew.Type = DAO.FieldTypeEnum.dbText Or Fdnew.Type = DAO.FieldTypeEnum.dbMemo Then
@@ -281,7 +281,7 @@ ok:
 	''' holds at most 201 fields.
 	''' </summary>
 	Public Sub ajout_table(ByRef vtablem As String, ByRef vtable As String, Optional ByRef l_SQL As Boolean = False)
-		majmdb.Text2.Text = majmdb.Text2.Text & "ajout table " & vtable & Chr(13) & Chr(10)
+		majmdb.Text2.Text = majmdb.Text2.Text & "ajout table " & vtable & vbCrLf
 		ReDim fdb(200)
 		tnew = New DAO.TableDef
 		'  ajoute le tableau temporaire (fdb) dans la struture cree
@@ -297,7 +297,7 @@ ok:
 			If l_SQL = True Then
 				' The "tempo" table never gets the counter note.
 				If mydbref.TableDefs(vtablem).Fields(m).Type = DAO.FieldTypeEnum.dbLong And vtablem <> "tempo" And mydbref.TableDefs(vtablem).Fields(m).Attributes = (DAO.FieldAttributeEnum.dbFixedField Or DAO.FieldAttributeEnum.dbAutoIncrField) Then
-					majmdb.Text2.Text = majmdb.Text2.Text & "vous devrez ajouter 'compteur' pour le champ '" & mydbref.TableDefs(vtablem).Fields(m).Name & "' de la table '" & vtable & "'" & Chr(13) & Chr(10)
+					majmdb.Text2.Text = majmdb.Text2.Text & "vous devrez ajouter 'compteur' pour le champ '" & mydbref.TableDefs(vtablem).Fields(m).Name & "' de la table '" & vtable & "'" & vbCrLf
 				End If
 			Else
 				If fdb(m).Type = DAO.FieldTypeEnum.dbText Or fdb(m).Type = DAO.FieldTypeEnum.dbMemo Then

@@ -109,7 +109,7 @@ Module TransCAM
             ' directory.
             ret = WritePrivateProfileString("defaut", "emplacement", "0", "FISImaj.ini")
             ret = WritePrivateProfileString("defaut", "cdrom", Str(doss), "FISImaj.ini")
-            bidon = "L'installation de TransCAM s'est terminée correctement." & Chr(13) & Chr(10) & "Vous devez redemarrer l'ordinateur avant de lancer TransCAM" & Chr(13) & Chr(10) & "Voulez-vous redémarrer immédiatement ?"
+            bidon = "L'installation de TransCAM s'est terminée correctement." & vbCrLf & "Vous devez redemarrer l'ordinateur avant de lancer TransCAM" & vbCrLf & "Voulez-vous redémarrer immédiatement ?"
             ri = MsgBox(bidon, MsgBoxStyle.YesNo + MsgBoxStyle.Information, "Installation FISI")
             ' 6 is the Yes answer of MsgBox.
             If ri = MsgBoxResult.Yes Then

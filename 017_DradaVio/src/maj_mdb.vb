@@ -729,9 +729,9 @@ Resume_traitement:
         Next
         If vtable <> "tempo" Then
             If TypeOf ztext Is String Then
-                If kk Then ztext = ztext & "supprime table " & vtable & Chr(13) & Chr(10)
+                If kk Then ztext = ztext & "supprime table " & vtable & vbCrLf
             Else
-                If kk Then ztext.text = ztext.text & "supprime table " & vtable & Chr(13) & Chr(10)
+                If kk Then ztext.text = ztext.text & "supprime table " & vtable & vbCrLf
             End If
         End If
         Exit Sub
@@ -786,9 +786,9 @@ gestion_erreur:
 
         If vtable <> "tempo" Then
             If TypeOf ztext Is String Then
-                If kk Then ztext = ztext & "supprime table " & vtable & Chr(13) & Chr(10)
+                If kk Then ztext = ztext & "supprime table " & vtable & vbCrLf
             Else
-                If kk Then ztext.text = ztext.text & "supprime table " & vtable & Chr(13) & Chr(10)
+                If kk Then ztext.text = ztext.text & "supprime table " & vtable & vbCrLf
             End If
         End If
         Exit Sub
