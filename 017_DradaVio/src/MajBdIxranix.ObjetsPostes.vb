@@ -18,7 +18,7 @@ Partial Module MajBdIxranix
         Dim i As Integer
         'UPGRADE_WARNING: DBEngine object was upgraded to DAODBEngine_definst. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
         mydbref = DAODBEngine_definst.OpenDatabase(vardest & "ref\bd\ixranix.mdb")
-        mydyna1 = mydbref.OpenRecordset("typeobjet", 2, dbOptions)
+        mydyna1 = mydbref.OpenRecordset("typeobjet", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If mydyna1.BOF And mydyna1.EOF Then Exit Sub
 		' on recup?re le num?ro de l'objet
 		If (IxraNix.SQL_Base) Then
@@ -29,7 +29,7 @@ Partial Module MajBdIxranix
 		Else
 			mydbold = DAODBEngine_definst.OpenDatabase(netDestDir & "bd\ixranix.mdb")
 		End If
-		mydyna2 = mydbold.OpenRecordset("typeobjet", 2, dbOptions)
+		mydyna2 = mydbold.OpenRecordset("typeobjet", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 		If Not (mydyna2.BOF And mydyna2.EOF) Then
 			' The next id comes from the last row in recordset order, so this relies on that row
 			' holding the highest identtypeobjet.
@@ -46,7 +46,7 @@ Partial Module MajBdIxranix
 		' The storage path comes from the "Alerte" row of workstation "A"; C:\IXRANIX\DATA\ is
 		' used when that row is missing.
 		sqlstr = "select * from typeobjet where typeobjet.typeobjet =""Alerte""" & "   and typeobjet.poste = ""A"""
-		mydyna2 = mydbold.OpenRecordset(sqlstr, 2, dbOptions)
+		mydyna2 = mydbold.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 		If Not (mydyna2.BOF And mydyna2.EOF) Then
 			vpathdefaut = Trim(CStr(mydyna2.Fields("pathdefaut").Value))
 		Else
@@ -74,10 +74,10 @@ Partial Module MajBdIxranix
 		' vposte adds nothing. Embedded double quotes are doubled to keep the Jet string literal
 		' intact.
 		sqlstr = "select * from typeobjet where typeobjet.poste = """ & Replace(Trim(vposte), """", """""") & """"
-		mydyna2 = mydbold.OpenRecordset(sqlstr, 2, dbOptions)
+		mydyna2 = mydbold.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 		If mydyna2.BOF And mydyna2.EOF Then
 			' The filtered set is empty here; the whole table is reopened to take the new rows.
-			mydyna2 = mydbold.OpenRecordset("typeobjet", 2, dbOptions)
+			mydyna2 = mydbold.OpenRecordset("typeobjet", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 			mydyna1.MoveFirst()
 			While Not mydyna1.EOF
                 'UPGRADE_WARNING: DBEngine object was upgraded to DAODBEngine_definst. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
@@ -124,7 +124,7 @@ Partial Module MajBdIxranix
 				If videsinull(mydyna1.Fields("classwindow")) <> "" Then mydyna2.Fields("classwindow").Value = mydyna1.Fields("classwindow").Value
 				If videsinull(mydyna1.Fields("modele")) <> "" Then mydyna2.Fields("modele").Value = mydyna1.Fields("modele").Value
 				mydyna2.Fields("poste").Value = vposte
-                mydyna2.Update(1, False)
+                mydyna2.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                 'UPGRADE_WARNING: DBEngine object was upgraded to DAODBEngine_definst. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
                 DAODBEngine_definst.CommitTrans(0)
 				vidtypeobjet = CStr(CDbl(vidtypeobjet) + 1)
@@ -151,13 +151,13 @@ Partial Module MajBdIxranix
         'UPGRADE_WARNING: DBEngine object was upgraded to DAODBEngine_definst. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
         mydbref = DAODBEngine_definst.OpenDatabase(vardest & "ref\bd\ixranix.mdb")
 
-        mydyna1 = mydbref.OpenRecordset("typeobjet", 2, dbOptions)
+        mydyna1 = mydbref.OpenRecordset("typeobjet", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         If mydyna1.BOF And mydyna1.EOF Then Exit Sub
         ' on recup?re le num?ro de l'objet
         'UPGRADE_WARNING: DBEngine object was upgraded to DAODBEngine_definst. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
         mydbold = DAODBEngine_definst.OpenDatabase(vardest & "bd\ixranix.mdb")
 
-        mydyna2 = mydbold.OpenRecordset("typeobjet", 2, dbOptions)
+        mydyna2 = mydbold.OpenRecordset("typeobjet", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
 
 
         ' r?cup?re la alste des postes distincts
@@ -166,7 +166,7 @@ Partial Module MajBdIxranix
             "GROUP BY [poste]" & _
             "HAVING Count([poste])>1"
 
-        mydyna3 = mydbold.OpenRecordset(sqlstr, 2, dbOptions)
+        mydyna3 = mydbold.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
         ' Without such a workstation nothing is added.
         If mydyna3.BOF And mydyna3.EOF Then
             mydyna1.Close()
@@ -272,7 +272,7 @@ Partial Module MajBdIxranix
                     'UPGRADE_WARNING: Couldn't resolve default property of object mydyna2.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'
                     mydyna2.Fields("poste").Value = mydyna3.Fields("posteChamps").Value
                     ' on ecrit
-                    mydyna2.Update(1, False)
+                    mydyna2.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                     'UPGRADE_WARNING: DBEngine object was upgraded to DAODBEngine_definst. Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="2EED02CB-5C0E-4DC1-AE94-4FAA3A30F51A"'
                     DAODBEngine_definst.CommitTrans(0)
                 End If
@@ -308,7 +308,7 @@ Partial Module MajBdIxranix
              "GROUP BY [poste]"
 
             ' 4 opens a read-only snapshot, enough since the list is only read.
-            mydyna3 = mydbold.OpenRecordset(sqlstr, 4, dbOptions)
+            mydyna3 = mydbold.OpenRecordset(sqlstr, DAO.RecordsetTypeEnum.dbOpenSnapshot, dbOptions)
 
             While Not mydyna3.EOF
                 'UPGRADE_WARNING: Couldn't resolve default property of object mydyna3.Fields(). Click for more: 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="6A50421D-15FE-4896-8A1B-2EC21E9037B2"'

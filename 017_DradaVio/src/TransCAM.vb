@@ -216,11 +216,11 @@ err:
             rs.AddNew()
             rs.Fields("nom").Value = nom
             rs.Fields("valeur").Value = Left(valeur, 255)
-            rs.Update(1, False)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
         Else 'Modifier
             rs.Edit()
             rs.Fields("valeur").Value = Left(valeur, 255)
-            rs.Update(1, False)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
         End If
         rs.Close()
         Return True
@@ -244,7 +244,7 @@ err:
         While Not rs.EOF
             rs.Edit()
             rs.Fields("ENV_BLOC").Value = ""
-            rs.Update(1, False)
+            rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
             System.Windows.Forms.Application.DoEvents()
             rs.MoveNext()
         End While
@@ -504,7 +504,7 @@ err:
                     rs.Fields("cedex").Value = cedex
                     rs.Fields("telephone").Value = telephone
                     rs.Fields("fax").Value = fax
-                    rs.Update(1, False)
+                    rs.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                     i = i + 1
                 End If
             Else
