@@ -78,7 +78,7 @@ Partial Public Module modJalnozo
                         rstfm.Fields("nomfichier").Value = nomlongfichier
                         rstfm.Fields("nom").Value = "Courrier reçu le " + VB6.Format(Today, "dd/mm/yyyy")
                         rstfm.Fields("ttx").Value = findexename(nomlongfichier)
-                        rstfm.Update(1, False)
+                        rstfm.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
                         resultintegration = "OK (Courriers)"
 
@@ -110,7 +110,7 @@ Partial Public Module modJalnozo
                         rstfm.Fields("nomfichier").Value = nomlongfichier
                         rstfm.Fields("nom").Value = "C.R.O. reçu le " + VB6.Format(Today, "dd/mm/yyyy")
                         rstfm.Fields("ttx").Value = findexename(nomlongfichier)
-                        rstfm.Update(1, False)
+                        rstfm.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
                         resultintegration = "OK (C.R.O.)"
 
@@ -185,7 +185,7 @@ Partial Public Module modJalnozo
                         End If
 
                         rstfm.Fields("datemaj").Value = Date.Now
-                        rstfm.Update(1, False)
+                        rstfm.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
 
                         CreerObjetIxraNixDansConsult(ModObjConsult, dbixranix, identpatient, numerocorrespondance)
 
@@ -195,7 +195,7 @@ Partial Public Module modJalnozo
                             rstA = dbkermed.OpenRecordset("select * from historique where numero = " & NoHistoAmodifier)
                             rstA.Edit()
                             rstA.Fields("patient").Value = identpatient
-                            rstA.Update(1, False)
+                            rstA.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                             rstA.Close()
 
                             Dim nest_pas_une_analyse = BioIntegerDansIxraNix(dbkermed, dbixranix, NoHistoAmodifier, numerocorrespondance, medPrescripteurBio)
@@ -263,7 +263,7 @@ Partial Public Module modJalnozo
                 rstA.Fields("lu").Value = False
                 rstA.Fields("associeaunumero").Value = aj_numero_historique
 
-                rstA.Update(1, False)
+                rstA.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                 rstA.Close()
 
                 Log("genererlignehistorique OK")
@@ -287,7 +287,7 @@ Partial Public Module modJalnozo
                     rstA.Fields("patient").Value = identpatient
                     rstA.Fields("dansfm").Value = True
                     rstA.Fields("etat").Value = 0
-                    rstA.Update(1, False)
+                    rstA.Update(DAO.UpdateTypeEnum.dbUpdateRegular, False)
                     rstA.Close()
                 End If
             End If

@@ -289,7 +289,7 @@ Partial Public Module modJalnozo
         ' The path is not known until the record number exists, so a space is stored here and
         ' replaced at 339.
         crsdata5.Fields("fichier").Value = " "
-        crsdata5.Update(1)
+        crsdata5.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
 
         ' The file name uses the numero of the last record, which relies on the new row being last
         ' in the dynaset.
@@ -371,7 +371,7 @@ Partial Public Module modJalnozo
         ' The record is updated again now that the file is closed and its path is known.
         crsdata5.Edit()
         crsdata5.Fields("fichier").Value = chemin
-        crsdata5.Update(1)
+        crsdata5.Update(DAO.UpdateTypeEnum.dbUpdateRegular)
         crsdata5.Close()
         crsdata5 = Nothing
 
