@@ -545,7 +545,7 @@ CABGetXMLErr:
                         ' this is a count operation
                         mlngCount = mlngCount + 1
                         ' 2 is FILEOP_SKIP, so counting visits every entry without extracting any.
-                        Return 2
+                        Return FILEOP.FILEOP_SKIP
 
                     Case SetupIterateCabinetActions.sicReport
                         ' this is a report operation

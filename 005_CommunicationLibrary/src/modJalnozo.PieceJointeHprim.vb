@@ -480,35 +480,35 @@ erreur:
 
 
         Select Case err
-            Case 0
+            Case kNoErr
                 decrypter_fichier = True
-            Case -4
+            Case kFrameTooShort
                 messageerreur = "Erreur de décryptage : un paquet est inférieur à la taille minimum."
-            Case -5
+            Case KeyNotFoundErr
                 messageerreur = "Erreur de décryptage : clé introuvable."
-            Case -6
+            Case kBadKeyHeader
                 messageerreur = "Entête de clé corrompue."
-            Case -7
+            Case kMemErr
                 messageerreur = "Problème de mémoire ou de clé en lecture seule."
-            Case -8
+            Case kOffsetOutOfRangeErr
                 messageerreur = "Offset de la clé en dehors de la plage."
-            Case -9
+            Case kFrameTooLong
                 messageerreur = "Erreur de décryptage : Paquet supérieur à la taille maximum."
-            Case -10
+            Case kAttachmentToBig
                 messageerreur = "La pièce jointe dépasse la taille maximum pour être traitée."
-            Case -11
+            Case kHdlNil
                 messageerreur = "Handle à décrypter null."
-            Case -12
+            Case kEncapsulationFailed
                 messageerreur = "L'encapsulation d'une pièce jointe en format transport apicrypt a échouée."
-            Case -1
+            Case kOtherErr
                 messageerreur = "Erreur indéterminée."
-            Case -13
+            Case kErrFileCantBeCreated
                 messageerreur = "Impossible de créer le fichier : Tentative de ré adressage d'un email crypté reçu."
-            Case -14
+            Case kErrLZOCompress
                 messageerreur = "Erreur de compression."
-            Case -15
+            Case kErrLZOInit
                 messageerreur = "Erreur d'initialisation du systeme de compression."
-            Case -16
+            Case kFormatNonDisponible
                 messageerreur = "Un format n'est pas actif dans les sources apicrypt utilisés."
         End Select
         If decrypter_fichier = False Then

@@ -230,7 +230,7 @@ finindatain:
                 If indin1 <> indin2 Then
                     indin1 = indin1 + 1
                     ' Index wraps from 10000 back to 1.
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                     incheck = bufin(indin1)
                     longin = longin - 1
                     '* Accumule pour checksum dans packet D
@@ -265,7 +265,7 @@ finindatain:
                         'Init externe end?
                         Do Until indin1 = indin2
                             indin1 = indin1 + 1
-                            If indin1 > 10000 Then indin1 = 1
+                            If indin1 > bufinlen Then indin1 = 1
                             ' LF ends a modem text line and CR clears it. Byte 1 marks a packet
                             ' start.
                             If bufin(indin1) = 10 Then
@@ -287,7 +287,7 @@ finindatain:
                     Case 2
                         If indin1 <> indin2 Then
                             indin1 = indin1 + 1
-                            If indin1 > 10000 Then indin1 = 1
+                            If indin1 > bufinlen Then indin1 = 1
                             ' A zero length byte is consumed and ignored, and the state stays 2.
                             If bufin(indin1) = 0 Then
                                 Exit Sub
@@ -304,7 +304,7 @@ finindatain:
                         If indin1 <> indin2 Then
                             indin1 = indin1 + 1
                             longin = longin - 1
-                            If indin1 > 10000 Then indin1 = 1
+                            If indin1 > bufinlen Then indin1 = 1
                             If bufin(indin1) = 0 Then
                                 Exit Sub
                                 'erreur
@@ -344,7 +344,7 @@ finindatain:
                         If indin1 <> indin2 Then
                             longin = longin - 1
                             indin1 = indin1 + 1
-                            If indin1 > 10000 Then indin1 = 1
+                            If indin1 > bufinlen Then indin1 = 1
                             sommedesdataentree = sommedesdataentree + Val(CStr(bufin(indin1)))
                             lgdesdataentree = lgdesdataentree + 1
                             ' charet1 is the repeat-prefix state: 0 means no prefix, 1 means the
@@ -489,7 +489,7 @@ finindatain:
                         '*Recup Version op?
                         Do Until indin1 = indin2
                             indin1 = indin1 + 1
-                            If indin1 > 10000 Then indin1 = 1
+                            If indin1 > bufinlen Then indin1 = 1
                             If bufin(indin1) = 10 Then
                                 temp = linein
                             ElseIf bufin(indin1) = 13 Then
@@ -512,7 +512,7 @@ fintrtinit:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                     If bufin(indin1) <> 0 Then
                         typpac.Value = Chr(bufin(indin1))
                         '* si packet init n'est pas recu
@@ -573,21 +573,21 @@ fintyp1:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                 End If
                 Exit Sub
 fintyp2:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                 End If
                 Exit Sub
 restlecture:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                     databuf = databuf & Chr(bufin(indin1))
                 End If
                 Exit Sub
@@ -595,7 +595,7 @@ fintyp3:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                     filnam = filnam & Chr(bufin(indin1))
                 End If
                 Exit Sub
@@ -603,7 +603,7 @@ fintyp4:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                     ' Zero bytes do not advance etinit, so they do not count as a parameter.
                     If bufin(indin1) <> 0 Then
                         etinit = etinit + 1
@@ -666,7 +666,7 @@ fintyp5:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                     attrib = attrib & Chr(bufin(indin1))
                 End If
                 Exit Sub
@@ -679,7 +679,7 @@ finfilin:
                 If indin1 <> indin2 Then
                     longin = longin - 1
                     indin1 = indin1 + 1
-                    If indin1 > 10000 Then indin1 = 1
+                    If indin1 > bufinlen Then indin1 = 1
                 End If
             Case Else
                 ' A negative longin cannot be followed, so the application is closed.
