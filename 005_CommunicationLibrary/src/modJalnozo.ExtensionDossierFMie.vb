@@ -351,7 +351,7 @@ erreurDepartCOM:
         ' throws before Kill.
         FileCopy(fic, fichier)
         Kill(fic)
-        If CStr(Dir(fichierjoint)) <> "" Then
+        If Dir(fichierjoint) <> "" Then
             Kill(fichierjoint)
         End If
 
@@ -422,7 +422,7 @@ erreurDepartCOM:
 
         ' connexion BDSQL Serveur ou Access
         Dim db_DONNEE As DAO.Database
-        If GetPrivateProfileint("path", "UseSQL", CInt(0), Filenameini) <> 0 Then
+        If GetPrivateProfileint("path", "UseSQL", 0, Filenameini) <> 0 Then
             Dim BufSql As New VB6.FixedLengthString(2048)
             LenRet = GetPrivateProfileString("path", "connectmdb", "", BufSql.Value, 2048, Filenameini)
             db_DONNEE = openDatabaseMdbOuSql(VB.Left(BufSql.Value, LenRet), False, False)
