@@ -266,7 +266,7 @@ Partial Module MajBdIxranix
         If IsDBNull(entree.value) Then
             ' Day 0 of the OLE Automation date scale is 30/12/1899. It sits below DateZero in
             ' DernièreModificationDossier, so a null field never becomes the latest date.
-            Return CDate(Date.FromOADate(0)) 'l'entrée est nulle => retour d'une date par défaut (30/12/1899)
+            Return Date.FromOADate(0) 'l'entrée est nulle => retour d'une date par défaut (30/12/1899)
         Else
             Return CDate(entree.value)
         End If

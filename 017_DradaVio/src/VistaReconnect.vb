@@ -141,7 +141,7 @@ Module VistaReconnect
                     ' n starts at buffer + (n - 1) * 32.
                     CopyMemory(nr, MyP, Len(nr))
                     MyP = MyP + Len(nr)
-                    Dim s As String = CStr(PointerToString(nr.lpLocalName))
+                    Dim s As String = PointerToString(nr.lpLocalName)
                     ' Only entries with a local drive name such as "Z:" are considered. Remembered
                     ' connections without a letter are skipped.
                     If Len(s) >= 2 Then
