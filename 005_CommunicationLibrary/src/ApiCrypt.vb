@@ -576,9 +576,7 @@ Erreur:
                         ' An empty body has its raw bytes written to testMessage.txt next to the
                         ' executable.
                         If Trim(message).Length = 0 Then
-                            Dim test As Byte()
-                            test = ServPOP.GetMessageAsBytes(NumMessage)
-                            Teleservices.StreamUtil.exporterDataDansFichier(test, My.Application.Info.DirectoryPath + "/testMessage.txt")
+                            Teleservices.StreamUtil.exporterDataDansFichier(ServPOP.GetMessageAsBytes(NumMessage), My.Application.Info.DirectoryPath + "/testMessage.txt")
                         End If
                         MsgBox("Vous avez reçu un message qui n'est pas un résultat APICrypt ! (Body sans APICRYPT)" &
                                vbCrLf & vbCrLf &
@@ -594,9 +592,7 @@ Erreur:
 
                 Catch ex As Exception
 
-                    Dim test As Byte()
-                    test = ServPOP.GetMessageAsBytes(NumMessage)
-                    Teleservices.StreamUtil.exporterDataDansFichier(test, My.Application.Info.DirectoryPath + "/testMessage.txt")
+                    Teleservices.StreamUtil.exporterDataDansFichier(ServPOP.GetMessageAsBytes(NumMessage), My.Application.Info.DirectoryPath + "/testMessage.txt")
 
                     MsgBox(ex.Message + vbCrLf + ex.StackTrace)
                 End Try
