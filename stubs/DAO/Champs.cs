@@ -69,19 +69,19 @@ namespace DAO
         public short Type
         {
             get { return type; }
-            set { if (Rs != null || Enregistre) throw Erreur.Nouvelle(3219, "Invalid operation."); type = value; if (taille == 0) { int t; JetSql.TypeDao(JetSql.Declaration(value, 0, 0), out t); taille = t; } }
+            set { if (Rs != null || Enregistre) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation."); type = value; if (taille == 0) { int t; JetSql.TypeDao(JetSql.Declaration(value, 0, 0), out t); taille = t; } }
         }
 
         public int Size
         {
             get { return taille; }
-            set { if (Rs != null || Enregistre) throw Erreur.Nouvelle(3219, "Invalid operation."); taille = value; }
+            set { if (Rs != null || Enregistre) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation."); taille = value; }
         }
 
         public int Attributes
         {
             get { return attributs; }
-            set { if (Rs != null || Enregistre) throw Erreur.Nouvelle(3219, "Invalid operation."); attributs = value; }
+            set { if (Rs != null || Enregistre) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation."); attributs = value; }
         }
 
         public bool Required
@@ -132,7 +132,7 @@ namespace DAO
 
         public void AppendChunk(object Val)
         {
-            if (Rs == null) throw Erreur.Nouvelle(3219, "Invalid operation.");
+            if (Rs == null) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
             Rs.AjouterMorceau(Ord, Val);
         }
 
@@ -261,7 +261,7 @@ namespace DAO
             get { return Trouver(Item); }
             set
             {
-                if (rs == null) throw Erreur.Nouvelle(3219, "Invalid operation.");
+                if (rs == null) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
                 var f = Trouver(Item);
                 // VB writes a field passed ByRef back into itself: nothing to change then.
                 if (ReferenceEquals(value, f)) return;
@@ -272,7 +272,7 @@ namespace DAO
         public void Append(object Object)
         {
             var f = Object as Field;
-            if ((object)f == null || rs != null) throw Erreur.Nouvelle(3219, "Invalid operation.");
+            if ((object)f == null || rs != null) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
             if (Contient(f.Name)) throw Erreur.Nouvelle(Erreur.ProprieteExiste, "Object is already in collection.");
             if (Table != null) Table.AjouterChamp(f);
             else if (Index != null) Index.AjouterChamp(f);
@@ -283,7 +283,7 @@ namespace DAO
         public void Delete(string Name)
         {
             var f = Trouver(Name);
-            if (rs != null) throw Erreur.Nouvelle(3219, "Invalid operation.");
+            if (rs != null) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
             if (Table != null) Table.SupprimerChamp(f.Name);
             else if (Index != null) Index.VerifierModifiable();
             Liste.Remove(f);

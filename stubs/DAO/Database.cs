@@ -66,7 +66,7 @@ namespace DAO
                 rs = new Recordset(this, s, (short)RecordsetTypeEnum.dbOpenTable, o, info, null, null);
             else
             {
-                if (t == (short)RecordsetTypeEnum.dbOpenTable) throw Erreur.Nouvelle(3219, "Invalid operation.");
+                if (t == (short)RecordsetTypeEnum.dbOpenTable) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
                 if (t == 0) t = (short)RecordsetTypeEnum.dbOpenDynaset;
                 string sql = info != null ? "SELECT * FROM [" + info.Nom + "]" : s;
                 var premier = JetSql.Decouper(sql).Find(j => j.Type != TypeJeton.Espace && !(j.Type == TypeJeton.Symbole && j.Texte == "("));
@@ -168,7 +168,7 @@ namespace DAO
             {
                 string def = JetSql.TraduireDefinition(reste);
                 string decl = def.Substring(JetSql.Nom(champ).Length).Trim();
-                if (info.Colonne(champ) == null) throw Erreur.Nouvelle(3265, "Item not found in this collection. (" + champ + ")");
+                if (info.Colonne(champ) == null) throw Erreur.Nouvelle(Erreur.ElementIntrouvable, "Item not found in this collection. (" + champ + ")");
                 tdef.Reconstruire(null, new[] { champ, decl }, null);
             }
             else if (action.Est("DROP"))

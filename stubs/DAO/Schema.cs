@@ -407,7 +407,7 @@ namespace DAO
 
         internal void VerifierModifiable()
         {
-            if (enregistre) throw Erreur.Nouvelle(3219, "Invalid operation.");
+            if (enregistre) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
         }
 
         internal void AjouterChamp(Field f) { VerifierModifiable(); }
@@ -536,7 +536,7 @@ namespace DAO
         {
             var p = (Property)Object;
             foreach (var x in liste) if (string.Equals(x.Name, p.Name, StringComparison.OrdinalIgnoreCase)) throw Erreur.Nouvelle(Erreur.ProprieteExiste, "Object is already in collection. (" + p.Name + ")");
-            if (Table == null) throw Erreur.Nouvelle(3219, "Invalid operation.");
+            if (Table == null) throw Erreur.Nouvelle(Erreur.OperationInvalide, "Invalid operation.");
             Table.AjouterPropriete(p);
             var n = new Property(p.Name, p.Type, p.Value, this, true);
             liste.Add(n);
