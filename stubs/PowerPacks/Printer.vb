@@ -64,7 +64,7 @@ Namespace Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6
         Private _papier As PaperSize
         Private _police As New Font("Arial", 10)
         Private _x, _y, _scaleLeft, _scaleTop As Single
-        Private _scaleMode As Short = 1
+        Private _scaleMode As Short = ScaleModeConstants.vbTwips
         Private _orientation As Short = PrinterObjectConstants.vbPRORPortrait
 
         Public Property Copies As Short = 1
