@@ -118,7 +118,7 @@ Public Class CartesTests
         Environment.SetEnvironmentVariable("CARTE_VITALE", Path.Combine(depot, "stubs", "CpsPkcs11", "carte-vitale-demo.txt"))
         Dim minuterie As System.Windows.Forms.Timer = Nothing
         Assert.IsTrue(interface_entree_vitale.lectureCarteVitale(minuterie, Today.ToString("dd/MM/yyyy"), False, False, True))
-        Assert.IsTrue(CBool(structures_publiques_cartevitale.vitale_presente))
+        Assert.IsTrue(structures_publiques_cartevitale.vitale_presente)
         Assert.AreEqual("1800375123456", structures_publiques_cartevitale.VITALE.assure.Fields(structures_publiques_cartevitale.VITALE_NUMERO_IMMAT))
         Dim noms As New List(Of String)
         For Each b As interface_entree_vitale.infosGeneralesBeneficiaire In interface_entree_vitale.getListBeneficiairesVitale()
