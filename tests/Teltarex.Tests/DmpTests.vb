@@ -138,7 +138,7 @@ Public Class DmpAvecLaCarteTests
     ' Le courrier imprimé par « Maj DMP » (imprCourrier_Pdf) : un PDF sous le nom demandé.
     <Test, Order(3)>
     Public Sub CourrierEnPdf()
-        Dim nom As String = CStr(p.CourrierEnPdf("Lettre au confrère"))
+        Dim nom As String = p.CourrierEnPdf("Lettre au confrère")
         Assert.That(nom, Does.EndWith("test.pdf"), p.Journal())
         Using f As New StreamReader(Path.Combine(Pilote.Dossier(), "test.pdf"))
             Assert.That(f.ReadLine(), Does.StartWith("%PDF"))

@@ -121,7 +121,7 @@ Partial Public Class Pilote
                                           Return Nothing
                                       End Function)
         ClicJusquAuBout(f.enregistre)
-        Dim serie As Integer = SurLeFil("la série", Function() CInt(Microsoft.VisualBasic.Compatibility.VB6.GetItemData(f.cserie, f.cserie.SelectedIndex)))
+        Dim serie As Integer = SurLeFil("la série", Function() Microsoft.VisualBasic.Compatibility.VB6.GetItemData(f.cserie, f.cserie.SelectedIndex))
         SurLeFil("séance choisie", Function()
                                        f.lSeances.Row = 1
                                        f.lSeances.RowSel = 1
