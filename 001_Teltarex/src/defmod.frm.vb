@@ -170,7 +170,7 @@ erreur:
         flg_selitem_click = False
         flg_maj_ecran = False
         ldesti.Visible = True
-        MsgBox(Err.Number & " : " & Err.Description, 48, "maj_ecran")
+        MsgBox(Err.Number & " : " & Err.Description, MsgBoxStyle.Exclamation, "maj_ecran")
 
     End Sub
 
@@ -552,11 +552,11 @@ erreur:
         ' The editor only opens once a name and at least one recipient are set, the same
         ' conditions that enable saving.
         If Not enregistre.Enabled Then
-            MsgBox("Avant de modifier ce document type, vous devez renseigner son nom" & crlf & "ainsi que le(s) destinataire(s) en relation avec ce document type", 48, "Description du modèle incomplète")
+            MsgBox("Avant de modifier ce document type, vous devez renseigner son nom" & crlf & "ainsi que le(s) destinataire(s) en relation avec ce document type", MsgBoxStyle.Exclamation, "Description du modèle incomplète")
         Else
 
             If NumMenu = 0 Then
-                MsgBox("Pour modifier ce document, passer par l'ecran d'orientation puis bouton personnalisation puis bouton création courrier", 48, "Pas de modification du modèle")
+                MsgBox("Pour modifier ce document, passer par l'ecran d'orientation puis bouton personnalisation puis bouton création courrier", MsgBoxStyle.Exclamation, "Pas de modification du modèle")
             Else
 
                 ' Pending changes are saved first, so the editor receives the stored record.

@@ -376,7 +376,7 @@ Friend Class frmcompta_fse
         ' Only a positive consultation number is deleted. Style 4 + 48 is Yes/No with the
         ' exclamation icon.
         If rConsult.Fields("num").Value > 0 Then
-            If MsgBox("Confirmez-vous la suppression de cette facture ?", 4 + 48) = MsgBoxResult.Yes Then
+            If MsgBox("Confirmez-vous la suppression de cette facture ?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation) = MsgBoxResult.Yes Then
                 ' The prescriber version deletes the consultation; other versions delete the
                 ' invoice series. The tree is redrawn only when the deletion succeeds.
                 If FlgVersionPrescripteur Then
@@ -396,7 +396,7 @@ Friend Class frmcompta_fse
 
 
     Private Sub BFseARefaire_Click(eventSender As Object, eventArgs As EventArgs) Handles BFseARefaire.Click
-        If MsgBox("Attention, la carte vitale du Patient est nécessaire pour continuer la procédure" & vbCrLf & "Voulez-vous continuer ?", 4 + 48) = MsgBoxResult.Yes Then
+        If MsgBox("Attention, la carte vitale du Patient est nécessaire pour continuer la procédure" & vbCrLf & "Voulez-vous continuer ?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation) = MsgBoxResult.Yes Then
 
             If MsgBox("Voici la procédure à suivre pour refaire votre FSE : " & CrLf & CrLf & _
                 "1. Mettre la date du jour à la date de la FSE à refaire" & CrLf & _
@@ -404,7 +404,7 @@ Friend Class frmcompta_fse
                 "3. Supprimer le règlement associé" & CrLf & _
                 "4. Retirer la clé de protection pour cette consultation" & CrLf & _
                 "5. Enregistrer à nouveau la consultation" & CrLf & CrLf & _
-                "   CONFIRMEZ-VOUS LE DEBUT DE CETTE PROCEDURE ?", 4 + 48) = MsgBoxResult.Yes Then
+                "   CONFIRMEZ-VOUS LE DEBUT DE CETTE PROCEDURE ?", MsgBoxStyle.YesNo + MsgBoxStyle.Exclamation) = MsgBoxResult.Yes Then
             End If
         End If
         ' Whatever the answers, the anomalies view is redrawn.
@@ -1160,7 +1160,7 @@ Friend Class frmcompta_fse
                     If flgFse = False Then Exit Sub
 
                     ' 256 makes "No" the default button, so Enter alone does not start the purge.
-                    If (MsgBox("Confirmez vous la suppression des fichiers, lots, RSP, ARL FSE et DRE créés depuis plus de 365 jours ?", MsgBoxStyle.Exclamation + 256 + MsgBoxStyle.YesNo, "Suppression de documents") = MsgBoxResult.Yes) Then
+                    If (MsgBox("Confirmez vous la suppression des fichiers, lots, RSP, ARL FSE et DRE créés depuis plus de 365 jours ?", MsgBoxStyle.Exclamation + MsgBoxStyle.DefaultButton2 + MsgBoxStyle.YesNo, "Suppression de documents") = MsgBoxResult.Yes) Then
 
                         Dim sOK As Integer
                         Dim sErr As Integer
@@ -1736,7 +1736,7 @@ err_affiche_bordereau_transmission:
         If testSecurisation() Then
             _bouton_13.ForeColor = System.Drawing.Color.Red
             _bouton_13.Visible = True
-            MsgBox("Vous avez des FSE ou des DRE qui ne sont pas sécurisés", 48, "Sécurisation")
+            MsgBox("Vous avez des FSE ou des DRE qui ne sont pas sécurisés", MsgBoxStyle.Exclamation, "Sécurisation")
         Else
             _bouton_13.ForeColor = System.Drawing.Color.Black
             _bouton_13.Visible = False
@@ -1747,7 +1747,7 @@ err_affiche_bordereau_transmission:
         If testAnomalie() Then
             _bouton_5.ForeColor = System.Drawing.Color.Red
             _bouton_5.Visible = True
-            MsgBox("Vous avez des anomalies dans les FSE ou dans les lots à traiter manuellement", 48, "Anomalies")
+            MsgBox("Vous avez des anomalies dans les FSE ou dans les lots à traiter manuellement", MsgBoxStyle.Exclamation, "Anomalies")
             Call bouton_Click(_bouton_5, New System.EventArgs())
         Else
             _bouton_5.ForeColor = System.Drawing.Color.Black
