@@ -227,7 +227,7 @@ Friend Class FrmAllergie
 		index = lnom(i).SelectedIndex
 		' 46 is Delete. After removal the same position stays selected, or the last row if the
 		' removed one was last. An empty list gives -1, which clears the selection.
-		If index > -1 And KeyCode = 46 Then
+		If index > -1 And KeyCode = System.Windows.Forms.Keys.Delete Then
 			lnom(i).Items.RemoveAt(index)
 			If index > lnom(i).Items.Count - 1 Then
 				index = lnom(i).Items.Count - 1

@@ -780,10 +780,10 @@ Module bascombo
                 Search_Element(sText, ListBox1)
             End If
         Else
-            If ListBox1.SelectedIndex < ListBox1.Items.Count - 1 And KeyCode = 40 Then
+            If ListBox1.SelectedIndex < ListBox1.Items.Count - 1 And KeyCode = Keys.Down Then
                 ListBox1.SelectedIndex = ListBox1.SelectedIndex + 1
             Else
-                If ListBox1.SelectedIndex > 0 And KeyCode = 38 Then
+                If ListBox1.SelectedIndex > 0 And KeyCode = Keys.Up Then
                     ListBox1.SelectedIndex = ListBox1.SelectedIndex - 1
                 End If
             End If

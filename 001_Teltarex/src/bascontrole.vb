@@ -145,14 +145,14 @@ Module bascontrole
 	Sub prix_keydown(ByRef c As TextBox, ByRef KeyCode As Short)
 		If c.ReadOnly Then KeyCode = 0
 		Select Case KeyCode
-			Case 8
+			Case Keys.Back
 				' This runs before Backspace is applied. With the separator just left of the
 				' cursor, the cursor steps over it, so the digit before it is erased instead.
 				' Position 1 is not adjusted.
 				If c.SelectionStart > 1 Then
 					If Mid(c.Text, c.SelectionStart, 1) = Teleservices.StringUtil.SepDeci Then c.SelectionStart = c.SelectionStart - 1
 				End If
-			Case 46 'delete
+			Case Keys.Delete 'delete
 				' Delete likewise steps over a separator to the right, so the first decimal is
 				' removed.
 				If c.SelectionStart < Len(c.Text) Then

@@ -91,18 +91,18 @@ Partial Friend Class frmantecedent
         ' On Backspace or Delete, one entry is removed for each line whose end falls inside the
         ' selection. Every removal is at the same index, so the list shifts and the removals take
         ' consecutive entries.
-        If (KeyCode = 8 Or KeyCode = 46) Then
+        If (KeyCode = System.Windows.Forms.Keys.Back Or KeyCode = System.Windows.Forms.Keys.Delete) Then
             Dim txtCtrl As TextBox = CType(Sender, System.Windows.Forms.TextBox)
             Dim ligneAffichees As String() = RTrim(txtCtrl.Text).Split(vbCrLf)
             Dim ct As Integer = 0
             Dim idx As Short = 0
             Dim selDebut As Integer = txtCtrl.SelectionStart
             Dim selLongueur As Integer = txtCtrl.SelectionLength
-            If (KeyCode = 8 And selLongueur = 0) Then
+            If (KeyCode = System.Windows.Forms.Keys.Back And selLongueur = 0) Then
                 ' Backspace at the start of a line removes the CR and LF just before the cursor.
                 selDebut = selDebut - 2
                 selLongueur = 1
-            ElseIf (KeyCode = 46 And selLongueur = 0) Then
+            ElseIf (KeyCode = System.Windows.Forms.Keys.Delete And selLongueur = 0) Then
                 ' Delete at the end of a line removes the CR and LF just after the cursor.
                 selLongueur = 1
             End If

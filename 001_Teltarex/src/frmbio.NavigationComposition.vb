@@ -157,7 +157,7 @@ Partial Class frmbio
                 cvariable.SelectedIndex = -1
                 KeyCode = 0
             ' 39 is Keys.Right. The right arrow moves focus on as Tab does.
-            Case 39
+            Case System.Windows.Forms.Keys.Right
                 SendKeys.Send("{tab}")
                 KeyCode = 0
             Case System.Windows.Forms.Keys.Enter
@@ -444,7 +444,7 @@ Partial Class frmbio
             message_bio()
         Else
             ' 74 is Keys.J. J puts today's date in the field.
-            If KeyCode = 74 Then date_preleve.Text = sDateJour
+            If KeyCode = System.Windows.Forms.Keys.J Then date_preleve.Text = sDateJour
             date_keyup(date_preleve)
             maj_bouton()
         End If

@@ -122,7 +122,7 @@ skip:   'un pb dans une version de VB3 on a rustine
         ' example, Control+Shift gives &H30000 \ &H10000 = 3.
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 74 Then 'TOUCHE J = DATE JOUR
+        If KeyCode = Keys.J Then 'TOUCHE J = DATE JOUR
             date_preleve.Text = sDateJour
         End If
     End Sub
@@ -146,7 +146,7 @@ skip:   'un pb dans une version de VB3 on a rustine
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
 
-        If KeyCode = 74 Then 'TOUCHE J = DATE JOUR
+        If KeyCode = Keys.J Then 'TOUCHE J = DATE JOUR
             date_prescrit.Text = sDateJour
         End If
     End Sub

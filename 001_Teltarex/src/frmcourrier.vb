@@ -741,7 +741,7 @@ Friend Class frmcourrier
         If (Shift And 4) = 0 Then Exit Sub
 
         Select Case KeyCode
-            Case 45   ' ctrl + ins ajout
+            Case Keys.Insert   ' ctrl + ins ajout
                 tampon(1) = n_dest
                 AffichageFrm(frmdefdesti)
                 If Val(tampon(1)) <> n_dest Then
@@ -753,7 +753,7 @@ Friend Class frmcourrier
                 End If
                 maj_ecran()
                 KeyCode = 0
-            Case 46   ' ctrl + del effacement
+            Case Keys.Delete   ' ctrl + del effacement
                 ' Deletion needs a current recipient and is refused in demo mode.
                 If n_dest > 0 And Not flg_demo Then
                     m = MsgBox("Confirmez-vous la suppression du destinataire :" & destinataire.Fields.Item("nom").Value & " ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2)
@@ -820,7 +820,7 @@ Friend Class frmcourrier
         If (Shift And 4) = 0 Then Exit Sub
 
         Select Case KeyCode
-            Case 45   ' ctrl + ins ajout
+            Case Keys.Insert   ' ctrl + ins ajout
                 tampon(1) = n_mod
                 ' n_data is kept across the template dialog and restored before redisplay.
                 x = n_data
@@ -828,7 +828,7 @@ Friend Class frmcourrier
                 n_data = x
                 maj_ecran()
                 KeyCode = 0
-            Case 46   ' ctrl + del effacement
+            Case Keys.Delete   ' ctrl + del effacement
                 If n_mod > 0 And Not flg_demo Then
                     m = MsgBox("Confirmez-vous la suppression du modèle :" & modele.Fields.Item("nom").Value & " ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2)
                     If (m = MsgBoxResult.Yes) Then
@@ -930,7 +930,7 @@ Friend Class frmcourrier
         If (Shift And 4) = 0 Then Exit Sub
 
         Select Case KeyCode
-            Case 45   ' ctrl + ins ajout
+            Case Keys.Insert   ' ctrl + ins ajout
                 tampon(1) = n_rub
                 ' pour simplifier si creation rubrique on masque tout
                 tout.Visible = False
@@ -942,7 +942,7 @@ Friend Class frmcourrier
                 maj_ecran()
                 tout.Visible = True
                 KeyCode = 0
-            Case 46   ' ctrl + del effacement
+            Case Keys.Delete   ' ctrl + del effacement
                 If n_rub > 0 And Not flg_demo Then
                     m = MsgBox("Confirmez-vous la suppression de la rubrique :" & rubrique.Fields.Item("nom").Value & " ?", MsgBoxStyle.Exclamation + MsgBoxStyle.YesNo + MsgBoxStyle.DefaultButton2)
                     If (m = MsgBoxResult.Yes) Then
@@ -1085,7 +1085,7 @@ Friend Class frmcourrier
     Private Sub Trubrique_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Trubrique.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Return Then
             lrubrique_SelectedIndexChanged(Me.lrubrique, New System.EventArgs())
             Tdestinataire.Text = ""
             If lrubrique.SelectedIndex > -1 Then Tdestinataire.Focus()
@@ -1097,7 +1097,7 @@ Friend Class frmcourrier
     Private Sub Tdestinataire_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Tdestinataire.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Return Then
             ldestinataire_SelectedIndexChanged(Me.ldestinataire, New System.EventArgs())
             Tmodele.Text = ""
             If ldestinataire.SelectedIndex > -1 Then Tmodele.Focus()
@@ -1108,7 +1108,7 @@ Friend Class frmcourrier
     Private Sub Tmodele_KeyUp(ByVal eventSender As System.Object, ByVal eventArgs As System.Windows.Forms.KeyEventArgs) Handles Tmodele.KeyUp
         Dim KeyCode As Short = eventArgs.KeyCode
         Dim Shift As Short = eventArgs.KeyData \ &H10000
-        If KeyCode = 13 Then
+        If KeyCode = Keys.Return Then
             lmodele_SelectedIndexChanged(Me.lmodele, New System.EventArgs())
             ' Enter in the template box selects the template and creates a sent letter at once.
             lmodele_DoubleClick(Me.lmodele, New System.EventArgs())
