@@ -269,7 +269,7 @@ erreur:
 
         'recup du medicament
         i = ExtrNum(sOrdo, 0)
-        Ordonnance.NbMedicament = CShort(i)
+        Ordonnance.NbMedicament = i
         If Ordonnance.NbMedicament > 0 Then ReDim Ordonnance.Medicament(Ordonnance.NbMedicament - 1)
 
         For i = 0 To Ordonnance.NbMedicament - 1

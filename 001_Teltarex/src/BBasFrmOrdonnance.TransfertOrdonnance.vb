@@ -192,7 +192,7 @@ Partial Module BBasFrmOrdonnance
 
         ' Only a consultation prescription not flagged as another doctor's and dated other than
         ' today counts as old.
-        Ordonnance.FlgAncien = Not Ordonnance.FlgChronique And Not Ordonnance.FlgStandard And Not Ordonnance.FlgAutreMedecin And CDate(Ordonnance.DatePrescription) <> CDate(sDateJour)
+        Ordonnance.FlgAncien = Not Ordonnance.FlgChronique And Not Ordonnance.FlgStandard And Not Ordonnance.FlgAutreMedecin And Ordonnance.DatePrescription <> CDate(sDateJour)
 
         If Ordonnance.NbAld > Ordonnance.NbMedicament Then
             Ordonnance.NbAld = 0

@@ -55,7 +55,7 @@ Partial Module bascommun_frm
             If TypeName(Controle) = "AxSSPanel" _
             Or TypeName(Controle) = "Panel" _
             Or TypeOf Controle Is UserControl Then
-                With CType(Controle, Control)
+                With Controle
                     nb1 = .Font.Size
                     nb1 = .Font.SizeInPoints
                     If nb1 > 14 Then

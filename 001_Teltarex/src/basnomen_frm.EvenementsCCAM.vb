@@ -221,11 +221,11 @@ Partial Module basnomen_frm
             Else
                 .num_acte = iNumActe
                 ' Amounts are stored in hundredths: montantpaye 23.5 gives 2350.
-                .montant = CDbl(StrFSE.facfse.prest(iNumActe).montantpaye) * 100
+                .montant = StrFSE.facfse.prest(iNumActe).montantpaye * 100
                 .taux = CStr((StrFSE.facfse.prest(iNumActe).tauxremb))
-                .base_rbmt = CDbl(StrFSE.facfse.prest(iNumActe).baseremb) * 100
-                .AMC = CDbl(StrFSE.facfse.prest(iNumActe).rembcomp) * 100
-                .prix = CDbl(StrFSE.facfse.prest(iNumActe).prixunitaire) * 100
+                .base_rbmt = StrFSE.facfse.prest(iNumActe).baseremb * 100
+                .AMC = StrFSE.facfse.prest(iNumActe).rembcomp * 100
+                .prix = StrFSE.facfse.prest(iNumActe).prixunitaire * 100
                 .exo_fact = StrFSE.facfse.prest(iNumActe).topexofacture
                 .activite = StrFSE.facfse.prest(iNumActe).activiteCCAM
                 .association = StrFSE.facfse.prest(iNumActe).associationCCAM

@@ -157,7 +157,7 @@ Partial Friend Class frmbio
 			Else
 				' Option Compare Text makes this Like test case-insensitive. A match on the first
 				' item selects it in black; otherwise the typed text is kept in red.
-				If CStr(EffaceAccent(VB6.GetItemString(cvariable, 0))) Like SqlCtrlLike(txt) & "*" Then
+				If EffaceAccent(VB6.GetItemString(cvariable, 0)) Like SqlCtrlLike(txt) & "*" Then
 					cvariable.ForeColor = ColorTranslator.FromOle(0)
 					cvariable.SelectedIndex = 0
 				Else
@@ -239,7 +239,7 @@ Partial Friend Class frmbio
 				cvariableLoc.ForeColor = ColorTranslator.FromOle(255)
 				cvariableLoc.Text = txt
 			Else
-				If CStr(EffaceAccent(VB6.GetItemString(cvariableLoc, 0))) Like SqlCtrlLike(txt) & "*" Then
+				If EffaceAccent(VB6.GetItemString(cvariableLoc, 0)) Like SqlCtrlLike(txt) & "*" Then
 					cvariableLoc.ForeColor = ColorTranslator.FromOle(0)
 					cvariableLoc.SelectedIndex = 0
 				Else

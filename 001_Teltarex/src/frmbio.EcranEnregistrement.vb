@@ -253,7 +253,7 @@ Partial Friend Class frmbio
         ' "2123" gives colour "2" and value "123". Colour "9" is never overwritten.
         If ts.iIndex > 0 Then
             Dim v As String = ts.Item(ts.iIndex)
-            If ts.couleur <> "9" Then ts.couleur = CStr(Microsoft.VisualBasic.Left(v, 1))
+            If ts.couleur <> "9" Then ts.couleur = Microsoft.VisualBasic.Left(v, 1)
             uniteVariable.valeurVariable = Mid(v, 2)
         End If
         Me.saisie(j).Text = uniteVariable.valeurVariable

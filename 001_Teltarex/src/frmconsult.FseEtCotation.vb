@@ -258,7 +258,7 @@ Partial Friend Class frmconsult
     Private Sub b_code_Enter(ByVal eventSender As Object, ByVal eventArgs As EventArgs) Handles b_code.Enter '20041021
         ' A consultation that may not be changed, with protection on, shows the message instead of
         ' opening the code list.
-        If CBool(interdit_modif_consult()) And Protection.value Then
+        If interdit_modif_consult() And Protection.value Then
             message_frm(Nothing)
         Else
             ' lcode fills scode from its own top down. The frame is then placed just under _z_2

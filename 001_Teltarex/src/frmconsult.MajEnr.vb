@@ -655,7 +655,7 @@ Fin_Controle_Vitale:
 ' Every jump to this label still reloads the prescriptions and the reminder text. The early Exit
 ' Function paths skip this and leave the wait cursor set.
 Fin_Maj_Enr:
-        Call BBasFrmOrdonnance.InitPatientOrdo(CInt(patient.NumPatient), patient)
+        Call BBasFrmOrdonnance.InitPatientOrdo(patient.NumPatient, patient)
         My.Forms.frmpensebete.maj_texte_pensebete()
 
         Cursor.Current = curActuel

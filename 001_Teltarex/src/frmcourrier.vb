@@ -61,9 +61,9 @@ Friend Class frmcourrier
         Dim numRepertoire As Integer
         numRepertoire = CInt(tabDest(0))
 
-        SelEnrTb(CType(numRepertoire, Integer), repertoire, 2)
+        SelEnrTb(numRepertoire, repertoire, 2)
         Dim numRubrique As Integer = tbx.Fields.Item("num_rubrique").Value
-        SelEnrTb(CType(numRubrique, Integer), rubrique, 2)
+        SelEnrTb(numRubrique, rubrique, 2)
 
         Dim tpx As String
         tpx = CType(tbx.Fields.Item("date").Value, String) & "  "
@@ -201,7 +201,7 @@ Friend Class frmcourrier
                 SqlInit()
                 SqlAjout("date", CDate(.Sdate))
                 SqlAjout("num_medecin", CShort(.NumMedecin))
-                SqlAjout("num_consult", CInt(.Numconsult))
+                SqlAjout("num_consult", .Numconsult)
                 SqlUpdate(db_docu, "docu_data", "where num =" & n_data)
                 maj_ecran()
 
@@ -388,8 +388,8 @@ Friend Class frmcourrier
         ' ** CREATION D'UN COURRIER EMIS
         SqlInit()
         SqlAjout("num_medecin", CShort(Medecin.NumMedecin))
-        SqlAjout("num_patient", CInt(patient.NumPatient))
-        SqlAjout("num_consult", CInt(num_consult))
+        SqlAjout("num_patient", patient.NumPatient)
+        SqlAjout("num_consult", num_consult)
         SqlAjout("date", CDate(sDateJour))
         ' maj_bouton enables this button only with a template selected, which keeps modele on that
         ' template.
