@@ -85,8 +85,7 @@ Module BasErreur
 		
 		' The loop reuses the depth counter and lists the entries innermost first.
 		For NomErr = NomErr To 1 Step -1
-            Dim txt As String = SErrFatale(NomErr)
-			s_msg = s_msg & "   - " & SupprimeVirgule(txt) & vbCrLf
+			s_msg = s_msg & "   - " & SupprimeVirgule(SErrFatale(NomErr)) & vbCrLf
 		Next NomErr
 		s_msg = s_msg & CrLf
 		

@@ -180,8 +180,7 @@ Erreur:
   '*******************************************************************************
   Sub ListeFichiers(ByRef NomCompletRepertoireouFichierAvecStar As String, ByRef ListeFichier() As String, ByRef FlgSousRepertoire As Boolean)
     Dim LibelleErreur As String = ""
-    Dim nomRepertoireF As String = ExtraitRepertoire(NomCompletRepertoireouFichierAvecStar)
-    If Not zzzTestPresenceRepertoire(nomRepertoireF, LibelleErreur) Then GoTo Erreur
+    If Not zzzTestPresenceRepertoire(ExtraitRepertoire(NomCompletRepertoireouFichierAvecStar), LibelleErreur) Then GoTo Erreur
 
     zzzListeFichiers(NomCompletRepertoireouFichierAvecStar, ListeFichier, FlgSousRepertoire, True)
     Exit Sub

@@ -85,8 +85,7 @@ Partial Module BasCommun
         ' When the stored path contains "¤", the path expanded by MajCheminAvec is written back to
         ' the ini file.
         If ch_local.Contains("¤") Then
-            Dim ch_local_maj As String = MajCheminAvec(ch_local)
-            EcritureFichierIni(ch_local_maj, "base", "chemin_local")
+            EcritureFichierIni(MajCheminAvec(ch_local), "base", "chemin_local")
         End If
 
         ' Everything from "altybase\" onward is dropped. With "C:\x\altybase\", lg is 6 and the
@@ -156,8 +155,7 @@ Partial Module BasCommun
         ch_serveur = AjouteSlashRepertoire(LecIniString("base", "chemin_serveur"))
 
         If ch_serveur.Contains("¤") Then
-            Dim ch_serveur_maj As String = MajCheminAvec(ch_serveur)
-            EcritureFichierIni(ch_serveur_maj, "base", "chemin_serveur")
+            EcritureFichierIni(MajCheminAvec(ch_serveur), "base", "chemin_serveur")
         End If
 
         lg = InStr(ch_serveur, "altybase\", CompareMethod.Text)

@@ -78,8 +78,7 @@ Partial Module basImprimante
             End If
             Dim stEnteteINS As String
             stEnteteINS = getTexteEnteteIns()
-            Dim RectangleINS As System.Drawing.Rectangle = New System.Drawing.Rectangle(iLimiteX - 95, iLimiteY + 82, 210, 300)
-            e.Graphics.DrawString(stEnteteINS, fcourriel, textBrush, RectangleINS)
+            e.Graphics.DrawString(stEnteteINS, fcourriel, textBrush, New System.Drawing.Rectangle(iLimiteX - 95, iLimiteY + 82, 210, 300))
         End If
 
         bu.imprRTF(optionImprLN, fonteAImprimer, False)

@@ -420,8 +420,7 @@ err_system:
 			' The file and date callbacks are assigned before Initialize.
 			FDMP.Initialize()
 			'lancement de DMP pour chercher de docs DMP
-			Dim lstRechercheDMPInitiale As List(Of String) = New List(Of String)
-			DMP.RechercheDocumentsDMP.afficheDocuments(FDMP.ListView1, lstRechercheDMPInitiale)
+			DMP.RechercheDocumentsDMP.afficheDocuments(FDMP.ListView1, New List(Of String))
 			'affichage
 			FDMP.ShowDialog()
 		End If
