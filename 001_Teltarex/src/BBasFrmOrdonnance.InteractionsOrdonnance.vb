@@ -367,7 +367,7 @@ Partial Module BBasFrmOrdonnance
         Dim adressebase As Short  'adresse de recherche pour la fonction rechercheRMO_inter
         Dim tb As DAO.Recordset = Nothing
 
-        SelEnrTb(NumRmo, tb, 0, "")
+        SelEnrTb(NumRmo, tb, IdErreurSelEnrTbMessageEtEnr0, "")
 
         ' -1 is True and 0 is False, so the bitwise And on flg below behaves as a logical And.
         flg = -1

@@ -336,7 +336,7 @@ Partial Module BBasFrmOrdonnance
             SqlAjout("num_consult", Ordonnance.Numconsult, False)
             Ordonnance.NumOrdo = SqlInsert(db_docu, "docu_data", 0)
             ' docu is positioned on the newly inserted record.
-            SelEnrTb(Ordonnance.NumOrdo, docu, 0, "")
+            SelEnrTb(Ordonnance.NumOrdo, docu, IdErreurSelEnrTbMessageEtEnr0, "")
         Else
             SqlUpdate(db_docu, "docu_data", "where num = " & CStr(Ordonnance.NumOrdo), 0, False)
         End If
@@ -361,7 +361,7 @@ Partial Module BBasFrmOrdonnance
         If Ordonnance.Numconsult > 1 And Not Ordonnance.FlgStandard And Not Ordonnance.FlgChronique Then
             If FlgImprime Then
                 num_consult = consult.Fields("num").Value
-                SelEnrTb(Ordonnance.Numconsult, consult, 0, "")
+                SelEnrTb(Ordonnance.Numconsult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
                 SqlInit()
                 SqlAjout("edition_ordonnance", True, False)
                 SqlUpdate(db_consult, "consult_data", "where num = " & CStr(Ordonnance.Numconsult), 0, False)

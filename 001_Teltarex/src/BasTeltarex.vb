@@ -53,7 +53,7 @@ Module BasTeltarex
     ''' </summary>
     Public Sub RecupererDonneesTransmission()
         If tbMedecin Is Nothing Then Exit Sub
-        SelEnrTb(Medecin.NumMedecin, tbMedecin, 0, "")
+        SelEnrTb(Medecin.NumMedecin, tbMedecin, IdErreurSelEnrTbMessageEtEnr0, "")
     End Sub
 
 End Module

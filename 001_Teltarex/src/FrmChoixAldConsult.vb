@@ -40,7 +40,7 @@ Friend Class FrmChoixAldConsult
                 lald.Items.Add(vidal.interface_vidal.getCim10ParCode(cim))
                 codes.Add(cim & Teleservices.StringUtil.sep0 & "CIM10")
             ElseIf numAld(i) > 0 Then
-                SelEnrTb(numAld(i), rAld, 0, "")
+                SelEnrTb(numAld(i), rAld, IdErreurSelEnrTbMessageEtEnr0, "")
                 lald.Items.Add(BasChaine.Reduc(rAld.Fields("nom").Value, 0))
                 codes.Add(BasChaine.Reduc(rAld.Fields("codeALD").Value, 0) & Teleservices.StringUtil.sep0 & "CIM")
             End If

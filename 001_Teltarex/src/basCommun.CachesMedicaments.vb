@@ -319,7 +319,7 @@ Partial Module BasCommun
     Public Sub selenr_var_ext(ByRef num As Integer, ByRef tb As DAO.Recordset)
         '----------------------------------------------------------------
         OuvertureTable(db_com, tb, classe_base(calcul_classe_var(num)), 4, False, "")
-        SelEnrTb(calcul_num_var(num), tb, 0, "")
+        SelEnrTb(calcul_num_var(num), tb, IdErreurSelEnrTbMessageEtEnr0, "")
     End Sub
 
     ''' <summary>
@@ -488,7 +488,7 @@ Partial Module BasCommun
         OuvertureTableClone(tbrecette, recette)
         OuvertureTableClone(rDetailrecette, impaye)
         ' The result stays False unless the record is found and ctrl_medecin allows it.
-        If SelEnrTb(lNumRecette, tbrecette, 0, "") Then ctrl_efface_recette = ctrl_medecin(tbrecette, lNumRecette, True)
+        If SelEnrTb(lNumRecette, tbrecette, IdErreurSelEnrTbMessageEtEnr0, "") Then ctrl_efface_recette = ctrl_medecin(tbrecette, lNumRecette, True)
         ' Fee numbers up to 1, and the number held in the sep_demo property, can never be deleted,
         ' whatever ctrl_medecin returned.
         If lNumRecette <= 1 Or lNumRecette = tbrecette.Properties("sep_demo").Value Then ctrl_efface_recette = False

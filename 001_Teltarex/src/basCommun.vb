@@ -48,7 +48,7 @@ Partial Module BasCommun
       Dim x As String
       NumCompte = CalculNumMedecinTitulaire(NumMedecin)
 
-      SelEnrTb(NumCompte, tb, 0, "")
+      SelEnrTb(NumCompte, tb, IdErreurSelEnrTbMessageEtEnr0, "")
 
       num_serie = tb.Fields("num_compte").Value
       nom_serie = tb.Fields("nom").Value + " " + tb.Fields("prenom").Value

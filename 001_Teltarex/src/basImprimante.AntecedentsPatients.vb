@@ -55,7 +55,7 @@ Partial Module basImprimante
 
         ' Nothing is printed and no message is shown when record n is not found or the printer
         ' cannot be initialised.
-        If SelEnrTb(n, Rstemp, 0, "") Then
+        If SelEnrTb(n, Rstemp, IdErreurSelEnrTbMessageEtEnr0, "") Then
             If InitPrinter(Printer, Imprimante) Then
 
                 ' The header is printed bold and not italic. Bold is then turned off for the

@@ -23,7 +23,7 @@ Partial Module basImprimante
 		BasBase.OuvertureTableClone(rs, tbPatient)
 		
 		' An unknown patient or a failed InitPrinter prints nothing and shows no message.
-		If BasBase.SelEnrTb(n, rs, 0, "") Then
+		If BasBase.SelEnrTb(n, rs, IdErreurSelEnrTbMessageEtEnr0, "") Then
 			If InitPrinter(Printer, Imprimante) Then
 				Printer.Font = VB6.FontChangeItalic(Printer.Font, False)
 				Printer.Font = VB6.FontChangeBold(Printer.Font, True)

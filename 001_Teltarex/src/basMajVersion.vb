@@ -902,7 +902,7 @@ Module basMajVersion
         MajMedBis = False
         OuvertureBase(db_nom, NomCompletBaseCom, False, False, False, "")
         OuvertureTable(db_nom, rMedBis, "med_bis_base", 0, False, "")
-        SelEnrTb(0, rMedBis, 0, "")
+        SelEnrTb(0, rMedBis, IdErreurSelEnrTbMessageEtEnr0, "")
         ' The counter is the first med_bis_base row's cip plus one, reset to 10 outside 10 to
         ' 10000. Cip 57 gives 58; cip 10000 gives 10001 and thus 10.
         db_new = Val(rMedBis.Fields("cip").Value) + 1
@@ -912,7 +912,7 @@ Module basMajVersion
             AjouteChamp(db_med, "t00", "fMedBis", 12, Nothing, "")
         End If
         OuvertureTable(db_med, rCor, "cor", 0, False, "")
-        SelEnrTb(0, rCor, 0, "")
+        SelEnrTb(0, rCor, IdErreurSelEnrTbMessageEtEnr0, "")
         ' Val reads the leading number of a stored "58 A", giving 58, so the copy is skipped until
         ' the counter changes.
         db_old = Val(rCor.Fields("unite_vente").Value)

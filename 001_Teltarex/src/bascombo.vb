@@ -656,7 +656,7 @@ Module bascombo
                 Dim tbMed As DAO.Recordset
                 tbMed = Nothing
                 OuvertureTableClone(tbMed, tbMedecin)
-                SelEnrTb(tbcconsult.Fields("num_medecin").Value, tbMed, 0)
+                SelEnrTb(tbcconsult.Fields("num_medecin").Value, tbMed, IdErreurSelEnrTbMessageEtEnr0)
                 ' In VB6.Format, "mm" between day and year means the month.
                 ItemSelect = VB6.Format(tbcconsult.Fields("date").Value, "dd/mm/yy") & " - " + tbMed.Fields("initiale").Value + " - " + Reduc(tbMed.Fields("nom").Value, 0)
                 tbMed.Close()

@@ -154,7 +154,7 @@ Partial Module basnomen_frm
     ''' "MU" is returned as "U", so both names give the same qualifier value.
     ''' </summary>
     Function getValeurQualificatif(ByVal indexValeur As Integer) As String
-        SelEnrTb(indexValeur, BasCommun.PrestationNgap, 0, "")
+        SelEnrTb(indexValeur, BasCommun.PrestationNgap, IdErreurSelEnrTbMessageEtEnr0, "")
         getValeurQualificatif = LTrim(BasCommun.PrestationNgap.Fields("nom").Value)
         If getValeurQualificatif = "MU" Then
             getValeurQualificatif = "U"
@@ -226,7 +226,7 @@ Partial Module basnomen_frm
         ' are kept. Reloading needs n_data above 1, but the combo selection below only needs it
         ' above 0.
         If n_data > 1 And flg_modif = False Then
-            SelEnrTb(n_data, BasCommun.Nomen, 0, "")
+            SelEnrTb(n_data, BasCommun.Nomen, IdErreurSelEnrTbMessageEtEnr0, "")
             SSV_ecrans.DecompNomenFse(BasCommun.Nomen.Fields("detail").Value, True, False, False, True, False, False)
         End If
 
@@ -356,7 +356,7 @@ Partial Module basnomen_frm
         If f1.Name = "frmNomenCCAM" Then
             ' Record 0 of the template table is decoded, so the first refresh fills the grid from
             ' it.
-            SelEnrTb(0, BasCommun.Nomen, 0, "")
+            SelEnrTb(0, BasCommun.Nomen, IdErreurSelEnrTbMessageEtEnr0, "")
             DecompNomenFse(BasCommun.Nomen.Fields("detail").Value, True, False, False, True, False, False)
         End If
 

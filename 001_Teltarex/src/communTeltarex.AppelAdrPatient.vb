@@ -152,7 +152,7 @@ Partial Module communTeltarex
     ''' </summary>
     Public Sub initialisationPatientCourant()
         If tbPatient Is Nothing Then OuvertureTable(db_pat, tbPatient, "patient_data", 0, False, "")
-        SelEnrTb(patient.NumPatient, tbPatient, 0, "")
+        SelEnrTb(patient.NumPatient, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
         If (structures_publiques_cartevitale.vitale_presente = True) Then
         ElseIf strfse.facfse.ident.avecAdr = True Then

@@ -204,7 +204,7 @@ Partial Module communTeltarex
         CtrlConsultImpaye(num_consult, db_pat, db_consult, tbPatient, "")
         ' For a negative code_consult, the codes of the linked FSE and DRE records are reset to 0.
         If mode_fse_patient <> 0 And num_consult > 1 Then
-            SelEnrTb(num_consult, consult, 0, "")
+            SelEnrTb(num_consult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
             If consult.Fields("code_consult").Value < 0 Then
                 If consult.Fields("num_fse").Value > 0 Then
                     SqlInit()
@@ -284,7 +284,7 @@ Partial Module communTeltarex
             'effacement de la consultation
             'Si flag FLG_RECTIFIE_DRE est activé alors on efface la consultation sans demander confirmation c.f.Traitement dans ctrl_efface_consult qui teste la meme chose
             'en provenance de traite_rectification_dre
-            If SelEnrTb(Numconsult, consult, 0, "") Then
+            If SelEnrTb(Numconsult, consult, IdErreurSelEnrTbMessageEtEnr0, "") Then
                 efface_consult = ctrl_efface_consult(Numconsult, FlgEffaceConsultJour)
             End If
 
@@ -331,7 +331,7 @@ Partial Module communTeltarex
 
         'effacement d'une recette
         OuvertureTableClone(rImpaye, recette)
-        If SelEnrTb(lNumRecette, rImpaye, 0, "") Then
+        If SelEnrTb(lNumRecette, rImpaye, IdErreurSelEnrTbMessageEtEnr0, "") Then
             efface_recette = ctrl_efface_recette(lNumRecette)
         End If
         If efface_recette = True Then
@@ -358,7 +358,7 @@ Partial Module communTeltarex
                     TypeOrigine = False
                 End If
                 If TypeOrigine Then
-                    SelEnrTb(rImpaye.Fields("num_origine").Value, rConsult_, 0, "")
+                    SelEnrTb(rImpaye.Fields("num_origine").Value, rConsult_, IdErreurSelEnrTbMessageEtEnr0, "")
                 End If
                 SqlInit()
                 SqlAjout("num_recette", 0, False)
@@ -393,7 +393,7 @@ Partial Module communTeltarex
             ' effacement de la recette
             OuvertureTableClone(rImpaye, recette)
             ' The receipt is deleted last, after the rows that refer to it.
-            SelEnrTb(lNumRecette, rImpaye, 0, "")
+            SelEnrTb(lNumRecette, rImpaye, IdErreurSelEnrTbMessageEtEnr0, "")
             BasBase.DeleteEnr(rImpaye, Nothing, Nothing)
             rFse_.Close()
             rFse_ = Nothing

@@ -71,7 +71,7 @@ Partial Module communTeltarex
         End If
         ' Both a missing invoice and a zero link are reported. numImp 0 then makes the code below
         ' create a new invoice.
-        If Not SelEnrTb(numImp, tbif, 2) Or numImp = 0 Then
+        If Not SelEnrTb(numImp, tbif, IdErreurSelEnrTbEnr0) Or numImp = 0 Then
             serr = serr & "la facture n° " & numImp & " de la consultation n° " & Numconsult & " n'existe pas" & vbCrLf
             numImp = 0
         End If
@@ -237,13 +237,13 @@ Fin:
         If ndre = 1 Then ndre = 0
         SelEnrTb(rImpaye.Fields("num_patient").Value, tbPatient)
         If nfse2 > 1 Then
-            If Not SelEnrTb(nfse2, rFse2, 2) Then
+            If Not SelEnrTb(nfse2, rFse2, IdErreurSelEnrTbEnr0) Then
                 vfac = vfac & "la FSE n° " & nfse2 & " de la consultation " & hFse & " n'existe pas" & vbCrLf
                 nfse2 = 0
             End If
         End If
         If ndre > 1 Then
-            If Not SelEnrTb(ndre, rDreLocal, 2) Then
+            If Not SelEnrTb(ndre, rDreLocal, IdErreurSelEnrTbEnr0) Then
                 vfac = vfac & "la DRE n° " & ndre & " de la consultation " & hFse & " n'existe pas" & vbCrLf
                 ndre = 0
             End If

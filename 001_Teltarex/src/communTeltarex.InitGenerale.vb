@@ -17,10 +17,10 @@ Partial Module communTeltarex
         Dim num_recette As Integer
         Dim flg_enr_automatique_recette As Boolean
         reste_du = 0
-        If Not SelEnrTb(num, consult, 0) Then
+        If Not SelEnrTb(num, consult, IdErreurSelEnrTbMessageEtEnr0) Then
             Exit Sub
         End If
-        If Not SelEnrTb(consult.Fields("num_impaye").Value, impaye, 0) Then
+        If Not SelEnrTb(consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbMessageEtEnr0) Then
             Exit Sub
         End If
 
@@ -32,7 +32,7 @@ Partial Module communTeltarex
         ' A stored receipt number counts only if that receipt still exists; a number with no
         ' matching record leads to a new receipt.
         If impaye.Fields("num_recette").Value <> 0 Then
-            SelEnrTb(impaye.Fields("num_recette").Value, recette, 0)
+            SelEnrTb(impaye.Fields("num_recette").Value, recette, IdErreurSelEnrTbMessageEtEnr0)
             If Not recette.EOF Then
                 flg_enr_recette = True
             End If

@@ -183,7 +183,7 @@ Partial Module communTeltarex
         End If
 
         OuvertureTableClone(rsConsult, consult)
-        ctrl_efface_consult = SelEnrTb(n, rsConsult, 0, "")
+        ctrl_efface_consult = SelEnrTb(n, rsConsult, IdErreurSelEnrTbMessageEtEnr0, "")
         If ctrl_efface_consult Then
             ctrl_efface_consult = ctrl_medecin(rsConsult, n, True)
         End If
@@ -223,7 +223,7 @@ Partial Module communTeltarex
             ' numbers above.
             If num_impaye > 1 Then
                 OuvertureTableClone(rsConsult, impaye)
-                If SelEnrTb(num_impaye, impaye, 0, "") Then
+                If SelEnrTb(num_impaye, impaye, IdErreurSelEnrTbMessageEtEnr0, "") Then
                     ' A non-zero num_recette means the unpaid item is already settled, so deletion
                     ' is refused.
                     If impaye.Fields("num_recette").Value <> 0 Then

@@ -72,10 +72,10 @@ Friend Class frmdefmod
 
         ' A negative n_data shows record 0 with an empty name.
         If n_data >= 0 Then
-            BasBase.SelEnrTb(n_data, modele, 0, "")
+            BasBase.SelEnrTb(n_data, modele, IdErreurSelEnrTbMessageEtEnr0, "")
             tnom.Text = BasChaine.Reduc(modele.Fields("nom").Value, 0)
         Else
-            BasBase.SelEnrTb(0, modele, 0, "")
+            BasBase.SelEnrTb(0, modele, IdErreurSelEnrTbMessageEtEnr0, "")
             tnom.Text = ""
         End If
 
@@ -289,7 +289,7 @@ erreur:
         ' Setting 1 makes maj_enr save the screen as a new record, with its text and recipients.
         n_data = 1
         maj_enr()
-        BasBase.SelEnrTb(n_data, modele, 0, "")
+        BasBase.SelEnrTb(n_data, modele, IdErreurSelEnrTbMessageEtEnr0, "")
         BaseUtil.EditEnr(modele, n_data)
         ' If the suffix cannot be added, the copy keeps the original name.
         On Error Resume Next
@@ -580,7 +580,7 @@ erreur:
                     BaseUtil.UpdateEnr(modele, False)
 
                     n = modele.Fields("num").Value
-                    BasBase.SelEnrTb(m, modele, 0, "")
+                    BasBase.SelEnrTb(m, modele, IdErreurSelEnrTbMessageEtEnr0, "")
                     BaseUtil.EditEnr(modele, m)
 
                     BasBase.CtrlChampText(modele, "nom", modele.Fields("nom").Value + " (original)")
@@ -589,7 +589,7 @@ erreur:
 
                     ' on selectionne la copie
                     n_data = n
-                    BasBase.SelEnrTb(n_data, modele, 0, "")
+                    BasBase.SelEnrTb(n_data, modele, IdErreurSelEnrTbMessageEtEnr0, "")
 
                     '   Copy en duplicant les enrégistrements
                     ' ouvrir la table copier de destinataire doc type pour le document type original

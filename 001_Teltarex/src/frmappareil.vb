@@ -79,7 +79,7 @@ Friend Class frmappareil
 			Case System.Windows.Forms.Keys.Delete
 				If cappareil.SelectedIndex >= 0 And cappareil.Text <> "" Then
 					i = VB6.GetItemData(cappareil, cappareil.SelectedIndex)
-					SelEnrTb(i, rAppareil, 0, "") 
+					SelEnrTb(i, rAppareil, IdErreurSelEnrTbMessageEtEnr0, "") 
 					' Read the record number again before RemoveAt, because removing the item
 					' changes SelectedIndex and would point at another device.
 					DeleteEnr(rAppareil, VB6.GetItemData(cappareil, cappareil.SelectedIndex), Nothing)

@@ -89,7 +89,7 @@ Partial Friend Class frmapropos
     Private Sub BConvention_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BConvention.Click
         Dim idfacturation, s As String
         idfacturation = ZenveLio.Transmit.TransRecupererIdentFacturation()
-        s = "Répertoire de stockage des fichiers de conventions et de regroupements normés : " & ZenveLio.Transmit.TransRecupererCheminBAL(idfacturation, 5) & vbCrLf
+        s = "Répertoire de stockage des fichiers de conventions et de regroupements normés : " & ZenveLio.Transmit.TransRecupererCheminBAL(idfacturation, ZenveLio.Transmit.eBAL.conv_) & vbCrLf
         s = s & "[AMC] Table des conventions : " & ZenveLio.interface_entree_generale_librairie.LireParametre(ZenveLio.accesbd32.bdd, "VER_CONVENTIONS", "") & vbCrLf
         s = s & "[AMC] Table des correspondances : " & ZenveLio.interface_entree_generale_librairie.LireParametre(ZenveLio.accesbd32.bdd, "VER_CORRESPONDANCE", "") & vbCrLf
         s = s & "[AMC] Table des regroupements : " & ZenveLio.interface_entree_generale_librairie.LireParametre(ZenveLio.accesbd32.bdd, "VER_REGROUPEMENTS", "") & vbCrLf

@@ -296,7 +296,7 @@ Partial Friend Class frmbio
             BioTab.Add(varBio)
             ret = True
         End While
-        SelEnrTb(data, bio_var, 0, "")
+        SelEnrTb(data, bio_var, IdErreurSelEnrTbMessageEtEnr0, "")
         ' Form 1 is a group: param1 starts with the number of members, and each member fills the
         ' next slot after index.
         If bio_var.Fields("num_forme").Value = 1 Then
@@ -325,7 +325,7 @@ Partial Friend Class frmbio
                 BioTab(ind).IdExType = StringUtil.ExtrNum(param, i)
                 BioTab(ind).num_var_ext = calcul_num_var_ext(4, BioTab(ind).IdExType)
 
-                SelEnrTb(BioTab(ind).IdExType, bio_var, 0, "")
+                SelEnrTb(BioTab(ind).IdExType, bio_var, IdErreurSelEnrTbMessageEtEnr0, "")
                 If bio_var.Fields("num_forme").Value = 1 Then
                     param2 = bio_var.Fields("param1").Value
                     i = 0

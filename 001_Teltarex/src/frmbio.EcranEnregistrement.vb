@@ -18,7 +18,7 @@ Partial Friend Class frmbio
     Public Sub maj_ecran()
         If n_data <= 0 Then sp_arret(1, "maj_ecran")
         flg_maj_ecran = True
-        Call SelEnrTb(n_data, bio, 0)
+        Call SelEnrTb(n_data, bio, IdErreurSelEnrTbMessageEtEnr0)
         Me.cvariable.Items.Clear()
         Me.date_preleve.Text = VB6.Format(bio.Fields("date_preleve").value, "dd/mm/yyyy")
         ' The date 01/01/1900 is how maj_enr stores an empty sample date, so it is shown as a
@@ -72,7 +72,7 @@ Partial Friend Class frmbio
             ' The variable number starts at character 3. With a 3-character number, characters 3
             ' to 5 hold the number and the value starts at character 7.
             num_var_ext = Val(Mid(val_var, 3, l_num_var))
-            Call SelEnrTb(num_var_ext, table_util, 0)
+            Call SelEnrTb(num_var_ext, table_util, IdErreurSelEnrTbMessageEtEnr0)
             ' Type 2 values get their decimal separator normalised; other types are kept as typed.
             If table_util.Fields("type").value = 2 Then
                 res = Mid(val_var, l_num_var + 4)
@@ -120,7 +120,7 @@ Partial Friend Class frmbio
                 num_consult = BasCommun.num_consult
             Else
                 flg_nouv = False
-                Call SelEnrTb(n_data, bio, 0)
+                Call SelEnrTb(n_data, bio, IdErreurSelEnrTbMessageEtEnr0)
                 num_consult = bio.Fields("num_consult").value
             End If
             ' A result with no consultation is attached to the current consultation.
@@ -147,7 +147,7 @@ Partial Friend Class frmbio
                     For i = 0 To BioTab.Count - 1
                         ' reset des valeurs quantitatives de semi collection
                         If BioTab(i).num_var_ext > 0 And BioTab(i).IdExType > 0 And BioTab(i).variable.uniteVariable(BioTab(i).indexParcoursLie).numForme > 1 Then
-                            Call SelEnrTb(BioTab(i).IdExType, bio_var, 0)
+                            Call SelEnrTb(BioTab(i).IdExType, bio_var, IdErreurSelEnrTbMessageEtEnr0)
                             If bio_var.Fields("suivie").value Then
                                 Call del_variable(BioTab(i).num_var_ext, calcul_num_doc_ext(13, n_data), bio_var.Fields("unique").value, CDate(bio.Fields("date_preleve").value), BioTab(i).variable.uniteVariable(BioTab(i).indexParcoursLie).valeurVariable)
                                 BioTab(i).Etat = "E"
@@ -169,7 +169,7 @@ Partial Friend Class frmbio
                 ' The insert returns the new record number. bio is reloaded so the history writes
                 ' below use that number instead of 1.
                 Me.n_data = SqlInsert(db_pat, "bio_data", 0)
-                Call SelEnrTb(n_data, bio, 0)
+                Call SelEnrTb(n_data, bio, IdErreurSelEnrTbMessageEtEnr0)
             Else
                 Call SqlUpdate(db_pat, "bio_data", "where num = " & CStr(n_data), 0)
             End If
@@ -183,7 +183,7 @@ Partial Friend Class frmbio
             ' Entries marked "R" are skipped.
             For i = 0 To BioTab.Count - 1
                 If BioTab(i).num_var_ext > 0 And BioTab(i).IdExType > 0 And BioTab(i).variable.uniteVariable(BioTab(i).indexParcoursLie).numForme > 1 And BioTab(i).Etat <> "R" Then
-                    Call SelEnrTb(BioTab(i).IdExType, bio_var, 0)
+                    Call SelEnrTb(BioTab(i).IdExType, bio_var, IdErreurSelEnrTbMessageEtEnr0)
                     If bio_var.Fields("suivie").value And Me.date_preleve.Text <> "" Then
                         Call enr_variable(BioTab(i).num_var_ext, calcul_num_doc_ext(13, n_data), bio_var.Fields("unique").value, CDate(Me.date_preleve.Text), BioTab(i).variable.uniteVariable(BioTab(i).indexParcoursLie).valeurVariable)
                     End If
@@ -307,7 +307,7 @@ Partial Friend Class frmbio
         bioVar.iIndex = 0
         ' A type missing from the table is reset to 0. maj_saisie and the history saves then skip
         ' it.
-        If Not SelEnrTb(bioVar.IdExType, Me.bio_var, 0) Then
+        If Not SelEnrTb(bioVar.IdExType, Me.bio_var, IdErreurSelEnrTbMessageEtEnr0) Then
             bioVar.IdExType = 0
             If flg_debug Then Call sp_arret(1)
         End If

@@ -34,7 +34,7 @@ Partial Friend Class frmcompta
         If Medecin.NumMedecinTitulaire = Medecin.NumMedecin Then
             'lecture de la table médecin, passage de NumMedecin+99
             For i = Medecin.NumMedecinTitulaire To Medecin.NumMedecinTitulaire + 99
-                If SelEnrTb(i, tbMedecin, 2, "") Then  'toujours genre_medecin
+                If SelEnrTb(i, tbMedecin, IdErreurSelEnrTbEnr0, "") Then  'toujours genre_medecin
                     ' la requete récupère la totalité des médecins  et on ne retient que celui qui sont actifs et qui sont de genre médecin
                     If tbMedecin.Fields("annule").Value = False Then
 
@@ -51,7 +51,7 @@ Partial Friend Class frmcompta
                 End If
             Next i
         Else
-            SelEnrTb(Medecin.NumMedecin, tbMedecin, 0, "")
+            SelEnrTb(Medecin.NumMedecin, tbMedecin, IdErreurSelEnrTbMessageEtEnr0, "")
             lmedecin.Items.Add(New ListBoxItem(tbMedecin.Fields("nom").Value + " " + tbMedecin.Fields("prenom").Value, tbMedecin.Fields("num").Value))
         End If
 

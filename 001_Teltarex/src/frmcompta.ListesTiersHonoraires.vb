@@ -81,11 +81,11 @@ Partial Friend Class frmcompta
                                 'on compare avec la caisse qui a été voter
 
 
-                                Call SelEnrTb(CInt(Val(tabcaisse(2, k))), paiement, 0, "")
+                                Call SelEnrTb(CInt(Val(tabcaisse(2, k))), paiement, IdErreurSelEnrTbMessageEtEnr0, "")
                                 ' The payment record must be loaded first, since the receipt and
                                 ' patient keys are read from its fields.
-                                Call SelEnrTb(paiement.Fields("num_recette").Value, recette, 0, "")
-                                Call SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, 0, "")
+                                Call SelEnrTb(paiement.Fields("num_recette").Value, recette, IdErreurSelEnrTbMessageEtEnr0, "")
+                                Call SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
                                 ' Blanking the name marks the entry as listed, so it neither
                                 ' matches a later fund block nor opens a new one.
@@ -183,9 +183,9 @@ Partial Friend Class frmcompta
                                 'on compare avec la caisse qui a été voter
 
 
-                                Call SelEnrTb(CInt(Val(tabcaisse(2, k))), paiement, 0, "")
-                                Call SelEnrTb(paiement.Fields("num_recette").Value, recette, 0, "")
-                                Call SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, 0, "")
+                                Call SelEnrTb(CInt(Val(tabcaisse(2, k))), paiement, IdErreurSelEnrTbMessageEtEnr0, "")
+                                Call SelEnrTb(paiement.Fields("num_recette").Value, recette, IdErreurSelEnrTbMessageEtEnr0, "")
+                                Call SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 
                                 tabcaisse(0, k) = ""
                                 nb = nb + 1

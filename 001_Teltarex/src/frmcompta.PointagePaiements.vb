@@ -70,9 +70,9 @@ Partial Friend Class frmcompta
         If VB6.GetItemData(Liste, Liste.SelectedIndex) = 0 Then
             Exit Sub
         Else
-            SelEnrTb(VB6.GetItemData(Liste, Liste.SelectedIndex), paiement, 0, "")
-            SelEnrTb(paiement("num_recette").Value, recette, 0, "")
-            SelEnrTb(recette("num_patient").Value, tbPatient, 0, "")
+            SelEnrTb(VB6.GetItemData(Liste, Liste.SelectedIndex), paiement, IdErreurSelEnrTbMessageEtEnr0, "")
+            SelEnrTb(paiement("num_recette").Value, recette, IdErreurSelEnrTbMessageEtEnr0, "")
+            SelEnrTb(recette("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
             tampon(0) = tbPatient("nom").Value + "   " + tbPatient("prenom").Value
             decomp(paiement("s").Value)
             If paiement("mode").Value = 2 Then
@@ -129,7 +129,7 @@ Partial Friend Class frmcompta
                 id = VB6.GetItemData(Liste, i)
                 ' Rows with ItemData 0 carry no payment id and are left alone.
                 If id > 0 Then
-                    SelEnrTb(id, paiement, 0, "")
+                    SelEnrTb(id, paiement, IdErreurSelEnrTbMessageEtEnr0, "")
                     EditEnr(paiement, id)
                     paiement("paye").Value = True
                     ' Amounts are stored in the currency of their deposit year: francs before
@@ -293,7 +293,7 @@ Partial Friend Class frmcompta
 
         debut_bouton_click()
         ' The bank header always comes from the titular doctor, whichever doctors are selected.
-        SelEnrTb(Medecin.NumMedecinTitulaire, tbMedecin, 0, "")
+        SelEnrTb(Medecin.NumMedecinTitulaire, tbMedecin, IdErreurSelEnrTbMessageEtEnr0, "")
         lec_texteRTF(tbMedecin("banque").Value, TexteRTF)
 
         ' The caret is moved to the end so that appended text follows the bank header.

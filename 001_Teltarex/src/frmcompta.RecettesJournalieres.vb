@@ -18,7 +18,7 @@ Partial Friend Class frmcompta
 			If impaye.Fields("num_recette").Value = 0 And impaye.Fields("montant").Value <> 0 And (impaye.Fields("type_origine").Value = 3 Or impaye.Fields("type_origine").Value = 2) And (flg_demo Or impaye.Fields("Num").Value > impaye.Properties("sep_demo").Value) Then
 				Dim j As Integer
 				j = impaye.Fields("num_patient").Value
-				SelEnrTb(j, tbPatient, 0, "")
+				SelEnrTb(j, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 				t = t & " " & ChaineCadreGauche(tdatex, 12, " ", 0, 0) & ChaineCadreGauche(decode_fisc(tbPatient.Fields("nom").Value) & "  " & decode_fisc(tbPatient.Fields("prenom").Value), 40, ".", 0, 0)
 				' A negative amount is an overpayment and goes in the second column; a positive
 				' one is unpaid and goes in the first. total_trop therefore stays negative.
@@ -182,7 +182,7 @@ Partial Friend Class frmcompta
 				Dim dem As String
 				decomp(CStr(paiement.Fields("s").Value))
 				sdemandeur = s(1)
-				SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, 0, "")
+				SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
 				' If the payer is the patient's surname, the first name is added. If the payer
 				' differs from the full name, the patient is shown in brackets.
 				If tbPatient.Fields("nom").Value = sdemandeur Then

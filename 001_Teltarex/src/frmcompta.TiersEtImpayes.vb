@@ -16,7 +16,7 @@ Partial Friend Class frmcompta
         OuvertureTableClone(tb, tbMedecin)
         For i = 0 To lmedecin.Items.Count - 1
             If lmedecin.GetSelected(i) Then
-                If SelEnrTb(VB6.GetItemData(lmedecin, i), tb, 2, "") Then
+                If SelEnrTb(VB6.GetItemData(lmedecin, i), tb, IdErreurSelEnrTbEnr0, "") Then
                     entete = entete & "Docteur " & Reduc(tb.Fields("nom").Value, 0) & " " & Reduc(tb.Fields("prenom").Value, 0) & CrLf
                 End If
             End If
@@ -50,7 +50,7 @@ Partial Friend Class frmcompta
         Do While Not impaye.EOF And Not impaye.NoMatch
             If impaye.Fields("date").Value <> CDate(tdatex) Or impaye.Fields("num_medecin").Value <> n_medecin Or impaye.Fields("num_recette").Value <> 0 Then Exit Do
             If impaye.Fields("montant").Value <> 0 And impaye.Fields("type_origine").Value = 1 And (flg_demo Or impaye.Fields("Num").Value > impaye.Properties("sep_demo").Value) Then
-                SelEnrTb(impaye.Fields("num_patient").Value, tbPatient, 0, "")
+                SelEnrTb(impaye.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
                 t = t & " " & ChaineCadreGauche(tdatex, 12, " ", 0, 0) & ChaineCadreGauche(decode_fisc(tbPatient.Fields("nom").Value) & "  " & decode_fisc(tbPatient.Fields("prenom").Value), 40, ".", 0, 0)
                 If impaye.Fields("montant").Value < 0 Then
                     total_trop = total_trop + impaye.Fields("montant").Value
@@ -87,7 +87,7 @@ Partial Friend Class frmcompta
                 qd.Parameters("pRecette").Value = recette.Fields("Num").Value
                 facture = qd.OpenRecordset()
                 If Not facture.EOF Then
-                    If SelEnrTb(facture.Fields("num_origine").Value, rs, 2, "") Then
+                    If SelEnrTb(facture.Fields("num_origine").Value, rs, IdErreurSelEnrTbEnr0, "") Then
                         fse = Reduc(rs.Fields("fse_signe").Value, 0) <> ""
                     Else
                         nontrouve = False
@@ -99,7 +99,7 @@ Partial Friend Class frmcompta
                     If tp.Fields("num_recette").Value <> recette.Fields("Num").Value Then Exit Do
                     If (tp.Fields("mode").Value = 2 Or tp.Fields("mode").Value = 5) And tp.Fields("paye").Value = False And fse = FlgFse Then
                         decomp(CStr(tp.Fields("s").Value))
-                        SelEnrTb(tp.Fields("num_patient").Value, tbPatient, 0, "")
+                        SelEnrTb(tp.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
                         t = t & " " & ChaineCadreGauche(tdatex, 12, " ", 0, 0) & ChaineCadreGauche(decode_fisc(tbPatient.Fields("nom").Value) & "  " & decode_fisc(tbPatient.Fields("prenom").Value), 33, ".", 0, 0)
                         t = t & ChaineCadreGauche(IIf(tp.Fields("mode").Value = 2, s(4), s(5)), 12, " ", 0, 0)
                         t = t & PrixCadreDroite(tp.Fields("montant").Value, 10, 0, 0, CDate(tdate.Item(1).Text), Nothing) & CrLf
@@ -175,13 +175,13 @@ Partial Friend Class frmcompta
         Do While Not tb.EOF And Not tb.NoMatch
             If tb.Fields("date").Value <> CDate(jour) Or tb.Fields("num_medecin").Value <> n_medecin Then Exit Do
             If tb.Fields("type_origine").Value = 1 And (flg_demo Or tb.Fields("Num").Value > tb.Properties("sep_demo").Value) Then
-                If SelEnrTb(tb.Fields("num_origine").Value, consult, 2, "") Then
+                If SelEnrTb(tb.Fields("num_origine").Value, consult, IdErreurSelEnrTbEnr0, "") Then
                     If nbactes = 0 Then
-                        SelEnrTb(n_medecin, tbMedecin, 0, "")
+                        SelEnrTb(n_medecin, tbMedecin, IdErreurSelEnrTbMessageEtEnr0, "")
                         t = t & CrLf & "Actes du " & VB6.Format(CDate(jour), "dddd d mmmm yyyy") & "    ( " & Reduc(tbMedecin.Fields("nom").Value, 0) & " )" & CrLf & CrLf
                         nbj = nbj + 1
                     End If
-                    SelEnrTb(consult.Fields("num_patient").Value, tbPatient, 0, "")
+                    SelEnrTb(consult.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
                     t = t & marge & ChaineCadreGauche(decode_fisc(tbPatient.Fields("nom").Value) & "  " & decode_fisc(tbPatient.Fields("prenom").Value), 35, ".", 0, 0)
                     t = t & ChaineCadreGauche(Reduc(consult.Fields("nomenclature").Value, 0), 20, " ", 0, 0)
                     t = t & PrixCadreDroite(consult.Fields("montant").Value, 12, 0, 0, CDate(jour), Nothing)
@@ -225,9 +225,9 @@ Partial Friend Class frmcompta
                     For j = 0 To lmedecin.Items.Count - 1
                         If lmedecin.GetSelected(j) Then
                             If Val(tabcaisse(1, k)) = VB6.GetItemData(lmedecin, j) And tabcaisse(0, k) = ncaisse And Not CBool(tabcaisse(3, k)) Then
-                                SelEnrTb(CInt(Val(tabcaisse(2, k))), paiement, 0, "")
-                                SelEnrTb(paiement.Fields("num_recette").Value, recette, 0, "")
-                                SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, 0, "")
+                                SelEnrTb(CInt(Val(tabcaisse(2, k))), paiement, IdErreurSelEnrTbMessageEtEnr0, "")
+                                SelEnrTb(paiement.Fields("num_recette").Value, recette, IdErreurSelEnrTbMessageEtEnr0, "")
+                                SelEnrTb(paiement.Fields("num_patient").Value, tbPatient, IdErreurSelEnrTbMessageEtEnr0, "")
                                 tabcaisse(0, k) = ""
                                 nb = nb + 1
                                 totcaisse = totcaisse + paiement.Fields("montant").Value

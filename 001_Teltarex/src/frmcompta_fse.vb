@@ -137,7 +137,7 @@ Friend Class frmcompta_fse
             rMed.MoveLast()
             NumMedecinTitulaire = rMed.Fields("num").Value
             For i = 100 To NumMedecinTitulaire Step 100
-                If SelEnrTb(i, rMed, 0) Then
+                If SelEnrTb(i, rMed, IdErreurSelEnrTbMessageEtEnr0) Then
                     ' A block counts only when its first record is authorised, not cancelled and
                     ' has flg_cpe off. Its NumIdFacture and RaisonSociale become the holder values
                     ' of every entry collected from it.
@@ -223,7 +223,7 @@ Friend Class frmcompta_fse
             rMed.MoveLast()
             NumMedecinTitulaire = rMed.Fields("num").Value
             For i = 100 To NumMedecinTitulaire Step 100
-                If SelEnrTb(i, rMed, 0) Then
+                If SelEnrTb(i, rMed, IdErreurSelEnrTbMessageEtEnr0) Then
                     If rMed.Fields("AutorisationCpe").Value And rMed.Fields("annule").Value = False And rMed.Fields("flg_cpe").Value = False Then
                         Do Until rMed.EOF
                             If rMed.Fields("num").Value > Medecin.NumMedecinTitulaire + 99 Then Exit Do
@@ -433,7 +433,7 @@ Friend Class frmcompta_fse
 
         ' A node must be selected, and its Tag must hold a lot number.
         NumLot = plan.SelectedNode.Tag
-        If SelEnrTb(NumLot, LotDre, 0) Then
+        If SelEnrTb(NumLot, LotDre, IdErreurSelEnrTbMessageEtEnr0) Then
             IndexEnr(rDre, "num_lot")
         End If
         bouton_Click(_bouton_5, New System.EventArgs())
@@ -453,7 +453,7 @@ Friend Class frmcompta_fse
 
         ' A node must be selected, and its Tag must hold a lot number.
         NumLot = plan.SelectedNode.Tag
-        If SelEnrTb(NumLot, LotFse, 0) Then
+        If SelEnrTb(NumLot, LotFse, IdErreurSelEnrTbMessageEtEnr0) Then
             IndexEnr(rFse, "num_lot")
             Do
                 SeekEnr(rFse, "=", LotFse.Fields("num").Value)
@@ -1538,7 +1538,7 @@ Friend Class frmcompta_fse
         ' The lot looked up is the selected node's position among its siblings, not its Tag. With
         ' no node selected this line throws.
         NumLot = plan.SelectedNode.Index
-        If SelEnrTb(NumLot, rLot, 0, NumLotTmp) Then
+        If SelEnrTb(NumLot, rLot, IdErreurSelEnrTbMessageEtEnr0, NumLotTmp) Then
 
             Select Case rLot.Fields("code_arl").Value
                 ' For these ARL codes, libelle_arl starts with the sheet number before "=", so
@@ -1585,7 +1585,7 @@ Friend Class frmcompta_fse
                     ' Holder values are read from tbMedecin after moving it to the holder's
                     ' record.
                     n_med_ref = CalculNumMedecinTitulaire(.NumMedecin)
-                    SelEnrTb(n_med_ref, tbMedecin, 0, "")
+                    SelEnrTb(n_med_ref, tbMedecin, IdErreurSelEnrTbMessageEtEnr0, "")
                     .NumFacturationTitulaire = tbMedecin.Fields("numIdFacture").Value
                     .RaisonSocialeTitulaire = tbMedecin.Fields("Raisonsociale").Value
                 End With

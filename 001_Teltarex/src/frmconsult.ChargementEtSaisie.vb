@@ -120,7 +120,7 @@ Partial Friend Class frmconsult
             consult.MoveNext()
         Loop
         IndexEnr(consult, "num")
-        If n_data > 0 Then SelEnrTb(n_data, consult, 0, "")
+        If n_data > 0 Then SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
     End Sub
 
     ' Consultation du jour du patient pour le médecin : celle qui existe, ou une nouvelle.
@@ -144,7 +144,7 @@ Partial Friend Class frmconsult
         Dim libelles() As Label = {_libelle_0, _libelle_1, _libelle_2, _libelle_3, _libelle_4, _libelle_5, _libelle_6}
         Dim unites() As Label = {_unite_0, _unite_1, _unite_2, _unite_3, _unite_4, _unite_5, _unite_6}
         For i = 0 To nb_var_mini_protocole
-            If SelEnrTb(i + 2, gen_var, 2, "") Then
+            If SelEnrTb(i + 2, gen_var, IdErreurSelEnrTbEnr0, "") Then
                 libelles(i).Text = Reduc(gen_var.Fields("nom").Value, 0)
                 unites(i).Text = Reduc(gen_var.Fields("unite").Value, 0)
                 libelles(i).Visible = True
@@ -334,7 +334,7 @@ Partial Friend Class frmconsult
             .MargeGauche = LecIniVal("frmconsult", "MargeGauche", CvMmTwips(10))
             .MargeDroite = LecIniVal("frmconsult", "MargeDroite", CvMmTwips(10))
         End With
-        SelEnrTb(n_data, consult, 0, "")
+        SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
         If InitPrinter(basImprimante.Printer, Imprimante) Then
             edition_feuille_soins(Imprimante, CBool(consult.Fields("edition_feuille").Value) Or interface_entree_Transmission.getModeFseEnCours() > 0)
             edition_feuille.Checked = True
@@ -372,7 +372,7 @@ Partial Friend Class frmconsult
         num = VB6.GetItemData(c, c.SelectedIndex)
         If bCCAM Then n_nomenccam = num Else n_nomenclature = num
         If Not flg_protection And n_data > 1 Then
-            SelEnrTb(num, Nomen, 0, "")
+            SelEnrTb(num, Nomen, IdErreurSelEnrTbMessageEtEnr0, "")
             If num = id_consult_annule Or num = id_consult_attente Then
                 montant.Text = PrixCadre(0, Nothing, Nothing, Nothing, Nothing, "")
             Else
@@ -417,7 +417,7 @@ Partial Friend Class frmconsult
         Dim tb As DAO.Recordset = Nothing
         If flg_maj_ecran Or flg_protection Or consult_precedente.SelectedIndex < 0 Then Exit Sub
         OuvertureTableClone(tb, consult)
-        If SelEnrTb(VB6.GetItemData(consult_precedente, consult_precedente.SelectedIndex), tb, 2, "") Then
+        If SelEnrTb(VB6.GetItemData(consult_precedente, consult_precedente.SelectedIndex), tb, IdErreurSelEnrTbEnr0, "") Then
             If CBool(Val(tb.Fields("ccam").Value)) Then
                 SSccam.Checked = True
                 SSngap.Checked = False

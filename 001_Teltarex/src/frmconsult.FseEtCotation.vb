@@ -115,7 +115,7 @@ Partial Friend Class frmconsult
             End If
             ' Positions impaye on this consultation's record (origin type 2) before num_recette is
             ' read from it.
-            SelEnrTb(consult.Fields("num_impaye").Value, impaye, 2, "")
+            SelEnrTb(consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbEnr0, "")
 
             ' A num_recette above 1 means a recette is linked, and every branch below treats that
             ' as paid. 0 or 1 means no payment.
@@ -143,7 +143,7 @@ Partial Friend Class frmconsult
                             Dim payee As Boolean
                             payee = False
                             If n_rec > 1 Then
-                                SelEnrTb(n_rec, Teltarex.recette, 0, "")
+                                SelEnrTb(n_rec, Teltarex.recette, IdErreurSelEnrTbMessageEtEnr0, "")
                                 Select Case Teltarex.recette.Fields("impaye").Value
                                     Case 0
                                         payee = True
@@ -179,7 +179,7 @@ Partial Friend Class frmconsult
                                                 payee = True
                                             End If
                                         End If
-                                        SelEnrTb(consult.Fields("num_impaye").Value, impaye, 2, "")
+                                        SelEnrTb(consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbEnr0, "")
                                 End Select
                             End If
                             If payee Then
@@ -192,7 +192,7 @@ Partial Friend Class frmconsult
                 Case 4
                     lfse.Text = lfse.Text & " en attente d'ARL"
                 Case -1
-                    SelEnrTb(consult.Fields("num_impaye").Value, impaye, 2, "")
+                    SelEnrTb(consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbEnr0, "")
                     If n_rec > 1 Then
                         lfse.Text = lfse.Text & " payée"
                     Else
@@ -212,12 +212,12 @@ Partial Friend Class frmconsult
                 ' name is added. The same recordset is then reopened on the patient table to read
                 ' that name.
                 OuvertureTableClone(rsrecettepatient, Teltarex.recette)
-                If SelEnrTb(n_rec, rsrecettepatient, 0, "") Then
+                If SelEnrTb(n_rec, rsrecettepatient, IdErreurSelEnrTbMessageEtEnr0, "") Then
                     If impaye.Fields("num_patient").Value <> rsrecettepatient.Fields("num_patient").Value Then
                         Dim num_patient As Double
                         num_patient = rsrecettepatient.Fields("num_patient").Value
                         OuvertureTableClone(rsrecettepatient, Teltarex.tbPatient)
-                        If SelEnrTb(num_patient, rsrecettepatient, 0, "") Then
+                        If SelEnrTb(num_patient, rsrecettepatient, IdErreurSelEnrTbMessageEtEnr0, "") Then
                             lfse.Text = lfse.Text & " ( payée par " + rsrecettepatient.Fields("nom").Value + " " + rsrecettepatient.Fields("prenom").Value + " )"
                         End If
                     End If
@@ -503,13 +503,13 @@ Partial Friend Class frmconsult
                     For Rang = 0 To cnom.Items.Count - 1
                         If Rang <> cnom.SelectedIndex Then '20020817
                             item_num_consult = VB6.GetItemData(cnom, Rang)
-                            SelEnrTb(item_num_consult, consult, 0, "")
+                            SelEnrTb(item_num_consult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
                             If consult.Fields("date").Value = CDate(sDateJour) Then
                                 Exit For
                             End If
                         End If
                     Next
-                    SelEnrTb(num_consult, consult, 0, "")
+                    SelEnrTb(num_consult, consult, IdErreurSelEnrTbMessageEtEnr0, "")
                     ' When no match is found the loop leaves Rang at the item count: with 3 items
                     ' Rang ends at 3, past the last index 2.
                     If Rang <= cnom.Items.Count - 1 Then

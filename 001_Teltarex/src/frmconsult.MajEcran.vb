@@ -49,10 +49,10 @@ Partial Friend Class frmconsult
         Else
 
             Call IndexEnr(consult, "num")
-            Call SelEnrTb(n_data, consult, 0, "")
+            Call SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
             Call CtrlConsultImpaye(n_data, db_pat, db_consult, tbPatient, "")
             Call IndexEnr(impaye, "num")
-            Call SelEnrTb(consult.Fields("num_impaye").Value, impaye, 0, "")
+            Call SelEnrTb(consult.Fields("num_impaye").Value, impaye, IdErreurSelEnrTbMessageEtEnr0, "")
             If n_data = num_consult Then Call MajNumConsult(patient.NumPatient, n_data)
             ' Any consultation other than the current one, and consultation 1, gets a non-white
             ' background.
@@ -72,7 +72,7 @@ Partial Friend Class frmconsult
             If n_data > 1 Then 'pour ne pas prendre la consult initial_dre1
                 num_med = Nothing
                 Call OuvertureTableClone(num_med, tbMedecin)
-                Call SelEnrTb(consult.Fields("num_medecin").Value, num_med, 0, "")
+                Call SelEnrTb(consult.Fields("num_medecin").Value, num_med, IdErreurSelEnrTbMessageEtEnr0, "")
 
                 titre_pense_bete = "Le " & CStr(consult.Fields("date").Value) & _
                                     " (Docteur " + num_med.Fields("nom").Value + _
@@ -117,7 +117,7 @@ Partial Friend Class frmconsult
                         ' Only the first entry of a comma separated num_destinataire is looked up.
                         ' An empty value still yields one element, so b(0) exists.
                         b = sw_initial.Split(","c)
-                        Call SelEnrTb(b(0), repertoire, 2, "")
+                        Call SelEnrTb(b(0), repertoire, IdErreurSelEnrTbEnr0, "")
                         d_item = classe.Value
                         If docu.Fields("classe").Value = 11 Then
                             d_item = d_item & " à "
@@ -136,7 +136,7 @@ Partial Friend Class frmconsult
                         If NoMatch(tracé) = False Then
                             sw_initial = tracé.Fields("num_destinataire").Value
                             b = sw_initial.Split(","c)
-                            Call SelEnrTb(b(0), repertoire, 2, "")
+                            Call SelEnrTb(b(0), repertoire, IdErreurSelEnrTbEnr0, "")
                             ledition.Items.Add(New VB6.ListBoxItem("     Réponse: " & Reduc(tracé.Fields("nom").Value, 0) & " à " & Reduc(repertoire.Fields("nom").Value, 0), calcul_num_doc_ext(tracé.Fields("classe").Value, tracé.Fields("num").Value)))
                         End If
 
@@ -317,7 +317,7 @@ Partial Friend Class frmconsult
                         ' A code missing from the list is shown as text only, and Nomen is not
                         ' repositioned.
                         If cnomenCCAM.SelectedIndex > -1 Then
-                            Call SelEnrTb(VB6.GetItemData(cnomenCCAM, cnomenCCAM.SelectedIndex), Nomen, 0, "")
+                            Call SelEnrTb(VB6.GetItemData(cnomenCCAM, cnomenCCAM.SelectedIndex), Nomen, IdErreurSelEnrTbMessageEtEnr0, "")
                         Else
                             cnomenCCAM.Text = nom_nomenclature
                         End If
@@ -329,7 +329,7 @@ Partial Friend Class frmconsult
                         End If
 
                         If cnomenclature.SelectedIndex > -1 Then
-                            Call SelEnrTb(VB6.GetItemData(cnomenclature, cnomenclature.SelectedIndex), Nomen, 0, "")
+                            Call SelEnrTb(VB6.GetItemData(cnomenclature, cnomenclature.SelectedIndex), Nomen, IdErreurSelEnrTbMessageEtEnr0, "")
                         Else
                             cnomenclature.Text = nom_nomenclature
                         End If
@@ -422,7 +422,7 @@ Partial Friend Class frmconsult
 
             ' This re-reads the record of n_data so the montant tests below use this consultation
             ' even if a call above moved the current record.
-            Call SelEnrTb(n_data, consult, 0, "")
+            Call SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
             ' It selects the first entry of the active list only when nothing is coded, the amount
             ' is zero and the consultation is unprotected.
             If ((cnom.SelectedIndex() = 0) And (consult.Fields("montant").Value = 0)) And Me.cnomenclature.Text = "" _

@@ -98,7 +98,7 @@ Partial Friend Class frmconsult
             End If
 
             ' The consultation is reloaded so that num_fse reflects the stored record.
-            Call SelEnrTb(n_data, consult, 0, "")
+            Call SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
             'new 6.0.036. idem uscensd 6.0.028 TT 3035
             If FlgModeDossierPatient = True Then
                 Dim numer As Integer = CInt(consult.Fields("num_fse").Value)
@@ -132,7 +132,7 @@ Partial Friend Class frmconsult
             'Si rectification suite à la réception du code closure de LOT
             If CBool(mode_fse_patient) And FlgModeDossierPatient = True And Interface_entree_Transmission.getModeFseEnCours() <> structures_publiques_fse.eMode_fse.Indefini And flg_protection = 0 Then
 
-                Call SelEnrTb(CInt(consult.Fields("num_impaye").Value), impaye, 0, "")
+                Call SelEnrTb(CInt(consult.Fields("num_impaye").Value), impaye, IdErreurSelEnrTbMessageEtEnr0, "")
 
                 'Sauvegarde de la situation
                 Interface_entree_Transmission.setModeFseEnCours(mode_fse_patient)
@@ -258,7 +258,7 @@ Fin_Controle_Vitale:
 
 
                 'Lecture de l'enregistrement. : Edition de la colonne 1.
-                Call SelEnrTb(n_data, consult, 0, "")
+                Call SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
 
                 Call SqlInit()
 
@@ -332,7 +332,7 @@ Fin_Controle_Vitale:
                     If System.Drawing.ColorTranslator.ToOle(v(i).ForeColor) = 0 And v(i).Text <> "" Then
                         Call AjouteJournal("gen_var")
                         Try
-                            Call SelEnrTb(i + 2, gen_var, 0, "")
+                            Call SelEnrTb(i + 2, gen_var, IdErreurSelEnrTbMessageEtEnr0, "")
                             If CBool(gen_var.Fields("suivie").Value) Then
                                 Call enr_variable(calcul_num_var_ext(9, i + 2), calcul_num_doc_ext(21, n_data), gen_var.Fields("unique").Value, CDate(consult.Fields("date").Value), v(i).Text)
                             End If
@@ -621,7 +621,7 @@ Fin_Controle_Vitale:
                         facfse.ident.datfse = Now
                         facfse.ident.montanttotalregle = facfse.ident.mtdu
                         If facfse.ident.tpAmo_b Or facfse.ident.tpAmc_b Then
-                            Call SelEnrTb(CInt(consult.Fields("num_impaye").Value), impaye, 0, "")
+                            Call SelEnrTb(CInt(consult.Fields("num_impaye").Value), impaye, IdErreurSelEnrTbMessageEtEnr0, "")
                             BaseUtil.EditEnr(impaye, Nothing)
                             impaye.Fields("montant_fse").Value = maj_enr_montants_fse(True)
                             BaseUtil.UpdateEnr(impaye, False)

@@ -48,7 +48,7 @@ Partial Friend Class frmconsult
 			Case "cnom"
 				Dim tb As DAO.Recordset = Nothing
 				OuvertureTableClone(tb, tbMedecin)
-				SelEnrTb(consult.Fields("num_medecin").Value, tb, 0, "")
+				SelEnrTb(consult.Fields("num_medecin").Value, tb, IdErreurSelEnrTbMessageEtEnr0, "")
 				' Each entry reads as date, doctor initials and name. Debug mode appends the visit
 				' number.
 				item_combo = VB6.Format(consult.Fields("date").Value, "dd/mm/yy") & (" - " + tb.Fields("initiale").Value + " - " + Reduc(consult.Fields("nom").Value, 0))
@@ -273,7 +273,7 @@ Partial Friend Class frmconsult
 		tb = Nothing
 		BaseUtil.OuvertureTable(db_com, tb, "var_base", 4, False, "")
 		' If visit n_data is not found, nothing is saved.
-		If SelEnrTb(n_data, consult, 0, "") Then
+		If SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "") Then
 			d = Reduc(consult.Fields("texte").Value, 0)
 			' These five calls discard the leading fields of the notes text.
 			tc = StringUtil.Extr(d, 0)
@@ -288,7 +288,7 @@ Partial Friend Class frmconsult
 			For i = 0 To 5
 				tc = StringUtil.Extr(d, 0)
 				If StringUtil.ExtrNum(d, 0) = 0 And tc <> "" Then
-					If SelEnrTb(i + 2, tb, 0, "") AndAlso tb.Fields("suivie").Value Then
+					If SelEnrTb(i + 2, tb, IdErreurSelEnrTbMessageEtEnr0, "") AndAlso tb.Fields("suivie").Value Then
 						enr_variable(calcul_num_var_ext(9, i + 2), calcul_num_doc_ext(21, n_data), CBool(tb.Fields("unique").Value), CDate(consult.Fields("date").Value), tc)
 					End If
 				End If

@@ -61,9 +61,9 @@ Friend Class frmcourrier
         Dim numRepertoire As Integer
         numRepertoire = CInt(tabDest(0))
 
-        SelEnrTb(numRepertoire, repertoire, 2)
+        SelEnrTb(numRepertoire, repertoire, IdErreurSelEnrTbEnr0)
         Dim numRubrique As Integer = tbx.Fields.Item("num_rubrique").Value
-        SelEnrTb(numRubrique, rubrique, 2)
+        SelEnrTb(numRubrique, rubrique, IdErreurSelEnrTbEnr0)
 
         Dim tpx As String
         tpx = CType(tbx.Fields.Item("date").Value, String) & "  "
@@ -688,7 +688,7 @@ Friend Class frmcourrier
                 Do While Not (relation.EOF Or relation.NoMatch)
                     If relation.Fields("num1").Value <> n_dest Then Exit Do
                     If relation.Fields("type").Value = 2 Then ' type modèle de courrier
-                        If SelEnrTb(relation.Fields("num2").Value, modele, 2) Then
+                        If SelEnrTb(relation.Fields("num2").Value, modele, IdErreurSelEnrTbEnr0) Then
                             tx = modele.Fields("nom").Value
                             If Not modele.Fields.Item("annule").Value Then
                                 lmodele.Items.Add(New VB6.ListBoxItem(tx, calcul_num_doc_ext(17, modele.Fields("num").Value)))
@@ -902,7 +902,7 @@ Friend Class frmcourrier
                     Do While Not (relation.EOF Or relation.NoMatch)
                         If (relation.Fields("num2").Value <> n_rub Or n_rub = 1) Then Exit Do
                         If relation.Fields("type").Value = 1 Then ' type destinataire de courrier
-                            If SelEnrTb(relation.Fields("num1").Value, destinataire, 2) Then ' L'enregistrement relation existe
+                            If SelEnrTb(relation.Fields("num1").Value, destinataire, IdErreurSelEnrTbEnr0) Then ' L'enregistrement relation existe
                                 If Not destinataire.Fields.Item("annule").Value Then
                                     ldestinataire.Items.Add(New VB6.ListBoxItem(destinataire.Fields("nom").Value & " " & destinataire.Fields("prenom").Value & " (" & destinataire.Fields("titre").Value & ")", destinataire.Fields("num").Value))
                                 End If
@@ -1197,7 +1197,7 @@ Friend Class frmcourrier
             If Not flg_retour_edit Then NumFrmRetour = result
             BaseUtil.IndexEnr(docu, "num")
             ' An unknown letter number falls back to 1, the case with no letter.
-            If Not SelEnrTb(n, docu, 2) Then
+            If Not SelEnrTb(n, docu, IdErreurSelEnrTbEnr0) Then
                 n = 1
             End If
             n_data = n

@@ -25,7 +25,7 @@ Partial Friend Class frmcpsmessage
 			enregistre_Click()
 		End If
 		num_orga = VB6.GetItemData(Corganisme, Corganisme.SelectedIndex)
-		SelEnrTb(num_orga, organisme, 0, "")
+		SelEnrTb(num_orga, organisme, IdErreurSelEnrTbMessageEtEnr0, "")
 		caisse.Text = organisme.Fields("num_caisse").Value
 		If organisme.Fields("num_centre").Value > 0 Then
 			centre.Text = organisme.Fields("num_centre").Value

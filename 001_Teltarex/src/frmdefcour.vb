@@ -192,7 +192,7 @@ Friend Class frmdefcour
 			If nom_liste <> "ldesti" Or num_liste <> VB6.GetItemData(ldesti, ldesti.SelectedIndex) Then
 				nom_liste = "ldesti"
 				num_liste = VB6.GetItemData(ldesti, ldesti.SelectedIndex)
-                BasBase.SelEnrTb(VB6.GetItemData(ldesti, ldesti.SelectedIndex), desti, 0, "")
+                BasBase.SelEnrTb(VB6.GetItemData(ldesti, ldesti.SelectedIndex), desti, IdErreurSelEnrTbMessageEtEnr0, "")
                 ' Drives the caption of the masque button in maj_boutons_frm.
                 flg_masque = desti.Fields("annule").Value
 			Else
@@ -229,7 +229,7 @@ Friend Class frmdefcour
 			If nom_liste <> "lmodele" Or num_liste <> VB6.GetItemData(lmodele, lmodele.SelectedIndex) Then
 				nom_liste = "lmodele"
 				num_liste = VB6.GetItemData(lmodele, lmodele.SelectedIndex)
-                BasBase.SelEnrTb(VB6.GetItemData(lmodele, lmodele.SelectedIndex), modele, 0, "")
+                BasBase.SelEnrTb(VB6.GetItemData(lmodele, lmodele.SelectedIndex), modele, IdErreurSelEnrTbMessageEtEnr0, "")
                 flg_masque = modele.Fields("annule").Value
 			Else
 				lmodele.SelectedIndex = -1
@@ -263,7 +263,7 @@ Friend Class frmdefcour
             If nom_liste <> "lrubrique" Or num_liste <> VB6.GetItemData(lrubrique, lrubrique.SelectedIndex) Then
                 nom_liste = "lrubrique"
                 num_liste = VB6.GetItemData(lrubrique, lrubrique.SelectedIndex)
-                BasBase.SelEnrTb(VB6.GetItemData(lrubrique, lrubrique.SelectedIndex), rub, 0, "")
+                BasBase.SelEnrTb(VB6.GetItemData(lrubrique, lrubrique.SelectedIndex), rub, IdErreurSelEnrTbMessageEtEnr0, "")
                 flg_masque = rub.Fields("annule").Value
             Else
                 lrubrique.SelectedIndex = -1
