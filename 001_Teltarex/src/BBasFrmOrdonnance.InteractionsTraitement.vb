@@ -78,7 +78,7 @@ Partial Module BBasFrmOrdonnance
             ' When every row has matched, each must carry -1. Any other value stops with an error.
             For i As Integer = 1 To nb_t
                 If t(i, 0) <> -1 Then
-                    sp_arret(1, "CalculInteractionRmo")
+                    sp_arret(id_arret, "CalculInteractionRmo")
                 End If
             Next
             ' flg1 is only ever set here, never cleared. When rows remain unmatched, the collected

@@ -1320,7 +1320,7 @@ traite_err:
                             StopDev()
 
                         Case Else
-                            Call sp_arret(1, "structure")
+                            Call sp_arret(id_arret, "structure")
                     End Select
 
 

@@ -36,7 +36,7 @@ Partial Module BasCommun
 
         '--- Controle de la variable
         If s_cache = "" Then
-            sp_arret(1, "MajCacheBase")
+            sp_arret(id_arret, "MajCacheBase")
         Else
             '--- Corrige le champs cache_base.nummed
             AjouteChamp_NomBase(NomBaseLoc, "cache_base", "NumMed", DAO.DataTypeEnum.dbLong, Nothing, 0)
@@ -135,7 +135,7 @@ Partial Module BasCommun
         sDateLoc = lec_date_version(NomCompletBaseLoc)
 
         If s_cache = "" Then
-            sp_arret(1, "MajCacheBase")
+            sp_arret(id_arret, "MajCacheBase")
         Else
 
             OuvertureBase(dbloc, NomCompletBaseLoc, db_exclusif, False, False, "")

@@ -431,7 +431,7 @@ MajCacheDansBase_Error:
                 color_carnet = vbRed
             Case Else
                 If flg_debug Then
-                    sp_arret(1, "")
+                    sp_arret(id_arret, "")
                 End If
         End Select
         maj_carnet = res

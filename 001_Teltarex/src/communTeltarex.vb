@@ -143,7 +143,7 @@ Partial Module communTeltarex
             Case 1
                 IdCouleurAld = 255
             Case Else
-                If flg_debug Then Call sp_arret(1, "")
+                If flg_debug Then Call sp_arret(id_arret, "")
         End Select
 
         Return ald_etat
@@ -295,7 +295,7 @@ gestion_erreur:
             Case 1
                 color_amo = 255
             Case Else
-                If flg_debug Then Call sp_arret(1, "")
+                If flg_debug Then Call sp_arret(id_arret, "")
         End Select
 
         maj_amo = amo_etat
@@ -390,7 +390,7 @@ gestion_erreur:
             Case 1
                 color_amc = 255
             Case Else
-                If flg_debug Then Call sp_arret(1, "")
+                If flg_debug Then Call sp_arret(id_arret, "")
         End Select
         Return amc_etat
 
@@ -545,7 +545,7 @@ gestion_erreur:
             Case 1
                 color_bloc_note = 255
             Case Else
-                If flg_debug Then Call sp_arret(1, "")
+                If flg_debug Then Call sp_arret(id_arret, "")
         End Select
 
         maj_bloc_note = maj_bloc_note_etat

@@ -185,9 +185,9 @@ erreur:
 
         ' n_data must be positive. Above 1, the current modele row must be that record, otherwise
         ' sp_arret is called.
-        If n_data <= 0 Then sp_arret(1, "maj_enr")
+        If n_data <= 0 Then sp_arret(id_arret, "maj_enr")
         If n_data > 1 And modele.Fields("num").Value <> n_data Then _
-            sp_arret(1, "maj_enr : modele(""num"") = " & modele.Fields("num").Value & " <> n_data = " & n_data)
+            sp_arret(id_arret, "maj_enr : modele(""num"") = " & modele.Fields("num").Value & " <> n_data = " & n_data)
 
         ' 1 creates a new record and stores the preview text. Existing records keep their stored
         ' text, which only the editor changes.

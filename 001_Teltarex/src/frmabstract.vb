@@ -496,7 +496,7 @@ Friend Class frmabstract
 
             ' The hidden "Base" button (index 0) also lands here.
             Case Else
-                sp_arret(1, "Memo_Click")
+                sp_arret(id_arret, "Memo_Click")
 
         End Select
 

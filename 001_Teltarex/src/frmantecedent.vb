@@ -172,14 +172,14 @@ Partial Friend Class frmantecedent
 	
     Private Sub BAllergies_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BAllergies.Click
         ' The notes are written to the record before the alert screen opens.
-        If Me.enregistre.Enabled = False Then sp_arret(1, "bouton_interdit_Click")
+        If Me.enregistre.Enabled = False Then sp_arret(id_arret, "bouton_interdit_Click")
         maj_enr()
         AffichageFrm(FrmAllergie, Nothing, False)
         maj_bouton()
     End Sub
 
     Private Sub BAutre_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BAutre.Click
-        If Me.enregistre.Enabled = False Then sp_arret(1, "bouton_interdit_Click")
+        If Me.enregistre.Enabled = False Then sp_arret(id_arret, "bouton_interdit_Click")
         maj_enr()
         AffichageFrm(frmPhysiologie, Nothing, False)
         ' After the physiology screen, the prescription patient data and the reminder text are
@@ -196,14 +196,14 @@ Partial Friend Class frmantecedent
     End Sub
 
     Private Sub bouton_terrain_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bouton_terrain.Click
-        If Me.enregistre.Enabled = False Then sp_arret(1, "bouton_terrain_Click")
+        If Me.enregistre.Enabled = False Then sp_arret(id_arret, "bouton_terrain_Click")
         maj_enr()
         AffichageFrm(frmterrain, Nothing, False)
         maj_bouton()
     End Sub
 
     Private Sub BPathologie_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles BPathologie.Click
-        If Me.enregistre.Enabled = False Then sp_arret(1, "bouton_terrain_Click")
+        If Me.enregistre.Enabled = False Then sp_arret(id_arret, "bouton_terrain_Click")
         maj_enr()
         AffichageFrm(FrmPathologie, Nothing, False)
         maj_bouton()
@@ -299,7 +299,7 @@ Partial Friend Class frmantecedent
 	End Sub
 	
     Private Sub bouton_interdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bouton_interdit.Click
-        If Me.enregistre.Enabled = False Then sp_arret(1, "bouton_interdit_Click")
+        If Me.enregistre.Enabled = False Then sp_arret(id_arret, "bouton_interdit_Click")
         maj_enr()
         AffichageFrm(frminterdit, Nothing, False)
 

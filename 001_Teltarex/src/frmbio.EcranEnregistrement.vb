@@ -16,7 +16,7 @@ Partial Friend Class frmbio
     '-----------------------------------------------------------------------------
 
     Public Sub maj_ecran()
-        If n_data <= 0 Then sp_arret(1, "maj_ecran")
+        If n_data <= 0 Then sp_arret(id_arret, "maj_ecran")
         flg_maj_ecran = True
         Call SelEnrTb(n_data, bio, IdErreurSelEnrTbMessageEtEnr0)
         Me.cvariable.Items.Clear()
@@ -100,7 +100,7 @@ Partial Friend Class frmbio
             Dim num_consult As Integer
             Dim bio_data As String
             Dim val_entete As Object
-            If n_data <= 0 Then sp_arret(1, "maj_enr")
+            If n_data <= 0 Then sp_arret(id_arret, "maj_enr")
             Curs = System.Windows.Forms.Cursor.Current
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             Me.FlgMajEnr = True
@@ -309,7 +309,7 @@ Partial Friend Class frmbio
         ' it.
         If Not SelEnrTb(bioVar.IdExType, Me.bio_var, IdErreurSelEnrTbMessageEtEnr0) Then
             bioVar.IdExType = 0
-            If flg_debug Then Call sp_arret(1)
+            If flg_debug Then Call sp_arret(id_arret)
         End If
         If Not maj_var_interne(bioVar, Me.bio_var) Then
             Call gestion_arret(ActiveForm.Name, "decomp_maq_var_ext", bioVar.variable.uniteVariable(bioVar.indexParcoursLie).numForme)

@@ -80,7 +80,7 @@ Friend Class frmcodecps
                 libelle1.Text = "( voir sur le courrier reçu avec le CDROM )"
             Case Else
                 If flg_debug Then
-                    sp_arret(1, "")
+                    sp_arret(id_arret, "")
                 End If
         End Select
         'si tampon(0)=false (time-out) alors le timer n'est pas engagé

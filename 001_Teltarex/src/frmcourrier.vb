@@ -121,7 +121,7 @@ Friend Class frmcourrier
         Dim iPos As Integer
 
         If n_data < 0 Then
-            sp_arret(1, "maj_ecran")
+            sp_arret(id_arret, "maj_ecran")
         End If
         ' maj_bouton returns at once while this is set, so the buttons are refreshed once at the
         ' end.

@@ -305,7 +305,7 @@ Friend Class frmdefcour
             Case "lmodele"
                 maj_masque(lmodele, modele, My.Computer.Keyboard.ShiftKeyDown)
             Case Else
-                sp_arret(2, "nom_liste: " & nom_liste)
+                sp_arret(id_arreTMessage, "nom_liste: " & nom_liste)
         End Select
     End Sub
 
