@@ -192,19 +192,19 @@ Module bascontrole
 
 	Sub boite_keydown(ByRef key As Short, ByRef Shift As Short, ByRef c As Windows.Forms.ComboBox)
 		Select Case key
-			Case 33 'page haut
+			Case Keys.PageUp 'page haut
 				If c.DropDownStyle = ComboBoxStyle.DropDown Then c.Height = CInt(Teleservices.ImprimanteUtil._TwipsToPixelsY(380))
-			Case 34 'page bas
+			Case Keys.PageDown 'page bas
 				c.BringToFront()
 				' Heights are given in twips and converted: 300 plus 250 per item when
 				' opening, and 220 per item after insert or delete, the latter only while the
 				' box is taller than 380.
 				If c.DropDownStyle = ComboBoxStyle.DropDown Then c.Height = CInt(Teleservices.ImprimanteUtil._TwipsToPixelsY(300 + (250 * c.Items.Count)))
-			Case 45 'insert
+			Case Keys.Insert 'insert
 				If c.SelectedIndex = -1 Then boite_insert(c)
 				c.SelectionStart = 9999
 				If Teleservices.ImprimanteUtil._PixelsToTwipsY(c.Height) > 380 And c.DropDownStyle = ComboBoxStyle.DropDown Then c.Height = CInt(Teleservices.ImprimanteUtil._TwipsToPixelsY(300 + (220 * c.Items.Count)))
-			Case 46 'delete
+			Case Keys.Delete 'delete
 				' The selected row is removed only while Shift is nonzero.
 				If c.SelectedIndex > -1 And Shift Then boite_delete(c)
 				If Teleservices.ImprimanteUtil._PixelsToTwipsY(c.Height) > 380 And c.DropDownStyle = ComboBoxStyle.DropDown Then c.Height = CInt(Teleservices.ImprimanteUtil._TwipsToPixelsY(300 + (220 * c.Items.Count)))
