@@ -353,7 +353,7 @@ print_error:
             strPrintIns = strPrintIns + vbCrLf + "N° SS : " + tbPatient.Fields("num_ss").Value
 
         Else
-            If individu.ins_histo(0).statut = 1 Then
+            If individu.ins_histo(0).statut = Teleservices.Structures_publiques_services.statutIdentite.Recuperee Then
                 Dim nomOID As String = ""
                 ' Only the production NIR OID is labelled NIR. Every other OID is labelled NIA.
                 If individu.ins_histo(0).OID = DMPLibrary.ServicesDMP.BaseService.oidNIR_Prod Then

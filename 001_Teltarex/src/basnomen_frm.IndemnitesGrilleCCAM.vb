@@ -175,51 +175,51 @@ Partial Module basnomen_frm
         s = ""
         For iCol = 0 To 28
             Select Case iCol
-                Case 0
+                Case id_col_acte
                     ' In a FormatString, "^" centres a column and "|" separates columns. The
                     ' spaces widen the header text and so the column.
                     s = s & "^" & Space(5) & lib_col_acte & Space(6) & "|"
-                Case 1
+                Case id_col_montant
                     s = s & "^" & Space(1) & lib_col_montant & Space(3) & "|"
-                Case 2
+                Case id_col_taux
                     s = s & "^" & Space(2) & lib_col_taux & Space(3) & "|"
-                Case 3
+                Case id_col_rbmt
                     s = s & "^" & Space(1) & lib_col_rbmt & Space(3) & "|"
-                Case 4
+                Case id_col_AMC
                     s = s & "^" & Space(2) & lib_col_AMC & Space(2) & "|"
-                Case 5
+                Case id_col_prix
                     s = s & "^" & Space(3) & lib_col_prix & Space(3) & "|"
-                Case 6
+                Case id_col_activite
                     s = s & "^" & Space(0) & lib_col_activite & Space(0) & "|"
-                Case 7
+                Case id_col_regroupe
                     s = s & "^" & Space(0) & lib_col_regroupe & Space(0) & "|"
-                Case 8
+                Case id_col_ext_docu
                     s = s & "^" & Space(0) & lib_col_ext_docu & Space(0) & "|"
-                Case 9
+                Case id_col_phase
                     s = s & "^" & Space(0) & lib_col_phase & Space(0) & "|"
-                Case 10
+                Case id_col_modif1
                     s = s & "^" & Space(0) & lib_col_modif1 & Space(0) & "|"
-                Case 11
+                Case id_col_modif2
                     s = s & "^" & Space(0) & lib_col_modif2 & Space(0) & "|"
-                Case 12
+                Case id_col_modif3
                     s = s & "^" & Space(0) & lib_col_modif3 & Space(0) & "|"
-                Case 13
+                Case id_col_modif4
                     s = s & "^" & Space(0) & lib_col_modif4 & Space(0) & "|"
-                Case 14
+                Case id_col_asso
                     s = s & "^" & Space(0) & lib_col_asso & Space(0) & "|"
-                Case 15
+                Case id_col_rbmt_except
                     s = s & "^" & Space(0) & lib_col_rbmt_except & Space(0) & "|"
-                Case 16
+                Case id_col_supp
                     s = s & "^" & Space(0) & lib_col_supp & Space(0) & "|"
-                Case 17
+                Case id_col_supp_val
                     s = s & "^" & Space(0) & lib_col_supp_val & Space(0) & "|"
-                Case 18
+                Case id_col_seuil
                     s = s & "^" & Space(0) & lib_col_seuil & Space(0) & "|"
-                Case 19
+                Case id_col_dent
                     s = s & "^" & Space(0) & lib_col_dent & Space(0) & "|"
-                Case 20
+                Case id_col_exo_fact
                     s = s & "^" & Space(0) & lib_col_exo_fact & Space(0) & "|"
-                Case 21
+                Case id_col_ngap
                     ' Column 21 has no title. It holds the NGAP flag read by affiche_libelle.
                     ' Columns 22 to 28 get no header text.
                     s = s & "|"

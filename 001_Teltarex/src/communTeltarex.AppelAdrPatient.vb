@@ -162,7 +162,7 @@ Partial Module communTeltarex
             strfse.facfse.ident.mode_degrade = True
 
             Dim temp_deg As Teleservices.structures_publiques_cartevitale.parametresDegradeStructure = New Teleservices.structures_publiques_cartevitale.parametresDegradeStructure()
-            temp_deg.etat_accident = 1
+            temp_deg.etat_accident = Teleservices.structures_publiques_cartevitale.etatAccident.Non_accident
             temp_deg.AME = strfse.facfse.ident.en_AME
 
             structures_publiques_cartevitale.VITALE = New structures_publiques_cartevitale.cartevitale
