@@ -371,22 +371,22 @@ Partial Module BBasFrmOrdonnance
 
                     If .FlgordoEnCours Then
                         .LibelleTraitement = .LibelleTraitement & " ( Ordo. En Cours )"
-                        .FlgAlerte = bpref(70)
+                        .FlgAlerte = bpref(iPref_Alerte_OrdoJour)
 
                     ElseIf .FlgOrdoChronique Then
                         .LibelleTraitement = .LibelleTraitement & " ( Ordo. Chronique )"
 
-                        .FlgAlerte = bpref(71)
+                        .FlgAlerte = bpref(iPref_Alerte_OrdoChronique)
 
                     ElseIf .FlgOrdoAutreMedecin Then
                         .LibelleTraitement = .LibelleTraitement & " ( Ordo. Autre Médecin: " & OrdonnanceOrigine.AutreMedecin.Replace(":", " ") & " " & OrdonnanceOrigine.DatePrescription & " )"
 
-                        .FlgAlerte = bpref(72)
+                        .FlgAlerte = bpref(iPref_Alerte_AutreOrdo)
 
                     Else
                         .LibelleTraitement = .LibelleTraitement & " ( Ordo.: " & OrdonnanceOrigine.DatePrescription & " )"
 
-                        .FlgAlerte = bpref(72)
+                        .FlgAlerte = bpref(iPref_Alerte_AutreOrdo)
                     End If
                     If .FlgcChronique And Not .FlgOrdoChronique Then
                         .LibelleTraitement = .LibelleTraitement & " ( Renouvellement Chronique )"

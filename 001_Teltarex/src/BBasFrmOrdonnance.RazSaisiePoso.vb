@@ -66,14 +66,14 @@ Partial Module BBasFrmOrdonnance
             LibelleTraitement = LibelleTraitement & "TRAITEMENT CHRONIQUE"
             ' The section is marked as left out of alert calculation unless bpref(71) or
             ' FlgToutesLesAlertes is set.
-            If Not (bpref(71) Or OrdonnanceTraitement.FlgToutesLesAlertes) Then
+            If Not (bpref(iPref_Alerte_OrdoChronique) Or OrdonnanceTraitement.FlgToutesLesAlertes) Then
                 LibelleTraitement = LibelleTraitement & " ***   NON UTILISE DANS LE CALCUL DES ALERTES   ***"
             End If
             LibelleTraitement = LibelleTraitement & CrLf & sChronique & CrLf
         End If
         If sTraitement <> "" Then
             LibelleTraitement = LibelleTraitement & "TRAITEMENT EN COURS"
-            If Not (bpref(72) Or OrdonnanceTraitement.FlgToutesLesAlertes) Then
+            If Not (bpref(iPref_Alerte_AutreOrdo) Or OrdonnanceTraitement.FlgToutesLesAlertes) Then
                 LibelleTraitement = LibelleTraitement & " ***   NON UTILISE DANS LE CALCUL DES ALERTES   ***"
             End If
             LibelleTraitement = LibelleTraitement & CrLf & sTraitement & CrLf
@@ -81,7 +81,7 @@ Partial Module BBasFrmOrdonnance
 
         If sOrdonnance <> "" Then
             LibelleTraitement = LibelleTraitement & "ORDONNANCE EN COURS"
-            If Not (bpref(70) Or OrdonnanceTraitement.FlgToutesLesAlertes) Then
+            If Not (bpref(iPref_Alerte_OrdoJour) Or OrdonnanceTraitement.FlgToutesLesAlertes) Then
                 LibelleTraitement = LibelleTraitement & " ***   NON UTILISE DANS LE CALCUL DES ALERTES   ***"
             End If
             LibelleTraitement = LibelleTraitement & CrLf & sOrdonnance & CrLf

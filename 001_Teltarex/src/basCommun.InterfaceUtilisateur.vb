@@ -344,7 +344,7 @@ Module commun_UI
 		' Key code 106 does not insert a character. It replaces the whole text with sDateJour, and
 		' 9999 is clamped so the caret sits at the end.
 		If KeyAscii <> 106 Then
-			If bpref(48) Then
+			If bpref(iPref_AutoDate) Then
 				Bloc_KeyPress = False
                 If KeyAscii = System.Windows.Forms.Keys.Back Then
                     If tdate.Text <> "" AndAlso tdate.SelectionStart + tdate.SelectionLength > 0 Then
@@ -400,7 +400,7 @@ Module commun_UI
 	Public Sub date_keyup(ByRef tDateText As System.Windows.Forms.TextBox)
 		' Bloc_KeyPress is still True here when the preceding keypress hit a slash, so no slash is
 		' appended after a blocked erase.
-		If Not Bloc_KeyPress And bpref(48) Then
+		If Not Bloc_KeyPress And bpref(iPref_AutoDate) Then
 			' "12" becomes "12/" and "12/05" becomes "12/05/".
 			If Len(tDateText.Text) = 2 Or Len(tDateText.Text) = 5 Then
 				tDateText.Text = tDateText.Text & "/"

@@ -330,13 +330,13 @@ Partial Module BasCommun
         Parametres.KLoupe = 1.2
 
 
-        If bascommun_frm.bpref(9) = True Then
+        If bascommun_frm.bpref(iPref_Police) = True Then
             Parametres.Ecran.NamePolice = "Ms Sans Serif"
         Else
             Parametres.Ecran.NamePolice = "Arial"
         End If
         '___________________________________________________________________________________________________
-        If bascommun_frm.bpref(9) = True Then
+        If bascommun_frm.bpref(iPref_Police) = True Then
             Parametres.Ecran.NamePoliceChasseFixe = "Courier new"
         Else
             Parametres.Ecran.NamePoliceChasseFixe = "Courier new"
@@ -354,14 +354,14 @@ Partial Module BasCommun
         ' set again to match the new value.
         If LecIniBool("init", "FlgInitNamePolice", 0) = 0 Then ' instance de Teltarex rapport de l'ecran
             If Parametres.Ecran.Rapport > 4 / 3 Then
-                bascommun_frm.bpref(9) = False 'Police de charactère vectorielle
+                bascommun_frm.bpref(iPref_Police) = False 'Police de charactère vectorielle
             Else
-                bascommun_frm.bpref(9) = True 'Police de charactère vectorielle
+                bascommun_frm.bpref(iPref_Police) = True 'Police de charactère vectorielle
             End If
-            EcritureFichierIni(bascommun_frm.bpref(9), "preference", "pref " & 9)
-            Parametres.Ecran.NamePolice = If(bascommun_frm.bpref(9), "Ms Sans Serif", "Arial")
+            EcritureFichierIni(bascommun_frm.bpref(iPref_Police), "preference", "pref " & 9)
+            Parametres.Ecran.NamePolice = If(bascommun_frm.bpref(iPref_Police), "Ms Sans Serif", "Arial")
             EcritureFichierIni(True, "init", "FlgInitNamePolice")
-            If bascommun_frm.bpref(9) = True Then
+            If bascommun_frm.bpref(iPref_Police) = True Then
                 vMess = "Par défaut, TELTAREX a sélectionné une Police de Caractères NON Vectorielle" & CrLf & CrLf
                 vMess = vMess & "Si vous souhaitez modifier ce choix:" & CrLf
                 vMess = vMess & "   - dans l'écran ""Paramètres""" & CrLf

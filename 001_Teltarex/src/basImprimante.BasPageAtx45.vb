@@ -338,7 +338,7 @@ Partial Module basImprimante
             Else
                 printerY = memCurrentY - _PixelsToTwipsY(2 * hauteur2 + bottom / 2 + 110)
                 ' bpref(34) raises the block by two more text lines.
-                If bpref(34) Then
+                If bpref(iPref_2Lignes) Then
                     printerY -= Printer.TextHeight("a") * 2
                 End If
             End If

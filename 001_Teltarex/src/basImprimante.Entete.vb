@@ -89,7 +89,7 @@ Partial Module basImprimante
             Dim v As Object
 
             'Le 08/04/2020 : rajout du controle sur la présence non null de la variable "poids" appelé depuis la palette outil du template ordo
-            If bpref(61) Then
+            If bpref(iPref_AffichePoids) Then
                 ' With bpref(61) set, the weight is read at any age and a zero value is kept.
                 ' Otherwise it is read only up to vpref(2) months of age, and zero counts as no
                 ' weight.
@@ -216,7 +216,7 @@ Partial Module basImprimante
                 'Le 10/07/2024 : rajout impression du nom et prénom actuellement utilisé par la patient qui a déjà été modifié dans sa fiche patient via l'INSI
                 If (((Teleservices.fonctionsCommunes.videsinull(tbPatient.Fields("prenomUtilise"))).Length > 0) Or
                     ((Teleservices.fonctionsCommunes.videsinull(tbPatient.Fields("nom"))).Length > 0)) _
-                    And bpref(80) Then
+                    And bpref(iPref_TestNomPrenomUtiliseOrdo) Then
 
                     prenomNaissance = ""
                     Dim prenomActuel As String = Teleservices.fonctionsCommunes.videsinull(tbPatient.Fields("prenomUtilise"))
@@ -333,7 +333,7 @@ Partial Module basImprimante
                     End If
 
                     Dim lieuNaissance As String = ""
-                    If Teleservices.fonctionsCommunes.videsinothing(expectedDMP.LieuNaissance).Length > 0 And bpref(81) Then
+                    If Teleservices.fonctionsCommunes.videsinothing(expectedDMP.LieuNaissance).Length > 0 And bpref(iPref_TestLieuNaissOrdo) Then
                         lieuNaissance = ", INSEE.Nais. : " + expectedDMP.LieuNaissance
                     End If
 

@@ -296,7 +296,7 @@ print_error:
         End If
         strPrintIns = strPrintIns + str_prenom_naissance
         '
-        If ((fonctionsCommunes.videsinull(tbPatient.Fields("prenomUtilise")).Length > 0) Or (fonctionsCommunes.videsinull(tbPatient.Fields("nom")).Length > 0)) And bpref(80) Then
+        If ((fonctionsCommunes.videsinull(tbPatient.Fields("prenomUtilise")).Length > 0) Or (fonctionsCommunes.videsinull(tbPatient.Fields("nom")).Length > 0)) And bpref(iPref_TestNomPrenomUtiliseOrdo) Then
             str_prenom_naissance = ""
             '
             Dim prenomUtilise As String = fonctionsCommunes.videsinull(tbPatient.Fields("prenomUtilise"))
@@ -362,7 +362,7 @@ print_error:
                     nomOID = "NIA"
                 End If
                 Dim str_LieuNaissance As String = ""
-                If fonctionsCommunes.videsinothing(individu.LieuNaissance).Length > 0 And bpref(81) Then
+                If fonctionsCommunes.videsinothing(individu.LieuNaissance).Length > 0 And bpref(iPref_TestLieuNaissOrdo) Then
                     str_LieuNaissance = ", INSEE.Nais. : " + individu.LieuNaissance
                 End If
 

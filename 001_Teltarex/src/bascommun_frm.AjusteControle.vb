@@ -61,7 +61,7 @@ Partial Module bascommun_frm
                     If nb1 > 14 Then
                         bNonRempl = bNonRempl
                     End If
-                    If bpref(9) Then
+                    If bpref(iPref_Police) Then
                         Select Case nb1
                             Case 8.25
                                 s = 9.75
@@ -125,7 +125,7 @@ Partial Module bascommun_frm
                     ' With preference 9, the usual sizes move up one step, capped at the plain
                     ' scaled size. For 8.25 pt with KEcran 1.1 the step gives 9.75, but the cap of
                     ' 9.075 wins. With KEcran 1.25 the cap is 10.3125, so 9.75 stays.
-                    If bpref(9) Then
+                    If bpref(iPref_Police) Then
                         Select Case nb1
                             Case 8.25
                                 s = 9.75

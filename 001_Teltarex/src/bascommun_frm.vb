@@ -122,11 +122,11 @@ Partial Module bascommun_frm
     ''' <summary>
     ''' Indexed 0 to i_last_index_pref, so each iPref_ constant must stay within 0 to 82.
     ''' </summary>
-    Public bpref(82) As Boolean
+    Public bpref(i_last_index_pref) As Boolean
 	''' <summary>
 	''' Indexed 0 to i_last_index_prefcc.
 	''' </summary>
-	Public vpref(4) As Short
+	Public vpref(i_last_index_prefcc) As Short
 	Public FlgEcranFSE As Boolean
 	'**************************************************************
 	'Modes utilisés dans les formulaires

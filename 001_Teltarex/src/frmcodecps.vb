@@ -128,7 +128,7 @@ Friend Class frmcodecps
     End Sub
     Private Sub Timer_Renamed_Tick(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Timer_Renamed.Tick
         TTimer = TTimer - 1
-        If bascommun_frm.bpref(55) Then sp_beep() 'Si le bip est validé on valide le bip sonore
+        If bascommun_frm.bpref(iPref_beep_CPS) Then sp_beep() 'Si le bip est validé on valide le bip sonore
         If TTimer <= 0 Then
             annule_frm_Click(annule_frm, New System.EventArgs())
         End If

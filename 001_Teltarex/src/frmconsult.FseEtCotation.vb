@@ -338,7 +338,7 @@ Partial Friend Class frmconsult
         Dim t As String
         ' CCAM selection needs preference 41 and an empty message from ControleCaissePS. Any text
         ' returned is shown as the reason for refusing.
-        If bpref(41) Then 'gestion ccam
+        If bpref(iPref_CCAM) Then 'gestion ccam
             t = ""
             ControleCaissePS(t)
             If t = "" Then
