@@ -80,7 +80,7 @@ Partial Friend Class EDITRTF
                 End If
                 rs.Close()
                 If mode = "edit" Then
-                    ModeForm = 3
+                    ModeForm = IdModeFormEdit
                     texte.ReadOnly = True
                 End If
             Case "modele", "modele_edit"
@@ -121,7 +121,7 @@ Partial Friend Class EDITRTF
     End Sub
 
     Private Sub texte_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles texte.TextChanged
-        If ModeForm <> 3 Then enregistre.Enabled = True
+        If ModeForm <> IdModeFormEdit Then enregistre.Enabled = True
     End Sub
 
     ' Les boutons de style suivent la police du début de la sélection.
@@ -144,7 +144,7 @@ Partial Friend Class EDITRTF
         If Under.Checked Then style = style Or FontStyle.Underline
         If Strike.Checked Then style = style Or FontStyle.Strikeout
         texte.SelectionFont = New Font(f, style)
-        enregistre.Enabled = ModeForm <> 3
+        enregistre.Enabled = ModeForm <> IdModeFormEdit
     End Sub
 
     Public Sub Cmdcolors_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Cmdcolors.Click
@@ -175,7 +175,7 @@ Partial Friend Class EDITRTF
     ' Ecrit le texte où il a été lu ; un fichier sans nom n'en demande un qu'à la demande de
     ' l'utilisateur (bouton), pas au changement de fenêtre.
     Private Sub Enregistrer(ByVal FlgDemandeNom As Boolean)
-        If Not enregistre.Enabled Or ModeForm = 3 Then Exit Sub
+        If Not enregistre.Enabled Or ModeForm = IdModeFormEdit Then Exit Sub
         Dim rs As DAO.Recordset = Nothing
         Select Case f_edit
             Case "docu"

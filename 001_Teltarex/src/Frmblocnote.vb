@@ -204,7 +204,7 @@ Friend Class frmblocnote
         InitImprimante(Imprimante, Me.Name)
 
         mem_session = 0
-		ModeForm = 0
+		ModeForm = IdModeFormNonDefini
 
 	End Sub
 
@@ -555,11 +555,11 @@ Friend Class frmblocnote
             ' Any other value of tampon(0) leaves ModeForm unchanged.
             Select Case tampon(0)
                 Case "init"
-                    ModeForm = 1
+                    ModeForm = IdModeFormInit
                 Case "modif"
-                    ModeForm = 2
+                    ModeForm = IdModeFormModif
                 Case "edit"
-                    ModeForm = 3
+                    ModeForm = IdModeFormEdit
             End Select
 
 

@@ -295,12 +295,12 @@ gestion_erreur:
                 dateParcours = decomp_parcours(tbMedecin.Fields("parcours").Value)
                 ' The parcours date goes to at most one of the two fields and the other is
                 ' cleared.
-                If iEtatParcours = -1 Then
+                If iEtatParcours = iEtatNouvelleInstall Then
                     promPraticien.dateGeneralisteNouveau = dateParcours
                 Else
                     promPraticien.dateGeneralisteNouveau = ""
                 End If
-                If iEtatParcours = -2 Then
+                If iEtatParcours = iEtatZoneSousMedicalise Then
                     promPraticien.dateZoneSousMedicalisee = dateParcours
                 Else
                     promPraticien.dateZoneSousMedicalisee = ""

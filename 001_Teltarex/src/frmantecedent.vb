@@ -248,7 +248,7 @@ Partial Friend Class frmantecedent
         patientCharge = False
 
 		mem_session = 0
-		ModeForm = 0
+		ModeForm = IdModeFormNonDefini
 		mem_sexe = 0
 
         AddHandler Me._y1_0.MouseDown, AddressOf y1_MouseDown
@@ -531,11 +531,11 @@ Partial Friend Class frmantecedent
         Select Case tampon(0)
             Case ""
             Case "init"
-                ModeForm = 1
+                ModeForm = IdModeFormInit
             Case "modif"
-                ModeForm = 2
+                ModeForm = IdModeFormModif
             Case "edit"
-                ModeForm = 3
+                ModeForm = IdModeFormEdit
         End Select
         NumFrmRetour = FrmMdi.maj_frm(Me, -1, CStr(FrmMdi.menu_medical_antecedent.Enabled), True)
 		

@@ -171,25 +171,25 @@ Partial Friend Class frmbio
         '311211 PB génération AN tampon(0) ="" hors analyse certainement d'un clic précédent lors dun débor des actions ici 
         Select Case tampon(0)
             Case ""
-                ModeForm = 1
+                ModeForm = IdModeFormInit
             Case "init"
                 ' "init" opens the blank entry (ItemData 1) in mode 1; "modif" gives mode 2;
                 ' "edit" and "direct" give read-only mode 3.
                 n_data_courant = 1
                 num_page = 0
-                ModeForm = 1
+                ModeForm = IdModeFormInit
             Case "modif"
                 n_data_courant = CInt(tampon(1))
                 num_page = 0
-                ModeForm = 2
+                ModeForm = IdModeFormModif
             Case "edit"
                 n_data_courant = CInt(tampon(1))
                 num_page = 0
-                ModeForm = 3
+                ModeForm = IdModeFormEdit
             Case "direct"
                 n_data_courant = CInt(tampon(1))
                 num_page = 0
-                ModeForm = 3
+                ModeForm = IdModeFormEdit
 
             Case Else
 
@@ -247,7 +247,7 @@ Partial Friend Class frmbio
         Next
 
         mem_session = 0
-        ModeForm = 0
+        ModeForm = IdModeFormNonDefini
         n_data = 0
 
         ' Labels and unit buttons are found by name inside x_resultats; the number after
@@ -473,7 +473,7 @@ Partial Friend Class frmbio
         End If
 
         ' Record 1 is the blank new entry and mode 3 is read-only, so neither can be duplicated.
-        If n_data > 1 And ModeForm <> 3 Then
+        If n_data > 1 And ModeForm <> IdModeFormEdit Then
             duplic.Enabled = True
         Else
             duplic.Enabled = False

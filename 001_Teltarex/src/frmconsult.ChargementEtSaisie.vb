@@ -154,7 +154,7 @@ Partial Friend Class frmconsult
         Next
         Timer1.Enabled = False
         mem_session = 0
-        ModeForm = 0
+        ModeForm = IdModeFormNonDefini
         n_data = 0
     End Sub
 
@@ -179,13 +179,13 @@ Partial Friend Class frmconsult
         ' tampon(0) may still hold another screen's number (Antériorité's variable): it is read as text.
         Select Case CStr(tampon(0))
             Case "", "init"
-                ModeForm = 1
+                ModeForm = IdModeFormInit
             Case "modif"
                 n_data_courant = CInt(Val(tampon(1)))
-                ModeForm = 2
+                ModeForm = IdModeFormModif
             Case "edit"
                 n_data_courant = CInt(Val(tampon(1)))
-                ModeForm = 3
+                ModeForm = IdModeFormEdit
         End Select
 
         NumFrmRetour = FrmMdi.maj_frm(Me, -1, "menu_medical_consult", True)
@@ -271,7 +271,7 @@ Partial Friend Class frmconsult
             .Detail = 0
             .Numconsult = consult.Fields("num").Value
             AffichageFrm(frmadmin, Nothing, False)
-            If .retour = "ok" And ModeForm <> 3 Then
+            If .retour = "ok" And ModeForm <> IdModeFormEdit Then
                 SqlInit()
                 SqlAjout("date", CDate(.Sdate), False)
                 SqlAjout("num_medecin", CShort(.NumMedecin), False)

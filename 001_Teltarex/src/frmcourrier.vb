@@ -197,7 +197,7 @@ Friend Class frmcourrier
             .Numconsult = CInt(docu.Fields("num_consult").Value)
             AffichageFrm(frmadmin)
             ' Changes are written only when the dialog returns "ok" and the form is not in mode 3.
-            If .retour = "ok" And ModeForm <> 3 Then
+            If .retour = "ok" And ModeForm <> IdModeFormEdit Then
                 SqlInit()
                 SqlAjout("date", CDate(.Sdate))
                 SqlAjout("num_medecin", CShort(.NumMedecin))
@@ -602,7 +602,7 @@ Friend Class frmcourrier
         flg_maj_lcourrier = True
         mem_session = 0
         ' ** absence de mise à jour de l'ecran
-        ModeForm = 0
+        ModeForm = IdModeFormNonDefini
         ' ** pas de doc cour projet
         n_data = 0
     End Sub
@@ -1182,13 +1182,13 @@ Friend Class frmcourrier
                 Case "" ' mode 0
                 Case "init" ' mode 1
                     n = 1
-                    ModeForm = 1
+                    ModeForm = IdModeFormInit
                 Case "modif" ' mode 2
                     n = CInt(tampon(1))
-                    ModeForm = 2
+                    ModeForm = IdModeFormModif
                 Case "edit" ' mode 3
                     n = CInt(tampon(1))
-                    ModeForm = 3
+                    ModeForm = IdModeFormEdit
                 Case Else
             End Select
             result = FrmMdi.maj_frm(Me, -1, FrmMdi.menu_document_courrier.Enabled, True)
