@@ -209,7 +209,6 @@ Partial Module basImprimante
                             End If
                             printerX += largeurTexte
                         Catch ex As Exception
-                            'bug 1867
                         End Try
 
                         s4 = "" 'fin de boucle

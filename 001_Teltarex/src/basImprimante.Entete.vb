@@ -202,7 +202,6 @@ Partial Module basImprimante
 
                 AjouteJournal("Avant nom", True)
 
-                'Le 20/10/2022 : fiche 3855
                 Dim prenomNaissance As String = ""
                 If bpref(23) = True Then
                     prenomNaissance = "1er Prénom de Naissance : " + tbPatient.Fields("prenom").Value + vbNewLine +
@@ -286,7 +285,6 @@ Partial Module basImprimante
                         Case 2, 3, 5
                             age = age & "Sexe: Féminin"
                     End Select
-                    'Le 20/02/2018 : fiche  3855
                 End If
 
                 If age <> "" Then

@@ -674,7 +674,6 @@ Module basnomen
         ' counted. An empty slot 0 gives 0.
         For i = 0 To 99
             If Strfse.facfse.prest(i).num_prestation > 0 Then
-                ' correction erreur mantis 2376
                 If bSansID Then
                     ' With bSansID, indemnities (TypeActe 1) are not counted.
                     If TypeActe(i) <> id_acte_ID Then NbActes = NbActes + 1 '---

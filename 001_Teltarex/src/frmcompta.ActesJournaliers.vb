@@ -134,7 +134,6 @@ Partial Friend Class frmcompta
                 Dim tb As Recordset
                 tb = Nothing
 
-                ' Anomalie #1723
                 Teleservices.BaseUtil.OuvertureTable(db_pat, tb, "serie_data")
                 Try
 

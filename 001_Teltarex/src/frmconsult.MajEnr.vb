@@ -99,7 +99,7 @@ Partial Friend Class frmconsult
 
             ' The consultation is reloaded so that num_fse reflects the stored record.
             Call SelEnrTb(n_data, consult, IdErreurSelEnrTbMessageEtEnr0, "")
-            'new 6.0.036. idem uscensd 6.0.028 TT 3035
+            'new 6.0.036. idem uscensd 6.0.028
             If FlgModeDossierPatient = True Then
                 Dim numer As Integer = CInt(consult.Fields("num_fse").Value)
 
@@ -175,7 +175,7 @@ Partial Friend Class frmconsult
                 End If
 
                 If facfse.ident.accfse = "O" Or facfse.ident.acctfse = "O" Then
-                    'new 3.41.009 TT 1546
+                    'new 3.41.009
                     If Not IsDate(facfse.ident.dateaccmat) Then
 
                         tampon(0) = True
@@ -200,7 +200,7 @@ Fin_Controle_Vitale:
                 'new v4.55.003
                 facfse.ident.origine_prescription = casParticuliersFrm.OriginePrescription
 
-                'new 6.1.002. TT 3275
+                'new 6.1.002.
                 'Recherche et contrôle de données variables associées à une prescription.           
                 If Interface_entree_librairie.possedeUnActeDeTelemedecine() And CBool(Interface_entree_Transmission.getModeFseEnCours()) Then
                     ' For telemedicine acts, the prescriber details must be confirmed. Cancelling
@@ -383,7 +383,7 @@ Fin_Controle_Vitale:
                                 FrmAppui = Me
                             End If
 
-                            'new 3.41.008 TT 1551
+                            'new 3.41.008
                             Try
                                 ' Any error while reading the complementary parameters is ignored,
                                 ' and forcerDRE keeps its current value.
@@ -529,7 +529,7 @@ Fin_Controle_Vitale:
                                 params.caisse = ""
                                 params.centre = ""
                                 params.dateFeuilleDeSoins = facfse.ident.datfse
-                                'new 6.0.048 TT 4355
+                                'new 6.0.048
                                 Dim lienavecag As Boolean = False
                                 ' The payment is linked only when lienag2035 is set to 1 in the
                                 ' general section of the ini file.

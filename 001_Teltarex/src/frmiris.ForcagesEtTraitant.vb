@@ -51,11 +51,9 @@ Partial Friend Class frmiris
         If bt.ForeColor = Color.Blue Then
             'en déconnexion volontaire
         ElseIf date_fin_cmu.Text.Length = 0 Then
-            ' bug 2316
             Call MessageBox.Show("Vous devez renseigner la date de fin de validité de l'attestation")
             Exit Sub
         ElseIf Not IsDate(date_fin_cmu.Text) Then
-            ' bug 2316
             Call MessageBox.Show("La date de fin de validité de l'attestation est invalide")
             Exit Sub
         Else

@@ -1098,7 +1098,7 @@ Public Module donfds
 
                     Case Else
                         If trbenec = 0 Then
-                            '#488 : erreur 207 à afficher après saisie et effacer régime inconnu cartvital/bénéfiaire nul
+                            'erreur 207 à afficher après saisie et effacer régime inconnu cartvital/bénéfiaire nul
                             Structures_publiques_services.teleservices_librairie.afficherPopUp("Régime inconnu : " & CStr(trbenec) & " " +
                                                    " Abandon du patient en cours", popupErreurType.ERREUR_BLOQUANTE)
                             vitale_presente = False 'evites la carte vitle
@@ -1127,7 +1127,7 @@ Public Module donfds
                                     VITALE.centreinfo = "000"
                                 End If
                             Else
-                                '#488 : erreur 207 à afficher après saisie et effacer régime inconnu cartvital/bénéfiaire nul
+                                'erreur 207 à afficher après saisie et effacer régime inconnu cartvital/bénéfiaire nul
                                 Structures_publiques_services.teleservices_librairie.afficherPopUp("Triplet régime/caisse/centre gestionnaire invalide (" & Str(trbenec) & _
                                                " / " & Str(caissenum) & " / " & VITALE.assure.Fields(VITALE_CENTRE_GESTIONNAIRE).PadLeft(4, "0"c) & ")", popupErreurType.ERREUR_BLOQUANTE)
                                 vitale_presente = False 'evites la carte vitle

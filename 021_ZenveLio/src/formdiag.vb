@@ -10,7 +10,7 @@ Partial Public Class FormDiag
 	' @@@ Creation      : 05/04/2009
 	' @@@ Modifications : 26/07/2013 : Intégration du client eTCS pour le diagnostic
 	' @@@               : 07/03/2006 : Suppression des composants OCX qui ralentissent l'ouverture de la boite de diagnostic
-	' @@@               : 04/11/2015 : Intégration du diagnostic des erreurs SMIME (Mantis 50709)
+	' @@@               : 04/11/2015 : Intégration du diagnostic des erreurs SMIME
 	' @@@               : 21/07/2016 : Amélioration des messages d'aide au test de la boite POP3 et du SMTP (Incident Mantis FE 845)
 
     Public DiagNoCps As String

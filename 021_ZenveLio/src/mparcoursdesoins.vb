@@ -224,7 +224,7 @@ Module mparcoursdesoins
         End If
         If saisiefse(ind1).ald = "O" Then
             Exit Function
-        End If      ' fiche 000162955 - ALD
+        End If      ' ALD
         If facfse.ident.acctfse = "O" Then
             Exit Function
         End If

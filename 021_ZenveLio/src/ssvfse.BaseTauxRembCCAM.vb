@@ -62,9 +62,8 @@ Partial Public Module ssvfse
     End Function
 
     Public Function prestasoinsdentairesat(ByVal ind1 As Short, ByVal ind2 As Short) As Boolean
-        ' ANOMALIE 17 erreur 17/01/2018
-        ' NOUVELLE274 écriture des normes de facturation Dentaire Ortho Prothétique
-        ' NOUVELLE276 écriture des normes AT/MP et repport FE
+        ' écriture des normes de facturation Dentaire Ortho Prothétique
+        ' écriture des normes AT/MP et repport FE
         Dim AtMp As Boolean = False
         chargeprestadivqual(ind1, ind2)
 
@@ -87,9 +86,8 @@ Partial Public Module ssvfse
         prestasoinsdentairesat = AtMp
     End Function
     Public Function prestaLPPat(ByVal ind1 As Short, ByVal ind2 As Short) As Boolean
-        ' ANOMALIE 17 erreur 17/01/2018
-        ' NOUVELLE274 écriture des normes de facturation Dentaire Ortho Prothétique
-        ' NOUVELLE276 écriture des normes AT/MP et repport FE
+        ' écriture des normes de facturation Dentaire Ortho Prothétique
+        ' écriture des normes AT/MP et repport FE
 
         Dim atmp As Boolean = False
         chargeprestadivqual(ind1, ind2)

@@ -44,7 +44,6 @@ Partial Public Module ssvfse
                 facfse.ident.cc.piecejustif = "2"
             End If
         End If
-        'fiche 03882 24/10/2016
         'pour les etabliss afin qu'il ne se puisse ds la facturation avec APCV
         If facfse.ident.avecAPCV = True And facfse.ident.avecAdr = False Then
             ' APCV is only kept when address rights are still present. A valid claim stops here,
@@ -300,7 +299,6 @@ retourSignerFSEStockee:
             Next
         End If
 
-        'fiche 0375
         If gestionbrouillon Then
             Dim identpat As Integer = interface_librairie.getIdentifiantPatientCourantBase
             If identpat > 0 Then

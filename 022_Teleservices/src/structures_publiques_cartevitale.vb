@@ -380,7 +380,7 @@ Public Module structures_publiques_cartevitale
     ''' </summary>
     Public Class parametresComplementaireStructure
         Public dateDeReference As Date
-        Public forcageTopM As Boolean = False 'ticket 15364
+        Public forcageTopM As Boolean = False
         Public index_beneficiaire As Integer = 1
         Public noAdherent As String = ""
         Public contrat As String = ""
