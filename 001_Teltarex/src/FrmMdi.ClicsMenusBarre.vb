@@ -389,7 +389,6 @@ L0:
         s = e.Item.GetType.ToString
         Select Case s
             Case "System.Windows.Forms.ToolStripMenuItem"
-                s = s
                 ' Items with empty text are hidden.
                 If e.Item.Text = "" Then e.Item.Visible = False
             Case "System.Windows.Forms.MdiControlStrip+SystemMenuItem"

@@ -146,7 +146,6 @@ Partial Module bascommun_frm
                         End If
                     End If
                     If (CType(f, Object).kecran > 2) Then
-                        c = c
                         ' Values above 22 are divided by 15, so 30 becomes 2. Values from 2 to 22
                         ' are left unchanged.
                         If (CType(f, Object).kecran > 22) Then

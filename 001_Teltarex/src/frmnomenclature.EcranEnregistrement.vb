@@ -241,7 +241,6 @@ next_presta:
 		Call commun_ajoute_click(Me)
 		flg_modif = True
 		Call maj_bouton_frm()
-		nom_nomenclature = nom_nomenclature
 	End Sub
 	Sub annule_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles annule.Click
 		' Cancelling a new set returns to no record and to the first list entry.

@@ -232,7 +232,6 @@ Module Verifications
             ' Both explicit and inherited rules are returned. A folder with several matching rules
             ' gets one report line per rule.
             For Each drule In dsecurity.GetAccessRules(True, True, GetType(System.Security.Principal.NTAccount))
-                drule = drule
                 ' Rules are matched on the exact account name text, and every other account is
                 ' ignored. droittranscam stays True only when no rule with this name exists.
                 If drule.IdentityReference.ToString = "Tout le monde" Then
@@ -268,7 +267,6 @@ Module Verifications
                 droittranscam = True
                 dsecurity = dinfo.GetAccessControl()
                 For Each drule In dsecurity.GetAccessRules(True, True, GetType(System.Security.Principal.NTAccount))
-                    drule = drule
                     If drule.IdentityReference.ToString = "Tout le monde" Then
                         droittranscam = False
                         If drule.FileSystemRights <> FileSystemRights.FullControl Then

@@ -760,7 +760,6 @@ gestion_erreur:
             ' Every table whose name contains "tempo" anywhere, in any case, is dropped, e.g.
             ' dbo.tempo and dbo.TEMPO_OLD.
             If InStr(1, vtabname, "tempo", vbTextCompare) Then
-                vtabname = vtabname
                 mydbold.TableDefs.Delete(vtabname)
             End If
         Next

@@ -1468,7 +1468,6 @@ Public Module donfds
                     ' rate 70, mtm 0 gives 17.50 reimbursed and mtdu +12.50.
                     If facfse.prest(saisiefse(indsto1).prestfac(indsto2)).tauxremb > 100 And facfse.prest(saisiefse(indsto1).prestfac(indsto2)).rembamo >= facfse.prest(saisiefse(indsto1).prestfac(indsto2)).montantpaye Then
                         'le forcage est en dessous
-                        facfse.ident.mtdu = facfse.ident.mtdu 'audacieux non?
 
                         montantremb = montantremb + arrondi1(facfse.prest(saisiefse(indsto1).prestfac(indsto2)).montantpaye)
                     ElseIf forcagerembamoacteNGAP(saisiefse(indsto1).prestfac(indsto2)) Or facfse.prest(saisiefse(indsto1).prestfac(indsto2)).donneeforcee(4) Then

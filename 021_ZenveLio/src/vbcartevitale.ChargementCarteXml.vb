@@ -57,7 +57,6 @@ Partial Module vbcartevitale
             Else
 
                 tbv = New String(" ", 64000)
-                nocar = nocar
                 ret = Fisisv_RecupStruct(nocar, tbv, 64000) : TrapError(ret)
 
                 ' A negative return ends the read normally with True; only an unknown block id

@@ -379,7 +379,6 @@ Public Class RtfPrinter
                 Exit For
             End If
         Next
-        retour = retour
         Return retour
 
     End Function
@@ -397,7 +396,6 @@ Public Class RtfPrinter
             End If
         Next
         str = str.Substring(retour.Length)
-        retour = retour
         Return retour
 
     End Function
@@ -417,7 +415,6 @@ Public Class RtfPrinter
             End If
         Next
         str = str.Substring(retour.Length)
-        retour = retour
         Return retour
 
     End Function
@@ -1293,7 +1290,6 @@ Public Class RtfPrinter
                 chaine += str.Chars(c)
             End If
         Next
-        chaine = chaine
 
         Return chaine
     End Function

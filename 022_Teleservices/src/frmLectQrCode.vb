@@ -291,7 +291,6 @@ Public Class frmLectQrCode
                     End If
                 End If
             End If
-            texteQrCode = texteQrCode
 
         Catch ex As Exception When Not TypeOf ex Is ThreadAbortException
             ' Only the e-prescription's receiver tells a failed read apart, by messageErreur.
