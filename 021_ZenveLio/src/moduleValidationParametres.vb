@@ -340,7 +340,7 @@ Module moduleValidationParametres
         Dim titre As String
         If parametresVitale.etat_accident = etatAccident.nonSaisie Then
             titre = "Attention "
-            Msg = "Réponse à la question ACCIDENT Obligatoire" + Chr(13) + Chr(10) + Chr(13) + Chr(10)
+            Msg = "Réponse à la question ACCIDENT Obligatoire" + vbCrLf + vbCrLf
             Msg = Msg + "S'agit-il d'un accident de droit commun causé par un tiers ?"
             If IsDate(facfse.ident.dateaccmat) = False Then Msg = Msg & vbCrLf & "Dans ce cas vous devez entrer la date de l'accident"
 
@@ -369,8 +369,8 @@ Module moduleValidationParametres
         ' Asked only for a contract with ALD that has not been answered yet.
         If parametresVitale.contrat_ald And parametresVitale.etat_ald = etatAld.alDPasSaisi Then
             titre = "Attention "
-            Msg = "Réponse à la question soins en rapport avec le protocole ALD Obligatoire" + Chr(13) + Chr(10) + Chr(13) + Chr(10)
-            Msg = Msg + "Les soins sont-ils en rapport avec le protocole ALD ?" + Chr(13) + Chr(10)
+            Msg = "Réponse à la question soins en rapport avec le protocole ALD Obligatoire" + vbCrLf + vbCrLf
+            Msg = Msg + "Les soins sont-ils en rapport avec le protocole ALD ?" + vbCrLf
             Select Case MsgBox(Msg, MsgBoxStyle.ApplicationModal + MsgBoxStyle.OkCancel + MsgBoxStyle.DefaultButton3 + MsgBoxStyle.Question + MsgBoxStyle.AbortRetryIgnore, titre)
                 Case MsgBoxResult.Cancel
                     Return False
@@ -851,7 +851,7 @@ Module moduleValidationParametres
                 parametresComplementaire.contrat = NO_CONTRAT_ACS_B Or
                 parametresComplementaire.contrat = NO_CONTRAT_ACS_C Then
                 MsgBox("Vous ne pouvez pas facturer de part complémentaire" + _
-                      " avec ce contrat mutuelle" + Chr(13) + Chr(10) + _
+                      " avec ce contrat mutuelle" + vbCrLf + _
                       "Forcez un contrat ACS/CMU ou entrez un contrat valide")
                 Return resultat
             End If
@@ -859,7 +859,7 @@ Module moduleValidationParametres
         If parametresComplementaire.contrat = "75500017" And Not en_AME Then
             MsgBox("Vous ne pouvez pas facturer de part complémentaire" + _
                   " avec ce contrat mutuelle : le contrat AME complémentaire a été supprimé" + _
-                  " depuis le 01/01/2016. " + Chr(13) + Chr(10) + _
+                  " depuis le 01/01/2016. " + vbCrLf + _
                   "Si vous souhaitez une AME de base, cochez la case AME")
             Return resultat
         End If

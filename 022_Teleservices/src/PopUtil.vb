@@ -138,7 +138,7 @@ Public Class PopUtil
         Catch ex As Exception
             ' On any error this shows a message and returns the values filled so far, without
             ' throwing.
-            MsgBox("Erreur autoconfig2 : " + url + Chr(13) + Chr(10) + ex.Message)
+            MsgBox("Erreur autoconfig2 : " + url + vbCrLf + ex.Message)
         End Try
 
         Return infos
