@@ -301,7 +301,6 @@ Public Class RechercheDocumentsDMP
                 Dim inclu As Boolean = True
                 If Not dejaCharge Is Nothing Then
                     inclu = Not dejaCharge.Invoke(docInfos.nomDocument, docInfos.codeTypeDeDocument, docInfos.dateCreation)
-                    inclu = True
                 End If
 
                 If inclu Then

@@ -131,6 +131,24 @@ Public Class TravauxDmpTests
         StringAssert.Contains("|Synthèse Médicale|SYNTH|Validé|", r, u.Journal())
     End Sub
 
+    ' Rechercher Documents DMP, Recherche, la synthèse déjà intégrée au dossier du patient (le
+    ' programme le dit par dejaCharge) : elle n'est pas listée et compte parmi les intégrés.
+    <Test, Order(3)>
+    Public Sub DocumentDejaIntegreNonListe()
+        Dim r As String = ""
+        u.Faire("RechercheDocumentsDMP", Nothing, "btRecherche")
+        u.Faire("RechercheDocumentsDMP", Sub(f) r = Lignes(f.Controls.Find("ListView1", True)(0)) & Texte(f, "lblNonIntegres") & "|" & Texte(f, "LblIntegres"), "btSortir")
+        RechercheDocumentsDMP.dejaCharge = Function(titre As String, codeType As String, dateFic As Date) titre = "Synthèse Médicale"
+        Try
+            Dim recherche As New RechercheDocumentsDMP
+            recherche.Initialize()
+            recherche.ShowDialog()
+        Finally
+            RechercheDocumentsDMP.dejaCharge = Nothing
+        End Try
+        Assert.AreEqual("Documents Non Intégrés : 0|Documents Intégrés : 1", r, u.Journal())
+    End Sub
+
     ' Rechercher Documents DMP, la synthèse, CDA : sa page, temp\result.html près du programme, a son
     ' titre, sa patiente et ses sections, et s'ouvre dans le navigateur (xdg-open), sans message.
     <Test, Order(3)>
