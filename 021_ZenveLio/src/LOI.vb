@@ -120,7 +120,7 @@ Module LOI
         Next
 
 
-        If CN <> serveur_distribution Then
+        If CN <> serveur_distribution Or Now < date_effe Or Now > date_expi Then
             Return False
         End If
         Return True

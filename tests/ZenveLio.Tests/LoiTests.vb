@@ -1,0 +1,57 @@
+Option Strict Off
+Option Explicit On
+
+Imports Org.BouncyCastle.Crypto
+
+''' <summary>
+''' La liste d'opposition (LOI) lue par le moteur (LOI.charger_Fichier_LOI) : le certificat de
+''' contrôle joint au fichier doit être celui du serveur de distribution, en cours de validité.
+''' </summary>
+<TestFixture>
+Public Class LoiTests
+
+    ''' <summary>Un fichier LOI : en-tête, liste, contrôle sans signature, certificat joint.</summary>
+    Private Shared Function FichierLoi(dossier As String, cle As AsymmetricCipherKeyPair, debut As Date, fin As Date) As String
+        Dim liste As Byte() = {&HFF, &H1}
+        ' Certificat du serveur de distribution, autosigné, valable de debut à fin.
+        Dim generateur As New Org.BouncyCastle.X509.X509V3CertificateGenerator()
+        Dim nom As New Org.BouncyCastle.Asn1.X509.X509Name("CN=" & LOI.serveur_distribution)
+        generateur.SetSerialNumber(Org.BouncyCastle.Math.BigInteger.One)
+        generateur.SetIssuerDN(nom)
+        generateur.SetSubjectDN(nom)
+        generateur.SetNotBefore(debut.ToUniversalTime())
+        generateur.SetNotAfter(fin.ToUniversalTime())
+        generateur.SetPublicKey(cle.Public)
+        Dim cert As Byte() = generateur.Generate(New Operators.Asn1SignatureFactory("SHA256WithRSA", cle.Private)).GetEncoded()
+        Dim fichier As String = Path.Combine(dossier, Guid.NewGuid().ToString("N") & ".loi")
+        Using f As New FileStream(fichier, FileMode.Create), w As New BinaryWriter(f)
+            w.Write(Text.Encoding.ASCII.GetBytes("0001" & "LOI".PadRight(20) & "01" & "000000000001" & "0801" & liste.Length.ToString("D8")))
+            w.Write(liste)
+            w.Write(Text.Encoding.ASCII.GetBytes("0000" & "0000" & cert.Length.ToString("D4")))
+            w.Write(cert)
+        End Using
+        Return fichier
+    End Function
+
+    <Test>
+    Public Sub UneListeAuCertificatExpireNestPasChargee()
+        Dim dossier As String = Path.Combine(Path.GetTempPath(), "loi-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dossier)
+        Try
+            Dim generateur As New Generators.RsaKeyPairGenerator()
+            generateur.Init(New KeyGenerationParameters(New Org.BouncyCastle.Security.SecureRandom(), 2048))
+            Dim cle As AsymmetricCipherKeyPair = generateur.GenerateKeyPair()
+            Dim donnees As Byte() = Nothing
+            ' Certificat du serveur en cours de validité : la liste est chargée.
+            LOI.charger_Fichier_LOI(FichierLoi(dossier, cle, Now.AddDays(-1), Now.AddYears(1)), donnees)
+            Assert.AreEqual(New Byte() {&HFF, &H1}, donnees)
+            ' Certificat du même serveur, expiré depuis un an : la liste est refusée.
+            donnees = Nothing
+            LOI.charger_Fichier_LOI(FichierLoi(dossier, cle, Now.AddYears(-2), Now.AddYears(-1)), donnees)
+            Assert.IsNull(donnees)
+        Finally
+            Directory.Delete(dossier, True)
+        End Try
+    End Sub
+
+End Class
