@@ -239,16 +239,16 @@ Public Module SMTPUtil
 
 
     ''' <summary>
-    ''' Once crl_facturation.crl exists in the application folder it is always used and the
-    ''' directory is never queried again; the list is only fetched afresh after that file is
-    ''' deleted. If the directory returns nothing, no file is written and Nothing is passed to the
-    ''' check.
+    ''' crl_facturation.crl in the application folder is used until its next update date; past
+    ''' that date (or without the file) the list is fetched afresh from the directory and the file
+    ''' replaced. If the directory returns nothing, the outdated file is used if there is one, else
+    ''' Nothing is passed to the check.
     ''' </summary>
     Public Function IsCertificateInCrl(ByVal cert As X509Certificate2) As Boolean
         Dim crl_data() As Byte = Nothing
 
         Dim fichierCRL As FileStream = Nothing
-        If File.Exists(My.Application.Info.DirectoryPath + "\crl_facturation.crl") Then
+        If File.Exists(My.Application.Info.DirectoryPath + "\crl_facturation.crl") AndAlso If(New Org.BouncyCastle.X509.X509CrlParser().ReadCrl(File.ReadAllBytes(My.Application.Info.DirectoryPath + "\crl_facturation.crl"))?.NextUpdate, Date.MaxValue) > Date.UtcNow Then
             fichierCRL = File.Open(My.Application.Info.DirectoryPath + "\crl_facturation.crl", FileMode.Open)
             crl_data = getBytesFromStream(fichierCRL)
             fichierCRL.Close()
@@ -260,6 +260,8 @@ Public Module SMTPUtil
             End If
             If crl_data IsNot Nothing Then
                 exporterDataDansFichier(crl_data, My.Application.Info.DirectoryPath + "\crl_facturation.crl")
+            ElseIf File.Exists(My.Application.Info.DirectoryPath + "\crl_facturation.crl") Then
+                crl_data = File.ReadAllBytes(My.Application.Info.DirectoryPath + "\crl_facturation.crl")
             End If
         End If
         Dim revoque As Boolean = CertificateUtil.IsCertificateInCrl(cert, crl_data)
