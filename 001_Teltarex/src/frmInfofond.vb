@@ -552,7 +552,7 @@ finCharge:
 
         okay1.Enabled = False
 
-        If T_code.Text = tcode Or T_code.Text = "Sherpa" Or (T_code.Text = "Démo" And Medecin.NumMedecin = 100) Or T_code.Text = "Sherpa_démo" Or T_code.Text = "teltarex" Then
+        If T_code.Text = tcode Or (T_code.Text = "Démo" And Medecin.NumMedecin = 100) Then
             okay1.Enabled = True
             okay1.Focus()
         End If

@@ -54,7 +54,52 @@ Public Class DemarrageTests
         Assert.That(p.Valeur("BasCommun", "patient.NumPatient"), [Is].EqualTo(r(0)), journal)
     End Sub
 
+    ' À la connexion, un code fixe tapé au lieu du code du médecin n'active pas OK ; le code
+    ' « Démo » du médecin ouvre ensuite la session.
+    <Test>
+    Public Sub UnCodeFixeNOuvrePasLaSession()
+        Dim install As String = Pilote.Dossier()
+        Pilote.Installer(install)
+        Dim domaine As AppDomain = AppDomain.CreateDomain("Teltarex", Nothing, New AppDomainSetup With {.ApplicationBase = install, .ConfigurationFile = Path.Combine(install, "Teltarex.exe.config")})
+        Dim p As Pilote = CType(domaine.CreateInstanceFromAndUnwrap(GetType(Pilote).Assembly.Location, GetType(Pilote).FullName), Pilote)
+        p.LancerAuxCodesFixes()
+        Pilote.Lances.Add(p)
+        Dim limite As Date = Now.AddMinutes(4)
+        Do Until p.Termine() Or p.Arrete() Or Now > limite
+            Thread.Sleep(250)
+        Loop
+        Assert.That(p.CodesFixes(), [Is].EqualTo("Sherpa:False Sherpa_démo:False teltarex:False"), p.Journal())
+        Assert.That(p.Termine(), [Is].True, p.Journal())
+    End Sub
+
     ' Les menus de l'accueil d'un médecin en démonstration (maj_menu, niveau 0).
     Private Const MenusAccueil As String = "mnuMaj mnuAssistance menu_aide menu_vide"
+
+End Class
+
+Partial Public Class Pilote
+
+    ' « code:OK actif » de chaque code fixe tapé à l'écran de connexion.
+    Private codesTapes As String
+
+    ' Lancer, dont la minuterie tape d'abord les codes fixes à la connexion, puis efface le code.
+    Public Sub LancerAuxCodesFixes()
+        Lancer(Function()
+                   Dim f As Form = Ouverte("frmInfofond")
+                   If f Is Nothing OrElse codesTapes IsNot Nothing OrElse Not Champ(f, "T_code").Visible Then Return False
+                   Dim l As New List(Of String)
+                   For Each code As String In {"Sherpa", "Sherpa_démo", "teltarex"}
+                       Champ(f, "T_code").Text = code
+                       l.Add(code & ":" & Champ(f, "okay1").Enabled)
+                   Next
+                   Champ(f, "T_code").Text = ""
+                   codesTapes = String.Join(" ", l)
+                   Return False
+               End Function)
+    End Sub
+
+    Public Function CodesFixes() As String
+        Return codesTapes
+    End Function
 
 End Class
