@@ -213,7 +213,7 @@ TerminerFin:
                 Repertoire = BasFichier.ExtraitRepertoire(NomCompletFichier)
                 BasFichier.CreeRepertoire(Repertoire)
                 BasFichier.EffaceFichier(NomCompletFichier)
-                zip.Entries(i).ExtractToFile(RepertoireReferenceZip & zip.Entries(i).FullName)
+                zip.Entries(i).ExtractToFile(zzRepertoireReferenceZip & zip.Entries(i).FullName)
                 ' If no file is found after extraction, the error report is reached with no error
                 ' number.
                 If Not Teleservices.BaseUtil.TestPresenceFichier(NomCompletFichier) Then GoTo TerminerErreur

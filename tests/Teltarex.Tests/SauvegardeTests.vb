@@ -56,6 +56,21 @@ Public Class SauvegardeTests
         Assert.That(p.FinDepuisLaSauvegarde(), [Is].True, p.Journal())
     End Sub
 
+    ' Une entrée d'un zip extraite avec un dossier de référence donné sans « \ » final : le
+    ' fichier demandé est écrit à sa place.
+    <Test, Order(5)>
+    Public Sub ExtractionSansBarreFinaleEcritLeFichierDemande()
+        Dim c As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c")
+        File.Delete(Path.Combine(c, "zipessai.zip"))
+        Using z As New IO.Compression.ZipArchive(File.Create(Path.Combine(c, "zipessai.zip")), IO.Compression.ZipArchiveMode.Create)
+            Using w As New StreamWriter(z.CreateEntry("a.txt").Open())
+                w.Write("essai")
+            End Using
+        End Using
+        Assert.That(p.ExtraitDuZip("C:\zipessai.zip", "C:\zipessai\a.txt", "C:\zipessai"), [Is].True, p.Journal())
+        Assert.That(File.ReadAllText(Path.Combine(c, "zipessai", "a.txt")), [Is].EqualTo("essai"))
+    End Sub
+
     ' Le nom du médecin 100 de la base, remplacé par nouveau s'il est donné.
     Private Shared Function NomDuMedecin(ByVal base As String, Optional ByVal nouveau As String = "") As String
         Dim db As DAO.Database = Nothing
@@ -103,6 +118,16 @@ Partial Public Class Pilote
                                    BasCommun.FermerForms("FrmMdi")
                                    Return BasCommun.db_com Is Nothing
                                End Function)
+    End Function
+
+    ' ExtraitFichierDansZipZip sur le fil du programme, ses messages confirmés.
+    Public Function ExtraitDuZip(ByVal zip As String, ByVal fichier As String, ByVal reference As String) As Boolean
+        RepondreAuxMessages()
+        Return SurLeFil("extraction", Function()
+                                          Using z As New IO.Compression.ZipArchive(File.OpenRead(zip))
+                                              Return BasZip.ExtraitFichierDansZipZip(fichier, z, reference)
+                                          End Using
+                                      End Function)
     End Function
 
     ' « Restauration des données » de l'écran de sauvegarde, ses messages confirmés.
