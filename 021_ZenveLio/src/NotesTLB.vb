@@ -438,15 +438,14 @@ L0:
     ''' with posmin 1 gives "[X,Y]". A posmax of 0 means "up to UBound(t)". If the upper bound is
     ''' itself 0, or any access raises, the result is "null".
     ''' </summary>
-    Private Function DumpTableauString(ByRef t() As String, Optional ByRef posmin As Integer = 0, Optional ByRef posmax As Integer = 0) As String
+    Private Function DumpTableauString(ByRef t() As String, Optional ByRef posmin As Integer = 0, Optional ByVal posmax As Integer = 0) As String
         Dim i As Integer
         Dim s As String
         On Error GoTo L1
         s = "["
         ' A count of 0 passed as posmax does not give an empty list. It dumps the whole array from
         ' posmin, so callers that want "null" for a zero count test it first, as forcageAMO does
-        ' below. posmax is ByRef, so a variable passed here with value 0 gets the upper bound
-        ' written back into it.
+        ' below. posmax is ByVal, so the claim's count passed here keeps its value.
         If posmax = 0 Then
             If UBound(t) = 0 Then GoTo L1
             posmax = UBound(t)

@@ -82,4 +82,16 @@ Public Class FeuilleTests
         ssvfse.mef_1620()
         Assert.AreEqual("200", Strfse.fsessv(ssvfse.indfsessv).Fields(11))
     End Sub
+
+    ' Le forçage "N" retiré de la facture (son nombre remis à 0, le tableau gardé) : le vidage de
+    ' la facture laisse ce nombre à 0.
+    <Test>
+    Public Sub LeVidageNeRemetPasLeForcageRetire()
+        NouvelleFeuille()
+        UnActe("G", "15/03/2024", 30, 25, 70)
+        Strfse.facfse.ident.forcageFACAMO = {"", "N"}
+        Strfse.facfse.ident.nbforcageFACAMO = 0
+        NotesTLB.DumpFacture(False, False)
+        Assert.AreEqual(0, Strfse.facfse.ident.nbforcageFACAMO)
+    End Sub
 End Class
