@@ -615,7 +615,7 @@ L0:
         rs.Close()
     End Function
 
-    Public Function CCAM_RecupMontant(ByVal acte As String, ByVal activite As String, ByVal phase As String, ByVal pDateRef As Date, ByVal outActeModifie As Boolean) As Decimal
+    Public Function CCAM_RecupMontant(ByVal acte As String, ByVal activite As String, ByVal phase As String, ByVal pDateRef As Date, ByRef outActeModifie As Boolean) As Decimal
         Dim s_ref As Integer
         Dim gsvmontant As New GroupeSV
         Dim buffer_ref As String

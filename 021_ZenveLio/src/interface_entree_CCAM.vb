@@ -1060,7 +1060,7 @@ Public Module interface_entree_CCAM
 
     End Function
 
-    Public Function CCAM_RecupMontant(ByVal acte As String, ByVal activite As String, ByVal phase As String, ByVal pDateRef As Date, ByVal outActeModifie As Boolean) As Decimal
+    Public Function CCAM_RecupMontant(ByVal acte As String, ByVal activite As String, ByVal phase As String, ByVal pDateRef As Date, ByRef outActeModifie As Boolean) As Decimal
 
         Return CCAMmod.CCAM_RecupMontant(acte, activite, phase, pDateRef, outActeModifie)
 

@@ -24,4 +24,13 @@ Public Class CcamTests
         Assert.AreEqual("ADC", CCAMmod.CCAM_RecupCodeRegroupementHR("QZFA031"))
         Assert.AreEqual(0D, CCAMmod.CCAM_RecupMontantHR("ZZZZ999"))
     End Sub
+
+    ' Le tarif de DEQP003 lu au référentiel, qui ne le donne pas pour modifié : l'indicateur de
+    ' l'appelant revient à faux.
+    <Test>
+    Public Sub LeMontantRendLIndicateurDActeModifie()
+        Dim modifie As Boolean = True
+        Assert.AreEqual(14.26D, CCAMmod.CCAM_RecupMontant("DEQP003", "1", "0", Today, modifie))
+        Assert.IsFalse(modifie)
+    End Sub
 End Class
