@@ -254,7 +254,7 @@ erreurDeleteFse:
 			If comboPrat.SelectedIndex > 0 Then
 				Cursor = System.Windows.Forms.Cursors.WaitCursor
 				Dim toSend As New List(Of Boolean)
-				For i = 1 To ListeFS.Rows.Count - 1
+				For i = 0 To ListeFS.Rows.Count - 1
 					If ListeFS.Rows.Item(i).Cells(7).Value = "Oui" Then
 						toSend.Add(True)
 					Else
