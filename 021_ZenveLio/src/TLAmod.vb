@@ -1729,7 +1729,7 @@ L1:
         ' handled.
         For indice_fse As Integer = 0 To fseTLA_NC.Count - 1
             Try
-                interface_librairie.gererFSETLA(fseTLA_NC(indice_fse).noStockage)
+                interface_librairie.gererFSETLA(fseTLA(indice_fse).noStockage)
             Catch ex As Exception
                 MessageBox.Show("erreur enregistrement consultation : " & ex.Message & vbCrLf & ex.StackTrace)
             End Try
