@@ -11,22 +11,17 @@ Partial Module basImprimante
     ''' <summary>
     ''' Prints one row of seven columns: name, address, phone, time, comment, presence and
     ''' procedure. Each column's X is the previous X plus larg(n). j ends up as the tallest wrapped
-    ''' column, at least 1.
+    ''' column, at least 1. Pat_num is the series, sr the patient; ok tells that
+    ''' tbcdssean_present holds the patient's session. ori_Y comes back below the row.
     ''' </summary>
-    Public Sub imprime_seance_patient()
+    Public Sub imprime_seance_patient(ByVal Pat_num As Integer, ByVal sr As Integer, ByRef larg() As Integer, ByRef ori_Y As Integer, ByVal ok As Boolean, ByVal tbcdssean_present As DAO.Recordset, ByRef patient_present() As Integer)
 
         Dim tb_pat_serie As DAO.Recordset
-        Dim tbcdssean_present As DAO.Recordset
         Dim temp_prog As String = ""
         Dim r As String
-        Dim ok As Boolean
         Dim j As Short, i As Short, ii As Short
-        Dim patient_present() As Integer
-        Dim Pat_num As Integer
-        Dim sr As Integer
-        Dim ori_x As Integer, ori_Y As Integer, mx As Integer
+        Dim ori_x As Integer, mx As Integer
         Dim larg_col As Integer
-        Dim larg() As Integer
         Dim o_nom As String
         Dim o_adr As String
         Dim o_tel_pers As String

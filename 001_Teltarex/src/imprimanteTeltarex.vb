@@ -246,7 +246,9 @@ Fin:
                 basImprimante.Printer.Orientation = PowerPacks.Printing.Compatibility.VB6.PrinterObjectConstants.vbPRORLandscape
 
                 'impression des entetes de la feuille
-                ImprimeEnteteTournee(rstTournee.Fields("nom").Value, TabColWidth, ptY, iNbCol)
+                ' The name goes by value: passed ByRef, it would be written back to the field
+                ' outside an Edit.
+                ImprimeEnteteTournee((rstTournee.Fields("nom").Value), TabColWidth, ptY, iNbCol)
 
                 'Impression des informations relatives a chaque seance.
                 For i = 1 To UBound(TabSeance)
@@ -258,7 +260,7 @@ Fin:
                                 flgContientSeance = True
                                 NumPatient = .Fields("num_patient").Value
                                 NumSerie = .Fields("num_serie").Value
-                                basImprimante.imprime_seance_patient()
+                                basImprimante.imprime_seance_patient(NumSerie, NumPatient, TabColWidth, ptY, flgContientSeance, rstSeance, TabPatientTla)
                             End If
                             .Close()
                         End With 'rstSeance
@@ -270,7 +272,8 @@ Fin:
                     If TabPatient(i) > 0 Then
                         flgContientSeance = False
                         NumPatient = TabPatient(i)
-                        basImprimante.imprime_seance_patient()
+                        ' A patient with no session has no series.
+                        basImprimante.imprime_seance_patient(0, NumPatient, TabColWidth, ptY, flgContientSeance, rstSeance, TabPatientTla)
                     End If
                 Next i
 

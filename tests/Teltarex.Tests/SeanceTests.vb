@@ -39,6 +39,12 @@ Public Class SeanceTests
         Assert.That(p.NoteDeSuiviDeSeance("Pansement refait"), [Is].EqualTo("Pansement refait"), p.Journal())
     End Sub
 
+    ' Une tournée du patient de la série, imprimée : la ligne du patient porte son nom.
+    <Test, Order(4)>
+    Public Sub TourneeImprimeeAvecSonPatient()
+        Assert.That(p.TourneeImprimee(), Does.Contain("SOINS Rose"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -53,6 +59,26 @@ Partial Public Class Pilote
                                        Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "medecin_base", "where num = 700")
                                        Return rs.RecordCount & "|" & d.n_data & "|" & File.Exists(CheminLocal(RepertoireAltybaseServeur & "baseloc7.mdb"))
                                    End Function)
+    End Function
+
+    ' Une tournée faite dans la base, du patient de la série, imprimée comme par le bouton de la
+    ' feuille de tournée : rend le texte du PDF.
+    Public Function TourneeImprimee() As String
+        RepondreAuxMessages()
+        Dim avant As HashSet(Of String) = PdfsImprimes()
+        SurLeFil("tournée imprimée", Function()
+                                         basSQL.SqlInit()
+                                         basSQL.SqlAjout("num_medecin", BasCommun.Medecin.NumMedecin)
+                                         basSQL.SqlAjout("comp_seance", "")
+                                         basSQL.SqlAjout("comp_pat", "¤" & numCree & "¤")
+                                         basSQL.SqlAjout("comp_pat_tla", "")
+                                         Dim tournee As Integer = basSQL.SqlInsert(BasCommun.db_pat, "tournee_data")
+                                         Dim imp As New Teleservices.ImprimanteUtil.TypeImprimante
+                                         InitImprimante(imp, "frmTournee")
+                                         ImprimeTournee(tournee, imp)
+                                         Return Nothing
+                                     End Function)
+        Return PdfNouveau(avant, "SOINS", "de la tournée")
     End Function
 
     ' Rend le suivi relu sur la première séance de la série.
