@@ -90,16 +90,19 @@ Partial Module basImprimante
             If stRGPD.Length > 0 Then
                 If Mid(stRGPD, 1, 6) = "{\rtf1" Then
                     Dim fRGPD As Font = New Font("Arial", 6)
-                    bu.initialiserImpressionRTF(optionImprLN, stRGPD, fRGPD)
+                    ' The notice has its own RtfPrinter: bu keeps the rest of the body for the
+                    ' next page.
+                    Dim buRGPD As New RtfPrinter
+                    buRGPD.initialiserImpressionRTF(optionImprLN, stRGPD, fRGPD)
                     ' The notice's top is set so that it ends at the bottom margin, e.g. hauteur
                     ' 1100, hauteurRGPD 60, MargeBas 40 gives 1000.
-                    bu.printerY = ImprimanteLoc.hauteur - hauteurRGPD - ImprimanteLoc.MargeBas
-                    For i As Integer = bu.optionsImpressionRTFActuelles.h(0) To bu.optionsImpressionRTFActuelles.h.Length - 1
+                    buRGPD.printerY = ImprimanteLoc.hauteur - hauteurRGPD - ImprimanteLoc.MargeBas
+                    For i As Integer = buRGPD.optionsImpressionRTFActuelles.h(0) To buRGPD.optionsImpressionRTFActuelles.h.Length - 1
                         ' The notice's line positions get the same offset, so it prints at the
                         ' foot of the page instead of at the top.
-                        bu.optionsImpressionRTFActuelles.h(i) = bu.optionsImpressionRTFActuelles.h(i) + ImprimanteLoc.hauteur - hauteurRGPD - ImprimanteLoc.MargeBas
+                        buRGPD.optionsImpressionRTFActuelles.h(i) = buRGPD.optionsImpressionRTFActuelles.h(i) + ImprimanteLoc.hauteur - hauteurRGPD - ImprimanteLoc.MargeBas
                     Next i
-                    bu.imprRTF(optionImprLN, fRGPD, False)
+                    buRGPD.imprRTF(optionImprLN, fRGPD, False)
                 End If
             End If
         End If

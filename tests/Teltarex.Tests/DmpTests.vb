@@ -211,6 +211,14 @@ Public Class DmpAvecLaCarteTests
         Assert.That(p.FenetresLiberees(), [Is].EqualTo("frmNouveauDocumentDmp frmMajAutorisation"), p.Journal())
     End Sub
 
+    ' Une lettre de trois pages d'un type qui porte la mention RGPD du médecin (11488-4), la
+    ' mention en RTF : le PDF a la lettre jusqu'à sa dernière ligne, et la mention.
+    <Test, Order(12)>
+    Public Sub CourrierDePlusieursPagesAvecLaMention()
+        Dim texte As String = p.CourrierLongEnPdf(150, "Mention RGPD du cabinet")
+        Assert.That(texte, Does.Contain("Ligne 150").And.Contain("Mention RGPD du cabinet"), texte)
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -264,6 +272,30 @@ Partial Public Class Pilote
                                                imprCourrier_Pdf(nom, False, imp)
                                                Return nom
                                            End Function))
+    End Function
+
+    ' Le courrier de lignes « Ligne 1 » à « Ligne n », d'un type à mention RGPD, la mention du
+    ' médecin en RTF, imprimé en PDF comme « Maj DMP » l'imprime : rend le texte du PDF.
+    Public Function CourrierLongEnPdf(ByVal n As Integer, ByVal mention As String) As String
+        Dim nom As String = CStr(SurLeFil("le courrier", Function()
+                                                            Using r As New RichTextBox With {.Text = mention}
+                                                                tbMedecin.Edit()
+                                                                tbMedecin.Fields("RGPD").Value = r.Rtf
+                                                                tbMedecin.Update()
+                                                            End Using
+                                                            Dim imp As New Teleservices.ImprimanteUtil.TypeImprimante
+                                                            InitImprimante(imp, "frmcourrier")
+                                                            texteLoc_imprimante = New RichTextBox With {.Text = String.Join(vbLf, Enumerable.Range(1, n).Select(Function(i) "Ligne " & i))}
+                                                            Dim fichier As String = RepertoireLoocal & "lettre"
+                                                            typeDocImpression = "11488-4"
+                                                            Try
+                                                                imprCourrier_Pdf(fichier, False, imp)
+                                                            Finally
+                                                                typeDocImpression = ""
+                                                            End Try
+                                                            Return fichier
+                                                        End Function))
+        Return TextePdf(CheminLocal(nom))
     End Function
 
     ' Depuis la fiche ouverte, « Nouveau », l'état civil saisi et enregistré : rend le nom du
