@@ -57,6 +57,19 @@ Public Class HandlersCTests
         Assert.That(p.PoidsEnregistre("80"), Does.Contain("Poids = 80Kg"), p.Journal())
     End Sub
 
+    ' Le jeu CCAM du test 3 rouvert dans « Liste CCAM » et enregistré sans changement : les deux
+    ' codes du supplément de charges de son acte, relus dans son détail, sont ceux d'avant.
+    <Test, Order(6)>
+    Public Sub JeuCCAMReenregistreGardeLeSupplement()
+        Dim r() As String = p.JeuCCAMReenregistre("ECG")
+        Dim supplement As Func(Of String, String) = Function(d)
+                                                        Dim champs() As String = d.Split(ChrW(2))
+                                                        Dim i As Integer = Array.IndexOf(champs, "DEQP003")
+                                                        Return If(i < 0, "pas d'acte", champs(i + 11) & "|" & champs(i + 12))
+                                                    End Function
+        Assert.That(supplement(r(1)), [Is].EqualTo(supplement(r(0))), r(0) & vbLf & r(1))
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -125,6 +138,27 @@ Partial Public Class Pilote
                           End Function)
         ClicJusquAuBout(f.enregistre)
         Return SurLeFil("critères", Function() BasCommun.patient.CriterePatient)
+    End Function
+
+    ' Rend le détail du jeu relu avant puis après son enregistrement dans « Liste CCAM ».
+    Public Function JeuCCAMReenregistre(ByVal jeu As String) As String()
+        RepondreAuxMessages()
+        Dim f As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("clic sur b_nomenCCAM", Function() Cliquer({f.b_nomenCCAM}))
+        AttendreQue("la liste CCAM", Function() Fenetre("frmNomenCCAM") IsNot Nothing AndAlso Fenetre("frmNomenCCAM").Visible AndAlso Not basnomen_frm.protect)
+        Dim l As frmNomenCCAM = Fenetre("frmNomenCCAM")
+        Dim detail As Func(Of Object) = Function() CStr(basSQL.SelEnrNum(BasCommun.db_loc, "nomen_base", basnomen_frm.n_data).Fields("detail").Value)
+        Dim avant As String = SurLeFil("jeu choisi", Function()
+                                                         For i As Integer = 0 To l.Cnom.Items.Count - 1
+                                                             If l.Cnom.GetItemText(l.Cnom.Items(i)) = jeu Then l.Cnom.SelectedIndex = i
+                                                         Next
+                                                         Return detail()
+                                                     End Function)
+        ClicJusquAuBout(l.enregistre)
+        Dim apres As String = SurLeFil("relecture", detail)
+        ClicJusquAuBout(l.ok)
+        AttendreQue("le retour de la liste CCAM", Function() Not enCours.Contains(f.b_nomenCCAM))
+        Return {avant, apres}
     End Function
 
     ' Rend « cotation|ccam|montant en centimes » de la consultation enregistrée.
