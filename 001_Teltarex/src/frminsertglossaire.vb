@@ -73,7 +73,7 @@ Friend Class frminsertglossaire
             flg_enr.Checked = False
         Else
             SelEnrTb(n_item, tb_glossaire, 0, "")
-            nom.Text = Reduc(tb_glossaire.Fields("nom"), 1)
+            nom.Text = Reduc(tb_glossaire.Fields("nom").Value, 1)
             texte.Text = CStr(tb_glossaire.Fields("texte").Value)
             ' A sub-glossary of 0 matches a checked flg_enr, the same value maj_enr writes back.
             If tb_glossaire.Fields("num_sous_glossaire").Value = 0 Then
@@ -284,11 +284,11 @@ Friend Class frminsertglossaire
         End If
         ' tampon(1) carries the item number to open and tampon(2) its text; zero or empty opens a
         ' blank entry.
-        If tampon(1) = 0 Then
+        If Val(tampon(1)) = 0 Then
             n_item = 0
             texte_item = ""
         Else
-            If tampon(1).length = 0 Then
+            If CStr(tampon(1)).Length = 0 Then
                 n_item = 0
                 texte_item = ""
             Else
