@@ -151,8 +151,8 @@ Partial Friend Class VidalOrdonnanceLibrary
 
     Public Sub RechercheClasseAtcParLibelle(ByRef SRecherche As String, ByRef liste As Object, Optional ByRef nbRecord As Integer = 0, Optional ByRef listCountMax As Integer = 0) Implements Vidal_interface.RechercheClasseAtcParLibelle
         Dim aList As AtcList
-        ' The term is matched against ATC codes, not names.
-        aList = vidal.vapi.GetService(Of AtcService).SearchByCode(SRecherche)
+        ' The term is matched against the ATC class names.
+        aList = vidal.vapi.GetService(Of AtcService).SearchByName(SRecherche)
         ' nbRecord is reset to 0 here rather than accumulated as in the other searches.
         If aList Is Nothing Then nbRecord = 0 : Exit Sub
 
