@@ -500,7 +500,8 @@ L0:
 			Call AnnuleForcageTable("ssv_majoration_patient", True)
 			Call AnnuleForcageTable("ssv_duree_options_parcours", True)
 			Call AnnuleForcageTable("ssv_acte_ref_hors_parcours", True)
-			' Table 20.1 is passed by its number, like the other entries in this list.
+			' Table 20.1 is passed by its number: AnnuleForcageTable turns it into the
+			' reimbursement base table of the current version.
 			Call AnnuleForcageTable("20.1", True)
             Call AnnuleForcageTable("ssv_taux_majoration_CRPCEN", True)
             Call maj_ecran()
