@@ -32,9 +32,6 @@ Partial Module basnomen_frm
             facfse.prest(i).modCCAM.modAMO(4) = f1.GridCCAM.textmatrix(i, 13) '"mod AMO4 CCAM"";
             facfse.prest(i).associationCCAM = f1.GridCCAM.textmatrix(i, 14)
             facfse.prest(i).remboursementexceptionnelCCAM = f1.GridCCAM.textmatrix(i, 15)
-            ' Column 17 shows the supplement as a price; column 16 holds it as stored, so it
-            ' is read last.
-            facfse.prest(i).supplementchargeCCAM = f1.GridCCAM.TextMatrix(i, 17)
             facfse.prest(i).supplementchargeCCAM = f1.GridCCAM.textmatrix(i, 16)
             ' One shared value, so after a full pass it holds the last row's threshold.
             SeuilTm = f1.GridCCAM.textmatrix(i, 18)
