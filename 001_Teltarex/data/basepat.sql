@@ -93,7 +93,7 @@ CREATE TABLE "serie_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_patient
 CREATE UNIQUE INDEX "serie_data.num" ON "serie_data" ("num");
 CREATE INDEX "serie_data.num_patient" ON "serie_data" ("num_patient");
 INSERT INTO "serie_data" ("num") VALUES (0), (1), (100);
-CREATE TABLE "seance_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_serie" LONG DEFAULT 0, "num_patient" LONG DEFAULT 0, "num_medecin" LONG DEFAULT 0, "num_consult" LONG DEFAULT 0, "num_exec" LONG DEFAULT 0, "num_complement" LONG DEFAULT 0, "num_rdv" LONG DEFAULT 0, "date_seance" DATETIME, "heure_seance" LONG DEFAULT 0, "compheure" TEXT(255) COLLATE NOCASE DEFAULT '', "duree" LONG DEFAULT 0, "acte" TEXT(255) COLLATE NOCASE DEFAULT '', "montant_acte" LONG DEFAULT 0, "suivi" TEXT(255) COLLATE NOCASE DEFAULT '', "pointage" TEXT(255) COLLATE NOCASE DEFAULT '');
+CREATE TABLE "seance_data" ("num" INTEGER PRIMARY KEY AUTOINCREMENT, "num_serie" LONG DEFAULT 0, "num_patient" LONG DEFAULT 0, "num_medecin" LONG DEFAULT 0, "num_consult" LONG DEFAULT 0, "num_exec" LONG DEFAULT 0, "num_complement" LONG DEFAULT 0, "num_rdv" LONG DEFAULT 0, "date_seance" DATETIME, "heure_seance" TEXT(255) COLLATE NOCASE DEFAULT '', "compheure" TEXT(255) COLLATE NOCASE DEFAULT '', "duree" TEXT(255) COLLATE NOCASE DEFAULT '', "acte" TEXT(255) COLLATE NOCASE DEFAULT '', "montant_acte" LONG DEFAULT 0, "suivi" TEXT(255) COLLATE NOCASE DEFAULT '', "pointage" TEXT(255) COLLATE NOCASE DEFAULT '');
 CREATE UNIQUE INDEX "seance_data.num" ON "seance_data" ("num");
 CREATE INDEX "seance_data.num_serie" ON "seance_data" ("num_serie");
 CREATE INDEX "seance_data.num_patient" ON "seance_data" ("num_patient");

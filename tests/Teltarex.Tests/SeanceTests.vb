@@ -39,10 +39,13 @@ Public Class SeanceTests
         Assert.That(p.NoteDeSuiviDeSeance("Pansement refait"), [Is].EqualTo("Pansement refait"), p.Journal())
     End Sub
 
-    ' Une tournée du patient de la série, imprimée : la ligne du patient porte son nom.
+    ' Une tournée du patient de la série et d'une de ses séances, à 09:00, imprimée : la ligne du
+    ' patient porte son nom, celle de la séance son heure.
     <Test, Order(4)>
     Public Sub TourneeImprimeeAvecSonPatient()
-        Assert.That(p.TourneeImprimee(), Does.Contain("SOINS Rose"), p.Journal())
+        Dim texte As String = p.TourneeImprimee()
+        Assert.That(texte, Does.Contain("SOINS Rose"), p.Journal())
+        Assert.That(texte, Does.Contain("09:00"), p.Journal())
     End Sub
 
 End Class
@@ -61,15 +64,19 @@ Partial Public Class Pilote
                                    End Function)
     End Function
 
-    ' Une tournée faite dans la base, du patient de la série, imprimée comme par le bouton de la
-    ' feuille de tournée : rend le texte du PDF.
+    ' Une tournée faite dans la base, du patient de la série et de sa première séance mise à
+    ' 09:00, imprimée comme par le bouton de la feuille de tournée : rend le texte du PDF.
     Public Function TourneeImprimee() As String
         RepondreAuxMessages()
         Dim avant As HashSet(Of String) = PdfsImprimes()
         SurLeFil("tournée imprimée", Function()
+                                         Dim seance As Integer = basSQL.SqlSelect(BasCommun.db_pat, "seance_data", "where num_patient = " & numCree).Fields("num").Value
+                                         basSQL.SqlInit()
+                                         basSQL.SqlAjout("heure_seance", "09:00")
+                                         basSQL.SqlUpdate(BasCommun.db_pat, "seance_data", "where num = " & seance)
                                          basSQL.SqlInit()
                                          basSQL.SqlAjout("num_medecin", BasCommun.Medecin.NumMedecin)
-                                         basSQL.SqlAjout("comp_seance", "")
+                                         basSQL.SqlAjout("comp_seance", "¤" & seance & "¤")
                                          basSQL.SqlAjout("comp_pat", "¤" & numCree & "¤")
                                          basSQL.SqlAjout("comp_pat_tla", "")
                                          Dim tournee As Integer = basSQL.SqlInsert(BasCommun.db_pat, "tournee_data")
