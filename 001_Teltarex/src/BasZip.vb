@@ -130,15 +130,16 @@ Module BasZip
     ''' entry.
     ''' </summary>
     Public Sub CopieZip(zipOrigine As String, ByRef zipTo As IO.Compression.ZipArchive)
-        Dim archive = IO.Compression.ZipFile.Open(zipOrigine, IO.Compression.ZipArchiveMode.Read)
-        For Each zipArchiveEntry In archive.Entries
-            Dim currentEntry = zipTo.CreateEntry(zipArchiveEntry.FullName)
-            Using s1 As IO.Stream = zipArchiveEntry.Open()
-                Using s2 As IO.Stream = currentEntry.Open()
-                    s1.CopyTo(s2)
+        Using archive = IO.Compression.ZipFile.Open(zipOrigine, IO.Compression.ZipArchiveMode.Read)
+            For Each zipArchiveEntry In archive.Entries
+                Dim currentEntry = zipTo.CreateEntry(zipArchiveEntry.FullName)
+                Using s1 As IO.Stream = zipArchiveEntry.Open()
+                    Using s2 As IO.Stream = currentEntry.Open()
+                        s1.CopyTo(s2)
+                    End Using
                 End Using
-            End Using
-        Next
+            Next
+        End Using
     End Sub
     Public Sub zzzListeFichiersDansZipZip(ByRef zip As IO.Compression.ZipArchive, ByRef ListeFichiers() As String, ByRef RepertoireReferenceZip As String)
         Dim i As Int16

@@ -71,6 +71,22 @@ Public Class SauvegardeTests
         Assert.That(File.ReadAllText(Path.Combine(c, "zipessai", "a.txt")), [Is].EqualTo("essai"))
     End Sub
 
+    ' Un zip copié dans un autre : le zip copié est rendu, il peut être ouvert en écriture ensuite.
+    <Test, Order(6)>
+    Public Sub ZipCopieRendLeZipDOrigine()
+        Dim c As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c")
+        Dim origine As String = Path.Combine(c, "zipcopie.zip")
+        File.Delete(origine)
+        Using z As New IO.Compression.ZipArchive(File.Create(origine), IO.Compression.ZipArchiveMode.Create)
+            z.CreateEntry("a.txt")
+        End Using
+        Using cible As New IO.Compression.ZipArchive(New MemoryStream(), IO.Compression.ZipArchiveMode.Update)
+            BasZip.CopieZip(origine, cible)
+            Assert.That(cible.Entries.Single().FullName, [Is].EqualTo("a.txt"))
+        End Using
+        Assert.DoesNotThrow(Sub() File.Open(origine, FileMode.Open, FileAccess.ReadWrite, FileShare.None).Dispose())
+    End Sub
+
     ' Le nom du médecin 100 de la base, remplacé par nouveau s'il est donné.
     Private Shared Function NomDuMedecin(ByVal base As String, Optional ByVal nouveau As String = "") As String
         Dim db As DAO.Database = Nothing
