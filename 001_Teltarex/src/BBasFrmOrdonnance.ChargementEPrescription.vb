@@ -55,7 +55,9 @@ Partial Module BBasFrmOrdonnance
             For i = 0 To infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL.Length - 1
                 ordonnance.Medicament(infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL(i).NumLigne - 1).Initialize
                 ordonnance.Medicament(infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL(i).NumLigne - 1).NumMed = vidal.interface_vidal.getNumProduitParLPP(infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL(i).CodeLPP)
-                If VidalLibrary Then
+                If ordonnance.Medicament(infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL(i).NumLigne - 1).NumMed = 0 Then
+                    ' LPP code absent from the drug base: the line keeps only its label.
+                ElseIf VidalLibrary Then
                     vidal.interface_vidal.MajUvDansMedicament(ordonnance.Medicament(infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL(i).NumLigne - 1))
                     vidal.interface_vidal.MajSpecialiteDansMedicament(ordonnance.Medicament(infoPrescription.PRESCRIPTION.CONTENUPRESCRIPTION.LIGDISPOSITIFMEDICAL(i).NumLigne - 1))
                 Else
@@ -121,6 +123,25 @@ Partial Module BBasFrmOrdonnance
                                 Next
                             End If
                             With INFOMODIFICATION(j).MODIFICATION(k).LIGMODIFICATION(l).LIGDISPOSITIFMEDICAL
+                                If .Id > ordonnance.NbMedicament Then
+                                    ordonnance.NbMedicament = .Id
+                                    ReDim Preserve ordonnance.Medicament(ordonnance.NbMedicament - 1)
+                                    ordonnance.Medicament(ordonnance.NbMedicament - 1).Initialize
+                                    ordonnance.Medicament(ordonnance.NbMedicament - 1).ligneAjoutee = True
+                                    ordonnance.Medicament(ordonnance.NbMedicament - 1).NumMed = vidal.interface_vidal.getNumProduitParLPP(.CodeLPP)
+                                    If ordonnance.Medicament(ordonnance.NbMedicament - 1).NumMed = 0 Then
+                                        ' As above, a code absent from the drug base leaves only the label.
+                                    ElseIf VidalLibrary Then
+                                        vidal.interface_vidal.MajUvDansMedicament(ordonnance.Medicament(ordonnance.NbMedicament - 1))
+                                        vidal.interface_vidal.MajSpecialiteDansMedicament(ordonnance.Medicament(ordonnance.NbMedicament - 1))
+                                    Else
+                                        Dim codeFormeGalenique As Short = Left(ordonnance.Medicament(ordonnance.NbMedicament - 1).NumMed, 1)
+                                        ordonnance.Medicament(ordonnance.NbMedicament - 1).NumMed = Right(ordonnance.Medicament(ordonnance.NbMedicament - 1).NumMed, CStr(ordonnance.Medicament(ordonnance.NbMedicament - 1).NumMed).Length - 1)
+                                        vidal.interface_vidal.MajUvDansMedicament(ordonnance.Medicament(ordonnance.NbMedicament - 1), codeFormeGalenique)
+                                        vidal.interface_vidal.MajSpecialiteDansMedicament(ordonnance.Medicament(ordonnance.NbMedicament - 1), codeFormeGalenique)
+                                    End If
+                                    ordonnance.Medicament(ordonnance.NbMedicament - 1).LibellePublicMed = .LibelleLPPLibre
+                                End If
                                 Dim libelle As String = ""
                                 If Not .LibelleMarque Is Nothing Then
                                     libelle = .LibelleMarque

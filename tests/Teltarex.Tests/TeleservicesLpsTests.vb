@@ -84,6 +84,13 @@ Public Class TeleservicesLpsTests
         Assert.That(p.OuvrirEPrescription("202612010930150009"), [Is].EqualTo("1|3400900000011|1 comprimé 3 fois par jour"), p.Journal())
     End Sub
 
+    ' Une ePrescription d'un dispositif sans code LPP de la base, à laquelle le pharmacien a ajouté
+    ' un dispositif : l'ordonnance chargée porte les deux lignes, l'ajoutée marquée comme telle.
+    <Test, Order(6)>
+    Public Sub EPrescriptionAvecDispositifAjoute()
+        Assert.That(p.EPrescriptionAvecDispositifAjoute("FAUTEUIL ROULANT", "CANNE ANGLAISE"), [Is].EqualTo("2|FAUTEUIL ROULANT|False|CANNE ANGLAISE|True"), p.Journal())
+    End Sub
+
     ' Une ordonnance de deux médicaments imprimée avec consentement : la plateforme l'enregistre, le
     ' PDF porte son numéro ; de l'accueil, « Recherche de ePrescriptions » la trouve et l'ouvre avec
     ' ses lignes sur l'écran des prescriptions, prête à imprimer.
@@ -231,6 +238,24 @@ Partial Public Class Pilote
                                                      Return .NbMedicament & "|" & .Medicament(0).CIP & "|" & .Medicament(0).Posologie.LibellePosologie
                                                  End With
                                              End Function))
+    End Function
+
+    ' Une ePrescription d'un dispositif de ce libellé, dont une modification ajoute une seconde ligne
+    ' de dispositif, chargée comme l'ouvre l'écran des prescriptions : rend « nombre de lignes », puis
+    ' « libellé|ajoutée » de chaque ligne.
+    Public Function EPrescriptionAvecDispositifAjoute(ByVal prescrit As String, ByVal ajoute As String) As String
+        Return CStr(SurLeFil("l'ePrescription", Function()
+                                                    Dim info As New Teleservices.ePrescriptionService.INFOPRESCRIPTION_SE_ARCONSEPRESCR With {.PRESCRIPTION = New Teleservices.ePrescriptionService.PRESCRIPTION_SE_CREEREPRESCR With {.NbLignes = 1, .CONTENUPRESCRIPTION = New Teleservices.ePrescriptionService.CONTENUEPRESCRIPTION With {.LIGDISPOSITIFMEDICAL = {New Teleservices.ePrescriptionService.LIGDISPOSITIFMEDICAL_SE_CREEREPRESCR With {.NumLigne = 1, .LibelleLPPLibre = prescrit}}}}}
+                                                    Dim ligne As New Teleservices.ePrescriptionService.LIGMODIFICATION_SE_ARCONSEPRESCR With {.LIGDISPOSITIFMEDICAL = New Teleservices.ePrescriptionService.LIGDISPOSITIFMEDICAL_SE_CREEREPRESCR With {.Id = 2, .LibelleLPPLibre = ajoute}}
+                                                    Dim modifications() As Teleservices.ePrescriptionService.INFOMODIFICATION_SE_ARCONSEPRESCR_INF_MODIF = {New Teleservices.ePrescriptionService.INFOMODIFICATION_SE_ARCONSEPRESCR_INF_MODIF With {.EXECUTANT = New Teleservices.ePrescriptionService.EXECUTANT_SE_CREEREPRESCR, .MODIFICATION = {New Teleservices.ePrescriptionService.MODIFICATION_SE_ARCONSEPRESCR With {.LIGMODIFICATION = {ligne}}}}}
+                                                    Dim executions() As Teleservices.ePrescriptionService.INFOEXECUTION_SE_ARCONSEPRESCR_INF_EXEC = {}
+                                                    Dim o As TypeOrdonnance = BBasFrmOrdonnance.chargerEPrescription(info, modifications, executions)
+                                                    Dim r As String = CStr(o.NbMedicament)
+                                                    For i As Integer = 0 To o.NbMedicament - 1
+                                                        r &= "|" & o.Medicament(i).LibellePublicMed & "|" & o.Medicament(i).ligneAjoutee
+                                                    Next
+                                                    Return r
+                                                End Function))
     End Function
 
     ' Un dossier fait à l'écran, une ordonnance des premiers médicaments cherchés, Imprimer avec
