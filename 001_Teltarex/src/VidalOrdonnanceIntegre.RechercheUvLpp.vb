@@ -133,7 +133,9 @@ Partial Class VidalOrdonnanceIntegre
                                            ByRef nbRecord As Integer,
                                            ByRef FlgRechercheSpecialiteHumaineSeulement As Object,
                                            ByRef FlgAvecHomeo As Boolean,
-                                           ByRef rI As Recordset)
+                                           ByRef rI As Recordset,
+                                           ByRef SRecherche As String,
+                                           ByRef listCountMax As Integer)
         Dim tempsExecuteSql As Integer
         Dim i, j, k, nbRec As Integer
         Dim LibelleAAfficher As String
@@ -507,7 +509,7 @@ FINRECHERCHE:
         ' v_count only receives the SQL execution time through ByRef.
         rI = rRechercheUVParLibelle(SRecherche, FlgTriPrix, v_count)
         'UPGRADE_WARNING: L'objet FlgRechercheSpecialiteHumaineSeulement ne peut pas être converti en Integer. Cliquez ici pour plus d'informations : 'ms-help://MS.VSCC.v90/dv_commoner/local/redirect.htm?keyword="93DEEE46-09AC-4406-AAB9-4F3B8549EAA1"'
-        RechercheUVLPPParLibelle(False, liste, FlgTriPrix, nbRecord, FlgRechercheSpecialiteHumaineSeulement, FlgAvecHomeo, rI)
+        RechercheUVLPPParLibelle(False, liste, FlgTriPrix, nbRecord, FlgRechercheSpecialiteHumaineSeulement, FlgAvecHomeo, rI, SRecherche, listCountMax)
         rI.Close()
         rI = Nothing
 

@@ -256,7 +256,7 @@ fin:
 		Dim rrecordset As DAO.Recordset
 		
 		rrecordset = rRechercheLPPParLibelle(SRecherche, FlgTriPrix)
-		RechercheUVLPPParLibelle(True, liste, FlgTriPrix, nbRecord, FlgRechercheSpecialiteHumaineSeulement, FlgAvecHomeo, rrecordset)
+		RechercheUVLPPParLibelle(True, liste, FlgTriPrix, nbRecord, FlgRechercheSpecialiteHumaineSeulement, FlgAvecHomeo, rrecordset, SRecherche, listCountMax)
 		' The recordset is closed only after RechercheUVLPPParLibelle has filled the list.
 		rrecordset.Close()
 		rrecordset = Nothing

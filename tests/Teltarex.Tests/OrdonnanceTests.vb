@@ -79,6 +79,13 @@ Public Class OrdonnanceTests
         Assert.That(ecrans.OrdonnanceParVoie("PARA", "orale"), [Is].EqualTo("orale"), ecrans.Journal())
     End Sub
 
+    ' La recherche par unité de vente que l'appelant borne à deux lignes : sans texte, sur les trois
+    ' médicaments de la base, la liste en garde deux.
+    <Test>
+    Public Sub RechercheBorneeParLAppelant()
+        Assert.That(ecrans.UnitesDeVente("", 2), [Is].EqualTo(2), ecrans.Journal())
+    End Sub
+
     ' L'état civil, puis l'ordonnance ouverte depuis lui : Retour rend l'état civil.
     <Test>
     Public Sub RetourRendLEcranPrecedent()
@@ -206,6 +213,21 @@ Public Class EcransOrdonnance
         SurOrdonnance(Function(f) GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.BRetour, New Object() {EventArgs.Empty}))
         Thread.Sleep(1000)
         Return SurOrdonnance(Function(f) Application.OpenForms.Cast(Of Form).First(Function(o) o.Name = "FrmMdi").ActiveMdiChild.Name)
+    End Function
+
+    ' L'écran d'ordonnance ouvert, la recherche par unité de vente de ce texte, bornée par
+    ' l'appelant, comme la lance RechercheMedicament : rend le nombre de lignes de la liste.
+    Public Function UnitesDeVente(ByVal texte As String, ByVal borne As Integer) As Integer
+        SurOrdonnance(Function(f)
+                          appel_frm_outil(300)
+                          Return Nothing
+                      End Function)
+        Return CInt(SurOrdonnance(Function(f)
+                                      Dim liste As New List(Of String)
+                                      FlgNewRecherche = False
+                                      vidal.interface_vidal.RechercheUVParLibelle(texte, liste, 0, False, Nothing, borne, False)
+                                      Return liste.Count
+                                  End Function))
     End Function
 
     ' Accueil > Base de médicaments : l'écran d'ordonnance sur le dossier 1.
