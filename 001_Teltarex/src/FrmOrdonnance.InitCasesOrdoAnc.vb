@@ -141,7 +141,7 @@ Partial Friend Class FrmOrdonnance
             IndexRecherche = 1
             EcritureFichierIni(IndexRecherche, "init", "IndexRecherche")
             max = UBound(tssrecherche) - 1
-            For i = 1 To max
+            For i = 0 To max
                 tempo = tssrecherche(i)
                 tempo.Visible = True
                 tempo.Enabled = True
