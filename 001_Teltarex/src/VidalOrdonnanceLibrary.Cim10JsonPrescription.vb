@@ -298,18 +298,8 @@ Partial Friend Class VidalOrdonnanceLibrary
             allaitementType = Breastfeeding.Total
         End If
         ''HepaticInsufficiency
-        Dim insuffisanceHepatique As DorroRo.Domain.HepaticInsufficiency
-        ' The glomerular filtration rate is banded: above 89 gives None, 60–89 Moderate, 1–59
-        ' Severe, and 0 or below Undefined.
-        If patient.DebitFiltrationGlomerulaire > 89 Then
-            insuffisanceHepatique = DorroRo.Domain.HepaticInsufficiency.None
-        ElseIf patient.DebitFiltrationGlomerulaire > 59 Then
-            insuffisanceHepatique = DorroRo.Domain.HepaticInsufficiency.Moderate
-        ElseIf patient.DebitFiltrationGlomerulaire > 0 Then
-            insuffisanceHepatique = DorroRo.Domain.HepaticInsufficiency.Severe
-        Else
-            insuffisanceHepatique = DorroRo.Domain.HepaticInsufficiency.Undefined
-        End If
+        ' The patient's record holds no liver function (the filtration rate is a renal one).
+        Dim insuffisanceHepatique As DorroRo.Domain.HepaticInsufficiency = DorroRo.Domain.HepaticInsufficiency.Undefined
         Dim i As Integer
         ''allergic Classes
         Dim allergicClass As New List(Of Integer)
