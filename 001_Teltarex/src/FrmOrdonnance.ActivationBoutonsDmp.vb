@@ -475,6 +475,7 @@ Partial Friend Class FrmOrdonnance
             Dim alim As ServicesDMP.Alimentation = DMP.dmp.initialiserEnvoiDocument(timestampDocument, "57833-6", Nothing, False, True, True, False, Nothing, "")
 
             If alim Is Nothing Then
+                DMP.dmp.afficherMessagesDMP = True
                 AjouteJournal("Nir invalide pour envoi vers DMP", False)
                 Exit Sub
             End If
@@ -498,7 +499,8 @@ Partial Friend Class FrmOrdonnance
             End If
 
         Catch ex As Exception
-
+            DMP.dmp.afficherMessagesDMP = True
+            AjouteJournal("envoi_dmp_presc" & ex.Message, False)
         End Try
 
     End Sub
