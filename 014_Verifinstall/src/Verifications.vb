@@ -152,20 +152,20 @@ Module Verifications
             End If
             ' fisisv32.ini de VirtualStore
             ligneini1 = Space(255)
-            ' This copy is looked up under the roaming AppData folder. Its absence is silent, with
+            ' This copy is looked up under the local AppData folder. Its absence is silent, with
             ' no report line.
-            If File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\VirtualStore\windows\fisisv32.ini") Then
+            If File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\VirtualStore\windows\fisisv32.ini") Then
                 section = "options"
                 cle = "fisisv32log"
                 val1 = ""
-                resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\VirtualStore\windows\fisisv32.ini")
+                resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\VirtualStore\windows\fisisv32.ini")
                 If resultat1 = 0 Then
                     ' La vache on a un pb on change le log vers Transcam dans fin de la loi
                     cle = dossiertranscam & "\fisisv32.log"
                     section = "options"
                     val1 = "fisisv32log"
 
-                    resultat1 = WritePrivateProfileString(section, val1, cle, System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\VirtualStore\windows\fisisv32.ini")
+                    resultat1 = WritePrivateProfileString(section, val1, cle, System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\VirtualStore\windows\fisisv32.ini")
                     tb.Text = tb.Text & "Correction du log de fisisv32 de Virtualstore avec " & dossiertranscam & "\fisisv32.log" & vbCrLf
                 Else
                     tb.Text = tb.Text & "Log de fisisv32 de virtualstore défini vers " & Mid(ligneini1, 1, resultat1) & vbCrLf
@@ -192,18 +192,18 @@ Module Verifications
             ligneini1 = Space(255)
             ' This block repeats the Repdll check for the VirtualStore copy only when that file
             ' exists.
-            If File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\VirtualStore\windows\fisisv32.ini") Then
+            If File.Exists(System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\VirtualStore\windows\fisisv32.ini") Then
                 section = "options"
                 cle = "Repdll"
                 val1 = ""
-                resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\VirtualStore\windows\fisisv32.ini")
+                resultat1 = GetPrivateProfileString(section, cle, val1, ligneini1, 255, System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\VirtualStore\windows\fisisv32.ini")
                 If Left(ligneini1, resultat1) <> dossierx86santesocial() & "\fsv\" & ssvVersion & "\lib" Then
                     '  change le repertoire des librairies def pour fisisv32
                     val1 = dossierx86santesocial() & "\fsv\" & ssvVersion & "\lib"
                     cle = "Repdll"
                     section = "options"
 
-                    resultat1 = WritePrivateProfileString(section, cle, val1, System.Environment.GetFolderPath(System.Environment.SpecialFolder.ApplicationData) & "\VirtualStore\windows\fisisv32.ini")
+                    resultat1 = WritePrivateProfileString(section, cle, val1, System.Environment.GetFolderPath(System.Environment.SpecialFolder.LocalApplicationData) & "\VirtualStore\windows\fisisv32.ini")
                     tb.Text = tb.Text & "Correction du repertoire des librairies fisisv32 de Virtualstore avec " & dossierx86santesocial() & "\fsv\" & ssvVersion & "\lib" & vbCrLf
 
                 End If

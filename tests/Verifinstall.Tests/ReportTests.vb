@@ -51,4 +51,17 @@ Public Class ReportTests
         StringAssert.Contains("Repdll=C:\Program Files (x86)\santesocial\fsv\1.40.13\lib", ini)
         StringAssert.Contains("Log de fisisv32 de windows défini vers c:\Teltarex\fisisv32.log", Report())
     End Sub
+
+    ' La copie virtualisée de fisisv32.ini est celle du dossier local de l'utilisateur (VirtualStore).
+    <Test>
+    Public Sub CorrigeLaCopieVirtualStoreDuDossierLocal()
+        Directory.CreateDirectory(Path.Combine(c, "teltarex"))
+        Directory.CreateDirectory(Path.Combine(c, "windows"))
+        File.WriteAllText(Path.Combine(c, "windows", "fisisv32.ini"), "[options]" & vbCrLf)
+        Dim ombre As String = Path.Combine(c, "Users", "Teltarex", "AppData", "Local", "VirtualStore", "windows")
+        Directory.CreateDirectory(ombre)
+        File.WriteAllText(Path.Combine(ombre, "fisisv32.ini"), "[options]" & vbCrLf)
+        StringAssert.Contains("Correction du log de fisisv32 de Virtualstore avec c:\Teltarex\fisisv32.log", Report())
+        StringAssert.Contains("fisisv32log=c:\Teltarex\fisisv32.log", File.ReadAllText(Path.Combine(ombre, "fisisv32.ini")))
+    End Sub
 End Class
