@@ -462,6 +462,7 @@ exitfunc:
             Do
                 ligne = LineInput(1)
                 i = i + 1
+                On Error GoTo Erreurligne
 
                 If Len(Trim(ligne)) <> 0 And Left(ligne, 1) <> "'" And Left(ligne, 1) <> ";" And Left(ligne, 1) <> "*" And Left(ligne, 1) <> """" And Left(ligne, 1) <> "/" Then
                     pMode = InStr(ligne, "*")
@@ -1083,11 +1084,18 @@ exitfunc:
                         MsgBox(s, MsgBoxStyle.Information, "Installation DALNERIA")
                     End If
                 End If
+Lignesuivante:
+                On Error Resume Next
             Loop While Not (EOF(1))
         End If
         FileClose(1)
         traiter_fichier = 1
         Exit Function
+Erreurligne:
+        s = "Ligne " & i & " : Le fichier '" & Fichier & "' contient une instruction en erreur : " & ErrorToString() & " (" & Err.Number & ")" & vbCrLf & "La suite de cette ligne sera ignorée."
+        Log(s)
+        MsgBox(s, MsgBoxStyle.Exclamation, "Installation DALNERIA")
+        Resume Lignesuivante
 Exitfunction:
         Log(s)
         MauvaisePioche()

@@ -88,6 +88,25 @@ Public Class ScriptTests
         StringAssert.Contains("Fichier C:\dest\vieux.txt non modifié", Lire("DradaVio.log"))
     End Sub
 
+    ' Une instruction en erreur (ici une date illisible) est signalée et la suite de sa ligne
+    ' ignorée ; le script continue avec les lignes suivantes.
+    <Test>
+    Public Sub SignaleUneInstructionEnErreur()
+        Ecrire(maj, "limite.txt", "nouveau") : Ecrire(dest, "limite.txt", "ancien", #6/1/2020#)
+        Ecrire(maj, "autre.txt", "nouveau")
+        Ecrire(maj, "maj.txt", "DATEINFERIEURE*limite.txt*%ORIGINE*%DESTINATION*12/31/2021" & vbCrLf &
+               "TOUJOURS*autre.txt*%ORIGINE*%DESTINATION*" & vbCrLf)
+
+        Using boites As New Boites("OK")
+            traiter_fichier("C:\maj\maj.txt")
+            Assert.AreEqual(0, boites.Restantes)
+        End Using
+
+        Assert.AreEqual("ancien", Lire("limite.txt"))
+        Assert.AreEqual("nouveau", Lire("autre.txt"))
+        StringAssert.Contains("Ligne 1 : Le fichier 'C:\maj\maj.txt' contient une instruction en erreur", Lire("DradaVio.log"))
+    End Sub
+
     ' Une partie de version à cinq chiffres compte comme un nombre (1.10000 est plus récente que
     ' 1.9999), et une version courte est complétée par des zéros.
     <Test>
