@@ -761,11 +761,11 @@ Public Module interface_entree_CCAM
     End Function
 
     Public Function getCompatibiliteActe(ByVal code As String, ByVal dateReference As String, ByRef erreur As Boolean) As Boolean
-        Return getCompatibiliteActe(code, dateReference, erreur)
+        Return mdetailCCAM.getCompatibiliteActe(code, dateReference, erreur)
     End Function
 
     Public Function estJourFerie(ByVal dateReference As String, ByRef erreur As Boolean) As Boolean
-        Return estJourFerie(dateReference, erreur)
+        Return mdetailCCAM.estJourFerie(dateReference, erreur)
     End Function
 
     ' Travaux octobre 2008 (modifier un code regroupement)

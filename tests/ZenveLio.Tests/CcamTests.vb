@@ -33,4 +33,16 @@ Public Class CcamTests
         Assert.AreEqual(14.26D, CCAMmod.CCAM_RecupMontant("DEQP003", "1", "0", Today, modifie))
         Assert.IsFalse(modifie)
     End Sub
+
+    ' Le référentiel ne répond rien pour la caisse 751 et le modificateur A au 01/05/2024 : ni
+    ' férié (avec l'erreur levée), ni acte incompatible.
+    <Test>
+    Public Sub JourFerieEtCompatibiliteSansReponseDuReferentiel()
+        Dim erreur As Boolean
+        interface_entree_CCAM.setDonneesGenerales("751", #5/1/2024#)
+        interface_entree_CCAM.setTypeModificateurs("A")
+        Assert.IsFalse(interface_entree_CCAM.estJourFerie("01/05/2024", erreur))
+        Assert.IsTrue(erreur)
+        Assert.IsTrue(interface_entree_CCAM.getCompatibiliteActe("DEQP003", "01/05/2024", erreur))
+    End Sub
 End Class
