@@ -226,15 +226,15 @@ err_majlien:
 			FileGet(3, caractere)
 			' LF ends a line and CR is dropped; PrintLine writes each kept line back with CRLF.
 			If Asc(caractere) = 10 Then
-				' Numbers above 100000 are searched with the prefix F, smaller ones with FSE. The
-				' Text comparison ignores case.
+				' Numbers above 100000 are searched with the prefix F, smaller ones with FSE, as the
+				' whole quoted field, so that 12 does not match FSE123. The Text comparison ignores case.
 				If fse > 100000 Then
-					If InStr(1, texte, "F" & Trim(Str(fse)), CompareMethod.Text) = 0 Then
+					If InStr(1, texte, Chr(34) & "F" & Trim(Str(fse)) & Chr(34), CompareMethod.Text) = 0 Then
 						PrintLine(2, texte)
 					Else
 					End If
 				Else
-					If InStr(1, texte, "FSE" & Trim(Str(fse)), CompareMethod.Text) = 0 Then
+					If InStr(1, texte, Chr(34) & "FSE" & Trim(Str(fse)) & Chr(34), CompareMethod.Text) = 0 Then
 						PrintLine(2, texte)
 					Else
 					End If
@@ -248,7 +248,7 @@ err_majlien:
 		End While 
 		' The text after the last line feed is kept as it is, without a line end.
 		If texte <> "" Then
-			If InStr(1, texte, IIf(fse > 100000, "F", "FSE") & Trim(Str(fse)), CompareMethod.Text) = 0 Then
+			If InStr(1, texte, Chr(34) & IIf(fse > 100000, "F", "FSE") & Trim(Str(fse)) & Chr(34), CompareMethod.Text) = 0 Then
 				Print(2, texte)
 			End If
 		End If

@@ -141,6 +141,22 @@ Public Class ReglementTests
         End Try
     End Function
 
+    ' La feuille 12 retirée du fichier d'échange Ag2035 (mag2035.delfseag2035) : la ligne de la
+    ' feuille 123, dont le numéro commence par 12, reste.
+    <Test>
+    Public Sub SuppressionAg2035GardeLaFeuilleDontLeNumeroLaProlonge()
+        mag2035.varag2035b = Path.Combine(dossier, "ag2035.mdb")
+        mag2035.varag2035c = Path.Combine(dossier, "ag2035.ag")
+        File.WriteAllText(mag2035.varag2035c, "15/03/2024,""DUPONT JEANNE"",""FSE12""" & vbCrLf & "15/03/2024,""MARTIN PAUL"",""FSE123""" & vbCrLf)
+        Try
+            mag2035.delfseag2035(12)
+            Assert.AreEqual({"15/03/2024,""MARTIN PAUL"",""FSE123"""}, File.ReadAllLines(mag2035.varag2035c))
+        Finally
+            mag2035.varag2035b = ""
+            mag2035.varag2035c = ""
+        End Try
+    End Sub
+
     ' Une feuille sans groupe non signé stocké (la liste des lots en affiche le montant) : 0, sans erreur.
     <Test>
     Public Sub MontantDUneFeuilleSansGroupeStocke()
