@@ -284,14 +284,15 @@ Module TLAmod
                 TrapSSVError(l)
                 l = FISISV_TLA_ChargerDonneesTLA(G_resVitale)
                 TrapSSVError(l)
-                ' On success l is 0, so the code goes straight to reading structure 0 without
-                ' identifying the TLA again.
+                ' On success the TLA is identified again, so that structure 0 read below is its
+                ' identification with the new header, not the load's answer.
                 If l <> 0 Then
                     MsgBox("TransCAM n'a pas pu initialiser l'entête FSE sur ce TLA." & vbCrLf _
                            & "Essayez de procéder à cette initialisation manuellement." & vbCrLf _
                            & vbCrLf & "Il est conseillé d'utiliser la valeur : " & entete.ToString("000"), MsgBoxStyle.Exclamation, TLA_TITRE)
                     Return TrapTLAError.TRAPTLA_ENTETENUMFSE_NONINITIALISEE
                 End If
+                l = FISISV_TLA_IdentifierTLA(G_resVitale, TLA_VERSIONCDC)
             Else
                 Return TrapTLAError.TRAPTLA_ENTETENUMFSE_NONINITIALISEE
             End If
