@@ -273,7 +273,7 @@ Partial Friend Class frmdefmedecin
             tb.MoveNext()
         Loop
 
-        ctarif.SelectedIndex = 0
+        If ctarif.Items.Count > 0 Then ctarif.SelectedIndex = 0
 
     End Sub
 End Class

@@ -82,6 +82,13 @@ Public Class HandlersBTests
         Assert.That(p.EffacementPermis(1), [Is].EqualTo("False"), p.Journal())
     End Sub
 
+    ' La fiche du médecin déverrouillée, une convention sans zone tarifaire dans la base choisie :
+    ' la liste des zones reste vide, sans erreur.
+    <Test, Order(8)>
+    Public Sub ConventionSansZoneTarifaire()
+        Assert.That(p.ZonesDeLaConvention(3), [Is].EqualTo("0|-1"), p.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -265,6 +272,23 @@ Partial Public Class Pilote
                                      End Function)
         Dim f As frmreparation = Ecran(102, "frmreparation")
         Return SurLeFil("cases", Function() If(f.r_base(5).Checked, "5", "") & If(f.r_base(7).Checked, "7", ""))
+    End Function
+
+    ' Les zones de la convention (son numéro est sa place dans la liste) mises sous une autre le
+    ' temps de la choisir. Rend « zones listées|zone choisie ».
+    Public Function ZonesDeLaConvention(ByVal convention As Integer) As String
+        RepondreAuxMessages()
+        Dim f As frmdefmedecin = Ecran(100, "frmdefmedecin")
+        Deverrouiller(f.protection)
+        Return CStr(SurLeFil("convention", Function()
+                                               BasCommun.db_com.Execute("UPDATE ssv_zone_tarif_base SET code_convention = 99 WHERE code_convention = " & convention)
+                                               Try
+                                                   f.Cconvention.SelectedIndex = convention
+                                                   Return f.ctarif.Items.Count & "|" & f.ctarif.SelectedIndex
+                                               Finally
+                                                   BasCommun.db_com.Execute("UPDATE ssv_zone_tarif_base SET code_convention = " & convention & " WHERE code_convention = 99")
+                                               End Try
+                                           End Function))
     End Function
 
     ' ---------------------------------------------------------------- outils
