@@ -67,9 +67,9 @@ Friend Class frmractes
         i = 1
         If Gridresults.Row > -1 Then
             ReDim actes_select(1)
-            ' If RowSel is above Row, the loop runs zero times and actes_select keeps one empty
-            ' slot at index 1. Tdetailacte ends up showing the label of the last selected row.
-            For ligne = Gridresults.Row To Gridresults.RowSel
+            ' The selection runs from Row to RowSel, either way; the rows are taken from the top.
+            ' Tdetailacte ends up showing the label of the lowest selected row.
+            For ligne = System.Math.Min(Gridresults.Row, Gridresults.RowSel) To System.Math.Max(Gridresults.Row, Gridresults.RowSel)
                 ReDim Preserve actes_select(i)
                 actes_select(i) = Gridresults.TextMatrix(ligne, i_col_num)
                 Tdetailacte.Text = Gridresults.TextMatrix(ligne, i_col_lib)

@@ -70,9 +70,42 @@ Public Class HandlersCTests
         Assert.That(supplement(r(1)), [Is].EqualTo(supplement(r(0))), r(0) & vbLf & r(1))
     End Sub
 
+    ' La recherche d'actes, DEQP003 tapé (l'acte du référentiel et celui hors cabinet) : la
+    ' seconde ligne choisie, puis Maj+Haut ; les deux lignes sont retenues.
+    <Test, Order(7)>
+    Public Sub ActesChoisisEnRemontant()
+        Assert.That(p.ActesChoisisEnRemontant("DEQP003"), [Is].EqualTo("0|1"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' La recherche d'actes ouverte comme le fait « Ajouter » de la liste CCAM, l'acte tapé. Rend
+    ' les lignes retenues, puis la referme.
+    Public Function ActesChoisisEnRemontant(ByVal acte As String) As String
+        RepondreAuxMessages()
+        Fenetre("FrmMdi").BeginInvoke(New MethodInvoker(Sub() bascommun_frm.AffichageFrm(Global.Teltarex.My.MyProject.Forms.frmractes, Nothing, False)))
+        AttendreQue("la recherche d'actes", Function() Ouverte("frmractes") IsNot Nothing)
+        Dim r As frmractes = Fenetre("frmractes")
+        SurLeFil("acte tapé", Function()
+                                  r.tacte.Text = acte
+                                  GetType(Control).GetMethod("OnKeyUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(r.tacte, New Object() {New KeyEventArgs(Keys.D3)})
+                                  Return Nothing
+                              End Function)
+        AttendreQue("les actes trouvés", Function() r.Gridresults.Rows = 2)
+        Dim lu As String = CStr(SurLeFil("sélection", Function()
+                                                          r.Gridresults.Row = 1
+                                                          Touche(r.Gridresults, Keys.Up Or Keys.Shift)
+                                                          Return String.Join("|", r.actes_select, 1, r.actes_select.Length - 1)
+                                                      End Function))
+        SurLeFil("fermeture", Function()
+                                  r.Hide()
+                                  Return Nothing
+                              End Function)
+        AttendreQue("la fin de la recherche", Function() Ouverte("frmractes") Is Nothing)
+        Return lu
+    End Function
 
     ' Rend « titre|cotation|montant en centimes|texte » de la consultation enregistrée, puis le post-it affiché.
     Public Function ConsultationEnregistree(ByVal nom As String, ByVal prenom As String, ByVal observation As String, ByVal conclusion As String, ByVal cotation As String) As String
