@@ -360,9 +360,9 @@ Friend Class frmdefdesti
         oldcurs = System.Windows.Forms.Cursor.Current
         System.Windows.Forms.Cursor.Current = Windows.Forms.Cursors.WaitCursor
 
-        If (My.Computer.Keyboard.ShiftKeyDown And 2) Then
+        If My.Computer.Keyboard.CtrlKeyDown Then
 
-        ElseIf (My.Computer.Keyboard.ShiftKeyDown And 4) And n_data < desti.Properties("sep_demo").Value Then
+        ElseIf My.Computer.Keyboard.AltKeyDown And n_data < desti.Properties("sep_demo").Value Then
 
             If MsgBox("Vous allez " & LCase(masque.Text) & " tous les destinataires livrés avec la démonstration" & CrLf & "Confirmez vous cette modification ?", MsgBoxStyle.Critical Or _
                 MsgBoxStyle.YesNo Or MsgBoxStyle.Question Or MsgBoxStyle.DefaultButton2, "Modification des destinataires") = vbYes Then

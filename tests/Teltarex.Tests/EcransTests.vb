@@ -50,9 +50,67 @@ Public Class EcransTests
         Assert.That(r(3), Does.Contain("je vous adresse ce patient"), p.Journal())
     End Sub
 
+    ' Un correspondant livré dans la base, un autre enregistré à l'écran, tous deux de la
+    ' démonstration (sep_demo de la table au-delà d'eux) : Alt tenue, « Masquer » masque aussi le
+    ' premier, un second clic le rend.
+    <Test>
+    Public Sub CorrespondantsDeLaDemonstrationMasquesAvecAlt()
+        Assert.That(p.CorrespondantMasqueAvecAlt("LIVRE", "MASQUE"), [Is].EqualTo("True|False"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend « masqué après le premier clic|après le second » du correspondant livré, lu dans la base.
+    Public Function CorrespondantMasqueAvecAlt(ByVal livre As String, ByVal nom As String) As String
+        RepondreAuxMessages()
+        SurLeFil("correspondant livré", Function()
+                                            basSQL.SqlInit()
+                                            basSQL.SqlAjout("nom", livre)
+                                            Return basSQL.SqlInsert(BasCommun.db_com, "repertoire_base")
+                                        End Function)
+        Dim f As frmcourrier = Ecran(207, "frmcourrier")
+        Poster(f.b_correspondant)
+        AttendreQue("les correspondants", Function() Ouverte("frmdefdesti") IsNot Nothing)
+        Dim d As frmdefdesti = Fenetre("frmdefdesti")
+        SurLeFil("correspondant", Function()
+                                      d.tnom.Text = nom
+                                      d.tprenom.Text = "Jean"
+                                      Return Nothing
+                                  End Function)
+        ClicJusquAuBout(d.enregistre)
+        SurLeFil("correspondants de la démonstration", Function() SepDemo(1000000))
+        Dim lu As New List(Of String)
+        For k As Integer = 1 To 2
+            lu.Add(CStr(SurLeFil("Alt et Masquer", Function()
+                                                      AltTenue(True)
+                                                      Try
+                                                          GetType(Control).GetMethod("OnMouseUp", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(d.masque, New Object() {New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0)})
+                                                      Finally
+                                                          AltTenue(False)
+                                                      End Try
+                                                      Return basSQL.SqlSelect(BasCommun.db_com, "repertoire_base", "nom = '" & livre & "'").Fields("annule").Value
+                                                  End Function)))
+        Next
+        SurLeFil("sep_demo rendu", Function() SepDemo(0))
+        ClicJusquAuBout(d.retour)
+        AttendreQue("le retour aux courriers", Function() Ouverte("frmdefdesti") Is Nothing AndAlso Not enCours.Contains(f.b_correspondant))
+        Return String.Join("|", lu)
+    End Function
+
+    Private Shared Function SepDemo(ByVal n As Integer) As Object
+        BasCommun.db_com.TableDefs("repertoire_base").Properties("sep_demo").Value = n
+        Return Nothing
+    End Function
+
+    ' La touche Alt tenue ou lâchée, dans l'état du clavier que Mono tient pour X11 (ModifierKeys).
+    Private Shared Sub AltTenue(ByVal tenue As Boolean)
+        Dim x11 As Type = GetType(Form).Assembly.GetType("System.Windows.Forms.XplatUIX11")
+        Dim clavier As Object = x11.GetField("Keyboard", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
+        Dim etat() As Byte = clavier.GetType().GetField("key_state_table", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(clavier)
+        etat(Keys.Menu) = If(tenue, CByte(&H80), CByte(0))
+    End Sub
 
     ' Rend la spécialité choisie en tapant ses deux premières lettres, les correspondants listés, le
     ' texte de la lettre lu dans docu_data et celui du PDF imprimé.
