@@ -419,6 +419,7 @@ Partial Module ssv_ecrans
 
         ' ajout du 150703 pour rafraichir les montants en cas de tiers payant
         recalculMontantsFse((True), True, facfse.ident.regime_accident_de_travail = "08")
+        ctrl_exo = True
 
 sortir:
     End Function

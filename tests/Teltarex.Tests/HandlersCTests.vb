@@ -77,9 +77,35 @@ Public Class HandlersCTests
         Assert.That(p.ActesChoisisEnRemontant("DEQP003"), [Is].EqualTo("0|1"), p.Journal())
     End Sub
 
+    ' Le jeu CCAM du test 3 rouvert dans « Liste CCAM » : le code d'exonération 3 sur la ligne de
+    ' son acte est accepté.
+    <Test, Order(8)>
+    Public Sub CodeExonerationAccepte()
+        Assert.That(p.CodeExonerationAccepte("ECG", "3"), [Is].EqualTo("True"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
+
+    ' Rend la réponse du contrôle du code d'exonération sur la première ligne du jeu, puis ferme la
+    ' liste CCAM.
+    Public Function CodeExonerationAccepte(ByVal jeu As String, ByVal code As String) As String
+        RepondreAuxMessages()
+        Dim f As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("clic sur b_nomenCCAM", Function() Cliquer({f.b_nomenCCAM}))
+        AttendreQue("la liste CCAM", Function() Fenetre("frmNomenCCAM") IsNot Nothing AndAlso Fenetre("frmNomenCCAM").Visible AndAlso Not basnomen_frm.protect)
+        Dim l As frmNomenCCAM = Fenetre("frmNomenCCAM")
+        Dim lu As String = CStr(SurLeFil("code d'exonération", Function()
+                                                                   For i As Integer = 0 To l.Cnom.Items.Count - 1
+                                                                       If l.Cnom.GetItemText(l.Cnom.Items(i)) = jeu Then l.Cnom.SelectedIndex = i
+                                                                   Next
+                                                                   Return ssv_ecrans.ctrl_exo(1, code)
+                                                               End Function))
+        ClicJusquAuBout(l.ok)
+        AttendreQue("le retour de la liste CCAM", Function() Not enCours.Contains(f.b_nomenCCAM))
+        Return lu
+    End Function
 
     ' La recherche d'actes ouverte comme le fait « Ajouter » de la liste CCAM, l'acte tapé. Rend
     ' les lignes retenues, puis la referme.
