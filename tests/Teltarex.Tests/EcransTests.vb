@@ -55,19 +55,19 @@ Public Class EcransTests
     ' premier, un second clic le rend.
     <Test>
     Public Sub CorrespondantsDeLaDemonstrationMasquesAvecAlt()
-        Assert.That(p.CorrespondantMasqueAvecAlt("LIVRE", "MASQUE"), [Is].EqualTo("True|False"), p.Journal())
+        Assert.That(p.CorrespondantMasqueAvecAlt(), [Is].EqualTo("True|False"), p.Journal())
     End Sub
 
 End Class
 
 Partial Public Class Pilote
 
-    ' Rend « masqué après le premier clic|après le second » du correspondant livré, lu dans la base.
-    Public Function CorrespondantMasqueAvecAlt(ByVal livre As String, ByVal nom As String) As String
+    ' Rend « masqué après le premier clic|après le second » du correspondant livré LIVRE, lu dans la base.
+    Public Function CorrespondantMasqueAvecAlt() As String
         RepondreAuxMessages()
         SurLeFil("correspondant livré", Function()
                                             basSQL.SqlInit()
-                                            basSQL.SqlAjout("nom", livre)
+                                            basSQL.SqlAjout("nom", "LIVRE")
                                             Return basSQL.SqlInsert(BasCommun.db_com, "repertoire_base")
                                         End Function)
         Dim f As frmcourrier = Ecran(207, "frmcourrier")
@@ -75,7 +75,7 @@ Partial Public Class Pilote
         AttendreQue("les correspondants", Function() Ouverte("frmdefdesti") IsNot Nothing)
         Dim d As frmdefdesti = Fenetre("frmdefdesti")
         SurLeFil("correspondant", Function()
-                                      d.tnom.Text = nom
+                                      d.tnom.Text = "MASQUE"
                                       d.tprenom.Text = "Jean"
                                       Return Nothing
                                   End Function)
@@ -90,7 +90,7 @@ Partial Public Class Pilote
                                                       Finally
                                                           AltTenue(False)
                                                       End Try
-                                                      Return basSQL.SqlSelect(BasCommun.db_com, "repertoire_base", "nom = '" & livre & "'").Fields("annule").Value
+                                                      Return basSQL.SqlSelect(BasCommun.db_com, "repertoire_base", "nom = 'LIVRE'").Fields("annule").Value
                                                   End Function)))
         Next
         SurLeFil("sep_demo rendu", Function() SepDemo(0))

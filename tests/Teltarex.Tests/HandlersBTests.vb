@@ -86,7 +86,7 @@ Public Class HandlersBTests
     ' la liste des zones reste vide, sans erreur.
     <Test, Order(8)>
     Public Sub ConventionSansZoneTarifaire()
-        Assert.That(p.ZonesDeLaConvention(3), [Is].EqualTo("0|-1"), p.Journal())
+        Assert.That(p.ZonesDeLaConvention(), [Is].EqualTo("0|-1"), p.Journal())
     End Sub
 
 End Class
@@ -274,19 +274,19 @@ Partial Public Class Pilote
         Return SurLeFil("cases", Function() If(f.r_base(5).Checked, "5", "") & If(f.r_base(7).Checked, "7", ""))
     End Function
 
-    ' Les zones de la convention (son numéro est sa place dans la liste) mises sous une autre le
+    ' Les zones de la convention 3 (son numéro est sa place dans la liste) mises sous une autre le
     ' temps de la choisir. Rend « zones listées|zone choisie ».
-    Public Function ZonesDeLaConvention(ByVal convention As Integer) As String
+    Public Function ZonesDeLaConvention() As String
         RepondreAuxMessages()
         Dim f As frmdefmedecin = Ecran(100, "frmdefmedecin")
         Deverrouiller(f.protection)
         Return CStr(SurLeFil("convention", Function()
-                                               BasCommun.db_com.Execute("UPDATE ssv_zone_tarif_base SET code_convention = 99 WHERE code_convention = " & convention)
+                                               BasCommun.db_com.Execute("UPDATE ssv_zone_tarif_base SET code_convention = 99 WHERE code_convention = 3")
                                                Try
-                                                   f.Cconvention.SelectedIndex = convention
+                                                   f.Cconvention.SelectedIndex = 3
                                                    Return f.ctarif.Items.Count & "|" & f.ctarif.SelectedIndex
                                                Finally
-                                                   BasCommun.db_com.Execute("UPDATE ssv_zone_tarif_base SET code_convention = " & convention & " WHERE code_convention = 99")
+                                                   BasCommun.db_com.Execute("UPDATE ssv_zone_tarif_base SET code_convention = 3 WHERE code_convention = 99")
                                                End Try
                                            End Function))
     End Function
