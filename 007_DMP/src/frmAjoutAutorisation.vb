@@ -27,10 +27,14 @@ Public Class frmAjoutAutorisation
 
         Try
             Dim choixUtilisateur As DMPLibrary.HabilitationService.actionType
-            ' Anything other than the authorisation button, including neither button checked,
-            ' sends interdiction.
+            ' Emergency access sends the authorisation in break-glass mode with the typed reason;
+            ' neither button checked sends interdiction.
             If (rbAutorisationAcces.Checked) Then
                 choixUtilisateur = DMPLibrary.HabilitationService.actionType.[autorisation]
+            ElseIf (rbBrisDeGlace.Checked) Then
+                choixUtilisateur = DMPLibrary.HabilitationService.actionType.[autorisation]
+                readSet.purposeOfUseDMP = DMPLibrary.VIHF.tPurposeOfUse.EMERGENCY
+                readSet.modeAccesRaison = tbBrisDeGlace.Text
             Else
                 choixUtilisateur = DMPLibrary.HabilitationService.actionType.[interdiction]
             End If

@@ -234,6 +234,21 @@ Public Class TravauxDmpTests
         Assert.IsFalse(dmp.initialiserEnvoiDocument(Date.Now.ToString("ddMMyyHHmmss"), "SYNTH", Nothing, False, True, True).useCPS)
     End Sub
 
+    ' Ajout d'Autorisation, l'accès en urgence (bris de glace) et son motif, Envoyer : le médecin
+    ' est autorisé, l'accès n'est pas interdit.
+    <Test, Order(10)>
+    Public Sub AccesEnUrgenceAutorise()
+        u.Faire("frmAjoutAutorisation", Sub(f)
+                                            CType(f.Controls.Find("rbBrisDeGlace", True)(0), RadioButton).Checked = True
+                                            f.Controls.Find("tbBrisDeGlace", True)(0).Text = "Patiente inconsciente"
+                                        End Sub, "btEnvoyer")
+        u.Faire("frmAjoutAutorisation", Nothing, "bt_fermer")
+        Dim ajout As New frmAjoutAutorisation
+        ajout.ShowDialog()
+        StringAssert.Contains("Autorisation modifiée avec Succès", u.Journal())
+        Assert.AreEqual("DMP actif|Autorisé", Statut(), u.Journal())
+    End Sub
+
     Private Shared Function Texte(ByVal f As Form, ByVal nom As String) As String
         Return f.Controls.Find(nom, True)(0).Text
     End Function
