@@ -156,7 +156,7 @@ Friend Class CABFile
     Private Structure FILEPATHS
         Public Target As Integer
         Public Source As Integer
-        Public Win32Error As Short
+        Public Win32Error As Integer
         Public Flags As Integer
     End Structure
 
@@ -527,7 +527,10 @@ CABGetXMLErr:
 
             Case SPFILENOTIFY_FILEEXTRACTED
                 ' copy code to do stuff after extracting a file
-                '
+                ' Param1 carries the FILEPATHS of the file: its Target and Win32Error lie where
+                ' NameInCabinet and Win32Error lie.
+                udtFP.Target = Param1.NameInCabinet
+                udtFP.Win32Error = Param1.Win32Error
                 If udtFP.Win32Error = 0 Then
                     ' success!
                     RaiseEvent AfterExtract(fStringFromPointer(udtFP.Target))
