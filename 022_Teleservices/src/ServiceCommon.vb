@@ -485,8 +485,9 @@ Public Module ServiceCommon
         If Not IsDate(sDate) Then
             Return False
         End If
-        dDate = Convert.ToDateTime(sDate)
-        ' For example, issued at 10:00:00, the assertion stays valid until 11:00:00.
+        dDate = Convert.ToDateTime(sDate).ToUniversalTime()
+        ' Read back in UTC, as UtcNow: for example, issued at 10:00:00 UTC, the assertion stays valid
+        ' until 11:00:00 UTC.
         If dDate.AddSeconds(DELAI_VALIDITE_ASSERTION_PS).CompareTo(DateTime.UtcNow) < 0 Then
             Return False
         End If

@@ -256,4 +256,27 @@ Public Class TeleservicesTests
         Assert.AreEqual("IS01" & New String("0"c, 22) & "S1180017512345638S21.2.250.1.213.1.4.8" & gs & "S3JEAN HELENE" & gs & "S4DUPONT" & gs & "S5MS615-01-1980S775056", texte)
     End Sub
 
+    ' Une assertion PS enregistrée avec son instant UTC (« Z »), lue sur un poste à l'heure de Tokyo
+    ' (UTC+9) : émise il y a une demi-heure elle vaut encore, émise il y a une heure et demie elle a
+    ' passé son heure de validité.
+    <Test>
+    Public Sub isAssertionPsValide_compte_l_heure_de_validite_en_UTC_dans_un_fuseau_en_avance()
+        Dim fichier As String = Path.Combine(TestContext.CurrentContext.TestDirectory, "TLSI", "assertionPS.xml")
+        Directory.CreateDirectory(Path.GetDirectoryName(fichier))
+        Dim fuseau As String = Environment.GetEnvironmentVariable("TZ")
+        Environment.SetEnvironmentVariable("TZ", "Asia/Tokyo")
+        TimeZoneInfo.ClearCachedData()
+        Try
+            For Each minutes As Integer In {30, 90}
+                Dim instant As String = Date.UtcNow.AddMinutes(-minutes).ToString("yyyy-MM-dd'T'HH:mm:ss.fff'Z'", Globalization.CultureInfo.InvariantCulture)
+                File.WriteAllText(fichier, "<Assertion IssueInstant=""" & instant & """><Subject>899700012345</Subject></Assertion>")
+                Assert.AreEqual(minutes = 30, ServiceCommon.isAssertionPsValide("899700012345"), minutes & " min")
+            Next
+        Finally
+            Environment.SetEnvironmentVariable("TZ", fuseau)
+            TimeZoneInfo.ClearCachedData()
+            File.Delete(fichier)
+        End Try
+    End Sub
+
 End Class
