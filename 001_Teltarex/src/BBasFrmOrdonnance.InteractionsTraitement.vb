@@ -300,6 +300,9 @@ Partial Module BBasFrmOrdonnance
                     Rs.MoveNext()
                 Next i
             Catch ex As Exception
+                ' As when the loop runs on the form's thread, a failure shows its message (on the
+                ' form's thread) and the records after it stay unloaded; an abort shows nothing.
+                If Not TypeOf ex Is ThreadAbortException Then ChargeOrdoSync.Invoke(New MethodInvoker(Sub() MsgBox(ex.Message, MsgBoxStyle.Exclamation, "InitOrdonnanceTraitement")))
             End Try
             ' This is a separate Try, so the completion callback still runs when the loop failed
             ' part way.
