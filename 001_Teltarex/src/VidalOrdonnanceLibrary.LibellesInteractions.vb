@@ -409,8 +409,9 @@ Partial Class VidalOrdonnanceLibrary
             listUvSubstances.Add(Ordonnance.Medicament(ire).NumUv)
         Next
 
-        ' The lookup covers every product on the prescription. Every couple it returns is credited
-        ' to the line iMedicament, whichever pair it concerns.
+        ' The lookup covers every product on the prescription. A couple is credited to the line
+        ' iMedicament only when its ProductA is that line's product, as in
+        ' CalculInteractionEntreTousMedicaments.
         Dim redundantInteractionCoupleList = vidal.vapi.GetService(Of DorroRo.Services.RedundantInteractionService).SearchRedundantInteractionByProductIds(listUvSubstances)
         If redundantInteractionCoupleList Is Nothing Then
             Nb = 0
@@ -418,6 +419,7 @@ Partial Class VidalOrdonnanceLibrary
         End If
 
         For Each couple In redundantInteractionCoupleList
+            If couple.ProductA.Id <> Ordonnance.Medicament(iMedicament).NumUv Then Continue For
             Nb = Nb + 1
             ' Slot 7 is added to and never reset here, so repeated calls accumulate count and
             ' text.
