@@ -231,9 +231,16 @@ Module LOI
         Next
 
 
+        ' The list file keeps its 42-byte header and its control part; the list and its 8-digit
+        ' length in between are replaced.
+        Dim contenu As Byte() = IO.File.ReadAllBytes(path_dloi)
+        Dim longueur_LR As Integer = CInt(System.Text.Encoding.ASCII.GetString(contenu, 42, 8))
         Dim fichierLOIS As IO.FileStream
-        fichierLOIS = IO.File.Open(path_dloi, IO.FileMode.Open)
+        fichierLOIS = IO.File.Open(path_dloi, IO.FileMode.Create)
+        fichierLOIS.Write(contenu, 0, 42)
+        fichierLOIS.Write(System.Text.Encoding.ASCII.GetBytes(donnees_LOI_mis_a_jour.Length.ToString("D8")), 0, 8)
         fichierLOIS.Write(donnees_LOI_mis_a_jour, 0, donnees_LOI_mis_a_jour.Length)
+        fichierLOIS.Write(contenu, 50 + longueur_LR, contenu.Length - 50 - longueur_LR)
         fichierLOIS.Close()
         donnees_LOI = donnees_LOI_mis_a_jour
     End Sub

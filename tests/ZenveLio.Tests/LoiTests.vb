@@ -10,9 +10,13 @@ Imports Org.BouncyCastle.Crypto
 <TestFixture>
 Public Class LoiTests
 
-    ''' <summary>Un fichier LOI : en-tête, liste, contrôle sans signature, certificat joint.</summary>
-    Private Shared Function FichierLoi(dossier As String, cle As AsymmetricCipherKeyPair, debut As Date, fin As Date) As String
-        Dim liste As Byte() = {&HFF, &H1}
+    ''' <summary>
+    ''' Un fichier LOI (ou dLOI, d'après l'extension de nomFichier) : en-tête, liste, contrôle sans
+    ''' signature, certificat joint.
+    ''' </summary>
+    Private Shared Function FichierLoi(dossier As String, cle As AsymmetricCipherKeyPair, debut As Date, fin As Date, Optional nomFichier As String = Nothing, Optional liste As Byte() = Nothing) As String
+        If liste Is Nothing Then liste = {&HFF, &H1}
+        Dim dloi As Boolean = nomFichier IsNot Nothing AndAlso nomFichier.EndsWith(".dloi")
         ' Certificat du serveur de distribution, autosigné, valable de debut à fin.
         Dim generateur As New Org.BouncyCastle.X509.X509V3CertificateGenerator()
         Dim nom As New Org.BouncyCastle.Asn1.X509.X509Name("CN=" & LOI.serveur_distribution)
@@ -23,9 +27,10 @@ Public Class LoiTests
         generateur.SetNotAfter(fin.ToUniversalTime())
         generateur.SetPublicKey(cle.Public)
         Dim cert As Byte() = generateur.Generate(New Operators.Asn1SignatureFactory("SHA256WithRSA", cle.Private)).GetEncoded()
-        Dim fichier As String = Path.Combine(dossier, Guid.NewGuid().ToString("N") & ".loi")
+        Dim fichier As String = Path.Combine(dossier, If(nomFichier, Guid.NewGuid().ToString("N") & ".loi"))
         Using f As New FileStream(fichier, FileMode.Create), w As New BinaryWriter(f)
-            w.Write(Text.Encoding.ASCII.GetBytes("0001" & "LOI".PadRight(20) & "01" & "000000000001" & "0801" & liste.Length.ToString("D8")))
+            ' Une dLOI porte en plus les références des listes précédente et actuelle, et sa signature.
+            w.Write(Text.Encoding.ASCII.GetBytes("0001" & If(dloi, "DLOI", "LOI").PadRight(20) & "01" & "000000000001" & "0801" & If(dloi, "000000000001" & "000000000002" & "0000", "") & liste.Length.ToString("D8")))
             w.Write(liste)
             w.Write(Text.Encoding.ASCII.GetBytes("0000" & "0000" & cert.Length.ToString("D4")))
             w.Write(cert)
@@ -50,6 +55,31 @@ Public Class LoiTests
             LOI.charger_Fichier_LOI(FichierLoi(dossier, cle, Now.AddYears(-2), Now.AddYears(-1)), donnees)
             Assert.IsNull(donnees)
         Finally
+            Directory.Delete(dossier, True)
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub UneMiseAJourParDLoiGardeLEnTeteDeLaListe()
+        Dim dossier As String = Path.Combine(Path.GetTempPath(), "loi-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dossier)
+        Dim courant As String = Environment.CurrentDirectory
+        Try
+            Dim generateur As New Generators.RsaKeyPairGenerator()
+            generateur.Init(New KeyGenerationParameters(New Org.BouncyCastle.Security.SecureRandom(), 2048))
+            Dim cle As AsymmetricCipherKeyPair = generateur.GenerateKeyPair()
+            ' La liste (FF 01) et sa mise à jour, plus longue d'un octet, dans le dossier courant.
+            FichierLoi(dossier, cle, Now.AddDays(-1), Now.AddYears(1), "200804111007.loi")
+            FichierLoi(dossier, cle, Now.AddDays(-1), Now.AddYears(1), "190001011000_200804101001.dloi", {&HF, &H0, &H80})
+            Environment.CurrentDirectory = dossier
+            LOI.charger_LOI()
+            LOI.mettre_a_jour_LOI()
+            ' La liste écrite se relit : la liste mise à jour, avec son en-tête et son contrôle.
+            Dim donnees As Byte() = Nothing
+            LOI.charger_Fichier_LOI("200804111007.loi", donnees)
+            Assert.AreEqual(New Byte() {&HF0, &H1, &H80}, donnees)
+        Finally
+            Environment.CurrentDirectory = courant
             Directory.Delete(dossier, True)
         End Try
     End Sub
