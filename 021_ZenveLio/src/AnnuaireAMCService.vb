@@ -248,12 +248,15 @@ Public Module AnnuaireAMCService
             Dim foundcertificates As X509Certificate2Collection = certificates.Find(X509FindType.FindByTimeValid, DateTime.Now, False)
             Dim enumerator As X509Certificate2Enumerator = foundcertificates.GetEnumerator
             Dim strCertDistinguished_Name As String
+            ' The card's certificates come from the test authorities with a test card or in
+            ' agreement mode, as for the URL above; otherwise from the production ones.
+            Dim emetteurAC As String = If(Teleservices.structures_publiques_generales.encoursagrement = 1 Or structures_publiques_cps.carte_de_test, "CN=TEST AC IGC-SANTE ", "CN=AC IGC-SANTE ")
             ' The loop never stops early, because Exit For leaves only the extension loop. The
             ' last matching certificate in store order therefore becomes clientAAMC; with no match
             ' it stays Nothing.
             Do While enumerator.MoveNext
                 certificateSignature = enumerator.Current
-                If certificateSignature.Issuer.Contains("TEST AC IGC-SANTE ELEMENTAIRE ORGANISATIONS") Then
+                If certificateSignature.Issuer.Contains(emetteurAC & "ELEMENTAIRE ORGANISATIONS") Then
                     For Each e As X509Extension In certificateSignature.Extensions
                         If e.Oid.Value = "2.5.29.15" Then
                             Dim ext As X509KeyUsageExtension = e
@@ -265,7 +268,7 @@ Public Module AnnuaireAMCService
                     Next
                 End If
 
-                If certificateSignature.Issuer.Contains("TEST AC IGC-SANTE FORT PERSONNES") Then
+                If certificateSignature.Issuer.Contains(emetteurAC & "FORT PERSONNES") Then
                     For Each e As X509Extension In certificateSignature.Extensions
                         If e.Oid.Value = "2.5.29.15" Then
                             Dim ext As X509KeyUsageExtension = e
