@@ -170,9 +170,12 @@ Namespace ZenveLio
                 rescps = numserie.ToString.TrimStart("0"c).PadLeft(12, "0"c)
 
                 Dim initok As Boolean = ServiceCommon.common_service_initialization(appel.Endpoint, useVitale, identifiant_Type & cle_Identifiant_Type, code_specialite, type_Id_National & id_National, numserie.PadLeft(12, "0"c), compteur, g_resCps, g_resvitale, "", False)
-                ' When initialization fails the sub returns here without writing an error file or
-                ' invoking the callback.
-                If Not initok Then Exit Sub
+                ' A failed initialization is reported as an error, with the callback, as the other
+                ' failures are.
+                If Not initok Then
+                    gereErreur(methode)
+                    Exit Sub
+                End If
                 Dim ctxLPS As ContexteLPS
                 ' The test LPS identifier is used in agreement mode or with a test card; otherwise
                 ' the production one is used.

@@ -190,9 +190,12 @@ Public Module IMTservice
             End If
             Dim ok As Boolean = common_service_initialization(lectureIMT.Endpoint, useVitale, identifiant, code_specialite, type_Id_National & id_National, numserie.PadLeft(12, "0"c), compteur, G_resCPS, G_resVitale, "", False)
 
-            ' On failed initialization the callback is not run and the statuses are left as they
-            ' were.
-            If Not ok Then Exit Sub
+            ' A failed initialization is reported as an error, with the callback, as the other
+            ' failures are.
+            If Not ok Then
+                gereErreur(methode)
+                Exit Sub
+            End If
 
             Dim lpsContext As ContexteLPS
 
