@@ -56,10 +56,10 @@ Module Versions
     End Structure
 
     Public Structure tVersionInfo
-        Dim v1 As Short
-        Dim v2 As Short
-        Dim v3 As Short
-        Dim v4 As Short
+        Dim v1 As Integer
+        Dim v2 As Integer
+        Dim v3 As Integer
+        Dim v4 As Integer
     End Structure
 
     Public Structure FileTime
@@ -163,10 +163,10 @@ Module Versions
         If p2 = 0 Then p2 = Len(v) + 1
         p3 = InStr(p2 + 1, v, ".", CompareMethod.Text)
         If p3 = 0 Then p3 = Len(v) + 1
-        StringToVersion.v1 = CShort(Left(v, p1 - 1))
-        StringToVersion.v2 = CShort(Mid(v, p1 + 1, (p2 - p1) - 1))
-        StringToVersion.v3 = CShort(Mid(v, p2 + 1, (p3 - p2) - 1))
-        StringToVersion.v4 = CShort(Mid(v, p3 + 1))
+        StringToVersion.v1 = CInt(Left(v, p1 - 1))
+        StringToVersion.v2 = CInt(Mid(v, p1 + 1, (p2 - p1) - 1))
+        StringToVersion.v3 = CInt(Mid(v, p2 + 1, (p3 - p2) - 1))
+        StringToVersion.v4 = CInt(Mid(v, p3 + 1))
     End Function
 
     Public Function ComparerVersions(ByRef v1 As tVersionInfo, ByRef v2 As tVersionInfo) As String

@@ -114,4 +114,24 @@ Public Class ScriptTests
         Assert.AreEqual(">", ComparerVersions(StringToVersion("1.10000.0.0"), StringToVersion("1.9999.0.0")))
         Assert.AreEqual("2.1.0.0", VersionToString(StringToVersion("2.1")))
     End Sub
+
+    ' Une partie de version au-delà de 32767 se lit et se compare : le fichier en 1.2.40000.50000,
+    ' plus ancien que la limite 1.2.40001.0, est remplacé (sa version dépassait un entier court et
+    ' l'instruction partait en erreur).
+    <Test>
+    Public Sub RemplaceUneVersionAuDelaDe32767()
+        Dim ab = AppDomain.CurrentDomain.DefineDynamicAssembly(New Reflection.AssemblyName("grande"), Reflection.Emit.AssemblyBuilderAccess.Save, dest)
+        ab.SetCustomAttribute(New Reflection.Emit.CustomAttributeBuilder(GetType(Reflection.AssemblyFileVersionAttribute).GetConstructor({GetType(String)}), {"1.2.40000.50000"}))
+        ab.DefineVersionInfoResource()
+        ab.DefineDynamicModule("grande", "grande.dll")
+        ab.Save("grande.dll")
+        Ecrire(maj, "grande.dll", "nouveau")
+        Ecrire(maj, "maj.txt", "VERSIONINFERIEURE*grande.dll*%ORIGINE*%DESTINATION*1.2.40001.0" & vbCrLf)
+
+        Using boites As New Boites()
+            traiter_fichier("C:\maj\maj.txt")
+            Assert.AreEqual(0, boites.Inattendues)
+        End Using
+        Assert.AreEqual("nouveau", Lire("grande.dll"))
+    End Sub
 End Class
