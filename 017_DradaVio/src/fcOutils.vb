@@ -249,6 +249,7 @@ localerror:
 
     vp1dir = strPath1
     vp2dir = strPath2
+    vp3dir = ""
 
     ' Input and result pass through module variables. vp3dir is read after the modal dialog
     ' closes.

@@ -49,4 +49,25 @@ Public Class FrmmajTests
             f.Dispose()
         End Try
     End Sub
+
+    ' La recherche du fichier d'initialisation (findpath) refermée par sa case de fermeture, sans
+    ' choix, rend un nom vide (l'abandon) et non le fichier choisi à la recherche précédente.
+    <Test>
+    Public Sub RechercheFermeeSansChoixRendUnNomVide()
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c", "recherche")
+        Directory.CreateDirectory(dossier)
+        File.WriteAllText(Path.Combine(dossier, "fisim32.ini"), "")
+        Dim choisir As Boolean = True
+        Using minuteur As New Timer With {.Interval = 200}
+            AddHandler minuteur.Tick, Sub()
+                                          Dim f As WinSeek = Application.OpenForms.OfType(Of WinSeek)().FirstOrDefault(Function(x) x.Visible)
+                                          If f Is Nothing Then Exit Sub
+                                          If choisir Then f.filList.SelectedIndex = 0 : f.Command2.PerformClick() Else f.Close()
+                                      End Sub
+            minuteur.Start()
+            StringAssert.EndsWith("\fisim32.ini", findpath("C:\recherche", "fisim32.ini"))
+            choisir = False
+            Assert.AreEqual("", findpath("C:\recherche", "fisim32.ini"))
+        End Using
+    End Sub
 End Class
