@@ -478,7 +478,7 @@ Command2_Click_Error:
     Private Sub Text1_Enter(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.Enter
         Command7.Enabled = False
         Text1.Text = UCase(Text1.Text)
-        If Dir(Text1.Text) <> "" And Combo1.Text <> "" Then Command7.Enabled = True
+        If Strings.Right(Text1.Text, 15) = "\BD\IXRANIX.MDB" And Dir(Text1.Text) <> "" And Combo1.Text <> "" Then Command7.Enabled = True
     End Sub
     Private Sub Text1_Leave(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Text1.Leave
         Command7.Enabled = False
