@@ -16,7 +16,7 @@ Module basRasFunction
     Private Structure RASEntryName
         Public dwSize As Integer
 
-        <VBFixedArray(RAS_MaxEntryName)>
+        <VBFixedArray(RAS_MaxEntryName), MarshalAs(UnmanagedType.ByValArray, SizeConst:=RAS_MaxEntryName + 1)>
         Public szEntryName() As Byte
 
         Public Sub Initialize()
@@ -61,7 +61,7 @@ Module basRasFunction
     Private Declare Function lstrcpy Lib "kernel32" Alias "lstrcpyA" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef lpString1 As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpString2 As String) As Integer
     Private Declare Function RasDial Lib "rasapi32.dll" Alias "RasDialA" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef lpRasDialExtensions As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, ByRef lprasdialparams As RASDIALPARAMS, ByVal dwNotifierType As Integer, ByRef lpvNotifier As Integer, ByRef lphRasConn As Integer) As Integer
     Private Declare Function RasHangUp Lib "rasapi32.dll" Alias "RasHangUpA" (ByVal lphRasConn As Integer) As Integer
-    Private Declare Function RasEnumEntries Lib "rasapi32.dll" Alias "RasEnumEntriesA" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef Reserved As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, ByRef lprasentryname As RASEntryName, ByRef lpcb As Integer, ByRef lpcentries As Integer) As Integer
+    Private Declare Function RasEnumEntries Lib "rasapi32.dll" Alias "RasEnumEntriesA" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef Reserved As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, <[In](), Out()> ByVal lprasentryname() As RASEntryName, ByRef lpcb As Integer, ByRef lpcentries As Integer) As Integer
     Private Declare Function RasGetEntryDialParams Lib "rasapi32.dll" Alias "RasGetEntryDialParamsA" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpcstr As String, ByRef lprasdialparamsa As RASDIALPARAMS, ByRef lpbool As Integer) As Integer
     Private Declare Function InternetGetConnectedStateEx Lib "wininet.dll" (ByRef lpSFlags As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszConnectionName As String, ByVal dwNameLen As Integer, ByVal dwReserved As Integer) As Integer
     Public Declare Function RasGetErrorString Lib "rasapi32.dll" Alias "RasGetErrorStringA" (ByVal uErrorValue As Integer, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszErrorString As String, ByRef cBufSize As Integer) As Integer
@@ -85,9 +85,9 @@ Module basRasFunction
         For Counter = 0 To RAS_MaxEntryName - 1
             EntriesPtr(Counter).Initialize()
         Next
-        EntriesPtr(0).dwSize = Len(EntriesPtr(0))
+        EntriesPtr(0).dwSize = Marshal.SizeOf(EntriesPtr(0))
         EntriesSize = (RAS_MaxEntryName * EntriesPtr(0).dwSize)
-        RasEnumEntries(vbNullString, vbNullString, EntriesPtr(0), EntriesSize, EntriesNumber)
+        RasEnumEntries(vbNullString, vbNullString, EntriesPtr, EntriesSize, EntriesNumber)
         ' If the call writes no count, EntriesNumber stays 0 and no names are read.
         For Counter = 0 To (EntriesNumber - 1) Step 1
             Name = StrConv(Encoding.Default.GetString(EntriesPtr(Counter).szEntryName), VbStrConv.None)
@@ -136,10 +136,10 @@ Module basRasFunction
         Dim ConnectionNumber As Integer
         Dim RasEntries(RAS_MaxEntryName - 1) As RASEntryName
         Dim BufferSize As Integer
-        RasEntries(0).dwSize = Len(RasEntries(0))
+        RasEntries(0).dwSize = Marshal.SizeOf(RasEntries(0))
         BufferSize = RAS_MaxEntryName * RasEntries(0).dwSize
         RasEnumEntries(vbNullString, vbNullString, _
-                                            RasEntries(0), BufferSize, ConnectionNumber)
+                                            RasEntries, BufferSize, ConnectionNumber)
         GetConnectionNumber = ConnectionNumber
 
     End Function
