@@ -137,10 +137,11 @@ Partial Module basImprimante
             Dim boolSupAutPdf As Boolean = False
 
             ' If the old file cannot be deleted, the next suffixed name is tried: "name.pdf", then
-            ' "name1.pdf", "name2.pdf", and so on.
+            ' "name1.pdf", "name2.pdf", and so on. If the name fails with no file there (missing
+            ' folder, invalid path), no name will do: nothing is printed and False is returned.
             While (Not boolSupAutPdf)
+                Dim sTmp = printDocName
                 Try
-                    Dim sTmp = printDocName
                     If (numAuthPdf > 0) Then
                         sTmp = printDocName & numAuthPdf & ".pdf"
                     Else
@@ -152,6 +153,7 @@ Partial Module basImprimante
                     printDocName = sTmp
                 Catch Exp As Exception
                     AjouteJournal("imprCourrier_Pdf " & Exp.Message)
+                    If Not IO.File.Exists(sTmp) Then Return False
                     numAuthPdf += 1
                 End Try
             End While
