@@ -171,10 +171,8 @@ Partial Module basImprimante
 
         InitPrinter = False
 
-        InitPrinter = True
-
-        ' With no default printer number set, nothing is changed, no message is shown, and True is
-        ' returned.
+        ' With no default printer number set, or an out-of-range printer number, nothing is
+        ' changed: the error message is shown and False is returned.
         If NumImprimanteParDefaut <= -1 Then
         Else
             If GetPrivateProfileInt("options", "activerImprimantes", 1, structures_publiques_generales.tcecini) = 1 Then

@@ -104,6 +104,13 @@ Public Class HandlersATests
         Assert.That(ecrans.SyntheseRetour(), [Is].Not.EqualTo("frmresume"), ecrans.Journal())
     End Sub
 
+    ' Une imprimante d'un numéro hors de la liste des imprimantes : son initialisation, après le
+    ' message, est un échec.
+    <Test>
+    Public Sub ImprimanteHorsDeLaListeEnEchec()
+        Assert.That(ecrans.InitPrinterHorsDeLaListe(), [Is].False, ecrans.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -311,6 +318,17 @@ Public Class EcransA
     ' La biologie ouverte, Imprimer : le texte du PDF qui porte ce mot.
     Public Function BiologieImprimee(ByVal mot As String) As String
         Return Imprime(CType(Ouvrir(301, "frmdocument"), frmdocument).imprime, mot, "de la biologie")
+    End Function
+
+    ' InitPrinter d'une imprimante au numéro qui suit la liste des imprimantes (le message reçoit
+    ' sa réponse du Pilote) : rend son résultat.
+    Public Function InitPrinterHorsDeLaListe() As Boolean
+        Return Sur(Function()
+                       Dim imp As New Teleservices.ImprimanteUtil.TypeImprimante
+                       InitImprimante(imp, "frmdocument")
+                       imp.num = Drawing.Printing.PrinterSettings.InstalledPrinters.Count
+                       Return InitPrinter(basImprimante.Printer, imp)
+                   End Function)
     End Function
 
     ' Le bouton cliqué : le texte (pdftotext -layout, ou ces options) du PDF nouveau qui porte ce mot.
