@@ -95,10 +95,11 @@ Partial Module basImprimante
         End If
         If GetPrivateProfileInt("options", "activerImprimantes", 1, tcecini) = 1 Then
             If pr Is Nothing Then
-                ' Falls back to the printer at NumImprimanteParDefaut in the installed list.
-                ' prName is replaced so printSettings below targets the printer actually returned.
-                prName = Printing.PrinterSettings.InstalledPrinters(NumImprimanteParDefaut)
+                ' Falls back to the printer at NumImprimanteParDefaut in the installed list, if it
+                ' is in the list. prName is replaced so printSettings below targets the printer
+                ' actually returned.
                 Try
+                    prName = Printing.PrinterSettings.InstalledPrinters(NumImprimanteParDefaut)
                     pr = printerList.Item(prName)
                 Catch ex As Exception
                 End Try

@@ -111,6 +111,13 @@ Public Class HandlersATests
         Assert.That(ecrans.InitPrinterHorsDeLaListe(), [Is].False, ecrans.Journal())
     End Sub
 
+    ' Une imprimante d'un nom inconnu alors que l'imprimante par défaut n'est plus dans la liste
+    ' (ôtée depuis le démarrage) : aucune imprimante n'est rendue.
+    <Test>
+    Public Sub ImprimanteInconnueSansImprimanteParDefaut()
+        Assert.That(ecrans.ImprimanteInconnueSansDefaut(), [Is].True, ecrans.Journal())
+    End Sub
+
 End Class
 
 ''' <summary>
@@ -328,6 +335,20 @@ Public Class EcransA
                        InitImprimante(imp, "frmdocument")
                        imp.num = Drawing.Printing.PrinterSettings.InstalledPrinters.Count
                        Return InitPrinter(basImprimante.Printer, imp)
+                   End Function)
+    End Function
+
+    ' getImprimanteStr d'un nom inconnu, le numéro de l'imprimante par défaut mis après la liste
+    ' puis remis : rend True quand aucune imprimante n'est rendue.
+    Public Function ImprimanteInconnueSansDefaut() As Boolean
+        Return Sur(Function()
+                       Dim num As Short = NumImprimanteParDefaut
+                       NumImprimanteParDefaut = Drawing.Printing.PrinterSettings.InstalledPrinters.Count
+                       Try
+                           Return getImprimanteStr("Imprimante ôtée") Is Nothing
+                       Finally
+                           NumImprimanteParDefaut = num
+                       End Try
                    End Function)
     End Function
 
