@@ -393,7 +393,7 @@ Partial Module basImprimante
 
         ' memCurrentY is passed by value, so lowering it here only places Ligne2.
         If Not pourMesure Then
-            memCurrentY = memCurrentY - hauteur2 - bottom
+            memCurrentY = memCurrentY - _PixelsToTwipsY(hauteur2 + bottom)
             ev.Graphics.DrawString(Ligne2, police, p.Brush, _TwipsToPixelsX(x_courrier), _TwipsToPixelsY(memCurrentY))
             If optionsImpressionStandard.Length > 0 Then
                 If Mid(optionsImpressionStandard, 1, 6) = "{\rtf1" Then

@@ -104,6 +104,18 @@ Public Class HandlersATests
         Assert.That(ecrans.SyntheseRetour(), [Is].Not.EqualTo("frmresume"), ecrans.Journal())
     End Sub
 
+    ' Une biologie imprimée : la mention du bas de page (« Membre d'une association agréée... »)
+    ' finit au-dessus du bas de la page de 297 mm (16840 twips, la marge basse de l'ordonnance
+    ' étant nulle), que l'impression met à 808 points (15 twips le point d'écran, compté pour un
+    ' centième de pouce).
+    <Test>
+    Public Sub MentionDuBasDePageFinitAvantLeBasDeLaPage()
+        ecrans.Biologie("GLY", "3")
+        Dim bbox As String = ecrans.BiologieImprimee("Membre", "-bbox")
+        Dim m As Text.RegularExpressions.Match = Text.RegularExpressions.Regex.Match(bbox, "yMax=""([0-9.]+)"">Membre</word>")
+        Assert.That(Val(m.Groups(1).Value), [Is].LessThanOrEqualTo(16840 * 0.72 / 15), bbox)
+    End Sub
+
     ' Une imprimante d'un numéro hors de la liste des imprimantes : son initialisation, après le
     ' message, est un échec.
     <Test>
@@ -322,9 +334,10 @@ Public Class EcransA
             End Sub)
     End Sub
 
-    ' La biologie ouverte, Imprimer : le texte du PDF qui porte ce mot.
-    Public Function BiologieImprimee(ByVal mot As String) As String
-        Return Imprime(CType(Ouvrir(301, "frmdocument"), frmdocument).imprime, mot, "de la biologie")
+    ' La biologie ouverte, Imprimer : le texte (pdftotext -layout, ou ces options) du PDF qui
+    ' porte ce mot.
+    Public Function BiologieImprimee(ByVal mot As String, Optional ByVal options As String = "-layout") As String
+        Return Imprime(CType(Ouvrir(301, "frmdocument"), frmdocument).imprime, mot, "de la biologie", options)
     End Function
 
     ' InitPrinter d'une imprimante au numéro qui suit la liste des imprimantes (le message reçoit
