@@ -270,7 +270,7 @@ Friend Class frmdefdesti
             Catch ex As Exception
                 'Si le champ n'existe pas dans la base
             End Try
-            ctitre.Text = desti.Fields("titre").Value
+            ctitre.Text = Reduc(desti.Fields("titre").Value)
             str1 = Reduc(desti.Fields("divers").Value)
             ' Extr is called twice on the same str1: first e-mail, then fax, matching the order
             ' written in maj_enr.
