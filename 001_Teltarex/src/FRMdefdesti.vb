@@ -56,10 +56,12 @@ Friend Class frmdefdesti
 
 
         ' UpdateEnr gives the record number, which a new entry only receives here. The links below
-        ' must be written with this number, not the old one.
+        ' must be written with this number, not the old one. Only a new entry is recorded as
+        ' created in this session.
+        j = n_data
         n_data = BaseUtil.UpdateEnr(desti)
         SelEnrTb(n_data, desti)
-        ajout_n(n_data, mem_n)
+        If j <= 1 Then ajout_n(n_data, mem_n)
 
         BaseUtil.IndexEnr(relation, "num1-num2-type")
         For i = 0 To lmodele.Items.Count - 1

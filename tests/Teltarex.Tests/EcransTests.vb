@@ -58,6 +58,14 @@ Public Class EcransTests
         Assert.That(p.CorrespondantMasqueAvecAlt(), [Is].EqualTo("True|False"), p.Journal())
     End Sub
 
+    ' Un correspondant déjà dans la base, sans titre (Null), la table interdisant l'effacement :
+    ' choisi, il s'affiche avec un titre vide ; enregistré puis relu (Annuler), « Effacer » reste
+    ' interdit.
+    <Test>
+    Public Sub CorrespondantExistantSansTitreEnregistre()
+        Assert.That(p.CorrespondantExistantEnregistre(), [Is].EqualTo("|False|False"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -94,6 +102,43 @@ Partial Public Class Pilote
                                                   End Function)))
         Next
         SurLeFil("sep_demo rendu", Function() SepDemo(0))
+        ClicJusquAuBout(d.retour)
+        AttendreQue("le retour aux courriers", Function() Ouverte("frmdefdesti") Is Nothing AndAlso Not enCours.Contains(f.b_correspondant))
+        Return String.Join("|", lu)
+    End Function
+
+    ' Rend « titre affiché|Effacer permis avant|après l'enregistrement et Annuler » du correspondant
+    ' EXISTANT.
+    Public Function CorrespondantExistantEnregistre() As String
+        RepondreAuxMessages()
+        SurLeFil("correspondant existant", Function()
+                                               basSQL.SqlInit()
+                                               basSQL.SqlAjout("nom", "EXISTANT")
+                                               basSQL.SqlInsert(BasCommun.db_com, "repertoire_base")
+                                               BasCommun.db_com.Execute("UPDATE repertoire_base SET titre = Null WHERE nom = 'EXISTANT'")
+                                               BasCommun.db_com.TableDefs("repertoire_base").Properties("delete").Value = 0
+                                               Return Nothing
+                                           End Function)
+        Dim f As frmcourrier = Ecran(207, "frmcourrier")
+        Poster(f.b_correspondant)
+        AttendreQue("les correspondants", Function() Ouverte("frmdefdesti") IsNot Nothing)
+        Dim d As frmdefdesti = Fenetre("frmdefdesti")
+        Dim lu As New List(Of String)
+        Try
+            lu.Add(CStr(SurLeFil("choix", Function()
+                                             d.cnom.SelectedIndex = d.cnom.FindStringExact("EXISTANT")
+                                             Return d.ctitre.Text
+                                         End Function)))
+            lu.Add(CStr(SurLeFil("avant", Function() d.efface.Enabled)))
+            ClicJusquAuBout(d.enregistre)
+            ClicJusquAuBout(d.annule)
+            lu.Add(CStr(SurLeFil("après", Function() d.efface.Enabled)))
+        Finally
+            SurLeFil("effacement rendu", Function()
+                                             BasCommun.db_com.TableDefs("repertoire_base").Properties("delete").Value = -1
+                                             Return Nothing
+                                         End Function)
+        End Try
         ClicJusquAuBout(d.retour)
         AttendreQue("le retour aux courriers", Function() Ouverte("frmdefdesti") Is Nothing AndAlso Not enCours.Contains(f.b_correspondant))
         Return String.Join("|", lu)
