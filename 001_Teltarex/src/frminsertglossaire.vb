@@ -197,7 +197,7 @@ Friend Class frminsertglossaire
 
         If tb_glossaire.EOF = False Then
             tb_glossaire.MoveNext()
-            If tb_glossaire.EOF Or tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire Or tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
+            If tb_glossaire.EOF OrElse tb_glossaire.Fields("num_glossaire").Value <> num_insert_glossaire OrElse tb_glossaire.Fields("num_sous_glossaire").Value <> num_insert_sous_glossaire Then
                 bouton_doc_fin.Enabled = False
             Else
                 n_item = tb_glossaire.Fields("num").Value

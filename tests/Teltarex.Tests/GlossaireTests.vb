@@ -21,13 +21,21 @@ Public Class GlossaireTests
         Assert.That(p.FicheDeLAbrege("ABDO", "Abdomen souple"), [Is].EqualTo("ABDO|Abdomen souple"), p.Journal())
     End Sub
 
+    ' Le dernier abrégé écrit (le dernier de la table), sa fiche ouverte par « Modifier », puis
+    ' « Suivant » : la fiche reste sur lui, « Suivant » éteint.
+    <Test>
+    Public Sub SuivantSurLeDernierAbrege()
+        Assert.That(p.FicheDeLAbrege("ZYGO", "Zygoma", True), [Is].EqualTo("ZYGO|Zygoma|ZYGO|False"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
 
     ' L'abrégé écrit dans le glossaire 1, le glossaire affiché, l'abrégé choisi et « Modifier » :
-    ' rend « nom|texte » de la fiche ouverte, puis la ferme par Annuler.
-    Public Function FicheDeLAbrege(ByVal nom As String, ByVal texte As String) As String
+    ' rend « nom|texte » de la fiche ouverte (avec suivant, « Suivant » cliqué : puis « |nom|Suivant
+    ' permis »), puis la ferme par Annuler.
+    Public Function FicheDeLAbrege(ByVal nom As String, ByVal texte As String, Optional ByVal suivant As Boolean = False) As String
         RepondreAuxMessages()
         Dim g As frmglossaire = Global.Teltarex.My.MyProject.Forms.frmglossaire
         SurLeFil("abrégé et glossaire", Function()
@@ -54,6 +62,10 @@ Partial Public Class Pilote
                                                  f.frminsertglossaire_Activated(f, EventArgs.Empty)
                                                  Return f.nom.Text & "|" & f.texte.Text
                                              End Function)
+        If suivant Then
+            ClicJusquAuBout(f.bouton_doc_suivant)
+            lu &= "|" & CStr(SurLeFil("suivant", Function() f.nom.Text & "|" & f.bouton_doc_suivant.Enabled))
+        End If
         ClicJusquAuBout(f.annule_frm)
         AttendreQue("la fin de Modifier", Function() Not enCours.Contains(g.modifier))
         Return lu
