@@ -433,15 +433,17 @@ Partial Friend Class frmiris
     Private Sub tservice_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles tservice.TextChanged
     End Sub
     Private Sub select_tab()
-        ' Page 4 is shown only for "confidentiel", and pages 0 to 3 only otherwise. Comparisons
-        ' ignore case under Option Compare Text.
+        ' For "confidentiel" only page 4 is left in the tabs, as Visible does not hide a tab. Any
+        ' other opening puts the five pages back in order if an earlier one took them out.
+        ' Comparisons ignore case under Option Compare Text.
         If NomOnglet = "confidentiel" Then
-            tabSesam.TabPages(0).Visible = False
-            tabSesam.TabPages(1).Visible = False
-            tabSesam.TabPages(2).Visible = False
-            tabSesam.TabPages(3).Visible = False
-            tabSesam.TabPages(4).Visible = True
+            tabSesam.TabPages.Clear()
+            tabSesam.TabPages.Add(_tabSesam_TabPage4)
         Else
+            If tabSesam.TabCount < 5 Then
+                tabSesam.TabPages.Clear()
+                tabSesam.TabPages.AddRange(New TabPage() {_tabSesam_TabPage0, _tabSesam_TabPage1, _tabSesam_TabPage2, _tabSesam_TabPage3, _tabSesam_TabPage4})
+            End If
             tabSesam.TabPages(0).Visible = True
             tabSesam.TabPages(1).Visible = True
             tabSesam.TabPages(2).Visible = True
@@ -454,7 +456,7 @@ Partial Friend Class frmiris
             Case "ssv"
                 tabSesam.SelectedIndex = id_tabSSV
             Case "confidentiel"
-                tabSesam.SelectedIndex = id_tabconf
+                tabSesam.SelectedTab = _tabSesam_TabPage4
             Case "carnet"
                 tabSesam.SelectedIndex = id_tabref
             Case "amc"

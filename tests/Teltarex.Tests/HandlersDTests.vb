@@ -24,6 +24,13 @@ Public Class HandlersDTests
         Assert.That(r(1), [Is].EqualTo(CStr(ZenveLio.structures_publiques_fse.eMode_fse.FSE_Papier)), p.Journal())
     End Sub
 
+    ' L'écran des droits ouvert sur l'onglet confidentiel ne propose que lui ; rouvert sur l'AMO,
+    ' il retrouve tous ses onglets.
+    <Test>
+    Public Sub DroitsOuvertsSurLeConfidentiel()
+        Assert.That(p.OngletsDesDroits("CONFIDENTIEL", "Paul"), [Is].EqualTo("Confidentiel/Confidentiel|Sesam Vitale,AMO - ALD,AMC,Parcours de soins,Confidentiel/AMO - ALD"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -45,6 +52,26 @@ Partial Public Class Pilote
         Dim securite As Control = Fenetre("frmfpatient").Controls.Find("securite", True)(0)
         AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing AndAlso Not enCours.Contains(securite))
     End Sub
+
+    ' Depuis l'accueil, un patient fait à l'écran ; l'écran des droits ouvert par sa fiche sur
+    ' « confidentiel » puis sur « amo ». Rend, pour chacun, « onglets proposés/onglet choisi ».
+    Public Function OngletsDesDroits(ByVal nom As String, ByVal prenom As String) As String
+        SurLeFil("accueil", Function() AppelMenu(112))
+        AttendreQue("l'accueil", Function() FenetreActive() = "frmmenu")
+        CreerPuisRetrouverPatient(nom, prenom, "01/02/1970")
+        AttendreQue("le dossier du patient", Function() PatientFait(), 120)
+        Dim fiche As Form = Fenetre("frmfpatient")
+        Dim lu As New List(Of String)
+        For Each onglet As String In {"confidentiel", "amo"}
+            Dim ouverture As IAsyncResult = fiche.BeginInvoke(New MethodInvoker(Sub() CObj(fiche).ModifDansEcranIris(onglet)))
+            AttendreQue("l'écran des droits", Function() Ouverte("frmiris") IsNot Nothing)
+            Dim f As Object = Fenetre("frmiris")
+            lu.Add(CStr(SurLeFil("onglets", Function() String.Join(",", CType(f.tabSesam, TabControl).TabPages.Cast(Of TabPage)().Select(Function(t) t.Text)) & "/" & f.tabSesam.SelectedTab.Text)))
+            ClicJusquAuBout(f.BRetour)
+            AttendreQue("le retour à la fiche", Function() Ouverte("frmiris") Is Nothing AndAlso ouverture.IsCompleted)
+        Next
+        Return String.Join("|", lu)
+    End Function
 
     ' Rend la colonne ssv de la fiche relue dans la base et le mode de la feuille de soins.
     Public Function DroitsEnregistres(ByVal nom As String, ByVal prenom As String, ByVal numSS As String) As String()
