@@ -81,6 +81,11 @@ Friend Class frminsertglossaire
             Else
                 flg_enr.Checked = False
             End If
+            ' SelEnrTb leaves the table on its "num" index; the navigation buttons walk the group
+            ' index, set back here on this entry.
+            Dim cle() As Object = {tb_glossaire.Fields("num_glossaire").Value, tb_glossaire.Fields("num_sous_glossaire").Value, tb_glossaire.Fields("nom").Value}
+            IndexEnr(tb_glossaire, "num_glossaire-num_sous_glossaire-nom")
+            SeekEnr(tb_glossaire, "=", cle(0), cle(1), cle(2))
 
         End If
 

@@ -22,10 +22,11 @@ Public Class GlossaireTests
     End Sub
 
     ' Le dernier abrégé écrit (le dernier de la table), sa fiche ouverte par « Modifier », puis
-    ' « Suivant » : la fiche reste sur lui, « Suivant » éteint.
+    ' « Suivant » : la fiche reste sur lui, « Suivant » éteint ; puis « >> » : le dernier du
+    ' glossaire, lui encore.
     <Test>
     Public Sub SuivantSurLeDernierAbrege()
-        Assert.That(p.FicheDeLAbrege("ZYGO", "Zygoma", True), [Is].EqualTo("ZYGO|Zygoma|ZYGO|False"), p.Journal())
+        Assert.That(p.FicheDeLAbrege("ZYGO", "Zygoma", True), [Is].EqualTo("ZYGO|Zygoma|ZYGO|False|ZYGO"), p.Journal())
     End Sub
 
 End Class
@@ -33,8 +34,8 @@ End Class
 Partial Public Class Pilote
 
     ' L'abrégé écrit dans le glossaire 1, le glossaire affiché, l'abrégé choisi et « Modifier » :
-    ' rend « nom|texte » de la fiche ouverte (avec suivant, « Suivant » cliqué : puis « |nom|Suivant
-    ' permis »), puis la ferme par Annuler.
+    ' rend « nom|texte » de la fiche ouverte (avec suivant, « Suivant » puis « >> » cliqués : puis
+    ' « |nom|Suivant permis|nom »), puis la ferme par Annuler.
     Public Function FicheDeLAbrege(ByVal nom As String, ByVal texte As String, Optional ByVal suivant As Boolean = False) As String
         RepondreAuxMessages()
         Dim g As frmglossaire = Global.Teltarex.My.MyProject.Forms.frmglossaire
@@ -65,6 +66,8 @@ Partial Public Class Pilote
         If suivant Then
             ClicJusquAuBout(f.bouton_doc_suivant)
             lu &= "|" & CStr(SurLeFil("suivant", Function() f.nom.Text & "|" & f.bouton_doc_suivant.Enabled))
+            ClicJusquAuBout(f.bouton_doc_fin)
+            lu &= "|" & CStr(SurLeFil("dernier", Function() f.nom.Text))
         End If
         ClicJusquAuBout(f.annule_frm)
         AttendreQue("la fin de Modifier", Function() Not enCours.Contains(g.modifier))
