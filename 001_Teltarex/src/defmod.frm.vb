@@ -207,11 +207,12 @@ erreur:
         End If
 
         ' UpdateEnr returns the saved record number, which replaces 1 for a new record. ajout_n
-        ' then records it in mem_n.
+        ' then records a new record in mem_n.
+        n = n_data
         n_data = BaseUtil.UpdateEnr(modele, False)
         SelEnrTb(n_data, modele)
 
-        ajout_n(n_data, mem_n)
+        If n = 1 Then ajout_n(n_data, mem_n)
 
         ' On the num1-num2-type key, a selected recipient without a link gets one, and an
         ' unselected recipient loses its link.

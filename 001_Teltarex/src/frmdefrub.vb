@@ -118,11 +118,12 @@ Partial Friend Class frmdefrub
 
             CtrlChampText(rub, "nom", tnom.Text)
             ' n_data takes the key returned by the update, so a new record keeps its real number
-            ' from here on. ajout_n records it in mem_n as created during this session.
+            ' from here on. Only a new record goes into mem_n, as created during this session.
+            n = n_data
             n_data = BaseUtil.UpdateEnr(rub)
             SelEnrTb(n_data, rub)
 
-            ajout_n(n_data, mem_n)
+            If n <= 1 Then ajout_n(n_data, mem_n)
 
             ' This seek needs the three-part index on num1, num2 and type. A selected item with no
             ' link gets one, and an unselected item with a link loses it, so saving twice adds no
