@@ -242,6 +242,23 @@ Public Class CartesTests
         Assert.IsTrue(File.Exists(bal & "\In\ARL000001.txt"))
     End Sub
 
+    ' Le lot préparé, puis envoyé une fois (état 3, comme l'envoi le laisse, sans ARL provisoire) :
+    ' la « Corbeille départ » l'ouvre et le liste « Envoyé ».
+    <Test>
+    Public Sub LaCorbeilleDepartListeUnLotEnvoye()
+        UneFseSignee(12)
+        UnLot()
+        executerRequete(db, "update ENVOI_LOT set ENV_ETAT = 3, NB_TRANS = 1 where ENV_CODE = 1")
+        Dim o As New OutBox()
+        Try
+            o.Show()
+            Assert.AreEqual("Corbeille départ [1 lot(s)]", o.Text)
+            Assert.AreEqual("Envoyé", o.Listelot.Rows(0).Cells(3).Value)
+        Finally
+            o.Close()
+        End Try
+    End Sub
+
     ' Diagnostic Transmission's reader test (mDiagnostic.DiagLecteur) after the reader's clock was
     ' set a day ahead (majDateLecteur): the readers and that date reported, the test failed.
     <Test>
