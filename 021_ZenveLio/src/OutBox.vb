@@ -570,183 +570,186 @@ erreur:
 
         If Not chargementLots Then
             chargementLots = True
+            ' The flag is cleared even when a row fails to load, so later reloads still run.
+            Try
 
-            Dim i As Integer
-            Dim r As Short
-            Dim c As Short
+                Dim i As Integer
+                Dim r As Short
+                Dim c As Short
 
-            Dim mode As String = ""
+                Dim mode As String = ""
 
-            Dim j As DAO.Recordset
-            Listelot.Rows.Clear()
-            Listelot.ClearSelection()
+                Dim j As DAO.Recordset
+                Listelot.Rows.Clear()
+                Listelot.ClearSelection()
 
-            Dim etats As New List(Of EtatLot)
-            ' The third box covers both sent lots and lots whose file is set to be sent again.
-            If CkLot1.CheckState = 1 Then
-                etats.Add(EtatLot.ETATLOT_AENVOYER)
-            End If
-            If ckLot2.CheckState = 1 Then
-                etats.Add(EtatLot.ETATLOT_DIFFERE)
-            End If
-            If ckLot3.CheckState = 1 Then
-                etats.Add(EtatLot.ETATLOT_ENVOYE)
-                etats.Add(EtatLot.ETATLOT_ENVOIEC)
-            End If
-
-            Dim rejete As Boolean = False
-            If ckLot4.CheckState = 1 Then
-                rejete = True
-                etats.Add(EtatLot.ETATLOT_TRAITEMANUELLEMENT)
-            End If
-
-            Dim manuel As Boolean = False
-            If ckLot5.CheckState = 1 Then
-                manuel = True
-                etats.Add(EtatLot.ETATLOT_ATRAITERMANUELLEMENT)
-            End If
-
-            ' The fourth box adds manually handled lots and the fifth adds lots to handle
-            ' manually. Their flags go to getLots together with the state list.
-            rsListeLot = getLots(etats, rejete, manuel, cPrat.Text, "", cNoLot.Text)
-            r = 1
-            ' One grid row is added per record, in recordset order. Handlers that reposition with
-            ' MoveFirst plus Move(row index) depend on row N matching record N, so rows must not
-            ' be reordered or filtered in the grid alone.
-            Do While Not rsListeLot.EOF
-                ' Appel de la base errsp
-                j = accesbd32.base_envoi.OpenRecordset("select ERSP_LIBELLE from ERREURS_RSP where ERSP_NO_LOT = '" & Replace(CStr(NullDonneZero(rsListeLot.Fields("ENV_CODE"))), "'", "''") & "' ORDER BY ERSP_IDENT DESC", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
-
-                mode = getModeLot(rsListeLot)
-
-                Listelot.Rows.Add()
-                ' Rows were cleared before the loop, so the row just added is at r - 1.
-                i = r - 1
-                c = 0
-
-                If NullDonneZero(rsListeLot.Fields("ENV_ARL_NO_LOT")) = 0 Then
-                    ' Cell 0 holds the lot code, then the mode, "/" and the ARL lot number.
-                    ' ENV_ARL_NO_LOT_DRE is used when ENV_ARL_NO_LOT is null or 0. For code 1234
-                    ' the cell starts "1234", and lookups use Val on this text to recover 1234
-                    ' from the leading digits.
-                    Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_CODE").Value & mode & "/" & NullDonneVide(rsListeLot.Fields("ENV_ARL_NO_LOT_DRE"))
-                Else
-                    Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_CODE").Value & mode & "/" & NullDonneVide(rsListeLot.Fields("ENV_ARL_NO_LOT"))
+                Dim etats As New List(Of EtatLot)
+                ' The third box covers both sent lots and lots whose file is set to be sent again.
+                If CkLot1.CheckState = 1 Then
+                    etats.Add(EtatLot.ETATLOT_AENVOYER)
                 End If
-                Listelot.Rows(i).Cells(c).Style.BackColor = System.Drawing.Color.LightGray
+                If ckLot2.CheckState = 1 Then
+                    etats.Add(EtatLot.ETATLOT_DIFFERE)
+                End If
+                If ckLot3.CheckState = 1 Then
+                    etats.Add(EtatLot.ETATLOT_ENVOYE)
+                    etats.Add(EtatLot.ETATLOT_ENVOIEC)
+                End If
 
-                c = 1
-                Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_NOM_PRAT").Value
+                Dim rejete As Boolean = False
+                If ckLot4.CheckState = 1 Then
+                    rejete = True
+                    etats.Add(EtatLot.ETATLOT_TRAITEMANUELLEMENT)
+                End If
 
-                c = 2
-                Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_NBRE_FSE").Value
+                Dim manuel As Boolean = False
+                If ckLot5.CheckState = 1 Then
+                    manuel = True
+                    etats.Add(EtatLot.ETATLOT_ATRAITERMANUELLEMENT)
+                End If
 
-                c = 3
-                ' Etat du lot
-                Select Case rsListeLot.Fields("ENV_ETAT").Value
-                    Case EtatLot.ETATLOT_ENCOURS
-                        Listelot.Rows(i).Cells(c).Value = "A envoyer"
-                    Case EtatLot.ETATLOT_AENVOYER
-                        ' A lot waiting to be sent shows "A réenvoyer" once NB_TRANS is nonzero.
-                        If NullDonneZero(rsListeLot.Fields("NB_TRANS")) = 0 Then
+                ' The fourth box adds manually handled lots and the fifth adds lots to handle
+                ' manually. Their flags go to getLots together with the state list.
+                rsListeLot = getLots(etats, rejete, manuel, cPrat.Text, "", cNoLot.Text)
+                r = 1
+                ' One grid row is added per record, in recordset order. Handlers that reposition with
+                ' MoveFirst plus Move(row index) depend on row N matching record N, so rows must not
+                ' be reordered or filtered in the grid alone.
+                Do While Not rsListeLot.EOF
+                    ' Appel de la base errsp
+                    j = accesbd32.base_envoi.OpenRecordset("select ERSP_LIBELLE from ERREURS_RSP where ERSP_NO_LOT = '" & Replace(CStr(NullDonneZero(rsListeLot.Fields("ENV_CODE"))), "'", "''") & "' ORDER BY ERSP_IDENT DESC", DAO.RecordsetTypeEnum.dbOpenDynaset, dbOptions)
+
+                    mode = getModeLot(rsListeLot)
+
+                    Listelot.Rows.Add()
+                    ' Rows were cleared before the loop, so the row just added is at r - 1.
+                    i = r - 1
+                    c = 0
+
+                    If NullDonneZero(rsListeLot.Fields("ENV_ARL_NO_LOT")) = 0 Then
+                        ' Cell 0 holds the lot code, then the mode, "/" and the ARL lot number.
+                        ' ENV_ARL_NO_LOT_DRE is used when ENV_ARL_NO_LOT is null or 0. For code 1234
+                        ' the cell starts "1234", and lookups use Val on this text to recover 1234
+                        ' from the leading digits.
+                        Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_CODE").Value & mode & "/" & NullDonneVide(rsListeLot.Fields("ENV_ARL_NO_LOT_DRE"))
+                    Else
+                        Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_CODE").Value & mode & "/" & NullDonneVide(rsListeLot.Fields("ENV_ARL_NO_LOT"))
+                    End If
+                    Listelot.Rows(i).Cells(c).Style.BackColor = System.Drawing.Color.LightGray
+
+                    c = 1
+                    Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_NOM_PRAT").Value
+
+                    c = 2
+                    Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_NBRE_FSE").Value
+
+                    c = 3
+                    ' Etat du lot
+                    Select Case rsListeLot.Fields("ENV_ETAT").Value
+                        Case EtatLot.ETATLOT_ENCOURS
                             Listelot.Rows(i).Cells(c).Value = "A envoyer"
-                        Else
-                            Listelot.Rows(i).Cells(c).Value = "A réenvoyer"
-                        End If
-                    Case EtatLot.ETATLOT_ENVOIEC
-                        Listelot.Rows(i).Cells(c).Value = "A envoyer"
-                    Case EtatLot.ETATLOT_DIFFERE
-                        Listelot.Rows(i).Cells(c).Value = "Différé"
-                    Case EtatLot.ETATLOT_ENVOYE
-                        If rsListeLot.Fields("ENV_ARL_PROV").Value = True Then
-                            Listelot.Rows(i).Cells(c).Value = "En attente"
-                        Else
-                            ' The count is exactly 1 for "Envoyé". Any other value, including 0
-                            ' when NB_TRANS is null, shows "Réenvoyé".
-                            If NullDonneZero(rsListeLot.Fields("NB_TRANS")) = 1 Then
-                                Listelot.Rows(i).Cells(c).Value = "Envoyé"
+                        Case EtatLot.ETATLOT_AENVOYER
+                            ' A lot waiting to be sent shows "A réenvoyer" once NB_TRANS is nonzero.
+                            If NullDonneZero(rsListeLot.Fields("NB_TRANS")) = 0 Then
+                                Listelot.Rows(i).Cells(c).Value = "A envoyer"
                             Else
-                                Listelot.Rows(i).Cells(c).Value = "Réenvoyé"
+                                Listelot.Rows(i).Cells(c).Value = "A réenvoyer"
+                            End If
+                        Case EtatLot.ETATLOT_ENVOIEC
+                            Listelot.Rows(i).Cells(c).Value = "A envoyer"
+                        Case EtatLot.ETATLOT_DIFFERE
+                            Listelot.Rows(i).Cells(c).Value = "Différé"
+                        Case EtatLot.ETATLOT_ENVOYE
+                            If rsListeLot.Fields("ENV_ARL_PROV").Value = True Then
+                                Listelot.Rows(i).Cells(c).Value = "En attente"
+                            Else
+                                ' The count is exactly 1 for "Envoyé". Any other value, including 0
+                                ' when NB_TRANS is null, shows "Réenvoyé".
+                                If NullDonneZero(rsListeLot.Fields("NB_TRANS")) = 1 Then
+                                    Listelot.Rows(i).Cells(c).Value = "Envoyé"
+                                Else
+                                    Listelot.Rows(i).Cells(c).Value = "Réenvoyé"
+                                End If
+                            End If
+                        Case EtatLot.ETATLOT_ARLRECU
+                            If rsListeLot.Fields("ENV_ACCEPTE").Value Then
+                                Listelot.Rows(i).Cells(c).Value = "Accepté"
+                            Else
+                                Listelot.Rows(i).Cells(c).Value = "Refusé"
+                            End If
+                        Case EtatLot.ETATLOT_ATRAITERMANUELLEMENT
+                            Listelot.Rows(i).Cells(c).Value = "A traiter manuellement"
+                        Case EtatLot.ETATLOT_TRAITEMANUELLEMENT
+                            Listelot.Rows(i).Cells(c).Value = "Traité manuellement"
+                    End Select
+
+                    c = 4
+
+                    If IsDBNull(rsListeLot.Fields("ENV_DATE_ENVOI").Value) Then
+                        Listelot.Rows(i).Cells(c).Value = ""
+                    Else
+                        Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_DATE_ENVOI").Value
+                    End If
+
+                    c = 5
+
+                    ' A received ARL with no ARL_CODE gets a generated description. Otherwise the
+                    ' treatment label is used, falling back to the newest error label, and the cell
+                    ' stays empty when neither exists.
+                    If (rsListeLot.Fields("ENV_ETAT").Value = EtatLot.ETATLOT_ARLRECU) And (IsDBNull(rsListeLot.Fields("ARL_CODE").Value)) Then
+                        If rsListeLot.Fields("ENV_ACCEPTE").Value = True Then
+                            If IsDate(rsListeLot.Fields("ENV_DATE_ARL").Value) Then
+                                Listelot.Rows(i).Cells(c).Value = "Lot accepté le " & CDate(rsListeLot.Fields("ENV_DATE_ARL").Value).ToLongDateString()
+                            Else
+                                Listelot.Rows(i).Cells(c).Value = "Lot accepté (Date Arl Inconnue)"
+                            End If
+                        Else
+                            If IsDate(rsListeLot.Fields("ENV_DATE_ARL").Value) Then
+                                Listelot.Rows(i).Cells(c).Value = "Lot refusé le " & CDate(rsListeLot.Fields("ENV_DATE_ARL").Value).ToLongDateString() & " suite à un message de service (code 3xxx)"
+                            Else
+                                Listelot.Rows(i).Cells(c).Value = "Lot refusé (Date Arl Inconnue)"
                             End If
                         End If
-                    Case EtatLot.ETATLOT_ARLRECU
-                        If rsListeLot.Fields("ENV_ACCEPTE").Value Then
-                            Listelot.Rows(i).Cells(c).Value = "Accepté"
-                        Else
-                            Listelot.Rows(i).Cells(c).Value = "Refusé"
-                        End If
-                    Case EtatLot.ETATLOT_ATRAITERMANUELLEMENT
-                        Listelot.Rows(i).Cells(c).Value = "A traiter manuellement"
-                    Case EtatLot.ETATLOT_TRAITEMANUELLEMENT
-                        Listelot.Rows(i).Cells(c).Value = "Traité manuellement"
-                End Select
-
-                c = 4
-
-                If IsDBNull(rsListeLot.Fields("ENV_DATE_ENVOI").Value) Then
-                    Listelot.Rows(i).Cells(c).Value = ""
-                Else
-                    Listelot.Rows(i).Cells(c).Value = rsListeLot.Fields("ENV_DATE_ENVOI").Value
-                End If
-
-                c = 5
-
-                ' A received ARL with no ARL_CODE gets a generated description. Otherwise the
-                ' treatment label is used, falling back to the newest error label, and the cell
-                ' stays empty when neither exists.
-                If (rsListeLot.Fields("ENV_ETAT").Value = EtatLot.ETATLOT_ARLRECU) And (IsDBNull(rsListeLot.Fields("ARL_CODE").Value)) Then
-                    If rsListeLot.Fields("ENV_ACCEPTE").Value = True Then
-                        If IsDate(rsListeLot.Fields("ENV_DATE_ARL").Value) Then
-                            Listelot.Rows(i).Cells(c).Value = "Lot accepté le " & CDate(rsListeLot.Fields("ENV_DATE_ARL").Value).ToLongDateString()
-                        Else
-                            Listelot.Rows(i).Cells(c).Value = "Lot accepté (Date Arl Inconnue)"
-                        End If
                     Else
-                        If IsDate(rsListeLot.Fields("ENV_DATE_ARL").Value) Then
-                            Listelot.Rows(i).Cells(c).Value = "Lot refusé le " & CDate(rsListeLot.Fields("ENV_DATE_ARL").Value).ToLongDateString() & " suite à un message de service (code 3xxx)"
+                        If IsDBNull(rsListeLot.Fields("ARL_LIBELLE_TRAIT").Value) Then
+                            If Not j.EOF Then
+                                Listelot.Rows(i).Cells(c).Value = j.Fields("ERSP_LIBELLE").Value
+                            End If
+
                         Else
-                            Listelot.Rows(i).Cells(c).Value = "Lot refusé (Date Arl Inconnue)"
+                            Listelot.Rows(i).Cells(c).Value = LCase(NullDonneVide(rsListeLot.Fields("ARL_LIBELLE_TRAIT")))
                         End If
                     End If
-                Else
-                    If IsDBNull(rsListeLot.Fields("ARL_LIBELLE_TRAIT").Value) Then
-                        If Not j.EOF Then
-                            Listelot.Rows(i).Cells(c).Value = j.Fields("ERSP_LIBELLE").Value
-                        End If
 
+                    c = 6
+
+                    Listelot.Rows(i).Cells(c).Value = NullDonneVide(rsListeLot.Fields("ENV_RSS_SUJET"))
+
+                    c = 7
+
+                    If NullDonneVide(rsListeLot.Fields("ENV_RSS_DEST")) = "" Then
+                        ' Without an RSS recipient, this shows "recipient/group" or just the group
+                        ' when the recipient is empty.
+                        Listelot.Rows(i).Cells(c).Value = VB.Interaction.IIf(NullDonneVide(rsListeLot.Fields("ENV_DESTINATAIRE")) <> "", NullDonneVide(rsListeLot.Fields("ENV_DESTINATAIRE")) & "/", "") & NullDonneVide(rsListeLot.Fields("ENV_REGROUP_FIC"))
                     Else
-                        Listelot.Rows(i).Cells(c).Value = LCase(NullDonneVide(rsListeLot.Fields("ARL_LIBELLE_TRAIT")))
+                        Listelot.Rows(i).Cells(c).Value = NullDonneVide(rsListeLot.Fields("ENV_RSS_DEST"))
                     End If
-                End If
 
-                c = 6
-
-                Listelot.Rows(i).Cells(c).Value = NullDonneVide(rsListeLot.Fields("ENV_RSS_SUJET"))
-
-                c = 7
-
-                If NullDonneVide(rsListeLot.Fields("ENV_RSS_DEST")) = "" Then
-                    ' Without an RSS recipient, this shows "recipient/group" or just the group
-                    ' when the recipient is empty.
-                    Listelot.Rows(i).Cells(c).Value = VB.Interaction.IIf(NullDonneVide(rsListeLot.Fields("ENV_DESTINATAIRE")) <> "", NullDonneVide(rsListeLot.Fields("ENV_DESTINATAIRE")) & "/", "") & NullDonneVide(rsListeLot.Fields("ENV_REGROUP_FIC"))
+                    rsListeLot.MoveNext()
+                    r = r + 1
+                    j.Close()
+                    j = Nothing
+                Loop
+                'surlignage du premier
+                If rsListeLot.RecordCount = 0 Then
+                    Me.Text = "Corbeille départ [aucun lot]"
                 Else
-                    Listelot.Rows(i).Cells(c).Value = NullDonneVide(rsListeLot.Fields("ENV_RSS_DEST"))
+                    Listelot.Rows(0).Selected = True
+                    Me.Text = "Corbeille départ [" & rsListeLot.RecordCount & " lot(s)]"
                 End If
-
-                rsListeLot.MoveNext()
-                r = r + 1
-                j.Close()
-                j = Nothing
-            Loop
-            'surlignage du premier
-            If rsListeLot.RecordCount = 0 Then
-                Me.Text = "Corbeille départ [aucun lot]"
-            Else
-                Listelot.Rows(0).Selected = True
-                Me.Text = "Corbeille départ [" & rsListeLot.RecordCount & " lot(s)]"
-            End If
-
-            chargementLots = False
+            Finally
+                chargementLots = False
+            End Try
         End If
 
         ' This is reset even when the guard skipped the load, so a pending change seen by the
