@@ -1894,7 +1894,7 @@ sortieok:
 
         Dim dateLimite As Date = DateAdd(DateInterval.Day, x, CDate(saisiefse(0).datesaisie))
         donfds.dateminmax(dateLimite, datemintarif, datemaxtarif)
-        changerTarif = gererChangementTarif(datemintarif, datemaxtarif, premiereLigne)
+        changerTarif = gererChangementTarif(datemintarif, datemaxtarif, 0)
 
         For i = 1 To x
             datecalc = DateAdd(DateInterval.Day, i, CDate(saisiefse(0).datesaisie))
@@ -1903,7 +1903,7 @@ sortieok:
             While ligneLibre <= MAX_LIGNES
                 If saisiefse(ligneLibre).prestasaisie = "" Then
                     If ligneLibre <> 0 Then
-                        saisiefse(ligneLibre).prestasaisie = saisiefse(premiereLigne).prestasaisie
+                        saisiefse(ligneLibre).prestasaisie = saisiefse(0).prestasaisie
                         ' A Date is stored into the text field datesaisie, so its format follows
                         ' the current culture.
                         saisiefse(ligneLibre).datesaisie = datecalc
@@ -1920,18 +1920,18 @@ sortieok:
                                 j = j + 1
                             Loop
 
-                            If Not donfds.recopieprestation140(premiereLigne, ligneLibre, changerTarif) Then
+                            If Not donfds.recopieprestation140(0, ligneLibre, changerTarif) Then
                                 'ici on affiche pas le message 
                                 i = x
                                 Exit While
                             End If
 
-                            donfds.recopieentente(ligneLibre, premiereLigne)
+                            donfds.recopieentente(ligneLibre, 0)
                             ' Both branches take the invoice-level ALD here, unlike
                             ' recopierPrestation.
                             saisiefse(ligneLibre).ald = facfse.ident.aldfse
                             If facfse.ident.fsevalid <> "O" Then
-                                donfds.recopiejustif(ligneLibre, premiereLigne)
+                                donfds.recopiejustif(ligneLibre, 0)
                             End If
                             ' The holiday and Sunday test is made, but no surcharge is added in
                             ' this procedure.
@@ -1941,14 +1941,14 @@ sortieok:
 
                         Else
                             'ligne non modifiable par l'utilisateur
-                            If Not donfds.recopieprestation140(premiereLigne, ligneLibre, changerTarif) Then
+                            If Not donfds.recopieprestation140(0, ligneLibre, changerTarif) Then
                                 i = x
                                 Exit While
                             End If
-                            donfds.recopieentente(ligneLibre, premiereLigne)
+                            donfds.recopieentente(ligneLibre, 0)
                             saisiefse(ligneLibre).ald = facfse.ident.aldfse
                             If facfse.ident.fsevalid <> "O" Then
-                                donfds.recopiejustif(ligneLibre, premiereLigne)
+                                donfds.recopiejustif(ligneLibre, 0)
                             End If
                             If isferie(saisiefse(ligneLibre).datesaisie) Or Microsoft.VisualBasic.Weekday(saisiefse(ligneLibre).datesaisie) = 1 Then
                                 'CAL FINI

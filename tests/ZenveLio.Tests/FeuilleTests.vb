@@ -94,4 +94,30 @@ Public Class FeuilleTests
         NotesTLB.DumpFacture(False, False)
         Assert.AreEqual(0, Strfse.facfse.ident.nbforcageFACAMO)
     End Sub
+
+    ' L'acte de la ligne 0 recopié un jour de plus alors que la grille défile (première ligne
+    ' visible : 1, un autre acte) : la nouvelle ligne reprend l'acte de la ligne 0, à sa date + 1.
+    <Test>
+    Public Sub LaRecopieReprendLActeDeLaLigne0()
+        db.Execute("CREATE TABLE saisie_actes" & posteuro & " (specialite TEXT(3), acte_saisi TEXT(10), ANCIEN_PRIX_DATE_FIN DATETIME, ANCIEN_PRIX_ACTE DOUBLE, PRIX_ACTE DOUBLE)")
+        db.Execute("CREATE TABLE jourferies (dateferie DATETIME)")
+        Dim situ As New Structures_publiques_services.SSVBloc
+        situ.Fields = Enumerable.Repeat("", 21).ToArray()
+        situ.Fields(13) = "01"
+        structures_publiques_cps.situcps(1) = situ
+        structures_publiques_cps.situec = 1
+        NouvelleFeuille()
+        UnActe("G", "15/03/2024", 30, 25, 70)
+        Strfse.saisiefse(1).datesaisie = "15/03/2024"
+        Strfse.saisiefse(1).prestasaisie = "VG"
+        Strfse.saisiefse(1).prestfac(0) = 2
+        Strfse.facfse.prest(2).presta_Renamed = "VG"
+        Dim changerTarif As Boolean
+        Interface_entree_librairie.recopierXFoisPrestation(1, 1, 10, changerTarif)
+        With Strfse.saisiefse(2)
+            Assert.AreEqual("G", .prestasaisie)
+            Assert.AreEqual(New Date(2024, 3, 16), CDate(.datesaisie))
+            Assert.AreEqual("G", Strfse.facfse.prest(.prestfac(0)).presta_Renamed)
+        End With
+    End Sub
 End Class
