@@ -197,6 +197,10 @@ erreurDeleteFse:
 	Private Sub bTLA4_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles bTLA4.Click
 		Dim rowIndex As Integer
 		
+		If rsfse.EOF And rsfse.BOF Then
+			Exit Sub
+		End If
+		
 		' DoEvents lets the disabled buttons repaint before the load starts.
 		bTLA4.Enabled = False
 		bTLA6.Enabled = False
