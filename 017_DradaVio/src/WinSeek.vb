@@ -60,9 +60,8 @@ L0:
 	
 	
 	Private Sub filList_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles filList.SelectedIndexChanged
-		' The path is stored on every non-empty selection, before Ok is pressed.
+		' A highlighted file only enables Ok; the path is stored when Ok confirms it.
 		If filList.Items(filList.SelectedIndex) <> "" Then
-			IxraNix.vp3dir = dirList.DirList(dirList.DirListIndex) & "\" & filList.Items(filList.SelectedIndex)
 			Command2.Enabled = True
 		Else
 			Command2.Enabled = False

@@ -70,4 +70,23 @@ Public Class FrmmajTests
             Assert.AreEqual("", findpath("C:\recherche", "fisim32.ini"))
         End Using
     End Sub
+
+    ' Un fichier surligné dans la recherche, puis la fenêtre refermée par sa case de fermeture sans
+    ' appuyer sur Ok : c'est un abandon, le nom rendu est vide.
+    <Test>
+    Public Sub RechercheFermeeApresUnFichierSurligneRendUnNomVide()
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c", "recherche")
+        Directory.CreateDirectory(dossier)
+        File.WriteAllText(Path.Combine(dossier, "fisim32.ini"), "")
+        Using minuteur As New Timer With {.Interval = 200}
+            AddHandler minuteur.Tick, Sub()
+                                          Dim f As WinSeek = Application.OpenForms.OfType(Of WinSeek)().FirstOrDefault(Function(x) x.Visible)
+                                          If f Is Nothing Then Exit Sub
+                                          f.filList.SelectedIndex = 0
+                                          f.Close()
+                                      End Sub
+            minuteur.Start()
+            Assert.AreEqual("", findpath("C:\recherche", "fisim32.ini"))
+        End Using
+    End Sub
 End Class
