@@ -201,9 +201,9 @@ Public Module ServiceCommon
         Catch ex As TLSi_AssertionLibrary.AssertionException
             Dim contenu As String = Format(Now, "dd/MM/yyyy;HH:mm:ss:ff") & ";REQUETE;ERR;" & ex.Message & " details : " & ex.ToString & vbNewLine
             My.Computer.FileSystem.WriteAllText(Application.StartupPath & "/TLSI/FisiADR.log", contenu, True)
-            ' The message box appears only when the full exception text is exactly "Slot CPS
+            ' The message box appears only when the exception's message is exactly "Slot CPS
             ' invalide". Every other error is only appended to FisiADR.log.
-            If ex.ToString = "Slot CPS invalide" Then
+            If ex.Message = "Slot CPS invalide" Then
                 MessageBox.Show("Erreur de lecture de la carte CPS" & vbNewLine & vbNewLine & "Veuillez enlevez et remettre la carte CPS du lecteur" & vbNewLine & vbNewLine & "Puis appuyez sur ""OK""")
             End If
         Catch ex2 As Exception
