@@ -324,9 +324,9 @@ Public Module ServiceCommon
         Dim retour As New ContexteLPS
         retour.Emetteur = Emetteur
         Dim tempGen As DateTime = AssertionFactory.tempsGenerationAdrUTC
-        ' In both patterns the braces, 0, T and Z are literal characters. The round trip through
-        ' text only drops ticks below one millisecond. The parsed value has Kind Unspecified, and
-        ' ToUniversalTime converts it as if it were local time.
+        ' The braces, 0 and T are literal characters; Z is written as it stands and read back as
+        ' UTC, so the parsed value is the local time and ToUniversalTime returns the same UTC
+        ' instant. The round trip through text only drops ticks below one millisecond.
         tempGen = DateTime.ParseExact(tempGen.ToString("{0:yyyy-MM-ddTHH:mm:ss.fffZ}"), "{0:yyyy-MM-ddTHH:mm:ss.fffZ}", System.Globalization.CultureInfo.InvariantCulture)
 
         retour.Temps = tempGen.ToUniversalTime()
