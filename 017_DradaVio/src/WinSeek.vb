@@ -29,7 +29,7 @@ Friend Class WinSeek
 	End Sub
 	
 	Private Sub Command2_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Command2.Click
-		If filList.Items(filList.SelectedIndex) <> "" Then
+		If filList.SelectedIndex >= 0 AndAlso filList.Items(filList.SelectedIndex) <> "" Then
 			IxraNix.vp3dir = dirList.DirList(dirList.DirListIndex) & "\" & filList.Items(filList.SelectedIndex)
 		Else
 			IxraNix.vp3dir = ""
@@ -61,7 +61,7 @@ L0:
 	
 	Private Sub filList_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles filList.SelectedIndexChanged
 		' A highlighted file only enables Ok; the path is stored when Ok confirms it.
-		If filList.Items(filList.SelectedIndex) <> "" Then
+		If filList.SelectedIndex >= 0 AndAlso filList.Items(filList.SelectedIndex) <> "" Then
 			Command2.Enabled = True
 		Else
 			Command2.Enabled = False

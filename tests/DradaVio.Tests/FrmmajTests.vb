@@ -89,4 +89,31 @@ Public Class FrmmajTests
             Assert.AreEqual("", findpath("C:\recherche", "fisim32.ini"))
         End Using
     End Sub
+
+    ' Un fichier surligné, puis un autre motif de recherche qui recharge la liste sans choix : Ok ne
+    ' tombe plus en erreur, la recherche rend un nom vide.
+    <Test>
+    Public Sub OkApresUnNouveauMotifSansChoixRendUnNomVide()
+        Dim dossier As String = Path.Combine(Environment.GetEnvironmentVariable("WIN_DRIVE_ROOT"), "c", "recherche")
+        Directory.CreateDirectory(dossier)
+        File.WriteAllText(Path.Combine(dossier, "fisim32.ini"), "")
+        Dim erreur As Exception = Nothing
+        Using minuteur As New Timer With {.Interval = 200}
+            AddHandler minuteur.Tick, Sub()
+                                          Dim f As WinSeek = Application.OpenForms.OfType(Of WinSeek)().FirstOrDefault(Function(x) x.Visible)
+                                          If f Is Nothing Then Exit Sub
+                                          f.filList.SelectedIndex = 0
+                                          f.txtSearchSpec.Text = "*.ini"
+                                          Try
+                                              f.Command2.PerformClick()
+                                          Catch ex As Exception
+                                              erreur = ex
+                                              f.Close()
+                                          End Try
+                                      End Sub
+            minuteur.Start()
+            Assert.AreEqual("", findpath("C:\recherche", "fisim32.ini"))
+        End Using
+        Assert.IsNull(erreur)
+    End Sub
 End Class
