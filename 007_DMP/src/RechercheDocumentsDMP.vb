@@ -181,9 +181,9 @@ Public Class RechercheDocumentsDMP
         If optionRecherche = optionRechercheDMP.derniereConnection Then
             Dim HrDernModifTexte As String = dateDerniereModif.Invoke
             _tdate_0.Text = HrDernModifTexte
-            ' The search window runs from the stored last-modification date to 24 months after it.
-            ' The stored text must parse as a date, otherwise CDate throws.
-            _tdate_1.Text = CStr(DateAdd(DateInterval.Month, 24, CDate(HrDernModifTexte)))
+            ' The search window runs from the stored last-modification date to 24 months after it;
+            ' with no stored date the end is left empty too, and the search has no bounds.
+            _tdate_1.Text = If(IsDate(HrDernModifTexte), CStr(DateAdd(DateInterval.Month, 24, CDate(HrDernModifTexte))), "")
         End If
 
         'recherche de la date de début de recherche

@@ -149,6 +149,33 @@ Public Class TravauxDmpTests
         Assert.AreEqual("Documents Non Intégrés : 0|Documents Intégrés : 1", r, u.Journal())
     End Sub
 
+    ' Rechercher Documents DMP, Depuis la dernière connexion, sans date de dernière connexion
+    ' gardée pour la patiente (sa première recherche) : la synthèse déposée est listée.
+    <Test, Order(3)>
+    Public Sub DocumentsDepuisUneDerniereConnexionAbsente()
+        Dim r As String = ""
+        ' Le clic est fait dans le geste : une erreur qu'il lève est notée au lieu de bloquer.
+        u.Faire("RechercheDocumentsDMP", Sub(f)
+                                             Try
+                                                 CType(f.Controls.Find("btRechDerniereConnexion", True)(0), Button).PerformClick()
+                                                 r = Lignes(f.Controls.Find("ListView1", True)(0))
+                                             Catch ex As Exception
+                                                 r = ex.Message
+                                             End Try
+                                         End Sub, "btSortir")
+        RechercheDocumentsDMP.dateDerniereModif = Function() ""
+        Try
+            Dim recherche As New RechercheDocumentsDMP
+            recherche.setDateDerniereModif = Sub(d As Date)
+                                             End Sub
+            recherche.Initialize()
+            recherche.ShowDialog()
+        Finally
+            RechercheDocumentsDMP.dateDerniereModif = Nothing
+        End Try
+        StringAssert.Contains("|Synthèse Médicale|SYNTH|Validé|", r, u.Journal())
+    End Sub
+
     ' Rechercher Documents DMP, la synthèse, CDA : sa page, temp\result.html près du programme, a son
     ' titre, sa patiente et ses sections, et s'ouvre dans le navigateur (xdg-open), sans message.
     <Test, Order(3)>
