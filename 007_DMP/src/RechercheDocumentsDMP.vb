@@ -169,10 +169,9 @@ Public Class RechercheDocumentsDMP
 
         'Recherche du type de document si choisi dans la liste
         If cbTypeDoc.SelectedIndex >= 0 And cbTypeDoc.Text.Length > 0 Then
-            ' The combo index is used directly as a typesDoc index, so the two must stay aligned.
-            ' Initialize adds one item per non-Nothing entry, so they match while typesDoc has no
-            ' Nothing entry before the selected one.
-            typeDocAAjout = structures_publiques_generales.typesDoc(cbTypeDoc.SelectedIndex).code
+            ' Initialize adds one item per non-Nothing entry of typesDoc, so the combo index counts
+            ' those entries only.
+            typeDocAAjout = structures_publiques_generales.typesDoc.Where(Function(t) t IsNot Nothing).ElementAt(cbTypeDoc.SelectedIndex).code
         ElseIf cbTypeDoc.Text.Length > 0 Then
             ' Text typed into the combo without picking an item is sent as the type code itself.
             typeDocAAjout = cbTypeDoc.Text
@@ -386,6 +385,7 @@ Public Class RechercheDocumentsDMP
                     If cdaLoc.contenuFichier IsNot Nothing Or cdaLoc.contenuHTML IsNot Nothing Then
                         Dim titreDoc As String = listeDocs(listeIndex(lvi.Index)).codeTypeDeDocument
                         For Mobjet.i = 0 To structures_publiques_generales.typesDoc.Length - 1
+                            If structures_publiques_generales.typesDoc(Mobjet.i) Is Nothing Then Continue For
                             ' The loop does not stop at the first match, so the last matching
                             ' type's display name wins. With no match the title stays the type
                             ' code.
@@ -425,6 +425,7 @@ Public Class RechercheDocumentsDMP
                 Dim nomFic As String
                 If Not structures_publiques_generales.typesDoc Is Nothing Then
                     For Mobjet.i = 0 To structures_publiques_generales.typesDoc.Length - 1
+                        If structures_publiques_generales.typesDoc(Mobjet.i) Is Nothing Then Continue For
                         If structures_publiques_generales.typesDoc(Mobjet.i).code = listeDocs(listeIndex(indexDocument)).codeTypeDeDocument Then titreDoc = structures_publiques_generales.typesDoc(Mobjet.i).displayName
                     Next
                 End If
