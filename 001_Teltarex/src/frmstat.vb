@@ -563,6 +563,9 @@ gestion_erreur:
                                 d2 = d2 + 1
                             Else
 
+                                ' The consultation's own acts are decoded into facfse.prest, which
+                                ' both branches below read.
+                                DecompNomenFse(rstSqlExec.Fields("detail_nomenclature").Value, CBool(rstSqlExec.Fields("ccam").Value), True, False, True)
                                 bTrouve = False
                                 ' Entries are combined with AND. The loop leaves at the first
                                 ' entry not found, and bTrouve then keeps the consultation out of
@@ -614,7 +617,7 @@ gestion_erreur:
                                     Else
 
                                         For k = 0 To 99
-                                            With fse_prestation(k)
+                                            With facfse.prest(k)
                                                 If .num_prestation > 0 Then
                                                     nActesExec = True
 
@@ -1031,6 +1034,8 @@ gestion_erreur:
                 nb_consultations = nb_consultations + 1
 
                 If rstSqlExec.Fields("detail_nomenclature").Value <> "" Then
+                    ' The consultation's own acts are decoded into facfse.prest before they are read.
+                    DecompNomenFse(rstSqlExec.Fields("detail_nomenclature").Value, CBool(rstSqlExec.Fields("ccam").Value), True, False, True)
                     For i = 0 To 99
                         If facfse.prest(i).num_prestation > 0 Then
 
