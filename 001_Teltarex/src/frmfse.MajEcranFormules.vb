@@ -350,9 +350,9 @@ Partial Friend Class frmfse
     Private Sub CFormuleAMC_SelectedIndexChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles CFormuleAMC.SelectedIndexChanged
 
 
-        ' event gérer sur la facture
+        ' event gérer sur la facture ; une liste vidée (SelectedIndex -1) n'a pas de formule
 
-        maj_formule_facture_actes(True, VB6.GetItemData(CFormuleAMC, CFormuleAMC.SelectedIndex), 0)
+        If CFormuleAMC.SelectedIndex > -1 Then maj_formule_facture_actes(True, VB6.GetItemData(CFormuleAMC, CFormuleAMC.SelectedIndex), 0)
 
 
     End Sub
@@ -382,7 +382,7 @@ Partial Friend Class frmfse
         If KeyCode = System.Windows.Forms.Keys.Back Then
 
             CFormuleAMC.SelectedIndex = -1
-            maj_formule_facture_actes(True, VB6.GetItemData(CFormuleAMC, CFormuleAMC.SelectedIndex), 0)
+            If CFormuleAMC.SelectedIndex > -1 Then maj_formule_facture_actes(True, VB6.GetItemData(CFormuleAMC, CFormuleAMC.SelectedIndex), 0)
             gereTopParcours()
             recalculMontantsFse(True, True, facfse.ident.regime_accident_de_travail = "08")
             maj_bouton_frm()

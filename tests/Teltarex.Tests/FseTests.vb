@@ -46,6 +46,13 @@ Public Class FseTests
         Assert.That(p.FeuilleEnMaternite("01/12/2026", "G"), [Is].EqualTo("True|O|01/12/2026|G|4|01/12/2026"), p.Journal())
     End Sub
 
+    ' Retour arrière dans la formule AMC de la facture : la liste reste sans formule choisie, la
+    ' feuille de soins reste utilisable et Retour rend la consultation.
+    <Test, Order(5)>
+    Public Sub RetourArriereDansLaFormuleAMC()
+        Assert.That(p.FormuleAMCEffacee(), [Is].EqualTo("-1|True"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -71,6 +78,22 @@ Partial Public Class Pilote
         ClicJusquAuBout(f.retour)
         AttendreQue("le retour à la consultation", Function() Not enCours.Contains(c.b_fse))
         Return lu & "|" & SurLeFil("date du patient", Function() interface_generale_TransCAM.preferencesPatient.date_maternite)
+    End Function
+
+    ' Rend « formule choisie|Retour permis » après Retour arrière dans la formule AMC de la facture.
+    Public Function FormuleAMCEffacee() As String
+        Dim c As frmconsult = Ecran(204, "frmconsult")
+        SurLeFil("clic sur b_fse", Function() Cliquer({c.b_fse}))
+        AttendreQue("la feuille de soins", Function() Ouverte("frmfse") IsNot Nothing AndAlso CObj(Fenetre("frmfse")).ss_fse.Visible)
+        Dim f As frmfse = Fenetre("frmfse")
+        Dim lu As String = SurLeFil("retour arrière", Function()
+                                                          f.ss_fse.SelectedIndex = 1
+                                                          GetType(Control).GetMethod("OnKeyDown", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(f.CFormuleAMC, New Object() {New KeyEventArgs(Keys.Back)})
+                                                          Return f.CFormuleAMC.SelectedIndex & "|" & f.retour.Enabled
+                                                      End Function)
+        ClicJusquAuBout(f.retour)
+        AttendreQue("le retour à la consultation", Function() Not enCours.Contains(c.b_fse))
+        Return lu
     End Function
 
     ' Rend « contrat|nombre de conventions listées ».
