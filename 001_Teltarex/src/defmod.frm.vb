@@ -85,8 +85,8 @@ Friend Class frmdefmod
         ' Only a non-empty stored code changes the type selection.
         If Teleservices.fonctionsCommunes.videsinull(modele.Fields("typeDoc")).Length > 0 Then
             For r = 0 To Teleservices.structures_publiques_generales.typesDoc.Length - 1
-                If modele.Fields("typeDoc").Value = Teleservices.structures_publiques_generales.typesDoc(r).code Then
-                    cbTypeDoc.SelectedIndex = r
+                If Teleservices.structures_publiques_generales.typesDoc(r) IsNot Nothing AndAlso modele.Fields("typeDoc").Value = Teleservices.structures_publiques_generales.typesDoc(r).code Then
+                    cbTypeDoc.SelectedIndex = Teleservices.structures_publiques_generales.typesDoc.Take(r).Count(Function(t) t IsNot Nothing)
                 End If
             Next
         End If
@@ -200,10 +200,10 @@ erreur:
 
         BasBase.CtrlChampText(modele, "nom", tnom.Text)
 
-        ' The combo index is used directly as the typesDoc index, so the combo must list the table
-        ' in the same order.
+        ' The combo lists the non-Nothing entries of typesDoc in their order, so its index counts
+        ' those entries only.
         If cbTypeDoc.SelectedIndex >= 0 Then
-            modele.Fields("typeDoc").Value = Teleservices.structures_publiques_generales.typesDoc(cbTypeDoc.SelectedIndex).code
+            modele.Fields("typeDoc").Value = Teleservices.structures_publiques_generales.typesDoc.Where(Function(t) t IsNot Nothing).ElementAt(cbTypeDoc.SelectedIndex).code
         End If
 
         ' UpdateEnr returns the saved record number, which replaces 1 for a new record. ajout_n
