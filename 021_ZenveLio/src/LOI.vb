@@ -130,7 +130,7 @@ Module LOI
     Function verifier_carte_vitale(ByVal num_serie_vitale As Integer) As Boolean
 
         Dim index_du_numero As Integer = num_serie_vitale \ 8
-        If index_du_numero >= donnees_LOI.Length Then Return True
+        If donnees_LOI Is Nothing OrElse index_du_numero >= donnees_LOI.Length Then Return True
         Dim droit_acces As Short = donnees_LOI(index_du_numero) And (1 << (num_serie_vitale Mod 8))
         If droit_acces = 0 Then Return False
 

@@ -84,4 +84,24 @@ Public Class LoiTests
         End Try
     End Sub
 
+    <Test>
+    Public Sub UneCarteSeVerifieApresUneListeRefusee()
+        Dim dossier As String = Path.Combine(Path.GetTempPath(), "loi-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(dossier)
+        Dim courant As String = Environment.CurrentDirectory
+        Try
+            Dim generateur As New Generators.RsaKeyPairGenerator()
+            generateur.Init(New KeyGenerationParameters(New Org.BouncyCastle.Security.SecureRandom(), 2048))
+            ' La liste du dossier courant porte un certificat expiré : elle n'est pas chargée.
+            FichierLoi(dossier, generateur.GenerateKeyPair(), Now.AddYears(-2), Now.AddYears(-1), "200804111007.loi")
+            Environment.CurrentDirectory = dossier
+            LOI.charger_LOI()
+            ' Sans liste, la carte se vérifie comme un numéro au-delà de la liste.
+            Assert.IsTrue(LOI.verifier_carte_vitale(9))
+        Finally
+            Environment.CurrentDirectory = courant
+            Directory.Delete(dossier, True)
+        End Try
+    End Sub
+
 End Class
