@@ -240,7 +240,7 @@ Public Module Strfse
         Public Sub Initialize()
             ReDim nofse(10)
             ReDim couvfse(10)
-            ReDim croix_a_imprimer(10)
+            ReDim croix_a_imprimer(15)
             ReDim ChoixFormuleSTSfacture(0)
             ReDim forcageFACAMO(0)
             ReDim forcageFACAMC(0)

@@ -81,13 +81,12 @@ Public Module modimp
         End If
     End Sub
     ''' <summary>
-    ''' Same as imprimer_croix, but through a new compatibility Printer object, in twips, and only
-    ''' when apercu in tcecini is not 1.
+    ''' Same as imprimer_croix, but with the position in twips, and only when apercu in tcecini is
+    ''' not 1.
     ''' </summary>
-    Public Sub imprimer_croix_avecapercu(ByVal num As Short)
+    Public Sub imprimer_croix_avecapercu(ByVal num As Short, ByRef e As PrintPageEventArgs)
         Dim varresult As Object
         Dim varcarac As String
-        Dim monimpri As New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer
         varcarac = Space(254)
         varresult = GetPrivateProfileString(wsrecto, "s" & CStr(num), "0,0 ", varcarac, 250, fisisoinini)
         varcarac = Trim(varcarac)
@@ -96,9 +95,7 @@ Public Module modimp
         If Trim(varcarac) <> "" Then
             If GetPrivateProfileint("impressions", "apercu", 0, tcecini) = 1 Then
             Else
-                monimpri.CurrentX = CDbl(Left(varcarac, varresult - 1)) + vmargeg
-                monimpri.CurrentY = CDbl(Right(varcarac, Len(varcarac) - varresult)) + vmargeh
-                monimpri.Print("X")
+                e.Graphics.DrawString("X", wfont, wpen.Brush, _TwipsToPixelsX(CDbl(Left(varcarac, varresult - 1)) + vmargeg), _TwipsToPixelsY(CDbl(Right(varcarac, Len(varcarac) - varresult)) + vmargeh))
             End If
         End If
     End Sub
@@ -712,15 +709,15 @@ Public Module modimp
                 If rs_des.Fields("SDES_TYPE_FACTURE").Value = 2 Then
                     ' Type 2 claims print their own titles and the complementary-insurance fields
                     ' (zones 40 to 45). They also spell out labels where other types get an "X".
-                    imprimer_zone_de_titre(34, "Date Facture")
-                    imprimer_zone_de_titre(0, "No SS Assure")
-                    imprimer_zone_de_titre(10, "Nom et prénom du malade")
-                    imprimer_zone_de_titre(14, "Régime/caisse")
-                    imprimer_zone_de_titre(40, "Données remboursement complémentaire")
+                    imprimer_zone_de_titre(34, "Date Facture", e)
+                    imprimer_zone_de_titre(0, "No SS Assure", e)
+                    imprimer_zone_de_titre(10, "Nom et prénom du malade", e)
+                    imprimer_zone_de_titre(14, "Régime/caisse", e)
+                    imprimer_zone_de_titre(40, "Données remboursement complémentaire", e)
 
-                    imprimer_zone_de_titre_c(0, "Dates des actes")
-                    imprimer_zone_de_titre_c(1, "Actes effectués")
-                    imprimer_zone_de_titre_c(2, "Montants facturés")
+                    imprimer_zone_de_titre_c(0, "Dates des actes", e)
+                    imprimer_zone_de_titre_c(1, "Actes effectués", e)
+                    imprimer_zone_de_titre_c(2, "Montants facturés", e)
 
                     imprimer_zone_de_texte_new(40, "CONTRAT : " & facfse.ident.cc.contrat, e)
                     imprimer_zone_de_texte_new(41, "DOMAINE : " & facfse.ident.cc.domaine, e)
@@ -807,17 +804,16 @@ Public Module modimp
                     End If
                 End If
 
-                ' These crosses go through the compatibility Printer object, not through
-                ' e.Graphics, and are drawn only outside preview mode.
-                If facfse.ident.croix_a_imprimer(7) Then imprimer_croix_avecapercu(7)
-                If facfse.ident.croix_a_imprimer(8) Then imprimer_croix_avecapercu(8)
-                If facfse.ident.croix_a_imprimer(9) Then imprimer_croix_avecapercu(9)
-                If facfse.ident.croix_a_imprimer(10) Then imprimer_croix_avecapercu(10)
-                If facfse.ident.croix_a_imprimer(11) Then imprimer_croix_avecapercu(11)
-                If facfse.ident.croix_a_imprimer(12) Then imprimer_croix_avecapercu(12)
-                If facfse.ident.croix_a_imprimer(13) Then imprimer_croix_avecapercu(13)
-                If facfse.ident.croix_a_imprimer(14) Then imprimer_croix_avecapercu(14)
-                If facfse.ident.croix_a_imprimer(15) Then imprimer_croix_avecapercu(15)
+                ' These crosses are drawn only outside preview mode.
+                If facfse.ident.croix_a_imprimer(7) Then imprimer_croix_avecapercu(7, e)
+                If facfse.ident.croix_a_imprimer(8) Then imprimer_croix_avecapercu(8, e)
+                If facfse.ident.croix_a_imprimer(9) Then imprimer_croix_avecapercu(9, e)
+                If facfse.ident.croix_a_imprimer(10) Then imprimer_croix_avecapercu(10, e)
+                If facfse.ident.croix_a_imprimer(11) Then imprimer_croix_avecapercu(11, e)
+                If facfse.ident.croix_a_imprimer(12) Then imprimer_croix_avecapercu(12, e)
+                If facfse.ident.croix_a_imprimer(13) Then imprimer_croix_avecapercu(13, e)
+                If facfse.ident.croix_a_imprimer(14) Then imprimer_croix_avecapercu(14, e)
+                If facfse.ident.croix_a_imprimer(15) Then imprimer_croix_avecapercu(15, e)
                 'impression lignes de la fse
                 j = 0
 
@@ -1003,14 +999,12 @@ Public Module modimp
 
     ''' <summary>
     ''' Draws a title 200 twips (about 3.5 mm) above the r&lt;numero&gt; field of the recto section,
-    ''' through a fresh compatibility Printer object. Nothing is drawn in preview mode or when Texte
-    ''' is empty.
+    ''' on the page being printed. Nothing is drawn in preview mode or when Texte is empty.
     ''' </summary>
-    Public Sub imprimer_zone_de_titre(ByRef numero As Object, ByRef Texte As Object)
+    Public Sub imprimer_zone_de_titre(ByRef numero As Object, ByRef Texte As Object, ByRef e As PrintPageEventArgs)
 
         Dim varresult, varpath1 As Object
         Dim varcarac As String
-        Dim monimpri As New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer
 
 
 
@@ -1022,9 +1016,7 @@ Public Module modimp
             If varcarac <> "" Then
                 If GetPrivateProfileint("impressions", "apercu", 0, tcecini) = 1 Then
                 Else
-                    monimpri.CurrentX = CDbl(Left(varcarac, varpath1 - 1)) + vmargeg
-                    monimpri.CurrentY = CDbl(Right(varcarac, Len(varcarac) - varpath1)) + vmargeh - 200
-                    monimpri.Print((Texte))
+                    e.Graphics.DrawString(CStr(Texte), wfont, wpen.Brush, _TwipsToPixelsX(CDbl(Left(varcarac, varpath1 - 1)) + vmargeg), _TwipsToPixelsY(CDbl(Right(varcarac, Len(varcarac) - varpath1)) + vmargeh - 200))
                 End If
             End If
         End If
@@ -1032,11 +1024,10 @@ Public Module modimp
     ''' <summary>
     ''' Same as imprimer_zone_de_titre, for the column keys c&lt;numero&gt;.
     ''' </summary>
-    Public Sub imprimer_zone_de_titre_c(ByRef numero As Object, ByRef Texte As Object)
+    Public Sub imprimer_zone_de_titre_c(ByRef numero As Object, ByRef Texte As Object, ByRef e As PrintPageEventArgs)
 
         Dim varresult, varpath1 As Object
         Dim varcarac As String
-        Dim monimpri As New Microsoft.VisualBasic.PowerPacks.Printing.Compatibility.VB6.Printer
         If Texte <> "" Then
             varcarac = Space(254)
             varresult = GetPrivateProfileString(wsrecto, "c" & numero, "0,0 ", varcarac, 250, fisisoinini)
@@ -1045,9 +1036,7 @@ Public Module modimp
             If varcarac <> "" Then
                 If GetPrivateProfileint("impressions", "apercu", 0, tcecini) = 1 Then
                 Else
-                    monimpri.CurrentX = CDbl(Left(varcarac, varpath1 - 1)) + vmargeg
-                    monimpri.CurrentY = CDbl(Right(varcarac, Len(varcarac) - varpath1)) + vmargeh - 200
-                    monimpri.Print((Texte))
+                    e.Graphics.DrawString(CStr(Texte), wfont, wpen.Brush, _TwipsToPixelsX(CDbl(Left(varcarac, varpath1 - 1)) + vmargeg), _TwipsToPixelsY(CDbl(Right(varcarac, Len(varcarac) - varpath1)) + vmargeh - 200))
                 End If
             End If
         End If

@@ -342,4 +342,54 @@ Public Class CartesTests
             structures_publiques_cartevitale.VITALE.accidenttravail = Nothing
         End Try
     End Sub
+
+    ' Duplicata d'une demande de remboursement (type 2) avec la case s7 à cocher : les titres et la
+    ' croix sont écrits sur la page imprimée (modimp.reimpression_d_une_fse_new), qui va à son terme.
+    <Test>
+    Public Sub LeDuplicataPorteSesTitresEtSesCroix()
+        NouvelleFeuille()
+        Strfse.facfse.ident.croix_a_imprimer(7) = True
+        Dim rs As DAO.Recordset = db.OpenRecordset("stockage_DES", DAO.RecordsetTypeEnum.dbOpenDynaset)
+        rs.AddNew()
+        rs.Fields("SDES_CODE").Value = 5
+        rs.Fields("SDES_TYPE_FACTURE").Value = 2
+        rs.Fields("SDES_NOPATIENT").Value = 1
+        rs.Fields("sdes_nompatient").Value = "VITALE"
+        rs.Fields("sdes_prenompatient").Value = "JEAN"
+        rs.Update()
+        rs.Close()
+        Dim groupes(2) As Teleservices.Structures_publiques_services.SSVBloc
+        groupes(0).Type = 1110 : groupes(0).Fields = {"000000005", "", "20240315"} : groupes(0).FieldsCount = 3
+        groupes(1).Type = 1610 : groupes(1).Fields = {"", "20240315", "", "G", "", "2500", "", "100", "1", "", "2500"} : groupes(1).FieldsCount = 11
+        Assert.AreNotEqual(0, Stockage.Stocker(db, "stockage", 5, groupes))
+        db.Execute("CREATE TABLE appareils (ident LONG, identification TEXT(50))")
+        ' Le titre « Date Facture » à r34 (9000 twips, soit 600 points) et la croix à s7.
+        fisisoinini = Path.Combine(dossier, "transcam.ini")
+        tcecini = Path.Combine(dossier, "tcsoin.ini")
+        donfds.wsrecto = "recto"
+        donfds.wsnouf = "nouf"
+        Teleservices.declare32.WritePrivateProfileString("recto", "r34", "9000,9000", fisisoinini)
+        Teleservices.declare32.WritePrivateProfileString("recto", "s7", "3000,9000", fisisoinini)
+        Try
+            Using page As New System.Drawing.Bitmap(1000, 1000), g As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(page)
+                g.Clear(System.Drawing.Color.White)
+                Dim cadre As New System.Drawing.Rectangle(0, 0, 1000, 1000)
+                modimp.impnfimp_i = 0
+                modimp.reimpression_d_une_fse_new(5, New System.Drawing.Printing.PrintPageEventArgs(g, cadre, cadre, New System.Drawing.Printing.PageSettings()))
+                Dim encre = Function(x0 As Integer, y0 As Integer) As Boolean
+                                For x As Integer = x0 To x0 + 40
+                                    For y As Integer = y0 - 20 To y0 + 20
+                                        If page.GetPixel(x, y).R < 128 Then Return True
+                                    Next
+                                Next
+                                Return False
+                            End Function
+                Assert.IsTrue(encre(600, 590), "titre")
+                Assert.IsTrue(encre(200, 600), "croix")
+            End Using
+        Finally
+            fisisoinini = "transcam.ini"
+            tcecini = "tcsoin.ini"
+        End Try
+    End Sub
 End Class

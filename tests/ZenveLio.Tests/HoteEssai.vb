@@ -176,7 +176,7 @@ Public Class HoteEssai
 
     Public Function recupereInfosPatientImpression(ByVal identPatient As Integer, ByVal nomPatient As String, ByVal prenomPatient As String) As tPatientInfos Implements Formsoin_interface.recupereInfosPatientImpression
         Appels.Add("recupereInfosPatientImpression")
-        Return Nothing
+        Return New tPatientInfos()
     End Function
 
     Public Sub TransImpressionFacture(ByVal nofact As Integer) Implements Formsoin_interface.TransImpressionFacture
