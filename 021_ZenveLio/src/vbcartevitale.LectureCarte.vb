@@ -499,9 +499,10 @@ Namespace ZenveLio
             Dim date_fin_24 As String = accidentTravail.Fields(id_at * 3 + 2).PadLeft(6, "0")
             Dim date_fin As String = Mid(date_fin_24, 7, 2) & "/" & Mid(date_fin_24, 5, 2) & "/" & Left(date_fin_24, 4)
             ' If the type is "01", or the third field does not give a valid date, that field is
-            ' treated as a 9-digit number padded with zeros. Digits 1-2 are the day, digits 3-4
-            ' the month, with 20 subtracted when above 20, and digits 5-6 the year. For example,
-            ' "152301234" gives day "15", month 3 and year digits "01".
+            ' treated as a 9-digit number padded with zeros. Under the practice's day-first
+            ' culture CDate reads digits 5-6 as the day, digits 3-4 as the month, with 20
+            ' subtracted when above 20, and digits 1-2 as the year, as choixat and
+            ' getOrganismesAt read it. For example, "212503157" gives 03/05/2021.
             If accidentTravail.Fields(id_at * 3 + 1) = "01" Or Not IsDate(date_fin) Then
                 Dim aaaa As String = Mid(accidentTravail.Fields(id_at * 3 + 2).PadLeft(9, "0"), 5, 2)
                 Dim mm As String = Mid(accidentTravail.Fields(id_at * 3 + 2).PadLeft(9, "0"), 3, 2)
