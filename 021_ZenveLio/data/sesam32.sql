@@ -42,6 +42,11 @@ INSERT INTO praticien (nomps, prenomps, password, codecivilite, typcarteps, typi
   agrement1, agrement2, agrement3, habfse, hablot, caisseexecutant, optioncoordination
   FROM praticien, (SELECT 200 AS n UNION SELECT 300 UNION SELECT 400 UNION SELECT 500 UNION SELECT 600) WHERE IdPS = 1;
 
+-- The heavy devices (nuclear medicine, radiotherapy) that an act line names by ident (mAppareils).
+CREATE TABLE "appareils" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "libelle" TEXT(50) COLLATE NOCASE,
+  "discipline" TEXT(255) COLLATE NOCASE, "modetraitement" TEXT(255) COLLATE NOCASE, "identification" TEXT(50) COLLATE NOCASE,
+  "Dateinstallation" DATETIME, "Puissance" TEXT(255) COLLATE NOCASE, "zoneimplantation" TEXT(255) COLLATE NOCASE, "numeroordre" LONG);
+
 -- Who replaces whom (identremplacant replaces identremplace, each with its situation).
 CREATE TABLE "remplacant" ("ident" INTEGER PRIMARY KEY AUTOINCREMENT, "idps" LONG, "identremplacant" TEXT(9) COLLATE NOCASE,
   "situationremplacant" SHORT, "identremplace" TEXT(9) COLLATE NOCASE, "situationremplace" SHORT, "datesremplacement" TEXT(24) COLLATE NOCASE);

@@ -362,7 +362,6 @@ Public Class CartesTests
         groupes(0).Type = 1110 : groupes(0).Fields = {"000000005", "", "20240315"} : groupes(0).FieldsCount = 3
         groupes(1).Type = 1610 : groupes(1).Fields = {"", "20240315", "", "G", "", "2500", "", "100", "1", "", "2500"} : groupes(1).FieldsCount = 11
         Assert.AreNotEqual(0, Stockage.Stocker(db, "stockage", 5, groupes))
-        db.Execute("CREATE TABLE appareils (ident LONG, identification TEXT(50))")
         ' Le titre « Date Facture » à r34 (9000 twips, soit 600 points) et la croix à s7.
         fisisoinini = Path.Combine(dossier, "transcam.ini")
         tcecini = Path.Combine(dossier, "tcsoin.ini")
