@@ -260,7 +260,7 @@ Partial Friend Class frmdefvar1
 			End If
 			
 			If lettre_clef.Visible = True Then var_ext.Fields("lettre_clef").Value = lettre_clef.Text
-			If coef.Visible = True Then var_ext.Fields("coeff").Value = CDec(coef.Text)
+			If coef.Visible = True Then var_ext.Fields("coeff").Value = If(coef.Text = "", 0, CDec(coef.Text))
 		End If
 		
 		
@@ -1381,6 +1381,12 @@ Partial Friend Class frmdefvar1
 	Private Sub stype_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles stype.CheckedChanged
 		Dim Index As Short = stype.GetIndex(sender)
 		stype_Click(Index, -1)
+	End Sub
+
+	' A class chosen on the screen opens its table; the class set by the opening is already open.
+	Private Sub classe_CheckedChanged(ByVal sender As Object, ByVal e As EventArgs) Handles classe.CheckedChanged
+		Dim Index As Short = classe.GetIndex(sender)
+		If sender.Checked And Index <> num_classe_var Then classe_Click(Index, -1)
 	End Sub
 
 End Class

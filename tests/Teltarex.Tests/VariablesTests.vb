@@ -38,6 +38,13 @@ Public Class VariablesTests
         Assert.That(p.ChoixDeLaListe("Mensurations"), [Is].EqualTo("Taille,Poids"), p.Journal())
     End Sub
 
+    ' Une variable de biologie nouvelle, de type nombre, enregistrée sans coefficient : elle est
+    ' dans la base, avec un coefficient nul.
+    <Test>
+    Public Sub BiologieSansCoefficientEnregistree()
+        Assert.That(p.BiologieEnregistree("Ferritine"), [Is].EqualTo("0"), p.Journal())
+    End Sub
+
 End Class
 
 Partial Public Class Pilote
@@ -87,6 +94,33 @@ Partial Public Class Pilote
                                                 Next
                                                 Return String.Join(",", noms)
                                             End Function)
+        ClicJusquAuBout(f.retour)
+        Return r
+    End Function
+
+    ' Classe biologie choisie, nouvelle variable nom de type nombre, coefficient vide, enregistrée ;
+    ' rend le coefficient lu dans bio_base ("" si elle n'y est pas), puis ferme par Retour.
+    Public Function BiologieEnregistree(ByVal nom As String) As String
+        RepondreAuxMessages()
+        SurLeFil("menu 104", Function() AppelMenu(104))
+        AttendreQue("l'écran des variables", Function() Ouverte("frmdefvar1") IsNot Nothing AndAlso Not enCours.Any())
+        Dim f As frmdefvar1 = Fenetre("frmdefvar1")
+        SurLeFil("biologie", Function()
+                                 f._classe_4.Checked = True
+                                 f.nom.Text = nom
+                                 f._stype_2.Checked = True
+                                 f.coef.Text = ""
+                                 Return Nothing
+                             End Function)
+        ' La démonstration laisse Enregistrer éteint : ce qu'il fait, maj_enr, est appelé.
+        SurLeFil("enregistrement", Function()
+                                       f.maj_enr()
+                                       Return Nothing
+                                   End Function)
+        Dim r As String = SurLeFil("relecture", Function()
+                                                    Dim rs As DAO.Recordset = basSQL.SqlSelect(BasCommun.db_com, "bio_base", "nom = '" & nom & "'")
+                                                    Return If(rs.EOF, "", CStr(rs.Fields("coeff").Value))
+                                                End Function)
         ClicJusquAuBout(f.retour)
         Return r
     End Function
