@@ -59,7 +59,7 @@ Module basRasFunction
     End Structure
 
     Private Declare Function lstrcpy Lib "kernel32" Alias "lstrcpyA" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef lpString1 As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpString2 As String) As Integer
-    Private Declare Function RasDial Lib "rasapi32.dll" Alias "RasDialA" (<MarshalAs(UnmanagedType.AnsiBStr)> ByRef lpRasDialExtensions As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, ByRef lprasdialparams As RASDIALPARAMS, ByVal dwNotifierType As Integer, ByRef lpvNotifier As Integer, ByRef lphRasConn As Integer) As Integer
+    Private Declare Function RasDial Lib "rasapi32.dll" Alias "RasDialA" (ByVal lpRasDialExtensions As IntPtr, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, ByRef lprasdialparams As RASDIALPARAMS, ByVal dwNotifierType As Integer, ByVal lpvNotifier As IntPtr, ByRef lphRasConn As Integer) As Integer
     Private Declare Function RasHangUp Lib "rasapi32.dll" Alias "RasHangUpA" (ByVal lphRasConn As Integer) As Integer
     Private Declare Function RasEnumEntries Lib "rasapi32.dll" Alias "RasEnumEntriesA" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef Reserved As String, <MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpszPhonebook As String, <[In](), Out()> ByVal lprasentryname() As RASEntryName, ByRef lpcb As Integer, ByRef lpcentries As Integer) As Integer
     Private Declare Function RasGetEntryDialParams Lib "rasapi32.dll" Alias "RasGetEntryDialParamsA" (<MarshalAs(UnmanagedType.VBByRefStr)> ByRef lpcstr As String, ByRef lprasdialparamsa As RASDIALPARAMS, ByRef lpbool As Integer) As Integer
@@ -167,7 +167,7 @@ Module basRasFunction
 
         ' With no notifier, RasDial does not return until dialing succeeds or fails. The null
         ' phonebook selects the default one.
-        rtn = RasDial(0, vbNullString, DialParams, 0&, 0, hRasConn)
+        rtn = RasDial(IntPtr.Zero, vbNullString, DialParams, 0&, IntPtr.Zero, hRasConn)
 
         If rtn <> 0 AndAlso hRasConn <> 0 Then RasHangUp(hRasConn)
         If rtn = 0 Then Dial = hRasConn Else Dial = 0
@@ -186,7 +186,7 @@ Module basRasFunction
         DialParams.dwSize = Len(DialParams)
         lstrcpy(DialParams.szEntryName(0), ConName)
         RasGetEntryDialParams(vbNullString, DialParams, 0)
-        rtn = RasDial(0, vbNullString, DialParams, 0&, 0, hRasConn)
+        rtn = RasDial(IntPtr.Zero, vbNullString, DialParams, 0&, IntPtr.Zero, hRasConn)
         If rtn = 0 Then
             AutoDial = hRasConn
         Else
