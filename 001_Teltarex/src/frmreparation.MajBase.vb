@@ -191,7 +191,8 @@ Partial Friend Class frmreparation
 								' 2-Puis le recréer avec les caractéristiques de l'étalon
 								td_base.Fields.Delete(fe.Name)
 								' Only the standard's type and size are passed when the field is
-								' recreated.
+								' recreated; its default, required and zero-length settings follow
+								' once the values are copied.
 								AjouteChamp(dwork, ta_base.Name, fe.Name, fe.Type, fe.Size, Nothing)
 								
 								' mise à jour du champ à partir de la base originale
@@ -227,6 +228,10 @@ Partial Friend Class frmreparation
 								Loop
 								rse.Close()
 								rs.Close()
+								fd = dWork.TableDefs(ta_base.Name).Fields(fe.Name)
+								fd.DefaultValue = fe.DefaultValue
+								fd.Required = fe.Required
+								If fe.Type = DAO.DataTypeEnum.dbText Or fe.Type = DAO.DataTypeEnum.dbMemo Then fd.AllowZeroLength = fe.AllowZeroLength
 							End If
 						End If
 					Next l
